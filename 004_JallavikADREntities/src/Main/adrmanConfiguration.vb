@@ -1,0 +1,63 @@
+Imports System.Data.Common
+Imports System.Data.Entity
+Imports System.Data.Entity.Core.Common
+Imports System.Data.Entity.SqlServer
+Imports System.Data.SQLite.EF6
+Imports System.Data.SQLite
+
+Imports Jallavik.Framework.Data.Sql
+
+Namespace Main
+    Public Class adrmanConfiguration
+        Inherits DbConfiguration
+
+
+#Region " Shared "
+
+'---------------------------------------------------------------------------------
+        Public Shared Function CreateConnectionForContext(ByRef cConnectionMan As clConnectionManager) As DbConnection
+            Dim MyConnection As DbConnection = Nothing
+            ' A DatabaseType of 3 opens SQLite and any value of 900 or above opens SQL Server. Any
+            ' other type returns Nothing.
+            Select Case If(cConnectionMan Is Nothing, 900, cConnectionMan.DatabaseType)
+                Case 3 'SQLite
+                    MyConnection = New SQLiteConnection(cConnectionMan.MyConnection.ConnectionString)
+            Case Is >= 900 'SQlServer
+                    MyConnection = New SqlClient.SqlConnection(cConnectionMan.MyConnection.ConnectionString)
+            End Select
+
+            Return MyConnection
+        End Function
+#End Region
+
+        Public Sub RegisterDbProviderFactories(ByVal sAssemblyName As String)
+            ' If the config has no system.data section, nothing is registered.
+            Dim dsSystemData As DataSet = CType(System.Configuration.ConfigurationManager.GetSection("system.data"), DataSet)
+            If dsSystemData IsNot Nothing Then
+                ' First throws if the section has no DbProviderFactories table.
+                Dim dtFactories As DataTable = dsSystemData.Tables.OfType(Of DataTable).First(Function(f) f.TableName = GetType(System.Data.Common.DbProviderFactories).Name)
+
+                ' Column 2 is the invariant name. An existing row with that name is removed first
+                ' so the Add below does not clash with it when this runs more than once.
+                Dim drExisting = dtFactories.Rows.Cast(Of DataRow).FirstOrDefault(Function(x) x.ItemArray(2).ToString() = sAssemblyName)
+                If drExisting IsNot Nothing Then
+                    dtFactories.Rows.Remove(drExisting)
+                End If
+
+                dtFactories.Rows.Add("SQLite Data Provider (Entity Framework 6)", ".NET Framework Data Provider for SQLite (Entity Framework 6)", sAssemblyName, GetType(SQLiteProviderFactory).AssemblyQualifiedName)
+            End If
+        End Sub
+
+        Public Sub New()
+            ' The SQLite EF6 assembly name is the invariant name for both the ADO.NET factory and
+            ' the EF provider services.
+            Dim sEFAssemblyName = GetType(SQLiteProviderFactory).Assembly.GetName().Name
+            RegisterDbProviderFactories(sEFAssemblyName)
+            SetProviderFactory(sEFAssemblyName, SQLiteFactory.Instance)
+            SetProviderFactory(sEFAssemblyName, SQLiteProviderFactory.Instance)
+            SetProviderServices(sEFAssemblyName, SQLiteProviderFactory.Instance.GetService(GetType(DbProviderServices)))
+            ' SQL Server connections use the EF SqlClient provider services.
+            SetProviderServices("System.Data.SqlClient", SqlProviderServices.Instance)
+        End Sub
+    End Class
+End Namespace

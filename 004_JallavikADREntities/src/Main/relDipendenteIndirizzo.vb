@@ -1,0 +1,86 @@
+Imports System.ComponentModel.DataAnnotations
+Imports System.ComponentModel.DataAnnotations.Schema
+Imports System.Text
+Imports System.Xml.Serialization
+Imports Jallavik.ADR.Entities.Main.Interfaces
+
+Namespace Main
+	''' <summary>
+	''' Entità per la gestione della relazione dipendente-indirizzo
+	''' </summary>
+	<Table("relDipendenteIndirizzo")>
+	Public Class relDipendenteIndirizzo
+		Implements IRelEntitaIndirizzo(Of Dipendente)
+
+		Private _GUIDP_Dipendente As Guid
+		Private _Dipendente As Dipendente
+
+		''' <summary>
+		''' GUIDP_Entita holds the employee id under the interface's generic name.
+		''' </summary>
+		<Key()>
+		<Column(Order:=0)>
+		Public Property GUIDP_Entita As Guid Implements IRelEntitaIndirizzo(Of Dipendente).GUIDP_Entita
+			Get
+				Return _GUIDP_Dipendente
+			End Get
+			Set(value As Guid)
+				_GUIDP_Dipendente = value
+			End Set
+		End Property
+
+		Public Property GUIDP_Indirizzo As Guid
+
+		Public Property DS As String
+
+		Public Property Ordine As Byte
+
+		''' <summary>
+		''' Label for the link, built as trimmed DS, then ": ", then the address text. For example,
+		''' DS " Casa " with address "Via Roma 1" gives "Casa: Via Roma 1".
+		''' </summary>
+		Public ReadOnly Property DSComplete As String
+
+			Get
+
+				Dim sb As StringBuilder = Nothing
+				Dim s As String = If(Indirizzo Is Nothing, String.Empty, Indirizzo.DSComplete)
+				' A missing or empty address shows as "<null>", so the result is never empty.
+				If String.IsNullOrEmpty(s) Then s = "<null>"
+
+				' A null or blank DS adds neither the label nor the separator.
+				If Not DS Is Nothing AndAlso Not String.IsNullOrEmpty(DS.Trim()) Then
+					sb = New StringBuilder(DS.Trim())
+					sb.Append(": ")
+				End If
+
+				If sb Is Nothing Then
+					sb = New StringBuilder(s)
+				Else
+					sb.Append(s)
+				End If
+
+				If Not sb Is Nothing Then Return sb.ToString()
+
+				Return String.Empty
+
+			End Get
+
+		End Property
+
+		'--- foreign entities
+		<XmlIgnore>
+		Public Overridable Property Entita As Dipendente Implements IRelEntitaIndirizzo(Of Dipendente).Entita
+			Get
+				Return _Dipendente
+			End Get
+			Set(value As Dipendente)
+				_Dipendente = value
+			End Set
+		End Property
+
+		Public Overridable Property Indirizzo As Indirizzo
+
+	End Class
+
+End Namespace

@@ -1,0 +1,369 @@
+Namespace Import
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmImportRaccoltaGenerica
+    Inherits System.Windows.Forms.Form
+
+    'Form esegue l'override del metodo Dispose per pulire l'elenco dei componenti.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Richiesto da Progettazione Windows Form
+    Private components As System.ComponentModel.IContainer
+
+    'NOTA: la procedura che segue è richiesta da Progettazione Windows Form
+    'Può essere modificata in Progettazione Windows Form.  
+    'Non modificarla mediante l'editor del codice.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmImportRaccoltaGenerica))
+        Me.panTitolo = New System.Windows.Forms.Panel()
+        Me.labJunk = New System.Windows.Forms.Label()
+        Me.picIco = New System.Windows.Forms.PictureBox()
+        Me.panConsole = New System.Windows.Forms.TableLayoutPanel()
+        Me.buHelp = New System.Windows.Forms.Button()
+        Me.labAvvisoSimulato = New System.Windows.Forms.Label()
+        Me.buOk = New System.Windows.Forms.Button()
+        Me.buCancel = New System.Windows.Forms.Button()
+        Me.panMain = New System.Windows.Forms.TableLayoutPanel()
+        Me.panOri = New System.Windows.Forms.GroupBox()
+        Me.tabOri = New System.Windows.Forms.TableLayoutPanel()
+        Me.txtFileName = New System.Windows.Forms.TextBox()
+        Me.buBrowse = New System.Windows.Forms.Button()
+        Me.labFileError = New System.Windows.Forms.Label()
+        Me.picFileError = New System.Windows.Forms.PictureBox()
+        Me.panPreview = New System.Windows.Forms.GroupBox()
+        Me.tabPreview = New System.Windows.Forms.TableLayoutPanel()
+        Me.labPreview = New System.Windows.Forms.Label()
+        Me.grdPreview = New Jallavik.Framework.UI.List.ucDataListView()
+        Me.panProgresso = New System.Windows.Forms.GroupBox()
+        Me.tabProgresso = New System.Windows.Forms.TableLayoutPanel()
+        Me.labProgresso = New System.Windows.Forms.Label()
+        Me.cheSimulation = New System.Windows.Forms.CheckBox()
+        Me.buImportConfig = New System.Windows.Forms.Button()
+        Me.buDetail = New System.Windows.Forms.Button()
+        Me.proProgresso = New Jallavik.Framework.UI.ucCustomProgressBar()
+        Me.diaOpen = New System.Windows.Forms.OpenFileDialog()
+        Me.hlpProv = New System.Windows.Forms.HelpProvider()
+        Me.panTitolo.SuspendLayout()
+        CType(Me.picIco, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.panConsole.SuspendLayout()
+        Me.panMain.SuspendLayout()
+        Me.panOri.SuspendLayout()
+        Me.tabOri.SuspendLayout()
+        CType(Me.picFileError, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.panPreview.SuspendLayout()
+        Me.tabPreview.SuspendLayout()
+        CType(Me.grdPreview, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.panProgresso.SuspendLayout()
+        Me.tabProgresso.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'panTitolo
+        '
+        Me.panTitolo.BackColor = System.Drawing.Color.FromArgb(CType(CType(230, Byte), Integer), CType(CType(230, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.panTitolo.Controls.Add(Me.labJunk)
+        Me.panTitolo.Controls.Add(Me.picIco)
+        resources.ApplyResources(Me.panTitolo, "panTitolo")
+        Me.panTitolo.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.panTitolo.Name = "panTitolo"
+        Me.hlpProv.SetShowHelp(Me.panTitolo, CType(resources.GetObject("panTitolo.ShowHelp"), Boolean))
+        '
+        'labJunk
+        '
+        Me.labJunk.BackColor = System.Drawing.Color.Transparent
+        resources.ApplyResources(Me.labJunk, "labJunk")
+        Me.labJunk.Name = "labJunk"
+        Me.hlpProv.SetShowHelp(Me.labJunk, CType(resources.GetObject("labJunk.ShowHelp"), Boolean))
+        '
+        'picIco
+        '
+        Me.picIco.BackColor = System.Drawing.Color.Transparent
+        Me.picIco.BackgroundImage = Global.Jallavik.Macchine.Core.Resources.Resources.imps32
+        resources.ApplyResources(Me.picIco, "picIco")
+        Me.picIco.Name = "picIco"
+        Me.hlpProv.SetShowHelp(Me.picIco, CType(resources.GetObject("picIco.ShowHelp"), Boolean))
+        Me.picIco.TabStop = False
+        '
+        'panConsole
+        '
+        resources.ApplyResources(Me.panConsole, "panConsole")
+        Me.panConsole.Controls.Add(Me.buHelp, 0, 0)
+        Me.panConsole.Controls.Add(Me.labAvvisoSimulato, 1, 0)
+        Me.panConsole.Controls.Add(Me.buOk, 2, 0)
+        Me.panConsole.Controls.Add(Me.buCancel, 3, 0)
+        Me.panConsole.Name = "panConsole"
+        Me.hlpProv.SetShowHelp(Me.panConsole, CType(resources.GetObject("panConsole.ShowHelp"), Boolean))
+        '
+        'buHelp
+        '
+        resources.ApplyResources(Me.buHelp, "buHelp")
+        Me.buHelp.Name = "buHelp"
+        Me.hlpProv.SetShowHelp(Me.buHelp, CType(resources.GetObject("buHelp.ShowHelp"), Boolean))
+        Me.buHelp.UseVisualStyleBackColor = True
+        '
+        'labAvvisoSimulato
+        '
+        resources.ApplyResources(Me.labAvvisoSimulato, "labAvvisoSimulato")
+        Me.labAvvisoSimulato.Name = "labAvvisoSimulato"
+        Me.hlpProv.SetShowHelp(Me.labAvvisoSimulato, CType(resources.GetObject("labAvvisoSimulato.ShowHelp"), Boolean))
+        '
+        'buOk
+        '
+        Me.buOk.DialogResult = System.Windows.Forms.DialogResult.OK
+        resources.ApplyResources(Me.buOk, "buOk")
+        Me.buOk.Name = "buOk"
+        Me.hlpProv.SetShowHelp(Me.buOk, CType(resources.GetObject("buOk.ShowHelp"), Boolean))
+        Me.buOk.UseVisualStyleBackColor = True
+        '
+        'buCancel
+        '
+        Me.buCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        resources.ApplyResources(Me.buCancel, "buCancel")
+        Me.buCancel.Name = "buCancel"
+        Me.hlpProv.SetShowHelp(Me.buCancel, CType(resources.GetObject("buCancel.ShowHelp"), Boolean))
+        Me.buCancel.UseVisualStyleBackColor = True
+        '
+        'panMain
+        '
+        resources.ApplyResources(Me.panMain, "panMain")
+        Me.panMain.Controls.Add(Me.panOri, 0, 0)
+        Me.panMain.Controls.Add(Me.panPreview, 0, 1)
+        Me.panMain.Controls.Add(Me.panProgresso, 0, 2)
+        Me.panMain.Name = "panMain"
+        Me.hlpProv.SetShowHelp(Me.panMain, CType(resources.GetObject("panMain.ShowHelp"), Boolean))
+        '
+        'panOri
+        '
+        resources.ApplyResources(Me.panOri, "panOri")
+        Me.panOri.Controls.Add(Me.tabOri)
+        Me.panOri.Name = "panOri"
+        Me.hlpProv.SetShowHelp(Me.panOri, CType(resources.GetObject("panOri.ShowHelp"), Boolean))
+        Me.panOri.TabStop = False
+        '
+        'tabOri
+        '
+        resources.ApplyResources(Me.tabOri, "tabOri")
+        Me.tabOri.Controls.Add(Me.txtFileName, 0, 0)
+        Me.tabOri.Controls.Add(Me.buBrowse, 2, 0)
+        Me.tabOri.Controls.Add(Me.labFileError, 1, 1)
+        Me.tabOri.Controls.Add(Me.picFileError, 0, 1)
+        Me.tabOri.Name = "tabOri"
+        Me.hlpProv.SetShowHelp(Me.tabOri, CType(resources.GetObject("tabOri.ShowHelp"), Boolean))
+        '
+        'txtFileName
+        '
+        resources.ApplyResources(Me.txtFileName, "txtFileName")
+        Me.tabOri.SetColumnSpan(Me.txtFileName, 2)
+        Me.txtFileName.Name = "txtFileName"
+        Me.txtFileName.ReadOnly = True
+        Me.hlpProv.SetShowHelp(Me.txtFileName, CType(resources.GetObject("txtFileName.ShowHelp"), Boolean))
+        '
+        'buBrowse
+        '
+        resources.ApplyResources(Me.buBrowse, "buBrowse")
+        Me.buBrowse.Name = "buBrowse"
+        Me.hlpProv.SetShowHelp(Me.buBrowse, CType(resources.GetObject("buBrowse.ShowHelp"), Boolean))
+        Me.buBrowse.UseVisualStyleBackColor = True
+        '
+        'labFileError
+        '
+        resources.ApplyResources(Me.labFileError, "labFileError")
+        Me.tabOri.SetColumnSpan(Me.labFileError, 2)
+        Me.labFileError.Name = "labFileError"
+        Me.hlpProv.SetShowHelp(Me.labFileError, CType(resources.GetObject("labFileError.ShowHelp"), Boolean))
+        '
+        'picFileError
+        '
+        resources.ApplyResources(Me.picFileError, "picFileError")
+        Me.picFileError.Name = "picFileError"
+        Me.hlpProv.SetShowHelp(Me.picFileError, CType(resources.GetObject("picFileError.ShowHelp"), Boolean))
+        Me.picFileError.TabStop = False
+        '
+        'panPreview
+        '
+        resources.ApplyResources(Me.panPreview, "panPreview")
+        Me.panPreview.Controls.Add(Me.tabPreview)
+        Me.panPreview.Name = "panPreview"
+        Me.hlpProv.SetShowHelp(Me.panPreview, CType(resources.GetObject("panPreview.ShowHelp"), Boolean))
+        Me.panPreview.TabStop = False
+        '
+        'tabPreview
+        '
+        resources.ApplyResources(Me.tabPreview, "tabPreview")
+        Me.tabPreview.Controls.Add(Me.labPreview, 0, 0)
+        Me.tabPreview.Controls.Add(Me.grdPreview, 0, 1)
+        Me.tabPreview.Name = "tabPreview"
+        Me.hlpProv.SetShowHelp(Me.tabPreview, CType(resources.GetObject("tabPreview.ShowHelp"), Boolean))
+        '
+        'labPreview
+        '
+        resources.ApplyResources(Me.labPreview, "labPreview")
+        Me.labPreview.Name = "labPreview"
+        Me.hlpProv.SetShowHelp(Me.labPreview, CType(resources.GetObject("labPreview.ShowHelp"), Boolean))
+        '
+        'grdPreview
+        '
+        Me.grdPreview.AllowWordWrap = False
+        Me.grdPreview.BindingSourceDataMember = Nothing
+        Me.grdPreview.BindingSourceDataSource = Nothing
+        Me.grdPreview.BindingSourceFilter = Nothing
+        Me.grdPreview.ColumnCheckVisible = False
+        Me.grdPreview.ColumnIconVisible = False
+        Me.grdPreview.ColumnRadioVisible = False
+        Me.grdPreview.CustomRendererImageList = Nothing
+        Me.grdPreview.DataSource = Nothing
+        resources.ApplyResources(Me.grdPreview, "grdPreview")
+        Me.grdPreview.FullRowSelect = True
+        Me.grdPreview.GridLines = True
+        Me.grdPreview.HideSelection = False
+        Me.grdPreview.MultiSelect = False
+        Me.grdPreview.Name = "grdPreview"
+        Me.grdPreview.Overlay = Nothing
+        Me.grdPreview.OwnerDraw = True
+        Me.grdPreview.PrimaryKeyName = "GUID"
+        Me.grdPreview.SelectColumnsOnRightClickBehaviour = BrightIdeasSoftware.ObjectListView.ColumnSelectBehaviour.Submenu
+        Me.grdPreview.SelectedColumnTint = System.Drawing.Color.FromArgb(CType(CType(15, Byte), Integer), CType(CType(241, Byte), Integer), CType(CType(239, Byte), Integer), CType(CType(226, Byte), Integer))
+        Me.grdPreview.ShowCommandMenuOnRightClick = True
+        Me.grdPreview.ShowGroups = False
+        Me.hlpProv.SetShowHelp(Me.grdPreview, CType(resources.GetObject("grdPreview.ShowHelp"), Boolean))
+        Me.grdPreview.TableLayout = Nothing
+        Me.grdPreview.TintSortColumn = True
+        Me.grdPreview.UseCompatibleStateImageBehavior = False
+        Me.grdPreview.UseCustomSelectionColors = True
+        Me.grdPreview.UseFiltering = True
+        Me.grdPreview.View = System.Windows.Forms.View.Details
+        '
+        'panProgresso
+        '
+        resources.ApplyResources(Me.panProgresso, "panProgresso")
+        Me.panProgresso.Controls.Add(Me.tabProgresso)
+        Me.panProgresso.Name = "panProgresso"
+        Me.hlpProv.SetShowHelp(Me.panProgresso, CType(resources.GetObject("panProgresso.ShowHelp"), Boolean))
+        Me.panProgresso.TabStop = False
+        '
+        'tabProgresso
+        '
+        resources.ApplyResources(Me.tabProgresso, "tabProgresso")
+        Me.tabProgresso.Controls.Add(Me.labProgresso, 0, 0)
+        Me.tabProgresso.Controls.Add(Me.cheSimulation, 0, 2)
+        Me.tabProgresso.Controls.Add(Me.buImportConfig, 1, 2)
+        Me.tabProgresso.Controls.Add(Me.buDetail, 2, 2)
+        Me.tabProgresso.Controls.Add(Me.proProgresso, 0, 1)
+        Me.tabProgresso.Name = "tabProgresso"
+        Me.hlpProv.SetShowHelp(Me.tabProgresso, CType(resources.GetObject("tabProgresso.ShowHelp"), Boolean))
+        '
+        'labProgresso
+        '
+        resources.ApplyResources(Me.labProgresso, "labProgresso")
+        Me.tabProgresso.SetColumnSpan(Me.labProgresso, 3)
+        Me.labProgresso.Name = "labProgresso"
+        Me.hlpProv.SetShowHelp(Me.labProgresso, CType(resources.GetObject("labProgresso.ShowHelp"), Boolean))
+        '
+        'cheSimulation
+        '
+        resources.ApplyResources(Me.cheSimulation, "cheSimulation")
+        Me.cheSimulation.Name = "cheSimulation"
+        Me.hlpProv.SetShowHelp(Me.cheSimulation, CType(resources.GetObject("cheSimulation.ShowHelp"), Boolean))
+        Me.cheSimulation.UseVisualStyleBackColor = True
+        '
+        'buImportConfig
+        '
+        resources.ApplyResources(Me.buImportConfig, "buImportConfig")
+        Me.buImportConfig.Name = "buImportConfig"
+        Me.hlpProv.SetShowHelp(Me.buImportConfig, CType(resources.GetObject("buImportConfig.ShowHelp"), Boolean))
+        Me.buImportConfig.UseVisualStyleBackColor = True
+        '
+        'buDetail
+        '
+        resources.ApplyResources(Me.buDetail, "buDetail")
+        Me.buDetail.Name = "buDetail"
+        Me.hlpProv.SetShowHelp(Me.buDetail, CType(resources.GetObject("buDetail.ShowHelp"), Boolean))
+        Me.buDetail.UseVisualStyleBackColor = True
+        '
+        'proProgresso
+        '
+        Me.tabProgresso.SetColumnSpan(Me.proProgresso, 3)
+        resources.ApplyResources(Me.proProgresso, "proProgresso")
+        Me.proProgresso.Name = "proProgresso"
+        Me.hlpProv.SetShowHelp(Me.proProgresso, CType(resources.GetObject("proProgresso.ShowHelp"), Boolean))
+        '
+        'diaOpen
+        '
+        resources.ApplyResources(Me.diaOpen, "diaOpen")
+        '
+        'frmImportRaccoltaGenerica
+        '
+        Me.AcceptButton = Me.buOk
+        resources.ApplyResources(Me, "$this")
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.CancelButton = Me.buCancel
+        Me.Controls.Add(Me.panMain)
+        Me.Controls.Add(Me.panConsole)
+        Me.Controls.Add(Me.panTitolo)
+        Me.hlpProv.SetHelpKeyword(Me, resources.GetString("$this.HelpKeyword"))
+        Me.hlpProv.SetHelpNavigator(Me, CType(resources.GetObject("$this.HelpNavigator"), System.Windows.Forms.HelpNavigator))
+        Me.MaximizeBox = False
+        Me.Name = "frmImportRaccoltaGenerica"
+        Me.hlpProv.SetShowHelp(Me, CType(resources.GetObject("$this.ShowHelp"), Boolean))
+        Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Show
+        Me.panTitolo.ResumeLayout(False)
+        CType(Me.picIco, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.panConsole.ResumeLayout(False)
+        Me.panMain.ResumeLayout(False)
+        Me.panMain.PerformLayout()
+        Me.panOri.ResumeLayout(False)
+        Me.panOri.PerformLayout()
+        Me.tabOri.ResumeLayout(False)
+        Me.tabOri.PerformLayout()
+        CType(Me.picFileError, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.panPreview.ResumeLayout(False)
+        Me.tabPreview.ResumeLayout(False)
+        Me.tabPreview.PerformLayout()
+        CType(Me.grdPreview, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.panProgresso.ResumeLayout(False)
+        Me.panProgresso.PerformLayout()
+        Me.tabProgresso.ResumeLayout(False)
+        Me.tabProgresso.PerformLayout()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+
+    Protected WithEvents panTitolo As Panel
+    Protected WithEvents labJunk As Label
+    Protected WithEvents picIco As PictureBox
+    Friend WithEvents panConsole As TableLayoutPanel
+    Protected WithEvents buHelp As Button
+    Friend WithEvents labAvvisoSimulato As Label
+    Protected WithEvents buOk As Button
+    Protected WithEvents buCancel As Button
+    Friend WithEvents panMain As TableLayoutPanel
+    Friend WithEvents panOri As GroupBox
+    Friend WithEvents tabOri As TableLayoutPanel
+    Friend WithEvents txtFileName As TextBox
+    Friend WithEvents buBrowse As Button
+    Friend WithEvents labFileError As Label
+    Friend WithEvents picFileError As PictureBox
+    Friend WithEvents panPreview As GroupBox
+    Friend WithEvents tabPreview As TableLayoutPanel
+    Friend WithEvents labPreview As Label
+    Friend WithEvents grdPreview As Jallavik.Framework.UI.List.ucDataListView
+    Friend WithEvents panProgresso As GroupBox
+    Friend WithEvents tabProgresso As TableLayoutPanel
+    Friend WithEvents labProgresso As Label
+    Friend WithEvents cheSimulation As CheckBox
+    Friend WithEvents buImportConfig As System.Windows.Forms.Button
+    Friend WithEvents buDetail As System.Windows.Forms.Button
+    Friend WithEvents proProgresso As Jallavik.Framework.UI.ucCustomProgressBar
+    Friend WithEvents diaOpen As OpenFileDialog
+    Public WithEvents hlpProv As System.Windows.Forms.HelpProvider
+End Class
+End Namespace

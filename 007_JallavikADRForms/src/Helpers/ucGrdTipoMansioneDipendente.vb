@@ -1,0 +1,19 @@
+Imports System.ComponentModel
+Imports Jallavik.Framework
+Imports Jallavik.Framework.UI.List
+Imports Jallavik.Framework.Utility
+Imports Jallavik.ADR.Core.UI.Grid
+Imports Jallavik.ADR.Entities.Main
+
+Namespace Helpers
+
+    ''' <summary>
+    ''' Binds ucGrdTipoMansione to Dipendente and adds nothing of its own.
+    ''' </summary>
+    <ToolboxItem(True)> _
+    Friend Class ucGrdTipoMansioneDipendente
+        Inherits ucGrdTipoMansione(Of Dipendente)
+
+    End Class
+
+End Namespace

@@ -1,0 +1,395 @@
+Namespace Properties
+    <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
+    Partial Class frmProMisuraSicurezza
+        Inherits Global.Jallavik.ADR.Forms.Properties.Helpers.frmProMisuraSicurezza
+
+#Region "Codice windows form designer"
+        ''' <summary>
+        ''' Dispose
+        ''' </summary>
+        ''' <param name="disposing">True se deve liberare le risorse gestite</param>
+        <System.Diagnostics.DebuggerNonUserCode()>
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            Try
+                If disposing AndAlso components IsNot Nothing Then components.Dispose()
+            Finally
+                MyBase.Dispose(disposing)
+            End Try
+        End Sub
+
+        Private components As System.ComponentModel.IContainer
+
+        <System.Diagnostics.DebuggerStepThrough()> _
+        Private Sub InitializeComponent()
+            Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmProMisuraSicurezza))
+            Me.panMain = New System.Windows.Forms.TableLayoutPanel()
+            Me.T1 = New System.Windows.Forms.TabControl()
+            Me.P1 = New System.Windows.Forms.TabPage()
+            Me.panP1 = New System.Windows.Forms.TableLayoutPanel()
+            Me.labDtInizio = New System.Windows.Forms.Label()
+            Me.comDtInizio = New System.Windows.Forms.DateTimePicker()
+            Me.labDtFine = New System.Windows.Forms.Label()
+            Me.comDtFine = New System.Windows.Forms.DateTimePicker()
+            Me.labDtControllo = New System.Windows.Forms.Label()
+            Me.comDtControllo = New System.Windows.Forms.DateTimePicker()
+            Me.labDS = New System.Windows.Forms.Label()
+            Me.txtDS = New System.Windows.Forms.TextBox()
+            Me.labLocalizzazione = New System.Windows.Forms.Label()
+            Me.comLocalizzazione = New Jallavik.Framework.UI.ComboBoxes.ucLocalListComboBox()
+            Me.P2 = New System.Windows.Forms.TabPage()
+            Me.grdAziende = New Jallavik.ADR.Forms.Helpers.ucGrdAziendeMisuraSicurezza()
+            Me.labAzienda = New System.Windows.Forms.Label()
+            Me.P3 = New System.Windows.Forms.TabPage()
+            Me.grdConsulenti = New Jallavik.ADR.Core.UI.Grid.ucGrdConsulenti()
+            Me.labConsulente = New System.Windows.Forms.Label()
+            Me.barStatus = New System.Windows.Forms.ToolStrip()
+            CType(Me.errProv, System.ComponentModel.ISupportInitialize).BeginInit()
+            Me.panMain.SuspendLayout()
+            Me.T1.SuspendLayout()
+            Me.P1.SuspendLayout()
+            Me.panP1.SuspendLayout()
+            Me.P2.SuspendLayout()
+            CType(Me.grdAziende, System.ComponentModel.ISupportInitialize).BeginInit()
+            Me.P3.SuspendLayout()
+            CType(Me.grdConsulenti, System.ComponentModel.ISupportInitialize).BeginInit()
+            Me.SuspendLayout()
+            '
+            'panTitolo
+            '
+            Me.panTitolo.Size = New System.Drawing.Size(492, 48)
+            '
+            'panMain
+            '
+            Me.panMain.ColumnCount = 1
+            Me.panMain.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+            Me.panMain.Controls.Add(Me.T1, 0, 0)
+            Me.panMain.Dock = System.Windows.Forms.DockStyle.Fill
+            Me.panMain.Location = New System.Drawing.Point(0, 73)
+            Me.panMain.Name = "panMain"
+            Me.panMain.RowCount = 1
+            Me.panMain.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+            Me.panMain.Size = New System.Drawing.Size(492, 378)
+            Me.panMain.TabIndex = 8
+            '
+            'T1
+            '
+            Me.T1.Controls.Add(Me.P1)
+            Me.T1.Controls.Add(Me.P2)
+            Me.T1.Controls.Add(Me.P3)
+            Me.T1.Dock = System.Windows.Forms.DockStyle.Fill
+            Me.T1.Location = New System.Drawing.Point(3, 3)
+            Me.T1.Name = "T1"
+            Me.T1.SelectedIndex = 0
+            Me.T1.Size = New System.Drawing.Size(486, 372)
+            Me.T1.TabIndex = 0
+            '
+            'P1
+            '
+            Me.P1.Controls.Add(Me.panP1)
+            Me.P1.Location = New System.Drawing.Point(4, 22)
+            Me.P1.Name = "P1"
+            Me.P1.Padding = New System.Windows.Forms.Padding(3, 3, 3, 3)
+            Me.P1.Size = New System.Drawing.Size(478, 346)
+            Me.P1.TabIndex = 0
+            Me.P1.Text = "Generale"
+            Me.P1.UseVisualStyleBackColor = True
+            '
+            'panP1
+            '
+            Me.panP1.ColumnCount = 4
+            Me.panP1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle())
+            Me.panP1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+            Me.panP1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle())
+            Me.panP1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+            Me.panP1.Controls.Add(Me.labDtInizio, 0, 0)
+            Me.panP1.Controls.Add(Me.comDtInizio, 1, 0)
+            Me.panP1.Controls.Add(Me.labDtFine, 2, 0)
+            Me.panP1.Controls.Add(Me.comDtFine, 3, 0)
+            Me.panP1.Controls.Add(Me.labDtControllo, 0, 1)
+            Me.panP1.Controls.Add(Me.comDtControllo, 1, 1)
+            Me.panP1.Controls.Add(Me.labDS, 0, 2)
+            Me.panP1.Controls.Add(Me.txtDS, 1, 2)
+            Me.panP1.Controls.Add(Me.labLocalizzazione, 0, 3)
+            Me.panP1.Controls.Add(Me.comLocalizzazione, 1, 3)
+            Me.panP1.Dock = System.Windows.Forms.DockStyle.Fill
+            Me.panP1.Location = New System.Drawing.Point(3, 3)
+            Me.panP1.Name = "panP1"
+            Me.panP1.RowCount = 4
+            Me.panP1.RowStyles.Add(New System.Windows.Forms.RowStyle())
+            Me.panP1.RowStyles.Add(New System.Windows.Forms.RowStyle())
+            Me.panP1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+            Me.panP1.RowStyles.Add(New System.Windows.Forms.RowStyle())
+            Me.panP1.Size = New System.Drawing.Size(472, 340)
+            Me.panP1.TabIndex = 0
+            '
+            'labDtInizio
+            '
+            Me.labDtInizio.AutoSize = True
+            Me.labDtInizio.Dock = System.Windows.Forms.DockStyle.Fill
+            Me.labDtInizio.Location = New System.Drawing.Point(3, 0)
+            Me.labDtInizio.Name = "labDtInizio"
+            Me.labDtInizio.Size = New System.Drawing.Size(65, 27)
+            Me.labDtInizio.TabIndex = 1
+            Me.labDtInizio.Text = "Proposta:"
+            Me.labDtInizio.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+            '
+            'comDtInizio
+            '
+            Me.comDtInizio.Dock = System.Windows.Forms.DockStyle.Fill
+            Me.comDtInizio.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+            Me.comDtInizio.Location = New System.Drawing.Point(74, 3)
+            Me.comDtInizio.Name = "comDtInizio"
+            Me.comDtInizio.Size = New System.Drawing.Size(160, 21)
+            Me.comDtInizio.TabIndex = 2
+            Me.comDtInizio.Tag = "dtInizio"
+            '
+            'labDtFine
+            '
+            Me.labDtFine.AutoSize = True
+            Me.labDtFine.Dock = System.Windows.Forms.DockStyle.Fill
+            Me.labDtFine.Location = New System.Drawing.Point(240, 0)
+            Me.labDtFine.Name = "labDtFine"
+            Me.labDtFine.Size = New System.Drawing.Size(63, 27)
+            Me.labDtFine.TabIndex = 3
+            Me.labDtFine.Text = "Attuazione:"
+            Me.labDtFine.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+            '
+            'comDtFine
+            '
+            Me.comDtFine.Dock = System.Windows.Forms.DockStyle.Fill
+            Me.comDtFine.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+            Me.comDtFine.Location = New System.Drawing.Point(309, 3)
+            Me.comDtFine.Name = "comDtFine"
+            Me.comDtFine.Size = New System.Drawing.Size(160, 21)
+            Me.comDtFine.TabIndex = 4
+            Me.comDtFine.Tag = "dtFine"
+            '
+            'labDtControllo
+            '
+            Me.labDtControllo.AutoSize = True
+            Me.labDtControllo.Dock = System.Windows.Forms.DockStyle.Fill
+            Me.labDtControllo.Location = New System.Drawing.Point(3, 27)
+            Me.labDtControllo.Name = "labDtControllo"
+            Me.labDtControllo.Size = New System.Drawing.Size(65, 27)
+            Me.labDtControllo.TabIndex = 5
+            Me.labDtControllo.Text = "Controllo:"
+            Me.labDtControllo.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+            '
+            'comDtControllo
+            '
+            Me.comDtControllo.Dock = System.Windows.Forms.DockStyle.Fill
+            Me.comDtControllo.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+            Me.comDtControllo.Location = New System.Drawing.Point(74, 30)
+            Me.comDtControllo.Name = "comDtControllo"
+            Me.comDtControllo.Size = New System.Drawing.Size(160, 21)
+            Me.comDtControllo.TabIndex = 6
+            Me.comDtControllo.Tag = "dtControllo"
+            '
+            'labDS
+            '
+            Me.labDS.AutoSize = True
+            Me.labDS.Dock = System.Windows.Forms.DockStyle.Fill
+            Me.labDS.Location = New System.Drawing.Point(3, 54)
+            Me.labDS.Name = "labDS"
+            Me.labDS.Size = New System.Drawing.Size(65, 256)
+            Me.labDS.TabIndex = 7
+            Me.labDS.Text = "Descrizione:"
+            Me.labDS.TextAlign = System.Drawing.ContentAlignment.TopRight
+            '
+            'txtDS
+            '
+            Me.panP1.SetColumnSpan(Me.txtDS, 3)
+            Me.txtDS.Dock = System.Windows.Forms.DockStyle.Fill
+            Me.txtDS.Location = New System.Drawing.Point(74, 57)
+            Me.txtDS.MaxLength = 255
+            Me.txtDS.Multiline = True
+            Me.txtDS.Name = "txtDS"
+            Me.txtDS.Size = New System.Drawing.Size(395, 250)
+            Me.txtDS.TabIndex = 8
+            Me.txtDS.Tag = "DS"
+            '
+            'labLocalizzazione
+            '
+            Me.labLocalizzazione.AutoSize = True
+            Me.labLocalizzazione.Dock = System.Windows.Forms.DockStyle.Fill
+            Me.labLocalizzazione.Location = New System.Drawing.Point(3, 310)
+            Me.labLocalizzazione.Name = "labLocalizzazione"
+            Me.labLocalizzazione.Size = New System.Drawing.Size(65, 30)
+            Me.labLocalizzazione.TabIndex = 9
+            Me.labLocalizzazione.Text = "Lingua:"
+            Me.labLocalizzazione.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+            '
+            'comLocalizzazione
+            '
+            Me.panP1.SetColumnSpan(Me.comLocalizzazione, 3)
+            Me.comLocalizzazione.Dock = System.Windows.Forms.DockStyle.Fill
+            Me.comLocalizzazione.DrawMode = System.Windows.Forms.DrawMode.OwnerDrawFixed
+            Me.comLocalizzazione.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+            Me.comLocalizzazione.FormattingEnabled = True
+            Me.comLocalizzazione.ImageList = Nothing
+            Me.comLocalizzazione.Indent = 0
+            Me.comLocalizzazione.ItemHeight = 18
+            Me.comLocalizzazione.LocaleImageList = Nothing
+            Me.comLocalizzazione.Location = New System.Drawing.Point(74, 313)
+            Me.comLocalizzazione.Name = "comLocalizzazione"
+            Me.comLocalizzazione.Size = New System.Drawing.Size(395, 24)
+            Me.comLocalizzazione.TabIndex = 10
+            Me.comLocalizzazione.Tag = "Localizzazione"
+            '
+            'P2
+            '
+            Me.P2.Controls.Add(Me.grdAziende)
+            Me.P2.Controls.Add(Me.labAzienda)
+            Me.P2.Location = New System.Drawing.Point(4, 22)
+            Me.P2.Name = "P2"
+            Me.P2.Padding = New System.Windows.Forms.Padding(3, 3, 3, 3)
+            Me.P2.Size = New System.Drawing.Size(526, 355)
+            Me.P2.TabIndex = 1
+            Me.P2.Text = "Azienda"
+            Me.P2.UseVisualStyleBackColor = True
+            '
+            'grdAziende
+            '
+            Me.grdAziende.BorderStyle = System.Windows.Forms.BorderStyle.None
+            Me.grdAziende.DataSource = Nothing
+            Me.grdAziende.Dock = System.Windows.Forms.DockStyle.Fill
+            Me.grdAziende.FullRowSelect = True
+            Me.grdAziende.GridLines = True
+            Me.grdAziende.HideSelection = False
+            Me.grdAziende.Location = New System.Drawing.Point(3, 16)
+            Me.grdAziende.MultiSelect = False
+            Me.grdAziende.Name = "grdAziende"
+            Me.grdAziende.OwnerDraw = True
+            Me.grdAziende.SelectColumnsOnRightClickBehaviour = BrightIdeasSoftware.ObjectListView.ColumnSelectBehaviour.Submenu
+            Me.grdAziende.SelectedColumnTint = System.Drawing.Color.FromArgb(CType(CType(15, Byte), Integer), CType(CType(227, Byte), Integer), CType(CType(227, Byte), Integer), CType(CType(227, Byte), Integer))
+            Me.grdAziende.ShowCommandMenuOnRightClick = True
+            Me.grdAziende.Size = New System.Drawing.Size(520, 336)
+            Me.grdAziende.TabIndex = 2
+            Me.grdAziende.Tag = "GUIDP_Azienda"
+            Me.grdAziende.TintSortColumn = True
+            Me.grdAziende.UseCompatibleStateImageBehavior = False
+            Me.grdAziende.UseCustomSelectionColors = True
+            Me.grdAziende.UseFiltering = True
+            Me.grdAziende.View = System.Windows.Forms.View.Details
+            '
+            'labAzienda
+            '
+            Me.labAzienda.AutoSize = True
+            Me.labAzienda.Dock = System.Windows.Forms.DockStyle.Top
+            Me.labAzienda.Location = New System.Drawing.Point(3, 3)
+            Me.labAzienda.Name = "labAzienda"
+            Me.labAzienda.Size = New System.Drawing.Size(181, 13)
+            Me.labAzienda.TabIndex = 3
+            Me.labAzienda.Text = "Seleziona l'azienda di appartenenza:"
+            '
+            'P3
+            '
+            Me.P3.Controls.Add(Me.grdConsulenti)
+            Me.P3.Controls.Add(Me.labConsulente)
+            Me.P3.Location = New System.Drawing.Point(4, 22)
+            Me.P3.Name = "P3"
+            Me.P3.Padding = New System.Windows.Forms.Padding(3, 3, 3, 3)
+            Me.P3.Size = New System.Drawing.Size(526, 355)
+            Me.P3.TabIndex = 2
+            Me.P3.Text = "Consulente"
+            Me.P3.UseVisualStyleBackColor = True
+            '
+            'grdConsulenti
+            '
+            Me.grdConsulenti.BorderStyle = System.Windows.Forms.BorderStyle.None
+            Me.grdConsulenti.DataSource = Nothing
+            Me.grdConsulenti.Dock = System.Windows.Forms.DockStyle.Fill
+            Me.grdConsulenti.FullRowSelect = True
+            Me.grdConsulenti.GridLines = True
+            Me.grdConsulenti.HideSelection = False
+            Me.grdConsulenti.Location = New System.Drawing.Point(3, 16)
+            Me.grdConsulenti.MultiSelect = False
+            Me.grdConsulenti.Name = "grdConsulenti"
+            Me.grdConsulenti.OwnerDraw = True
+            Me.grdConsulenti.SelectColumnsOnRightClickBehaviour = BrightIdeasSoftware.ObjectListView.ColumnSelectBehaviour.Submenu
+            Me.grdConsulenti.SelectedColumnTint = System.Drawing.Color.FromArgb(CType(CType(15, Byte), Integer), CType(CType(227, Byte), Integer), CType(CType(227, Byte), Integer), CType(CType(227, Byte), Integer))
+            Me.grdConsulenti.ShowCommandMenuOnRightClick = True
+            Me.grdConsulenti.Size = New System.Drawing.Size(520, 336)
+            Me.grdConsulenti.TabIndex = 3
+            Me.grdConsulenti.Tag = "GUIDP_Consulente"
+            Me.grdConsulenti.TintSortColumn = True
+            Me.grdConsulenti.UseCompatibleStateImageBehavior = False
+            Me.grdConsulenti.UseCustomSelectionColors = True
+            Me.grdConsulenti.UseFiltering = True
+            Me.grdConsulenti.View = System.Windows.Forms.View.Details
+            '
+            'labConsulente
+            '
+            Me.labConsulente.AutoSize = True
+            Me.labConsulente.Dock = System.Windows.Forms.DockStyle.Top
+            Me.labConsulente.Location = New System.Drawing.Point(3, 3)
+            Me.labConsulente.Name = "labConsulente"
+            Me.labConsulente.Size = New System.Drawing.Size(199, 13)
+            Me.labConsulente.TabIndex = 2
+            Me.labConsulente.Text = "Seleziona il consulente di appartenenza:"
+            '
+            'barStatus
+            '
+            Me.barStatus.ImageScalingSize = New System.Drawing.Size(24, 24)
+            Me.barStatus.Location = New System.Drawing.Point(0, 48)
+            Me.barStatus.Name = "barStatus"
+            Me.barStatus.Size = New System.Drawing.Size(492, 25)
+            Me.barStatus.TabIndex = 9
+            Me.barStatus.Text = "ToolStrip1"
+            '
+            'frmProMisuraSicurezza
+            '
+            Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+            Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+            Me.ClientSize = New System.Drawing.Size(634, 451)
+            Me.Controls.Add(Me.panMain)
+            Me.Controls.Add(Me.barStatus)
+            Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+            Me.MinimumSize = New System.Drawing.Size(640, 480)
+            Me.Name = "frmProMisuraSicurezza"
+            Me.hlpProv.SetShowHelp(Me, True)
+            Me.Text = "frmProMisuraSicurezza"
+            Me.Controls.SetChildIndex(Me.panTitolo, 0)
+            Me.Controls.SetChildIndex(Me.barStatus, 0)
+            Me.Controls.SetChildIndex(Me.panMain, 0)
+            CType(Me.errProv, System.ComponentModel.ISupportInitialize).EndInit()
+            Me.panMain.ResumeLayout(False)
+            Me.T1.ResumeLayout(False)
+            Me.P1.ResumeLayout(False)
+            Me.panP1.ResumeLayout(False)
+            Me.panP1.PerformLayout()
+            Me.P2.ResumeLayout(False)
+            Me.P2.PerformLayout()
+            CType(Me.grdAziende, System.ComponentModel.ISupportInitialize).EndInit()
+            Me.P3.ResumeLayout(False)
+            Me.P3.PerformLayout()
+            CType(Me.grdConsulenti, System.ComponentModel.ISupportInitialize).EndInit()
+            Me.ResumeLayout(False)
+            Me.PerformLayout()
+
+        End Sub
+        Friend WithEvents panMain As System.Windows.Forms.TableLayoutPanel
+        Friend WithEvents T1 As System.Windows.Forms.TabControl
+        Friend WithEvents P1 As System.Windows.Forms.TabPage
+        Friend WithEvents P2 As System.Windows.Forms.TabPage
+        Friend WithEvents P3 As System.Windows.Forms.TabPage
+        Friend WithEvents panP1 As System.Windows.Forms.TableLayoutPanel
+        Friend WithEvents labDtInizio As System.Windows.Forms.Label
+        Friend WithEvents comDtInizio As System.Windows.Forms.DateTimePicker
+        Friend WithEvents labDtFine As System.Windows.Forms.Label
+        Friend WithEvents comDtFine As System.Windows.Forms.DateTimePicker
+        Friend WithEvents labDtControllo As System.Windows.Forms.Label
+        Friend WithEvents comDtControllo As System.Windows.Forms.DateTimePicker
+        Friend WithEvents labDS As System.Windows.Forms.Label
+        Friend WithEvents txtDS As System.Windows.Forms.TextBox
+        Friend WithEvents labLocalizzazione As System.Windows.Forms.Label
+        Friend WithEvents comLocalizzazione As Jallavik.Framework.UI.ComboBoxes.ucLocalListComboBox
+        Friend WithEvents grdAziende As Jallavik.ADR.Forms.Helpers.ucGrdAziendeMisuraSicurezza
+        Friend WithEvents labAzienda As System.Windows.Forms.Label
+        Friend WithEvents grdConsulenti As Jallavik.ADR.Core.UI.Grid.ucGrdConsulenti
+        Friend WithEvents labConsulente As System.Windows.Forms.Label
+        Friend WithEvents barStatus As System.Windows.Forms.ToolStrip
+#End Region
+
+    End Class
+End Namespace

@@ -1,0 +1,104 @@
+Imports Jallavik.Framework.App
+
+Namespace FormManager.Forms
+    Partial Class frmDoc
+        Inherits Jallavik.Framework.UI.DockingSuite.Docking.DockContent
+
+        'Form esegue l'override del metodo Dispose per pulire l'elenco dei componenti.
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+            MyBase.Dispose(disposing)
+        End Sub
+
+        'Richiesto da Progettazione Windows Form
+        Private components As System.ComponentModel.IContainer
+
+        'NOTA: la procedura che segue è richiesta da Progettazione Windows Form
+        'Può essere modificata in Progettazione Windows Form.  
+        'Non apportare modifiche nell'editor del codice.
+        Private Sub InitializeComponent()
+            Me.components = New System.ComponentModel.Container
+            Dim resources As New System.ComponentModel.ComponentResourceManager(GetType(frmDoc))
+            Me.barStatus = New System.Windows.Forms.StatusStrip
+            Me.barMain = New System.Windows.Forms.ToolStrip
+            Me.barMenu = New System.Windows.Forms.MenuStrip
+            Me.tipError = New System.Windows.Forms.ToolTip(Me.components)
+            Me.errProv = New System.Windows.Forms.ErrorProvider(Me.components)
+            Me.hlpProv = New System.Windows.Forms.HelpProvider
+            CType(Me.errProv, System.ComponentModel.ISupportInitialize).BeginInit()
+            Me.SuspendLayout()
+            '
+            'barStatus
+            '
+            Me.barStatus.Location = New System.Drawing.Point(0, 244)
+            Me.barStatus.Name = "barStatus"
+            Me.barStatus.RenderMode = System.Windows.Forms.ToolStripRenderMode.ManagerRenderMode
+            Me.hlpProv.SetShowHelp(Me.barStatus, True)
+            Me.barStatus.Size = New System.Drawing.Size(363, 22)
+            Me.barStatus.TabIndex = 2
+            Me.barStatus.Visible = False
+            '
+            'barMain
+            '
+            Me.barMain.ImageScalingSize = New System.Drawing.Size(24, 24)
+            Me.barMain.Location = New System.Drawing.Point(0, 0)
+            Me.barMain.Name = "barMain"
+            Me.hlpProv.SetShowHelp(Me.barMain, True)
+            Me.barMain.Size = New System.Drawing.Size(363, 25)
+            Me.barMain.TabIndex = 0
+            Me.barMain.Text = "barMain"
+            Me.barMain.Visible = False
+            '
+            'barMenu
+            '
+            Me.barMenu.Location = New System.Drawing.Point(0, 0)
+            Me.barMenu.Name = "barMenu"
+            Me.hlpProv.SetShowHelp(Me.barMenu, False)
+            Me.barMenu.Size = New System.Drawing.Size(363, 24)
+            Me.barMenu.TabIndex = 0
+            Me.barMenu.Visible = False
+
+            Me.barMenu.AllowMerge = True
+            '
+            'errProv
+            '
+            Me.errProv.ContainerControl = Me
+            '
+            'frmDoc
+            '
+            Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+            Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+            Me.ClientSize = New System.Drawing.Size(363, 266)
+            Me.Controls.Add(Me.barMenu)
+            Me.Controls.Add(Me.barMain)
+            Me.Controls.Add(Me.barStatus)
+            Me.DockAreas = CType((((((Jallavik.Framework.UI.DockingSuite.Docking.DockAreas.Float Or Jallavik.Framework.UI.DockingSuite.Docking.DockAreas.DockLeft) _
+                        Or Jallavik.Framework.UI.DockingSuite.Docking.DockAreas.DockRight) _
+                        Or Jallavik.Framework.UI.DockingSuite.Docking.DockAreas.DockTop) _
+                        Or Jallavik.Framework.UI.DockingSuite.Docking.DockAreas.DockBottom) _
+                        Or Jallavik.Framework.UI.DockingSuite.Docking.DockAreas.Document), Jallavik.Framework.UI.DockingSuite.Docking.DockAreas)
+            Me.Font = New System.Drawing.Font("Tahoma", 8.25!)
+            Me.Icon = Nothing
+            Me.MainMenuStrip = Me.barMenu
+            Me.Name = "frmDoc"
+            Me.hlpProv.SetShowHelp(Me, True)
+            Me.ShowHint = Jallavik.Framework.UI.DockingSuite.Docking.DockState.Document
+            Me.TabText = "<senzanome>"
+            Me.Text = "<senzanome>"
+            CType(Me.errProv, System.ComponentModel.ISupportInitialize).EndInit()
+            Me.ResumeLayout(False)
+            Me.PerformLayout()
+
+        End Sub
+
+        Protected Friend tipError As System.Windows.Forms.ToolTip
+        Protected Friend errProv As System.Windows.Forms.ErrorProvider
+        Protected Friend hlpProv As System.Windows.Forms.HelpProvider
+        Protected Friend barStatus As System.Windows.Forms.StatusStrip
+        Protected Friend barMain As System.Windows.Forms.ToolStrip
+        Protected Friend barMenu As System.Windows.Forms.MenuStrip
+
+    End Class
+End Namespace

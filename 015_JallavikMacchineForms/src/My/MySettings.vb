@@ -1,0 +1,7 @@
+Namespace My
+
+    Partial Friend NotInheritable Class MySettings
+
+    End Class
+
+End Namespace

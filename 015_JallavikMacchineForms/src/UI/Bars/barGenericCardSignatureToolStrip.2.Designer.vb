@@ -1,0 +1,6 @@
+Namespace UI.Bars
+  Partial Public Class barGenericCardSignatureToolStrip
+    Inherits ToolStrip
+
+  End Class
+End Namespace

@@ -1,0 +1,33 @@
+Namespace Jallavik.Framework.Core.Time.Scheduler
+
+    ''' <summary>
+    ''' Enumerates the scope of a task
+    ''' </summary>
+    <Flags()> Public Enum enTaskScope As Byte
+        ''' <summary>
+        ''' Nothing to be performed
+        ''' </summary>
+        None = 0
+
+        ''' <summary>
+        ''' Tasks running for a computer
+        ''' </summary>
+        Computer = 1
+
+        ''' <summary>
+        ''' Tasks running for a single user
+        ''' </summary>
+        User = 2
+
+        ''' <summary>
+        ''' Tasks running for a remote server
+        ''' </summary>
+        Server = 4
+
+        ''' <summary>
+        ''' Tasks running for every entity
+        ''' </summary>
+        [Global] = 255
+    End Enum
+
+End Namespace

@@ -1,0 +1,33 @@
+Namespace Jallavik.Framework.Nduja.Core.Enums
+
+    ''' <summary>
+    ''' Enumerazione dei vari stati in cui si trova una licenza
+    ''' </summary>
+    Public Enum enNdujaIntervalType As Byte
+        ''' <summary>
+        ''' Nessun tipo di invterval di licenza
+        ''' </summary>
+        None = 0
+
+        ''' <summary>
+        ''' Intervallo di licenza demo
+        ''' </summary>
+        Demo
+
+        ''' <summary>
+        ''' Intervallo di licenza validato
+        ''' </summary>
+        Valid
+
+        ''' <summary>
+        ''' Intervallo "tempo di grazia" licenza
+        ''' </summary>
+        Pending
+
+        ''' <summary>
+        ''' Intervallo default
+        ''' </summary>
+        [Default] = &HFF
+    End Enum
+
+End Namespace

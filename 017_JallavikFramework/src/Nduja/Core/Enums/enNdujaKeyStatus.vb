@@ -1,0 +1,54 @@
+Namespace Jallavik.Framework.Nduja.Core.Enums
+
+    ''' <summary>
+    ''' Definizione degli stati del License Key
+    ''' </summary>
+    Public Enum enNdujaKeyStatus As Byte
+        ''' <summary>
+        ''' La chiave è classica
+        ''' </summary>
+        OKClassic = 0
+
+        ''' <summary>
+        ''' La chiave è stata rinnovata
+        ''' </summary>
+        OKRenewed = 1
+
+        ''' <summary>
+        ''' La chiave è scaduta
+        ''' </summary>
+        Expired = 3
+
+        ''' <summary>
+        ''' La chiave è stata revocata
+        ''' </summary>
+        Revoked = 128
+
+        ''' <summary>
+        ''' La chiave è stata revocata e l'applicazione termina
+        ''' </summary>
+        RevokedAndExit = 129
+
+        ''' <summary>
+        ''' Il License Key non è stato trovato
+        ''' </summary>
+        NotFound = 252
+
+        ''' <summary>
+        ''' A Web Service Error occur
+        ''' </summary>
+        WebServiceError = 253
+
+        ''' <summary>
+        ''' C'è stata un'eccezione
+        ''' </summary>
+        Exception = 254
+
+        ''' <summary>
+        ''' Stato incognito
+        ''' </summary>
+        Unknown = 255
+
+    End Enum
+
+End Namespace

@@ -1,0 +1,12 @@
+Namespace Jallavik.Framework.UI.Navajo.Pages
+''' <summary>
+''' Registered by default for code 404. ErrorMessage is placed in the body as raw markup.
+''' </summary>
+Public Class page404 : Inherits pageError
+	Public Overrides ReadOnly Property ErrorMessage As String
+		Get
+			Return "<h1>Pagina non trovata</h1>"
+		End Get
+	End Property
+End Class
+End Namespace

@@ -1,0 +1,10 @@
+Option Strict On
+
+Namespace Jallavik.Framework.UI.Navajo.Uri
+  ''' <summary>
+  ''' Maps a key to the text that replaces it in a URI template.
+  ''' </summary>
+  Public Interface IResolver
+    Function Resolve(ByVal sKey As String) As String
+  End Interface
+End Namespace
