@@ -343,7 +343,7 @@ Partial Public Class cemfuDataSet
     '''<summary>
     '''Represents the strongly named DataTable class.
     '''</summary>
-    <Global.Serializable(),  _
+    <Global.System.Serializable(),  _
      Global.System.Xml.Serialization.XmlSchemaProviderAttribute("GetTypedTableSchema")>  _
     Partial Public Class NormaDataTable
         Inherits Global.System.Data.TypedTableBase(Of NormaRow)
