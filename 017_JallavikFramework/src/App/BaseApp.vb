@@ -55,7 +55,7 @@ Public MustInherit Class BaseApp
     ''' Internal reference to UI culture
     ''' </summary>
     ''' <remarks></remarks>
-    Private Shared cUICulture As Globalization.CultureInfo
+    Private Shared cUICulture As System.Globalization.CultureInfo
 
 #End Region
 
@@ -229,7 +229,7 @@ Public MustInherit Class BaseApp
     ''' <value></value>
     ''' <returns>Current UI Culture</returns>
     ''' <remarks></remarks>
-    Public Shared Property UICulture() As Globalization.CultureInfo
+    Public Shared Property UICulture() As System.Globalization.CultureInfo
         Get
             If cUICulture Is Nothing Then
                 Try
@@ -241,7 +241,7 @@ Public MustInherit Class BaseApp
             End If
             Return cUICulture
         End Get
-        Protected Set(ByVal Value As Globalization.CultureInfo)
+        Protected Set(ByVal Value As System.Globalization.CultureInfo)
             cUICulture = Value
         End Set
     End Property
@@ -809,7 +809,7 @@ Public MustInherit Class BaseApp
 #Region "Variabili"
 
     Private cEvents As ComponentModel.EventHandlerList = Nothing
-    Private cEventMan As clEvent
+    Private cEventMan As Core.Log.clEvent
     Private cTasteSpicy As Security.ISpicyGUI = Nothing
     ''' <summary>
     ''' Collection of connectors
@@ -894,7 +894,7 @@ Public MustInherit Class BaseApp
     ''' <value>Assignment of reference to API reference to EventMan</value>
     ''' <returns>Current EventMan reference to parent app</returns>
     ''' <remarks>Sinceapplication is supposed to be in one app domain, using one event mangager for app is reasonable</remarks>
-    Public ReadOnly Property EventMan() As clEvent
+    Public ReadOnly Property EventMan() As Core.Log.clEvent
         Get
             Return cEventMan
         End Get
@@ -1639,15 +1639,15 @@ Public MustInherit Class BaseApp
     Protected Overridable Sub proExceptionAppendDetail(ByVal sender As Object, ByVal e As ExceptionAppendDetailsEventArgs)
         ' Only HTTP protocol errors that carry an HttpWebResponse add a status code and
         ' description. LDAP errors add the error code and server message.
-        If TypeOf e.CurrentException Is Net.WebException Then
-            Dim exc As Net.WebException = DirectCast(e.CurrentException, Net.WebException)
-            If exc.Status = Net.WebExceptionStatus.ProtocolError AndAlso _
+        If TypeOf e.CurrentException Is System.Net.WebException Then
+            Dim exc As System.Net.WebException = DirectCast(e.CurrentException, System.Net.WebException)
+            If exc.Status = System.Net.WebExceptionStatus.ProtocolError AndAlso _
                exc.Response IsNot Nothing AndAlso _
-               TypeOf exc.Response Is Net.HttpWebResponse Then
+               TypeOf exc.Response Is System.Net.HttpWebResponse Then
                 ' The Italian format strings serve as both resource keys and fallback text.
-                e.Details.AppendFormat(GetString("Codice: {0}"), DirectCast(exc.Response, Net.HttpWebResponse).StatusCode)
+                e.Details.AppendFormat(GetString("Codice: {0}"), DirectCast(exc.Response, System.Net.HttpWebResponse).StatusCode)
                 e.Details.AppendLine()
-                e.Details.AppendFormat(GetString("Descrizione: {0}"), DirectCast(exc.Response, Net.HttpWebResponse).StatusDescription)
+                e.Details.AppendFormat(GetString("Descrizione: {0}"), DirectCast(exc.Response, System.Net.HttpWebResponse).StatusDescription)
                 e.Details.AppendLine()
                 e.Details.AppendLine()
                 Exit Sub
@@ -1799,7 +1799,7 @@ Public MustInherit Class BaseApp
             cGlobalLogger = New clGlobalLogger
         End If
         If cEventMan Is Nothing Then
-            cEventMan = New clEvent
+            cEventMan = New Core.Log.clEvent
             'Per la gestione di WebException
             AddHandler cEventMan.ExceptionAppendDetail, AddressOf proExceptionAppendDetail
             cEventMan.RegisterEventDumperExtensionType(GetType(Jallavik.Framework.Nduja.clInnoSetupRegistryKeyValuesDumperExtension))

@@ -47,7 +47,7 @@ Public Class frmAbout
         Dim sTmp As String
         Dim dTmp As Date
         ' In a public beta, or with no activation object, the activation frame is hidden.
-        If Not BaseApp.Current.BetaPubblica AndAlso Not BaseApp.Current.TasteSpicy Is Nothing Then
+        If Not BaseApp.Current.PublicBeta AndAlso Not BaseApp.Current.TasteSpicy Is Nothing Then
           oSpicy = BaseApp.Current.TasteSpicy
           ' Informazioni Wasabi\Nduja
           If TypeOf oSpicy Is Framework.Wasabi.clWasabiGUI Then
@@ -208,11 +208,11 @@ Public Class frmAbout
     Dim sTmp As String = String.Empty
     With My.Application.Info
       sTmp = BaseApp.GetStringFormat("Versione {0}.{1}.{2}", .Version.Major.ToString(), .Version.Minor.ToString(), .Version.Build.ToString())
-      If BaseApp.Current.BetaPubblica Then sTmp &= " BETA"
+      If BaseApp.Current.PublicBeta Then sTmp &= " BETA"
       sTmp &= " (Build " & .Version.Revision & ")"
     End With
     Me.labNoteProdotto.Text = sTmp
-    If BaseApp.Current.BetaPubblica Then
+    If BaseApp.Current.PublicBeta Then
       Me.labVersione.Text = "Versione Beta Pubblica"
     Else
       Me.labVersione.Text = "Versione completa"

@@ -53,7 +53,7 @@ Public Class clAutoFixer
                 For Each objAttribute As AutoFixAttribute In Me.PatchTypes.Keys
                     Dim iPatchID As Integer = objAttribute.ID
                     Dim strPatchDescr As String = objAttribute.Description
-                    Dim objPatch As AutoFixAttribute.absPatch = CType(Activator.CreateInstance(Me.PatchTypes.Item(objAttribute)), AutoFixAttribute.absPatch)
+                    Dim objPatch As absPatchSQL = CType(Activator.CreateInstance(Me.PatchTypes.Item(objAttribute)), absPatchSQL)
 
                     objPatch.ConnectionMan = Parent
 

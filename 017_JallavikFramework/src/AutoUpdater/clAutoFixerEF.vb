@@ -156,7 +156,7 @@ Namespace Jallavik.Framework.AutoUpdater
                                     If _Patch.IsCompatible = False Then
                                         ' Builds "x.y.z" from the Version entries at Maggiore,
                                         ' Minore and Revisione.
-                                        Dim strTestoMin As String = String.Format("{0}.{1}.{2}", _Patch.Version(Jallavik.Framework.Data.Sql.absPatchSQL.VersionNumbers.Maggiore), _Patch.Version(Jallavik.Framework.Data.Sql.absPatchSQL.VersionNumbers.Minore), _Patch.Version(Jallavik.Framework.Data.Sql.absPatchSQL.VersionNumbers.Revisione))
+                                        Dim strTestoMin As String = String.Format("{0}.{1}.{2}", _Patch.Version(Core.absPatchSQL.VersionNumbers.Maggiore), _Patch.Version(Core.absPatchSQL.VersionNumbers.Minore), _Patch.Version(Core.absPatchSQL.VersionNumbers.Revisione))
                                         BaseApp.Current.GlobalLogger.AppendFormatLine(enGlobalLoggerSubject.Autofix, enGlobalLoggerSeverity.Warning, BaseApp.GetString("Questa patch richiede la versione {0} o superiore"), strTestoMin)
                                     End If
                                 Else

@@ -371,14 +371,14 @@ Public Class clAutoUpdater
 
             Dim dtFileDate As Date = Nothing
             Dim ftpsend As FtpWebRequest = priGetRequest()
-            ftpsend.Method = Net.WebRequestMethods.Ftp.ListDirectory
+            ftpsend.Method = System.Net.WebRequestMethods.Ftp.ListDirectory
             Using response As FtpWebResponse = CType(ftpsend.GetResponse(), FtpWebResponse)
             End Using
 
 
             Try
                 ftpsend = priGetRequest()
-                ftpsend.Method = Net.WebRequestMethods.Ftp.GetDateTimestamp
+                ftpsend.Method = System.Net.WebRequestMethods.Ftp.GetDateTimestamp
 
                 Using response As FtpWebResponse = CType(ftpsend.GetResponse(), FtpWebResponse)
                     dtFileDate = response.LastModified
@@ -389,7 +389,7 @@ Public Class clAutoUpdater
 
             If dtFileDate = Nothing Or dtFileDate <> My.Settings.UpdateLastCheck Then
                 ftpsend = priGetRequest()
-                ftpsend.Method = Net.WebRequestMethods.Ftp.DownloadFile
+                ftpsend.Method = System.Net.WebRequestMethods.Ftp.DownloadFile
 
                 Using response As FtpWebResponse = CType(ftpsend.GetResponse(), FtpWebResponse)
                     Using responseStream As IO.Stream = response.GetResponseStream()

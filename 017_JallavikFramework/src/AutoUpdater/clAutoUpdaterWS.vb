@@ -257,7 +257,7 @@ Namespace Jallavik.Framework.AutoUpdater
                                     .Login = Me.LicenceKey
                                     .Password = String.Empty
                                     .URL = Me.URL
-                                    .ProtocolProviderType = GetType(Core.HttpProtocolProviderWithBasicAuthorization).AssemblyQualifiedName
+                                    .ProtocolProviderType = GetType(Legacy.HttpProtocolProviderWithBasicAuthorization).AssemblyQualifiedName
                                 End With
                             End If
 
@@ -280,7 +280,7 @@ Namespace Jallavik.Framework.AutoUpdater
                             .Login = Me.LicenceKey
                             .Password = String.Empty
                             .URL = Me.URL
-                            .ProtocolProviderType = GetType(Core.HttpProtocolProviderWithBasicAuthorization).AssemblyQualifiedName
+                            .ProtocolProviderType = GetType(Legacy.HttpProtocolProviderWithBasicAuthorization).AssemblyQualifiedName
                         End With
                         Me.UPDDownloader = MyDownloader.Core.DownloadManager.Instance.Add(rlLocation, _
                                                                                           Nothing, _
@@ -375,9 +375,9 @@ Namespace Jallavik.Framework.AutoUpdater
             Return boResult
         End Function
 
-        Public Overrides Function DeletePatch() As Boolean
+        Public Overrides Function DeletePatch() As enMsgBoxResult
             'Perform patch deletion from disk
-            Dim boOutcome As Boolean = MyBase.DeletePatch
+            Dim boOutcome As enMsgBoxResult = MyBase.DeletePatch
             'Reassign settings
             Me.URL = String.Empty
             With Me.Settings

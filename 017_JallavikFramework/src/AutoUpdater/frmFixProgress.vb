@@ -278,7 +278,7 @@ Namespace Jallavik.Framework.AutoUpdater
             End Get
         End Property
 
-        Public ReadOnly Property ApplyFormatMask() As Boolean Implements App.IAppWinStyle.ApplyFormatMask
+        Public ReadOnly Property ApplyFormatMask() As Boolean
             Get
                 Return False
             End Get

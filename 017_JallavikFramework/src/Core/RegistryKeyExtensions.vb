@@ -6,6 +6,7 @@ Namespace Jallavik.Framework.Core
         ''' <summary>Returns the full list of all names and values in reg key.</summary>
         ''' <param name="keySource">Reg key to read</param>
         ''' <returns>System.Collections.Generic.Dictionary(Of String, object) containing names and values </returns>
+        <System.Runtime.CompilerServices.Extension()>
         Public Function GetValueNamesAndValues(ByVal keySource As Microsoft.Win32.RegistryKey) As System.Collections.Generic.Dictionary(Of String, Object)
             ' Stays Nothing when the key holds no usable names, so callers must check for Nothing
             ' rather than for an empty dictionary.

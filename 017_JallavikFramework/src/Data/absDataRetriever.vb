@@ -94,7 +94,7 @@ Namespace Jallavik.Framework.Data
 
     Public MustOverride Function SupplyPageOfData(ByVal lowerPageBoundary As Integer, ByVal rowsPerPage As Integer) As DataTable Implements IDataPageRetriever.SupplyPageOfData
 
-    Public Overridable Property SelectFields() As String
+    Public Overridable Property SelectFields() As String Implements IDataPageRetrieverParameter.SelectFields
       Protected Get
         If Not (String.IsNullOrEmpty(sSelectFields)) Then
           Return sSelectFields
@@ -107,7 +107,7 @@ Namespace Jallavik.Framework.Data
       End Set
     End Property
 
-    Public Overridable Property WhereADD() As String
+    Public Overridable Property WhereADD() As String Implements IDataPageRetrieverParameter.WhereADD
       Protected Get
         If Not (String.IsNullOrEmpty(sWhereADD)) Then
           ' The setter takes a bare condition: "Active = 1" becomes " WHERE Active = 1 ". A value
@@ -122,7 +122,7 @@ Namespace Jallavik.Framework.Data
       End Set
     End Property
 
-    Public Overridable Property OrderBY() As String
+    Public Overridable Property OrderBY() As String Implements IDataPageRetrieverParameter.OrderBY
       Protected Get
         If (String.IsNullOrEmpty(sOrderBY) = False) Then
           Return String.Format(ORDER_MASK_2, sOrderBY, DefaultOrderColumn)
@@ -136,7 +136,7 @@ Namespace Jallavik.Framework.Data
       End Set
     End Property
 
-    Public Overridable Property DefaultOrderColumn() As String
+    Public Overridable Property DefaultOrderColumn() As String Implements IDataPageRetrieverParameter.DefaultOrderColumn
       Protected Get
         If Not (String.IsNullOrEmpty(sOrderColumn)) Then
           Return sOrderColumn
@@ -150,7 +150,7 @@ Namespace Jallavik.Framework.Data
       End Set
     End Property
 
-    Public Overridable Property TableName() As String
+    Public Overridable Property TableName() As String Implements IDataPageRetrieverParameter.TableName
       Get
         Return sTableName
       End Get
@@ -159,7 +159,7 @@ Namespace Jallavik.Framework.Data
       End Set
     End Property
 
-    Public Overridable Property RowCount() As Integer
+    Public Overridable Property RowCount() As Integer Implements IDataPageRetrieverParameter.RowCount
       Get
         Return iRowCount
       End Get

@@ -34,6 +34,11 @@ Namespace Jallavik.Framework.Data
         ''' </summary>
         SQLClientLocalDB2014 = 1299
 
+        ' Other names the callers use: the SQL Server types run from SQLServer2000 to SQLServer2999.
+        SQLServer2000 = SQLClient
+        SQLServer2005 = SQLClient
+        SQLServer2999 = 2999
+
     End Enum
 
 End Namespace

@@ -9,6 +9,8 @@ Namespace Jallavik.Framework.Localisation
         ''' </summary>
         Property Canceled As Boolean
 
+        ReadOnly Property LastException As Exception
+
 #End Region
 
 #Region " METHODS "

@@ -216,7 +216,7 @@ Namespace Jallavik.Framework.Localisation
 
         'PROPRIETA'------------------------------------------------------------
         Private exLastException As Exception = Nothing
-        Public Overridable Property LastException As Exception
+        Public Overridable Property LastException As Exception Implements ITranslator.LastException
             Get
                 Return exLastException
             End Get

@@ -1,20 +1,15 @@
 Namespace Jallavik.Framework.Nduja
 ''' <summary>
 ''' Carries an exception to handlers of an error event; the instance only reads it back.
+''' It is the framework's Core.ExceptionThrownEventArgs, so the Nduja events fit the generic
+''' ExceptionThrownEventHandler.
 ''' </summary>
 Public Class ExceptionThrownEventArgs
-    Inherits EventArgs
+    Inherits Jallavik.Framework.Core.ExceptionThrownEventArgs
 
-    Private ex As Exception = Nothing
     Public Sub New(ByRef newEx As Exception)
-        ex = newEx
+        MyBase.New(newEx)
     End Sub
-
-    Public ReadOnly Property Exception() As Exception
-        Get
-            Return ex
-        End Get
-    End Property
 
 End Class
 End Namespace

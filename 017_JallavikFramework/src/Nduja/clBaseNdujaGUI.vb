@@ -148,7 +148,7 @@ Namespace Jallavik.Framework.Nduja
         ''' <remarks></remarks>
         Public ReadOnly Property LicenceRow() As DataRow Implements Security.ISpicyGUI.LicenceRow
             Get
-                Return Me.Nduja?.LicenceRow
+                Return Me.Nduja?.LicenseRow
             End Get
         End Property
 
@@ -244,7 +244,7 @@ Namespace Jallavik.Framework.Nduja
                     ' Referer header injection (non tocca il valore eventualmente presente)
                     If (Me.cServiceRef IsNot Nothing) Then
                         'Applico all'HttpReferer la shard di succursale, altrimenti applico il localisation
-                        Dim myLicenceRow As DataRow = Me.Nduja.LicenceRow
+                        Dim myLicenceRow As DataRow = Me.Nduja.LicenseRow
                         If myLicenceRow IsNot Nothing Then
                             Dim sKey As String = myLicenceRow.Item("CHIAVE").ToString()
                             If Not String.IsNullOrEmpty(sKey) Then
@@ -267,7 +267,7 @@ Namespace Jallavik.Framework.Nduja
         ''' <value>Solitamente una stringa</value>
         ''' <returns></returns>
         ''' <remarks></remarks>
-        Public Property Resource(ByVal sKey As String) As Object
+        Public Property Resource(ByVal sKey As String) As Object Implements Security.ISpicyGUI.Resource
             Get
                 Dim objReturn As Object = Nothing
                 If Me.dicResources IsNot Nothing Then
@@ -298,7 +298,7 @@ Namespace Jallavik.Framework.Nduja
         ''' <value>Stringa vuota: parametro skippato</value>
         ''' <returns></returns>
         ''' <remarks></remarks>
-        Public Property Configuration(ByVal sKey As String) As String
+        Public Property Configuration(ByVal sKey As String) As String Implements Security.ISpicyGUI.Configuration
             Get
                 Dim sReturn As String = String.Empty
                 If Me.dicConfiguration IsNot Nothing Then
@@ -398,7 +398,7 @@ Namespace Jallavik.Framework.Nduja
         ''' <value></value>
         ''' <returns></returns>
         ''' <remarks></remarks>
-        Public Property AutoUpdater As AutoUpdater.Core.absAutoupdater
+        Public Property AutoUpdater As AutoUpdater.Core.absAutoupdater Implements Security.ISpicyGUI.AutoUpdater
             Get
                 Return Me.cAutoUpdater
             End Get
@@ -448,7 +448,7 @@ Namespace Jallavik.Framework.Nduja
                 Dim sLicenseDescription As String = String.Empty
 
                 If Me.IsDemo = False Then
-                    Dim cLicenceRow As System.Data.DataRow = Me.Nduja.LicenceRow
+                    Dim cLicenceRow As System.Data.DataRow = Me.Nduja.LicenseRow
                     If cLicenceRow IsNot Nothing Then
                         Dim iLeftDaysRenewType As Integer = Me.LeftDays("{RENEW}")
                         Dim dtActivation As Date = CDate(cLicenceRow.Item("DATA_ATTIVAZIONE")).ToLocalTime
@@ -561,7 +561,7 @@ Namespace Jallavik.Framework.Nduja
         ''' Lanciato in una attivazione da mailbox con successo
         ''' </summary>
         ''' <remarks></remarks>
-        Public Custom Event NdujaActivationCompleted As EventHandler(Of System.EventArgs)
+        Public Custom Event NdujaActivationCompleted As EventHandler(Of System.EventArgs) Implements Security.ISpicyGUI.NdujaActivationCompleted
             AddHandler(ByVal value As EventHandler(Of System.EventArgs))
                 Dim hCurrent As EventHandler(Of System.EventArgs) = CType(Events("NdujaActivationCompleted"), EventHandler(Of System.EventArgs))
                 If hCurrent Is Nothing Then
@@ -596,7 +596,7 @@ Namespace Jallavik.Framework.Nduja
         ''' </summary>
         ''' <status>Preliminary</status>
         ''' <remarks>In fase di redesing attualmente non ancora affidabile</remarks>
-        Public Custom Event CheckOnlineNdujaKeyStatusCompleted As EventHandler(Of EventArgs(Of enNdujaKeyStatus))
+        Public Custom Event CheckOnlineNdujaKeyStatusCompleted As EventHandler(Of EventArgs(Of enNdujaKeyStatus)) Implements Security.ISpicyGUI.CheckOnlineNdujaKeyStatusCompleted
             AddHandler(ByVal value As EventHandler(Of EventArgs(Of enNdujaKeyStatus)))
                 Dim hCurrent As EventHandler(Of EventArgs(Of enNdujaKeyStatus)) = CType(Events("CheckOnlineNdujaKeyStatusCompleted"), EventHandler(Of EventArgs(Of enNdujaKeyStatus)))
                 If hCurrent Is Nothing Then
@@ -749,7 +749,7 @@ Namespace Jallavik.Framework.Nduja
                     Me.AutoUpdater = New AutoUpdater.clAutoUpdaterWS(Me)
                 End If
                 ' Check on line della chiave Nduja
-                Dim myLicenceRow As DataRow = Me.Nduja.LicenceRow
+                Dim myLicenceRow As DataRow = Me.Nduja.LicenseRow
                 If myLicenceRow IsNot Nothing Then
                     Dim sKey As String = myLicenceRow.Item("CHIAVE").ToString()
                     AddHandler Me.Service.GET_STATUS_001Completed, AddressOf cService_GET_STATUS_Completed
@@ -787,7 +787,7 @@ Namespace Jallavik.Framework.Nduja
             Dim boReturn As Boolean = False
 
             ' Recupera lo stato precedentemente salvato
-            Dim sPrevious As String = If(Me.Nduja.LicenceRow.IsNull("ULTIMO_GET_STATUS_001"), String.Empty, Me.Nduja.LicenceRow.Item("ULTIMO_GET_STATUS_001").ToString())
+            Dim sPrevious As String = If(Me.Nduja.LicenseRow.IsNull("ULTIMO_GET_STATUS_001"), String.Empty, Me.Nduja.LicenseRow.Item("ULTIMO_GET_STATUS_001").ToString())
 
             ' Se sStatus e' valorizzato , usare quello come stato corrente
             Dim sCurrent As String = If(String.IsNullOrEmpty(sStatus), sPrevious, sStatus)
@@ -813,8 +813,8 @@ Namespace Jallavik.Framework.Nduja
                 Case 88117
                     ' Stato licenza cambiato, aggiornare lo stato su file solo in caso sia differente
                     If sCurrent <> sPrevious Then
-                        Me.Nduja.LicenceRow.Item("ULTIMO_GET_STATUS_001") = sCurrent
-                        Me.Nduja.SaveFile()
+                        Me.Nduja.LicenseRow.Item("ULTIMO_GET_STATUS_001") = sCurrent
+                        Me.Nduja.SaveFiles()
                     End If
                     OnCheckOnlineNdujaKeyStatusCompleted(enNdujaKeyStatus.RevokedAndExit)
                     BaseApp.Current.EventMan.Display()
@@ -842,8 +842,8 @@ Namespace Jallavik.Framework.Nduja
 
             ' Stato licenza cambiato, aggiornare lo stato su file solo in caso sia differente
             If sCurrent <> sPrevious Then
-                Me.Nduja.LicenceRow.Item("ULTIMO_GET_STATUS_001") = sCurrent
-                Me.Nduja.SaveFile()
+                Me.Nduja.LicenseRow.Item("ULTIMO_GET_STATUS_001") = sCurrent
+                Me.Nduja.SaveFiles()
             End If
 
             Return boReturn
@@ -866,7 +866,7 @@ Namespace Jallavik.Framework.Nduja
                 iReturn = CInt(Me.Nduja.WebServiceErrorCode(sReturnString))
                 If iReturn > 0 Then
                     ' Disparo l'evento solo se il numero non e' nullo, perche' skipperei la trasmissione del precedente
-                    Dim Recipients As String = Me.Nduja(sReturnString)
+                    Dim Recipients As String = Me.Nduja.WebServiceErrorMessage(sReturnString)
                     If Not String.IsNullOrEmpty(Recipients) Then
                         BaseApp.Current.EventMan.Generate(iReturn, Recipients)
                     Else
@@ -999,7 +999,7 @@ Namespace Jallavik.Framework.Nduja
             Dim boReturn As Boolean = False
             Dim sKey As String = String.Empty
             Try
-                sKey = Me.Nduja.LicenceRow.Item("CHIAVE").ToString()
+                sKey = Me.Nduja.LicenseRow.Item("CHIAVE").ToString()
                 boReturn = True
             Catch ex As System.Exception
                 boReturn = False
@@ -1021,7 +1021,7 @@ Namespace Jallavik.Framework.Nduja
         ''' <remarks></remarks>
         Protected Sub frmReg_StartCheckNdujaCredentials(ByVal sender As Object, ByVal e As StartCheckNdujaCredentialsCancelEventArgs)
             Dim boReturn As Boolean = False
-            If Me.Nduja.TestFile Then
+            If Me.Nduja.TestFiles Then
                 boReturn = Me.proStartGetLicenseList(e.UserName, e.Password)
             End If
             e.Cancel = Not boReturn

@@ -66,7 +66,7 @@ Public Class frmScegliLicenza
 
         Catch ex As Exception
             ' Load errors are logged and not rethrown, so the dialog still opens.
-            App.BaseApp.Current.GlobalLogger.Append(Core.Log.enGlobalLoggerSeverity.ERR, ex)
+            App.BaseApp.Current.GlobalLogger.Append(Framework.Core.Log.enGlobalLoggerSeverity.Critical, ex)
         End Try
     End Sub
 

@@ -37,6 +37,10 @@ Namespace Jallavik.Framework.UI
 
         ''' <summary>Non utilizzato</summary>
         Ridge
+
+        Bottom
+
+        Flat
     End Enum
 
 #End Region

@@ -736,7 +736,7 @@ Namespace Jallavik.Framework.UI
         ''' <summary>
         ''' False means the theme's format mask is not applied to this form.
         ''' </summary>
-        Public ReadOnly Property ApplyFormatMask() As Boolean Implements Jallavik.Framework.App.IAppWinStyle.ApplyFormatMask
+        Public ReadOnly Property ApplyFormatMask() As Boolean
             Get
                 Return False
             End Get

@@ -120,7 +120,7 @@ Public Class ucCustomPaintTextBox
 
                     Using fFont As New Font(txtParent.Font, FontStyle.Regular)
                         Using sbText As New SolidBrush(ForeColor)
-                            bufferGraphics.TextRenderingHint = If(BaseApp.Current.ThemeMan Is Nothing, Drawing.Text.TextRenderingHint.SystemDefault, BaseApp.Current.ThemeMan.ApplicationHint(EasyRender.ApplicationUIElement.CueBannerSystem))
+                            bufferGraphics.TextRenderingHint = If(BaseApp.Current.ThemeMan Is Nothing, Drawing.Text.TextRenderingHint.SystemDefault, BaseApp.Current.ThemeMan.PreferredTextRenderingHint(EasyRender.ApplicationUIElement.CueBannerSystem))
                             bufferGraphics.DrawString(ShadowText, fFont, sbText, bufferGraphics.ClipBounds, sfFormatter)
                             sbText.Dispose()
                         End Using
@@ -158,7 +158,7 @@ Public Class ucCustomPaintTextBox
 
                     Using fFont As New Font(comParent.Font, FontStyle.Regular)
                         Using sbText As New SolidBrush(ForeColor)
-                            bufferGraphics.TextRenderingHint = If(BaseApp.Current.ThemeMan Is Nothing, Drawing.Text.TextRenderingHint.SystemDefault, BaseApp.Current.ThemeMan.ApplicationHint(EasyRender.ApplicationUIElement.CueBannerSystem))
+                            bufferGraphics.TextRenderingHint = If(BaseApp.Current.ThemeMan Is Nothing, Drawing.Text.TextRenderingHint.SystemDefault, BaseApp.Current.ThemeMan.PreferredTextRenderingHint(EasyRender.ApplicationUIElement.CueBannerSystem))
                             bufferGraphics.DrawString(ShadowText, fFont, sbText, bufferGraphics.ClipBounds, sfFormatter)
                             sbText.Dispose()
                         End Using
@@ -233,7 +233,7 @@ Public Class ucCustomPaintTextBox
 
                         Using fFont As New Font(dtpParent.Font, FontStyle.Regular)
                             Using sbText As New SolidBrush(ForeColor)
-                                bufferGraphics.TextRenderingHint = If(BaseApp.Current.ThemeMan Is Nothing, Drawing.Text.TextRenderingHint.SystemDefault, BaseApp.Current.ThemeMan.ApplicationHint(EasyRender.ApplicationUIElement.CueBannerSystem))
+                                bufferGraphics.TextRenderingHint = If(BaseApp.Current.ThemeMan Is Nothing, Drawing.Text.TextRenderingHint.SystemDefault, BaseApp.Current.ThemeMan.PreferredTextRenderingHint(EasyRender.ApplicationUIElement.CueBannerSystem))
                                 bufferGraphics.DrawString(ShadowText, fFont, sbText, bufferGraphics.ClipBounds, sfFormatter)
                                 sbText.Dispose()
                             End Using
@@ -283,7 +283,7 @@ Public Class ucCustomPaintTextBox
 
                     Using fFont As New Font(txtParent.Font, FontStyle.Regular)
                         Using sbText As New SolidBrush(txtParent.ForeColor)
-                            bufferGraphics.TextRenderingHint = If(BaseApp.Current.ThemeMan Is Nothing, Drawing.Text.TextRenderingHint.SystemDefault, BaseApp.Current.ThemeMan.ApplicationHint(EasyRender.ApplicationUIElement.CueBannerSystem))
+                            bufferGraphics.TextRenderingHint = If(BaseApp.Current.ThemeMan Is Nothing, Drawing.Text.TextRenderingHint.SystemDefault, BaseApp.Current.ThemeMan.PreferredTextRenderingHint(EasyRender.ApplicationUIElement.CueBannerSystem))
                             bufferGraphics.DrawString(FakeText, fFont, sbText, bufferGraphics.ClipBounds, sfFormatter)
                             sbText.Dispose()
                         End Using
@@ -320,7 +320,7 @@ Public Class ucCustomPaintTextBox
 
                     Using fFont As New Font(comParent.Font, FontStyle.Regular)
                         Using sbText As New SolidBrush(comParent.ForeColor)
-                            bufferGraphics.TextRenderingHint = If(BaseApp.Current.ThemeMan Is Nothing, Drawing.Text.TextRenderingHint.SystemDefault, BaseApp.Current.ThemeMan.ApplicationHint(EasyRender.ApplicationUIElement.CueBannerSystem))
+                            bufferGraphics.TextRenderingHint = If(BaseApp.Current.ThemeMan Is Nothing, Drawing.Text.TextRenderingHint.SystemDefault, BaseApp.Current.ThemeMan.PreferredTextRenderingHint(EasyRender.ApplicationUIElement.CueBannerSystem))
                             bufferGraphics.DrawString(FakeText, fFont, sbText, bufferGraphics.ClipBounds, sfFormatter)
                             sbText.Dispose()
                         End Using
@@ -385,7 +385,7 @@ Public Class ucCustomPaintTextBox
 
                         Using fFont As New Font(dtpParent.Font, FontStyle.Regular)
                             Using sbText As New SolidBrush(dtpParent.ForeColor)
-                                bufferGraphics.TextRenderingHint = If(BaseApp.Current.ThemeMan Is Nothing, Drawing.Text.TextRenderingHint.SystemDefault, BaseApp.Current.ThemeMan.ApplicationHint(EasyRender.ApplicationUIElement.CueBannerSystem))
+                                bufferGraphics.TextRenderingHint = If(BaseApp.Current.ThemeMan Is Nothing, Drawing.Text.TextRenderingHint.SystemDefault, BaseApp.Current.ThemeMan.PreferredTextRenderingHint(EasyRender.ApplicationUIElement.CueBannerSystem))
                                 bufferGraphics.DrawString(FakeText, fFont, sbText, bufferGraphics.ClipBounds, sfFormatter)
                                 sbText.Dispose()
                             End Using

@@ -745,7 +745,7 @@ Namespace Jallavik.Framework.Users
                                         Dim dicFlagsSecondari As Dictionary(Of Guid, enValoreAutorizzazione) = cRequestAuth.GetGUIDDictionary
                                         If dicFlagsSecondari IsNot Nothing AndAlso dicFlagsSecondari.Count > 0 Then
                                             For Each dicEl In dicFlagsSecondari
-                                                cMyAuth.Item(dicEl.Key) = dicEl.Value
+                                                cMyAuth.ValorePerGUID(dicEl.Key) = dicEl.Value
                                             Next
                                         End If
                                     End If

@@ -11,7 +11,7 @@ Namespace Jallavik.Framework.Wasabi
 
         Public Sub New()
             desEngine = New clTripleDES(priGetKey("1.0.0"), priGetIV("1.0.0"))
-            tableChiavi = New Data.DataTable("fraChiave")
+            tableChiavi = New System.Data.DataTable("fraChiave")
 
             With tableChiavi.Columns
                 .Add("Nominativo", GetType(String))
@@ -37,7 +37,7 @@ Namespace Jallavik.Framework.Wasabi
 
 #Region "Private Member"
         'Risorse generali
-        Private tableChiavi As Data.DataTable
+        Private tableChiavi As System.Data.DataTable
         Private iIndiceChiave As Integer = -1
         Private sPCMAC As String = Nothing
         Private sPCSeriale As String = Nothing
@@ -123,11 +123,11 @@ Namespace Jallavik.Framework.Wasabi
                     boReturn = True
 
                     'Sistemo i settaggi di sicurezza
-                    Dim everyone As New System.Security.Principal.SecurityIdentifier(Security.Principal.WellKnownSidType.WorldSid, Nothing)
+                    Dim everyone As New System.Security.Principal.SecurityIdentifier(System.Security.Principal.WellKnownSidType.WorldSid, Nothing)
                     Dim diDirInfo As IO.DirectoryInfo = New IO.DirectoryInfo(sPercorsoWasabi)
-                    Dim ds As Security.AccessControl.DirectorySecurity = diDirInfo.GetAccessControl()
+                    Dim ds As System.Security.AccessControl.DirectorySecurity = diDirInfo.GetAccessControl()
 
-                    ds.AddAccessRule(New System.Security.AccessControl.FileSystemAccessRule(everyone, Security.AccessControl.FileSystemRights.FullControl, Security.AccessControl.InheritanceFlags.ContainerInherit Or Security.AccessControl.InheritanceFlags.ObjectInherit, Security.AccessControl.PropagationFlags.InheritOnly, Security.AccessControl.AccessControlType.Allow))
+                    ds.AddAccessRule(New System.Security.AccessControl.FileSystemAccessRule(everyone, System.Security.AccessControl.FileSystemRights.FullControl, System.Security.AccessControl.InheritanceFlags.ContainerInherit Or System.Security.AccessControl.InheritanceFlags.ObjectInherit, System.Security.AccessControl.PropagationFlags.InheritOnly, System.Security.AccessControl.AccessControlType.Allow))
                     diDirInfo.SetAccessControl(ds)
 
                 Else
@@ -224,7 +224,7 @@ Namespace Jallavik.Framework.Wasabi
             Dim boReturn As Boolean = False
 
             Try
-                Dim rowChiave As Data.DataRow = tableChiavi.NewRow
+                Dim rowChiave As System.Data.DataRow = tableChiavi.NewRow
                 Dim guidCodiceAccesso As Guid = Guid.NewGuid
 
                 With rowChiave
@@ -286,7 +286,7 @@ Namespace Jallavik.Framework.Wasabi
                 iIndiceChiave = -1
                 With tableChiavi
                     If .Rows.Count > 0 Then
-                        For Each rowChiave As Data.DataRow In .Rows
+                        For Each rowChiave As System.Data.DataRow In .Rows
                             If Not rowChiave.IsNull("MAC") Then
                                 iIndiceChiave = iIndice
                                 Exit For
@@ -316,7 +316,7 @@ Namespace Jallavik.Framework.Wasabi
             Dim guidCodiceAccesso As Guid = Guid.NewGuid
 
             Try
-                Dim rowChiave As Data.DataRow
+                Dim rowChiave As System.Data.DataRow
                 If tableChiavi.Rows.Count = 0 Then
                     rowChiave = tableChiavi.Rows.Add()
                 Else
@@ -515,7 +515,7 @@ Namespace Jallavik.Framework.Wasabi
             Dim boReturn As Boolean = False
 
             If (Me.iIndiceChiave >= 0 And sCodiceWasabi.Length = 19) Then
-                Dim rowChiave As Data.DataRow = tableChiavi.Rows(Me.iIndiceChiave)
+                Dim rowChiave As System.Data.DataRow = tableChiavi.Rows(Me.iIndiceChiave)
                 Dim dtAbbDataInizio As DateTime = Now
 
                 sCodiceWasabi = sCodiceWasabi.ToUpper
@@ -1371,17 +1371,17 @@ Namespace Jallavik.Framework.Wasabi
             End Set
         End Property
 
-        Public Function SetCPList(table As Data.DataTable) As Boolean
+        Public Function SetCPList(table As System.Data.DataTable) As Boolean
             Dim boReturn As Boolean = False
             Try
                 If table IsNot Nothing Then
                     If table.Rows.Count > 0 Then
-                        Dim dataView As Data.DataView
+                        Dim dataView As System.Data.DataView
 
                         'Mi assicuro che la tabella sia ordinata dal codice piu' vecchio al codice piu' nuovo
                         table.DefaultView.Sort = " DataRilascio ASC "
                         dataView = table.DefaultView
-                        For Each rowCP As Data.DataRow In dataView.ToTable.Rows
+                        For Each rowCP As System.Data.DataRow In dataView.ToTable.Rows
                             'Prendo il codice prodotto
                             'Creo la classe clCodiceProdotto
                             Dim sCodiceProdotto As String = CStr(rowCP.Item("CodiceProdotto"))
@@ -1439,18 +1439,18 @@ Namespace Jallavik.Framework.Wasabi
             End Set
         End Property
 
-        Public Function SetCPRemoteList(table As Data.DataTable) As Boolean
+        Public Function SetCPRemoteList(table As System.Data.DataTable) As Boolean
             Dim boReturn As Boolean = False
             Try
                 Me.dicRemoteCP = New Dictionary(Of String, clCodiceProdotto)
                 If table IsNot Nothing Then
                     If table.Rows.Count > 0 Then
-                        Dim dataView As Data.DataView
+                        Dim dataView As System.Data.DataView
 
                         'Mi assicuro che la tabella sia ordinata dal codice piu' vecchio al codice piu' nuovo
                         table.DefaultView.Sort = " DataRilascio ASC "
                         dataView = table.DefaultView
-                        For Each rowCP As Data.DataRow In dataView.ToTable.Rows
+                        For Each rowCP As System.Data.DataRow In dataView.ToTable.Rows
                             'Prendo il codice prodotto
                             'Creo la classe clCodiceProdotto
                             Dim sCodiceProdotto As String = CStr(rowCP.Item("CodiceProdotto"))
@@ -1550,10 +1550,10 @@ Namespace Jallavik.Framework.Wasabi
             Return SetCPList(Me.LocaleList)
         End Function
 
-        Public ReadOnly Property LocaleList() As Data.DataTable
+        Public ReadOnly Property LocaleList() As System.Data.DataTable
             Get
-                Dim dataRemoteList As Data.DataTable
-                Dim dataSet As Data.DataSet = App.BaseApp.Current.LocaleDataSet
+                Dim dataRemoteList As System.Data.DataTable
+                Dim dataSet As System.Data.DataSet = App.BaseApp.Current.LocaleDataSet
 
                 If dataSet IsNot Nothing AndAlso dataSet.Tables.Contains("RemoteList405") Then
                     dataRemoteList = dataSet.Tables("RemoteList405")
@@ -1561,12 +1561,12 @@ Namespace Jallavik.Framework.Wasabi
                     dataRemoteList = New DataTable("RemoteList405")
                     dataSet.Tables.Add(dataRemoteList)
                     With dataRemoteList.Columns
-                        .Add(New Data.DataColumn("CodiceProdotto", GetType(String)))
+                        .Add(New System.Data.DataColumn("CodiceProdotto", GetType(String)))
                         .Item(0).MaxLength = 20
                         .Item(0).AllowDBNull = False
-                        .Add(New Data.DataColumn("DataRilascio", GetType(Date)))
-                        .Add(New Data.DataColumn("URL", GetType(String)))
-                        .Add(New Data.DataColumn("ChangeLog", GetType(String)))
+                        .Add(New System.Data.DataColumn("DataRilascio", GetType(Date)))
+                        .Add(New System.Data.DataColumn("URL", GetType(String)))
+                        .Add(New System.Data.DataColumn("ChangeLog", GetType(String)))
                     End With
                 End If
 

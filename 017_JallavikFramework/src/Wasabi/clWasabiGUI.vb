@@ -112,7 +112,7 @@ Public Class clWasabiGUI
         End Get
     End Property
 
-    Public Property ForceAdvice As Boolean
+    Public Property ForceAdvice As Boolean Implements ISpicyGUI.ForceAdvice
         Get
             Return Me.boForceAdvice
         End Get
@@ -124,7 +124,7 @@ Public Class clWasabiGUI
     ''' <summary>
     ''' True means usage may continue. Any exception also yields True.
     ''' </summary>
-    Public Overridable Function ShowAdvice() As Boolean
+    Public Overridable Function ShowAdvice() As Boolean Implements ISpicyGUI.ShowAdvice
         Dim boRet As Boolean = True
 
         Try
@@ -224,7 +224,7 @@ Public Class clWasabiGUI
 
     End Function
 
-    Public Overridable Function ActivationWizard() As Boolean
+    Public Overridable Function ActivationWizard() As Boolean Implements ISpicyGUI.ActivationWizard
         Dim boRet As Boolean = False
 
         Try

@@ -71,7 +71,7 @@ Public Class frmRegistraAvviso
                .Version.Major.ToString, _
                .Version.Minor.ToString, _
                .Version.Build.ToString)
-         If App.BaseApp.Current.BetaPubblica Then
+         If App.BaseApp.Current.PublicBeta Then
             sVersione += " BETA"
          End If
          ' For example, 3.1.4 with revision 57 in a public beta gives "Versione 3.1.4 BETA (Build

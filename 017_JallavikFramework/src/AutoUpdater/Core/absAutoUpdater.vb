@@ -10,7 +10,7 @@ Namespace Jallavik.Framework.AutoUpdater.Core
 
     ''' <summary>Classe che implementa la logica e la struttura degli aggiornamenti automatici.</summary>
     ''' <remarks>Usa come backbone la DLL MyDownload (opensource: <see href="https://sourceforge.net/projects/mydownloader"></see>).</remarks>
-    Public MustInherit Class absAutoUpdater
+    Partial Public MustInherit Class absAutoUpdater
         Implements IDisposable, IGlobalLoggerExtendedListener, IGlobalLoggerDumper
 
         ' I nomi delle variabili sono in rif.to alla DLL MyDownload
@@ -1092,7 +1092,7 @@ Namespace Jallavik.Framework.AutoUpdater.Core
         End Property
 
         ''' <summary>Ottiene il contenuto raccolto del Dumping</summary>
-        Public Property DumpContent As String
+        Public Property DumpContent As String Implements IGlobalLoggerDumper.DumpContent
             Get
                 Return sDumpContent
             End Get

@@ -802,7 +802,7 @@ Namespace Jallavik.Framework.Core.ConsoleSupport
 			Dim errResult As Integer = 255
 			' The application-wide ConnectionKey is replaced even when the key is empty.
 			BaseApp.Current.ConnectionKey = sConnectionKey
-			Dim mngConnection As clConnectionManager = BaseApp.Current.GetDBConnectionManager(sConnectionKey)
+			Dim mngConnection As clConnectionManager = BaseApp.Current.ConnectionMan(sConnectionKey)
 			If mngConnection.LoadFromRegistry() Then
 				Dim enDBMS As enDBMSTypes = mngConnection.DatabaseType
 				' Only enDBMSTypes values from SQLServer2000 to SQLServer2999 inclusive are

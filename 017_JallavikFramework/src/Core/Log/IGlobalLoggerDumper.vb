@@ -13,6 +13,11 @@ Namespace Jallavik.Framework.Core.Log
         ''' </summary>
         ReadOnly Property DumpTitle As String
 
+        ''' <summary>
+        ''' Content for event dump
+        ''' </summary>
+        ReadOnly Property DumpContent As String
+
 #End Region
 
     End Interface

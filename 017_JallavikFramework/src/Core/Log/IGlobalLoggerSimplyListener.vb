@@ -9,7 +9,7 @@ Namespace Jallavik.Framework.Core.Log
     ''' implement it
     ''' </summary>
     Public Interface IGlobalLoggerSimplyListener
-        Inherits IGlobalLoggerBaseListener
+        Inherits IGlobalLoggerListener
 
 #Region " PROPERTIES "
 

@@ -824,7 +824,7 @@ Namespace Jallavik.Framework.Core.Log
                     If OwnerForm IsNot Nothing Then
                         ' Show runs through ThreadSafeCalls on the owner's thread, with the owner
                         ' as parent when one is set.
-                        BaseApp.Current.ThreadSafeCalls.InvokeSafeMethod1(OwnerForm, frm, "Show", OwnerForm)
+                        BaseApp.Current.ThreadSafeCalls.InvokeSafeMethod1(OwnerForm, frm, "Show", New Object() {OwnerForm})
                     Else
                         BaseApp.Current.ThreadSafeCalls.InvokeSafeMethod1(frm, frm, "Show", Nothing)
                     End If
@@ -979,9 +979,9 @@ Namespace Jallavik.Framework.Core.Log
                         sb = New StringBuilder("<")
                         sb.AppendFormat("{0}>", BaseApp.GetString("Scollegato").ToLowerInvariant())
                     Else
-                        sb = New StringBuilder(clUtente.CurrentUser.Item("CI", String.Empty).ToString)
+                        sb = New StringBuilder(clUtente.CurrentUser.Campi("CI", String.Empty).ToString)
 
-                        Dim o = clUtente.CurrentUser.Item("Nominativo")
+                        Dim o = clUtente.CurrentUser.Campi("Nominativo")
                         If o IsNot Nothing Then sb.AppendFormat(" - {0}", o)
                     End If
 
@@ -1661,7 +1661,7 @@ Namespace Jallavik.Framework.Core.Log
                         ' target control. The call returns Ok at once, and the real button reaches
                         ' the caller through dele.
                         If OwnerForm IsNot Nothing Then
-                            BaseApp.Current.ThreadSafeCalls.InvokeSafeMethod1(OwnerForm, frm, "Show", OwnerForm)
+                            BaseApp.Current.ThreadSafeCalls.InvokeSafeMethod1(OwnerForm, frm, "Show", New Object() {OwnerForm})
                         Else
                             BaseApp.Current.ThreadSafeCalls.InvokeSafeMethod1(frm, frm, "Show", Nothing)
                         End If

@@ -856,12 +856,12 @@ Namespace Jallavik.Framework.Core.Log
 
           ' HTTP status details are added only for ProtocolError with an HttpWebResponse.
           ' StatusCode is stored as the enum, so it prints by name, for example "NotFound".
-          Dim exWeb As Net.WebException
-          If (TypeOf ex Is Net.WebException) Then
-            exWeb = CType(ex, Net.WebException)
-            If (exWeb.Status = Net.WebExceptionStatus.ProtocolError AndAlso exWeb.Response IsNot Nothing AndAlso TypeOf exWeb.Response Is Net.HttpWebResponse) Then
-              dic.Add("Status code", DirectCast(exWeb.Response, Net.HttpWebResponse).StatusCode)
-              dic.Add("Status description", DirectCast(exWeb.Response, Net.HttpWebResponse).StatusDescription)
+          Dim exWeb As System.Net.WebException
+          If (TypeOf ex Is System.Net.WebException) Then
+            exWeb = CType(ex, System.Net.WebException)
+            If (exWeb.Status = System.Net.WebExceptionStatus.ProtocolError AndAlso exWeb.Response IsNot Nothing AndAlso TypeOf exWeb.Response Is System.Net.HttpWebResponse) Then
+              dic.Add("Status code", DirectCast(exWeb.Response, System.Net.HttpWebResponse).StatusCode)
+              dic.Add("Status description", DirectCast(exWeb.Response, System.Net.HttpWebResponse).StatusDescription)
             End If
           End If
 

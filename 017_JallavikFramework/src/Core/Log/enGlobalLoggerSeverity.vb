@@ -62,6 +62,36 @@ Namespace Jallavik.Framework.Core.Log
         ''' Indicates a fatal error
         ''' </summary>
         Fatal = 10
+
+        ' Other names the callers use for the same severities
+        [Error] = Critical
+        ERR_Error = Critical
+        Errore = Critical
+        Err = Critical
+        eError = Critical
+        lgError = Critical
+        ApplError = Critical
+        Critic = Critical
+        CriticalError = Critical
+        Exception = Critical
+        enSev_Exception = Critical
+        Information = Info
+        Informazione = Info
+        lgInfo = Info
+        enIMG_INFO = Info
+        Notice = Info
+        Summary = Info
+        Ok = Info
+        Success = Info
+        ActionOK = Info
+        [Default] = None
+        Debug = DBGDebug
+        LevelDButile = DBGInfo
+        Warn = Warning
+        Medium = Warning
+        ErrorWarning = Warning
+        Info2 = DBGInfo
+        LevelBUctrlrun = DBGInfo
     End Enum
 
 End Namespace

@@ -38,7 +38,7 @@ Namespace Jallavik.Framework.Data.Entities
     ''' </summary>
     Public Shared Function GetMigrationType(ByRef cnnSourceConnection As Sql.clConnectionManager, ByRef cnnDestinationConnection As Sql.clConnectionManager) As enMigrationType
 
-      Dim cSignificativeConnection As Sql.clConnectionManager = Framework.App.BaseApp.Current.Connection
+      Dim cSignificativeConnection As Sql.clConnectionManager = Framework.App.BaseApp.Current.ConnectionMan
 
       If ReferenceEquals(cnnSourceConnection, cSignificativeConnection) Then
 
@@ -66,11 +66,11 @@ Namespace Jallavik.Framework.Data.Entities
 
         If cnnDestinationConnection.DatabaseType = enDBMSTypes.SQLite Then
 
-          sRitorno = CStr(cnnDestinationConnection.MyConnection("Data Source"))
+          sRitorno = CStr(cnnDestinationConnection.MyConnection.Item("Data Source"))
 
         ElseIf cnnSourceConnection.DatabaseType = enDBMSTypes.SQLite Then
 
-          sRitorno = CStr(cnnSourceConnection.MyConnection("Data Source"))
+          sRitorno = CStr(cnnSourceConnection.MyConnection.Item("Data Source"))
 
         End If
 

@@ -143,7 +143,7 @@ Namespace Jallavik.Framework.Data.LINQ
 
     End Function
 
-    Public Overridable Property SelectFields() As String
+    Public Overridable Property SelectFields() As String Implements IDataPageRetrieverParameter.SelectFields
       Protected Get
         Return sSelectFields
       End Get
@@ -158,7 +158,7 @@ Namespace Jallavik.Framework.Data.LINQ
       End Set
     End Property
 
-    Public Overridable Property WhereADD() As String
+    Public Overridable Property WhereADD() As String Implements IDataPageRetrieverParameter.WhereADD
       Protected Get
         Return sWhereADD
       End Get
@@ -168,7 +168,7 @@ Namespace Jallavik.Framework.Data.LINQ
       End Set
     End Property
 
-    Public Overridable Property OrderBY() As String
+    Public Overridable Property OrderBY() As String Implements IDataPageRetrieverParameter.OrderBY
       Protected Get
         If Not (String.IsNullOrEmpty(sOrderBY)) Then
           ' With no DefaultOrderColumn, sOrderBY is used alone. When both are empty, Select is
@@ -184,7 +184,7 @@ Namespace Jallavik.Framework.Data.LINQ
       End Set
     End Property
 
-    Public Overridable Property DefaultOrderColumn() As String
+    Public Overridable Property DefaultOrderColumn() As String Implements IDataPageRetrieverParameter.DefaultOrderColumn
       Protected Get
         Return sOrderColumn
       End Get
@@ -196,7 +196,7 @@ Namespace Jallavik.Framework.Data.LINQ
     ''' <summary>
     ''' Name of the DataTable that will be used as the Source (from the DataSet).
     ''' </summary>
-    Public Overridable Property TableName() As String
+    Public Overridable Property TableName() As String Implements IDataPageRetrieverParameter.TableName
       Get
         Return sTableName
       End Get
@@ -218,7 +218,7 @@ Namespace Jallavik.Framework.Data.LINQ
     ''' Gets the number of Rows that match the provided search criteria.
     ''' </summary>
     ''' <value>Indication of the amount of rows.</value>
-    Public Overridable Property RowCount() As Integer
+    Public Overridable Property RowCount() As Integer Implements IDataPageRetrieverParameter.RowCount
       Get
         If (iRowCount < 0) Then
           Try

@@ -163,7 +163,7 @@ Namespace Jallavik.Framework.Data.Sql
 			Try
 				Dim sSQL As String = String.Empty
 
-				Dim cConnectionManager As clConnectionManager = App.BaseApp.Current.Item(BaseApp.Current.ConnectionKey)
+				Dim cConnectionManager As clConnectionManager = App.BaseApp.Current.ConnectionMan(BaseApp.Current.ConnectionKey)
 
 				If String.IsNullOrEmpty(sPath) Then
 
@@ -589,7 +589,7 @@ Namespace Jallavik.Framework.Data.Sql
 		Public Function BackupDatabaseWithCopy(ByVal sDestinationFileName As String, ByVal throwIfError As Boolean) As Boolean
 			Dim rReturn As Boolean = False
 			Try
-				Dim cConnectionManager As clConnectionManager = BaseApp.Current.Item(BaseApp.Current.ConnectionKey)
+				Dim cConnectionManager As clConnectionManager = BaseApp.Current.ConnectionMan(BaseApp.Current.ConnectionKey)
 				Dim sAttachDBFilename As String = CType(cConnectionManager.MyConnection, SqlConnectionStringBuilder).AttachDBFilename
 
 				If Not DetachDatabase() Then
@@ -658,7 +658,7 @@ Namespace Jallavik.Framework.Data.Sql
 		Public Function RestoreDatabaseCopy(ByVal sSourceFileName As String, ByVal throwIfError As Boolean) As Boolean
 			Dim rReturn As Boolean = False
 			Try
-				Dim cConnectionManager As clConnectionManager = BaseApp.Current.Item(BaseApp.Current.ConnectionKey)
+				Dim cConnectionManager As clConnectionManager = BaseApp.Current.ConnectionMan(BaseApp.Current.ConnectionKey)
 				Dim sAttachDBFilename As String = CType(cConnectionManager.MyConnection, SqlConnectionStringBuilder).AttachDBFilename
 
 				If Not DetachDatabase() Then
@@ -743,7 +743,7 @@ Namespace Jallavik.Framework.Data.Sql
 				' "a'b.bak" becomes "a''b.bak".
 				Dim sSetDevice As String = If(String.IsNullOrEmpty(sFileName), Me.DefaultSetDevice, sFileName.Replace("'", "''"))
 				Dim sSQL As String = String.Format("RESTORE HEADERONLY FROM DISK = N'{0}';", sSetDevice)
-				Dim sConnectionString As String = App.BaseApp.Current.Item(BaseApp.Current.ConnectionKey).MyConnection("RESTORE HEADERONLY").ConnectionString
+				Dim sConnectionString As String = App.BaseApp.Current.ConnectionMan(BaseApp.Current.ConnectionKey).MyConnection("RESTORE HEADERONLY").ConnectionString
 				Using oSqlConnection As New SqlConnection(sConnectionString)
 					oSqlConnection.Open()
 					Using adpCurrent As New SqlDataAdapter(sSQL, oSqlConnection)
@@ -759,7 +759,7 @@ Namespace Jallavik.Framework.Data.Sql
 		End Function
 
 		<Obsolete()> Public Function DeprecatedBackupDatabase(ByVal sDestinationFileName As String) As Boolean
-			Dim sql As String = App.BaseApp.Current.Item(BaseApp.Current.ConnectionKey).MyConnection("Backup Database").ConnectionString
+			Dim sql As String = App.BaseApp.Current.ConnectionMan(BaseApp.Current.ConnectionKey).MyConnection("Backup Database").ConnectionString
 			Try
 
 				'Optimization tip:  if you only open your connection once per session instead of opening a new connection in every individual function that connects to your database, 
@@ -807,7 +807,7 @@ Namespace Jallavik.Framework.Data.Sql
 		End Function
 
 		<Obsolete()> Public Function DeprecatedRestoreDatabase(ByVal sSourceFileName As String) As Boolean
-			Dim sql As String = App.BaseApp.Current.Item(BaseApp.Current.ConnectionKey).MyConnection("Restore Database").ConnectionString
+			Dim sql As String = App.BaseApp.Current.ConnectionMan(BaseApp.Current.ConnectionKey).MyConnection("Restore Database").ConnectionString
 			Try
 				Using cn As New SqlConnection(sql)
 					cn.Open()
@@ -859,7 +859,7 @@ Namespace Jallavik.Framework.Data.Sql
 		Protected Function proBackupDatabaseWithLibrary(ByVal sDestinationFileName As String, ByVal throwIfError As Boolean) As Boolean
 			Dim rReturn As Boolean = False
 			Try
-				Dim sql As String = App.BaseApp.Current.Item(BaseApp.Current.ConnectionKey).MyConnection("proBackupDatabaseWithLibrary").ConnectionString
+				Dim sql As String = App.BaseApp.Current.ConnectionMan(BaseApp.Current.ConnectionKey).MyConnection("proBackupDatabaseWithLibrary").ConnectionString
 
 				'Optimization tip:  if you only open your connection once per session instead of opening a new connection in every individual function that connects to your database, 
 				'then you can save yourself some code and save yourself the trouble of entrusting the GC to clean up the Connection due to a missing .Close() or .Dispose. 
@@ -957,7 +957,7 @@ Namespace Jallavik.Framework.Data.Sql
 			Dim rReturn As Boolean = False
 			Try
 
-				Dim sConnectionString As String = App.BaseApp.Current.Item(BaseApp.Current.ConnectionKey).MyConnection("proBackupDatabaseWithSQLScript").ConnectionString
+				Dim sConnectionString As String = App.BaseApp.Current.ConnectionMan(BaseApp.Current.ConnectionKey).MyConnection("proBackupDatabaseWithSQLScript").ConnectionString
 				Using cConnection As New SqlConnection(sConnectionString)
 					' Server progress and messages arrive through InfoMessage while the statement
 					' runs.
@@ -1052,7 +1052,7 @@ Namespace Jallavik.Framework.Data.Sql
 			Dim rReturn As Boolean = False
 			Try
 
-				Dim sConnectionString As String = App.BaseApp.Current.Item(BaseApp.Current.ConnectionKey).MyConnection("proRestoreDatabaseWithLibrary").ConnectionString
+				Dim sConnectionString As String = App.BaseApp.Current.ConnectionMan(BaseApp.Current.ConnectionKey).MyConnection("proRestoreDatabaseWithLibrary").ConnectionString
 				Using cConnection As New SqlConnection(sConnectionString)
 					cConnection.Open()
 
@@ -1167,7 +1167,7 @@ Namespace Jallavik.Framework.Data.Sql
 			Dim rReturn As Boolean = False
 			Try
 
-				Dim sConnectionString As String = App.BaseApp.Current.Item(BaseApp.Current.ConnectionKey).MyConnection("proRestoreDatabaseWithSQLScript").ConnectionString
+				Dim sConnectionString As String = App.BaseApp.Current.ConnectionMan(BaseApp.Current.ConnectionKey).MyConnection("proRestoreDatabaseWithSQLScript").ConnectionString
 				Dim sOnLine As String = String.Empty
 				Dim oException As Exception = Nothing
 
@@ -1305,7 +1305,7 @@ Namespace Jallavik.Framework.Data.Sql
 		''' SetDevice is empty. A failure to read the headers is logged and never thrown.
 		''' </summary>
 		Protected Sub proFillDump(ByVal sArea As String)
-			Dim cConnectionManager As clConnectionManager = BaseApp.Current.Item(BaseApp.Current.ConnectionKey)
+			Dim cConnectionManager As clConnectionManager = BaseApp.Current.ConnectionMan(BaseApp.Current.ConnectionKey)
 			Dim detailsDictionary As New Dictionary(Of Object, Object) From _
 			   {
 			   {"ConnectionString", cConnectionManager.MyConnection.ToString()},

@@ -202,7 +202,7 @@ Public Class frmBackupRestoreProgress
     End Set
   End Property
 
-  Public ReadOnly Property ApplyFormatMask As Boolean Implements IAppWinStyleWithGadgets.ApplyFormatMask
+  Public ReadOnly Property ApplyFormatMask As Boolean
     Get
       Return False
     End Get

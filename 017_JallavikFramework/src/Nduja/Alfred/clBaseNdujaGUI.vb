@@ -397,7 +397,7 @@ Namespace Jallavik.Framework.Nduja.Alfred
 			Return OnNdujaCheckStatusAsync(Me)
 		End Function
 
-		Protected Overridable Property NdujaCheckStatusAsyncDelegate As NdujaCheckStatusAsyncCancelEventHandler(Of CancelEventArgs(Of enNdujaKeyStatus))
+		Protected Overridable Property NdujaCheckStatusAsyncDelegate As NdujaCheckStatusAsyncCancelEventHandler(Of CancelEventArgs(Of enNdujaKeyStatus)) Implements IAsyncNdujaCheckSupport.NdujaCheckStatusAsyncDelegate
 			Get
 				' The getter always returns the built-in handler, so replacing it means overriding
 				' the property.
@@ -411,7 +411,7 @@ Namespace Jallavik.Framework.Nduja.Alfred
 			Return OnNdujaCheckUpdatesAsync(Me)
 		End Function
 
-		Protected Overridable Property NdujaCheckUpdatesAsyncDelegate As NdujaCheckUpdatesAsyncCancelEventHandler(Of CancelEventArgs)
+		Protected Overridable Property NdujaCheckUpdatesAsyncDelegate As NdujaCheckUpdatesAsyncCancelEventHandler(Of CancelEventArgs) Implements IAsyncNdujaCheckSupport.NdujaCheckUpdatesAsyncDelegate
 			Get
 				Return AddressOf proNdujaCheckUpdatesAsync
 			End Get
@@ -561,9 +561,9 @@ Namespace Jallavik.Framework.Nduja.Alfred
 						Using resp As HttpResponseMessage = Await Service.SendAsync(req).ConfigureAwait(False)
 							' The body of a 204 response is not read. An empty list is parsed
 							' instead, so no content is not treated as an error.
-							Dim sResponse As String = If(resp.StatusCode = Net.HttpStatusCode.NoContent, Nothing, Await resp.Content.ReadAsStringAsync().ConfigureAwait(False))
+							Dim sResponse As String = If(resp.StatusCode = System.Net.HttpStatusCode.NoContent, Nothing, Await resp.Content.ReadAsStringAsync().ConfigureAwait(False))
 
-							If resp.StatusCode = Net.HttpStatusCode.NoContent Then
+							If resp.StatusCode = System.Net.HttpStatusCode.NoContent Then
 								dsLicenses = Nduja.ParseLicenseList(String.Empty)
 							ElseIf resp.IsSuccessStatusCode Then
 								dsLicenses = Nduja.ParseLicenseList(sResponse)
@@ -793,9 +793,9 @@ Namespace Jallavik.Framework.Nduja.Alfred
 						If String.IsNullOrEmpty(Nduja.TokenHeader) = False Then req.Headers.Add(Nduja.TokenHeader, sAccessToken)
 
 						Using resp As HttpResponseMessage = Await Service.SendAsync(req).ConfigureAwait(False)
-							Dim sResponse As String = If(resp.StatusCode = Net.HttpStatusCode.NoContent, Nothing, Await resp.Content.ReadAsStringAsync().ConfigureAwait(False))
+							Dim sResponse As String = If(resp.StatusCode = System.Net.HttpStatusCode.NoContent, Nothing, Await resp.Content.ReadAsStringAsync().ConfigureAwait(False))
 
-							If resp.StatusCode = Net.HttpStatusCode.NoContent Then
+							If resp.StatusCode = System.Net.HttpStatusCode.NoContent Then
 								dsUpdates = Nduja.ParseUpdateList(String.Empty)
 							ElseIf resp.IsSuccessStatusCode Then
 								dsUpdates = Nduja.ParseUpdateList(sResponse)
@@ -852,9 +852,9 @@ Namespace Jallavik.Framework.Nduja.Alfred
 						req.Content = New StringContent(SystemInformationCache, Encoding.UTF8, "application/json")
 
 						Using resp As HttpResponseMessage = Await Service.SendAsync(req).ConfigureAwait(False)
-							Dim sResponse As String = If(resp.StatusCode = Net.HttpStatusCode.NoContent, Nothing, Await resp.Content.ReadAsStringAsync().ConfigureAwait(False))
+							Dim sResponse As String = If(resp.StatusCode = System.Net.HttpStatusCode.NoContent, Nothing, Await resp.Content.ReadAsStringAsync().ConfigureAwait(False))
 
-							If resp.StatusCode = Net.HttpStatusCode.NoContent Then
+							If resp.StatusCode = System.Net.HttpStatusCode.NoContent Then
 								uriUpdate = Nduja.ParseUpdateUrl(sProductCode, String.Empty)
 							ElseIf resp.IsSuccessStatusCode Then
 								uriUpdate = Nduja.ParseUpdateUrl(sProductCode, sResponse)

@@ -17,7 +17,7 @@ Namespace Jallavik.Framework.Nduja.Core
 #Region "Public declarations"
 
         <Obsolete("Non più supportato, da spostare in Nduja.Legacy.clBaseNdujaGUI")>
-        Public Custom Event NdujaActivationCompleted As EventHandler(Of EventArgs)
+        Public Custom Event NdujaActivationCompleted As EventHandler(Of EventArgs) Implements ISpicyGUI.NdujaActivationCompleted
             AddHandler(value As EventHandler(Of EventArgs))
                 ' Handlers live in the shared EventHandlerList under a string key rather than in a
                 ' delegate field, so an instance with no subscribers never needs the list.
@@ -47,7 +47,7 @@ Namespace Jallavik.Framework.Nduja.Core
         End Event
 
         <Obsolete("Non più supportato, da spostare in Nduja.Legacy.clBaseNdujaGUI")>
-        Public Custom Event CheckOnlineNdujaKeyStatusCompleted As EventHandler(Of EventArgs(Of enNdujaKeyStatus))
+        Public Custom Event CheckOnlineNdujaKeyStatusCompleted As EventHandler(Of EventArgs(Of enNdujaKeyStatus)) Implements ISpicyGUI.CheckOnlineNdujaKeyStatusCompleted
             AddHandler(value As EventHandler(Of EventArgs(Of enNdujaKeyStatus)))
                 Dim handler As EventHandler(Of EventArgs(Of enNdujaKeyStatus)) = CType(Me.Events("CheckOnlineNdujaKeyStatusCompleted"), EventHandler(Of EventArgs(Of enNdujaKeyStatus)))
                 If (handler Is Nothing) Then
@@ -109,7 +109,7 @@ Namespace Jallavik.Framework.Nduja.Core
         ''' Created on first use through Events. The On* methods test this field directly, so
         ''' raising an event with no subscribers never allocates the list.
         ''' </summary>
-        Private cEvents As ComponentModel.EventHandlerList = Nothing
+        Private cEvents As System.ComponentModel.EventHandlerList = Nothing
         Private dicResources As Dictionary(Of String, Object) = Nothing
         Private dicConfiguration As Dictionary(Of String, String) = Nothing
         Private byDisplaySeverity As enGlobalLoggerSeverity = enGlobalLoggerSeverity.DBGDebug
@@ -134,10 +134,10 @@ Namespace Jallavik.Framework.Nduja.Core
         ''' read the list and then write back into it, so a fresh list each time would lose
         ''' handlers.
         ''' </summary>
-        Protected Overridable ReadOnly Property Events As ComponentModel.EventHandlerList
+        Protected Overridable ReadOnly Property Events As System.ComponentModel.EventHandlerList
             Get
                 If cEvents Is Nothing Then
-                    cEvents = New ComponentModel.EventHandlerList()
+                    cEvents = New System.ComponentModel.EventHandlerList()
                 End If
                 Return cEvents
             End Get
@@ -153,7 +153,7 @@ Namespace Jallavik.Framework.Nduja.Core
 
 #Region "ISpicyGUI Members"
 
-        Public Overridable Property Resource(sKey As String) As Object
+        Public Overridable Property Resource(sKey As String) As Object Implements ISpicyGUI.Resource
             Get
                 Dim objResult As Object = Nothing
                 ' A Nothing key returns Nothing while the store is empty, but throws
@@ -214,7 +214,7 @@ Namespace Jallavik.Framework.Nduja.Core
 
         Public MustOverride Function CheckActivation() As Boolean Implements ISpicyGUI.CheckActivation
 
-        Public MustOverride Function ShowAdvice(sCustomInformationMessage As String, boIsModal As Boolean) As Boolean
+        Public MustOverride Function ShowAdvice(sCustomInformationMessage As String, boIsModal As Boolean) As Boolean Implements ISpicyGUI.ShowAdvice
 
         Public MustOverride Function ChooseLicense(dsLicenses As DataSet) As Boolean
 
@@ -395,7 +395,7 @@ Namespace Jallavik.Framework.Nduja.Core
             End Set
         End Property
 
-        Public Overridable Property IsDemo As Boolean
+        Public Overridable Property IsDemo As Boolean Implements ISpicyGUI.IsDemo
             Get
                 Return Me.boDemo
             End Get
@@ -412,7 +412,7 @@ Namespace Jallavik.Framework.Nduja.Core
             End Set
         End Property
 
-        Public Property AutoUpdater As absAutoUpdater
+        Public Property AutoUpdater As absAutoUpdater Implements ISpicyGUI.AutoUpdater
             Get
                 Return Me.cAutoUpdater
             End Get

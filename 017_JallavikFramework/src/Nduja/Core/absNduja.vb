@@ -81,7 +81,7 @@ Public MustInherit Class absNduja
                 If Not objAssemblyGUID Is Nothing Then sProductKey = objAssemblyGUID.Value
 
             Catch ex As Exception
-                BaseApp.Current.GlobalLogger.Append(, ex)
+                BaseApp.Current.GlobalLogger.Append(ex)
                 sProductKey = String.Empty
             End Try
 
@@ -277,7 +277,7 @@ Public MustInherit Class absNduja
                 End Select
 
             Catch ex As Exception
-                BaseApp.Current.GlobalLogger.Append(, ex)
+                BaseApp.Current.GlobalLogger.Append(ex)
                 Return Nothing
             End Try
         End Get
@@ -492,7 +492,7 @@ Public MustInherit Class absNduja
 
         Catch ex As Exception
             boResult = False
-            BaseApp.Current.GlobalLogger.Append(, ex)
+            BaseApp.Current.GlobalLogger.Append(ex)
         End Try
 
         Return boResult
@@ -528,7 +528,7 @@ Public MustInherit Class absNduja
 
         Catch ex As Exception
             sEncodedTimeStamp = String.Empty
-            BaseApp.Current.GlobalLogger.Append(, ex)
+            BaseApp.Current.GlobalLogger.Append(ex)
         End Try
 
         Return sEncodedTimeStamp
@@ -552,7 +552,7 @@ Public MustInherit Class absNduja
             sEncodedDemoDefaultKey = Me.TripleDesEngine.Encrypt(sJSON)
         Catch ex As Exception
             sEncodedDemoDefaultKey = String.Empty
-            BaseApp.Current.GlobalLogger.Append(, ex)
+            BaseApp.Current.GlobalLogger.Append(ex)
         End Try
 
         Return sEncodedDemoDefaultKey
@@ -603,7 +603,7 @@ Public MustInherit Class absNduja
             End If
 
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append(, ex)
+            BaseApp.Current.GlobalLogger.Append(ex)
             sException = ex.Message
             boResult = False
         Finally
@@ -669,7 +669,7 @@ Public MustInherit Class absNduja
             End If
 
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append(, ex)
+            BaseApp.Current.GlobalLogger.Append(ex)
             boResult = False
         End Try
 
@@ -696,7 +696,7 @@ Public MustInherit Class absNduja
 
             End If
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append(, ex)
+            BaseApp.Current.GlobalLogger.Append(ex)
             boResult = False
         End Try
 
@@ -753,7 +753,7 @@ Public MustInherit Class absNduja
             End If
 
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append(, ex)
+            BaseApp.Current.GlobalLogger.Append(ex)
             boResult = False
         End Try
 
@@ -826,7 +826,7 @@ Public MustInherit Class absNduja
 
         Catch ex As Exception When Not boThrow
 
-            BaseApp.Current.GlobalLogger.Append(, ex)
+            BaseApp.Current.GlobalLogger.Append(ex)
 
             boResult = False
 
@@ -934,7 +934,7 @@ Public MustInherit Class absNduja
             End If
 
         Catch ex As Exception When Not boThrow
-            BaseApp.Current.GlobalLogger.Append(, ex)
+            BaseApp.Current.GlobalLogger.Append(ex)
             sResult = String.Empty
         End Try
 
@@ -1037,7 +1037,7 @@ Public MustInherit Class absNduja
             boResult = True
 
         Catch ex As Exception When Not boThrow
-            BaseApp.Current.GlobalLogger.Append(, ex)
+            BaseApp.Current.GlobalLogger.Append(ex)
             boResult = False
         End Try
 
@@ -1111,7 +1111,7 @@ Public MustInherit Class absNduja
 
         Catch ex As Exception
             dtResult = Date.MinValue
-            BaseApp.Current.GlobalLogger.Append(, ex)
+            BaseApp.Current.GlobalLogger.Append(ex)
         End Try
 
         Return dtResult

@@ -17,7 +17,7 @@ Imports System.Text
 
 
 Namespace Jallavik.Framework.Nduja.Legacy
-Public MustInherit Class clBaseNdujaGUI
+Partial Public MustInherit Class clBaseNdujaGUI
     Inherits absBaseSpicyGUI(Of clNduja)
 
     Private cServiceRef As jallavikwsdlPortTypeClient = Nothing
@@ -244,14 +244,14 @@ Public MustInherit Class clBaseNdujaGUI
     ''' <returns><c>true</c> if started successfully; otherwise, <c>false</c>.</returns>
     ''' <remarks>
     ''' </remarks>
-    Public Overrides Function CheckUpdates(Optional frm As Form = Nothing) As Boolean
+    Public Overrides Function CheckUpdates(frm As Form) As Boolean
         Dim bReturn As Boolean = False
 
         Try
             Dim sLastestUpdateServiceBlockedReason As String = Configuration("AutoUpdateServiceBlockedReason").Trim
             If (Not String.IsNullOrEmpty(sLastestUpdateServiceBlockedReason)) AndAlso (String.IsNullOrEmpty(BaseApp.Current.AutoUpdateServiceBlockedReason)) Then BaseApp.Current.AutoUpdateServiceBlockedReason = sLastestUpdateServiceBlockedReason
 
-            If (AutoUpdater Is Nothing) AndAlso (Not BaseApp.Current.AutoUpdateServiceBlocked) Then AutoUpdater = New clAutoUpdaterWS(Me)
+            If (AutoUpdater Is Nothing) AndAlso (Not BaseApp.Current.AutoUpdateServiceBlocked) Then AutoUpdater = New Jallavik.Framework.AutoUpdater.Legacy.clAutoUpdaterWS(Me)
 
             'Eseguo un controllo dello stato della licenza, con restituzione immediata in caso di parametri assenti
             Dim sLicenseKey As String = [GetLicenseValue](Of String)(enNdujaValueType.LicenseKey, String.Empty)

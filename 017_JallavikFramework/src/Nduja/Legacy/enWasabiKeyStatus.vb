@@ -48,6 +48,8 @@ Namespace Jallavik.Framework.Nduja.Legacy
         ''' [Wasabi Read-Only Support] Stato incognito
         ''' </summary>
         Unknown = 255
+        ' First status that the licence windows handle (the ones below it are valid keys)
+        GUIBase = Expired
 
     End Enum
 

@@ -537,9 +537,9 @@ Namespace Jallavik.Framework.UI.Icons
                           graph.SmoothingMode = SmoothingMode.AntiAlias
                           ' Below 24 px the text is drawn without antialiasing.
                           If iCIPT < 24 Then
-                            graph.TextRenderingHint = System.Drawing.Text.TextRenderingHint.SingleBitPerPixelGridFit
+                            graph.TextRenderingHint = Global.System.Drawing.Text.TextRenderingHint.SingleBitPerPixelGridFit
                           Else
-                            graph.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAliasGridFit
+                            graph.TextRenderingHint = Global.System.Drawing.Text.TextRenderingHint.AntiAliasGridFit
                           End If
                           graph.FillRectangle(Brushes.Transparent, oRectFT)
                           graph.FillEllipse(If(sResName = "LocaleEx{0}", solidUE, solid), oRect)
@@ -557,9 +557,9 @@ Namespace Jallavik.Framework.UI.Icons
                           graph.PixelOffsetMode = PixelOffsetMode.HighQuality
                           graph.SmoothingMode = SmoothingMode.AntiAlias
                           If iCIPT < 24 Then
-                            graph.TextRenderingHint = System.Drawing.Text.TextRenderingHint.SingleBitPerPixelGridFit
+                            graph.TextRenderingHint = Global.System.Drawing.Text.TextRenderingHint.SingleBitPerPixelGridFit
                           Else
-                            graph.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAliasGridFit
+                            graph.TextRenderingHint = Global.System.Drawing.Text.TextRenderingHint.AntiAliasGridFit
                           End If
                           graph.FillRectangle(Brushes.Transparent, oRectFT)
                           graph.FillEllipse(solidZZ, oRect)

@@ -59,14 +59,14 @@ Partial Class rtfDataGridView
         Me.RowHeadersDefaultCellStyle = cellStyleRowHeader
         Me.RowHeadersWidthSizeMode = System.Windows.Forms.DataGridViewRowHeadersWidthSizeMode.DisableResizing
         Me.RowHeadersWidth = 16
-        Me.RowTemplate.HeaderCell = CType(New Jallavik.Framework.UI.Grid.DataGridViewGeneralRowHeaderCell(), System.Windows.Forms.DataGridViewRowHeaderCell)
+        Me.RowTemplate.HeaderCell = CType(New Jallavik.Framework.UI.RTF.DataGridViewGeneralRowHeaderCell(), System.Windows.Forms.DataGridViewRowHeaderCell)
         Me.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
         Me.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.CellSelect
         Me.ShowCellErrors = False
         Me.ShowCellToolTips = False
         Me.Size = New System.Drawing.Size(615, 325)
         Me.TabIndex = 0
-        Me.TopLeftHeaderCell = CType(New Jallavik.Framework.UI.Grid.DataGridViewGeneralHeaderCell(), System.Windows.Forms.DataGridViewHeaderCell)
+        Me.TopLeftHeaderCell = CType(New Jallavik.Framework.UI.RTF.DataGridViewGeneralHeaderCell(), System.Windows.Forms.DataGridViewHeaderCell)
         Me.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Name = "rtfDataGridView"
         CType(Me, System.ComponentModel.ISupportInitialize).EndInit()

@@ -245,7 +245,7 @@ Public Class frmTipoReport
         Return boResult
     End Function
 
-    Public ReadOnly Property TitleControls() As System.Windows.Forms.Control()
+    Public ReadOnly Property TitleControls() As System.Windows.Forms.Control() Implements App.IAppWinStyle.TitleControls
         Get
             Return New Control() {Me.panTitolo}
         End Get

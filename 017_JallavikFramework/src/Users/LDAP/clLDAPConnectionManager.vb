@@ -280,7 +280,7 @@ Namespace Jallavik.Framework.Users.LDAP
         ''' equal to String.Empty in VB, so it also reaches the plain case. Unknown names and null
         ''' flags give False.
         ''' </summary>
-        Public ReadOnly Property isEncodingSupported(ByVal sEncoding As String) As Boolean
+        Default Public ReadOnly Property isEncodingSupported(ByVal sEncoding As String) As Boolean
             Get
                 Dim flEncoding As Boolean = False
 

@@ -201,12 +201,12 @@ Public Class clUtenteLDAP
 #Region "Methods: LDAP"
   Public Function Bind(sUid As String, sPassCheck As String) As Boolean
     Dim sIUserField As String = ConnectionMan.CurrentServerUserField
-    Dim oLDAP As New Ldap.LdapDirectoryIdentifier(ConnectionMan.CurrentHost, ConnectionMan.CurrentPort, True, False)
+    Dim oLDAP As New System.DirectoryServices.Protocols.LdapDirectoryIdentifier(ConnectionMan.CurrentHost, ConnectionMan.CurrentPort, True, False)
 
-    Using oConn = New Ldap.LdapConnection(oLDAP)
+    Using oConn = New System.DirectoryServices.Protocols.LdapConnection(oLDAP)
       Dim sDN As String = $"{sIUserField}={sUid},{ConnectionMan.CurrentBaseDN}"
-      Dim oCredential As New Net.NetworkCredential(sDN, sPassCheck)
-      Dim enAuth As Ldap.AuthType = Ldap.AuthType.Basic
+      Dim oCredential As New System.Net.NetworkCredential(sDN, sPassCheck)
+      Dim enAuth As System.DirectoryServices.Protocols.AuthType = System.DirectoryServices.Protocols.AuthType.Basic
 
       oConn.Credential = oCredential
       oConn.AuthType = enAuth

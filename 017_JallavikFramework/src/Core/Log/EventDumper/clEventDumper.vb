@@ -634,7 +634,7 @@ Public Class clEventDumper : Implements IDisposable
                                                                                                              End Function)
             ' Handlers receive the live dictionary. Adding a key that already exists throws, and
             ' the catch below silently skips all later extensions.
-            _cExt.GetHandler(_rtnValue)
+            _cExt.GetHandler.Invoke(_rtnValue)
           Next
         End If
       Catch _ex As Exception

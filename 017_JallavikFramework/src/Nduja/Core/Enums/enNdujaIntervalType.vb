@@ -28,6 +28,10 @@ Namespace Jallavik.Framework.Nduja.Core.Enums
         ''' Intervallo default
         ''' </summary>
         [Default] = &HFF
+        ActivationDate = Valid
+        DemoDate = Demo
+        DemoTime = Demo
+        RenewDate = Pending
     End Enum
 
 End Namespace

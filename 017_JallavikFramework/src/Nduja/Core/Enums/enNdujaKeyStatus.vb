@@ -48,6 +48,9 @@ Namespace Jallavik.Framework.Nduja.Core.Enums
         ''' Stato incognito
         ''' </summary>
         Unknown = 255
+        Valid = OKClassic
+        ' First status that the licence windows handle (the ones below it are valid licences)
+        GUIBase = Expired
 
     End Enum
 

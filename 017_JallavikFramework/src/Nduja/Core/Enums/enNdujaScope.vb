@@ -35,6 +35,8 @@ Namespace Jallavik.Framework.Nduja.Core.Enums
         ''' kind of supported activities
         ''' </summary>
         All = CheckUpdates Or CheckStatus Or Activation
+        User = 8
+        ProductUpdate = CheckUpdates
 
     End Enum
 

@@ -136,6 +136,29 @@ Namespace Jallavik.Framework.Nduja.Core.Enums
         ''' Rappresenta lo scope corrente negli ZZZ_*
         ''' </summary>
         NdujaCurrentScope
+        GeneralMacAddress = 30
+        IDInstallazione = 31
+        CustomProperty = 32
+        ACTIVATION_STEP = 33
+        TargetName = 34
+        ' Other names the callers use for the same values
+        ActiveScope = NdujaCurrentScope
+        QueryLicense = LicenseRow
+        LICENSE = LicenseRow
+        LICENSE_KEY = LicenseKey
+        LICENSE_VALIDITY_DAYS = LicenseValidityDays
+        LICENSE_PENDING_DAYS = LicensePendingDays
+        LICENSE_STARTED_AT = LicenseStartedAt
+        LICENSE_EXPIRED_AT = LicenseExpiredAt
+        LicenseStartDate = LicenseStartedAt
+        LicenseEndDate = LicenseExpiredAt
+        LicenseGraceDays = LicensePendingDays
+        LicenseDescription = LicenseDetailedDescription
+        ProductActivationCode = PurchaseAccessCode
+        PRODUCT_KEY = ProductCode
+        PRODUCT_BUILD_DATE = ProductBuildDate
+        DEMO_START = DemoStartDate
+        DEMO_LIMIT = DemoEndDate
 
         ''' <summary>
         ''' Default action

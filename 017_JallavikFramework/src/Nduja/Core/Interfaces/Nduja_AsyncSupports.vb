@@ -12,6 +12,8 @@ Namespace Jallavik.Framework.Nduja.Core.Interfaces
     ''' Status and update checks are awaited, returning a key status or an update flag.
     ''' </summary>
     Public Interface IAsyncNdujaCheckSupport
+        WriteOnly Property NdujaCheckStatusAsyncDelegate As NdujaCheckStatusAsyncCancelEventHandler(Of CancelEventArgs(Of enNdujaKeyStatus))
+        WriteOnly Property NdujaCheckUpdatesAsyncDelegate As NdujaCheckUpdatesAsyncCancelEventHandler(Of System.ComponentModel.CancelEventArgs)
         Function OnNdujaCheckStatusAsync() As Task(Of enNdujaKeyStatus)
         Function OnNdujaCheckUpdatesAsync() As Task(Of Boolean)
     End Interface

@@ -8,6 +8,10 @@ Namespace Jallavik.Framework.UI.Navajo.Pages
 ''' </summary>
 Public MustInherit Class absPage : Inherits absTag : Implements INavajoPage
 #Region " Constructors and Destructors "
+	' A page is the root tag: it has no parent tag, and carries the page language.
+	Protected Sub New()
+		MyBase.New(Nothing, New clNavajoTagAttribute() {New clNavajoTagAttribute("lang", If(String.IsNullOrEmpty(App.BaseApp.Localisation), "it", App.BaseApp.Localisation.ToLowerInvariant))})
+	End Sub
 #End Region
 #Region " MustOverride Methods "
 

@@ -6,5 +6,7 @@ Namespace Jallavik.Framework.UI.Navajo.Uri
   ''' </summary>
   Public Interface IResolver
     Function Resolve(ByVal sKey As String) As String
+    Function [Get](ByVal sKey As String) As String
+    Sub Put(ByVal sKey As String, ByVal sValue As String)
   End Interface
 End Namespace

@@ -1,0 +1,16 @@
+' Missing type of the first commit, written from its caller (the report type form's designer names
+' its texts here): the localised texts the designers refer to.
+Namespace Jallavik.Framework.Localisation
+
+    Public Module mDummy
+
+        ''' <summary>Text of a link to a help page, in the program's language.</summary>
+        Public ReadOnly Property Link_3 As String
+            Get
+                Return App.BaseApp.GetString("Link_3")
+            End Get
+        End Property
+
+    End Module
+
+End Namespace

@@ -1,0 +1,41 @@
+' Missing type of the first commit, written from its callers in this part.
+Namespace Jallavik.Framework.UI.EasyRender
+
+    ''' <summary>
+    ''' Parts of the user interface whose look the theme manager chooses.
+    ''' </summary>
+    Public Enum ApplicationUIElement
+        [Default] = 0
+        Control
+        BackGround
+        ForeGround
+        Bar
+        BarMain
+        Selected
+        Spinner
+        CueBannerSystem
+        CueBannerCustom
+        CheckedNormal
+        CheckedDisabled
+        UncheckedNormal
+        UncheckedDisabled
+        MixedNormal
+        MixedDisabled
+        CaptionBeginColor
+        CaptionEndColor
+    End Enum
+
+    ''' <summary>
+    ''' Kind of a stored theme (column flUtente, a byte). All (255) lists every kind.
+    ''' </summary>
+    Public Enum ThemeType As Byte
+        Undefined = 0
+        NonSpecificato = 0
+        SystemIni = 1
+        SystemType = 2
+        User = 3
+        Utente = 3
+        All = 255
+    End Enum
+
+End Namespace

@@ -1,0 +1,104 @@
+' Missing type of the first commit, written from its callers in this part.
+Namespace Jallavik.Framework.Users
+
+    ''' <summary>
+    ''' Value of one authorization: not applied, allowed or denied. Stored as a byte
+    ''' (clAutorizzazioneUtente packs it in its byte array).
+    ''' </summary>
+    Public Enum enValoreAutorizzazione As Byte
+        NonApplicato = 0
+        Consenti = 1
+        Nega = 2
+    End Enum
+
+    ''' <summary>
+    ''' The answer to a request for an elevated (another user's) authorization.
+    ''' </summary>
+    Public Enum enAutorizzazioneElevata As Byte
+        NonApplicato = 0
+        Consenti = 1
+        ConsentiQuestaSessione = 2
+        ConsentiUnaVolta = 3
+        Nega = 4
+    End Enum
+
+    ''' <summary>
+    ''' User roles, in increasing order of rights (code compares them with &gt;=).
+    ''' </summary>
+    Public Enum enRuoliUtente As Byte
+        Ospite = 0
+        Utente = 1
+        Tecnico = 2
+        Progettista = 3
+        Config_1 = 4
+        Config_2 = 5
+        Configuratore = 6
+        Amministratore = 7
+        Sistema = 255
+    End Enum
+
+    ''' <summary>
+    ''' Kind of access an authorization grants.
+    ''' </summary>
+    Public Enum enTipoAccesso As Byte
+        ReadOnlyAccess = 1
+        WriteOnlyAccess = 2
+        ReadWriteAccess = 3
+        Admin = 4
+    End Enum
+
+    ''' <summary>
+    ''' Constraint attached to an authorization.
+    ''' </summary>
+    Public Enum enVincoliAutorizzazione As Byte
+        NessunVincolo = 0
+    End Enum
+
+    Public Delegate Sub RequestUserAuthorizationCancelEventHandler(Of T As EventArgs)(ByVal sender As Object, ByVal e As T)
+
+    Public Delegate Sub ChangingConfigurationCancelEventHandler(Of T As EventArgs)(ByVal sender As Object, ByVal e As T)
+
+    ''' <summary>
+    ''' A control that edits or shows one user's authorizations.
+    ''' </summary>
+    Public Interface IUserSupportInterface
+        Event ReadOnlyTableChanged As EventHandler(Of System.EventArgs)
+        Event IsModiChangedTrue As EventHandler(Of System.EventArgs)
+        Property ReadOnlyTable() As Boolean
+        Property ImageList() As ImageList
+        Property Utente() As clUtente
+        Property IsModi() As Boolean
+        Function Init(ByRef dicLocalisationStringsPara As Generic.Dictionary(Of String, String)) As Boolean
+        Function Init() As Boolean
+        ReadOnly Property AutorizzazioneMinimaRichiesta() As clAutorizzazioneUtente
+        Property AutorizzazioneUtente() As clAutorizzazioneUtente
+        Function GeneraMostraErrore() As enAutorizzazioneElevata
+        Function ControllaCondizioni() As Boolean
+    End Interface
+
+End Namespace
+
+Namespace Jallavik.Framework.Users
+
+    ''' <summary>
+    ''' Access level of an authorization, in increasing order (callers compare with &gt;=); the values
+    ''' match enTipoAccesso.
+    ''' </summary>
+    Public Enum enTipoAccessoAutorizzazione As Byte
+        Nessuno = 0
+        Sola_Lettura = 1
+        Sola_Scrittura = 2
+        Lettura_Scrittura = 3
+        Amministrazione = 4
+    End Enum
+
+    ''' <summary>Numbers (IDs in the authorization library of clUtente) of the authorizations the framework asks for.</summary>
+    Public Enum enAutorizzazioni As Integer
+        ModificaRuoloUtente = 1
+        IMP_Utenti_Get = 2
+        UdATitolaritaCI = 3
+        UdAPersonalizzazione = 4
+        UdACreazioneModificaStampa = 5
+    End Enum
+
+End Namespace

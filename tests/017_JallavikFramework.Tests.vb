@@ -1,0 +1,225 @@
+Imports System.Data.Common
+Imports Jallavik.Framework.App
+Imports Jallavik.Framework.Data
+Imports Jallavik.Framework.Data.Sql
+Imports Jallavik.Framework.UI.EasyRender
+Imports Xunit
+
+Namespace Jallavik.Tests
+
+    ''' <summary>The smallest application: BaseApp with its abstract members, as a program would derive it.</summary>
+    Public Class FrameworkTestApp
+        Inherits BaseApp
+
+        Public Overrides ReadOnly Property WindowsTitle As String
+            Get
+                Return "Framework test"
+            End Get
+        End Property
+
+        Public Overrides ReadOnly Property ProductInternalCode As String
+            Get
+                Return "TSTFUL"
+            End Get
+        End Property
+
+        Public Overrides ReadOnly Property DatabaseInternalCode(iDatabaseVersion As Integer) As String
+            Get
+                Return "TST" & iDatabaseVersion.ToString()
+            End Get
+        End Property
+
+        Public Overrides Function StartWindowsFormApplication(args() As String) As Integer
+            Return 0
+        End Function
+
+        Public Overrides Function StartConsoleApplication(args() As String) As Integer
+            Return 0
+        End Function
+
+        Public Overrides Function WindowsFormApplicationLoop() As Boolean
+            Return True
+        End Function
+    End Class
+
+    ''' <summary>017: the connection manager's default local SQLite connection, as the programs start through it.</summary>
+    Public Class FrameworkConnectionTests
+
+        ''' <summary>The running application, started as a program starts it (logger, event manager, extensions).</summary>
+        Private Shared Function StartedApp() As BaseApp
+            Dim app As BaseApp = BaseApp.Current(GetType(FrameworkTestApp))
+            app.Start(New String() {})
+            Return app
+        End Function
+
+        Private Shared Function NewManager(sKey As String, sName As String, sFolder As String) As clConnectionManager
+            Dim app As BaseApp = StartedApp()
+            Dim cm As clConnectionManager = app.ConnectionMan(sKey)
+            cm.DatabaseType = enDBMSTypes.SQLite
+            cm.DefaultDatabaseName = sName
+            cm.DefaultDatabasePath = sFolder
+            Return cm
+        End Function
+
+        <Fact>
+        Public Sub DefaultLocalSQLiteConnectionOpensTheDatabaseFileInTheDefaultFolder()
+            Dim dir As String = TestSupport.NewTempFolder("fw017")
+            Dim cm As clConnectionManager = NewManager("Fw017Open", "Archivio", dir)
+
+            Dim bld As DbConnectionStringBuilder = cm.DefaultLocalConnection
+            Dim sFile As String = IO.Path.Combine(dir, "Archivio.sqlite")
+            Assert.Equal(sFile, CStr(bld("Data Source")))
+
+            ' The same factory the retrievers use opens it: the file is created and holds data.
+            Dim fct As DataToolsFactory = DataToolsFactory.Current(enDBMSTypes.SQLite)
+            Using cn As DbConnection = fct.Activate(Of DbConnection)(bld.ConnectionString)
+                cn.Open()
+                Using cmd As DbCommand = fct.Activate(Of DbCommand)("CREATE TABLE fraVersione (ID INTEGER, Prodotto TEXT); INSERT INTO fraVersione VALUES (1, 'TSTFUL');", cn)
+                    cmd.ExecuteNonQuery()
+                End Using
+                Using cmd As DbCommand = fct.Activate(Of DbCommand)("SELECT COUNT(ID) FROM fraVersione WHERE Prodotto LIKE 'TST%'", cn)
+                    Assert.Equal(1L, CLng(cmd.ExecuteScalar()))
+                End Using
+            End Using
+            Assert.True(IO.File.Exists(sFile))
+        End Sub
+
+        <Fact>
+        Public Sub RenamingTheDatabaseDropsTheCachedDefaultConnection()
+            Dim dir As String = TestSupport.NewTempFolder("fw017")
+            Dim cm As clConnectionManager = NewManager("Fw017Rename", "Primo", dir)
+            Assert.Equal(IO.Path.Combine(dir, "Primo.sqlite"), CStr(cm.DefaultLocalConnection.Item("Data Source")))
+
+            cm.DefaultDatabaseName = "Secondo"
+
+            Assert.Equal(IO.Path.Combine(dir, "Secondo.sqlite"), CStr(cm.DefaultLocalConnection.Item("Data Source")))
+        End Sub
+
+        <Fact>
+        Public Sub ServerDatabaseFoldersGetATrailingBackslash()
+            Dim app As BaseApp = StartedApp()
+            Dim cm As clConnectionManager = app.ConnectionMan("Fw017Server")
+            cm.DatabaseType = enDBMSTypes.SQLClient
+
+            cm.DefaultDatabasePath = "C:\Dati"
+
+            Assert.Equal("C:\Dati\", cm.DefaultDatabasePath)
+        End Sub
+
+    End Class
+
+    ''' <summary>A theme manager as the programs derive it, with themes enabled.</summary>
+    Public Class FrameworkTestThemeManager
+        Inherits ThemeManager
+
+        Public Sub New()
+            Me.Enabled = True
+        End Sub
+
+        Public Overrides ReadOnly Property ApplicationColor(byStyle As ApplicationUIElement) As Color
+            Get
+                Return SystemColors.Control
+            End Get
+        End Property
+
+        Public Overrides ReadOnly Property ApplicationIcon(byStyle As ApplicationUIElement) As Icon
+            Get
+                Return SystemIcons.Application
+            End Get
+        End Property
+
+        Public Overrides ReadOnly Property ApplicationDateFormat(byStyle As ApplicationUIElement) As String
+            Get
+                Return "d"
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>017: a theme saved to its INI text and loaded back (ThemeManager through the INI reader).</summary>
+    Public Class FrameworkThemeTests
+
+        Private Shared Function NewManager() As ThemeManager
+            BaseApp.Current(GetType(FrameworkTestApp)).Start(New String() {})
+            Return New FrameworkTestThemeManager()
+        End Function
+
+        <Fact>
+        Public Sub SavedThemeLoadsBackTheSameValues()
+            Dim tm As ThemeManager = NewManager()
+            Dim source As New EasyRender()
+            source.SmoothText = False
+            source.NaviBarLayout = 2
+            source.Toolstrip.BorderTop = Color.FromArgb(255, 10, 20, 30)
+            source.MenuStrip.SeperatorInset = 31
+            source.SplitButton.ArrowDisplay = ArrowDisplay.Hover
+
+            Dim ms As New IO.MemoryStream()
+            Assert.True(tm.SaveTheme(ms, source))
+            ms.Position = 0
+            Dim target As New EasyRender()
+            Assert.True(tm.LoadTheme(ms, target))
+
+            Assert.False(target.SmoothText)
+            Assert.Equal(2, target.NaviBarLayout)
+            Assert.Equal(source.Toolstrip.BorderTop.ToArgb(), target.Toolstrip.BorderTop.ToArgb())
+            Assert.Equal(31, target.MenuStrip.SeperatorInset)
+            Assert.Equal(ArrowDisplay.Hover, target.SplitButton.ArrowDisplay)
+        End Sub
+
+        <Fact>
+        Public Sub KeysMissingFromTheThemeKeepTheRenderValues()
+            Dim tm As ThemeManager = NewManager()
+            Dim target As New EasyRender()
+            target.NaviBarLayout = 7
+            target.Panels.BackgroundAngle = 12.0!
+            Dim ini As String = "; partial theme" & vbCrLf & "[EasyRender]" & vbCrLf & "SmoothText=False" & vbCrLf
+
+            Assert.True(tm.LoadTheme(New IO.MemoryStream(Text.Encoding.UTF8.GetBytes(ini)), target))
+
+            Assert.False(target.SmoothText)
+            Assert.Equal(7, target.NaviBarLayout)
+            Assert.Equal(12.0!, target.Panels.BackgroundAngle)
+        End Sub
+
+    End Class
+
+    ''' <summary>The tab-separated reader that the database patches read their data files with.</summary>
+    Public Class FrameworkCsvTests
+
+        <Fact>
+        Public Sub TabSeparatedFileWithHeadersReadsRecordsAndQuotedFields()
+            Dim Q As String = ChrW(34)
+            Dim text As String = "RowState" & vbTab & "ID" & vbTab & "Nome" & vbCrLf &
+                                 "(2) Added" & vbTab & "-5" & vbTab & Q & "Acido " & vbTab & " " & Q & Q & "solforico" & Q & Q & Q & vbCrLf &
+                                 vbCrLf &
+                                 "(1) Unchanged" & vbTab & " 7 " & vbTab & "Acqua" & vbCrLf
+            Using csv As New Jallavik.Framework.Data.Csv.CsvReader(New IO.StringReader(text), True, ControlChars.Tab)
+                Assert.Equal(3, csv.FieldCount)
+                Assert.Equal(New String() {"RowState", "ID", "Nome"}, csv.GetFieldHeaders())
+
+                Assert.True(csv.ReadNextRecord())
+                Assert.Equal("(2) Added", csv(0))
+                Assert.Equal("-5", csv("ID"))
+                Assert.Equal("Acido " & vbTab & " ""solforico""", csv(2))
+
+                ' The empty line is skipped; unquoted values lose their spaces.
+                Assert.True(csv.ReadNextRecord())
+                Assert.Equal("7", csv(1))
+                Assert.Equal("Acqua", csv("Nome"))
+
+                Assert.False(csv.ReadNextRecord())
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub RecordWithTooFewFieldsIsMalformed()
+            Dim text As String = "A,B,C" & vbLf & "1,2" & vbLf
+            Using csv As New Jallavik.Framework.Data.Csv.CsvReader(New IO.StringReader(text), True)
+                csv.DefaultParseErrorAction = Jallavik.Framework.Data.Csv.ParseErrorAction.ThrowException
+                Assert.Throws(Of Jallavik.Framework.Data.Csv.MalformedCsvException)(Function() csv.ReadNextRecord())
+            End Using
+        End Sub
+
+    End Class
+
+End Namespace
