@@ -166,6 +166,14 @@ Public Class DataObjectCommandHelper
 		End Set
 	End Property
 	''' <summary>
+	''' True when the helper has a parent command to work on (see Parent)
+	''' </summary>
+	Public ReadOnly Property Enabled As Boolean
+		Get
+			Return (Me.Parent IsNot Nothing)
+		End Get
+	End Property
+	''' <summary>
 	''' Determine whether the parent command is a clone or not
 	''' </summary>
 	Public Overridable ReadOnly Property IsClone() As Boolean

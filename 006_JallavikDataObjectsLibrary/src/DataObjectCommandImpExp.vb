@@ -489,7 +489,7 @@ Public Class DataObjectCommandImpExp
         End Get
     End Property
 
-    Public Property ExportConfig(ByVal sKey As String) As String
+    Public Property ExportConfig(ByVal sKey As String) As String Implements ICommandExporter.ExportConfig
         Get
             Dim sRitorno As String = String.Empty
             If dicExportConfig IsNot Nothing AndAlso dicExportConfig.Count > 0 Then

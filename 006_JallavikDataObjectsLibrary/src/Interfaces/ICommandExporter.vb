@@ -10,6 +10,10 @@ Namespace Interfaces
 
         Property SuspendWriting() As Boolean
         ReadOnly Property OneByOne As Boolean
+        ''' <summary>
+        ''' Export settings by name; "*" gives the names joined by ",".
+        ''' </summary>
+        Property ExportConfig(sKey As String) As String
 
 #End Region
 

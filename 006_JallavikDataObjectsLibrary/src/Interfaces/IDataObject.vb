@@ -3,12 +3,10 @@ Namespace Interfaces
     ''' <summary>
     ''' Non-generic base, so that delegates and events can take any data object whatever its dataset
     ''' type.
+    ''' Companions, FactoryParent and Table stand in IDataObjectBase, which it inherits.
     ''' </summary>
     Public Interface IDataObject
-
-        ReadOnly Property Companions As List(Of IDataObjectCompanion)
-        Property FactoryParent As DataObjectFactory
-        Property Table As String
+        Inherits IDataObjectParent, IDataObjectLinked
 
     End Interface
 

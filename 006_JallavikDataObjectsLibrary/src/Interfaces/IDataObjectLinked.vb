@@ -1,0 +1,11 @@
+Namespace Interfaces
+
+    ''' <summary>
+    ''' A data object seen as linked to its companions and to its factory.
+    ''' </summary>
+    Public Interface IDataObjectLinked
+        Inherits IDataObjectBase
+
+    End Interface
+
+End Namespace
