@@ -29,8 +29,8 @@ Partial Class frmFixProgress
         Me.buCancel = New System.Windows.Forms.Button()
         Me.panMain = New System.Windows.Forms.TableLayoutPanel()
         Me.labLink01 = New System.Windows.Forms.LinkLabel()
-        Me.pro2 = New Jallavik.Framework.UI.Data.ucCustomProgressBar()
-        Me.pro1 = New Jallavik.Framework.UI.Data.ucCustomProgressBar()
+        Me.pro2 = New Jallavik.Framework.UI.ucCustomProgressBar()
+        Me.pro1 = New Jallavik.Framework.UI.ucCustomProgressBar()
         Me.panTitolo.SuspendLayout()
         CType(Me.picIco, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.panMain.SuspendLayout()
@@ -135,8 +135,8 @@ Partial Class frmFixProgress
     Friend WithEvents picIco As PictureBox
     Friend WithEvents labJunk As Label
     Friend WithEvents txtLog As System.Windows.Forms.TextBox
-    Friend WithEvents pro1 As Data.ucCustomProgressBar
-    Friend WithEvents pro2 As Data.ucCustomProgressBar
+    Friend WithEvents pro1 As ucCustomProgressBar
+    Friend WithEvents pro2 As ucCustomProgressBar
     Friend WithEvents buCancel As System.Windows.Forms.Button
     Friend WithEvents panMain As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents labLink01 As System.Windows.Forms.LinkLabel

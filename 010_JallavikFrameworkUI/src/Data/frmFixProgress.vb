@@ -253,13 +253,13 @@ Namespace Data
 
 #Region "Implementazione IGlobalLoggerListener"
 
-        Public ReadOnly Property LogClearedDelegate As EventHandler(Of EventArgs(Of String)) Implements IGlobalLoggerDumper.LogClearedDelegate
+        Public ReadOnly Property LogClearedDelegate As EventHandler(Of EventArgs(Of String)) Implements IGlobalLoggerExtendedListener.LogClearedDelegate
             Get
                 Return Nothing
             End Get
         End Property
 
-        Public ReadOnly Property MinimalSeverity As enGlobalLoggerSeverity Implements IGlobalLoggerListener.MinimalSeverity
+        Public ReadOnly Property MinimalSeverity As enGlobalLoggerSeverity Implements IGlobalLoggerExtendedListener.MinimalSeverity
             Get
                 Return BaseApp.Current.GlobalLogger.MinimalSeverity
             End Get
@@ -267,7 +267,7 @@ Namespace Data
 
         Private sTargetArea As String = String.Empty
 
-        Public Property TargetArea As String Implements IGlobalLoggerListener.TargetArea
+        Public Property TargetArea As String Implements IGlobalLoggerExtendedListener.TargetArea
             Get
                 Return sTargetArea & ";Event"
             End Get
@@ -300,7 +300,7 @@ Namespace Data
             End Get
         End Property
 
-        Public ReadOnly Property TitleControls As Control() Implements IGlobalLoggerDumper.TitleControls
+        Public ReadOnly Property TitleControls As Control() Implements IAppWinStyle.TitleControls
             Get
                 Return New Control() {panTitolo}
             End Get

@@ -188,7 +188,7 @@ Public Class frmAddItem
         Dim bReturn As Boolean = False
         Try
             grdEntities.View = View.LargeIcon
-            grdEntities.LargeImageList = absIconManager.Current.Library(enIconSize.Size64)
+            grdEntities.LargeImageList = absIconManager.Current.Library(enIconSize.Size64x64)
 
             ' Proprietà della OLV.
             grdEntities.HeaderStyle = ColumnHeaderStyle.None

@@ -38,9 +38,9 @@ Public Class BaseHtmlRenderingHelper
         Get
             Dim bRes As String = String.Empty
             Try
-                If Not App.BaseApp.DesignMode Then
-                    If App.BaseApp.Current.ThemeMan IsNot Nothing Then
-                        If App.BaseApp.Current.ThemeMan.Enabled Then
+                If Not Framework.App.BaseApp.DesignMode Then
+                    If Framework.App.BaseApp.Current.ThemeMan IsNot Nothing Then
+                        If Framework.App.BaseApp.Current.ThemeMan.Enabled Then
                             If ToolStripManager.Renderer IsNot Nothing Then
                                 If TypeOf ToolStripManager.Renderer Is UI.EasyRender.EasyRender Then
                                     Dim r As UI.EasyRender.EasyRender = CType(ToolStripManager.Renderer, UI.EasyRender.EasyRender)
@@ -121,13 +121,13 @@ Public Class BaseHtmlRenderingHelper
 
     Protected Overridable Function proShowPrivacy() As Boolean
         Try
-            Dim frmPrivacy As New App.frmMsgBoxExtraInfo With {
-                .Info = App.BaseApp.GetString(Nothing, "privacy", String.Empty),
+            Dim frmPrivacy As New frmMsgBoxExtraInfo With {
+                .Info = Framework.App.BaseApp.GetString(Nothing, "privacy", String.Empty),
                 .ReadOnlyInfo = True
             }
             CType(frmPrivacy, Form).ShowDialog()
         Catch ex As Exception
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
         Return True
     End Function

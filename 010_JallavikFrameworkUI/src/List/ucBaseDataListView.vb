@@ -44,15 +44,15 @@ Public Class ucBaseDataListView : Inherits BrightIdeasSoftware.DataListView
       Me.UseCustomSelectionColors = True
       Me.SelectedColumnTint = System.Drawing.SystemColors.ControlLight
 
-      ' App.BaseApp.Current is not touched in design mode.
-      If (Not App.BaseApp.DesignMode) Then
+      ' Framework.App.BaseApp.Current is not touched in design mode.
+      If (Not Framework.App.BaseApp.DesignMode) Then
          ' ...ma cosa abbiamo qui?
 
-         If (App.BaseApp.Current.ThemeMan IsNot Nothing) Then Me.HighlightBackgroundColor = App.BaseApp.Current.ThemeMan.ApplicationColor(EasyRender.ApplicationUIElement.MenuSelectionBackColor)
+         If (Framework.App.BaseApp.Current.ThemeMan IsNot Nothing) Then Me.HighlightBackgroundColor = Framework.App.BaseApp.Current.ThemeMan.ApplicationColor(EasyRender.ApplicationUIElement.MenuSelectionBackColor)
          Me.HighlightForegroundColor = System.Drawing.SystemColors.ControlText
 
          ' An empty Localisation counts as Italian, so the Italian labels are the default.
-         If String.IsNullOrEmpty(App.BaseApp.Localisation) OrElse App.BaseApp.Localisation.ToLowerInvariant() = "it" Then
+         If String.IsNullOrEmpty(Framework.App.BaseApp.Localisation) OrElse Framework.App.BaseApp.Localisation.ToLowerInvariant() = "it" Then
             Me.MenuLabelColumns = "Colonne"
             Me.MenuLabelGroupBy = "Raggruppa per '{0}'"
             Me.MenuLabelLockGroupingOn = "Blocca il raggruppamento per '{0}'"
@@ -136,7 +136,7 @@ Public Class ucBaseDataListView : Inherits BrightIdeasSoftware.DataListView
             End If
          End If
       Catch ex As Exception
-         App.BaseApp.Current.GlobalLogger.Append(ex)
+         Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
       End Try
    End Sub
 
@@ -246,7 +246,7 @@ Public Class ucBaseDataListView : Inherits BrightIdeasSoftware.DataListView
       End Get
       Set(value As String)
          ' In design mode the name is only stored and no layout is loaded.
-         If (Not App.BaseApp.DesignMode) Then
+         If (Not Framework.App.BaseApp.DesignMode) Then
             ' ...Load & select Layout
             If (value <> sTableLayout) Then
                ' Setting an empty name clears all columns and rebuilds. A failed load also leaves
@@ -429,7 +429,7 @@ Public Class ucBaseDataListView : Inherits BrightIdeasSoftware.DataListView
    Public Overridable Sub OnBindingCompletePrimaryKey(sender As Object, e As BindingCompleteEventArgs)
       ' ...update the appropriate information label
       If (e.BindingCompleteState = BindingCompleteState.Exception) Then
-         App.BaseApp.Current.GlobalLogger.Append(e.Exception)
+         Framework.App.BaseApp.Current.GlobalLogger.Append(e.Exception)
          Me.SelectedIndex = -1
       End If
    End Sub
@@ -516,7 +516,7 @@ Public Class ucBaseDataListView : Inherits BrightIdeasSoftware.DataListView
          ' ...Rebuild delle Colonne (eliminate)
          If boForceRebuild Then Me.RebuildColumns()
       Catch ex As Exception
-         App.BaseApp.Current.GlobalLogger.Append(ex)
+         Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
          Return
       End Try
 
@@ -570,7 +570,7 @@ Public Class ucBaseDataListView : Inherits BrightIdeasSoftware.DataListView
                colR.MinimumWidth = 24
                colR.Renderer = New List.Renderer.RadioButtonCellRenderer
 
-               colR.Text = App.BaseApp.GetString("Selezione elemento")
+               colR.Text = Framework.App.BaseApp.GetString("Selezione elemento")
 
                colR.Groupable = False
                colR.Sortable = False
@@ -582,7 +582,7 @@ Public Class ucBaseDataListView : Inherits BrightIdeasSoftware.DataListView
                Me.OwnerDraw = True
             End If
 
-            Dim daLayout As DataTable = App.BaseApp.Current.LocaleDataSet.Tables("TableLayout")
+            Dim daLayout As DataTable = Framework.App.BaseApp.Current.LocaleDataSet.Tables("TableLayout")
             ' An empty layout table raises an error that the Catch turns into a False result and
             ' an empty layout name.
             If (daLayout.Rows.Count = 0) Then Throw New Exception("La tabella TableLayout non contiene righe.")
@@ -629,9 +629,9 @@ Public Class ucBaseDataListView : Inherits BrightIdeasSoftware.DataListView
                      Dim sStateColumn As String = If(drCurr.IsNull("StateColumn"), String.Empty, drCurr("StateColumn").ToString().Trim())
                      Dim tStateTable As DataTable = Nothing
 
-                     If (Not String.IsNullOrEmpty(sStateTable) AndAlso App.BaseApp.Current.LocaleDataSet.Tables.Contains(sStateTable)) Then
+                     If (Not String.IsNullOrEmpty(sStateTable) AndAlso Framework.App.BaseApp.Current.LocaleDataSet.Tables.Contains(sStateTable)) Then
                         ' ...retrieve La StateTable
-                        tStateTable = App.BaseApp.Current.LocaleDataSet.Tables(sStateTable)
+                        tStateTable = Framework.App.BaseApp.Current.LocaleDataSet.Tables(sStateTable)
                      End If
 
                      ' ...check SateTable & StateColumn
@@ -667,8 +667,8 @@ Public Class ucBaseDataListView : Inherits BrightIdeasSoftware.DataListView
                            End If
 
                         Case 2 ' Radio Button / Check Box (per i Record in editId)
-                           colLayout.Renderer = New List.Renderer.RadioCheckCellRenderer
-                           colLayout.Renderer = New List.Renderer.RadioCheckCellRenderer
+                           colLayout.Renderer = New List.Renderer.RadioButtonCellRenderer
+                           colLayout.Renderer = New List.Renderer.RadioButtonCellRenderer
                            ' OwnerDraw is only ever turned on in this method. A later layout
                            ' without these renderers leaves it on.
                            Me.OwnerDraw = True
@@ -710,8 +710,8 @@ Public Class ucBaseDataListView : Inherits BrightIdeasSoftware.DataListView
                            Dim rnIntegerValue As BarRenderer = New BarRenderer(0, 100)
                            rnIntegerValue.UseStandardBar = False
                            rnIntegerValue.FrameColor = System.Drawing.Color.Gray
-                           If (App.BaseApp.Current.ThemeMan IsNot Nothing) Then
-                              rnIntegerValue.FillColor = App.BaseApp.Current.ThemeMan.ApplicationColor(EasyRender.ApplicationUIElement.LabelBackColor)
+                           If (Framework.App.BaseApp.Current.ThemeMan IsNot Nothing) Then
+                              rnIntegerValue.FillColor = Framework.App.BaseApp.Current.ThemeMan.ApplicationColor(EasyRender.ApplicationUIElement.LabelBackColor)
                            Else
                               rnIntegerValue.FillColor = Me.ForeColor
                            End If
@@ -721,7 +721,7 @@ Public Class ucBaseDataListView : Inherits BrightIdeasSoftware.DataListView
                         Case 6 ' Valore Autorizzazione
                            ' The array alternates key and image: each authorisation value is
                            ' followed by the icon shown for it.
-                           colLayout.Renderer = New MappedImageRenderer({Users.enValoreAutorizzazione.Nessuno, My.Resources.aut000s16, Users.enValoreAutorizzazione.Lettura, My.Resources.aut001s16, Users.enValoreAutorizzazione.Tutto, My.Resources.aut255s16})
+                           colLayout.Renderer = New MappedImageRenderer({Framework.Users.enValoreAutorizzazione.Nessuno, My.Resources.aut000s16, Framework.Users.enValoreAutorizzazione.Lettura, My.Resources.aut001s16, Framework.Users.enValoreAutorizzazione.Tutto, My.Resources.aut255s16})
                            Me.OwnerDraw = True
 
                         Case 7 ' ?
@@ -750,7 +750,7 @@ Public Class ucBaseDataListView : Inherits BrightIdeasSoftware.DataListView
                            ' TrueValue holds the date format and FalseValue the text shown for
                            ' Nothing, DBNull or any non-date value. An empty format falls back to
                            ' the short date string.
-                           Dim sDtTrue As String = If(drCurr.IsNull("TrueValue"), App.BaseApp.Current.ThemeMan.ApplicationDateFormat(EasyRender.ApplicationUIElement.ucBEDate), drCurr("TrueValue").ToString.Trim())
+                           Dim sDtTrue As String = If(drCurr.IsNull("TrueValue"), Framework.App.BaseApp.Current.ThemeMan.ApplicationDateFormat(EasyRender.ApplicationUIElement.ucBEDate), drCurr("TrueValue").ToString.Trim())
                            Dim sDtFalse As String = If(drCurr.IsNull("FalseValue"), String.Empty, drCurr("FalseValue").ToString.Trim())
                            Dim aspToString As AspectToStringConverterDelegate = Function(objModelValue)
                                                                                    If (objModelValue Is Nothing) Then Return sDtFalse
@@ -908,7 +908,7 @@ Public Class ucBaseDataListView : Inherits BrightIdeasSoftware.DataListView
       Catch ex As Exception
          boAns = False
          sTableLayout = String.Empty
-         App.BaseApp.Current.GlobalLogger.Append(ex)
+         Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
       Finally
          ' On success the name is stored here even when LoadLayout is called directly. A second
          ' call with the same name then returns True without rebuilding.
@@ -977,7 +977,7 @@ Public Class ucBaseDataListView : Inherits BrightIdeasSoftware.DataListView
 
          boAns = True
       Catch ex As Exception
-         App.BaseApp.Current.GlobalLogger.Append(ex)
+         Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
          boAns = False
       End Try
 

@@ -12,15 +12,15 @@ Namespace List
     ''' by instance. The host screen supplies check state, images, aspects and display text through
     ''' events. When fields are bound, stored GUIDs are converted to list positions and back.
     ''' </summary>
-    Public Class ucDataListView(Of TEntityBase As Data.Entities.EntityBase, TContext As DbContext)
+    Public Class ucDataListView(Of TEntityBase As Global.Jallavik.Framework.Data.Entities.EntityBase, TContext As DbContext)
         Inherits List.ucBaseDataListView
-        Implements Data.Entities.IDataCRUDProperties(Of TEntityBase, TContext)
+        Implements Global.Jallavik.Framework.Data.Entities.IDataCRUDProperties(Of TEntityBase, TContext)
 
 #Region "Properties"
 
         Private sConnectionKey As String = String.Empty
         <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-        Public Overridable Property ConnectionKey As String Implements Data.Entities.IDataCRUDProperties(Of TEntityBase, TContext).ConnectionKey
+        Public Overridable Property ConnectionKey As String Implements Global.Jallavik.Framework.Data.Entities.IDataCRUDProperties(Of TEntityBase, TContext).ConnectionKey
             Get
                 Return Me.sConnectionKey
             End Get
@@ -31,7 +31,7 @@ Namespace List
 
         Private cContext As TContext = Nothing
         <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-        Public Overridable Property Context As TContext Implements Data.Entities.IDataCRUDProperties(Of TEntityBase, TContext).Context
+        Public Overridable Property Context As TContext Implements Global.Jallavik.Framework.Data.Entities.IDataCRUDProperties(Of TEntityBase, TContext).Context
             Get
                 Return Me.cContext
             End Get
@@ -47,7 +47,7 @@ Namespace List
 
         Private cCurrent As TEntityBase = Nothing
         <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-        Public Overridable Overloads Property Current As TEntityBase Implements Data.Entities.IDataCRUDProperties(Of TEntityBase, TContext).Current
+        Public Overridable Overloads Property Current As TEntityBase Implements Global.Jallavik.Framework.Data.Entities.IDataCRUDProperties(Of TEntityBase, TContext).Current
             Get
                 Return Me.cCurrent
             End Get

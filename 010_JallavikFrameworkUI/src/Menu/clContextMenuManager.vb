@@ -544,7 +544,7 @@ Namespace Menu
 							' float the window over that screen's working area.
 							tblLayout.Rows.Add(idx, sTableName, "ToolStripMenuItemDock", String.Format("mnuScreen{0}", idx), String.Empty, _
 											   Jallavik.Framework.App.BaseApp.GetStringFormat("Schermo {0} ({1}x{2})", idx + 1, objScreen.Bounds.Width, objScreen.Bounds.Height), _
-											   "mnuWindowSessionScreen", CInt(Icons.enIconSize.Small), True, True, False, False, _
+											   "mnuWindowSessionScreen", CInt(Icons.enIconSize.Size16x16), True, True, False, False, _
 											   Jallavik.Framework.App.BaseApp.GetStringFormat("Mostra su schermo {0}", idx + 1), _
 											   objScreen, _
 											   String.Empty, _
@@ -1037,7 +1037,7 @@ Namespace Menu
 				Dim sKey As String = CType(rowLayout("ImageLibraryKey"), String)
 
 				' Small icons sit before the text, and all other sizes sit above it.
-				eImageRelation = If(enImageLibrarySize = Icons.enIconSize.Small, _
+				eImageRelation = If(enImageLibrarySize = Icons.enIconSize.Size16x16, _
 									TextImageRelation.ImageBeforeText, _
 									TextImageRelation.ImageAboveText)
 
@@ -1137,7 +1137,7 @@ Namespace Menu
 				Dim enImageLibrarySize As Icons.enIconSize = CType(rowLayout("ImageLibrarySize"), UInt16)
 				Dim sKey As String = CType(rowLayout("ImageLibraryKey"), String)
 
-				eImageRelation = If(enImageLibrarySize = Icons.enIconSize.Small, _
+				eImageRelation = If(enImageLibrarySize = Icons.enIconSize.Size16x16, _
 									TextImageRelation.ImageBeforeText, _
 									TextImageRelation.ImageAboveText)
 

@@ -45,9 +45,9 @@ Namespace Menu
     ''' </summary>
     Public Shared ReadOnly Property EditPictureSize(ByVal iSize As enIconSize, ByVal iMenuIndex As enMenuIndex) As Image
       Get
-        If iSize = enIconSize.SmallIcon Then
+        If iSize = enIconSize.Size16x16 Then
           Return EditPictureSize16(iMenuIndex)
-        ElseIf iSize = enIconSize.MediumIcon Then
+        ElseIf iSize = enIconSize.Size24x24 Then
           Return EditPictureSize24(iMenuIndex)
         Else
           Return EditPictureSize32(iMenuIndex)
@@ -425,7 +425,7 @@ Namespace Menu
       ' SmallIcon nor MediumIcon gets the 32 pixel images. Text sits beside the image only for
       ' small icons and under it otherwise.
       Dim icsCurrent As enIconSize = barTarget.ImageScalingSize.Height
-      Dim tirImage As TextImageRelation = If(icsCurrent = enIconSize.SmallIcon, TextImageRelation.ImageBeforeText, TextImageRelation.ImageAboveText)
+      Dim tirImage As TextImageRelation = If(icsCurrent = enIconSize.Size16x16, TextImageRelation.ImageBeforeText, TextImageRelation.ImageAboveText)
 
       tbrUndo = New ToolStripButton(BaseApp.GetString("Edit:Annulla"), EditPictureSize(icsCurrent, enMenuIndex.Undo))
       tbrRedo = New ToolStripButton(BaseApp.GetString("Edit:Ripristina"), EditPictureSize(icsCurrent, enMenuIndex.Redo))

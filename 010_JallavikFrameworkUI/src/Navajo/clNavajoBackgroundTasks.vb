@@ -111,7 +111,7 @@ Namespace Navajo
                 bgwNEW.WorkerSupportsCancellation = True
             Catch ex As Exception
                 bgwNEW = Nothing
-                App.BaseApp.Current.GlobalLogger.Append(ex)
+                Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
             Finally
                 ' Registration goes through the Task setter, so any worker already stored under
                 ' sKey is cancelled or disposed first.

@@ -6,18 +6,18 @@ Namespace Navajo
     ''' </summary>
     Public Class clNavajoNavigationChronology
 
-        Private stackBackURLs As Stack(Of Uri)
-        Private stackNextURLs As Stack(Of Uri)
-        Private uCurrentURL As Uri = Nothing
+        Private stackBackURLs As Stack(Of System.Uri)
+        Private stackNextURLs As Stack(Of System.Uri)
+        Private uCurrentURL As System.Uri = Nothing
 
         Private cParent As clNavajoFakeWebServer = Nothing
 
 #Region "Properties"
-        Public Overridable Property CurrentURL() As Uri
+        Public Overridable Property CurrentURL() As System.Uri
             Get
                 Return uCurrentURL
             End Get
-            Protected Set(ByVal uURL As Uri)
+            Protected Set(ByVal uURL As System.Uri)
                 uCurrentURL = uURL
             End Set
         End Property
@@ -59,10 +59,10 @@ Namespace Navajo
         ''' string form, so reloading the same URL leaves history unchanged. Once a current URL
         ''' exists, uURL must not be Nothing, because its ToString is called.
         ''' </summary>
-        Public Overridable Sub SetCurrent(ByVal uURL As Uri)
+        Public Overridable Sub SetCurrent(ByVal uURL As System.Uri)
             If CurrentURL IsNot Nothing AndAlso uURL.ToString <> CurrentURL.ToString Then
                 If stackBackURLs Is Nothing Then
-                    stackBackURLs = New Stack(Of Uri)(New Uri() {CurrentURL})
+                    stackBackURLs = New Stack(Of System.Uri)(New System.Uri() {CurrentURL})
                 Else
                     stackBackURLs.Push(CurrentURL)
                 End If
@@ -83,10 +83,10 @@ Namespace Navajo
         Public Overridable Function NavigateBack() As Boolean
             Dim boResult As Boolean = False
             If CanGoBack Then
-                Dim uPrevious As Uri = stackBackURLs.Pop
+                Dim uPrevious As System.Uri = stackBackURLs.Pop
                 If CurrentURL IsNot Nothing Then
                     If stackNextURLs Is Nothing Then
-                        stackNextURLs = New Stack(Of Uri)(New Uri() {CurrentURL})
+                        stackNextURLs = New Stack(Of System.Uri)(New System.Uri() {CurrentURL})
                     Else
                         stackNextURLs.Push(CurrentURL)
                     End If
@@ -100,10 +100,10 @@ Namespace Navajo
         Public Overridable Function NavigateNext() As Boolean
             Dim boResult As Boolean = False
             If CanGoNext Then
-                Dim uNext As Uri = stackNextURLs.Pop
+                Dim uNext As System.Uri = stackNextURLs.Pop
                 If CurrentURL IsNot Nothing Then
                     If stackBackURLs Is Nothing Then
-                        stackBackURLs = New Stack(Of Uri)(New Uri() {CurrentURL})
+                        stackBackURLs = New Stack(Of System.Uri)(New System.Uri() {CurrentURL})
                     Else
                         stackBackURLs.Push(CurrentURL)
                     End If

@@ -52,7 +52,7 @@ Public Class frmRegistra : Implements IAppWinStyleWithGadgets, IAsyncNdujaActiva
     ''' </summary>
     ''' <remarks>Utilizzare i metodi dell'interfaccia IAsyncNdujaActivationSupport</remarks>
     <Obsolete("Utilizzare i metodi dell'interfaccia IAsyncNdujaActivationSupport")>
-    Public Custom Event StartCheckNdujaCredentials As StartCheckNdujaCredentialsEventHandler(Of StartCheckNdujaCredentialsCancelEventArgs) Implements IAsyncNdujaActivationSupport.StartCheckNdujaCredentials
+    Public Custom Event StartCheckNdujaCredentials As StartCheckNdujaCredentialsEventHandler(Of StartCheckNdujaCredentialsCancelEventArgs)
         AddHandler(value As StartCheckNdujaCredentialsEventHandler(Of StartCheckNdujaCredentialsCancelEventArgs))
             Dim hEvent As StartCheckNdujaCredentialsEventHandler(Of StartCheckNdujaCredentialsCancelEventArgs) = CType(Me.Events.Item("StartCheckNdujaCredentials"), StartCheckNdujaCredentialsEventHandler(Of StartCheckNdujaCredentialsCancelEventArgs))
             If hEvent Is Nothing Then
@@ -103,7 +103,7 @@ Public Class frmRegistra : Implements IAppWinStyleWithGadgets, IAsyncNdujaActiva
     ''' Evento: Cancelling an asynchronous operation.
     ''' </summary>
     ''' <remarks></remarks>
-    Public Custom Event AbortAsyncOperation As EventHandler(Of CancelEventArgs) Implements IAsyncNdujaActivationSupport.AbortAsyncOperation
+    Public Custom Event AbortAsyncOperation As EventHandler(Of CancelEventArgs)
         AddHandler(value As EventHandler(Of CancelEventArgs))
             Dim hEvent As EventHandler(Of CancelEventArgs) = CType(Me.Events.Item("AbortAsyncOperation"), EventHandler(Of CancelEventArgs))
             If hEvent Is Nothing Then
@@ -243,7 +243,7 @@ Public Class frmRegistra : Implements IAppWinStyleWithGadgets, IAsyncNdujaActiva
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Property BarberBar As Image
+    Public Property BarberBar As Image Implements IAppWinStyleWithGadgets.BarberBar
         Get
             Return picBarberBar.Image
         End Get
@@ -406,7 +406,7 @@ Public Class frmRegistra : Implements IAppWinStyleWithGadgets, IAsyncNdujaActiva
         End If
     End Sub
 
-    Public Overridable Property NdujaActivationWithCredentialsAsyncDelegate As NdujaActivationWithCredentialsAsyncEventHandler(Of StartCheckNdujaCredentialsEventArgs)
+    Public Overridable Property NdujaActivationWithCredentialsAsyncDelegate As NdujaActivationWithCredentialsAsyncEventHandler(Of StartCheckNdujaCredentialsEventArgs) Implements IAsyncNdujaActivationSupport.NdujaActivationWithCredentialsAsyncDelegate
         Protected Get
             Return Me.deleNdujaActivationWithCredentialsAsyncDelegate
         End Get

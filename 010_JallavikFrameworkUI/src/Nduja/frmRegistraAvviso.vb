@@ -434,7 +434,7 @@ Public Class frmRegistraAvviso
     End Property
 
     <Browsable(False), Localizable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Overridable Property Logo() As Image Implements IAppWinStyle.Logo
+    Public Overridable Property Logo() As Image
         Get
             Return imaLogo
         End Get

@@ -2315,7 +2315,7 @@ Namespace Reports
                         Do While enumReportParameters.MoveNext
                             If Not enumReportParameters.Current.Key.StartsWith("Method.") Then
                                 Dim objReportParameterValue As Object = enumReportParameters.Current.Value
-                                cReport.Item(enumReportParameters.Current.Key) = objReportParameterValue
+                                cReport.Parameter(enumReportParameters.Current.Key) = objReportParameterValue
                                 ' The key match ignores case. The value can never be Nothing,
                                 ' because the ReportParameter setter removes keys set to Nothing,
                                 ' so ToString can always be called.
@@ -2337,7 +2337,7 @@ Namespace Reports
                     ' translation, then custom methods. The query therefore sees the parameters
                     ' already applied.
                     If cReport.SupportedFunctions.HasFlag(enReportExtendedFunctionType.QueryGenerator) Then
-                        cReport.Item("DataSetSource") = Parameters.DataSetSource
+                        cReport.Parameter("DataSetSource") = Parameters.DataSetSource
                         cReport.ExecuteQuery()
                     End If
                     ' Translation runs only when a destination locale or a localisation table was
@@ -2345,7 +2345,7 @@ Namespace Reports
                     If cReport.SupportedFunctions.HasFlag(enReportExtendedFunctionType.AutoTranslate) AndAlso _
                        ((Not String.IsNullOrEmpty(sLocalizationReport)) Or _
                         (dtbLocalizationTable IsNot Nothing)) Then
-                        cReport.Item(enReportParameterType.ClassName) = Parameters.ReportClassName
+                        cReport.Parameter(enReportParameterType.ClassName) = Parameters.ReportClassName
                         cReport.AutoTranslate()
                     End If
                     If cReport.SupportedFunctions.HasFlag(enReportExtendedFunctionType.JallavikCustomMethods) AndAlso _

@@ -264,7 +264,7 @@ Namespace Reports
                 ' again.
                 If imaSmallLayout IsNot value Then
                     imaSmallLayout = value
-                    If App.BaseApp.DesignMode = False Then
+                    If Framework.App.BaseApp.DesignMode = False Then
                         Me.picPreviewSmall.Image = imaSmallLayout
                         SmallLayout = Blob.ConvertToByte(imaSmallLayout, System.Drawing.Imaging.ImageFormat.Jpeg)
                     End If
@@ -280,7 +280,7 @@ Namespace Reports
             Protected Friend Set(value As Image)
                 If imaLargeLayout IsNot value Then
                     imaLargeLayout = value
-                    If App.BaseApp.DesignMode = False Then
+                    If Framework.App.BaseApp.DesignMode = False Then
                         Me.picPreviewLarge.Image = imaLargeLayout
                         LargeLayout = Blob.ConvertToByte(imaLargeLayout, System.Drawing.Imaging.ImageFormat.Jpeg)
                         ' Read straight after converting the large image, so CRC32 is taken from
@@ -316,13 +316,13 @@ Namespace Reports
             Get
                 ' The caption lives only in the toolbar item keyed "txtDescription"; without that
                 ' item this returns empty and the setter does nothing.
-                If App.BaseApp.DesignMode = False AndAlso Me.txtDescription IsNot Nothing Then
+                If Framework.App.BaseApp.DesignMode = False AndAlso Me.txtDescription IsNot Nothing Then
                     Return Me.txtDescription.Text
                 End If
                 Return String.Empty
             End Get
             Protected Friend Set(value As String)
-                If App.BaseApp.DesignMode = False AndAlso Me.txtDescription IsNot Nothing Then
+                If Framework.App.BaseApp.DesignMode = False AndAlso Me.txtDescription IsNot Nothing Then
                     Me.txtDescription.Text = value
                 End If
             End Set

@@ -12,7 +12,7 @@ Imports Jallavik.Framework.UI.Tabs
 
 Namespace Reports
 Public Class frmTipoReport
-    Implements App.IAppWinStyle
+    Implements Framework.App.IAppWinStyle
 
 #Region " Dichiarazioni "
     Private dsTipoReport As DataSet = Nothing
@@ -26,7 +26,7 @@ Public Class frmTipoReport
 #End Region
 
 #Region " Proprieta' "
-    Public ReadOnly Property TitleControls() As Control() Implements App.IAppWinStyle.TitleControls
+    Public ReadOnly Property TitleControls() As Control() Implements Framework.App.IAppWinStyle.TitleControls
         Get
             Return New Control() {panTitolo}
         End Get
@@ -315,8 +315,8 @@ Public Class frmTipoReport
 
         ' In the designer no BaseApp services are available, so styling and help setup are
         ' skipped.
-        If Not App.BaseApp.DesignMode Then
-            App.BaseApp.FixDefaultFont(Me.Controls)
+        If Not Framework.App.BaseApp.DesignMode Then
+            Framework.App.BaseApp.FixDefaultFont(Me.Controls)
 
             ' Se non ho il DesignMode e c'e' il ThemeMan allora lo uso per indicare la skin del form
             If (BaseApp.Current.ThemeMan IsNot Nothing) Then
@@ -327,7 +327,7 @@ Public Class frmTipoReport
             Dim helpKey As Object = BaseApp.Current.GlobalObject("HelpPage." & Me.Name)
             ' The Help button appears only when a "HelpPage." key exists for this form's Name.
             If Not (helpKey Is Nothing) Then
-                hlpProv.HelpNamespace = App.BaseApp.HelpFile
+                hlpProv.HelpNamespace = Framework.App.BaseApp.HelpFile
                 hlpProv.SetHelpKeyword(Me, helpKey.ToString())
                 hlpProv.SetHelpNavigator(Me, HelpNavigator.Topic)
                 hlpProv.SetShowHelp(Me, True)

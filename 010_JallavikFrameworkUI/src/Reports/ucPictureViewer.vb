@@ -121,7 +121,7 @@ Public Class ucPictureViewer
         Set(ByVal value As Boolean)
             If (Me.boScrolling <> value) Then
                 Me.boScrolling = value
-                If (Not App.BaseApp.DesignMode) Then
+                If (Not Framework.App.BaseApp.DesignMode) Then
                     If (Me.boScrolling) Then
                         ' The Paint handler is detached while scrolling and reattached when it
                         ' ends. The change guard above keeps exactly one subscription; without it,
@@ -140,7 +140,7 @@ Public Class ucPictureViewer
     Public Sub New()
         MyBase.New()
         InitializeComponent()
-        If (Not App.BaseApp.DesignMode) Then
+        If (Not Framework.App.BaseApp.DesignMode) Then
             InitializeMoreComponent()
         End If
     End Sub
@@ -149,17 +149,17 @@ Public Class ucPictureViewer
         Me.SuspendLayout()
         Try
             ' The designer texts double as lookup keys for GetString.
-            Me.P0.Text = App.BaseApp.GetString("Formato anteprima")
-            Me.P0.ToolTipText = App.BaseApp.GetString("Mostra un'anteprima dell'immagine in piccole dimensioni")
-            Me.P1.Text = App.BaseApp.GetString("Formato A4")
-            Me.P1.ToolTipText = App.BaseApp.GetString("Mostra l'immagine grande da stampare sul report immagini")
+            Me.P0.Text = Framework.App.BaseApp.GetString("Formato anteprima")
+            Me.P0.ToolTipText = Framework.App.BaseApp.GetString("Mostra un'anteprima dell'immagine in piccole dimensioni")
+            Me.P1.Text = Framework.App.BaseApp.GetString("Formato A4")
+            Me.P1.ToolTipText = Framework.App.BaseApp.GetString("Mostra l'immagine grande da stampare sul report immagini")
 
             Me.labDescription = New System.Windows.Forms.ToolStripLabel
             Me.labDescription.Name = "labDescription"
             Me.labDescription.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
             Me.labDescription.Size = New System.Drawing.Size(63, 22)
             ' The colon is appended after translation, so the key is the bare word.
-            Me.labDescription.Text = App.BaseApp.GetString("Didascalia") & ":"
+            Me.labDescription.Text = Framework.App.BaseApp.GetString("Didascalia") & ":"
 
             Me.txtDescription = New Bars.ToolStripPercentuageTextBox
             Me.txtDescription.MaxLength = 1024
@@ -176,11 +176,11 @@ Public Class ucPictureViewer
             AddHandler Me.panScroller.Paint, AddressOf panScroller_Paint
             Me.barDS.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.labDescription, Me.txtDescription})
 
-            App.BaseApp.FixDefaultFont(Me.Controls)
+            Framework.App.BaseApp.FixDefaultFont(Me.Controls)
         Catch ex As Exception
             ' Failures are logged, not rethrown, so construction still succeeds, possibly without
             ' the caption items; Finally always resumes layout.
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         Finally
             Me.ResumeLayout(False)
             Me.PerformLayout()
@@ -204,7 +204,7 @@ Public Class ucPictureViewer
     End Sub
 
     Private Sub panScroller_Scroll(ByVal sender As Object, ByVal e As ScrollEventArgs)
-        If (Not App.BaseApp.DesignMode) Then
+        If (Not Framework.App.BaseApp.DesignMode) Then
             Me.Scrolling = (e.Type <> ScrollEventType.EndScroll)
         End If
     End Sub
@@ -253,7 +253,7 @@ Public Class ucPictureViewer
         End Sub
 
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
-            If (Not App.BaseApp.DesignMode) Then
+            If (Not Framework.App.BaseApp.DesignMode) Then
                 ' The brush tiles from the client origin, and scrolling moves the child picture
                 ' rather than that origin, so the pattern stays fixed while the content scrolls.
                 Using tbBgRimozioneCliente As New TextureBrush(My.Resources.bgtile, Drawing2D.WrapMode.Tile)

@@ -16,7 +16,7 @@ Public Class ucAutorizzazioni
     Private dicLocalisationStrings As Dictionary(Of String, String)
 
     Private boReadOnlyTable As Boolean = False
-    Public Property ReadOnlyTable As Boolean
+    Public Property ReadOnlyTable As Boolean Implements IUserSupportInterface.ReadOnlyTable
         Get
             Return boReadOnlyTable
         End Get
@@ -47,7 +47,7 @@ Public Class ucAutorizzazioni
             End If
         End Set
     End Property
-    Public Custom Event ReadOnlyTableChanged As EventHandler(Of System.EventArgs)
+    Public Custom Event ReadOnlyTableChanged As EventHandler(Of System.EventArgs) Implements IUserSupportInterface.ReadOnlyTableChanged
         AddHandler(ByVal value As EventHandler(Of System.EventArgs))
             Dim handler As EventHandler(Of System.EventArgs) = CType(Me.Events("ReadOnlyTableChanged"), EventHandler(Of System.EventArgs))
             If handler Is Nothing Then
@@ -75,7 +75,7 @@ Public Class ucAutorizzazioni
     ''' <summary>
     ''' Icons for the value combo, indexed by the IconIndex column of AutorizzazioneValore.
     ''' </summary>
-    Public Property ImageList As ImageList
+    Public Property ImageList As ImageList Implements IUserSupportInterface.ImageList
         Get
             Return comValore.ImageList
         End Get
@@ -136,7 +136,7 @@ Public Class ucAutorizzazioni
         End RaiseEvent
     End Event
 
-    Public Function Init(ByRef dicLocalisationStringsPara As Dictionary(Of String, String)) As Boolean
+    Public Function Init(ByRef dicLocalisationStringsPara As Dictionary(Of String, String)) As Boolean Implements IUserSupportInterface.Init
         dicLocalisationStrings = dicLocalisationStringsPara
         Return Init()
     End Function

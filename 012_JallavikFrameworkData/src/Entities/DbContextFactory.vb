@@ -14,10 +14,10 @@ Namespace Entities
     ''' </summary>
     Public MustInherit Class DbContextFactory(Of TContext As DbContext)
         Implements IDbContextFactoryConfigurable(Of TContext)
-        Implements IDbContextFactoryUpdates
+        Implements Interfaces.IDbContextFactoryUpdates
         Private cParent As clConnectionManager
         Public MustOverride Function Create(ByRef cConnectionMan As clConnectionManager) As TContext Implements IDbContextFactoryConfigurable(Of TContext).Create
-        Public MustOverride Function RunUpdates(ByRef cConnectionMan As clConnectionManager) As Boolean Implements IDbContextFactoryUpdates.RunUpdates
+        Public MustOverride Function RunUpdates(ByRef cConnectionMan As clConnectionManager) As Boolean Implements Interfaces.IDbContextFactoryUpdates.RunUpdates
         Public ReadOnly Property Parent As clConnectionManager
             Get
                 Return cParent
@@ -38,7 +38,7 @@ Namespace Entities
                 Return Create(BaseApp.Current.ConnectionMan(sKey))
             End If
         End Function
-        Public Function RunUpdatesLegacy(sProductName As String, cAutoFixerProgress As IAutoFixerProgress) As Boolean Implements IDbContextFactoryUpdates.RunUpdatesLegacy
+        Public Function RunUpdatesLegacy(sProductName As String, cAutoFixerProgress As IAutoFixerProgress) As Boolean Implements Interfaces.IDbContextFactoryUpdates.RunUpdatesLegacy
             Return RunUpdatesLegacy(Parent, sProductName, cAutoFixerProgress)
         End Function
         ''' <summary>
@@ -47,7 +47,7 @@ Namespace Entities
         ''' after a Yes answer. Success requires reaching exactly VersionRequired. Any failure
         ''' raises event 353, and the return value is the inverse of that Generate call.
         ''' </summary>
-        Public Overridable Function RunUpdatesLegacy(ByRef cConnectionMan As clConnectionManager, sProductName As String, cAutoFixerProgress As IAutoFixerProgress) As Boolean Implements IDbContextFactoryUpdates.RunUpdatesLegacy
+        Public Overridable Function RunUpdatesLegacy(ByRef cConnectionMan As clConnectionManager, sProductName As String, cAutoFixerProgress As IAutoFixerProgress) As Boolean Implements Interfaces.IDbContextFactoryUpdates.RunUpdatesLegacy
             Dim bRet As Boolean = True
             Dim cAutofix As New clAutoFixerEF(cConnectionMan)
             Dim byVersionCurrent As Integer = cAutofix.RevisionCheck(sProductName)
@@ -78,7 +78,7 @@ Namespace Entities
 
             Return bRet
         End Function
-        Public Function RunUpdates() As Boolean Implements IDbContextFactoryUpdates.RunUpdates
+        Public Function RunUpdates() As Boolean Implements Interfaces.IDbContextFactoryUpdates.RunUpdates
             Return RunUpdates(Parent)
         End Function
         Protected Sub New(ByRef cParentNew As clConnectionManager)

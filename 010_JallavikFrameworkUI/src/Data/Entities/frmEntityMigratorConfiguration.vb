@@ -69,7 +69,7 @@ Namespace Data.Entities
         ''' </summary>
         ''' <value>Nome Logico della barra da caricare</value>
         ''' <remarks>Non funzionante per le toolbar in Ribbon. Per le Ribbon utilizzare l'attributo RibbonElement sulle definizioni dei comandi per specificare a quale gruppo applicare</remarks>
-        Public Overridable ReadOnly Property BarLayout() As String Implements Jallavik.Framework.UI.Menu.ISupportContextMenuClick.BarLayout
+        Public Overridable ReadOnly Property BarLayout() As String
             Get
                 Return "MIGRATOR.BAR"
             End Get
@@ -553,8 +553,8 @@ Namespace Data.Entities
                     grdSelection.ColumnCheckVisible = True
                     grdSelection.ColumnRadioVisible = False
                     grdSelection.ColumnIconVisible = True
-                    grdSelection.SmallImageList = absIconManager.Current.Library(enIconSize.iconSmall)
-                    grdSelection.LargeImageList = absIconManager.Current.Library(enIconSize.iconStandard)
+                    grdSelection.SmallImageList = absIconManager.Current.Library(enIconSize.Size16x16)
+                    grdSelection.LargeImageList = absIconManager.Current.Library(enIconSize.Size32x32)
                     grdSelection.EmptyListMsg = BaseApp.GetString("Seleziona il database da cui trasferire i dati")
                     Me.Text = BaseApp.GetString("Opzioni trasferimento dati")
                     BaseApp.FixDefaultFont(Me.Controls)

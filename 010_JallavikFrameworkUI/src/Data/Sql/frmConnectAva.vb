@@ -1,6 +1,6 @@
 Namespace Data.Sql
 Public Class frmConnectAva
-    Implements App.IAppWinStyle
+    Implements Framework.App.IAppWinStyle
 
     Private bldConnectionString As System.Data.SqlClient.SqlConnectionStringBuilder = Nothing
     Private sConnectionString As String = String.Empty
@@ -67,11 +67,11 @@ Public Class frmConnectAva
 
         ' AndAlso short-circuits, so the save dialog opens only after a Yes answer, and the export
         ' runs only after OK with a non-empty file name.
-        If App.BaseApp.Current.EventMan.Display() = Jallavik.Framework.Core.Log.enMsgBoxResult.Yes AndAlso
+        If Framework.App.BaseApp.Current.EventMan.Display() = Jallavik.Framework.Core.Log.enMsgBoxResult.Yes AndAlso
             Me.diaSave.ShowDialog() = System.Windows.Forms.DialogResult.OK AndAlso
             Not String.IsNullOrEmpty(Me.diaSave.FileName) Then
             Me.ConnectionMan.ExportKey(Me.diaSave.FileName)
-            App.BaseApp.Current.EventMan.Display()
+            Framework.App.BaseApp.Current.EventMan.Display()
         End If
 
     End Sub
@@ -97,41 +97,41 @@ Public Class frmConnectAva
         Me.InitializeComponent()
 
         ' Aggiungere le eventuali istruzioni di inizializzazione dopo la chiamata a InitializeComponent().
-        If Not App.BaseApp.DesignMode Then
+        If Not Framework.App.BaseApp.DesignMode Then
             ' Non dare eccezione se connection manager non settato. Pannello puo' essere solo 
             ' per info, per generare o eventuali istruzioni relative a file di connessione (richieste anche no status)
             If Me.ConnectionMan Is Nothing Then
-                If Not String.IsNullOrEmpty(App.BaseApp.Current.ConnectionKey) Then
-                    Me.ConnectionMan = App.BaseApp.Current.ConnectionMan(App.BaseApp.Current.ConnectionKey)
+                If Not String.IsNullOrEmpty(Framework.App.BaseApp.Current.ConnectionKey) Then
+                    Me.ConnectionMan = Framework.App.BaseApp.Current.ConnectionMan(Framework.App.BaseApp.Current.ConnectionKey)
                 Else
-                    Me.ConnectionMan = App.BaseApp.Current.ConnectionMan
+                    Me.ConnectionMan = Framework.App.BaseApp.Current.ConnectionMan
                 End If
             End If
 
-            Me.Text &= " - " & App.BaseApp.Current.WindowsTitle
+            Me.Text &= " - " & Framework.App.BaseApp.Current.WindowsTitle
 
             If Not String.IsNullOrEmpty(Me.ConnectionMan.Key) Then
-                Me.labJunk.Text &= System.Environment.NewLine & App.BaseApp.GetStringFormat("Profilo: {0}", Me.ConnectionMan.Key)
+                Me.labJunk.Text &= System.Environment.NewLine & Framework.App.BaseApp.GetStringFormat("Profilo: {0}", Me.ConnectionMan.Key)
             End If
 
             ' Stile
-            If Not App.BaseApp.Current.ThemeMan Is Nothing Then
-                App.BaseApp.Current.ThemeMan.ApplyApplicationStyle(Me)
+            If Not Framework.App.BaseApp.Current.ThemeMan Is Nothing Then
+                Framework.App.BaseApp.Current.ThemeMan.ApplyApplicationStyle(Me)
             End If
 
-            App.BaseApp.FixDefaultFont(Me.Controls)
+            Framework.App.BaseApp.FixDefaultFont(Me.Controls)
 
             ' This filter is set at run time and replaces whatever the designer resources
             ' assigned.
-            Me.diaSave.Filter = App.BaseApp.Current.GetDialogFilter("REG")
+            Me.diaSave.Filter = Framework.App.BaseApp.Current.GetDialogFilter("REG")
             Me.diaSave.AddExtension = True
 
             ' Help
-            Dim sHelp As Object = App.BaseApp.Current.GlobalObject("HelpPage." & Me.Name)
+            Dim sHelp As Object = Framework.App.BaseApp.Current.GlobalObject("HelpPage." & Me.Name)
             ' The help button appears only when a page is registered under "HelpPage." plus the
             ' form Name, so renaming the form changes the lookup key.
             If Not sHelp Is Nothing Then
-                Me.hlpProv.HelpNamespace = App.BaseApp.HelpFile
+                Me.hlpProv.HelpNamespace = Framework.App.BaseApp.HelpFile
                 Me.hlpProv.SetHelpKeyword(Me, sHelp.ToString)
                 Me.hlpProv.SetHelpNavigator(Me, HelpNavigator.Topic)
                 Me.hlpProv.SetShowHelp(Me, True)
@@ -146,7 +146,7 @@ Public Class frmConnectAva
 #End Region
 
 #Region "IAPPWINSTYLE"
-    Public ReadOnly Property TitleControls As System.Windows.Forms.Control() Implements App.IAppWinStyle.TitleControls
+    Public ReadOnly Property TitleControls As System.Windows.Forms.Control() Implements Framework.App.IAppWinStyle.TitleControls
         Get
             ' Exposes the title panel so the theme can style it separately.
             Return New Control() {panTitolo}

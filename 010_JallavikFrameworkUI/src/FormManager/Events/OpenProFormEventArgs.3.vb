@@ -92,11 +92,11 @@ Namespace FormManager.Events
     ''' supply its own.
     ''' </summary>
     Public Sub New(ByVal sObjectNEW As String)
-      Me.New(Nothing, sObjectNEW, String.Empty, Nothing, Nothing)
+      Me.New(Nothing, sObjectNEW, String.Empty, CType(Nothing, TEntityBase), Nothing)
     End Sub
 
     Public Sub New(ByVal sObjectNEW As String, ByVal dicParaNEW As Dictionary(Of String, Object))
-      Me.New(Nothing, sObjectNEW, String.Empty, Nothing, dicParaNEW)
+      Me.New(Nothing, sObjectNEW, String.Empty, CType(Nothing, TEntityBase), dicParaNEW)
     End Sub
 
     Public Sub New(ByVal sObjectNEW As String, ByVal cCurrentNEW As TEntityBase)
@@ -108,7 +108,7 @@ Namespace FormManager.Events
     End Sub
 
     Public Sub New(ByVal sObjectNEW As String, ByVal sObjectParentNEW As String)
-      Me.New(Nothing, sObjectNEW, sObjectParentNEW, Nothing, Nothing)
+      Me.New(Nothing, sObjectNEW, sObjectParentNEW, CType(Nothing, TEntityBase), Nothing)
     End Sub
 
     Public Sub New(ByVal sObjectNEW As String, ByVal sObjectParentNEW As String, ByVal cCurrentNEW As TEntityBase)
@@ -121,10 +121,10 @@ Namespace FormManager.Events
 
 
     Public Sub New(ByVal cContextNEW As TContext, ByVal sObjectNEW As String)
-      Me.New(cContextNEW, sObjectNEW, String.Empty, Nothing, Nothing)
+      Me.New(cContextNEW, sObjectNEW, String.Empty, CType(Nothing, TEntityBase), Nothing)
     End Sub
     Public Sub New(ByVal cContextNEW As TContext, ByVal sObjectNEW As String, ByVal dicParaNEW As Dictionary(Of String, Object))
-      Me.New(cContextNEW, sObjectNEW, String.Empty, Nothing, dicParaNEW)
+      Me.New(cContextNEW, sObjectNEW, String.Empty, CType(Nothing, TEntityBase), dicParaNEW)
     End Sub
 
     Public Sub New(ByVal cContextNEW As TContext, ByVal sObjectNEW As String, ByVal cCurrentNEW As TEntityBase)
@@ -149,7 +149,7 @@ Namespace FormManager.Events
 
 
     Public Sub New(ByVal cContextNEW As TContext, ByVal sObjectNEW As String, ByVal sObjectParentNEW As String)
-      Me.New(cContextNEW, sObjectNEW, sObjectParentNEW, Nothing, Nothing)
+      Me.New(cContextNEW, sObjectNEW, sObjectParentNEW, CType(Nothing, TEntityBase), Nothing)
     End Sub
 
     Public Sub New(ByVal cContextNEW As TContext, ByVal sObjectNEW As String, ByVal sObjectParentNEW As String, ByVal cCurrentNEW As TEntityBase)

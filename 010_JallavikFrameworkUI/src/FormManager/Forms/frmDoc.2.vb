@@ -497,7 +497,7 @@ Namespace FormManager.Forms
         ''' Entity correntemente sotto gestione, impostato anche l'oggetto DataSource di Source
         ''' </summary>
         Private cCurrent As TEntityBase
-        Public Overridable Property Current As TEntityBase Implements IDataCRUDProperties(Of TEntityBase, TContext).Current, IDataCRUDProperties(Of TEntityBase).Current
+        Public Overridable Property Current As TEntityBase Implements IDataCRUDProperties(Of TEntityBase, TContext).Current
             Get
                 Return cCurrent
             End Get

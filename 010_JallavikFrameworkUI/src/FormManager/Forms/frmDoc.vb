@@ -95,7 +95,7 @@ Namespace FormManager.Forms
             End Set
         End Property
 
-        Public Overridable Property Parameters() As OpenDocFormEventArgs
+        Public Overridable Property Parameters() As OpenDocFormEventArgs Implements IFormManagerSupport(Of OpenDocFormEventArgs).Parameters
             Get
                 Return cParameters
             End Get
@@ -192,7 +192,7 @@ Namespace FormManager.Forms
             Return (Not isModi)
         End Function
 
-        Public Overridable Function RollBack() As Boolean Implements IDataCRUDOperations.RollBack
+        Public Overridable Function RollBack() As Boolean
             ' Only the pending edit of the current item is cancelled. isModi is not reset here,
             ' and the result is always True.
             Source.CancelEdit()
@@ -797,11 +797,11 @@ Namespace FormManager.Forms
         <Browsable(False)>
         <EditorBrowsable(EditorBrowsableState.Never)>
         <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-        Public Overridable Property Binder() As clVerySimpleBinder Implements IVerySimpleBinderSource.Binder
+        Public Overridable Property Binder() As Data.clVerySimpleBinder Implements IVerySimpleBinderSource.Binder
             Get
                 Return cBinder
             End Get
-            Protected Set(value As clVerySimpleBinder)
+            Protected Set(value As Data.clVerySimpleBinder)
                 cBinder = value
             End Set
         End Property
@@ -819,7 +819,7 @@ Namespace FormManager.Forms
                 Dim evDelegate As EventHandler(Of FieldValueCancelEventArgs) = Sub(sender As Object, e As FieldValueCancelEventArgs)
                                                                                    OnIsModiChanged()
                                                                                End Sub
-                Me.Binder = New clVerySimpleBinder(Me, Source)
+                Me.Binder = New Data.clVerySimpleBinder(Me, Source)
                 AddHandler Me.Binder.eValidationCompleted, AddressOf binder_eValidationCompleted
                 AddHandler Me.Binder.eIsModiChanged, evDelegate
             End If
@@ -937,7 +937,7 @@ Namespace FormManager.Forms
             End If
         End Sub
 
-        Private cBinder As clVerySimpleBinder = Nothing
+        Private cBinder As Data.clVerySimpleBinder = Nothing
 #End Region
 
 #Region "Menu and Bar common style command item layout declaration"

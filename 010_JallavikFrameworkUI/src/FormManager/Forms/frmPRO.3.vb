@@ -15,8 +15,8 @@ Namespace FormManager.Forms
     ''' </summary>
     Public Class frmPro(Of TEntityBase As EntityBase, TContext As DbContext)
         Inherits frmPro
-        Implements Data.Entities.IDataCRUDEvents(Of TEntityBase)
-        Implements Data.Entities.IDataCRUDProperties(Of TEntityBase, TContext)
+        Implements IDataCRUDEvents(Of TEntityBase)
+        Implements IDataCRUDProperties(Of TEntityBase, TContext)
 
 #Region "Events"
 
@@ -32,7 +32,7 @@ Namespace FormManager.Forms
         ''' If false Sync will be set at true else false.  False should only be if this event was canceled, in turn the standard normal updating will
         ''' be done by the toolstripbuttons and/or it is up to the developer to set isSync to true.
         ''' </remarks>
-        Protected Overridable Function OnAfterNewItem(item As TEntityBase) As Boolean Implements Data.Entities.IDataCRUDEvents(Of TEntityBase).OnAfterNewItem
+        Protected Overridable Function OnAfterNewItem(item As TEntityBase) As Boolean Implements IDataCRUDEvents(Of TEntityBase).OnAfterNewItem
             Dim boNewValue As Boolean
             ' Handlers are kept in the form's Events list. With none registered, no arguments are
             ' built and the result is True, so a new item counts as synchronized by default.
@@ -55,7 +55,7 @@ Namespace FormManager.Forms
         ''' <remarks>
         ''' The after newitem event will only be raised by the Toolstrip New button or NewItem method.
         ''' </remarks>
-        Public Custom Event eAfterNewItem As EventHandler(Of CancelEventArgs(Of TEntityBase)) Implements Data.Entities.IDataCRUDEvents(Of TEntityBase).eAfterNewItem
+        Public Custom Event eAfterNewItem As EventHandler(Of CancelEventArgs(Of TEntityBase)) Implements IDataCRUDEvents(Of TEntityBase).eAfterNewItem
             AddHandler(value As EventHandler(Of CancelEventArgs(Of TEntityBase)))
                 ' Events.AddHandler already combines with an existing entry, so both branches
                 ' store the same chain.
@@ -95,7 +95,7 @@ Namespace FormManager.Forms
         ''' If true sync will be set at true else false.  False should only be if this event was canceled, in turn the standard normal updating will
         ''' be done by the toolstripbuttons and/or it is up to the developer to set isSync to true.
         ''' </returns>
-        Protected Overridable Function OnAfterSync(item As TEntityBase) As Boolean Implements Data.Entities.IDataCRUDEvents(Of TEntityBase).OnAfterSync
+        Protected Overridable Function OnAfterSync(item As TEntityBase) As Boolean Implements IDataCRUDEvents(Of TEntityBase).OnAfterSync
             Dim boNewValue As Boolean
             ' This follows the same rule as OnAfterNewItem: with no handler the result is True,
             ' and otherwise it is the final Cancel value negated.
@@ -116,7 +116,7 @@ Namespace FormManager.Forms
         ''' <remarks>
         ''' The sync event will only be raised by the Toolstrip Locate button or sync method.
         ''' </remarks>
-        Public Custom Event eAfterSync As EventHandler(Of CancelEventArgs(Of TEntityBase)) Implements Data.Entities.IDataCRUDEvents(Of TEntityBase).eAfterSync
+        Public Custom Event eAfterSync As EventHandler(Of CancelEventArgs(Of TEntityBase)) Implements IDataCRUDEvents(Of TEntityBase).eAfterSync
             AddHandler(value As EventHandler(Of CancelEventArgs(Of TEntityBase)))
                 ' This uses the same Events-list pattern as eAfterNewItem, under its own key
                 ' "eAfterSync".
@@ -151,7 +151,7 @@ Namespace FormManager.Forms
         ''' If true sync will be set at true else false.  False should only be if this event was canceled, in turn the standard normal updating will
         ''' be done by the toolstripbuttons and/or it is up to the developer to set isSync to true.
         ''' </returns>
-        Protected Overridable Function OnAfterUpdate(item As TEntityBase) As Boolean Implements Data.Entities.IDataCRUDEvents(Of TEntityBase).OnAfterUpdate
+        Protected Overridable Function OnAfterUpdate(item As TEntityBase) As Boolean Implements IDataCRUDEvents(Of TEntityBase).OnAfterUpdate
             Dim boNewValue As Boolean
             ' OnAfterUpdate runs only after UpdateItem's base step succeeds, so handlers see a
             ' record whose changes are already saved.
@@ -173,7 +173,7 @@ Namespace FormManager.Forms
         ''' The update event will only be raised by the Toolstrip Update button or UpdateItem method
         ''' after the entity has had saved changes it will then call the event.
         ''' </remarks>
-        Public Custom Event eAfterUpdate As EventHandler(Of CancelEventArgs(Of TEntityBase)) Implements Data.Entities.IDataCRUDEvents(Of TEntityBase).eAfterUpdate
+        Public Custom Event eAfterUpdate As EventHandler(Of CancelEventArgs(Of TEntityBase)) Implements IDataCRUDEvents(Of TEntityBase).eAfterUpdate
             AddHandler(value As EventHandler(Of CancelEventArgs(Of TEntityBase)))
                 ' This uses the same Events-list pattern as eAfterNewItem, under its own key
                 ' "eAfterUpdate".
@@ -207,7 +207,7 @@ Namespace FormManager.Forms
         ''' <summary>
         ''' The Connection Key to be used when initializing the Context
         ''' </summary>
-        Public Overridable Property ConnectionKey As String Implements Data.Entities.IDataCRUDProperties(Of TEntityBase, TContext).ConnectionKey
+        Public Overridable Property ConnectionKey As String Implements IDataCRUDProperties(Of TEntityBase, TContext).ConnectionKey
             Get
                 Return sConnectionKey
             End Get
@@ -228,7 +228,7 @@ Namespace FormManager.Forms
         ''' when click new item button, ctx will be cleanup, also a new data context will be created.
         ''' and by clicking new item button user can manually clear the Context and Current (Instance Entity) by themselves.
         ''' </remarks>
-        Public Overridable Property Context As TContext Implements Data.Entities.IDataCRUDProperties(Of TEntityBase, TContext).Context
+        Public Overridable Property Context As TContext Implements IDataCRUDProperties(Of TEntityBase, TContext).Context
             Get
                 If cContext Is Nothing Then
                     ' The context is created lazily from the connection registered under
@@ -262,7 +262,7 @@ Namespace FormManager.Forms
         ''' <remarks>
         ''' the reason to add shadow property is to make the base class General
         ''' </remarks>
-        Public Overridable Property Current As TEntityBase Implements Data.Entities.IDataCRUDProperties(Of TEntityBase, TContext).Current
+        Public Overridable Property Current As TEntityBase Implements IDataCRUDProperties(Of TEntityBase, TContext).Current
             Get
                 Return cCurrent
             End Get

@@ -268,6 +268,21 @@ Public MustInherit Class frmPro
         End RaiseEvent
     End Event
 #End Region
+    ''' <summary>
+    ''' The base hooks return False: a window that creates, loads or saves its data overrides them.
+    ''' </summary>
+    Protected Overridable Function OnNewItem() As Boolean Implements IDataCRUDEvents.OnNewItem
+        Return False
+    End Function
+
+    Protected Overridable Function OnSync() As Boolean Implements IDataCRUDEvents.OnSync
+        Return False
+    End Function
+
+    Protected Overridable Function OnUpdate() As Boolean Implements IDataCRUDEvents.OnUpdate
+        Return False
+    End Function
+
     Protected Overridable Sub OnIsModiChanged() Implements IDataCRUDEvents.OnIsModiChanged
         ' Nothing is raised when nobody is listening; the OK button is then updated only by the
         ' binder's own eIsModiChanged.
@@ -425,7 +440,7 @@ Public MustInherit Class frmPro
         ' step was skipped.
         Return Not Me.isModi
     End Function
-    Public Overridable Function RollBack() As Boolean Implements IDataCRUDOperations.RollBack
+    Public Overridable Function RollBack() As Boolean
         ' Only discards the pending edit of the current row. isModi is not reset here.
         Me.Source.CancelEdit()
         Return True
@@ -514,11 +529,11 @@ Public MustInherit Class frmPro
     ''' <value>The binder used by the form for databinding.</value>
     ''' <returns><see cref="Jallavik.Framework.UI.Data.clVerySimpleBinder">Verysimple binder</see> per la form.</returns>
     <Browsable(False), Localizable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Overridable Property Binder As clVerySimpleBinder Implements IVerySimpleBinderSource.Binder
+    Public Overridable Property Binder As Data.clVerySimpleBinder Implements IVerySimpleBinderSource.Binder
         Get
             Return cBinder
         End Get
-        Protected Set(value As clVerySimpleBinder)
+        Protected Set(value As Data.clVerySimpleBinder)
             cBinder = value
         End Set
     End Property
@@ -543,7 +558,7 @@ Public MustInherit Class frmPro
         ' The binder is created once, and only when Source exists. In design mode bsSource is
         ' never created, so there is no binder.
         If Me.Binder Is Nothing AndAlso Me.Source IsNot Nothing Then
-            Me.Binder = New clVerySimpleBinder(Me, Me.Source)
+            Me.Binder = New Data.clVerySimpleBinder(Me, Me.Source)
             AddHandler Me.Binder.eValidationCompleted, AddressOf binder_eValidationCompleted
             ' The binder's own change notification also drives the OK button, independent of
             ' OnIsModiChanged.
@@ -712,7 +727,7 @@ Public MustInherit Class frmPro
     Private boIsSync As Boolean   '(caso particolare per separare le FUNZIONI di sync da quelle di update)
     Private boIsModi As Boolean   'flag that specify if dataset contains changed data that must be saved for persist the data.
     Private boIsDel As Boolean   'if true you must delete the register instead save them.
-    Private cBinder As clVerySimpleBinder
+    Private cBinder As Data.clVerySimpleBinder
     Private cParameters As OpenProFormEventArgs
 #End Region
 

@@ -31,7 +31,7 @@ Namespace List.Events
         ''' </summary>
         Public Overridable Property CheckValue As Windows.Forms.CheckState
         Public Sub New(ByRef obj As Object,
-                        ByRef iCheckValueNEW As Windows.Forms.CheckState)
+                        Optional ByRef iCheckValueNEW As Windows.Forms.CheckState = Windows.Forms.CheckState.Unchecked)
             MyBase.new(obj)
             CheckValue = iCheckValueNEW
         End Sub
@@ -53,8 +53,8 @@ Namespace List.Events
 
         Public Sub New(ByRef obj As Object,
                         ByRef objValueNEW As Object,
-                        ByRef sFormatNEW As String,
-                        ByRef sColumnNEW As String)
+                        Optional ByRef sFormatNEW As String = "",
+                        Optional ByRef sColumnNEW As String = "")
             MyBase.New(obj)
             Value = objValueNEW
             Format = sFormatNEW

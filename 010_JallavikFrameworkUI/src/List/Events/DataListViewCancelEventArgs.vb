@@ -10,7 +10,7 @@ Namespace List.Events
 	''' </summary>
 	Public Class DataListViewCancelEventArgs(Of TEntityBase As EntityBase, TContext As DbContext)
 		Inherits CancelEventArgs
-		Implements Data.Entities.IDataCRUDProperties(Of TEntityBase, TContext)
+		Implements Global.Jallavik.Framework.Data.Entities.IDataCRUDProperties(Of TEntityBase, TContext)
 
 		''' <summary>
 		''' EntityType of the Form.
@@ -133,7 +133,7 @@ Namespace List.Events
 		''' <summary>
 		''' Arguments come as value, format, column; swapping the two strings still compiles.
 		''' </summary>
-		Public Sub New(ByRef cCurrentNEW As TEntityBase, ByRef cContextNEW As TContext, ByVal sConnectionKeyNEW As String, ByRef objValueNEW As Object, ByRef sFormatNEW As String, ByRef sColumnNEW As String)
+		Public Sub New(ByRef cCurrentNEW As TEntityBase, ByRef cContextNEW As TContext, ByVal sConnectionKeyNEW As String, ByRef objValueNEW As Object, Optional ByRef sFormatNEW As String = "", Optional ByRef sColumnNEW As String = "")
 			MyBase.New(cCurrentNEW, cContextNEW, sConnectionKeyNEW)
 			_value = objValueNEW
 			sFormat = sFormatNEW

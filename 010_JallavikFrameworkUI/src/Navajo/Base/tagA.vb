@@ -122,8 +122,8 @@ Namespace Navajo.Base
         '   Constructor interface for classes that allow only a parent
         '   and a Uri as arguments
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-        '   Public Sub New(href As Uri, ByRef cParentTagNEW As INavajoTag)
-        Public Sub New(href As Uri, ByRef cParentTagNEW As INavajoTag)
+        '   Public Sub New(href As System.Uri, ByRef cParentTagNEW As INavajoTag)
+        Public Sub New(href As System.Uri, ByRef cParentTagNEW As INavajoTag)
             ' In the Uri forms, href must not be Nothing, because the last constructor calls its
             ' ToString. Class, id and style are empty.
             Me.New(href, cParentTagNEW, String.Empty, String.Empty, String.Empty, Nothing)
@@ -133,8 +133,8 @@ Namespace Navajo.Base
         '   Constructor interface for classes that allow a parent, class
         '   and a Uri as arguments
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-        '   Public Sub New(href As Uri, ByRef cParentTagNEW As INavajoTag, sClassNEW As String)
-        Public Sub New(href As Uri, ByRef cParentTagNEW As INavajoTag, sClassNEW As String)
+        '   Public Sub New(href As System.Uri, ByRef cParentTagNEW As INavajoTag, sClassNEW As String)
+        Public Sub New(href As System.Uri, ByRef cParentTagNEW As INavajoTag, sClassNEW As String)
             ' Class given; id and style are empty, attributes Nothing.
             Me.New(href, cParentTagNEW, sClassNEW, String.Empty, String.Empty, Nothing)
         End Sub
@@ -143,8 +143,8 @@ Namespace Navajo.Base
         '   Constructor interface for classes that allow a parent, class
         '   and a Uri as arguments
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-        '   Public Sub New(href As Uri, ByRef cParentTagNEW As INavajoTag, sClassNEW As String, sIDNEW As String)
-        Public Sub New(href As Uri, ByRef cParentTagNEW As INavajoTag, sClassNEW As String, sIDNEW As String)
+        '   Public Sub New(href As System.Uri, ByRef cParentTagNEW As INavajoTag, sClassNEW As String, sIDNEW As String)
+        Public Sub New(href As System.Uri, ByRef cParentTagNEW As INavajoTag, sClassNEW As String, sIDNEW As String)
             ' Class and id given; style is empty, attributes Nothing.
             Me.New(href, cParentTagNEW, sClassNEW, sIDNEW, String.Empty, Nothing)
         End Sub
@@ -153,8 +153,8 @@ Namespace Navajo.Base
         '   Constructor interface for classes that allow a parent, class
         '   and a Uri as arguments
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-        '   Public Sub New(href As Uri, ByRef cParentTagNEW As INavajoTag, sClassNEW As String, sIDNEW As String, sStyleNEW As String)
-        Public Sub New(href As Uri, ByRef cParentTagNEW As INavajoTag, sClassNEW As String, sIDNEW As String, sStyleNEW As String)
+        '   Public Sub New(href As System.Uri, ByRef cParentTagNEW As INavajoTag, sClassNEW As String, sIDNEW As String, sStyleNEW As String)
+        Public Sub New(href As System.Uri, ByRef cParentTagNEW As INavajoTag, sClassNEW As String, sIDNEW As String, sStyleNEW As String)
             ' Class, id and style given; attributes Nothing.
             Me.New(href, cParentTagNEW, sClassNEW, sIDNEW, sStyleNEW, Nothing)
         End Sub
@@ -163,8 +163,8 @@ Namespace Navajo.Base
         '   Constructor interface for classes that allow a parent and
         '   a Uri and an array of attributes as arguments
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-        '   Public Sub New(href As Uri, ByRef cParentTagNEW As INavajoTag, cAttributesNEW As clNavajoTagAttribute())
-        Public Sub New(href As Uri, ByRef cParentTagNEW As INavajoTag, cAttributesNEW As clNavajoTagAttribute())
+        '   Public Sub New(href As System.Uri, ByRef cParentTagNEW As INavajoTag, cAttributesNEW As clNavajoTagAttribute())
+        Public Sub New(href As System.Uri, ByRef cParentTagNEW As INavajoTag, cAttributesNEW As clNavajoTagAttribute())
             ' Uri and attributes given; class, id and style are empty.
             Me.New(href, cParentTagNEW, String.Empty, String.Empty, String.Empty, cAttributesNEW)
         End Sub
@@ -173,8 +173,8 @@ Namespace Navajo.Base
         '   Constructor interface for classes that allow a parent, class
         '   and a Uri and an array of attributes as arguments
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-        '   Public Sub New(href As Uri, ByRef cParentTagNEW As INavajoTag, sClassNEW As String, cAttributesNEW As clNavajoTagAttribute())
-        Public Sub New(href As Uri, ByRef cParentTagNEW As INavajoTag, sClassNEW As String, cAttributesNEW As clNavajoTagAttribute())
+        '   Public Sub New(href As System.Uri, ByRef cParentTagNEW As INavajoTag, sClassNEW As String, cAttributesNEW As clNavajoTagAttribute())
+        Public Sub New(href As System.Uri, ByRef cParentTagNEW As INavajoTag, sClassNEW As String, cAttributesNEW As clNavajoTagAttribute())
             ' Class and attributes given; id and style are empty.
             Me.New(href, cParentTagNEW, sClassNEW, String.Empty, String.Empty, cAttributesNEW)
         End Sub
@@ -183,8 +183,8 @@ Namespace Navajo.Base
         '   Constructor interface for classes that allow a parent, class,
         '   id and a Uri and an array of attributes as arguments
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-        '   Public Sub New(href As Uri, ByRef cParentTagNEW As INavajoTag, sClassNEW As String, sIDNEW As String, cAttributesNEW As clNavajoTagAttribute())
-        Public Sub New(href As Uri, ByRef cParentTagNEW As INavajoTag, sClassNEW As String, sIDNEW As String, cAttributesNEW As clNavajoTagAttribute())
+        '   Public Sub New(href As System.Uri, ByRef cParentTagNEW As INavajoTag, sClassNEW As String, sIDNEW As String, cAttributesNEW As clNavajoTagAttribute())
+        Public Sub New(href As System.Uri, ByRef cParentTagNEW As INavajoTag, sClassNEW As String, sIDNEW As String, cAttributesNEW As clNavajoTagAttribute())
             ' Class, id and attributes given; style is empty.
             Me.New(href, cParentTagNEW, sClassNEW, sIDNEW, String.Empty, cAttributesNEW)
         End Sub
@@ -193,8 +193,8 @@ Namespace Navajo.Base
         '   Constructor interface for classes that allow a parent, class,
         '   id, style and a Uri and an array of attributes as arguments
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-        '   Public Sub New(href As Uri, ByRef cParentTagNEW As INavajoTag, sClassNEW As String, sIDNEW As String, sStyleNEW As String, cAttributesNEW As clNavajoTagAttribute())
-        Public Sub New(href As Uri, ByRef cParentTagNEW As INavajoTag, sClassNEW As String, sIDNEW As String, sStyleNEW As String, cAttributesNEW As clNavajoTagAttribute())
+        '   Public Sub New(href As System.Uri, ByRef cParentTagNEW As INavajoTag, sClassNEW As String, sIDNEW As String, sStyleNEW As String, cAttributesNEW As clNavajoTagAttribute())
+        Public Sub New(href As System.Uri, ByRef cParentTagNEW As INavajoTag, sClassNEW As String, sIDNEW As String, sStyleNEW As String, cAttributesNEW As clNavajoTagAttribute())
             ' The href value is Uri.ToString, the unescaped canonical form, not OriginalString. It
             ' is combined with cAttributesNEW through AttributeMixer before the base constructor
             ' receives them.

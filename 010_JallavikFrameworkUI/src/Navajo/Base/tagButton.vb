@@ -17,7 +17,7 @@ Namespace Navajo.Base
         ''' The Uri is navigated through its ToString form. Passing Nothing throws
         ''' NullReferenceException before any encoding happens.
         ''' </summary>
-        Public Shared Function OnClickNavigateNavajo(ByVal uURL As Uri) As String
+        Public Shared Function OnClickNavigateNavajo(ByVal uURL As System.Uri) As String
 
             Return OnClickNavigateNavajo(uURL.ToString)
 

@@ -262,7 +262,7 @@ Namespace Navajo.Core
             End Set
         End Property
 
-        Public Property Attributes() As clNavajoTagAttributeCollection
+        Public Property Attributes() As clNavajoTagAttributeCollection Implements Interfaces.INavajoTag.Attributes
             Get
                 Return cAttributes
             End Get

@@ -305,6 +305,7 @@ Namespace Navajo.Core
             End Get
         End Property
         Private cSource As StringBuilder
+        Private cTags As clNavajoTagCollection
 
         Public Property Tags As clNavajoTagCollection Implements INavajoTag.Tags
             Get
@@ -398,7 +399,7 @@ Namespace Navajo.Core
         ''' This is never cached; each read re-renders the children and invokes the dynamic
         ''' providers again.
         ''' </summary>
-        Public Overridable ReadOnly Property InnerHTML As String
+        Public Overridable ReadOnly Property InnerHTML As String Implements INavajoTag.InnerHTML
             Get
                 Dim sReturn As String
 

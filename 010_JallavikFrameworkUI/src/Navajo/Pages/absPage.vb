@@ -165,7 +165,7 @@ Partial Public MustInherit Class absPage
         End Get
     End Property
 
-    Public Overrides Property HTML As String
+    Public Overrides Property HTML As String Implements Core.Interfaces.INavajoPage.HTML
         Get
             Return sHTML
         End Get
@@ -293,7 +293,7 @@ Partial Public MustInherit Class absPage
 #Region " Class Constructor "
     Public Sub New()
         'This Base Tag or Derivates must always insert 'HTML' Attributes
-        Me.New(New Core.clNavajoTagAttribute("lang", If(String.IsNullOrEmpty(App.BaseApp.Localisation), "it", App.BaseApp.Localisation.ToLowerInvariant)))
+        Me.New(New Core.clNavajoTagAttribute("lang", If(String.IsNullOrEmpty(Framework.App.BaseApp.Localisation), "it", Framework.App.BaseApp.Localisation.ToLowerInvariant)))
     End Sub
 
 #End Region

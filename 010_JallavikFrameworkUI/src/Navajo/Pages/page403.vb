@@ -13,7 +13,7 @@ Public Class page403
         Get
             ' Any localisation other than "en", compared case-insensitively, gets the Italian
             ' text.
-            If App.BaseApp.Localisation.ToLowerInvariant = "en" Then
+            If Framework.App.BaseApp.Localisation.ToLowerInvariant = "en" Then
                 Return "Access Denied"
             Else
                 Return "Accesso negato"

@@ -12,7 +12,7 @@ Public Class page404
     Public Overrides ReadOnly Property ErrorText As String
         Get
             ' Any localisation other than "en" gets the Italian text.
-            If App.BaseApp.Localisation.ToLowerInvariant = "en" Then
+            If Framework.App.BaseApp.Localisation.ToLowerInvariant = "en" Then
                 Return "Page Not Found"
             Else
                 Return "Pagina non trovata"

@@ -175,7 +175,7 @@ Partial Public Class clNdujaGUI
 
                     If MyBase.Nduja.InfoLicenseList(dsLicenses) Then
                         OnOperationChanged(BaseApp.GetString("WAIT_USER"))
-                        enMsgRes = App.BaseApp.Current.EventMan.Display()
+                        enMsgRes = Framework.App.BaseApp.Current.EventMan.Display()
                     End If
 
                     If enMsgRes = enMsgBoxResult.Yes Then
@@ -428,7 +428,7 @@ Partial Public Class clNdujaGUI
 
 					If String.IsNullOrEmpty(sResource) = False Then
 						' Get requested iconsize
-						Dim enSize As enIconSize = If(System.Enum.IsDefined(GetType(enIconSize), iImageSize) = False, enIconSize.Icon32, CType(iImageSize, enIconSize))
+						Dim enSize As enIconSize = If(System.Enum.IsDefined(GetType(enIconSize), iImageSize) = False, enIconSize.Size32x32, CType(iImageSize, enIconSize))
 
 						' Get icon from the resource
 						Dim imgIcon As Image = absIconManager.Current.GetSingleResourceImage(sResource, enSize)

@@ -180,7 +180,7 @@ Partial Public Class clNdujaGUI
 
 			Case enNdujaKeyStatus.ID_KEY_IS_ALMOST_OVER
 				If DisplaySeverity >= enGlobalLoggerSeverity.User Then
-					App.BaseApp.Current.EventMan.Display()
+					Framework.App.BaseApp.Current.EventMan.Display()
 				End If
 				If ShowAdvice() = False Then
 					ActivationWizard()
@@ -188,12 +188,12 @@ Partial Public Class clNdujaGUI
 
 			' A software error shows pending events and then exits the application.
 			Case enNdujaKeyStatus.ID_ALFRED_SOFTWARE_ERROR
-				App.BaseApp.Current.EventMan.Display()
-				App.BaseApp.Current.Exit(False)
+				Framework.App.BaseApp.Current.EventMan.Display()
+				Framework.App.BaseApp.Current.Exit(False)
 
 			Case Else
 				If DisplaySeverity >= enGlobalLoggerSeverity.User Then
-					App.BaseApp.Current.EventMan.Display()
+					Framework.App.BaseApp.Current.EventMan.Display()
 				End If
 
 		End Select
@@ -206,7 +206,7 @@ Partial Public Class clNdujaGUI
 		Dim boRes As Boolean = Await MyBase.proNdujaCheckUpdatesAsync(sender, e)
 
 		If (boRes = False) AndAlso (DisplaySeverity >= enGlobalLoggerSeverity.User) Then
-			Await App.BaseApp.Current.EventMan.DisplayAsync()
+			Await Framework.App.BaseApp.Current.EventMan.DisplayAsync()
 		End If
 
 		Return boRes

@@ -1,6 +1,4 @@
 Imports Jallavik.Framework.App
-Imports Jallavik.Framework.AutoUpdater
-Imports Jallavik.Framework.AutoUpdater.Core
 Imports Jallavik.Framework.Core.Log
 Imports Jallavik.Framework.Data.Entities.AutoFixer.Core
 Imports Jallavik.Framework.Data.Sql

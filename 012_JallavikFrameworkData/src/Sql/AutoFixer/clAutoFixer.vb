@@ -11,7 +11,7 @@ Namespace Sql.AutoFixer
     ''' SQL auto-fixer. It counts the version rows for the product and applies every structural
     ''' patch before any data patch.
     ''' </summary>
-    Public Class clAutoFixer
+    Partial Public Class clAutoFixer
         Inherits absAutoFixer
 
 #Region " Property protette esposte "

@@ -85,7 +85,7 @@ Namespace Navajo.Core.Events
         ''' <summary>
         ''' Creates a new istance of the <see cref="NavigatingDelegateCancelEventArgs(Of T)"/> class.
         ''' </summary>
-        Public Sub New(uURLNEW As Uri, TValueNEW As T)
+        Public Sub New(uURLNEW As System.Uri, TValueNEW As T)
             ' With this overload Parameters is Nothing, not an empty dictionary, so readers must
             ' check for Nothing.
             Me.New(uURLNEW, Nothing, TValueNEW)
@@ -97,7 +97,7 @@ Namespace Navajo.Core.Events
         ''' <param name="uURLNEW">A <see cref="Uri"/> containing the URL to navigate to.</param>
         ''' <param name="dicParametersNEW">The parameters of the navigation.</param>
         ''' <param name="TValueNEW">The value of the event.</param>
-        Public Sub New(uURLNEW As Uri, dicParametersNEW As Dictionary(Of String, String), TValueNEW As T)
+        Public Sub New(uURLNEW As System.Uri, dicParametersNEW As Dictionary(Of String, String), TValueNEW As T)
             MyBase.New(TValueNEW)
             Me.uURL = uURLNEW
             ' The dictionary is stored by reference, so later changes by the caller are visible
@@ -113,17 +113,17 @@ Namespace Navajo.Core.Events
         ''' <summary>
         ''' URL and Parameters are set only by the constructor or a derived class.
         ''' </summary>
-        Public Overridable Property URL As Uri
+        Public Overridable Property URL As System.Uri
             Get
                 Return Me.uURL
 
             End Get
-            Protected Set(value As Uri)
+            Protected Set(value As System.Uri)
                 Me.uURL = value
 
             End Set
         End Property
-        Private uURL As Uri
+        Private uURL As System.Uri
 
         Public Overridable Property Parameters As Dictionary(Of String, String)
             Get

@@ -1,0 +1,22 @@
+' Missing type of the first commit, written from its callers (clVerySimpleBinder and the windows
+' that bind their controls through it).
+Namespace Data
+
+    ''' <summary>
+    ''' A window or control whose controls clVerySimpleBinder binds to a BindingSource.
+    ''' </summary>
+    Public Interface IVerySimpleBinderSource
+
+        ''' <summary>
+        ''' The binder of the controls.
+        ''' </summary>
+        Property Binder() As clVerySimpleBinder
+
+        ''' <summary>
+        ''' The source the controls are bound to.
+        ''' </summary>
+        ReadOnly Property Source() As BindingSource
+
+    End Interface
+
+End Namespace

@@ -1,0 +1,59 @@
+' Missing type of the first commit: the keys of OpenFormEventArgs.Parameters that the windows and
+' their callers use, as they name them.
+Namespace FormManager.Enums
+
+    ''' <summary>
+    ''' Names of the parameters handed to a window through OpenFormEventArgs.Parameters (used with
+    ''' ToString as the dictionary key).
+    ''' </summary>
+    Public Enum enDefaultParameters
+        Azienda
+        ContainerDescription
+        Context
+        DatasetCollection
+        Defaults
+        Description
+        EDP
+        Entity
+        FORMTITLE
+        GUIDP
+        GUIDParent
+        GridTitle
+        GuidApp
+        IDItemISA
+        Id
+        Instance
+        ListTitle
+        MC
+        MT
+        ManTitle
+        ManutFilterDesc
+        ManutTitolo
+        Node
+        NodeTree
+        ObjectGUID
+        ObjectGuidChild
+        ObjectToSearch
+        PageIndex
+        Parent
+        ParentEntity
+        ParentGUID
+        ParentToken
+        Parents
+        Recordset
+        RefreshDocument
+        SE
+        SelectGUID
+        SelectNode
+        SelectedGUID
+        TabPages
+        Title
+        Tree
+        WinDocPageTitle
+        WinDocSubTitle
+        WinDocTitle
+        guid
+        subtitle
+    End Enum
+
+End Namespace

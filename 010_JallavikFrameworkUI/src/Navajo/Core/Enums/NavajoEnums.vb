@@ -1,0 +1,70 @@
+' Missing types of the first commit, written from their callers (the Navajo tags and pages).
+Namespace Navajo.Core.Enums
+
+    ''' <summary>
+    ''' Which tags a tag writes: the start tag, the end tag, both, or none of its own (an empty
+    ''' element such as img). Start and End are flags, StartEnd holds both.
+    ''' </summary>
+    <Flags()>
+    Public Enum enClosingTag As Byte
+        Empty = 0
+        Start = 1
+        [End] = 2
+        StartEnd = 3
+    End Enum
+
+    ''' <summary>
+    ''' How a tag renders: UnSet takes the parent's mode (Lazy at the root), Lazy renders once and
+    ''' keeps the HTML, Dynamic renders on every request.
+    ''' </summary>
+    Public Enum enTagRenderMode As Byte
+        UnSet = 0
+        Lazy = 1
+        Dynamic = 2
+    End Enum
+
+    ''' <summary>
+    ''' The elements of a table; the tag name is the member's name in lower case.
+    ''' </summary>
+    Public Enum enTElement As Byte
+        Table = 0
+        THead = 1
+        TBody = 2
+        TR = 3
+    End Enum
+
+    ''' <summary>
+    ''' The type attribute of a button element; the attribute's value is the member's name.
+    ''' </summary>
+    Public Enum enButtonType As Byte
+        button = 0
+        submit = 1
+        reset = 2
+    End Enum
+
+    ''' <summary>
+    ''' How appended text is written: Clean is encoded as HTML text, Dirty is written as it is.
+    ''' </summary>
+    Public Enum enStringContent
+        Clean
+        Dirty
+    End Enum
+
+    ''' <summary>
+    ''' The text styles of tagF (the element it writes, or the style it sets).
+    ''' </summary>
+    Public Enum enFStyle
+        Emphasize
+        Strong
+        Code
+        Deleted
+        Inserted
+        Marked
+        Quoted
+        Small
+        Italic
+        WeightNormal
+        StyleNormal
+    End Enum
+
+End Namespace
