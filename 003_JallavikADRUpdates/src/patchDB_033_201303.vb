@@ -47,7 +47,7 @@ Public Class patchDB_033_201303
             Dim ds As New DataSet
             Dim iColumnsTot As Integer = 0
 
-            Using da As New SqlClient.SqlDataAdapter(" SELECT * FROM dbo.CALVIVAN ", Me.ConnectionString)
+            Using da As New Global.System.Data.SqlClient.SqlDataAdapter(" SELECT * FROM dbo.CALVIVAN ", Me.ConnectionString)
                 ' Reads only the schema, not the rows.
                 da.FillSchema(ds, SchemaType.Source)
             End Using

@@ -45,7 +45,7 @@ Public Class patchDB_042_201505
       Me.ItemCount = 1
       Me.ItemCurrent = 0
 
-      Using da As New SqlClient.SqlDataAdapter(" SELECT * FROM dbo.docScheda ", Me.ConnectionString)
+      Using da As New Global.System.Data.SqlClient.SqlDataAdapter(" SELECT * FROM dbo.docScheda ", Me.ConnectionString)
         ' FillSchema reads only the column metadata; no rows are loaded.
         da.FillSchema(dsCheck, SchemaType.Source)
       End Using

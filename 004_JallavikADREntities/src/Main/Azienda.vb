@@ -43,7 +43,7 @@ Public Class Azienda
     Private deleDefaultDelegate As SupportEditCopyEntityDelegate
     Public Property Stato As String Implements IStateEntity.Stato
 
-    Public Property UseDefaultDelegate As Boolean Implements ISupportDelegateDefaultMethod(Of SupportEditCopyEntityDelegate).UseDefaultDelegate
+    Public Property UseDefaultDelegate As Boolean Implements ISupportEditCopyEntity.UseDefaultDelegate
         Get
             Return boUseDefaultDelegate
         End Get
@@ -52,7 +52,7 @@ Public Class Azienda
         End Set
     End Property
 
-    Public Property DefaultDelegate As SupportEditCopyEntityDelegate Implements ISupportDelegateDefaultMethod(Of SupportEditCopyEntityDelegate).DefaultDelegate
+    Public Property DefaultDelegate As SupportEditCopyEntityDelegate Implements ISupportEditCopyEntity.DefaultDelegate
         Get
             ' The default delegate is built on first read and then reused. It captures Me, so it
             ' only ever renames this instance.

@@ -96,7 +96,7 @@ Public Class Contenitore
     End Property
 
 #Region "Pattern Sovrabbondante"
-    Public Function Cut(ByVal cParentNew As Azienda) As Boolean
+    Public Function Cut(ByVal cParentNew As Azienda) As Boolean Implements ISupportEditCutEntity(Of Azienda).Cut
         Return Me.Cut(cParentNew, Nothing)
     End Function
 

@@ -161,11 +161,11 @@ Public Class Dipendente
                         ' destination context is an adrman.
                         If (args.NewParent IsNot Nothing AndAlso
                             args.DestinationContext IsNot Nothing AndAlso
-                            TypeOf args.DestinationContext Is Jallavik.ADR.Entities.adrman) Then
+                            TypeOf args.DestinationContext Is Jallavik.ADR.Entities.Main.adrman) Then
                             ' Any exception while linking is swallowed, so the copy goes ahead
                             ' without the link.
                             Try
-                                Dim cContext As Jallavik.ADR.Entities.adrman = DirectCast(args.DestinationContext, Jallavik.ADR.Entities.adrman)
+                                Dim cContext As Jallavik.ADR.Entities.Main.adrman = DirectCast(args.DestinationContext, Jallavik.ADR.Entities.Main.adrman)
                                 Dim cLink As Main.relAziendaDipendente = Nothing
                                 Dim gAzienda As Guid
                                 ' NewParent may be a Guid or an Azienda. For any other type,

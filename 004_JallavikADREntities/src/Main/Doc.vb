@@ -32,7 +32,7 @@ Namespace Main
 #End Region
 
 #Region "Properties"
-        Public Property GUIDP_Azienda As Guid? Implements ISupportEditCutEntity(Of Azienda).GUIDP_Parent
+        Public Property GUIDP_Azienda As Guid?
         Public Property GUIDP_Consulente As Guid?
 
         Public Property Stato As String Implements IStateEntity.Stato

@@ -52,7 +52,7 @@ Namespace Main
             If cControlli IsNot Nothing AndAlso cControlli.Count > 0 Then
                 Dim o As Integer = 1
                 For Each cControllo In cControlli
-                    Dim cEntity As New DocRelazioneControlloInterno(cControllo, doc)
+                    Dim cEntity As New DocRelazioneControlloInterno(cControllo, DirectCast(CObj(doc), DocRelazione))
                     If cEntities Is Nothing Then
                         cEntities = New List(Of DocRelazioneControlloInterno) From {cEntity}
                     Else
@@ -66,6 +66,12 @@ Namespace Main
             If cEntities IsNot Nothing Then Return cEntities.ToArray()
 
             Return Nothing
+        End Function
+
+        ''' <summary>The rows of the internal checks of the document's company.</summary>
+        Public Shared Function GetDefault(Of TEntityParent As {C.Data.Entities.EntityBase, IDocumentEntity})(doc As TEntityParent, cContext As adrman) As DocRelazioneControlloInterno()
+            Dim gAzienda As Guid = cContext.GetDocumentAzienda(doc)
+            Return GetDefault(doc, cContext.ControlloInterno.Where(Function(c) c.GUIDP_Azienda = gAzienda).ToArray())
         End Function
 #End Region
 

@@ -48,7 +48,7 @@ Namespace Main
             If cDipendenti IsNot Nothing AndAlso cDipendenti.Count > 0 Then
                 Dim o As Integer = 1
                 For Each cDipendente In cDipendenti
-                    Dim cEntity As New DocRelazioneDipendente(cDipendente, doc)
+                    Dim cEntity As New DocRelazioneDipendente(cDipendente, DirectCast(CObj(doc), DocRelazione))
                     If cEntities Is Nothing Then
                         cEntities = New List(Of DocRelazioneDipendente) From {cEntity}
                     Else
@@ -62,6 +62,12 @@ Namespace Main
             If cEntities IsNot Nothing Then Return cEntities.ToArray()
 
             Return Nothing
+        End Function
+
+        ''' <summary>The rows of the employees of the document's company.</summary>
+        Public Shared Function GetDefault(Of TEntityParent As {C.Data.Entities.EntityBase, IDocumentEntity})(doc As TEntityParent, cContext As adrman) As DocRelazioneDipendente()
+            Dim gAzienda As Guid = cContext.GetDocumentAzienda(doc)
+            Return GetDefault(doc, cContext.relAziendaDipendente.Where(Function(r) r.GUIDP_Azienda = gAzienda).Select(Function(r) r.Entita).ToArray())
         End Function
 #End Region
 

@@ -52,7 +52,7 @@ Namespace Main
             If cFormazioni IsNot Nothing AndAlso cFormazioni.Count > 0 Then
                 Dim o As Integer = 1
                 For Each cFormazione In cFormazioni
-                    Dim cEntity As New DocRelazioneDipendenteFormazione(cFormazione, doc)
+                    Dim cEntity As New DocRelazioneDipendenteFormazione(cFormazione, DirectCast(CObj(doc), DocRelazione))
                     If cEntities Is Nothing Then
                         cEntities = New List(Of DocRelazioneDipendenteFormazione) From {cEntity}
                     Else
@@ -66,6 +66,13 @@ Namespace Main
             If cEntities IsNot Nothing Then Return cEntities.ToArray()
 
             Return Nothing
+        End Function
+
+        ''' <summary>The rows of the trainings of the employees of the document's company.</summary>
+        Public Shared Function GetDefault(Of TEntityParent As {C.Data.Entities.EntityBase, IDocumentEntity})(doc As TEntityParent, cContext As adrman) As DocRelazioneDipendenteFormazione()
+            Dim gAzienda As Guid = cContext.GetDocumentAzienda(doc)
+            Dim gDipendenti = cContext.relAziendaDipendente.Where(Function(r) r.GUIDP_Azienda = gAzienda).Select(Function(r) r.GUIDP_Entita)
+            Return GetDefault(doc, cContext.DipendenteFormazione.Where(Function(f) gDipendenti.Contains(f.GUIDP_Dipendente)).ToArray())
         End Function
 #End Region
 

@@ -70,6 +70,22 @@ Namespace Main
         End Sub
 #End Region
 
+#Region "GetDefault"
+        ''' <summary>
+        ''' One row per provision of the type table (TABLENAME_TYPE) in the document's language, or in
+        ''' Italian when that language has none; Nothing when there is none.
+        ''' </summary>
+        Public Shared Function GetDefault(Of TEntityParent As {C.Data.Entities.EntityBase, IDocumentEntity})(doc As TEntityParent, tableTipo As DataTable) As DocRelazioneDisposizione()
+            If tableTipo Is Nothing Then Return Nothing
+
+            Dim rows As DataRow() = tableTipo.Select($"Locale = '{doc.GetSupportedLocalisation()}'", "Ordine")
+            If rows.Length = 0 Then rows = tableTipo.Select("Locale = 'IT'", "Ordine")
+            If rows.Length = 0 Then Return Nothing
+
+            Return rows.Select(Function(r) New DocRelazioneDisposizione(r) With {.GUIDP_Doc = doc.GUID, .Doc = DirectCast(CObj(doc), DocRelazione)}).ToArray()
+        End Function
+#End Region
+
 #Region "Override ereditate da Framework.Data.Entities.EntityBase"
         Public Overrides Function GetIconIndex() As Integer
             Return 107

@@ -83,6 +83,12 @@ Namespace Main
             Return Nothing
         End Function
 
+        ''' <summary>The rows of the events of the document's company.</summary>
+        Public Shared Function GetDefault(Of TEntityParent As {EntityBase, IDocumentEntity})(doc As TEntityParent, cContext As adrman) As DocRelazioneEventoParticolare()
+            Dim gAzienda As Guid = cContext.GetDocumentAzienda(doc)
+            Return GetDefault(doc, cContext.EventoParticolare.Where(Function(e) e.GUIDP_Azienda = gAzienda).ToArray())
+        End Function
+
         Sub New(cEvento As EventoParticolare)
             Me.New()
             ' Each construction gets a new GUID, so copying the same event twice gives two
@@ -124,7 +130,7 @@ Namespace Main
                 GUIDP_Doc = cDocRelazione.GUID
                 Doc = cDocRelazione
                 ' For a list of events, GetDefault replaces this value with the list position.
-                Ordine = CByte(cDocRelazione.DocRelazioneVeicolo.Count + 1)
+                Ordine = CByte(cDocRelazione.DocRelazioneEventoParticolare.Count + 1)
             End If
         End Sub
 

@@ -25,7 +25,7 @@ Namespace Main
                 If (cContenitori.Length > 0) Then
                     nOrdine = 1
                     For Each cCon As Contenitore In cContenitori
-                        Dim d As New DocRelazioneOnuPerTipoContenitore(cCon, doc)
+                        Dim d As New DocRelazioneOnuPerTipoContenitore(cCon, DirectCast(CObj(doc), DocRelazione))
 
                         If (ldoc Is Nothing) Then
                             ldoc = New List(Of DocRelazioneOnuPerTipoContenitore) From {
@@ -49,6 +49,12 @@ Namespace Main
             End If
 
             Return Nothing
+        End Function
+
+        ''' <summary>The rows of the containers of the document's company.</summary>
+        Public Shared Function GetDefault(Of TEntityParent As {EntityBase, IDocumentEntity})(ByVal doc As TEntityParent, ByVal cContext As adrman) As DocRelazioneOnuPerTipoContenitore()
+            Dim gAzienda As Guid = cContext.GetDocumentAzienda(doc)
+            Return GetDefault(doc, cContext.Contenitore.Where(Function(c) c.GUIDP_Azienda = gAzienda).ToArray())
         End Function
 
 #End Region

@@ -119,7 +119,7 @@ Public Class EventoParticolare
 
                         ' The cap of 255 matches the StringLength on Dinamica, so the renamed copy
                         ' still passes validation.
-                        Me.Dinamica = EntityBase.proAppendField(Me.Dinamica, args.CopyIndex, 255)
+                        Me.Dinamica = Me.proAppendField(Me.Dinamica, args.CopyIndex, 255)
 
 
                         ' NewParent may be a Guid or an Azienda. Any other type leaves the copy

@@ -11,8 +11,8 @@ Partial Public Class adrman
     ''' The database type picks the provider, and only the connection string of the manager's
     ''' connection is passed on.
     ''' </summary>
-    Protected Shared Function proCreateConnectionForContext(ByRef cConnectionMan As clConnectionManager) As Common.DbConnection
-        Return DataToolsFactory.Current(cConnectionMan.DatabaseType).Activate(Of Common.DbConnection)(cConnectionMan.MyConnection.ConnectionString)
+    Protected Shared Function proCreateConnectionForContext(ByRef cConnectionMan As clConnectionManager) As System.Data.Common.DbConnection
+        Return DataToolsFactory.Current(cConnectionMan.DatabaseType).Activate(Of System.Data.Common.DbConnection)(cConnectionMan.MyConnection.ConnectionString)
     End Function
 
     Public Sub New(ByRef cConnectionMan As clConnectionManager)

@@ -21,7 +21,12 @@ Namespace Main
             ' other type returns Nothing.
             Select Case If(cConnectionMan Is Nothing, 900, cConnectionMan.DatabaseType)
                 Case 3 'SQLite
-                    MyConnection = New SQLiteConnection(cConnectionMan.MyConnection.ConnectionString)
+                    ' System.Data.SQLite stores a Guid as a blob unless the string says BinaryGUID=False, while its
+                    ' EF provider passes Guid parameters as text unless the string names BinaryGUID: the key is
+                    ' stated so that both agree.
+                    Dim bld As New SQLiteConnectionStringBuilder(cConnectionMan.MyConnection.ConnectionString)
+                    If Not bld.ContainsKey("BinaryGUID") Then bld.BinaryGUID = True
+                    MyConnection = New SQLiteConnection(bld.ConnectionString)
             Case Is >= 900 'SQlServer
                     MyConnection = New SqlClient.SqlConnection(cConnectionMan.MyConnection.ConnectionString)
             End Select
@@ -58,6 +63,19 @@ Namespace Main
             SetProviderServices(sEFAssemblyName, SQLiteProviderFactory.Instance.GetService(GetType(DbProviderServices)))
             ' SQL Server connections use the EF SqlClient provider services.
             SetProviderServices("System.Data.SqlClient", SqlProviderServices.Instance)
+            ' The SQLiteConnection of the System.Data.SQLite build in use gives no ProviderFactory, through
+            ' which EF looks up a connection's provider: the resolver hands EF the SQLite factory instead.
+            SetProviderFactoryResolver(New SQLiteProviderFactoryResolver())
         End Sub
+
+        ''' <summary>The provider factory of a connection: SQLite's for a SQLiteConnection, else the registered one.</summary>
+        Private NotInheritable Class SQLiteProviderFactoryResolver
+            Implements Infrastructure.IDbProviderFactoryResolver
+
+            Public Function ResolveProviderFactory(connection As DbConnection) As DbProviderFactory Implements Infrastructure.IDbProviderFactoryResolver.ResolveProviderFactory
+                If TypeOf connection Is SQLiteConnection Then Return SQLiteFactory.Instance
+                Return DbProviderFactories.GetFactory(connection)
+            End Function
+        End Class
     End Class
 End Namespace

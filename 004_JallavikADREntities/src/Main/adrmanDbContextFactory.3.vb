@@ -31,7 +31,9 @@ Public Class adrmanDbContextFactory
             Database.SetInitializer(Of adrman)(New MigrateDatabaseToLatestVersion(Of adrman, Configuration)())
 
             'We launch a new DB Context to use as a funnel to the main database
-            Call New adrman(cConnectionMan).Database.Initialize(False)
+            Using cContext As New adrman(cConnectionMan)
+                cContext.Database.Initialize(False)
+            End Using
 
             'Reset DB Context for future requests
             Database.SetInitializer(Of adrman)(New NullDatabaseInitializer(Of adrman))

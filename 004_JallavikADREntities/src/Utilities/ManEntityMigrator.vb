@@ -373,7 +373,7 @@ Namespace Utilities
                     Dim sSourceFile As String
 
                     'Recupera i dati dei file di default
-                    sTargetFile = CType(cnnDestinationConnection.MyConnection("Data Source"), String)
+                    sTargetFile = CType(cnnDestinationConnection.MyConnection.Item("Data Source"), String)
                     ' The empty template is laid down when the destination file is missing or
                     ' overwriting is allowed. Otherwise records are migrated into the existing
                     ' file.
@@ -520,8 +520,8 @@ Namespace Utilities
                     Dim sSourceFile As String 'Recupera i dati dei file sorgente e destinarione
                     Dim sTargetFile As String
 
-                    sSourceFile = CType(cnnSourceConnection.MyConnection("Data Source"), String)
-                    sTargetFile = CType(cnnDestinationConnection.MyConnection("Data Source"), String)
+                    sSourceFile = CType(cnnSourceConnection.MyConnection.Item("Data Source"), String)
+                    sTargetFile = CType(cnnDestinationConnection.MyConnection.Item("Data Source"), String)
                     ' A locked or missing file throws here. The catch turns that into Nothing, so
                     ' Migrate falls back to the record-by-record path.
                     File.Copy(sSourceFile, sTargetFile, True)

@@ -24,6 +24,82 @@ Namespace Utilities
 
 		End Function
 
+		''' <summary>Every entity that sName names (see proGenerateQuery).</summary>
+		Protected Overridable Function proGenerateQueryAll(sName As String) As List(Of System.Collections.IEnumerable)
+			Return proGenerateQuery(sName, Nothing)
+		End Function
+
+		''' <summary>
+		''' The entities that sName names, narrowed by the Parameters the archive hands the manager: the company
+		''' (GuidAzienda), the employee (GuidDipendente) and the folder (Tag, the type of the documents).
+		''' </summary>
+		Protected Overridable Function proGenerateQuerySome(sName As String) As List(Of System.Collections.IEnumerable)
+			Return proGenerateQuery(sName, Parameters)
+		End Function
+
+		''' <summary>
+		''' One list of rows for the entity set that sName names ("Azienda", "Dipendente", "Doc", "DocRelazione"...);
+		''' after a dot, the document type ("docScheda.CALVIVAN": the DocScheda of CALVIVAN documents). Each row holds
+		''' the entity (Item), its set (Entity), its GUID, description (DS) and state (Stato). Nothing for an unknown set.
+		''' </summary>
+		Protected Overridable Function proGenerateQuery(sName As String, dicParameters As Dictionary(Of String, Object)) As List(Of System.Collections.IEnumerable)
+			If String.IsNullOrEmpty(sName) OrElse Parent Is Nothing Then Return Nothing
+
+			Dim asName As String() = sName.Split("."c)
+			Dim pSet As Reflection.PropertyInfo = GetType(adrman).GetProperty(asName(0), Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.IgnoreCase)
+			If pSet Is Nothing OrElse Not pSet.PropertyType.IsGenericType Then Return Nothing
+			Dim tEntity As Type = pSet.PropertyType.GetGenericArguments()(0)
+			If Not GetType(EntityBase).IsAssignableFrom(tEntity) Then Return Nothing
+
+			Dim oValue As Object = Nothing
+			Dim gAzienda As Guid? = If(dicParameters IsNot Nothing AndAlso dicParameters.TryGetValue("GuidAzienda", oValue) AndAlso TypeOf oValue Is Guid AndAlso CType(oValue, Guid) <> Guid.Empty, CType(oValue, Guid), CType(Nothing, Guid?))
+			Dim gDipendente As Guid? = If(dicParameters IsNot Nothing AndAlso dicParameters.TryGetValue("GuidDipendente", oValue) AndAlso TypeOf oValue Is Guid, CType(oValue, Guid), CType(Nothing, Guid?))
+			Dim sTipo As String = If(asName.Length > 1, asName(1), If(dicParameters IsNot Nothing AndAlso dicParameters.TryGetValue("Tag", oValue), TryCast(oValue, String), Nothing))
+
+			Dim lisRows As New List(Of Object)
+			For Each cEntity As EntityBase In CType(Parent.Set(tEntity), System.Collections.IEnumerable).Cast(Of EntityBase)().ToList()
+				If proMatches(cEntity, gAzienda, gDipendente, sTipo) Then
+					lisRows.Add(New With {.Item = cEntity, .Entity = tEntity.Name, .GUID = cEntity.GUID, .DS = cEntity.DSComplete, .Stato = cEntity.GetStatus()})
+				End If
+			Next
+
+			Return New List(Of System.Collections.IEnumerable) From {lisRows}
+		End Function
+
+		''' <summary>
+		''' True when the entity belongs to the company (its GUIDP_Azienda, its document's company, or its link to the
+		''' company for employees and advisers), to the employee (GUIDP_Dipendente) and to the document type (the
+		''' folder "RA" holds every report type RAI, RAA, RAX); an absent filter lets everything through.
+		''' </summary>
+		Protected Overridable Function proMatches(cEntity As EntityBase, gAzienda As Guid?, gDipendente As Guid?, sTipo As String) As Boolean
+			Dim cDoc As Doc = If(TypeOf cEntity Is Doc, DirectCast(cEntity, Doc), If(TypeOf cEntity Is Main.Interfaces.IDocumentEntity, DirectCast(cEntity, Main.Interfaces.IDocumentEntity).Doc, Nothing))
+
+			If gAzienda.HasValue Then
+				Dim g As Guid = gAzienda.Value
+				Dim pAzienda As Reflection.PropertyInfo = cEntity.GetType().GetProperty("GUIDP_Azienda")
+				If TypeOf cEntity Is Dipendente Then
+					If Not Parent.relAziendaDipendente.Any(Function(r) r.GUIDP_Azienda = g AndAlso r.GUIDP_Entita = cEntity.GUID) Then Return False
+				ElseIf TypeOf cEntity Is Consulente Then
+					If Not Parent.relAziendaConsulente.Any(Function(r) r.GUIDP_Azienda = g AndAlso r.GUIDP_Entita = cEntity.GUID) Then Return False
+				ElseIf pAzienda IsNot Nothing Then
+					If Not g.Equals(pAzienda.GetValue(cEntity)) Then Return False
+				ElseIf cDoc IsNot Nothing Then
+					If Not g.Equals(cDoc.GUIDP_Azienda) Then Return False
+				End If
+			End If
+
+			If gDipendente.HasValue Then
+				Dim pDipendente As Reflection.PropertyInfo = cEntity.GetType().GetProperty("GUIDP_Dipendente")
+				If pDipendente IsNot Nothing AndAlso Not gDipendente.Value.Equals(pDipendente.GetValue(cEntity)) Then Return False
+			End If
+
+			If Not String.IsNullOrEmpty(sTipo) AndAlso cDoc IsNot Nothing Then
+				If cDoc.Tipo Is Nothing OrElse Not cDoc.Tipo.StartsWith(sTipo, StringComparison.OrdinalIgnoreCase) Then Return False
+			End If
+
+			Return True
+		End Function
+
 	End Class
 
 End Namespace

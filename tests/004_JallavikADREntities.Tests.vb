@@ -1,0 +1,104 @@
+Imports System.Data.SQLite
+Imports Jallavik.ADR.Entities.Main
+Imports Jallavik.Framework.App
+Imports Jallavik.Framework.Data
+Imports Jallavik.Framework.Data.Sql
+Imports Xunit
+
+Namespace Jallavik.Tests
+
+    ''' <summary>The smallest application the framework needs to hand out connection managers, logger and events.</summary>
+    Public Class AdrEntitiesTestApp
+        Inherits BaseApp
+
+        Public Overrides ReadOnly Property WindowsTitle As String
+            Get
+                Return "ADR tests"
+            End Get
+        End Property
+
+        Public Overrides ReadOnly Property ProductInternalCode As String
+            Get
+                Return "ADRTEST"
+            End Get
+        End Property
+
+        Public Overrides ReadOnly Property DatabaseInternalCode(iDatabaseVersion As Integer) As String
+            Get
+                Return "ADRTEST"
+            End Get
+        End Property
+
+        Public Overrides Function StartWindowsFormApplication(args() As String) As Integer
+            Return 0
+        End Function
+
+        Public Overrides Function StartConsoleApplication(args() As String) As Integer
+            Return 0
+        End Function
+
+        Public Overrides Function WindowsFormApplicationLoop() As Boolean
+            Return True
+        End Function
+
+        ''' <summary>The running application (this one unless another test made its own first), started once.</summary>
+        Public Shared Function Ensure() As BaseApp
+            Dim app As BaseApp = BaseApp.Current(GetType(AdrEntitiesTestApp))
+            If app.GlobalLogger Is Nothing Then app.Start(New String() {})
+            Return app
+        End Function
+    End Class
+
+    ''' <summary>004: ADR's main database through the adrman context on SQLite, as ADRApp opens it.</summary>
+    Public Class AdrEntitiesTests
+
+        ''' <summary>A SQLite main database holding the tables the test touches.</summary>
+        Friend Shared Function NewMainDatabase(prefix As String, ParamArray createTables() As String) As String
+            Dim file = IO.Path.Combine(TestSupport.NewTempFolder(prefix), "adrman.sqlite")
+            Using cn As New SQLiteConnection("Data Source=" & file)
+                cn.Open()
+                For Each sStatement In createTables
+                    Using cmd = cn.CreateCommand()
+                        cmd.CommandText = sStatement
+                        cmd.ExecuteNonQuery()
+                    End Using
+                Next
+            End Using
+            Return file
+        End Function
+
+        ''' <summary>A connection manager of the running application set to SQLite on the file, with adrman's factory.</summary>
+        Friend Shared Function MainConnection(key As String, file As String) As clConnectionManager
+            Dim app = AdrEntitiesTestApp.Ensure()
+            clConnectionManager.DbContextFactoryDefaultType = GetType(adrmanDbContextFactory)
+            Dim cnn As clConnectionManager = app.ConnectionMan(key)
+            cnn.DatabaseType = enDBMSTypes.SQLite
+            cnn.MyConnection.ConnectionString = "Data Source=" & file
+            Return cnn
+        End Function
+
+        <Fact>
+        Public Sub AdrmanSavesAnAziendaAndReadsItBack()
+            Dim file = NewMainDatabase("adrman",
+                "CREATE TABLE Azienda (GUID UNIQUEIDENTIFIER PRIMARY KEY, Stato CHAR(3), NomeImpresa TEXT, CapoImpresa TEXT, PIVA TEXT, MTCT TEXT, " &
+                "Tel TEXT, Fax TEXT, Sito TEXT, Email TEXT, GUID_Logo UNIQUEIDENTIFIER)")
+            Dim cnn = MainConnection("adrman-entities", file)
+            Dim gAzienda = Guid.NewGuid()
+
+            Using adr As adrman = cnn.DbContextFactory.Create()
+                adr.Azienda.Add(New Azienda With {.GUID = gAzienda, .Stato = "ABI", .NomeImpresa = "Trasporti Rossi", .PIVA = "01234567890", .Email = "info@example.com"})
+                Assert.Equal(1, adr.SaveChanges())
+            End Using
+
+            Using adr As adrman = cnn.DbContextFactory.Create()
+                Dim azienda = adr.Azienda.Single(Function(a) a.GUID = gAzienda)
+                Assert.Equal("Trasporti Rossi", azienda.NomeImpresa)
+                Assert.Equal("01234567890", azienda.PIVA)
+                Assert.Equal("ABI", azienda.Stato)
+                Assert.Null(azienda.GUID_Logo)
+            End Using
+        End Sub
+
+    End Class
+
+End Namespace
