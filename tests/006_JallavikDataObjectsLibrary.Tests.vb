@@ -151,6 +151,8 @@ Namespace Jallavik.Tests
         ''' </summary>
         <Fact>
         Public Sub CloneCommand_RunByTheFactoryDataObject_CopiesTheKeyedRecords()
+            ' The factory attaches every companion found beside the tests, some of which read the started program.
+            Global.Jallavik.Framework.App.BaseApp.Current(GetType(FrameworkTestApp)).Start(New String() {})
             Dim ds = NewVoci("uno", "due", "tre")
             Dim gUno = CType(ds.Tables("Voce").Rows(0)("GUID"), Guid), gDue = CType(ds.Tables("Voce").Rows(1)("GUID"), Guid)
             Dim factory As New DataObjectFactory("test006", AppDomain.CurrentDomain.BaseDirectory)

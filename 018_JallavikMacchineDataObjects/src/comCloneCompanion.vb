@@ -111,7 +111,7 @@ Public Class comCloneCompanion
                     Dim sChildTableName As String = CType(cmd.Parent, DataObjectCommand).ChildTables(0)
                     Dim ds As cemfuDataSet = e.Source
 
-                    cmd.Parent.OperationState = enCloneOperationState.CloningChildTables
+                    cmd.Parent.OperationState = enCloneOperationState.ProcessingData
                     BaseApp.Current.GlobalLogger.LogLastProgressBar("Clone", String.Format(Constants.COPYINGCOMMAND_MASK, "record"), 0, 1)
 
                     If sChildTableName <> "Statistiche" AndAlso ds.Tables.Contains(sChildTableName) = True Then
@@ -146,7 +146,7 @@ Public Class comCloneCompanion
                     ' Nothing is written when no row was cloned, when the clone was cancelled, or
                     ' when IsSimulation is set.
                     If cmd.Parent.Canceled = False AndAlso i > 0 AndAlso cmd.Parent.IsSimulation = False Then
-                        cmd.Parent.OperationState = enCloneOperationState.UpdatingDatabase
+                        cmd.Parent.OperationState = enCloneOperationState.SavingDB
                         Dim dof As DataObjectFactory = sender.FactoryParent
 
                         If dof IsNot Nothing Then
@@ -219,7 +219,7 @@ Public Class comCloneCompanion
                     Dim ds As cemfuDataSet = e.Source
                     Dim dof As DataObjectFactory
 
-                    cmd.Parent.OperationState = enCloneOperationState.AggregatingChildTables
+                    cmd.Parent.OperationState = enCloneOperationState.LoadingDB
 
                     If sChildTableName <> "Statistiche" And cmd.Parent.SubClone = True AndAlso ds.Tables.Contains(sChildTableName) = True Then
 
@@ -653,7 +653,7 @@ Public Class comCloneCompanion
     ''' </summary>
     Public Function GetCounter() As clContatore
         If cCounter Is Nothing Then
-            cCounter = New clContatore(BaseApp.Current.ConnectionMan.MyConnection("comCloneCompanion.GetLinea").ToString)
+            cCounter = New clContatore(BaseApp.Current.ConnectionMan.MyConnection("comCloneCompanion.GetLinea").ToString, New cemfuDataSet)
         End If
 
         Return cCounter
@@ -735,7 +735,7 @@ Public Class comCloneCompanion
                         ' This nested clone is forced to a single real copy with no SubClone. It
                         ' still follows the outer command's simulation flag.
                         Using cmd As New DataObjectCommandClone(String.Format("{0}.{1}", "CloneCollection.norPericolo", CType(cmdClone, DataObjectCommand).Name), Nothing, New String() {"norPericolo", "Statistiche"})
-                            CType(cmd, DataObjectCommand).KeyType = enKeyType.GUID
+                            CType(cmd, DataObjectCommand).KeyType = enKeyType.Item
                             CType(cmd, DataObjectCommand).KeyValue = strIDVR2
                             CType(cmd, DataObjectCommand).Progress.RepeatCount = 1
                             cmd.AllowFakeCloneForSingleClone = False
@@ -1720,7 +1720,7 @@ Public Class comCloneCompanion
                     iTot += priAddChildTables(tableChild, ds, cmdClone)
                 Else
                     'logga l'errore nel fatto cha fanno clone di una copia elettronica; qui
-                    BaseApp.Current.GlobalLogger.AppendLine("Clone", Log.enGlobalLoggerSeverity.Media, "Legacy assessments are not supported by this version of the software")
+                    BaseApp.Current.GlobalLogger.AppendLine("Clone", Log.enGlobalLoggerSeverity.Warning, "Legacy assessments are not supported by this version of the software")
                 End If
 
             End If

@@ -97,18 +97,18 @@ Public Class comExportCompanion
                     ' The test uses >= rather than =, so extra executions past the count still
                     ' save again.
                     If (e.Command.Progress.ItemCurrent >= e.Command.Progress.ItemCount) Then
-                        ' The state goes to Writing around the save and back to Undefined
-                        ' afterward. If SaveFile throws, the state stays Writing.
-                        oExportInterface.OperationState = enImpExpOperationState.Writing
+                        ' The state goes to ProcessingFile around the save and back to SubNew
+                        ' afterward. If SaveFile throws, the state stays ProcessingFile.
+                        oExportInterface.OperationState = enImpExpOperationState.ProcessingFile
                         '  Salvo la tabella di configurazione
                         oExportInterface.SaveFile()
-                        oExportInterface.OperationState = enImpExpOperationState.Undefined
+                        oExportInterface.OperationState = enImpExpOperationState.SubNew
                     End If
                 Else
-                    oExportInterface.OperationState = enImpExpOperationState.Writing
+                    oExportInterface.OperationState = enImpExpOperationState.ProcessingFile
                     '  Salvo la tabella di configurazione
                     oExportInterface.SaveFile()
-                    oExportInterface.OperationState = enImpExpOperationState.Undefined
+                    oExportInterface.OperationState = enImpExpOperationState.SubNew
                 End If
 
             Catch ex As Exception
@@ -140,7 +140,7 @@ Public Class comExportCompanion
                     Return
                 End If
 
-                oExportInterface.OperationState = enImpExpOperationState.Reading
+                oExportInterface.OperationState = enImpExpOperationState.ProcessingData
 
                 If Not oExportInterface.OneByOne Then
                     Dim impExpDs As cemfuDataSet
@@ -173,7 +173,7 @@ Public Class comExportCompanion
                         Catch ex As Exception
                             child = Nothing
                             strErrorMessage = String.Format("BeforeExport: cannot create istance for '{0}'", strTable)
-                            BaseApp.Current.GlobalLogger.Append("Export", enGlobalLoggerSeverity.NormalError, strErrorMessage, ex)
+                            BaseApp.Current.GlobalLogger.Append("Export", enGlobalLoggerSeverity.Critical, strErrorMessage, ex)
                         Finally
                             If child IsNot Nothing Then
                                 Try
@@ -183,7 +183,7 @@ Public Class comExportCompanion
                                     child.Fill(impExpDs, labelForSync)
                                 Catch ex As Exception
                                     strErrorMessage = String.Format("BeforeExport: cannot fill '{0}'", strTable)
-                                    BaseApp.Current.GlobalLogger.Append("Export", enGlobalLoggerSeverity.SystemError, strErrorMessage, ex)
+                                    BaseApp.Current.GlobalLogger.Append("Export", enGlobalLoggerSeverity.Fatal, strErrorMessage, ex)
                                 End Try
                             End If
                         End Try
@@ -250,7 +250,7 @@ Public Class comExportCompanion
                                 ' Each index row gets its own command for that exact GUID. The
                                 ' command is disposed after the fill.
                                 Using oDo As New DataObjectCommand(toLabel, toKeyValue, {toTable})
-                                    oDo.KeyType = enKeyType.ExactValue
+                                    oDo.KeyType = enKeyType.Item
                                     oDo.LoadParameters(String.Empty).ClearBeforeFill = True
                                     child.Fill(e.Source, oDo)
                                 End Using
@@ -388,7 +388,7 @@ Public Class comExportCompanion
                             e.Command.Progress.ItemCount = 1
                         End If
 
-                        exi.OperationState = enImpExpOperationState.Reading
+                        exi.OperationState = enImpExpOperationState.ProcessingData
 
                         ' Source wins whenever it is set; dsExternal is used only when Source
                         ' is Nothing.
@@ -454,7 +454,7 @@ Public Class comExportCompanion
                                     child = fact.Create(Of DataSet)(toTable)
                                 Catch ex As Exception
                                     child = Nothing
-                                    Jallavik.Framework.App.BaseApp.Current.GlobalLogger.Append("Export", Framework.Core.Log.enGlobalLoggerSeverity.NormalError,
+                                    Jallavik.Framework.App.BaseApp.Current.GlobalLogger.Append("Export", Framework.Core.Log.enGlobalLoggerSeverity.Critical,
                                         String.Format("BeforeExport: cannot create istance for '{0}'", toTable), ex)
                                 End Try
                                 If child IsNot Nothing Then
@@ -463,7 +463,7 @@ Public Class comExportCompanion
                                         Dim labelForSync As DataObjectCommand = e.Command.GetCopy(synkForExportLabel)
                                         child.Fill(impExpDs, labelForSync)
                                     Catch ex As Exception
-                                        Jallavik.Framework.App.BaseApp.Current.GlobalLogger.Append("Export", Framework.Core.Log.enGlobalLoggerSeverity.SystemError,
+                                        Jallavik.Framework.App.BaseApp.Current.GlobalLogger.Append("Export", Framework.Core.Log.enGlobalLoggerSeverity.Fatal,
                                             String.Format("BeforeExport: cannot fill '{0}'", toTable), ex)
                                     End Try
                                 End If
@@ -474,7 +474,7 @@ Public Class comExportCompanion
                         e.Command.Progress.ItemCurrent += 1
 
                     Else
-                        exi.OperationState = enImpExpOperationState.Reading
+                        exi.OperationState = enImpExpOperationState.ProcessingData
 
                         Dim index As Integer = 0
 

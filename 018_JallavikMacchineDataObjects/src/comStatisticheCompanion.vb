@@ -428,7 +428,7 @@ Public Class comStatisticheCompanion
   ''' The parameters are SqlClient types, so the factory has to yield SqlClient commands for them
   ''' to be accepted.
   ''' </summary>
-  Protected Overridable ReadOnly Property InternalDataAdapter As DbDataAdapter Implements Library.Interfaces.IDataObjectCompanion.InternalDataAdapter
+  Protected Overridable ReadOnly Property InternalDataAdapter As DbDataAdapter
     Get
       If cInternalDataAdapter Is Nothing Then
 

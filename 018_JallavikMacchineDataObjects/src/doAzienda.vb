@@ -30,11 +30,11 @@ Public Class doAzienda
 				' Only GUID, MultipleGUID and String load Azienda. Any other key type leaves
 				' iCount at 0, so the fraBLOB children below are skipped.
 				Select Case cmdhelper.KeyType
-					Case enKeyType.GUID
+					Case enKeyType.Item
 						iCount = ta.FillByAziendaGUID(dsT.Azienda, cmdhelper.SingleRecord)
-					Case enKeyType.MultipleGUID
+					Case enKeyType.ItemList
 						iCount = ta.FillByItemList(dsT.Azienda, cmdhelper.MultipleRecords, ";")
-					Case enKeyType.String
+					Case enKeyType.Unknown
 						iCount = ta.Fill(dsT.Azienda)
 						'in tutte le altre situazioni non faccio assolutamente nulla: la tabella sarà vuota
 					Case Else
@@ -51,13 +51,13 @@ Public Class doAzienda
 					' leaves Progetto unloaded. Every other key type, String included, loads
 					' all projects.
 					Select Case cmdhelper.KeyType
-						Case enKeyType.GUID
+						Case enKeyType.Item
 							ta2.FillByAziendaGUID(dsT.Progetto, cmdhelper.SingleRecord)
-						Case enKeyType.GUIDP
+						Case enKeyType.Parent
 							ta2.FillByAziendaGUID(dsT.Progetto, cmdhelper.SingleRecord)
-						Case enKeyType.MultipleGUID
+						Case enKeyType.ItemList
 							ta2.FillByParentList(dsT.Progetto, cmdhelper.MultipleRecords, ";")
-						Case enKeyType.MultipleGUIDP
+						Case enKeyType.ParentList
 							'in tutte le altre situazioni non faccio assolutamente nulla: la tabella progetto sarà vuota
 						Case Else
 							ta2.Fill(dsT.Progetto)
@@ -101,7 +101,7 @@ Public Class doAzienda
 
 								dobj = FactoryParent.Create(Of DataSet)("fraBLOB", True, False)
 								cmd = command.GetCopy(command.Name & ".fraBLOB", "fraBLOB", rowT.GUID)
-								cmd.KeyType = enKeyType.GUIDP
+								cmd.KeyType = enKeyType.Parent
 								' PARENT tells fraBLOB which table owns the attachments.
 								cmd.LoadParameters(String.Empty).Configuration(Constants.PARENT) = "Azienda"
 								dobj.Fill(ds, cmd)
@@ -124,7 +124,7 @@ Public Class doAzienda
 
 									dobj = FactoryParent.Create(Of DataSet)("fraBLOB", True, False)
 									cmd = command.GetCopy(command.Name & ".fraBLOB", "fraBLOB", sbIN.ToString)
-									cmd.KeyType = enKeyType.MultipleGUIDP
+									cmd.KeyType = enKeyType.ParentList
 									cmd.LoadParameters(String.Empty).Configuration(Constants.PARENT) = "Azienda"
 									dobj.Fill(ds, cmd)
 								End If
@@ -206,11 +206,11 @@ Public Class doAzienda
 		Catch ex As DBConcurrencyException
 			sReturnValue &= " " & ex.Message
 			command.LastException = ex
-			command.CommandState = enDataObjectCommandState.Update_With_Errors
+			command.CommandState = enDataObjectCommandState.Aborted
 		Catch ex As Exception
 			sReturnValue &= " " & ex.Message
 			command.LastException = ex
-			command.CommandState = enDataObjectCommandState.Update_With_Errors
+			command.CommandState = enDataObjectCommandState.Aborted
 		Finally
 			command.ReturnValue = sReturnValue
 		End Try
@@ -312,15 +312,15 @@ Public Class doAzienda
 		Dim sFilter As String = String.Empty
 
 		Select Case sender.KeyType
-			Case enKeyType.GUID
+			Case enKeyType.Item
 				sFilter = String.Format(" GUID = '{0}'", sender.SingleRecord)
-			Case enKeyType.GUIDP
+			Case enKeyType.Parent
 				sFilter = String.Empty
-			Case enKeyType.MultipleGUID
+			Case enKeyType.ItemList
 				' MultipleGUID matches rows whose GUID text occurs anywhere in the ";" list.
 				' For example, "a1;b2" selects the rows with GUID a1 and b2.
 				sFilter = String.Format(" '{0}' LIKE '%' + CONVERT(GUID,'System.String') + '%' ", sender.MultipleRecords)
-			Case enKeyType.MultipleGUIDP
+			Case enKeyType.ParentList
 				sFilter = String.Empty
 			Case Else
 				sFilter = String.Empty

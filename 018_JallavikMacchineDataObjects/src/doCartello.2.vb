@@ -12,7 +12,7 @@ Imports Jallavik.DataObjects
 ''' and Execute runs the three named commands below.
 ''' </summary>
 <DataObject("cemfu.sqlclient", "norCartello")>
-Public Class doCartello
+Partial Public Class doCartello
     Implements Library.Interfaces.IDataObject(Of DataSet)
 
 #Region " Member Variables "
@@ -260,11 +260,11 @@ Public Class doCartello
             Catch ex As DBConcurrencyException
                 result &= " " & ex.Message
                 command.LastException = ex
-                command.CommandState = enDataObjectCommandState.Errors
+                command.CommandState = enDataObjectCommandState.Aborted
             Catch ex As Exception
                 result &= " " & ex.Message
                 command.LastException = ex
-                command.CommandState = enDataObjectCommandState.Errors
+                command.CommandState = enDataObjectCommandState.Aborted
             Finally
                 command.ReturnValue = result
             End Try
@@ -801,15 +801,15 @@ Public Class doCartello
         Dim sFilter As String = String.Empty
 
         Select Case sender.KeyType
-            Case enKeyType.Guid
+            Case enKeyType.Item
                 sFilter = String.Format(" GUID = '{0}'", sender.SingleRecord)
-            Case enKeyType.KeyFKMaster
+            Case enKeyType.Parent
                 sFilter = String.Format(" GUIDP_norCartelloMaster = '{0}' ", sender.SingleRecord)
-            Case enKeyType.MultiGuid
+            Case enKeyType.ItemList
                 ' The row's GUID text is searched for inside the joined key string, so "A;B"
                 ' matches rows whose GUID is A or B.
                 sFilter = String.Format(" '{0}' LIKE '%' + CONVERT(GUID,'System.String') + '%' ", sender.MultipleRecords)
-            Case enKeyType.MultiMasterKeys
+            Case enKeyType.ParentList
                 sFilter = String.Format(" '{0}' LIKE '%' + CONVERT(GUIDP_norCartelloMaster,'System.String') + '%' ", sender.MultipleRecords)
             Case Else
                 ' Without a usable parent key the filter stays empty, and Select then returns
@@ -821,7 +821,7 @@ Public Class doCartello
         End Select
 
         ' Any other state is passed as the row-state argument of Select.
-        If e.State = enDataObjectCommandState.Normal Then
+        If e.State = enDataObjectCommandState.Ready Then
             e.Rows = CType(e.Table.Select(sFilter), cemfuDataSet.norCartelloRow())
         Else
             e.Rows = CType(e.Table.Select(sFilter, String.Empty, e.State), cemfuDataSet.norCartelloRow())

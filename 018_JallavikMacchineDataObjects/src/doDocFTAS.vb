@@ -566,11 +566,11 @@ Public Class doDocFTAS
             Catch ex_dbcc As System.Data.DBConcurrencyException
                 result &= " " & ex_dbcc.Message
                 command.LastException = ex_dbcc
-                command.CommandState = enDataObjectCommandState.Exception
+                command.CommandState = enDataObjectCommandState.Aborted
             Catch ex As Exception
                 result &= " " & ex.Message
                 command.LastException = ex
-                command.CommandState = enDataObjectCommandState.Exception
+                command.CommandState = enDataObjectCommandState.Aborted
             Finally
                 '--- In ogni caso definisco il risultato dell'update nella proprieta' return value
                 command.ReturnValue = result

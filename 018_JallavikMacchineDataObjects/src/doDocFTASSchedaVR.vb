@@ -369,7 +369,7 @@ Public Class doDocFTASSchedaVR
                     ' KeyType GUIDs_Item_List.
                     Using CrdConfig As New DataObjectCommand("FillForIndex", CType(GUIDaschedeVR, Object), {"relVRCartello"})
                         CrdConfig.LoadParameters().ClearBeforeFill = False
-                        CrdConfig.KeyType = enKeyType.GUIDs_Item_List
+                        CrdConfig.KeyType = enKeyType.ParentList
                         doRelVRCartello.Fill(ds, CrdConfig)
                     End Using
                     App.BaseApp.Current.GlobalLogger.LogLastProgressBar("FillIndex", String.Format(FILLINDEX_MASK, App.BaseApp.GetString("relazioni VRQ/cartelli")), 1)
@@ -388,7 +388,7 @@ Public Class doDocFTASSchedaVR
                     ' list is used.
                     Using CrdConfig As New DataObjectCommand("FillForIndex", CType(GUIDaschedeVR, Object), {"relVRPericolo"})
                         CrdConfig.LoadParameters().ClearBeforeFill = False
-                        CrdConfig.KeyType = enKeyType.GUIDs_Item_List
+                        CrdConfig.KeyType = enKeyType.ParentList
                         doRelVRPericolo.Fill(ds, CrdConfig)
                     End Using
                     App.BaseApp.Current.GlobalLogger.LogLastProgressBar("FillIndex", String.Format(FILLINDEX_MASK, App.BaseApp.GetString("relazioni VRQ/pericoli")), 1)
@@ -405,7 +405,7 @@ Public Class doDocFTASSchedaVR
                     ' The rows are merged into ds, keyed by the same list of evaluation GUIDs.
                     Using CrdConfig As New DataObjectCommand("FillForIndex", CType(GUIDaschedeVR, Object), {"relVRRequisito"})
                         CrdConfig.LoadParameters().ClearBeforeFill = False
-                        CrdConfig.KeyType = enKeyType.GUIDs_Item_List
+                        CrdConfig.KeyType = enKeyType.ParentList
                         doRelVRRequisito.Fill(ds, CrdConfig)
                     End Using
                     App.BaseApp.Current.GlobalLogger.LogLastProgressBar("FillIndex", String.Format(FILLINDEX_MASK, App.BaseApp.GetString("relazioni VRQ/requisiti")), 1)

@@ -147,12 +147,12 @@ Public Class doDocFTDCDato
                 ' Errors are recorded on the command instead of being rethrown, and
                 ' AfterUpdate still runs.
                 command.LastException = cex
-                command.CommandState = enDataObjectCommandState.Error
+                command.CommandState = enDataObjectCommandState.Aborted
 
             Catch ex As Exception
                 sReturn &= " " & ex.Message
                 command.LastException = ex
-                command.CommandState = enDataObjectCommandState.Error
+                command.CommandState = enDataObjectCommandState.Aborted
 
             Finally
                 ' valore di ritorno dell'operazione

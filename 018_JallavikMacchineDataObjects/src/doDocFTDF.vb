@@ -234,11 +234,11 @@ Public Class doDocFTDF
                 ' the database, the original values and the proposed values.
                 ret = ret & " " & exSQL.Message & Environment.NewLine & "Database  : " & priGetRowData(priGetCurrentRowInDB(DirectCast(drow, DataSets.cemfuDataSet.docFTDFRow)), DataRowVersion.Default) & Environment.NewLine & "Originale : " & priGetRowData(drow, DataRowVersion.Original) & Environment.NewLine & "Proposta  : " & priGetRowData(drow, DataRowVersion.Current)
                 command.LastException = exSQL
-                command.CommandState = enDataObjectCommandState.Failed
+                command.CommandState = enDataObjectCommandState.Aborted
             Catch ex As Exception
                 ret = ret & " " & ex.Message
                 command.LastException = ex
-                command.CommandState = enDataObjectCommandState.Failed
+                command.CommandState = enDataObjectCommandState.Aborted
             Finally
                 ' ReturnValue is set even on failure, for example " returns  docFTDF=2
                 ' FascicoloTecnico=1 docFTDF=0". Exceptions are not rethrown; callers must

@@ -58,21 +58,21 @@ Public Class doDocFTEsterno
 
 				Select Case cmdhelper.KeyType
 
-					Case enKeyType.RecordKey
+					Case enKeyType.Item
 
 						iNumRecord = ta.FillByFTEsternoGUID(_ds.docFTEsterno, cmdhelper.SingleRecord)
 
-					Case enKeyType.ParentKey
+					Case enKeyType.Parent
 
 						iNumRecord = ta.FillByParentMacchina(_ds.docFTEsterno, cmdhelper.SingleRecord)
 
-					Case enKeyType.ListKey
+					Case enKeyType.ItemList
 
 						' List keys arrive as one string of GUIDs separated by ";", and the
 						' same separator is passed to the adapter.
 						iNumRecord = ta.FillByItemList(_ds.docFTEsterno, cmdhelper.MultipleRecords, ";")
 
-					Case enKeyType.ParentListKey
+					Case enKeyType.ParentList
 
 						iNumRecord = ta.FillByParentListMacchina(_ds.docFTEsterno, cmdhelper.MultipleRecords, ";")
 
@@ -100,7 +100,7 @@ Public Class doDocFTEsterno
 							' The child command is named after the parent, for example "Load"
 							' becomes "Load.fraBLOB".
 							Dim cmdCHILD As DataObjectCommand = command.GetCopy(String.Concat(command.Name, ".fraBLOB"), "fraBLOB", r.GUIDF_fraBLOB)
-							cmdCHILD.KeyType = enKeyType.RecordKey
+							cmdCHILD.KeyType = enKeyType.Item
 							fraBLOBDO.Fill(ds, cmdCHILD)
 						End If
 					ElseIf rFiltered.Length > 1 Then
@@ -123,7 +123,7 @@ Public Class doDocFTEsterno
 							Dim cmdCHILD As DataObjectCommand = command.GetCopy(String.Concat(command.Name, ".fraBLOB"), "fraBLOB", sb.ToString())
 							' The joined attachment keys are sent as a parent list, not a
 							' record list.
-							cmdCHILD.KeyType = enKeyType.ParentListKey
+							cmdCHILD.KeyType = enKeyType.ParentList
 							fraBLOBDO.Fill(ds, cmdCHILD)
 						End If
 					End If
@@ -227,14 +227,14 @@ Public Class doDocFTEsterno
 				' rethrown.
 				sbUpdResult.Append(ex1.Message)
 				command.LastException = ex1
-				command.CommandState = enDataObjectCommandState.CompletedWithError
+				command.CommandState = enDataObjectCommandState.Aborted
 
 			Catch ex2 As Exception
 
 				sbUpdResult.Append("!")
 				sbUpdResult.Append(ex2.Message)
 				command.LastException = ex2
-				command.CommandState = enDataObjectCommandState.CompletedWithError
+				command.CommandState = enDataObjectCommandState.Aborted
 
 			Finally
 
@@ -372,12 +372,12 @@ Public Class doDocFTEsterno
 		' ad esempio nel caso esso faccia parte di un relazione Child di un BusinessObject di "tipo Atomico".
 		Dim strFilter As String = String.Empty
 		Select Case sender.KeyType
-			Case enKeyType.RecordKey
+			Case enKeyType.Item
 				strFilter = String.Format(" GUID = '{0}'", sender.SingleRecord)
-			Case enKeyType.ParentKey
+			Case enKeyType.Parent
 				strFilter = String.Format(" GUID = '{0}'", sender.SingleRecord)
-			Case enKeyType.ListKey,
-				enKeyType.ParentListKey
+			Case enKeyType.ItemList,
+				enKeyType.ParentList
 				' The row GUID is looked for as a substring of the whole ";"-joined key
 				' string. For example, "g1;g2" matches the rows g1 and g2.
 				strFilter = String.Format(" '{0}' LIKE '%' + CONVERT(GUID,'System.String') + '%' ", sender.MultipleRecords)

@@ -248,7 +248,7 @@ Public Class doDocFTMC
           Message &= " docFTMC=" & RowsAffected
         End Using
 
-      Catch ex As Data.DBConcurrencyException
+      Catch ex As System.Data.DBConcurrencyException
         ' Add concurrency error to return message for display by the client.
         '-------------------------------------------------------------------
         Dim dataRow As DataRow

@@ -103,11 +103,11 @@ Public Class doDocFTMCDato
       Catch e As System.Data.DBConcurrencyException
         retVal &= " " & e.Message
         command.LastException = e
-        command.CommandState = enDataObjectCommandState.enDataObjectCommandState_Error
+        command.CommandState = enDataObjectCommandState.Aborted
       Catch ex As Exception
         retVal &= " " & ex.Message
         command.LastException = ex
-        command.CommandState = enDataObjectCommandState.enDataObjectCommandState_Error
+        command.CommandState = enDataObjectCommandState.Aborted
       Finally
         ' Set in Finally, so the row counts or the error text reach the caller on success and on
         ' failure.

@@ -40,13 +40,13 @@ Public Class doDocFTVR
                         ta.GetAdapter.FillLoadOption = command.LoadParameters(String.Empty).FillLoadOption
                     End If
                     Select Case cmdhelper.KeyType
-                        Case enKeyType.SingleRecord
+                        Case enKeyType.Item
                             count = ta.FillByItem(dsCEM.docFTVR, cmdhelper.SingleRecord)
-                        Case enKeyType.SingleParentRecord
+                        Case enKeyType.Parent
                             count = ta.FillByParent(dsCEM.docFTVR, cmdhelper.SingleRecord)
-                        Case enKeyType.ListOfRecords
+                        Case enKeyType.ItemList
                             count = ta.FillByItemList(dsCEM.docFTVR, cmdhelper.MultipleRecords, ";")
-                        Case enKeyType.ListOfParentRecords
+                        Case enKeyType.ParentList
                             count = ta.FillByParentList(dsCEM.docFTVR, cmdhelper.MultipleRecords, ";")
                         Case Else
                             ' The table name "docFTVR.SCX" comes from the second registration on
@@ -82,7 +82,7 @@ Public Class doDocFTVR
                                     ' Hazards are looked up by the "<VR GUID>.VR2" group key with
                                     ' no key type. ClearBeforeFill is off so each fill adds to the
                                     ' rows already loaded.
-                                    Using cmdPER As New DataObjectCommand(command.Name & ".norPericolo", Nothing, New String() {"norPericolo"}) With {.KeyType = enKeyType.None}
+                                    Using cmdPER As New DataObjectCommand(command.Name & ".norPericolo", Nothing, New String() {"norPericolo"}) With {.KeyType = enKeyType.Unknown}
                                         cmdPER.LoadParameters(String.Empty).ClearBeforeFill = False
                                         cmdPER.KeyValue = row.GUID.ToString & ".VR2"
                                         daPER.Fill(ds, cmdPER)
@@ -92,21 +92,21 @@ Public Class doDocFTVR
                                 If loadNorma AndAlso Not row.IsGUID_NormaNull Then
                                     Dim daNOR As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("Norma", True, False)
                                     Dim cmdNOR As DataObjectCommand = command.GetCopy(command.Name & ".Norma", "Norma", row.GUID_Norma)
-                                    cmdNOR.KeyType = enKeyType.SingleRecord
+                                    cmdNOR.KeyType = enKeyType.Item
                                     daNOR.Fill(ds, cmdNOR)
                                 End If
 
                                 If loadSchede Then
                                     Dim daSCH As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("docFTVRScheda", True, False)
                                     Dim cmdSCH As DataObjectCommand = command.GetCopy(command.Name & ".docFTVRScheda", "docFTVRScheda", row.GUID)
-                                    cmdSCH.KeyType = enKeyType.SingleParentRecord
+                                    cmdSCH.KeyType = enKeyType.Parent
                                     daSCH.Fill(ds, cmdSCH)
                                 End If
 
                                 If loadExt Then
                                     Dim daExt As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("docFTEsterno", True, False)
                                     Dim cmdExt As DataObjectCommand = command.GetCopy(command.Name & ".docFTEsterno", "docFTEsterno", row.GUID)
-                                    cmdExt.KeyType = enKeyType.SingleRecord
+                                    cmdExt.KeyType = enKeyType.Item
                                     daExt.Fill(ds, cmdExt)
                                 End If
 
@@ -146,7 +146,7 @@ Public Class doDocFTVR
                                         End If
 
                                         If cmdPER Is Nothing Then
-                                            cmdPER = New DataObjectCommand(command.Name & ".norPericolo", Nothing, New String() {"norPericolo"}) With {.KeyType = enKeyType.None}
+                                            cmdPER = New DataObjectCommand(command.Name & ".norPericolo", Nothing, New String() {"norPericolo"}) With {.KeyType = enKeyType.Unknown}
                                             cmdPER.LoadParameters(String.Empty).ClearBeforeFill = False
                                         End If
                                         cmdPER.KeyValue = row.GUID.ToString & ".VR2"
@@ -159,19 +159,19 @@ Public Class doDocFTVR
                                     'Norma
                                     Dim daNor As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("Norma", True, False)
                                     Dim cmdNor As DataObjectCommand = command.GetCopy(command.Name & ".Norma", "Norma", strNorme.ToString)
-                                    cmdNor.KeyType = enKeyType.ListOfRecords
+                                    cmdNor.KeyType = enKeyType.ItemList
                                     daNor.Fill(ds, cmdNor)
                                 End If
                                 If loadSchede AndAlso Not strSchede Is Nothing Then
                                     Dim daSchede As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("docFTVRScheda", True, False)
                                     Dim cmdSchede As DataObjectCommand = command.GetCopy(command.Name & ".docFTVRScheda", "docFTVRScheda", strSchede.ToString)
-                                    cmdSchede.KeyType = enKeyType.ListOfParentRecords
+                                    cmdSchede.KeyType = enKeyType.ParentList
                                     daSchede.Fill(ds, cmdSchede)
                                 End If
                                 If loadExt Then
                                     Dim daExt As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("docFTEsterno", True, False)
                                     Dim cmdExt As DataObjectCommand = command.GetCopy(command.Name & ".docFTEsterno", "docFTEsterno", strSchede.ToString)
-                                    cmdExt.KeyType = enKeyType.ListOfRecords
+                                    cmdExt.KeyType = enKeyType.ItemList
                                     daExt.Fill(ds, cmdExt)
                                 End If
                             End If
@@ -217,7 +217,7 @@ Public Class doDocFTVR
                                     dsPericolo = FactoryParent.Create(Of DataSet)("norPericolo", True, False)
                                 End If
                                 Dim cmdPericolo As DataObjectCommand = command.GetCopy(command.Name & ".norPericolo.ROOT", "norPericolo", row.GUID_norPericolo)
-                                cmdPericolo.KeyType = enKeyType.SingleRecord
+                                cmdPericolo.KeyType = enKeyType.Item
 
                                 dsPericolo.Update(ds, cmdPericolo)
                             End If
@@ -237,7 +237,7 @@ Public Class doDocFTVR
                                     dsSchede = FactoryParent.Create(Of DataSet)("docFTVRScheda", True, False)
                                 End If
                                 Dim cmdSchede As DataObjectCommand = command.GetCopy(command.Name & ".docFTVRScheda", "docFTVRScheda", row.GUID)
-                                cmdSchede.KeyType = enKeyType.SingleParentRecord
+                                cmdSchede.KeyType = enKeyType.Parent
                                 dsSchede.Update(ds, cmdSchede)
                             End If
                         Else
@@ -272,7 +272,7 @@ Public Class doDocFTVR
                                     dsPericolo = FactoryParent.Create(Of DataSet)("norPericolo", True, False)
                                 End If
                                 Dim command2 As DataObjectCommand = command.GetCopy(command.Name & ".norPericolo.ROOT", "norPericolo", strPericolo.ToString)
-                                command2.KeyType = enKeyType.ListOfRecords
+                                command2.KeyType = enKeyType.ItemList
 
                                 dsPericolo.Update(ds, command2)
                             End If
@@ -293,7 +293,7 @@ Public Class doDocFTVR
                                     dsSchede = FactoryParent.Create(Of DataSet)("docFTVRScheda", True, False)
                                 End If
                                 Dim cmdSchede As DataObjectCommand = command.GetCopy(command.Name & ".docFTVRScheda", "docFTVRScheda", strSchede.ToString)
-                                cmdSchede.KeyType = enKeyType.ListOfParentRecords
+                                cmdSchede.KeyType = enKeyType.ParentList
                                 dsSchede.Update(ds, cmdSchede)
                             End If
                         End If
@@ -319,20 +319,20 @@ Public Class doDocFTVR
                             dsPericolo = FactoryParent.Create(Of DataSet)("norPericolo", True, False)
                         End If
                         Dim command2 As DataObjectCommand = command.GetCopy(command.Name & ".norPericolo", "norPericolo", Nothing)
-                        command2.KeyType = enKeyType.None
+                        command2.KeyType = enKeyType.Unknown
                         dsPericolo.Update(ds, command2)
                     End If
                 Catch exc As DBConcurrencyException
                     sbTotal.Append(exc.Message)
                     command.LastException = exc
-                    command.CommandState = enDataObjectCommandState.CollisionDetected
+                    command.CommandState = enDataObjectCommandState.Aborted
                 Catch exc As Exception
                     ' A "!" marks a general error in the summary, while a concurrency error adds
                     ' only its message.
                     sbTotal.Append("!")
                     sbTotal.Append(exc.Message)
                     command.LastException = exc
-                    command.CommandState = enDataObjectCommandState.CollisionDetected
+                    command.CommandState = enDataObjectCommandState.Aborted
                 Finally
                     ' ReturnValue is set on every path. Example on success with two rows:
                     ' "{TOTAL.docFTVR=2;UPDATE.docFTVR=2;}".
@@ -455,17 +455,17 @@ Public Class doDocFTVR
         Dim filter As String = String.Empty
 
         Select Case sender.KeyType
-            Case enKeyType.SingleRecord
+            Case enKeyType.Item
                 filter = String.Format(" GUID = '{0}'", sender.SingleRecord)
             ' Parent key types use no filter, so every current row of the table is returned,
             ' including rows already there before this fill.
-            Case enKeyType.SingleParentRecord
+            Case enKeyType.Parent
                 filter = String.Empty
-            Case enKeyType.ListOfRecords
+            Case enKeyType.ItemList
                 ' The key list is tested as text against each GUID, so rows match when their GUID
                 ' appears anywhere in the list. Example: 'a;b' LIKE '%a%'.
                 filter = String.Format(" '{0}' LIKE '%' + CONVERT(GUID,'System.String') + '%' ", sender.MultipleRecords)
-            Case enKeyType.ListOfParentRecords
+            Case enKeyType.ParentList
                 filter = String.Empty
             Case Else
                 filter = String.Empty
@@ -965,7 +965,7 @@ Public Class doDocFTVR
                     Using cmdClone As New DataObjectCommandClone(String.Format(strParentKeyPER, "CloneCollection.norPericolo"), Nothing, New String() {"norPericolo", "Statistiche"})
                         With cmdClone
                             'Il documento deve essere ricostruito come previsto dalla replica corrente
-                            .KeyType = enKeyType.None
+                            .KeyType = enKeyType.Unknown
                             .SubClone = False
                             .IsSimulation = True
                             .AllowFakeCloneForSingleClone = False      'NO FAKE!
@@ -1184,7 +1184,7 @@ Public Class doDocFTVR
                             ' Each VR's hazards are indexed through the same "<VR GUID>.VR2" group
                             ' key used when they are created.
                             cmdChild.KeyValue = String.Concat(guidVR, ".VR2")
-                            cmdChild.KeyType = enKeyType.None
+                            cmdChild.KeyType = enKeyType.Unknown
                             cmdChild.ReturnValue = dsIndex
                             daChild.Execute(ds, cmdChild)
                         Next

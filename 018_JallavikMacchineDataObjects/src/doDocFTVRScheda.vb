@@ -33,13 +33,13 @@ Public Class doDocFTVRScheda
                         ta.GetAdapter().FillLoadOption = command.LoadParameters().FillLoadOption
                     End If
                     Select Case cmdhelper.KeyType
-                        Case enKeyType.PrimaryKey
+                        Case enKeyType.Item
                             rows = ta.FillByItem(cds.docFTVRScheda, cmdhelper.SingleRecord)
-                        Case enKeyType.ForeignKey
+                        Case enKeyType.Parent
                             rows = ta.FillByParent(cds.docFTVRScheda, cmdhelper.SingleRecord)
-                        Case enKeyType.PrimaryKeys
+                        Case enKeyType.ItemList
                             rows = ta.FillByItemList(cds.docFTVRScheda, cmdhelper.MultipleRecords, ";")
-                        Case enKeyType.ForeignKeys
+                        Case enKeyType.ParentList
                             rows = ta.FillByParentList(cds.docFTVRScheda, cmdhelper.MultipleRecords, ";")
                         ' No key type loads the whole table.
                         Case Else
@@ -71,21 +71,21 @@ Public Class doDocFTVRScheda
                                     ' The child command name is the parent name plus "." plus the
                                     ' table, so nested calls can be traced by name.
                                     childCmd = command.GetCopy(command.Name & ".docFTVRSchedaAR", "docFTVRSchedaAR", row.GUID)
-                                    childCmd.KeyType = enKeyType.ForeignKey
+                                    childCmd.KeyType = enKeyType.Parent
                                     doChild.Fill(ds, childCmd)
                                 End If
                                 If haveRelPericolo Then
                                     Dim childCmd As DataObjectCommand
                                     Dim doChild As Interfaces.IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("relVRSchedaPericolo", True, False)
                                     childCmd = command.GetCopy(command.Name & ".relVRSchedaPericolo", "relVRSchedaPericolo", row.GUID)
-                                    childCmd.KeyType = enKeyType.ForeignKey
+                                    childCmd.KeyType = enKeyType.Parent
                                     doChild.Fill(ds, childCmd)
                                 End If
                                 If haveRelRequisito Then
                                     Dim childCmd As DataObjectCommand
                                     Dim doChild As Interfaces.IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("relVRSchedaRequisito", True, False)
                                     childCmd = command.GetCopy(command.Name & ".relVRSchedaRequisito", "relVRSchedaRequisito", row.GUID)
-                                    childCmd.KeyType = enKeyType.ForeignKey
+                                    childCmd.KeyType = enKeyType.Parent
                                     doChild.Fill(ds, childCmd)
                                 End If
                             Else
@@ -108,21 +108,21 @@ Public Class doDocFTVRScheda
                                         Dim childCmd As DataObjectCommand
                                         Dim doChild As Interfaces.IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("docFTVRSchedaAR", True, False)
                                         childCmd = command.GetCopy(command.Name & ".docFTVRSchedaAR", "docFTVRSchedaAR", sbParents.ToString)
-                                        childCmd.KeyType = enKeyType.ForeignKeys
+                                        childCmd.KeyType = enKeyType.ParentList
                                         doChild.Fill(ds, childCmd)
                                     End If
                                     If haveRelPericolo Then
                                         Dim childCmd As DataObjectCommand
                                         Dim doChild As Interfaces.IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("relVRSchedaPericolo", True, False)
                                         childCmd = command.GetCopy(command.Name & ".relVRSchedaPericolo", "relVRSchedaPericolo", sbParents.ToString)
-                                        childCmd.KeyType = enKeyType.ForeignKeys
+                                        childCmd.KeyType = enKeyType.ParentList
                                         doChild.Fill(ds, childCmd)
                                     End If
                                     If haveRelRequisito Then
                                         Dim childCmd As DataObjectCommand
                                         Dim doChild As Interfaces.IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("relVRSchedaRequisito", True, False)
                                         childCmd = command.GetCopy(command.Name & ".relVRSchedaRequisito", "relVRSchedaRequisito", sbParents.ToString)
-                                        childCmd.KeyType = enKeyType.ForeignKeys
+                                        childCmd.KeyType = enKeyType.ParentList
                                         doChild.Fill(ds, childCmd)
                                     End If
                                 End If
@@ -183,20 +183,20 @@ Public Class doDocFTVRScheda
                             If haveRelPericolo Then
                                 If doRelPericolo Is Nothing Then doRelPericolo = FactoryParent.Create(Of DataSet)("relVRSchedaPericolo", True, False)
                                 Dim cmdChild As DataObjectCommand = command.GetCopy(String.Concat(command.Name, ".relVRSchedaPericolo"), "relVRSchedaPericolo", row.GUID)
-                                cmdChild.KeyType = enKeyType.ForeignKey
+                                cmdChild.KeyType = enKeyType.Parent
                                 doRelPericolo.Update(ds, cmdChild)
                             End If
                             If haveRelRequisito Then
                                 If doRelRequisito Is Nothing Then doRelRequisito = FactoryParent.Create(Of DataSet)("relVRSchedaRequisito", True, False)
                                 Dim cmdChild As DataObjectCommand = command.GetCopy(String.Concat(command.Name, ".relVRSchedaRequisito"), "relVRSchedaRequisito", row.GUID)
-                                cmdChild.KeyType = enKeyType.ForeignKey
+                                cmdChild.KeyType = enKeyType.Parent
                                 doRelRequisito.Update(ds, cmdChild)
                             End If
 
                             If haveArt16 Then
                                 If doArt16 Is Nothing Then doArt16 = FactoryParent.Create(Of DataSet)("docFTVRSchedaAR", True, False)
                                 Dim cmdChild As DataObjectCommand = command.GetCopy(String.Concat(command.Name, ".docFTVRSchedaAR"), "docFTVRSchedaAR", row.GUID)
-                                cmdChild.KeyType = enKeyType.ForeignKey
+                                cmdChild.KeyType = enKeyType.Parent
                                 doArt16.Update(ds, cmdChild)
                             End If
                         Else
@@ -230,19 +230,19 @@ Public Class doDocFTVRScheda
                                 If haveRelPericolo Then
                                     If doRelPericolo Is Nothing Then doRelPericolo = FactoryParent.Create(Of DataSet)("relVRSchedaPericolo", True, False)
                                     Dim cmdChild As DataObjectCommand = command.GetCopy(String.Concat(command.Name, ".relVRSchedaPericolo"), "relVRSchedaPericolo", sbParents.ToString)
-                                    cmdChild.KeyType = enKeyType.ForeignKeys
+                                    cmdChild.KeyType = enKeyType.ParentList
                                     doRelPericolo.Update(ds, cmdChild)
                                 End If
                                 If haveRelRequisito Then
                                     If doRelRequisito Is Nothing Then doRelRequisito = FactoryParent.Create(Of DataSet)("relVRSchedaRequisito", True, False)
                                     Dim cmdChild As DataObjectCommand = command.GetCopy(String.Concat(command.Name, ".relVRSchedaRequisito"), "relVRSchedaRequisito", sbParents.ToString)
-                                    cmdChild.KeyType = enKeyType.ForeignKeys
+                                    cmdChild.KeyType = enKeyType.ParentList
                                     doRelRequisito.Update(ds, cmdChild)
                                 End If
                                 If haveArt16 Then
                                     If doArt16 Is Nothing Then doArt16 = FactoryParent.Create(Of DataSet)("docFTVRSchedaAR", True, False)
                                     Dim cmdChild As DataObjectCommand = command.GetCopy(String.Concat(command.Name, ".docFTVRSchedaAR"), "docFTVRSchedaAR", sbParents.ToString)
-                                    cmdChild.KeyType = enKeyType.ForeignKeys
+                                    cmdChild.KeyType = enKeyType.ParentList
                                     doArt16.Update(ds, cmdChild)
                                 End If
                             End If
@@ -263,12 +263,12 @@ Public Class doDocFTVRScheda
                     sb.Append("!")
                     sb.Append(exc.Message)
                     command.LastException = exc
-                    command.CommandState = enDataObjectCommandState.ErrorDuringUpdate
+                    command.CommandState = enDataObjectCommandState.Aborted
                 Catch exc As Exception
                     sb.Append("!")
                     sb.Append(exc.Message)
                     command.LastException = exc
-                    command.CommandState = enDataObjectCommandState.ErrorDuringUpdate
+                    command.CommandState = enDataObjectCommandState.Aborted
                 Finally
                     sb.Append("}")
                     command.ReturnValue = sb.ToString()
@@ -341,16 +341,16 @@ Public Class doDocFTVRScheda
         '16 = ForeignKey
         '17 = ForeignKeys
         Select Case sender.KeyType
-            Case enKeyType.PrimaryKey
+            Case enKeyType.Item
                 rowfilter = String.Format(" GUID = '{0}' ", sender.SingleRecord)
-            Case enKeyType.ForeignKey
+            Case enKeyType.Parent
                 rowfilter = String.Format(" GUIDP_DOC = '{0}' ", sender.SingleRecord)
-            Case enKeyType.PrimaryKeys
+            Case enKeyType.ItemList
                 ' Rows match when their GUID, as text, appears anywhere inside the joined key
                 ' list. With the list "g1;g2" a row whose GUID is g2 is selected. An empty list
                 ' selects nothing.
                 rowfilter = String.Format(" '{0}' LIKE '%' + CONVERT(GUID,'System.String') + '%' ", sender.MultipleRecords)
-            Case enKeyType.ForeignKeys
+            Case enKeyType.ParentList
                 ' This is the same substring match, applied to the parent GUID, so one filter
                 ' covers the children of every sheet in the list.
                 rowfilter = String.Format(" '{0}' LIKE '%' + CONVERT(GUIDP_DOC,'System.String') + '%' ", sender.MultipleRecords)
@@ -488,7 +488,7 @@ Public Class doDocFTVRScheda
                         ' ClearBeforeFill is off so these rows add to the child rows already in
                         ' the dataset instead of replacing them.
                         doFillChildCmdRelVRSchedaPericolo.LoadParameters().ClearBeforeFill = False
-                        doFillChildCmdRelVRSchedaPericolo.KeyType = enKeyType.ForeignKeys
+                        doFillChildCmdRelVRSchedaPericolo.KeyType = enKeyType.ParentList
                         doRelVRSchedaPericolo.Fill(ds, doFillChildCmdRelVRSchedaPericolo)
                     End Using
                     BaseApp.Current.GlobalLogger.LogLastProgressBar("FillIndex", String.Format(Constants.FILLINDEX_MASK, BaseApp.GetString("relazioni schede/pericoli")), 1)
@@ -501,7 +501,7 @@ Public Class doDocFTVRScheda
                 If doRelVRSchedaRequisito IsNot Nothing Then
                     Using doFillChildCmdRelVRSchedaRequisito As New DataObjectCommand("FillForIndex", lstID, {"relVRSchedaRequisito"})
                         doFillChildCmdRelVRSchedaRequisito.LoadParameters().ClearBeforeFill = False
-                        doFillChildCmdRelVRSchedaRequisito.KeyType = enKeyType.ForeignKeys
+                        doFillChildCmdRelVRSchedaRequisito.KeyType = enKeyType.ParentList
                         doRelVRSchedaRequisito.Fill(ds, doFillChildCmdRelVRSchedaRequisito)
                     End Using
                     BaseApp.Current.GlobalLogger.LogLastProgressBar("FillIndex", String.Format(Constants.FILLINDEX_MASK, BaseApp.GetString("relazioni schede/requisiti")), 1)

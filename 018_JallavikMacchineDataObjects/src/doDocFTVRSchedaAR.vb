@@ -44,13 +44,13 @@ Public Class doDocFTVRSchedaAR
                     End If
 
                     Select Case cmdhelper.KeyType
-                        Case enKeyType.Keyed
+                        Case enKeyType.Item
                             iRetCode = da.FillByItem(dsOggetto.docFTVRSchedaAR, cmdhelper.SingleRecord)
                         Case enKeyType.Parent
                             iRetCode = da.FillByParent(dsOggetto.docFTVRSchedaAR, cmdhelper.SingleRecord)
-                        Case enKeyType.MultipleKey
+                        Case enKeyType.ItemList
                             iRetCode = da.FillByItemList(dsOggetto.docFTVRSchedaAR, cmdhelper.MultipleRecords, ";")
-                        Case enKeyType.MultipleParent
+                        Case enKeyType.ParentList
                             iRetCode = da.FillByParentList(dsOggetto.docFTVRSchedaAR, cmdhelper.MultipleRecords, ";")
                         Case Else
                             iRetCode = da.Fill(dsOggetto.docFTVRSchedaAR)
@@ -86,7 +86,7 @@ Public Class doDocFTVRSchedaAR
                                 If sb IsNot Nothing Then
                                     Dim dao = FactoryParent.Create(Of DataSet)("docFTVRSchedaARCampo", True, False)
                                     Dim coco As DataObjectCommand = command.GetCopy(command.Name + ".docFTVRSchedaARCampo", "docFTVRSchedaARCampo", CType(sb.ToString, Object))
-                                    coco.KeyType = enKeyType.MultipleParent
+                                    coco.KeyType = enKeyType.ParentList
                                     dao.Fill(ds, coco)
                                 End If
                             End If
@@ -164,7 +164,7 @@ Public Class doDocFTVRSchedaAR
                             If sbguid IsNot Nothing Then
                                 If childhelper Is Nothing Then childhelper = FactoryParent.Create(Of DataSet)("docFTVRSchedaARCampo", True, False)
                                 Dim coco As DataObjectCommand = command.GetCopy(command.Name + ".docFTVRSchedaARCampo", "docFTVRSchedaARCampo", CType(sbguid.ToString, Object))
-                                coco.KeyType = enKeyType.MultipleParent
+                                coco.KeyType = enKeyType.ParentList
                                 childhelper.Update(ds, coco)
                             End If
                         End If
@@ -186,12 +186,12 @@ Public Class doDocFTVRSchedaAR
                     sb.Append("!")
                     sb.Append(dbex.Message)
                     command.LastException = dbex
-                    command.CommandState = enDataObjectCommandState.Exception
+                    command.CommandState = enDataObjectCommandState.Aborted
                 Catch ex As Exception
                     sb.Append("!")
                     sb.Append(ex.Message)
                     command.LastException = ex
-                    command.CommandState = enDataObjectCommandState.Exception
+                    command.CommandState = enDataObjectCommandState.Aborted
                 Finally
                     sb.Append("}")
                     command.ReturnValue = sb.ToString
@@ -260,17 +260,17 @@ Public Class doDocFTVRSchedaAR
     Private Sub cmdhelper_Filter(sender As DataObjectCommandHelper(Of Datasets.cemfuDataSet.docFTVRSchedaARRow, Datasets.cemfuDataSet.docFTVRSchedaARDataTable), e As DataObjectCommandHelperFilterCancelEventArgs(Of Datasets.cemfuDataSet.docFTVRSchedaARRow, Datasets.cemfuDataSet.docFTVRSchedaARDataTable))
         Dim sFilter As String = String.Empty
         Select Case sender.KeyType
-            Case enKeyType.Keyed
+            Case enKeyType.Item
                 sFilter = String.Format(" GUID = '{0}'", sender.SingleRecord)
             Case enKeyType.Parent
                 sFilter = String.Format(" GUIDP_VRScheda = '{0}'", sender.SingleRecord)
-            Case enKeyType.MultipleKey
+            Case enKeyType.ItemList
                 ' A row matches when its GUID text occurs anywhere inside the semicolon-separated
                 ' key string. For example, with 'a1;b2', the row with GUID a1 and the row with
                 ' GUID b2 both pass. The list must use the same GUID text format that CONVERT
                 ' produces.
                 sFilter = String.Format(" '{0}' LIKE '%' + CONVERT(GUID,'System.String') + '%' ", sender.MultipleRecords)
-            Case enKeyType.MultipleParent
+            Case enKeyType.ParentList
                 ' This is the same substring match as the MultipleKey case, tested against the
                 ' parent column instead of GUID.
                 sFilter = String.Format(" '{0}' LIKE '%' + CONVERT(GUIDP_VRScheda,'System.String') + '%' ", sender.MultipleRecords)

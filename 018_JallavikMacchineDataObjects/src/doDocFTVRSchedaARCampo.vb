@@ -57,15 +57,15 @@ Public Class doDocFTVRSchedaARCampo
 	Private Sub CmdHelper_Filter(sender As DataObjectCommandHelper(Of docFTVRSchedaARCampoRow, docFTVRSchedaARCampoDataTable), e As Events.DataObjectCommandHelperFilterCancelEventArgs(Of docFTVRSchedaARCampoRow, docFTVRSchedaARCampoDataTable))
 		Dim KeyFilter As String = String.Empty
 		Select Case sender.KeyType
-			Case enKeyType.ValueKey
+			Case enKeyType.Item
 				KeyFilter = String.Format(" GUID = '{0}'", sender.SingleRecord)
-			Case enKeyType.ParentKey
+			Case enKeyType.Parent
 				KeyFilter = String.Format(" GUIDP_AR = '{0}'", sender.SingleRecord)
-			Case enKeyType.ValueKeyList
+			Case enKeyType.ItemList
 				' List keys match by substring: a row is kept when its GUID text occurs anywhere
 				' in the joined list, so the separator does not matter to this filter.
 				KeyFilter = String.Format(" '{0}' LIKE '%' + CONVERT(GUID,'System.String') + '%' ", sender.MultipleRecords)
-			Case enKeyType.ParentKeyList
+			Case enKeyType.ParentList
 				KeyFilter = String.Format(" '{0}' LIKE '%' + CONVERT(GUIDP_AR,'System.String') + '%' ", sender.MultipleRecords)
 			Case Else
 				KeyFilter = String.Empty
@@ -97,17 +97,17 @@ Public Class doDocFTVRSchedaARCampo
 						cemfutad.GetAdapter.FillLoadOption = command.LoadParameters.FillLoadOption
 					End If
 					Select Case cmdhelper.KeyType
-						Case enKeyType.ValueKey
+						Case enKeyType.Item
 							' Filtriamo per id univoco;
 							' per prudenza, imponiamo che sia un solo record, ma potrebbe essere esteso...
 							riga = cemfutad.FillByItem(cemfudt.docFTVRSchedaARCampo, cmdhelper.SingleRecord)
-						Case enKeyType.ParentKey
+						Case enKeyType.Parent
 						' Filtriamo per elenco Parent?
 							riga = cemfutad.FillByParent(cemfudt.docFTVRSchedaARCampo, cmdhelper.SingleRecord)
-						Case enKeyType.ValueKeyList
+						Case enKeyType.ItemList
 							' Filtriamo per elenco ValueKey separate da ';'
 							riga = cemfutad.FillByItemList(cemfudt.docFTVRSchedaARCampo, cmdhelper.MultipleRecords, ";")
-						Case enKeyType.ParentKeyList
+						Case enKeyType.ParentList
 							' Filtriamo per elenco ParentKey separate da ';'
 							riga = cemfutad.FillByParentList(cemfudt.docFTVRSchedaARCampo, cmdhelper.MultipleRecords, ";")
 						Case Else
@@ -142,27 +142,27 @@ Public Class doDocFTVRSchedaARCampo
 										If bLoadARCampoCartello Then
 											Dim daoARCampoCartello As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("relARCampoCartello", True, False)
 											Dim ccommandARCampoCartello As DataObjectCommand = command.GetCopy(command.Name & ".relARCampoCartello", "relARCampoCartello", arule.GUID)
-											ccommandARCampoCartello.KeyType = enKeyType.ParentKey
+											ccommandARCampoCartello.KeyType = enKeyType.Parent
 											Call daoARCampoCartello.Fill(ds, ccommandARCampoCartello)
 										End If
 									Case "NOR", "REQ"
 										If bLoadARCampoNorma Then
 											Dim daoARCampoNorma As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("relARCampoNorma", True, False)
 											Dim ccommandARCampoNorma As DataObjectCommand = command.GetCopy(command.Name & ".relARCampoNorma", "relARCampoNorma", arule.GUID)
-											ccommandARCampoNorma.KeyType = enKeyType.ParentKey
+											ccommandARCampoNorma.KeyType = enKeyType.Parent
 											Call daoARCampoNorma.Fill(ds, ccommandARCampoNorma)
 										End If
 										If bLoadARCampoRequisito Then
 											Dim daoARCampoRequisito As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("relARCampoRequisito", True, False)
 											Dim ccommandARCampoRequisito As DataObjectCommand = command.GetCopy(command.Name & ".relARCampoRequisito", "relARCampoRequisito", arule.GUID)
-											ccommandARCampoRequisito.KeyType = enKeyType.ParentKey
+											ccommandARCampoRequisito.KeyType = enKeyType.Parent
 											Call daoARCampoRequisito.Fill(ds, ccommandARCampoRequisito)
 										End If
 									Case "PER"
 										If bLoadARCampoPericolo Then
 											Dim daoARCampoPericolo As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("relARCampoPericolo", True, False)
 											Dim ccommandARCampoPericolo As DataObjectCommand = command.GetCopy(command.Name & ".relARCampoPericolo", "relARCampoPericolo", arule.GUID)
-											ccommandARCampoPericolo.KeyType = enKeyType.ParentKey
+											ccommandARCampoPericolo.KeyType = enKeyType.Parent
 											Call daoARCampoPericolo.Fill(ds, ccommandARCampoPericolo)
 										End If
 								End Select
@@ -215,25 +215,25 @@ Public Class doDocFTVRSchedaARCampo
 								If Not lstARCampoCartello Is Nothing Then
 									Dim daoARCampoCartello As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("relARCampoCartello", True, False)
 									Dim ccommandARCampoCartello As DataObjectCommand = command.GetCopy(command.Name & ".relARCampoCartello", "relARCampoCartello", lstARCampoCartello.ToString)
-									ccommandARCampoCartello.KeyType = enKeyType.ParentKeyList
+									ccommandARCampoCartello.KeyType = enKeyType.ParentList
 									Call daoARCampoCartello.Fill(ds, ccommandARCampoCartello)
 								End If
 								If Not lstARCampoNorma Is Nothing Then
 									Dim daoARCampoNorma As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("relARCampoNorma", True, False)
 									Dim ccommandARCampoNorma As DataObjectCommand = command.GetCopy(command.Name & ".relARCampoNorma", "relARCampoNorma", lstARCampoNorma.ToString)
-									ccommandARCampoNorma.KeyType = enKeyType.ParentKeyList
+									ccommandARCampoNorma.KeyType = enKeyType.ParentList
 									Call daoARCampoNorma.Fill(ds, ccommandARCampoNorma)
 								End If
 								If Not lstARCampoPericolo Is Nothing Then
 									Dim daoARCampoPericolo As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("relARCampoPericolo", True, False)
 									Dim ccommandARCampoPericolo As DataObjectCommand = command.GetCopy(command.Name & ".relARCampoPericolo", "relARCampoPericolo", lstARCampoPericolo.ToString)
-									ccommandARCampoPericolo.KeyType = enKeyType.ParentKeyList
+									ccommandARCampoPericolo.KeyType = enKeyType.ParentList
 									Call daoARCampoPericolo.Fill(ds, ccommandARCampoPericolo)
 								End If
 								If Not lstARCampoRequisito Is Nothing Then
 									Dim daoARCampoRequisito As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("relARCampoRequisito", True, False)
 									Dim ccommandARCampoRequisito As DataObjectCommand = command.GetCopy(command.Name & ".relARCampoRequisito", "relARCampoRequisito", lstARCampoRequisito.ToString)
-									ccommandARCampoRequisito.KeyType = enKeyType.ParentKeyList
+									ccommandARCampoRequisito.KeyType = enKeyType.ParentList
 									Call daoARCampoRequisito.Fill(ds, ccommandARCampoRequisito)
 								End If
 							End If
@@ -294,7 +294,7 @@ Public Class doDocFTVRSchedaARCampo
 											daoARCampoPericolo = FactoryParent.Create(Of DataSet)("relARCampoPericolo", True, False)
 										End If
 										Dim ccommandARCampoPericolo As DataObjectCommand = command.GetCopy(command.Name & ".relARCampoPericolo", "relARCampoPericolo", docFTVRSchedaARCampoRow.GUID)
-										ccommandARCampoPericolo.KeyType = enKeyType.ParentKey
+										ccommandARCampoPericolo.KeyType = enKeyType.Parent
 										Call daoARCampoPericolo.Update(ds, ccommandARCampoPericolo)
 									End If
 								Case "NOR", "REQ"
@@ -303,7 +303,7 @@ Public Class doDocFTVRSchedaARCampo
 											daoARCampoNorma = FactoryParent.Create(Of DataSet)("relARCampoNorma", True, False)
 										End If
 										Dim ccommandARCampoNorma As DataObjectCommand = command.GetCopy(command.Name & ".relARCampoNorma", "relARCampoNorma", docFTVRSchedaARCampoRow.GUID)
-										ccommandARCampoNorma.KeyType = enKeyType.ParentKey
+										ccommandARCampoNorma.KeyType = enKeyType.Parent
 										Call daoARCampoNorma.Update(ds, ccommandARCampoNorma)
 									End If
 									If bLoadARCampoRequisito Then
@@ -311,7 +311,7 @@ Public Class doDocFTVRSchedaARCampo
 											daoARCampoRequisito = FactoryParent.Create(Of DataSet)("relARCampoRequisito", True, False)
 										End If
 										Dim ccommandARCampoRequisito As DataObjectCommand = command.GetCopy(command.Name & ".relARCampoRequisito", "relARCampoRequisito", docFTVRSchedaARCampoRow.GUID)
-										ccommandARCampoRequisito.KeyType = enKeyType.ParentKey
+										ccommandARCampoRequisito.KeyType = enKeyType.Parent
 										Call daoARCampoRequisito.Update(ds, ccommandARCampoRequisito)
 									End If
 								Case "CAR"
@@ -320,7 +320,7 @@ Public Class doDocFTVRSchedaARCampo
 											daoARCampoCartello = FactoryParent.Create(Of DataSet)("relARCampoCartello", True, False)
 										End If
 										Dim ccommandARCampoCartello As DataObjectCommand = command.GetCopy(command.Name & ".relARCampoCartello", "relARCampoCartello", docFTVRSchedaARCampoRow.GUID)
-										ccommandARCampoCartello.KeyType = enKeyType.ParentKey
+										ccommandARCampoCartello.KeyType = enKeyType.Parent
 										Call daoARCampoCartello.Update(ds, ccommandARCampoCartello)
 									End If
 							End Select
@@ -387,7 +387,7 @@ Public Class doDocFTVRSchedaARCampo
 									daoARCampoCartello = FactoryParent.Create(Of DataSet)("relARCampoCartello", True, False)
 								End If
 								Dim ccommandARCampoCartello As DataObjectCommand = command.GetCopy(command.Name & ".relARCampoCartello", "relARCampoCartello", lstARCampoCartello.ToString)
-								ccommandARCampoCartello.KeyType = enKeyType.ParentKeyList
+								ccommandARCampoCartello.KeyType = enKeyType.ParentList
 								Call daoARCampoCartello.Update(ds, ccommandARCampoCartello)
 							End If
 							If Not lstARCampoNorma Is Nothing Then
@@ -395,7 +395,7 @@ Public Class doDocFTVRSchedaARCampo
 									daoARCampoNorma = FactoryParent.Create(Of DataSet)("relARCampoNorma", True, False)
 								End If
 								Dim ccommandARCampoNorma As DataObjectCommand = command.GetCopy(command.Name & ".relARCampoNorma", "relARCampoNorma", lstARCampoNorma.ToString)
-								ccommandARCampoNorma.KeyType = enKeyType.ParentKeyList
+								ccommandARCampoNorma.KeyType = enKeyType.ParentList
 								Call daoARCampoNorma.Update(ds, ccommandARCampoNorma)
 							End If
 							If Not lstARCampoPericolo Is Nothing Then
@@ -403,7 +403,7 @@ Public Class doDocFTVRSchedaARCampo
 									daoARCampoPericolo = FactoryParent.Create(Of DataSet)("relARCampoPericolo", True, False)
 								End If
 								Dim ccommandARCampoPericolo As DataObjectCommand = command.GetCopy(command.Name & ".relARCampoPericolo", "relARCampoPericolo", lstARCampoPericolo.ToString)
-								ccommandARCampoPericolo.KeyType = enKeyType.ParentKeyList
+								ccommandARCampoPericolo.KeyType = enKeyType.ParentList
 								Call daoARCampoPericolo.Update(ds, ccommandARCampoPericolo)
 							End If
 							If Not lstARCampoRequisito Is Nothing Then
@@ -411,7 +411,7 @@ Public Class doDocFTVRSchedaARCampo
 									daoARCampoRequisito = FactoryParent.Create(Of DataSet)("relARCampoRequisito", True, False)
 								End If
 								Dim ccommandARCampoRequisito As DataObjectCommand = command.GetCopy(command.Name & ".relARCampoRequisito", "relARCampoRequisito", lstARCampoRequisito.ToString)
-								ccommandARCampoRequisito.KeyType = enKeyType.ParentKeyList
+								ccommandARCampoRequisito.KeyType = enKeyType.ParentList
 								Call daoARCampoRequisito.Update(ds, ccommandARCampoRequisito)
 							End If
 						End If
@@ -430,13 +430,13 @@ Public Class doDocFTVRSchedaARCampo
 					lstUpdateCount.Append("!")
 					lstUpdateCount.Append(ex.Message)
 					command.LastException = ex
-					command.CommandState = enDataObjectCommandState.Invalid
+					command.CommandState = enDataObjectCommandState.Aborted
 				Catch ex As Exception
 					lstUpdateCount.Append("!")
 					lstUpdateCount.Append(ex.Message)
 					command.LastException = ex
 
-					command.CommandState = enDataObjectCommandState.Invalid
+					command.CommandState = enDataObjectCommandState.Aborted
 				Finally
 					' Runs on success and on failure, so ReturnValue always holds a closed
 					' summary.
@@ -573,7 +573,7 @@ Public Class doDocFTVRSchedaARCampo
 						' Child rows are added to ds without clearing, so rows loaded for other
 						' sheets or tables stay in place.
 						commandARCampoCartello.LoadParameters.ClearBeforeFill = False
-						commandARCampoCartello.KeyType = enKeyType.ParentKeyList
+						commandARCampoCartello.KeyType = enKeyType.ParentList
 						Call daoARCampoCartello.Fill(ds, commandARCampoCartello)
 					End Using
 					BaseApp.Current.GlobalLogger.LogLastProgressBar("FillIndex", String.Format(Constants.FILLINDEX_MASK, BaseApp.GetString("relazioni campi/cartelli")), 1)
@@ -586,7 +586,7 @@ Public Class doDocFTVRSchedaARCampo
 				If Not daoARCampoNorma Is Nothing Then
 					Using commandARCampoNorma As New DataObjectCommand("FillForIndex", lstguid, {"relARCampoNorma"})
 						commandARCampoNorma.LoadParameters.ClearBeforeFill = False
-						commandARCampoNorma.KeyType = enKeyType.ParentKeyList
+						commandARCampoNorma.KeyType = enKeyType.ParentList
 						Call daoARCampoNorma.Fill(ds, commandARCampoNorma)
 					End Using
 					BaseApp.Current.GlobalLogger.LogLastProgressBar("FillIndex", String.Format(Constants.FILLINDEX_MASK, BaseApp.GetString("relazioni campi/norme")), 1)
@@ -599,7 +599,7 @@ Public Class doDocFTVRSchedaARCampo
 				If Not daoARCampoPericolo Is Nothing Then
 					Using commandARCampoPericolo As New DataObjectCommand("FillForIndex", lstguid, {"relARCampoPericolo"})
 						commandARCampoPericolo.LoadParameters.ClearBeforeFill = False
-						commandARCampoPericolo.KeyType = enKeyType.ParentKeyList
+						commandARCampoPericolo.KeyType = enKeyType.ParentList
 						Call daoARCampoPericolo.Fill(ds, commandARCampoPericolo)
 					End Using
 					BaseApp.Current.GlobalLogger.LogLastProgressBar("FillIndex", String.Format(Constants.FILLINDEX_MASK, BaseApp.GetString("relazioni campi/pericoli")), 1)
@@ -612,7 +612,7 @@ Public Class doDocFTVRSchedaARCampo
 				If Not daoARCampoRequisito Is Nothing Then
 					Using commandARCampoRequisito As New DataObjectCommand("FillForIndex", lstguid, {"relARCampoRequisito"})
 						commandARCampoRequisito.LoadParameters.ClearBeforeFill = False
-						commandARCampoRequisito.KeyType = enKeyType.ParentKeyList
+						commandARCampoRequisito.KeyType = enKeyType.ParentList
 						Call daoARCampoRequisito.Fill(ds, commandARCampoRequisito)
 					End Using
 					BaseApp.Current.GlobalLogger.LogLastProgressBar("FillIndex", String.Format(Constants.FILLINDEX_MASK, BaseApp.GetString("relazioni campi/requisiti")), 1)

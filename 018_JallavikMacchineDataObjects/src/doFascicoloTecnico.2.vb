@@ -17,7 +17,7 @@ Imports System.Data.SqlClient
 ''' the GUID of their FT node as their own GUID.
 ''' </summary>
 <DataObjectAttribute("cemfu.sqlclient", "FascicoloTecnico")> _
-Public Class doFascicoloTecnico
+Partial Public Class doFascicoloTecnico
     Implements IDataObject(Of DataSet)
 
 #Region " Funzioni della Fill "
@@ -59,17 +59,17 @@ Public Class doFascicoloTecnico
                         ' List keys come as one string separated by ";". Any other key type loads
                         ' the whole table.
                         Select Case cmdh.KeyType
-                            Case Enums.enKeyType.GUID
+                            Case Enums.enKeyType.Item
                                 iRows = adp.FillByGUID(dsCEM.FascicoloTecnico, _
                                                        cmdh.SingleRecord)
-                            Case Enums.enKeyType.ParentGUID
+                            Case Enums.enKeyType.Parent
                                 iRows = adp.FillByMacchinaGUID(dsCEM.FascicoloTecnico, _
                                                                 cmdh.SingleRecord)
-                            Case Enums.enKeyType.GUIDList
+                            Case Enums.enKeyType.ItemList
                                 iRows = adp.FillByItemList(dsCEM.FascicoloTecnico, _
                                                            cmdh.MultipleRecords, _
                                                            ";")
-                            Case Enums.enKeyType.ParentGUIDList
+                            Case Enums.enKeyType.ParentList
                                 iRows = adp.FillByParentList(dsCEM.FascicoloTecnico, _
                                                              cmdh.MultipleRecords, _
                                                              ";")
@@ -193,7 +193,7 @@ Public Class doFascicoloTecnico
                                             If lisSchedeGuids.Count = 1 Then
 
                                                 cmdBLOBImmagine.KeyValue = lisSchedeGuids(0)
-                                                cmdBLOBImmagine.KeyType = Enums.enKeyType.GUID
+                                                cmdBLOBImmagine.KeyType = Enums.enKeyType.Item
 
                                             Else
 
@@ -208,7 +208,7 @@ Public Class doFascicoloTecnico
                                                     End If
                                                 Next
                                                 cmdBLOBImmagine.KeyValue = sbFilter.ToString
-                                                cmdBLOBImmagine.KeyType = Enums.enKeyType.GUIDList
+                                                cmdBLOBImmagine.KeyType = Enums.enKeyType.ItemList
 
                                             End If
                                             doBLOB.Fill(ds, cmdBLOBImmagine)
@@ -683,7 +683,7 @@ Public Class doFascicoloTecnico
                 ' Legge TUTTI i DATI
                 cmdVR = command.GetCopy(String.Concat(command.Name, ".docFTVR"), "docFTVR", Nothing)
                 ' KeyType None makes the docFTVR data object load without a key.
-                cmdVR.KeyType = Enums.enKeyType.None
+                cmdVR.KeyType = Enums.enKeyType.Unknown
 
             Else
 
@@ -705,7 +705,7 @@ Public Class doFascicoloTecnico
 
                         ' Legge SOLO la scheda corrente
                         cmdVR.KeyValue = aFascicoloTecnico(0).GUID
-                        cmdVR.KeyType = Enums.enKeyType.GUID
+                        cmdVR.KeyType = Enums.enKeyType.Item
 
                     Else
 
@@ -720,7 +720,7 @@ Public Class doFascicoloTecnico
                             End If
                         Next
                         cmdVR.KeyValue = sbFilter.ToString
-                        cmdVR.KeyType = Enums.enKeyType.GUIDList
+                        cmdVR.KeyType = Enums.enKeyType.ItemList
 
                     End If
 
@@ -1305,12 +1305,12 @@ Public Class doFascicoloTecnico
                     sbLog.Append(" ")
                     sbLog.Append(ex.Message)
                     command.LastException = ex
-                    command.CommandState = Enums.enDataObjectCommandState.ConcurrencyDBError
+                    command.CommandState = Enums.enDataObjectCommandState.Aborted
                 Catch ex As Exception
                     sbLog.Append(" ")
                     sbLog.Append(ex.Message)
                     command.LastException = ex
-                    command.CommandState = Enums.enDataObjectCommandState.ConcurrencyDBError
+                    command.CommandState = Enums.enDataObjectCommandState.Aborted
                 Finally
                     ' ReturnValue receives the log even after a failure, replacing whatever the
                     ' caller had put there.
@@ -1356,7 +1356,7 @@ Public Class doFascicoloTecnico
                 ' it, so its dependent sheets follow it. If the row is missing, nothing is stored.
                 If cmdhelper.IsClone AndAlso command.ChildTables.Count > 0 AndAlso _
                     command.ChildTables(0) = Table AndAlso _
-                    cmdhelper.KeyType = Enums.enKeyType.GUID AndAlso _
+                    cmdhelper.KeyType = Enums.enKeyType.Item AndAlso _
                     cmdhelper.SingleRecord <> Guid.Empty Then
 
                     Dim cemRow As cemfuDataSet.FascicoloTecnicoRow = cemds.FascicoloTecnico.FindByGUID(cmdhelper.SingleRecord)
@@ -1395,7 +1395,7 @@ Public Class doFascicoloTecnico
                         ' Runs only with a ParentGUID key, which is the machine, and with the
                         ' process-schema DataSet in ReturnValue. On any failure ReturnValue
                         ' becomes Nothing; on success it still holds that DataSet.
-                        If cmdhelper.KeyType = Enums.enKeyType.ParentGUID Then
+                        If cmdhelper.KeyType = Enums.enKeyType.Parent Then
 
                             ' These are the machine's rows already in the dataset. They are reused
                             ' instead of being created again, so the machine's FT should be loaded
@@ -1530,16 +1530,16 @@ Public Class doFascicoloTecnico
 
         Select Case sender.KeyType
 
-            Case Enums.enKeyType.GUID
+            Case Enums.enKeyType.Item
                 sWhere = String.Format(" GUID = '{0}' ", sender.SingleRecord)
 
-            Case Enums.enKeyType.ParentGUID
+            Case Enums.enKeyType.Parent
                 sWhere = String.Format(" GUIDP_Macchina = '{0}' ", sender.SingleRecord)
 
-            Case Enums.enKeyType.GUIDList
+            Case Enums.enKeyType.ItemList
                 sWhere = String.Format(" '{0}' LIKE '%' + CONVERT(GUID,'System.String') + '%' ", sender.MultipleRecords)
 
-            Case Enums.enKeyType.ParentGUIDList
+            Case Enums.enKeyType.ParentList
                 sWhere = String.Format(" '{0}' LIKE '%' + CONVERT(GUIDP_Macchina,'System.String') + '%' ", sender.MultipleRecords)
 
             Case Else
@@ -1565,16 +1565,16 @@ Public Class doFascicoloTecnico
 
         Select Case sender.KeyType
 
-            Case Enums.enKeyType.GUID
+            Case Enums.enKeyType.Item
                 sWhere = String.Format(" GUID = '{0}' ", sender.SingleRecord)
 
-            Case Enums.enKeyType.ParentGUID
+            Case Enums.enKeyType.Parent
                 sWhere = String.Format(" GUIDP_Raccolta = '{0}' ", sender.SingleRecord)
 
-            Case Enums.enKeyType.GUIDList
+            Case Enums.enKeyType.ItemList
                 sWhere = String.Format(" '{0}' LIKE '%' + CONVERT(GUID,'System.String') + '%' ", sender.MultipleRecords)
 
-            Case Enums.enKeyType.ParentGUIDList
+            Case Enums.enKeyType.ParentList
                 sWhere = String.Format(" '{0}' LIKE '%' + CONVERT(GUIDP_Raccolta,'System.String') + '%' ", sender.MultipleRecords)
 
             Case Else

@@ -48,13 +48,13 @@ Public Class doFraBLOB
                     End If
 
                     Select Case cmdhelper.KeyType
-                        Case cdo.Enums.enKeyType.Primary
+                        Case cdo.Enums.enKeyType.Item
                             If bIsLite Then
                                 rowsaffected = da.FillLiteByBLOBGUID(data.fraBLOB, cmdhelper.SingleRecord)
                             Else
                                 rowsaffected = da.FillByBLOBGUID(data.fraBLOB, cmdhelper.SingleRecord)
                             End If
-                        Case cdo.Enums.enKeyType.ForeignParent
+                        Case cdo.Enums.enKeyType.Parent
                             If bIsLite Then
                                 ' The parent level is compared case-sensitively with "Societa",
                                 ' "Azienda" and "Macchina"; any other value, or no "Parent" key,
@@ -78,7 +78,7 @@ Public Class doFraBLOB
                                 End Select
                             End If
 
-                        Case cdo.Enums.enKeyType.PrimaryList
+                        Case cdo.Enums.enKeyType.ItemList
                             If bIsLite Then
                                 ' The list queries receive the keys as one string joined by ";",
                                 ' for example "g1;g2;g3".
@@ -86,7 +86,7 @@ Public Class doFraBLOB
                             Else
                                 rowsaffected = da.FillByItemList(data.fraBLOB, cmdhelper.MultipleRecords, ";")
                             End If
-                        Case cdo.Enums.enKeyType.ForeignParentList
+                        Case cdo.Enums.enKeyType.ParentList
                             If bIsLite Then
                                 Select Case sParentLevel
                                     Case "Societa"
@@ -168,11 +168,11 @@ Public Class doFraBLOB
                     ' adds its message text, while any other error adds just "!".
                     sbMessage.Append(dbex.Message)
                     command.LastException = dbex
-                    command.CommandState = cdo.Enums.enDataObjectCommandState.RaceCondition
+                    command.CommandState = cdo.Enums.enDataObjectCommandState.Aborted
                 Catch ex As System.Exception
                     sbMessage.Append("!")
                     command.LastException = ex
-                    command.CommandState = cdo.Enums.enDataObjectCommandState.RaceCondition
+                    command.CommandState = cdo.Enums.enDataObjectCommandState.Aborted
                 Finally
                     ' This runs on success and on failure, so ReturnValue is always a message
                     ' closed with "}", even when no rows were sent.
@@ -249,16 +249,16 @@ Public Class doFraBLOB
         Dim sWhere As String = String.Empty
 
         Select Case sender.KeyType
-            Case cdo.Enums.enKeyType.Primary
+            Case cdo.Enums.enKeyType.Item
                 sWhere = String.Format(" GUID = '{0}'", sender.SingleRecord)
-            Case cdo.Enums.enKeyType.ForeignParent
+            Case cdo.Enums.enKeyType.Parent
                 sWhere = String.Empty
-            Case cdo.Enums.enKeyType.PrimaryList
+            Case cdo.Enums.enKeyType.ItemList
                 ' A row matches when its GUID text appears anywhere inside the ";"-separated list
                 ' string, so the in-memory filter tests substring containment rather than
                 ' splitting the list into items.
                 sWhere = String.Format(" '{0}' LIKE '%' + CONVERT(GUID,'System.String') + '%' ", sender.MultipleRecords)
-            Case cdo.Enums.enKeyType.ForeignParentList
+            Case cdo.Enums.enKeyType.ParentList
                 sWhere = String.Empty
             Case Else
                 sWhere = String.Empty

@@ -65,7 +65,7 @@ Public Class doMacchina
 
                 Select Case cmdhelper.KeyType
 
-                    Case Library.Enums.enKeyType.GUID
+                    Case Library.Enums.enKeyType.Item
 
                         Rows = TA_Macchina.FillByMacchinaGUID(dsCEM.Macchina,
                                                               cmdhelper.SingleRecord)
@@ -87,18 +87,18 @@ Public Class doMacchina
 
                         End If
 
-                    Case Library.Enums.enKeyType.ParentGUID
+                    Case Library.Enums.enKeyType.Parent
 
                         Rows = TA_Macchina.FillByProgettoGUID(dsCEM.Macchina,
                                                               cmdhelper.SingleRecord)
 
-                    Case Library.Enums.enKeyType.GUIDList
+                    Case Library.Enums.enKeyType.ItemList
 
                         Rows = TA_Macchina.FillByItemList(dsCEM.Macchina,
                                                           cmdhelper.MultipleRecords,
                                                           ";")
 
-                    Case Library.Enums.enKeyType.ParentGUIDList
+                    Case Library.Enums.enKeyType.ParentList
 
                         Rows = TA_Macchina.FillByParentList(dsCEM.Macchina,
                                                             cmdhelper.MultipleRecords,
@@ -125,25 +125,25 @@ Public Class doMacchina
 
                     Select Case cmdhelper.KeyType
 
-                        Case Library.Enums.enKeyType.GUID
+                        Case Library.Enums.enKeyType.Item
 
                             TA_relMacchinaNorma.FillByMacchinaGUID(dsCEM.relMacchinaNorma,
                                                             cmdhelper.SingleRecord)
 
 
-                        Case Library.Enums.enKeyType.ParentGUID
+                        Case Library.Enums.enKeyType.Parent
 
                             TA_relMacchinaNorma.FillByMacchinaGUID(dsCEM.relMacchinaNorma,
                                                             cmdhelper.SingleRecord)
 
-                        Case Library.Enums.enKeyType.GUIDList
+                        Case Library.Enums.enKeyType.ItemList
 
                             TA_relMacchinaNorma.FillByParentList(dsCEM.relMacchinaNorma,
                                                               cmdhelper.MultipleRecords,
                                                               ";")
 
                         ' For a list of parent keys, no machine/standard links are loaded.
-                        Case Library.Enums.enKeyType.ParentGUIDList
+                        Case Library.Enums.enKeyType.ParentList
 
                         Case Else
 
@@ -168,7 +168,7 @@ Public Class doMacchina
 
                     Select Case cmdhelper.KeyType
 
-                        Case Library.Enums.enKeyType.GUID, Library.Enums.enKeyType.ParentGUID
+                        Case Library.Enums.enKeyType.Item, Library.Enums.enKeyType.Parent
 
                             TA_FascicoloTecnico.FillByMacchinaGUID(dsCEM.FascicoloTecnico,
                                                                 cmdhelper.SingleRecord)
@@ -185,7 +185,7 @@ Public Class doMacchina
                             End If
 
 
-                        Case Library.Enums.enKeyType.GUIDList
+                        Case Library.Enums.enKeyType.ItemList
 
                             TA_FascicoloTecnico.FillByParentList(dsCEM.FascicoloTecnico,
                                                               cmdhelper.MultipleRecords,
@@ -386,14 +386,14 @@ Public Class doMacchina
             ReturnStr &= " " & exDB.Message
 
             command.LastException = exDB
-            command.CommandState = Library.Enums.enDataObjectCommandState.Errore
+            command.CommandState = Library.Enums.enDataObjectCommandState.Aborted
 
         Catch ex As Exception
 
             ReturnStr &= " " & ex.Message
 
             command.LastException = ex
-            command.CommandState = Library.Enums.enDataObjectCommandState.Errore
+            command.CommandState = Library.Enums.enDataObjectCommandState.Aborted
 
         Finally
 
@@ -671,18 +671,18 @@ Public Class doMacchina
         Dim sFilter As String = String.Empty
 
         Select Case sender.KeyType
-            Case Library.Enums.enKeyType.GUID
+            Case Library.Enums.enKeyType.Item
                 sFilter = String.Format(" GUID = '{0}' ",
                                         sender.SingleRecord)
-            Case Library.Enums.enKeyType.ParentGUID
+            Case Library.Enums.enKeyType.Parent
                 sFilter = String.Format(" GUIDP_Progetto = '{0}' ",
                                         sender.SingleRecord)
-            Case Library.Enums.enKeyType.GUIDList
+            Case Library.Enums.enKeyType.ItemList
                 ' This matches a row when its GUID text appears anywhere in the ';'-joined
                 ' list. For example, "a;b" selects the rows whose GUID is a or b.
                 sFilter = String.Format(" '{0}' LIKE '%' + CONVERT(GUID,'System.String') + '%' ",
                                         sender.MultipleRecords)
-            Case Library.Enums.enKeyType.ParentGUIDList
+            Case Library.Enums.enKeyType.ParentList
                 sFilter = String.Format(" '{0}' LIKE '%' + CONVERT(GUIDP_Progetto,'System.String') + '%' ",
                                         sender.MultipleRecords)
             Case Else
@@ -1493,7 +1493,7 @@ Public Class doMacchina
 
                     Dim cFTCommand As Library.DataObjectCommand = command.GetCopy("FillIndex",
                                                                                   CType(command.Progress,
-                                                                                        DataSet),
+                                                                                        Library.DataObjectCommandProgress),
                                                                                   Nothing)
                     ' The copied command carries the same index, so the technical files are
                     ' appended to it rather than returned separately.
@@ -1525,7 +1525,7 @@ Public Class doMacchina
                         ' ClearBeforeFill is turned off so the links are added to ds alongside
                         ' the rows already loaded.
                         relMacchinaNormaCommand.LoadParameters(String.Empty).ClearBeforeFill = False
-                        relMacchinaNormaCommand.KeyType = Library.Enums.enKeyType.ParentGUIDList
+                        relMacchinaNormaCommand.KeyType = Library.Enums.enKeyType.ParentList
 
 
                         relMacchinaNormaDataObject.Fill(ds, relMacchinaNormaCommand)

@@ -16,7 +16,7 @@ Imports Jallavik.Macchine.Datasets.cemfuDataSetTableAdapters
 ''' standards.
 ''' </summary>
 <DataObject("cemfu.sqlclient", "Norma") _
-> Public Class doNorma
+> Partial Public Class doNorma
     Implements IDataObject(Of DataSet)
 
     Private lisCompanions As List(Of IDataObjectCompanion) = Nothing
@@ -49,15 +49,15 @@ Imports Jallavik.Macchine.Datasets.cemfuDataSetTableAdapters
 
                     Select Case DareCommand.KeyType
 
-                        Case enKeyType.SingleRecord
+                        Case enKeyType.Item
                             nRecs = daT1.FillByNormaGUID(dsT.Norma, DareCommand.SingleRecord)
 
-                        Case enKeyType.MultipleRecords
+                        Case enKeyType.ItemList
                             nRecs = daT1.FillByItemList(dsT.Norma, DareCommand.MultipleRecords, ";")
 
                         ' Nothing is read here for father keys, so nRecs stays 0 and every
                         ' child load below is skipped too.
-                        Case enKeyType.FatherGUID, enKeyType.MultipleFatherGUID
+                        Case enKeyType.Parent, enKeyType.ParentList
                             Exit Select
 
                         Case Else
@@ -85,7 +85,7 @@ Imports Jallavik.Macchine.Datasets.cemfuDataSetTableAdapters
                                 ' The child command name is the parent's name with
                                 ' ".Requisito" appended.
                                 Dim cmdChild As DataObjectCommand = command.GetCopy(command.Name & ".Requisito", "Requisito", rTemp.GUID)
-                                cmdChild.KeyType = enKeyType.FatherGUID
+                                cmdChild.KeyType = enKeyType.Parent
                                 dataObj.Fill(ds, cmdChild)
                             Else
                                 Dim sTemp As StringBuilder = Nothing
@@ -100,7 +100,7 @@ Imports Jallavik.Macchine.Datasets.cemfuDataSetTableAdapters
                                 If sTemp IsNot Nothing Then
                                     Dim dataObj As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("Requisito", True, False)
                                     Dim cmdChild As DataObjectCommand = command.GetCopy(command.Name & ".Requisito", "Requisito", sTemp.ToString)
-                                    cmdChild.KeyType = enKeyType.MultipleFatherGUID
+                                    cmdChild.KeyType = enKeyType.ParentList
                                     dataObj.Fill(ds, cmdChild)
                                 End If
                             End If
@@ -118,10 +118,10 @@ Imports Jallavik.Macchine.Datasets.cemfuDataSetTableAdapters
                             ' key. A MultipleRecords load gets no relRTFAllegato rows.
                             Select Case DareCommand.KeyType
 
-                                Case enKeyType.SingleRecord
+                                Case enKeyType.Item
                                     daT1.FillByNormaGUID(dsT.relRTFAllegato, DareCommand.SingleRecord)
 
-                                Case enKeyType.MultipleRecords, enKeyType.FatherGUID, enKeyType.MultipleFatherGUID
+                                Case enKeyType.ItemList, enKeyType.Parent, enKeyType.ParentList
                                     Exit Select
 
                                 Case Else 'KeyValue, ComplexValue
@@ -145,10 +145,10 @@ Imports Jallavik.Macchine.Datasets.cemfuDataSetTableAdapters
                             ' are loaded only for a single record or the default key.
                             Select Case DareCommand.KeyType
 
-                                Case enKeyType.SingleRecord
+                                Case enKeyType.Item
                                     daT1.FillByNormaGUID(dsT.fraBLOB, DareCommand.SingleRecord)
 
-                                Case enKeyType.MultipleRecords, enKeyType.FatherGUID, enKeyType.MultipleFatherGUID
+                                Case enKeyType.ItemList, enKeyType.Parent, enKeyType.ParentList
                                     Exit Select
 
                                 Case Else 'KeyValue, ComplexValue
@@ -215,7 +215,7 @@ Imports Jallavik.Macchine.Datasets.cemfuDataSetTableAdapters
                             If isRequisitoChild Then
                                 If daChild Is Nothing Then daChild = FactoryParent.Create(Of DataSet)("Requisito", True, False)
                                 Dim cmdChild As DataObjectCommand = command.GetCopy(command.Name & ".Requisito", "Requisito", rT.GUID)
-                                cmdChild.KeyType = enKeyType.FatherGUID
+                                cmdChild.KeyType = enKeyType.Parent
                                 daChild.Update(ds, cmdChild)
 
                             End If
@@ -248,7 +248,7 @@ Imports Jallavik.Macchine.Datasets.cemfuDataSetTableAdapters
                             If sTemp IsNot Nothing Then
                                 If daChild Is Nothing Then daChild = FactoryParent.Create(Of DataSet)("Requisito", True, False)
                                 Dim cmdChild As DataObjectCommand = command.GetCopy(command.Name & ".Requisito", "Requisito", sTemp.ToString)
-                                cmdChild.KeyType = enKeyType.MultipleFatherGUID
+                                cmdChild.KeyType = enKeyType.ParentList
                                 daChild.Update(ds, cmdChild)
                             End If
                         End If
@@ -270,14 +270,14 @@ Imports Jallavik.Macchine.Datasets.cemfuDataSetTableAdapters
                     sResult.Append("!")
                     sResult.Append(dbx.Message)
                     command.LastException = dbx
-                    command.CommandState = enDataObjectCommandState.ExecuteError
+                    command.CommandState = enDataObjectCommandState.Aborted
 
                 Catch ex As Exception
 
                     sResult.Append("!")
                     sResult.Append(ex.Message)
                     command.LastException = ex
-                    command.CommandState = enDataObjectCommandState.ExecuteError
+                    command.CommandState = enDataObjectCommandState.Aborted
 
                 Finally
 
@@ -362,16 +362,16 @@ Imports Jallavik.Macchine.Datasets.cemfuDataSetTableAdapters
 
         Select Case sender.KeyType
 
-            Case enKeyType.SingleRecord
+            Case enKeyType.Item
                 sFilter = String.Format(" GUID = '{0}'", sender.SingleRecord)
 
-            Case enKeyType.FatherGUID
+            Case enKeyType.Parent
                 sFilter = String.Format(" GUIDP_Societa = '{0}'", sender.SingleRecord)
 
-            Case enKeyType.MultipleRecords
+            Case enKeyType.ItemList
                 sFilter = String.Format(" '{0}' LIKE '%' + CONVERT(GUID,'System.String') + '%' ", sender.MultipleRecords)
 
-            Case enKeyType.MultipleFatherGUID
+            Case enKeyType.ParentList
                 sFilter = String.Format(" '{0}' LIKE '%' + CONVERT(GUIDP_Societa,'System.String') + '%' ", sender.MultipleRecords)
 
             Case Else

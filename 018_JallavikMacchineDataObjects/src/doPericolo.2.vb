@@ -6,7 +6,7 @@ Imports Jallavik.Macchine.Datasets
 ''' DataObjectHelper Before and After calls.
 ''' </summary>
 <Jallavik.DataObjects.Library.DataObject("cemfu.sqlclient", "norPericolo")>
-Public Class doPericolo
+Partial Public Class doPericolo
 
     Implements Jallavik.DataObjects.Library.Interfaces.IDataObject(Of System.Data.DataSet)
 
@@ -55,17 +55,17 @@ Public Class doPericolo
                     ' in base alla chiave inserisce i parametri ricavati dalla tabella
                     Select Case cmdhelper.KeyType
 
-                        Case Jallavik.DataObjects.Library.Enums.enKeyType.SingleRecord
+                        Case Jallavik.DataObjects.Library.Enums.enKeyType.Item
 
                             daPericolo.FillByPericoloGUID(myDataSet.norPericolo, cmdhelper.SingleRecord)
 
-                        Case Jallavik.DataObjects.Library.Enums.enKeyType.MultipleRecord
+                        Case Jallavik.DataObjects.Library.Enums.enKeyType.ItemList
 
                             daPericolo.FillByItemList(myDataSet.norPericolo, cmdhelper.MultipleRecords, ";")
 
                         ' Master keys load nothing from the database here; they are only used
                         ' when filtering in memory.
-                        Case Jallavik.DataObjects.Library.Enums.enKeyType.GUIDMaster, Jallavik.DataObjects.Library.Enums.enKeyType.GUIDMasterMultiple
+                        Case Jallavik.DataObjects.Library.Enums.enKeyType.Parent, Jallavik.DataObjects.Library.Enums.enKeyType.ParentList
 
                         Case Else
 
@@ -220,7 +220,7 @@ Public Class doPericolo
                     sbReturn.Append(ex.Message)
 
                     command.LastException = ex
-                    command.CommandState = Jallavik.DataObjects.Library.Enums.enDataObjectCommandState.Warning
+                    command.CommandState = Jallavik.DataObjects.Library.Enums.enDataObjectCommandState.Aborted
 
                 Catch ex As Exception
 
@@ -228,7 +228,7 @@ Public Class doPericolo
                     sbReturn.Append(ex.Message)
 
                     command.LastException = ex
-                    command.CommandState = Jallavik.DataObjects.Library.Enums.enDataObjectCommandState.Warning
+                    command.CommandState = Jallavik.DataObjects.Library.Enums.enDataObjectCommandState.Aborted
 
                 Finally
 
@@ -372,23 +372,23 @@ Public Class doPericolo
         ' in base alla chiave inserisce i parametri ricavati dalla tabella
         Select Case sender.KeyType
 
-            Case Jallavik.DataObjects.Library.Enums.enKeyType.SingleRecord
+            Case Jallavik.DataObjects.Library.Enums.enKeyType.Item
 
                 sbFilter.AppendFormat(" GUID = '{0}' ", sender.SingleRecord.ToString)
                 If bMaster Then sbFilter.Append(" AND Stato <> 'SHA' ")
 
-            Case Jallavik.DataObjects.Library.Enums.enKeyType.GUIDMaster
+            Case Jallavik.DataObjects.Library.Enums.enKeyType.Parent
 
                 sbFilter.AppendFormat(" GUIDP_norPericoloMaster = '{0}' ", sender.SingleRecord.ToString)
 
-            Case Jallavik.DataObjects.Library.Enums.enKeyType.MultipleRecord
+            Case Jallavik.DataObjects.Library.Enums.enKeyType.ItemList
 
                 ' The list match is a substring test: a row matches when its GUID text appears
                 ' anywhere in the ";"-separated string. For example "a;b" matches rows with
                 ' GUID a or b.
                 sbFilter.AppendFormat(" '{0}' LIKE '%' + CONVERT(GUID,'System.String') + '%' ", sender.MultipleRecords)
 
-            Case Jallavik.DataObjects.Library.Enums.enKeyType.GUIDMasterMultiple
+            Case Jallavik.DataObjects.Library.Enums.enKeyType.ParentList
 
                 sbFilter.AppendFormat(" '{0}' LIKE '%' + CONVERT(GUIDP_norPericoloMaster,'System.String') + '%' ", sender.MultipleRecords)
 
@@ -857,17 +857,17 @@ Public Class doPericolo
             ' in base alla chiave inserisce i parametri ricavati dalla tabella
             Select Case cmdhelper.KeyType
 
-                Case Jallavik.DataObjects.Library.Enums.enKeyType.SingleRecord
+                Case Jallavik.DataObjects.Library.Enums.enKeyType.Item
 
                     sbFilter.AppendFormat(" WHERE GUID = '{0}' ", cmdhelper.SingleRecord.ToString)
                     bDeleteAll = True
 
-                Case Jallavik.DataObjects.Library.Enums.enKeyType.GUIDMaster
+                Case Jallavik.DataObjects.Library.Enums.enKeyType.Parent
 
                     sbFilter.AppendFormat(" WHERE GUIDP_norPericoloMaster = '{0}' ", cmdhelper.SingleRecord.ToString)
                     bDeleteAll = True
 
-                Case Jallavik.DataObjects.Library.Enums.enKeyType.MultipleRecord
+                Case Jallavik.DataObjects.Library.Enums.enKeyType.ItemList
 
                     ' The whole list goes in as one parameter and is split on ";" by
                     ' dbo.F_Split on the server.
@@ -878,7 +878,7 @@ Public Class doPericolo
                     ' record or single master keys.
                     bNumeric = True
 
-                Case Jallavik.DataObjects.Library.Enums.enKeyType.GUIDMasterMultiple
+                Case Jallavik.DataObjects.Library.Enums.enKeyType.ParentList
 
                     sbFilter.AppendFormat(" WHERE GUIDP_norPericoloMaster IN (SELECT CAST (Value AS uniqueidentifier) FROM dbo.F_Split (@Records, '{0}') ) ", ";")
                     lisParams.Add(New SqlClient.SqlParameter("@Records", String.Format("{0}", cmdhelper.MultipleRecords)))

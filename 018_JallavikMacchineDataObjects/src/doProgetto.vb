@@ -62,13 +62,13 @@ Public Class doProgetto
                     ' and idLista and ElencoDiParent take ";"-separated lists of project or
                     ' Azienda GUIDs. Any other key type loads the whole table.
                     Select Case cmdHelper.KeyType
-                        Case Enums.enKeyType.GUID
+                        Case Enums.enKeyType.Item
                             nRecords = theAdapter.FillByProgettoGUID(theDatadet.Progetto, cmdHelper.SingleRecord)
-                        Case Enums.enKeyType.ParentGUID
+                        Case Enums.enKeyType.Parent
                             nRecords = theAdapter.FillByAziendaGUID(theDatadet.Progetto, cmdHelper.SingleRecord)
-                        Case Enums.enKeyType.idLista
+                        Case Enums.enKeyType.ItemList
                             nRecords = theAdapter.FillByItemList(theDatadet.Progetto, cmdHelper.MultipleRecords, ";")
-                        Case Enums.enKeyType.ElencoDiParent
+                        Case Enums.enKeyType.ParentList
                             nRecords = theAdapter.FillByParentList(theDatadet.Progetto, cmdHelper.MultipleRecords, ";")
                         Case Else
                             nRecords = theAdapter.Fill(theDatadet.Progetto)
@@ -86,13 +86,13 @@ Public Class doProgetto
                         ' For both GUID and ParentGUID, machines are filtered by project GUID
                         ' using SingleRecord.
                         Select Case cmdHelper.KeyType
-                            Case Enums.enKeyType.GUID
+                            Case Enums.enKeyType.Item
                                 theAdapter.FillByProgettoGUID(theDatadet.Macchina, cmdHelper.SingleRecord)
-                            Case Enums.enKeyType.ParentGUID
+                            Case Enums.enKeyType.Parent
                                 theAdapter.FillByProgettoGUID(theDatadet.Macchina, cmdHelper.SingleRecord)
-                            Case Enums.enKeyType.idLista
+                            Case Enums.enKeyType.ItemList
                                 theAdapter.FillByParentList(theDatadet.Macchina, cmdHelper.MultipleRecords, ";")
-                            Case Enums.enKeyType.ElencoDiParent
+                            Case Enums.enKeyType.ParentList
                             Case Else
                                 theAdapter.Fill(theDatadet.Macchina)
                         End Select
@@ -112,11 +112,11 @@ Public Class doProgetto
                             ' Only the GUID key and unrecognised key types fill this view. The
                             ' other key types leave the table as it was.
                             Select Case cmdHelper.KeyType
-                                Case Enums.enKeyType.GUID
+                                Case Enums.enKeyType.Item
                                     theAdapter.FillByProgettoGUID(theDatadet.ProgettoLineaView, cmdHelper.SingleRecord)
-                                Case Enums.enKeyType.ParentGUID
-                                Case Enums.enKeyType.idLista
-                                Case Enums.enKeyType.ElencoDiParent
+                                Case Enums.enKeyType.Parent
+                                Case Enums.enKeyType.ItemList
+                                Case Enums.enKeyType.ParentList
 
                                 Case Else
                                     theAdapter.Fill(theDatadet.ProgettoLineaView)
@@ -182,11 +182,11 @@ Public Class doProgetto
                 ' rolled back here.
                 msg = String.Concat(msg, " ", ex.Message)
                 command.LastException = ex
-                command.CommandState = Enums.enDataObjectCommandState.GenericError
+                command.CommandState = Enums.enDataObjectCommandState.Aborted
             Catch ex As Exception
                 msg = String.Concat(msg, " ", ex.Message)
                 command.LastException = ex
-                command.CommandState = Enums.enDataObjectCommandState.GenericError
+                command.CommandState = Enums.enDataObjectCommandState.Aborted
             Finally
                 ' ReturnValue always gets the count summary. With no child tables, two new
                 ' projects and nothing deleted, it reads " returns  Progetto=2 Progetto=0".
@@ -279,15 +279,15 @@ Public Class doProgetto
         Dim sFilter As String = String.Empty
 
         Select Case sender.KeyType
-            Case enKeyType.GUID
+            Case enKeyType.Item
                 sFilter = String.Format(" GUID = '{0}'", sender.SingleRecord)
-            Case enKeyType.ParentGUID
+            Case enKeyType.Parent
                 sFilter = String.Format(" GUIDP_Azienda = '{0}' ", sender.SingleRecord)
-            Case enKeyType.idLista
+            Case enKeyType.ItemList
                 ' A row matches when its GUID text appears anywhere in the ";"-separated list.
                 ' For example, the list "a;b" matches rows whose GUID is "a" or "b".
                 sFilter = String.Format(" '{0}' LIKE '%' + CONVERT(GUID,'System.String') + '%' ", sender.MultipleRecords)
-            Case enKeyType.ElencoDiParent
+            Case enKeyType.ParentList
                 sFilter = String.Format(" '{0}' LIKE '%' + CONVERT(GUIDP_Azienda,'System.String') + '%' ", sender.MultipleRecords)
             Case Else
                 sFilter = String.Empty

@@ -16,7 +16,7 @@ Public Class doRelARCampoCartello
 #Region "PROPERTY"
 #Region "COMPANION"
     Private lisCompanions As List(Of IDataObjectCompanion) = Nothing
-    Public ReadOnly Property Companions As List(Of IDataObjectCompanion)
+    Public ReadOnly Property Companions As List(Of IDataObjectCompanion) Implements IDataObject(Of DataSet).Companions
         Get
             ' The list is created on first access, so this property never returns Nothing.
             If lisCompanions Is Nothing Then
@@ -85,7 +85,7 @@ Public Class doRelARCampoCartello
                         End If
                     End If
                     Select Case cmdhelper.KeyType
-                        Case enKeyType.Identity, enKeyType.PrimaryKey
+                        Case enKeyType.Parent, enKeyType.Item
                             Select Case loadkey
                                 Case "Parent1"
                                     ri = ta.FillByParent1(dt.relARCampoCartello, cmdhelper.SingleRecord)
@@ -98,7 +98,7 @@ Public Class doRelARCampoCartello
                                 Case Else
                                     ri = ta.Fill(dt.relARCampoCartello)
                             End Select
-                        Case enKeyType.IdentityList, enKeyType.PrimaryKeyList
+                        Case enKeyType.ParentList, enKeyType.ItemList
                             Select Case loadkey
                                 Case "Parent1"
                                     ' The key list is passed with ";" as the separator, the
@@ -138,7 +138,7 @@ Public Class doRelARCampoCartello
                                     ' target table, e.g. "cmd.norCartello", and is keyed by
                                     ' this row's GUID_norCartello.
                                     Dim cmdfill As DataObjectCommand = command.GetCopy(String.Concat(command.Name, ".norCartello"), "norCartello", rw.GUID_norCartello)
-                                    cmdfill.KeyType = enKeyType.PrimaryKey
+                                    cmdfill.KeyType = enKeyType.Item
                                     'Load Parent dataset
                                     objParent.Fill(ds, cmdfill)
                                 End If
@@ -147,7 +147,7 @@ Public Class doRelARCampoCartello
                                     ' The child documents are keyed by this row's
                                     ' GUIDP_ARCampo.
                                     Dim cmdfill As DataObjectCommand = command.GetCopy(String.Concat(command.Name, ".docFTVRSchedaARCampo"), "docFTVRSchedaARCampo", rw.GUIDP_ARCampo)
-                                    cmdfill.KeyType = enKeyType.PrimaryKey
+                                    cmdfill.KeyType = enKeyType.Item
                                     'Load Child dataset
                                     objChild.Fill(ds, cmdfill)
                                 End If
@@ -181,14 +181,14 @@ Public Class doRelARCampoCartello
                                 If sbpar IsNot Nothing Then
                                     Dim objParent As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("norCartello", True, False)
                                     Dim cmdfill As DataObjectCommand = command.GetCopy(String.Concat(command.Name, ".norCartello"), "norCartello", sbpar.ToString)
-                                    cmdfill.KeyType = enKeyType.PrimaryKeyList
+                                    cmdfill.KeyType = enKeyType.ItemList
                                     'Load Parent dataset
                                     objParent.Fill(ds, cmdfill)
                                 End If
                                 If sbchi IsNot Nothing Then
                                     Dim objChild As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("docFTVRSchedaARCampo", True, False)
                                     Dim cmdfill As DataObjectCommand = command.GetCopy(String.Concat(command.Name, ".docFTVRSchedaARCampo"), "docFTVRSchedaARCampo", sbchi.ToString)
-                                    cmdfill.KeyType = enKeyType.PrimaryKeyList
+                                    cmdfill.KeyType = enKeyType.ItemList
                                     'Load Child dataset
                                     objChild.Fill(ds, cmdfill)
                                 End If
@@ -238,7 +238,7 @@ Public Class doRelARCampoCartello
                                 End If
                                 'Update data to Dataset with command
                                 Dim cmdupdate As DataObjectCommand = command.GetCopy(String.Concat(command.Name, ".norCartello"), "norCartello", rw.GUID_norCartello)
-                                cmdupdate.KeyType = enKeyType.PrimaryKey
+                                cmdupdate.KeyType = enKeyType.Item
                                 'Update relationship datatable
                                 objParent.Update(ds, cmdupdate)
                             End If
@@ -248,7 +248,7 @@ Public Class doRelARCampoCartello
                                 End If
                                 'Update data to Dataset with command
                                 Dim cmdupdate As DataObjectCommand = command.GetCopy(String.Concat(command.Name, ".docFTVRSchedaARCampo"), "docFTVRSchedaARCampo", rw.GUIDP_ARCampo)
-                                cmdupdate.KeyType = enKeyType.PrimaryKey
+                                cmdupdate.KeyType = enKeyType.Item
                                 'Update relationship datatable
                                 objChild.Update(ds, cmdupdate)
                             End If
@@ -297,7 +297,7 @@ Public Class doRelARCampoCartello
                                 End If
                                 'Update data to Dataset with command
                                 Dim cmdupdate As DataObjectCommand = command.GetCopy(String.Concat(command.Name, ".norCartello"), "norCartello", sbpar.ToString)
-                                cmdupdate.KeyType = enKeyType.PrimaryKeyList
+                                cmdupdate.KeyType = enKeyType.ItemList
                                 'Update relationship datatable
                                 objParent.Update(ds, cmdupdate)
                             End If
@@ -307,7 +307,7 @@ Public Class doRelARCampoCartello
                                 End If
                                 'Update data to Dataset with command
                                 Dim cmdupdate As DataObjectCommand = command.GetCopy(String.Concat(command.Name, ".docFTVRSchedaARCampo"), "docFTVRSchedaARCampo", sbchi.ToString)
-                                cmdupdate.KeyType = enKeyType.PrimaryKeyList
+                                cmdupdate.KeyType = enKeyType.ItemList
                                 'Update relationship datatable
                                 objChild.Update(ds, cmdupdate)
                             End If
@@ -338,12 +338,12 @@ Public Class doRelARCampoCartello
                     sb.Append("!")
                     sb.Append(ex.Message)
                     command.LastException = ex
-                    command.CommandState = enDataObjectCommandState.ConcurrencyError
+                    command.CommandState = enDataObjectCommandState.Aborted
                 Catch ex As System.Exception
                     sb.Append("!")
                     sb.Append(ex.Message)
                     command.LastException = ex
-                    command.CommandState = enDataObjectCommandState.ExecuteError
+                    command.CommandState = enDataObjectCommandState.Aborted
                 Finally
                     sb.Append("}")
                     command.ReturnValue = sb.ToString
@@ -368,16 +368,16 @@ Public Class doRelARCampoCartello
         ' PrimaryKey filters on GUID_norCartello and Identity filters on GUIDP_ARCampo. Any
         ' other key type leaves the filter empty, which matches every row.
         Select Case sender.KeyType
-            Case enKeyType.PrimaryKey
+            Case enKeyType.Item
                 flt = String.Format(" GUID_norCartello = '{0}' ", sender.SingleRecord)
-            Case enKeyType.Identity
+            Case enKeyType.Parent
                 flt = String.Format(" GUIDP_ARCampo = '{0}' ", sender.SingleRecord)
-            Case enKeyType.PrimaryKeyList
+            Case enKeyType.ItemList
                 ' A row is kept when the text of its GUID_norCartello appears anywhere in the
                 ' joined key list. For example, the list "g1;g2" keeps the rows whose
                 ' GUID_norCartello is g1 or g2.
                 flt = String.Format(" '{0}' LIKE '%' + CONVERT(GUID_norCartello,'System.String') + '%' ", sender.MultipleRecords)
-            Case enKeyType.IdentityList
+            Case enKeyType.ParentList
                 ' The same containment match as above, applied to GUIDP_ARCampo.
                 flt = String.Format(" '{0}' LIKE '%' + CONVERT(GUIDP_ARCampo,'System.String') + '%' ", sender.MultipleRecords)
             Case Else

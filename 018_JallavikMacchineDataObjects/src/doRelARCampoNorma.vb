@@ -52,7 +52,7 @@ Public Function Fill(ds As DataSet, command As DataObjectCommand) As DataSet Imp
                 End If
 
                 Select Case cmdhelper.KeyType
-                    Case enKeyType.Key, enKeyType.CompositeKey
+                    Case enKeyType.Item, enKeyType.Parent
 
                         If sKey = "Parent1" Then
                             iRowCount = tableAdapter_relARCampoNorma.FillByParent1(dsSpecifc.relARCampoNorma, cmdhelper.SingleRecord)
@@ -65,7 +65,7 @@ Public Function Fill(ds As DataSet, command As DataObjectCommand) As DataSet Imp
                             iRowCount = tableAdapter_relARCampoNorma.Fill(dsSpecifc.relARCampoNorma)
                         End If
 
-                    Case enKeyType.List, enKeyType.CompositeList
+                    Case enKeyType.ItemList, enKeyType.ParentList
 
                         If sKey = "Parent1" Then
                             ' The list for these queries is ";"-separated, the same separator
@@ -112,7 +112,7 @@ Public Function Fill(ds As DataSet, command As DataObjectCommand) As DataSet Imp
                             If FillNorma Then
                                 Dim dObj = FactoryParent.Create(Of DataSet)("Norma", True, False)
                                 Dim cmd As DataObjectCommand = command.GetCopy(command.Name + ".Norma", "Norma", row.GUID_Norma)
-                                cmd.KeyType = enKeyType.Key
+                                cmd.KeyType = enKeyType.Item
                                 ' Child rows are loaded into the same DataSet that was passed
                                 ' in.
                                 dObj.Fill(ds, cmd)
@@ -121,7 +121,7 @@ Public Function Fill(ds As DataSet, command As DataObjectCommand) As DataSet Imp
                             If FillSchedaARCampo Then
                                 Dim dObj = FactoryParent.Create(Of DataSet)("docFTVRSchedaARCampo", True, False)
                                 Dim cmd As DataObjectCommand = command.GetCopy(command.Name + ".docFTVRSchedaARCampo", "docFTVRSchedaARCampo", row.GUIDP_ARCampo)
-                                cmd.KeyType = enKeyType.Key
+                                cmd.KeyType = enKeyType.Item
                                 dObj.Fill(ds, cmd)
                             End If
 
@@ -152,14 +152,14 @@ Public Function Fill(ds As DataSet, command As DataObjectCommand) As DataSet Imp
                             If sbNorma IsNot Nothing Then
                                 Dim dObj = FactoryParent.Create(Of DataSet)("Norma", True, False)
                                 Dim cmd As DataObjectCommand = command.GetCopy(command.Name + ".Norma", "Norma", sbNorma.ToString)
-                                cmd.KeyType = enKeyType.List
+                                cmd.KeyType = enKeyType.ItemList
                                 dObj.Fill(ds, cmd)
                             End If
 
                             If sbdocFTVRSchedaARCampo IsNot Nothing Then
                                 Dim dObj = FactoryParent.Create(Of DataSet)("docFTVRSchedaARCampo", True, False)
                                 Dim cmd As DataObjectCommand = command.GetCopy(command.Name + ".docFTVRSchedaARCampo", "docFTVRSchedaARCampo", sbdocFTVRSchedaARCampo.ToString)
-                                cmd.KeyType = enKeyType.List
+                                cmd.KeyType = enKeyType.ItemList
                                 dObj.Fill(ds, cmd)
                             End If
 
@@ -227,7 +227,7 @@ Public Function Update(ds As DataSet, command As DataObjectCommand) As DataSet I
                             End If
 
                             Dim cmd As DataObjectCommand = command.GetCopy(command.Name + ".Norma", "Norma", rowCurrent.GUID_Norma)
-                            cmd.KeyType = enKeyType.Key
+                            cmd.KeyType = enKeyType.Item
                             dObjNorma.Update(ds, cmd)
 
                         End If
@@ -239,7 +239,7 @@ Public Function Update(ds As DataSet, command As DataObjectCommand) As DataSet I
                             End If
 
                             Dim cmd As DataObjectCommand = command.GetCopy(command.Name + ".docFTVRSchedaARCampo", "docFTVRSchedaARCampo", rowCurrent.GUIDP_ARCampo)
-                            cmd.KeyType = enKeyType.Key
+                            cmd.KeyType = enKeyType.Item
                             dObjSchedaARCampo.Update(ds, cmd)
 
                         End If
@@ -286,7 +286,7 @@ Public Function Update(ds As DataSet, command As DataObjectCommand) As DataSet I
                                 End If
 
                                 Dim cmd As DataObjectCommand = command.GetCopy(command.Name + ".Norma", "Norma", sbNorma.ToString)
-                                cmd.KeyType = enKeyType.List
+                                cmd.KeyType = enKeyType.ItemList
                                 dObjNorma.Update(ds, cmd)
 
                             End If
@@ -298,7 +298,7 @@ Public Function Update(ds As DataSet, command As DataObjectCommand) As DataSet I
                                 End If
 
                                 Dim cmd As DataObjectCommand = command.GetCopy(command.Name + ".docFTVRSchedaARCampo", "docFTVRSchedaARCampo", sbdocFTVRSchedaARCampo.ToString)
-                                cmd.KeyType = enKeyType.List
+                                cmd.KeyType = enKeyType.ItemList
                                 dObjSchedaARCampo.Update(ds, cmd)
 
                             End If
@@ -338,7 +338,7 @@ Public Function Update(ds As DataSet, command As DataObjectCommand) As DataSet I
                 sbReturnValue.Append(ex.Message)
 
                 command.LastException = ex
-                command.CommandState = enDataObjectCommandState.Error
+                command.CommandState = enDataObjectCommandState.Aborted
 
             Catch ex As Exception
 
@@ -346,7 +346,7 @@ Public Function Update(ds As DataSet, command As DataObjectCommand) As DataSet I
                 sbReturnValue.Append(ex.Message)
 
                 command.LastException = ex
-                command.CommandState = enDataObjectCommandState.Error
+                command.CommandState = enDataObjectCommandState.Aborted
 
             Finally
 
@@ -413,16 +413,16 @@ Private Sub cmdhelper_Filter(sender As DataObjectCommandHelper(Of relARCampoNorm
     Dim sFilter As String = String.Empty
 
     Select Case sender.KeyType
-        Case enKeyType.Key
+        Case enKeyType.Item
             ' MUST return only one row
             sFilter = String.Format(" GUID_Norma = '{0}' ", sender.SingleRecord)
-        Case enKeyType.CompositeKey
+        Case enKeyType.Parent
             ' MUST return only one row
             sFilter = String.Format(" GUIDP_ARCampo = '{0}' ", sender.SingleRecord)
-        Case enKeyType.List
+        Case enKeyType.ItemList
             ' MUST return only one or more rows
             sFilter = String.Format(" '{0}' LIKE '%' + CONVERT(GUID_Norma,'System.String') + '%' ", sender.MultipleRecords)
-        Case enKeyType.CompositeList
+        Case enKeyType.ParentList
             ' MUST return only one or more rows
             sFilter = String.Format(" '{0}' LIKE '%' + CONVERT(GUIDP_ARCampo,'System.String') + '%' ", sender.MultipleRecords)
         Case Else

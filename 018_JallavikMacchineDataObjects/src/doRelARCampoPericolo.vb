@@ -60,7 +60,7 @@ Public Class doRelARCampoPericolo
                         ' PrimaryKey and CurrentRow both pass the single key. The value of
                         ' Parent, not the key type, decides which column it is matched
                         ' against.
-                        Case enKeyType.PrimaryKey, enKeyType.CurrentRow
+                        Case enKeyType.Item, enKeyType.Parent
                             If sParent = "Parent1" Then
                                 rows = da.FillByParent1(dset.relARCampoPericolo, cmdhelper.SingleRecord)
                             ElseIf sParent = "Parent2" Then
@@ -70,7 +70,7 @@ Public Class doRelARCampoPericolo
                             Else
                                 rows = da.Fill(dset.relARCampoPericolo)
                             End If
-                        Case enKeyType.FilteredList, enKeyType.MultipleRecord
+                        Case enKeyType.ParentList, enKeyType.ItemList
                             If sParent = "Parent1" Then
                                 ' The key list is separated by ";", the same separator this
                                 ' class uses when it builds key lists for child objects.
@@ -102,13 +102,13 @@ Public Class doRelARCampoPericolo
                                 If bDO_norPericolo Then
                                     Dim doChild As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("norPericolo", True, False)
                                     Dim cmd As DataObjectCommand = command.GetCopy(command.Name & ".norPericolo", "norPericolo", row.GUID_norPericolo)
-                                    cmd.KeyType = enKeyType.PrimaryKey
+                                    cmd.KeyType = enKeyType.Item
                                     doChild.Fill(ds, cmd)
                                 End If
                                 If bDO_docFTVRSchedaARCampo Then
                                     Dim doChild As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("docFTVRSchedaARCampo", True, False)
                                     Dim cmd As DataObjectCommand = command.GetCopy(command.Name & ".docFTVRSchedaARCampo", "docFTVRSchedaARCampo", row.GUIDP_ARCampo)
-                                    cmd.KeyType = enKeyType.PrimaryKey
+                                    cmd.KeyType = enKeyType.Item
                                     doChild.Fill(ds, cmd)
                                 End If
                             Else
@@ -139,13 +139,13 @@ Public Class doRelARCampoPericolo
                                 If Not (multis Is Nothing) Then
                                     Dim doChild As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("norPericolo", True, False)
                                     Dim cmd As DataObjectCommand = command.GetCopy(command.Name & ".norPericolo", "norPericolo", multis.ToString())
-                                    cmd.KeyType = enKeyType.MultipleRecord
+                                    cmd.KeyType = enKeyType.ItemList
                                     doChild.Fill(ds, cmd)
                                 End If
                                 If Not (multip Is Nothing) Then
                                     Dim doChild As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("docFTVRSchedaARCampo", True, False)
                                     Dim cmd As DataObjectCommand = command.GetCopy(command.Name & ".docFTVRSchedaARCampo", "docFTVRSchedaARCampo", multip.ToString())
-                                    cmd.KeyType = enKeyType.MultipleRecord
+                                    cmd.KeyType = enKeyType.ItemList
                                     doChild.Fill(ds, cmd)
                                 End If
                             End If
@@ -187,7 +187,7 @@ Public Class doRelARCampoPericolo
                                     doChild1 = FactoryParent.Create(Of DataSet)("norPericolo", True, False)
                                 End If
                                 cmd = command.GetCopy(command.Name & ".norPericolo", "norPericolo", row.GUID_norPericolo)
-                                cmd.KeyType = enKeyType.PrimaryKey
+                                cmd.KeyType = enKeyType.Item
                                 doChild1.Update(ds, cmd)
                             End If
                             If bDO_docFTVRSchedaARCampo Then
@@ -195,7 +195,7 @@ Public Class doRelARCampoPericolo
                                     doChild = FactoryParent.Create(Of DataSet)("docFTVRSchedaARCampo", True, False)
                                 End If
                                 cmd = command.GetCopy(command.Name & ".docFTVRSchedaARCampo", "docFTVRSchedaARCampo", row.GUIDP_ARCampo)
-                                cmd.KeyType = enKeyType.PrimaryKey
+                                cmd.KeyType = enKeyType.Item
                                 doChild.Update(ds, cmd)
                             End If
                             ' For a single row only a changed row is sent. Deleted rows are
@@ -234,7 +234,7 @@ Public Class doRelARCampoPericolo
                                     doChild1 = FactoryParent.Create(Of DataSet)("norPericolo", True, False)
                                 End If
                                 cmd = command.GetCopy(command.Name & ".norPericolo", "norPericolo", multis.ToString())
-                                cmd.KeyType = enKeyType.MultipleRecord
+                                cmd.KeyType = enKeyType.ItemList
                                 doChild1.Update(ds, cmd)
                             End If
                             If Not (multip Is Nothing) Then
@@ -242,7 +242,7 @@ Public Class doRelARCampoPericolo
                                     doChild = FactoryParent.Create(Of DataSet)("docFTVRSchedaARCampo", True, False)
                                 End If
                                 cmd = command.GetCopy(command.Name & ".docFTVRSchedaARCampo", "docFTVRSchedaARCampo", multip.ToString())
-                                cmd.KeyType = enKeyType.MultipleRecord
+                                cmd.KeyType = enKeyType.ItemList
                                 doChild.Update(ds, cmd)
                             End If
                             ' Only added and modified rows are saved here. The children above
@@ -271,12 +271,12 @@ Public Class doRelARCampoPericolo
                     sbuilder.Append("!")
                     sbuilder.Append(dbc.Message)
                     command.LastException = dbc
-                    command.CommandState = enDataObjectCommandState.Exception
+                    command.CommandState = enDataObjectCommandState.Aborted
                 Catch ex As Exception
                     sbuilder.Append("!")
                     sbuilder.Append(ex.Message)
                     command.LastException = ex
-                    command.CommandState = enDataObjectCommandState.Exception
+                    command.CommandState = enDataObjectCommandState.Aborted
                 Finally
                     ' This always runs, so ReturnValue is set even when an exception was
                     ' recorded.
@@ -313,7 +313,7 @@ Public Class doRelARCampoPericolo
     ''' Reference to the parent factory.
     ''' </summary>
     ''' <value>The FactoryParent property gets/sets the FactoryParent value.</value>
-    Public Property FactoryParent() As DataObjectFactory
+    Public Property FactoryParent() As DataObjectFactory Implements IDataObject(Of DataSet).FactoryParent
         Get
             Return Me.cFactoryParent
         End Get
@@ -349,17 +349,17 @@ Public Class doRelARCampoPericolo
         Dim strFilter As String = String.Empty
         'filtra le tabelle
         Select Case sender.KeyType
-            Case enKeyType.PrimaryKey
+            Case enKeyType.Item
                 strFilter = String.Format(" GUID_norPericolo = '{0}' ", sender.SingleRecord)
-            Case enKeyType.CurrentRow
+            Case enKeyType.Parent
                 strFilter = String.Format(" GUIDP_ARCampo = '{0}' ", sender.SingleRecord)
-            Case enKeyType.MultipleRecord
+            Case enKeyType.ItemList
                 ' The LIKE is reversed. A row matches when its GUID, converted to text,
                 ' appears anywhere inside the key list. For example, "a;b" matches a row whose
                 ' key is "a". Any other key type gets an empty filter, which selects every
                 ' row.
                 strFilter = String.Format(" '{0}' LIKE '%' + CONVERT(GUID_norPericolo,'System.String') + '%' ", sender.MultipleRecords)
-            Case enKeyType.FilteredList
+            Case enKeyType.ParentList
                 strFilter = String.Format(" '{0}' LIKE '%' + CONVERT(GUIDP_ARCampo,'System.String') + '%' ", sender.MultipleRecords)
             Case Else
                 strFilter = String.Empty

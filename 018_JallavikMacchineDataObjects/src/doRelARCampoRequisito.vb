@@ -11,7 +11,7 @@ Imports System.Linq
 ''' Requisito and docFTVRSchedaARCampo records, but only when the command lists those tables in
 ''' ChildTables.
 ''' </summary>
-<DataObjectAttribute("cemfu.sqlclient", "relARCampoRequisito")> _
+<Jallavik.DataObjects.Library.DataObjectAttribute("cemfu.sqlclient", "relARCampoRequisito")> _
 Public Class doRelARCampoRequisito
     Implements Interfaces.IDataObject(Of DataSet)
     'IDataObject INTERFACE
@@ -42,7 +42,7 @@ Public Class doRelARCampoRequisito
                     ' The key type only chooses between a single key and a list of keys. The
                     ' Parent setting chooses which column the adapter searches.
                     Select Case cmdhelper.KeyType
-                        Case enKeyType.PrimaryKey, enKeyType.String
+                        Case enKeyType.Item, enKeyType.Parent
                             If sWichParent = "Parent1" Then
                                 lCount = cAdapter.FillByParent1(cDs.relARCampoRequisito, cmdhelper.SingleRecord)
                             ElseIf sWichParent = "Parent2" Then
@@ -52,7 +52,7 @@ Public Class doRelARCampoRequisito
                             Else
                                 lCount = cAdapter.Fill(cDs.relARCampoRequisito)
                             End If
-                        Case enKeyType.MultipleString, enKeyType.MultiplePrimaryKey
+                        Case enKeyType.ParentList, enKeyType.ItemList
                             If sWichParent = "Parent1" Then
                                 ' The adapter splits the key list on ";", the same separator the
                                 ' list filter and child key lists use.
@@ -88,7 +88,7 @@ Public Class doRelARCampoRequisito
                                     ' so its own log and state can be told apart. It is keyed by
                                     ' the row's GUID_Requisito.
                                     Dim sRequest1 As DataObjectCommand = command.GetCopy(String.Concat(command.Name, ".Requisito"), "Requisito", drtable1.GUID_Requisito)
-                                    sRequest1.KeyType = enKeyType.PrimaryKey
+                                    sRequest1.KeyType = enKeyType.Item
                                     cBo1.Fill(ds, sRequest1)
                                 End If
                                 If bRequestdocFTVRSchedaARCampo Then
@@ -96,7 +96,7 @@ Public Class doRelARCampoRequisito
                                     ' docFTVRSchedaARCampo is keyed by the row's GUIDP_ARCampo,
                                     ' not by GUID_Requisito.
                                     Dim sRequest2 As DataObjectCommand = command.GetCopy(String.Concat(command.Name, ".docFTVRSchedaARCampo"), "docFTVRSchedaARCampo", drtable1.GUIDP_ARCampo)
-                                    sRequest2.KeyType = enKeyType.PrimaryKey
+                                    sRequest2.KeyType = enKeyType.Item
                                     cBo2.Fill(ds, sRequest2)
                                 End If
                             Else
@@ -128,13 +128,13 @@ Public Class doRelARCampoRequisito
                                 If Not sV_GUID_RequisitoList Is Nothing Then
                                     Dim cBo1 As Interfaces.IDataObject(Of DataSet) = Me.FactoryParent.Create(Of DataSet)("Requisito", True, False)
                                     Dim sRequest1 As DataObjectCommand = command.GetCopy(String.Concat(command.Name, ".Requisito"), "Requisito", sV_GUID_RequisitoList.ToString())
-                                    sRequest1.KeyType = enKeyType.MultiplePrimaryKey
+                                    sRequest1.KeyType = enKeyType.ItemList
                                     cBo1.Fill(ds, sRequest1)
                                 End If
                                 If Not sV_GUIDP_ARCampoList Is Nothing Then
                                     Dim cBo2 As Interfaces.IDataObject(Of DataSet) = Me.FactoryParent.Create(Of DataSet)("docFTVRSchedaARCampo", True, False)
                                     Dim sRequest2 As DataObjectCommand = command.GetCopy(String.Concat(command.Name, ".docFTVRSchedaARCampo"), "docFTVRSchedaARCampo", sV_GUIDP_ARCampoList.ToString())
-                                    sRequest2.KeyType = enKeyType.MultiplePrimaryKey
+                                    sRequest2.KeyType = enKeyType.ItemList
                                     cBo2.Fill(ds, sRequest2)
                                 End If
                             End If
@@ -178,13 +178,13 @@ Public Class doRelARCampoRequisito
                             If bRequestRequisito Then
                                 If cBo1 Is Nothing Then cBo1 = Me.FactoryParent.Create(Of DataSet)("Requisito", True, False)
                                 Dim sSubCommand As DataObjectCommand = command.GetCopy(String.Concat(command.Name, ".Requisito"), "Requisito", row1.GUID_Requisito)
-                                sSubCommand.KeyType = enKeyType.PrimaryKey
+                                sSubCommand.KeyType = enKeyType.Item
                                 cBo1.Update(ds, sSubCommand)
                             End If
                             If bRequestdocFTVRSchedaARCampo Then
                                 If cBo2 Is Nothing Then cBo2 = Me.FactoryParent.Create(Of DataSet)("docFTVRSchedaARCampo", True, False)
                                 Dim sSubCommand As DataObjectCommand = command.GetCopy(String.Concat(command.Name, ".docFTVRSchedaARCampo"), "docFTVRSchedaARCampo", row1.GUIDP_ARCampo)
-                                sSubCommand.KeyType = enKeyType.PrimaryKey
+                                sSubCommand.KeyType = enKeyType.Item
                                 cBo2.Update(ds, sSubCommand)
                             End If
                             ' An unchanged single row never reaches the adapter, so no UPDATE
@@ -221,13 +221,13 @@ Public Class doRelARCampoRequisito
                             If sV_GUID_RequisitoList IsNot Nothing Then
                                 If cBo1 Is Nothing Then cBo1 = Me.FactoryParent.Create(Of DataSet)("Requisito", True, False)
                                 Dim sSubCommand As DataObjectCommand = command.GetCopy(String.Concat(command.Name, "Requisito"), "Requisito", sV_GUID_RequisitoList.ToString)
-                                sSubCommand.KeyType = enKeyType.MultiplePrimaryKey
+                                sSubCommand.KeyType = enKeyType.ItemList
                                 cBo1.Update(ds, sSubCommand)
                             End If
                             If sV_GUIDP_ARCampoList IsNot Nothing Then
                                 If cBo2 Is Nothing Then cBo2 = Me.FactoryParent.Create(Of DataSet)("docFTVRSchedaARCampo", True, False)
                                 Dim sSubCommand As DataObjectCommand = command.GetCopy(String.Concat(command.Name, ".docFTVRSchedaARCampo"), "docFTVRSchedaARCampo", sV_GUIDP_ARCampoList.ToString)
-                                sSubCommand.KeyType = enKeyType.MultiplePrimaryKey
+                                sSubCommand.KeyType = enKeyType.ItemList
                                 cBo2.Update(ds, sSubCommand)
                             End If
 
@@ -255,12 +255,12 @@ Public Class doRelARCampoRequisito
                     sSqlLog.Append("!")
                     sSqlLog.Append(dbex.Message)
                     command.LastException = dbex
-                    command.CommandState = enDataObjectCommandState.UnHandledError
+                    command.CommandState = enDataObjectCommandState.Aborted
                 Catch ex As Exception
                     sSqlLog.Append("!")
                     sSqlLog.Append(ex.Message)
                     command.LastException = ex
-                    command.CommandState = enDataObjectCommandState.UnHandledError
+                    command.CommandState = enDataObjectCommandState.Aborted
                 Finally
                     sSqlLog.Append("}")
                     command.ReturnValue = sSqlLog.ToString
@@ -312,18 +312,18 @@ Public Class doRelARCampoRequisito
     Private Sub cmdhelper_Filter(ByVal sender As DataObjectCommandHelper(Of cemfuDataSet.relARCampoRequisitoRow, cemfuDataSet.relARCampoRequisitoDataTable), ByVal e As Events.DataObjectCommandHelperFilterCancelEventArgs(Of cemfuDataSet.relARCampoRequisitoRow, cemfuDataSet.relARCampoRequisitoDataTable))
         Dim sFilter As String = String.Empty
         Select Case sender.KeyType
-            Case enKeyType.PrimaryKey
+            Case enKeyType.Item
                 ' PrimaryKey matches on GUID_Requisito and String matches on GUIDP_ARCampo. The
                 ' same key value therefore selects different rows depending on the key type.
                 sFilter = String.Format(" GUID_Requisito = '{0}' ", sender.SingleRecord)
-            Case enKeyType.String
+            Case enKeyType.Parent
                 sFilter = String.Format(" GUIDP_ARCampo = '{0}' ", sender.SingleRecord)
-            Case enKeyType.MultiplePrimaryKey
+            Case enKeyType.ItemList
                 ' This is a substring test: a row matches when its GUID text occurs anywhere in
                 ' the ";" list. For example, "G1;G2" matches rows whose GUID_Requisito is G1 or
                 ' G2.
                 sFilter = String.Format(" '{0}' LIKE '%' + CONVERT(GUID_Requisito,'System.String') + '%' ", sender.MultipleRecords)
-            Case enKeyType.MultipleString
+            Case enKeyType.ParentList
                 sFilter = String.Format(" '{0}' LIKE '%' + CONVERT(GUIDP_ARCampo,'System.String') + '%' ", sender.MultipleRecords)
             Case Else
                 ' An empty filter selects every row in the table.

@@ -91,11 +91,11 @@ Public Class doRelMacchinaNorma
             Catch dbex As DBConcurrencyException
                 sSqlLog &= " " & dbex.Message
                 command.LastException = dbex
-                command.CommandState = enDataObjectCommandState.UnHandledError
+                command.CommandState = enDataObjectCommandState.Aborted
             Catch ex As Exception
                 sSqlLog &= " " & ex.Message
                 command.LastException = ex
-                command.CommandState = enDataObjectCommandState.UnHandledError
+                command.CommandState = enDataObjectCommandState.Aborted
             Finally
                 command.ReturnValue = sSqlLog
             End Try

@@ -87,9 +87,9 @@ Public Class doRelRTFAllegato
             Catch dbex As System.Data.DBConcurrencyException
                 ' A concurrency error is recorded like any other error: its message follows
                 ' the counts reached so far, and the state becomes FatalError.
-                sUpdated &= " " & dbex.Message : command.LastException = dbex : command.CommandState = enDataObjectCommandState.FatalError
+                sUpdated &= " " & dbex.Message : command.LastException = dbex : command.CommandState = enDataObjectCommandState.Aborted
             Catch ex As Exception
-                sUpdated &= " " & ex.Message : command.LastException = ex : command.CommandState = enDataObjectCommandState.FatalError
+                sUpdated &= " " & ex.Message : command.LastException = ex : command.CommandState = enDataObjectCommandState.Aborted
             Finally
                 ' This is set in Finally so the caller gets the counts or the message on both
                 ' paths.

@@ -86,9 +86,9 @@ Public Class doRelVRCartello
             Catch dbex As System.Data.DBConcurrencyException
                 ' Both handlers record the error alike: the message is appended after any
                 ' counts, and the command is set to FatalError.
-                sUpdated &= " " & dbex.Message : command.LastException = dbex : command.CommandState = enDataObjectCommandState.FatalError
+                sUpdated &= " " & dbex.Message : command.LastException = dbex : command.CommandState = enDataObjectCommandState.Aborted
             Catch ex As Exception
-                sUpdated &= " " & ex.Message : command.LastException = ex : command.CommandState = enDataObjectCommandState.FatalError
+                sUpdated &= " " & ex.Message : command.LastException = ex : command.CommandState = enDataObjectCommandState.Aborted
             Finally
                 ' This runs in Finally, so ReturnValue is set on success and on failure.
                 command.ReturnValue = sUpdated

@@ -85,9 +85,9 @@ Public Class doRelVRPericolo
             Catch dbex As System.Data.DBConcurrencyException
                 ' Concurrency errors are handled like any other: the message follows the
                 ' counts so far, and the state is set to FatalError.
-                sUpdated &= " " & dbex.Message : command.LastException = dbex : command.CommandState = enDataObjectCommandState.FatalError
+                sUpdated &= " " & dbex.Message : command.LastException = dbex : command.CommandState = enDataObjectCommandState.Aborted
             Catch ex As Exception
-                sUpdated &= " " & ex.Message : command.LastException = ex : command.CommandState = enDataObjectCommandState.FatalError
+                sUpdated &= " " & ex.Message : command.LastException = ex : command.CommandState = enDataObjectCommandState.Aborted
             Finally
                 ' This is done in Finally so ReturnValue always holds the counts or the error
                 ' text.

@@ -87,9 +87,9 @@ Public Class doRelVRRequisito
             Catch dbex As System.Data.DBConcurrencyException
                 ' A concurrency error gets the same handling as other errors: its message is
                 ' added after the counts, and the state becomes FatalError.
-                sUpdated &= " " & dbex.Message : command.LastException = dbex : command.CommandState = enDataObjectCommandState.FatalError
+                sUpdated &= " " & dbex.Message : command.LastException = dbex : command.CommandState = enDataObjectCommandState.Aborted
             Catch ex As Exception
-                sUpdated &= " " & ex.Message : command.LastException = ex : command.CommandState = enDataObjectCommandState.FatalError
+                sUpdated &= " " & ex.Message : command.LastException = ex : command.CommandState = enDataObjectCommandState.Aborted
             Finally
                 ' This lives in Finally so the caller always receives counts or an error
                 ' message.

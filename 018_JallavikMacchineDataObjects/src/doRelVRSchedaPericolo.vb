@@ -40,7 +40,7 @@ Public Class doRelVRSchedaPericolo
                         If fillTypeValue IsNot Nothing Then sFillType = fillTypeValue.ToString
                     End If
                     Select Case cmdHelper.KeyType
-                        Case enKeyType.Parent, enKeyType.Primary
+                        Case enKeyType.Parent, enKeyType.Item
                             Select Case sFillType
                                 Case "Parent1"
                                     ' Parent and Primary keys both pass the single key value.
@@ -57,7 +57,7 @@ Public Class doRelVRSchedaPericolo
                                     rowCount = taAdapter.Fill(dsForFill.relVRSchedaPericolo)
                             End Select
 
-                        Case enKeyType.ForeignList, enKeyType.ParentList
+                        Case enKeyType.ItemList, enKeyType.ParentList
                             Select Case sFillType
                                 Case "Parent1"
                                     rowCount = taAdapter.FillByParent1List(dsForFill.relVRSchedaPericolo, cmdHelper.MultipleRecords, ";")
@@ -104,7 +104,7 @@ Public Class doRelVRSchedaPericolo
                                         command.Name & ".norPericolo", "norPericolo", currentParentRow.GUID_norPericolo)
                                     ' The copy's key type is set to Primary explicitly,
                                     ' whatever key type the incoming command used.
-                                    cmdChild.KeyType = enKeyType.Primary
+                                    cmdChild.KeyType = enKeyType.Item
                                     cFactory.Fill(ds, cmdChild)
                                 End If
 
@@ -112,7 +112,7 @@ Public Class doRelVRSchedaPericolo
                                     Dim cFactory As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("docFTVRScheda", True, False)
                                     Dim cmdChild As DataObjectCommand = command.GetCopy(
                                         command.Name & ".docFTVRScheda", "docFTVRScheda", currentParentRow.GUIDP_VRScheda)
-                                    cmdChild.KeyType = enKeyType.Primary
+                                    cmdChild.KeyType = enKeyType.Item
                                     cFactory.Fill(ds, cmdChild)
                                 End If
 
@@ -152,7 +152,7 @@ Public Class doRelVRSchedaPericolo
                                         command.Name & ".norPericolo", "norPericolo", varValues_norPericolo.ToString)
                                     ' ForeignList tells the child object that its key value is
                                     ' a semicolon-joined list, not a single key.
-                                    cmdChild.KeyType = enKeyType.ForeignList
+                                    cmdChild.KeyType = enKeyType.ItemList
                                     cFactory.Fill(ds, cmdChild)
                                 End If
                                 '----------------------------------------------------------------------------------------------
@@ -160,7 +160,7 @@ Public Class doRelVRSchedaPericolo
                                     Dim cFactory As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("docFTVRScheda", True, False)
                                     Dim cmdChild As DataObjectCommand = command.GetCopy(
                                         command.Name & ".docFTVRScheda", "docFTVRScheda", varValues_docFTVRScheda.ToString)
-                                    cmdChild.KeyType = enKeyType.ForeignList
+                                    cmdChild.KeyType = enKeyType.ItemList
                                     cFactory.Fill(ds, cmdChild)
                                 End If
                                 '----------------------------------------------------------------------------------------------
@@ -214,7 +214,7 @@ Public Class doRelVRSchedaPericolo
                                     End If
                                     Dim cmdChild As DataObjectCommand = command.GetCopy(
                                         command.Name & ".norPericolo", "norPericolo", currentParentRow.GUID_norPericolo)
-                                    cmdChild.KeyType = enKeyType.Primary
+                                    cmdChild.KeyType = enKeyType.Item
                                     cFactoryNorPericolo.Update(ds, cmdChild)
                                 End If
                                 If command.ChildTables.Contains("docFTVRScheda") Then
@@ -223,7 +223,7 @@ Public Class doRelVRSchedaPericolo
                                     End If
                                     Dim cmdChild As DataObjectCommand = command.GetCopy(
                                         command.Name & ".docFTVRScheda", "docFTVRScheda", currentParentRow.GUIDP_VRScheda)
-                                    cmdChild.KeyType = enKeyType.Primary
+                                    cmdChild.KeyType = enKeyType.Item
                                     cFactoryDocFTVRScheda.Update(ds, cmdChild)
                                 End If
                             End If
@@ -271,7 +271,7 @@ Public Class doRelVRSchedaPericolo
                                 End If
                                 Dim cmdChild As DataObjectCommand = command.GetCopy(
                                     command.Name & ".norPericolo", "norPericolo", varValues_norPericolo.ToString)
-                                cmdChild.KeyType = enKeyType.ForeignList
+                                cmdChild.KeyType = enKeyType.ItemList
                                 cFactoryNorPericolo.Update(ds, cmdChild)
                             End If
                             '----------------------------------------------------------------------------------------------
@@ -281,7 +281,7 @@ Public Class doRelVRSchedaPericolo
                                 End If
                                 Dim cmdChild As DataObjectCommand = command.GetCopy(
                                     command.Name & ".docFTVRScheda", "docFTVRScheda", varValues_docFTVRScheda.ToString)
-                                cmdChild.KeyType = enKeyType.ForeignList
+                                cmdChild.KeyType = enKeyType.ItemList
                                 cFactoryDocFTVRScheda.Update(ds, cmdChild)
                             End If
 
@@ -313,12 +313,12 @@ Public Class doRelVRSchedaPericolo
                     returnValue.Append("!")
                     returnValue.Append(ex.Message)
                     command.LastException = ex
-                    command.CommandState = enDataObjectCommandState.Error
+                    command.CommandState = enDataObjectCommandState.Aborted
                 Catch ex As Exception
                     returnValue.Append("!")
                     returnValue.Append(ex.Message)
                     command.LastException = ex
-                    command.CommandState = enDataObjectCommandState.Error
+                    command.CommandState = enDataObjectCommandState.Aborted
                 Finally
                     returnValue.Append("}")
                     command.ReturnValue = returnValue.ToString
@@ -388,13 +388,13 @@ Public Class doRelVRSchedaPericolo
     Private Sub cmdhelper_Filter(sender As DataObjectCommandHelper(Of dsCEMFU.relVRSchedaPericoloRow, dsCEMFU.relVRSchedaPericoloDataTable), e As DataObjectCommandHelperFilterCancelEventArgs(Of dsCEMFU.relVRSchedaPericoloRow, dsCEMFU.relVRSchedaPericoloDataTable))
         Dim sWhere As String = String.Empty
         Select Case sender.KeyType
-            Case enKeyType.Primary
+            Case enKeyType.Item
                 ' A Primary key selects by GUID_norPericolo and a Parent key selects by
                 ' GUIDP_VRScheda. The list cases use the same two columns.
                 sWhere = String.Format(" GUID_norPericolo = '{0}' ", sender.SingleRecord)
             Case enKeyType.Parent
                 sWhere = String.Format(" GUIDP_VRScheda = '{0}' ", sender.SingleRecord)
-            Case enKeyType.ForeignList
+            Case enKeyType.ItemList
                 ' A row matches when its key, converted to text, appears anywhere inside the
                 ' semicolon-joined list, e.g. "A;B" matches rows keyed A or B. Keys are
                 ' compared as text, not split on the separator.

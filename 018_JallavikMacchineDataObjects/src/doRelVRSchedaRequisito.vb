@@ -56,7 +56,7 @@ Public Class doRelVRSchedaRequisito
 					' load the whole table with the plain Fill.
 					Select Case cmdhelper.KeyType
 
-						Case enKeyType.DataRow, enKeyType.KeyValue
+						Case enKeyType.Parent, enKeyType.Item
 
 							If (strParent = "Parent1") Then             ' Parent1
 								' Select by parent 1
@@ -73,7 +73,7 @@ Public Class doRelVRSchedaRequisito
 								nRecords = da.Fill(dts.relVRSchedaRequisito)
 							End If
 
-						Case enKeyType.MultipleKeyValue, enKeyType.MultipleDataRow
+						Case enKeyType.ItemList, enKeyType.ParentList
 
 							' The list methods get the keys as one string with ";" as
 							' separator, so MultipleRecords must use that same separator.
@@ -130,7 +130,7 @@ Public Class doRelVRSchedaRequisito
 								If (bLoadRequisito) Then
 									Dim doChild As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("Requisito", True, False)
 									Dim cmdChild As DataObjectCommand = command.GetCopy(command.Name & ".Requisito", "Requisito", rowT.GUID_Requisito)
-									cmdChild.KeyType = enKeyType.KeyValue 'abbiamo solo l'identificativo
+									cmdChild.KeyType = enKeyType.Item 'abbiamo solo l'identificativo
 									doChild.Fill(ds, cmdChild)
 								End If
 
@@ -138,7 +138,7 @@ Public Class doRelVRSchedaRequisito
 								If (bLoadDiritto) Then
 									Dim doChild As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("docFTVRScheda", True, False)
 									Dim cmdChild As DataObjectCommand = command.GetCopy(command.Name & ".docFTVRScheda", "docFTVRScheda", rowT.GUIDP_VRScheda)
-									cmdChild.KeyType = enKeyType.KeyValue 'abbiamo solo l'identificativo
+									cmdChild.KeyType = enKeyType.Item 'abbiamo solo l'identificativo
 									doChild.Fill(ds, cmdChild)
 								End If
 
@@ -173,14 +173,14 @@ Public Class doRelVRSchedaRequisito
 								If (bufferRequisito IsNot Nothing) Then
 									Dim doChild As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("Requisito", True, False)
 									Dim cmdChild As DataObjectCommand = command.GetCopy(command.Name & ".Requisito", "Requisito", bufferRequisito.ToString)
-									cmdChild.KeyType = enKeyType.MultipleKeyValue 'abbiamo solo l'identificativo
+									cmdChild.KeyType = enKeyType.ItemList 'abbiamo solo l'identificativo
 									doChild.Fill(ds, cmdChild)
 								End If
 
 								If (bufferDiritto IsNot Nothing) Then
 									Dim doChild As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("docFTVRScheda", True, False)
 									Dim cmdChild As DataObjectCommand = command.GetCopy(command.Name & ".docFTVRScheda", "docFTVRScheda", bufferDiritto.ToString)
-									cmdChild.KeyType = enKeyType.MultipleKeyValue 'abbiamo solo l'identificativo
+									cmdChild.KeyType = enKeyType.ItemList 'abbiamo solo l'identificativo
 									doChild.Fill(ds, cmdChild)
 								End If
 							End If
@@ -238,7 +238,7 @@ Public Class doRelVRSchedaRequisito
 									doChildRequisito = FactoryParent.Create(Of DataSet)("Requisito", True, False)
 								End If
 								Dim cmdChild As DataObjectCommand = command.GetCopy(command.Name & ".Requisito", "Requisito", rowT.GUID_Requisito)
-								cmdChild.KeyType = enKeyType.KeyValue 'abbiamo solo l'identificativo
+								cmdChild.KeyType = enKeyType.Item 'abbiamo solo l'identificativo
 								doChildRequisito.Update(ds, cmdChild)
 							End If
 
@@ -247,7 +247,7 @@ Public Class doRelVRSchedaRequisito
 									doChildDiritto = FactoryParent.Create(Of DataSet)("docFTVRScheda", True, False)
 								End If
 								Dim cmdChild As DataObjectCommand = command.GetCopy(command.Name & ".docFTVRScheda", "docFTVRScheda", rowT.GUIDP_VRScheda)
-								cmdChild.KeyType = enKeyType.KeyValue 'abbiamo solo l'identificativo
+								cmdChild.KeyType = enKeyType.Item 'abbiamo solo l'identificativo
 								doChildDiritto.Update(ds, cmdChild)
 							End If
 
@@ -300,7 +300,7 @@ Public Class doRelVRSchedaRequisito
 									doChildRequisito = FactoryParent.Create(Of DataSet)("Requisito", True, False)
 								End If
 								Dim cmdChild As DataObjectCommand = command.GetCopy(command.Name & ".Requisito", "Requisito", bufferRequisito.ToString)
-								cmdChild.KeyType = enKeyType.MultipleKeyValue   'abbiamo solo l'identificativo
+								cmdChild.KeyType = enKeyType.ItemList   'abbiamo solo l'identificativo
 								doChildRequisito.Update(ds, cmdChild)
 							End If
 
@@ -309,7 +309,7 @@ Public Class doRelVRSchedaRequisito
 									doChildDiritto = FactoryParent.Create(Of DataSet)("docFTVRScheda", True, False)
 								End If
 								Dim cmdChild As DataObjectCommand = command.GetCopy(command.Name & ".docFTVRScheda", "docFTVRScheda", bufferDiritto.ToString)
-								cmdChild.KeyType = enKeyType.MultipleKeyValue   'abbiamo solo l'identificativo
+								cmdChild.KeyType = enKeyType.ItemList   'abbiamo solo l'identificativo
 								doChildDiritto.Update(ds, cmdChild)
 							End If
 
@@ -346,12 +346,12 @@ Public Class doRelVRSchedaRequisito
 					bufferMessage.Append("!")
 					bufferMessage.Append(ex.Message)
 					command.LastException = ex
-					command.CommandState = enDataObjectCommandState.DBError
+					command.CommandState = enDataObjectCommandState.Aborted
 				Catch ex As Exception
 					bufferMessage.Append("!")
 					bufferMessage.Append(ex.Message)
 					command.LastException = ex
-					command.CommandState = enDataObjectCommandState.DBError
+					command.CommandState = enDataObjectCommandState.Aborted
 				Finally
 					' Finally always closes the brace, so ReturnValue is set even after a
 					' failure.
@@ -414,19 +414,19 @@ Public Class doRelVRSchedaRequisito
 		Dim strFilter As String = String.Empty
 		Select Case sender.KeyType
 
-			Case enKeyType.KeyValue
+			Case enKeyType.Item
 				' KeyValue matches GUID_Requisito, while DataRow matches GUIDP_VRScheda.
 				strFilter = String.Format(" GUID_Requisito = '{0}' ", sender.SingleRecord)
 
-			Case enKeyType.DataRow
+			Case enKeyType.Parent
 				strFilter = String.Format(" GUIDP_VRScheda = '{0}' ", sender.SingleRecord)
 
-			Case enKeyType.MultipleKeyValue
+			Case enKeyType.ItemList
 				' A row matches when its GUID text appears anywhere inside the ";" joined key
 				' string. This is a substring test, not a split on the separator.
 				strFilter = String.Format(" '{0}' LIKE '%' + CONVERT(GUID_Requisito,'System.String') + '%' ", sender.MultipleRecords)
 
-			Case enKeyType.MultipleDataRow
+			Case enKeyType.ParentList
 				strFilter = String.Format(" '{0}' LIKE '%' + CONVERT(GUIDP_VRScheda,'System.String') + '%' ", sender.MultipleRecords)
 
 			Case Else

@@ -9,7 +9,7 @@ Imports Jallavik.Macchine.Datasets.cemfuDataSet
 Imports Jallavik.Macchine.Datasets
 
 <DataObject("cemfu.sqlclient", "Requisito")>
-Public Class doRequisito
+Partial Public Class doRequisito
   Implements IDataObject(Of DataSet)
 
 #Region " Variables "
@@ -49,9 +49,9 @@ Public Class doRequisito
           End If
 
           Select Case cmdhelper.KeyType
-            Case enKeyType.SingleItem
+            Case enKeyType.Item
               da.FillByRequisitoGUID(cemfu.Requisito, cmdhelper.SingleRecord)
-            Case enKeyType.FilteredByParentItem
+            Case enKeyType.Parent
               If String.IsNullOrEmpty(sFilter) = True Then
                 da.FillByNormaGUID(cemfu.Requisito, cmdhelper.SingleRecord)
                 If bFillGroup = True Then
@@ -75,10 +75,10 @@ Public Class doRequisito
                   End Using
                 End If
               End If
-            Case enKeyType.MultipleItems
+            Case enKeyType.ItemList
               ' MultipleRecords is a ';'-separated GUID list.
               da.FillByItemList(cemfu.Requisito, cmdhelper.MultipleRecords, ";")
-            Case enKeyType.MultipleItemsByParent
+            Case enKeyType.ParentList
               da.FillByParentList(cemfu.Requisito, cmdhelper.MultipleRecords, ";")
             Case Else
               da.Fill(cemfu.Requisito)
@@ -149,13 +149,13 @@ Public Class doRequisito
           sbTotal.Append("!"c)
           sbTotal.Append(exDB.Message)
           command.LastException = exDB
-          command.CommandState = enDataObjectCommandState.UserException
+          command.CommandState = enDataObjectCommandState.Aborted
 
         Catch ex As Exception
           sbTotal.Append("!"c)
           sbTotal.Append(ex.Message)
           command.LastException = ex
-          command.CommandState = enDataObjectCommandState.UserException
+          command.CommandState = enDataObjectCommandState.Aborted
 
         Finally
           ' The closing brace and ReturnValue are set on every path, including after an
@@ -200,15 +200,15 @@ Public Class doRequisito
     Dim sFilter As New StringBuilder(1024)
 
     Select Case sender.KeyType
-      Case enKeyType.SingleItem
+      Case enKeyType.Item
         sFilter.AppendFormat(" GUID = '{0}' ", sender.SingleRecord.ToString)
-      Case enKeyType.FilteredByParentItem
+      Case enKeyType.Parent
         sFilter.AppendFormat(" GUIDP_Norma = '{0}' ", sender.SingleRecord.ToString)
-      Case enKeyType.MultipleItems
+      Case enKeyType.ItemList
         ' Matching is by substring. With MultipleRecords "a;b", every row whose GUID text
         ' appears anywhere in the list is returned.
         sFilter.AppendFormat(" '{0}' LIKE '%' + CONVERT(GUID,'System.String') + '%' ", sender.MultipleRecords)
-      Case enKeyType.MultipleItemsByParent
+      Case enKeyType.ParentList
         sFilter.AppendFormat(" '{0}' LIKE '%' + CONVERT(GUIDP_Norma,'System.String') + '%' ", sender.MultipleRecords)
     End Select
 

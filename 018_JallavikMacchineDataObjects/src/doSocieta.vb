@@ -80,7 +80,7 @@ Public Class doSocieta
                             If command.ChildTables.Contains("fraBLOB") Then
                                 Dim doChild As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("fraBLOB", True, False)
                                 Dim cm As DataObjectCommand = command.GetCopy(command.Name + ".fraBLOB", "fraBLOB", sbGUIDF_fraBlob.ToString)
-                                cm.KeyType = enKeyType.SingleForeign
+                                cm.KeyType = enKeyType.ParentList
                                 cm.LoadParameters(String.Empty).Configuration("Parent") = "Societa"
                                 doChild.Fill(ds, cm)
                             End If
@@ -241,13 +241,13 @@ Public Class doSocieta
                 ' failure keep their changes, because nothing here rolls them back.
                 sReturns += " " + dbx.Message
                 command.LastException = dbx
-                command.CommandState = enDataObjectCommandState.Unknow
+                command.CommandState = enDataObjectCommandState.Aborted
 
             Catch ex As Exception
 
                 sReturns += " " + ex.Message
                 command.LastException = ex
-                command.CommandState = enDataObjectCommandState.Unknow
+                command.CommandState = enDataObjectCommandState.Aborted
 
             Finally
 
@@ -417,21 +417,21 @@ Public Class doSocieta
 
         Select Case sender.KeyType
 
-            Case enKeyType.SingleKey
+            Case enKeyType.Item
 
                 sSelection = String.Format(" GUID = '{0}'", sender.SingleRecord)
 
-            Case enKeyType.AllRows
+            Case enKeyType.Unknown
 
                 sSelection = String.Empty
 
-            Case enKeyType.MultiKey
+            Case enKeyType.ItemList
 
                 ' Matches rows whose GUID text appears anywhere in the joined key string. Example:
                 ' "guidA;guidB" selects both rows.
                 sSelection = String.Format(" '{0}' LIKE '%' + CONVERT(GUID,'System.String') + '%' ", sender.MultipleRecords)
 
-            Case enKeyType.SingleForeign
+            Case enKeyType.ParentList
 
                 ' Foreign-key and unknown key types select every row.
                 sSelection = String.Empty
@@ -611,9 +611,9 @@ Public Class doSocieta
                             If ut.UserGUID = App.BaseApp.Current.GlobalGUID("Admin") Then
                                 'aggiungo manualmente gruppi che possono essere stati cambiati per errore
                                 'privilegi addesso sono 255
-                                ut.GetAuthorization(9665).Valore = enValoreAutorizzazione.Tutto
+                                ut.GetAuthorization(9665).Valore = enValoreAutorizzazione.Consenti
                                 'Note 255
-                                ut.GetAuthorization(9669).Valore = enValoreAutorizzazione.Tutto
+                                ut.GetAuthorization(9669).Valore = enValoreAutorizzazione.Consenti
                             End If
 
                             Dim rwa As cemfuDataSet.UtenteAutorizzazioneRow = ds2.UtenteAutorizzazione.NewUtenteAutorizzazioneRow

@@ -55,15 +55,15 @@ Public Class doUtente
 					' The relation key types set the result to 0. This table is not filled by
 					' parent key here, so the child tables are skipped as well.
 					Select Case cmdhelper.KeyType
-						Case enKeyType.SingleKey
+						Case enKeyType.Item
 							lResult = DataAdapter.FillByUtenteGUID(cemfuDs.Utente, cmdhelper.SingleRecord)
-						Case enKeyType.SingleRelation
+						Case enKeyType.Parent
 							lResult = 0
-						Case enKeyType.MultipleKey
+						Case enKeyType.ItemList
 							' The ";" separator must match the one used when the key list is
 							' joined.
 							lResult = DataAdapter.FillByItemList(cemfuDs.Utente, cmdhelper.MultipleRecords, ";")
-						Case enKeyType.MultipleRelation
+						Case enKeyType.ParentList
 							lResult = 0
 						Case Else
 							lResult = DataAdapter.Fill(cemfuDs.Utente)
@@ -88,21 +88,21 @@ Public Class doUtente
 									Dim doUtenteAutorizzazione As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("UtenteAutorizzazione", True, False)
 									Dim cmdCopy As DataObjectCommand = command.GetCopy(command.Name & ".UtenteAutorizzazione", _
 																					   "UtenteAutorizzazione", row.GUID)
-									cmdCopy.KeyType = enKeyType.SingleRelation
+									cmdCopy.KeyType = enKeyType.Parent
 									doUtenteAutorizzazione.Fill(ds, cmdCopy)
 								End If
 								If bHasUtenteConfigurazione Then
 									Dim doUtenteConfigurazione As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("UtenteConfigurazione", True, False)
 									Dim cmdCopy As DataObjectCommand = command.GetCopy(command.Name & ".UtenteConfigurazione", _
 																					   "UtenteConfigurazione", row.GUID)
-									cmdCopy.KeyType = enKeyType.SingleRelation
+									cmdCopy.KeyType = enKeyType.Parent
 									doUtenteConfigurazione.Fill(ds, cmdCopy)
 								End If
 								If bHasUtenteSessione Then
 									Dim doUtenteSessione As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("UtenteSessione", True, False)
 									Dim cmdCopy As DataObjectCommand = command.GetCopy(command.Name & ".UtenteSessione", _
 																					   "UtenteSessione", row.GUID)
-									cmdCopy.KeyType = enKeyType.SingleRelation
+									cmdCopy.KeyType = enKeyType.Parent
 									doUtenteSessione.Fill(ds, cmdCopy)
 								End If
 							Else
@@ -122,21 +122,21 @@ Public Class doUtente
 										Dim doUtenteAutorizzazione As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("UtenteAutorizzazione", True, False)
 										Dim cmdCopy As DataObjectCommand = command.GetCopy(command.Name & ".UtenteAutorizzazione", _
 																						   "UtenteAutorizzazione", builder.ToString)
-										cmdCopy.KeyType = enKeyType.MultipleRelation
+										cmdCopy.KeyType = enKeyType.ParentList
 										doUtenteAutorizzazione.Fill(ds, cmdCopy)
 									End If
 									If bHasUtenteConfigurazione Then
 										Dim doUtenteConfigurazione As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("UtenteConfigurazione", True, False)
 										Dim cmdCopy As DataObjectCommand = command.GetCopy(command.Name & ".UtenteConfigurazione", _
 																						   "UtenteConfigurazione", builder.ToString)
-										cmdCopy.KeyType = enKeyType.MultipleRelation
+										cmdCopy.KeyType = enKeyType.ParentList
 										doUtenteConfigurazione.Fill(ds, cmdCopy)
 									End If
 									If bHasUtenteSessione Then
 										Dim doUtenteSessione As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("UtenteSessione", True, False)
 										Dim cmdCopy As DataObjectCommand = command.GetCopy(command.Name & ".UtenteSessione", _
 																						   "UtenteSessione", builder.ToString)
-										cmdCopy.KeyType = enKeyType.MultipleRelation
+										cmdCopy.KeyType = enKeyType.ParentList
 										doUtenteSessione.Fill(ds, cmdCopy)
 									End If
 								End If
@@ -217,21 +217,21 @@ Public Class doUtente
 								If doUtenteAutorizzazione Is Nothing Then doUtenteAutorizzazione = FactoryParent.Create(Of DataSet)("UtenteAutorizzazione", True, False)
 								Dim cmdCopy As DataObjectCommand = command.GetCopy(command.Name & ".UtenteAutorizzazione", _
 																				   "UtenteAutorizzazione", cemfuDataSetUtenteRow.GUID)
-								cmdCopy.KeyType = enKeyType.SingleRelation
+								cmdCopy.KeyType = enKeyType.Parent
 								doUtenteAutorizzazione.Update(ds, cmdCopy)
 							End If
 							If bHasUtenteConfigurazione Then
 								If doUtenteConfigurazione Is Nothing Then doUtenteConfigurazione = FactoryParent.Create(Of DataSet)("UtenteConfigurazione", True, False)
 								Dim cmdCopy As DataObjectCommand = command.GetCopy(command.Name & ".UtenteConfigurazione", _
 																				   "UtenteConfigurazione", cemfuDataSetUtenteRow.GUID)
-								cmdCopy.KeyType = enKeyType.SingleRelation
+								cmdCopy.KeyType = enKeyType.Parent
 								doUtenteConfigurazione.Update(ds, cmdCopy)
 							End If
 							If bHasUtenteSessione Then
 								If doUtenteSessione Is Nothing Then doUtenteSessione = FactoryParent.Create(Of DataSet)("UtenteSessione", True, False)
 								Dim cmdCopy As DataObjectCommand = command.GetCopy(command.Name & ".UtenteSessione", _
 																				   "UtenteSessione", cemfuDataSetUtenteRow.GUID)
-								cmdCopy.KeyType = enKeyType.SingleRelation
+								cmdCopy.KeyType = enKeyType.Parent
 								doUtenteSessione.Update(ds, cmdCopy)
 							End If
 						Else
@@ -260,21 +260,21 @@ Public Class doUtente
 									If doUtenteAutorizzazione Is Nothing Then doUtenteAutorizzazione = FactoryParent.Create(Of DataSet)("UtenteAutorizzazione", True, False)
 									Dim cmdCopy As DataObjectCommand = command.GetCopy(command.Name & ".UtenteAutorizzazione", _
 																					   "UtenteAutorizzazione", builderOtherDataObjects.ToString)
-									cmdCopy.KeyType = enKeyType.MultipleRelation
+									cmdCopy.KeyType = enKeyType.ParentList
 									doUtenteAutorizzazione.Update(ds, cmdCopy)
 								End If
 								If bHasUtenteConfigurazione Then
 									If doUtenteConfigurazione Is Nothing Then doUtenteConfigurazione = FactoryParent.Create(Of DataSet)("UtenteConfigurazione", True, False)
 									Dim cmdCopy As DataObjectCommand = command.GetCopy(command.Name & ".UtenteConfigurazione", _
 																					   "UtenteConfigurazione", builderOtherDataObjects.ToString)
-									cmdCopy.KeyType = enKeyType.MultipleRelation
+									cmdCopy.KeyType = enKeyType.ParentList
 									doUtenteConfigurazione.Update(ds, cmdCopy)
 								End If
 								If bHasUtenteSessione Then
 									If doUtenteSessione Is Nothing Then doUtenteSessione = FactoryParent.Create(Of DataSet)("UtenteSessione", True, False)
 									Dim cmdCopy As DataObjectCommand = command.GetCopy(command.Name & ".UtenteSessione", _
 																					   "UtenteSessione", builderOtherDataObjects.ToString)
-									cmdCopy.KeyType = enKeyType.MultipleRelation
+									cmdCopy.KeyType = enKeyType.ParentList
 									doUtenteSessione.Update(ds, cmdCopy)
 								End If
 							End If
@@ -304,12 +304,12 @@ Public Class doUtente
 					builder.Append("!")
 					builder.Append(ex.Message)
 					command.LastException = ex
-					command.CommandState = enDataObjectCommandState.InternalError
+					command.CommandState = enDataObjectCommandState.Aborted
 				Catch ex As Exception
 					builder.Append("!")
 					builder.Append(ex.Message)
 					command.LastException = ex
-					command.CommandState = enDataObjectCommandState.InternalError
+					command.CommandState = enDataObjectCommandState.Aborted
 				Finally
 					builder.Append("}")
 					command.ReturnValue = builder.ToString
@@ -354,7 +354,7 @@ Public Class doUtente
 	''' <remarks>Only the CompanionProxy can access this Property Getter.
 	''' Can be used to enumerate the Companions collection and invoke methods on companions instances
 	''' </remarks>
-	Public ReadOnly Property Companions() As List(Of IDataObjectCompanion)
+	Public ReadOnly Property Companions() As List(Of IDataObjectCompanion) Implements IDataObject(Of DataSet).Companions
 		Get
 			'I create the Companion Collection only when requested
 			If lisCompanions Is Nothing Then
@@ -417,17 +417,17 @@ Public Class doUtente
 								ByVal e As DataObjectCommandHelperFilterCancelEventArgs(Of cemfuDataSet.UtenteRow, cemfuDataSet.UtenteDataTable))
 		Dim strFilter As String = String.Empty
 		Select Case sender.KeyType
-			Case enKeyType.SingleKey
+			Case enKeyType.Item
 				strFilter = String.Format(" GUID = '{0}' ", sender.SingleRecord)
-			Case enKeyType.SingleRelation
+			Case enKeyType.Parent
 				' Relation keys are matched against GUIDP_Societa, so a relation key is a
 				' company GUID.
 				strFilter = String.Format(" GUIDP_Societa = '{0}' ", sender.SingleRecord)
-			Case enKeyType.MultipleKey
+			Case enKeyType.ItemList
 				' The key list is the left operand of LIKE. A row matches when its GUID text
 				' occurs anywhere in the list, so "a;b" selects the rows with GUID a and b.
 				strFilter = String.Format(" '{0}' LIKE '%' + CONVERT(GUID,'System.String') + '%' ", sender.MultipleRecords)
-			Case enKeyType.MultipleRelation
+			Case enKeyType.ParentList
 				strFilter = String.Format(" '{0}' LIKE '%' + CONVERT(GUIDP_Societa,'System.String') + '%' ", sender.MultipleRecords)
 			Case Else
 				strFilter = String.Empty

@@ -43,16 +43,16 @@ Imports Jallavik.Macchine.Datasets
                     End If
 
                     Select Case cmdhelper.KeyType
-                        Case enKeyType.KEY_GUID
+                        Case enKeyType.Item
                             rowsAffected = adapter.FillByAutorizzazioneGUID(oDS.UtenteAutorizzazione, cmdhelper.SingleRecord)
 
-                        Case enKeyType.KEY_GUIDP
+                        Case enKeyType.Parent
                             rowsAffected = adapter.FillByUtenteGUID(oDS.UtenteAutorizzazione, cmdhelper.SingleRecord)
 
-                        Case enKeyType.KEY_GUIDLIST
+                        Case enKeyType.ItemList
                             rowsAffected = adapter.FillByItemList(oDS.UtenteAutorizzazione, cmdhelper.MultipleRecords, ";")
 
-                        Case enKeyType.KEY_GUIDPLIST
+                        Case enKeyType.ParentList
                             rowsAffected = adapter.FillByParentList(oDS.UtenteAutorizzazione, cmdhelper.MultipleRecords, ";")
 
                         ' Any other key type loads the whole table.
@@ -159,12 +159,12 @@ Imports Jallavik.Macchine.Datasets
                     sb.Append("!")
                     sb.Append(ex.Message)
                     command.LastException = ex
-                    command.CommandState = enDataObjectCommandState.ApplicationError
+                    command.CommandState = enDataObjectCommandState.Aborted
                   Catch ex As System.Exception
                     sb.Append("!")
                     sb.Append(ex.Message)
                     command.LastException = ex
-                    command.CommandState = enDataObjectCommandState.ApplicationError
+                    command.CommandState = enDataObjectCommandState.Aborted
                   Finally
                     ' Runs on success and failure, so ReturnValue always holds a string enclosed
                     ' in braces.
@@ -247,16 +247,16 @@ Imports Jallavik.Macchine.Datasets
     Private Sub cmdhelper_Filter(ByVal sender As DataObjectCommandHelper(Of cemfuDataSet.UtenteAutorizzazioneRow, cemfuDataSet.UtenteAutorizzazioneDataTable), ByVal e As DataObjectCommandHelperFilterCancelEventArgs(Of cemfuDataSet.UtenteAutorizzazioneRow, cemfuDataSet.UtenteAutorizzazioneDataTable))
         Dim sCriteria As String = String.Empty
         Select Case sender.KeyType
-            Case enKeyType.KEY_GUID
+            Case enKeyType.Item
                 sCriteria = String.Format(" GUID = '{0}'", sender.SingleRecord)
-            Case enKeyType.KEY_GUIDP
+            Case enKeyType.Parent
                 sCriteria = String.Format(" GUIDP_Utente = '{0}'", sender.SingleRecord)
-            Case enKeyType.KEY_GUIDLIST
+            Case enKeyType.ItemList
                 ' A row matches when its GUID text occurs anywhere inside the list string, so
                 ' "a;b" selects rows whose GUID is a or b. An empty criteria string selects every
                 ' row.
                 sCriteria = String.Format(" '{0}' LIKE '%' + CONVERT(GUID,'System.String') + '%' ", sender.MultipleRecords)
-            Case enKeyType.KEY_GUIDPLIST
+            Case enKeyType.ParentList
                 sCriteria = String.Format(" '{0}' LIKE '%' + CONVERT(GUIDP_Utente,'System.String') + '%' ", sender.MultipleRecords)
             Case Else
                 sCriteria = String.Empty

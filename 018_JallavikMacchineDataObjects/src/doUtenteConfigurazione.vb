@@ -38,19 +38,19 @@ Public Class doUtenteConfigurazione
 
                         Select Case fillhelper.KeyType
 
-                            Case Enums.enKeyType.Primary
+                            Case Enums.enKeyType.Item
                                 nRC = taFill.FillByConfigurazioneGUID(dsCEM.UtenteConfigurazione, fillhelper.SingleRecord)
 
-                            Case Enums.enKeyType.Foreign
+                            Case Enums.enKeyType.Parent
                                 nRC = taFill.FillByUtenteGUID(dsCEM.UtenteConfigurazione, fillhelper.SingleRecord)
 
-                            Case Enums.enKeyType.Multiple
+                            Case Enums.enKeyType.ItemList
                                 ' MultipleRecords is a ';'-separated list of configuration
                                 ' GUIDs, and ForeignList below takes user GUIDs in the same
                                 ' form.
                                 nRC = taFill.FillByItemList(dsCEM.UtenteConfigurazione, fillhelper.MultipleRecords, ";")
 
-                            Case Enums.enKeyType.ForeignList
+                            Case Enums.enKeyType.ParentList
                                 nRC = taFill.FillByParentList(dsCEM.UtenteConfigurazione, fillhelper.MultipleRecords, ";")
 
                             Case Else
@@ -151,12 +151,12 @@ Public Class doUtenteConfigurazione
                     sbReturnValue.Append("!")
                     sbReturnValue.Append(dbexc.Message)
                     command.LastException = dbexc
-                    command.CommandState = Enums.enDataObjectCommandState.Err
+                    command.CommandState = Enums.enDataObjectCommandState.Aborted
                 Catch exc As Exception
                     sbReturnValue.Append("!")
                     sbReturnValue.Append(exc.Message)
                     command.LastException = exc
-                    command.CommandState = Enums.enDataObjectCommandState.Err
+                    command.CommandState = Enums.enDataObjectCommandState.Aborted
                 Finally
                     ' Runs on success and on failure alike, so ReturnValue is always a closed
                     ' {...} string.
@@ -267,21 +267,21 @@ Public Class doUtenteConfigurazione
 
         Select Case sender.KeyType
 
-            Case Enums.enKeyType.Primary
+            Case Enums.enKeyType.Item
                 sbFilter.AppendFormat(" GUID = '{0}' ", sender.SingleRecord)
                 'AGGIUNTA GLOBAL
                 If bGetGlobal Then
                     sbFilter.Append(" OR GUIDP_Utente IS NULL ")
                 End If
 
-            Case Enums.enKeyType.Foreign
+            Case Enums.enKeyType.Parent
                 sbFilter.AppendFormat(" GUIDP_Utente = '{0}' ", sender.SingleRecord)
                 'AGGIUNTA GLOBAL
                 If bGetGlobal Then
                     sbFilter.Append(" OR GUIDP_Utente IS NULL ")
                 End If
 
-            Case Enums.enKeyType.Multiple
+            Case Enums.enKeyType.ItemList
                 ' The GUID list is one ';'-joined string, and a row matches when its GUID text
                 ' occurs in it.
                 sbFilter.AppendFormat(" ( '{0}' LIKE '%' + CONVERT(GUID,'System.String') + '%' ) ", sender.MultipleRecords)
@@ -290,7 +290,7 @@ Public Class doUtenteConfigurazione
                     sbFilter.Append(" OR GUIDP_Utente IS NULL ")
                 End If
 
-            Case Enums.enKeyType.ForeignList
+            Case Enums.enKeyType.ParentList
                 ' This is a containment test on the joined list, e.g. 'a;b' LIKE '%a%'. A null
                 ' parent becomes '', giving '%%', which matches any list, so global rows pass
                 ' this filter even without the Global option.
@@ -384,13 +384,13 @@ Public Class doUtenteConfigurazione
         App.BaseApp.Current.GlobalLogger.LogLastProgressBar("FillIndex", String.Format(Constants.FILLINDEX_MASK, App.BaseApp.GetString("configurazioni utente")), 0)
         Dim sbValues As System.Text.StringBuilder = Nothing
 
-        Using sqlConn As New Data.SqlClient.SqlConnection(App.BaseApp.Current.ConnectionMan.MyConnection("doUtenteConfigurazione.FillIndex").ConnectionString)
+        Using sqlConn As New System.Data.SqlClient.SqlConnection(App.BaseApp.Current.ConnectionMan.MyConnection("doUtenteConfigurazione.FillIndex").ConnectionString)
             sqlConn.Open()
-            Using cmdSql As New Data.SqlClient.SqlCommand(sbSelect.ToString, sqlConn)
+            Using cmdSql As New System.Data.SqlClient.SqlCommand(sbSelect.ToString, sqlConn)
                 If Not sSplitValues Is Nothing Then
                     cmdSql.Parameters.AddWithValue("@SplitValues", sSplitValues)
                 End If
-                Dim sqlReader As Data.SqlClient.SqlDataReader = cmdSql.ExecuteReader()
+                Dim sqlReader As System.Data.SqlClient.SqlDataReader = cmdSql.ExecuteReader()
                 While sqlReader.Read
                     Dim RowGUID As Guid = DirectCast(sqlReader("GUID"), Guid)
                     Dim NewGUID As Guid = Guid.NewGuid
@@ -446,7 +446,7 @@ Public Class doUtenteConfigurazione
     Public ReadOnly Property Contatore() As Datasets.clContatore
         Get
             If Me.cContatore Is Nothing Then
-                Me.cContatore = New Datasets.clContatore(App.BaseApp.Current.ConnectionMan.MyConnection("doUtenteConfigurazione.clContatore").ConnectionString)
+                Me.cContatore = New Datasets.clContatore(App.BaseApp.Current.ConnectionMan.MyConnection("doUtenteConfigurazione.clContatore").ConnectionString, New Datasets.cemfuDataSet)
             End If
             Return Me.cContatore
         End Get

@@ -32,17 +32,17 @@ Public Class doUtenteSessione
 
                     Select Case cmdhelper.KeyType
 
-                        Case enKeyType.GUID
+                        Case enKeyType.Item
                             affectedRows = da.FillByItem(xds.UtenteSessione, cmdhelper.SingleRecord)
 
-                        Case enKeyType.GUIDParent
+                        Case enKeyType.Parent
                             affectedRows = da.FillByParent(xds.UtenteSessione, cmdhelper.SingleRecord)
 
-                        Case enKeyType.List
+                        Case enKeyType.ItemList
                             ' List keys are passed as one string separated by ";".
                             affectedRows = da.FillByItemList(xds.UtenteSessione, cmdhelper.MultipleRecords, ";")
 
-                        Case enKeyType.ListParent
+                        Case enKeyType.ParentList
                             affectedRows = da.FillByParentList(xds.UtenteSessione, cmdhelper.MultipleRecords, ";")
 
                         Case Else
@@ -112,13 +112,13 @@ Public Class doUtenteSessione
                     retExec.Append("!")
                     retExec.Append(ex.Message)
                     command.LastException = ex
-                    command.CommandState = enDataObjectCommandState.ERROR
+                    command.CommandState = enDataObjectCommandState.Aborted
                 Catch ex As Exception
 
                     retExec.Append("!")
                     retExec.Append(ex.Message)
                     command.LastException = ex
-                    command.CommandState = enDataObjectCommandState.ERROR
+                    command.CommandState = enDataObjectCommandState.Aborted
                 Finally
                     retExec.Append("}")
                     command.ReturnValue = retExec.ToString()
@@ -166,7 +166,7 @@ Public Class doUtenteSessione
         End Set
     End Property
 
-    Public Property Table As String
+    Public Property Table As String Implements Interfaces.IDataObject.Table
         Get
             ' An empty or null value restores the default table name used in the ReturnValue
             ' counters.
@@ -189,18 +189,18 @@ Public Class doUtenteSessione
         Dim whereClause As String = String.Empty
         Select Case sender.KeyType
 
-            Case enKeyType.GUID
+            Case enKeyType.Item
                 whereClause = String.Format(" GUID = '{0}'", sender.SingleRecord)
 
-            Case enKeyType.GUIDParent
+            Case enKeyType.Parent
                 whereClause = String.Format(" GUIDP_Utente = '{0}'", sender.SingleRecord)
 
-            Case enKeyType.List
+            Case enKeyType.ItemList
                 ' A substring test of each row's GUID against the whole list. For example, with
                 ' "a;b" a row is kept when its GUID text appears inside that string.
                 whereClause = String.Format(" '{0}' LIKE '%' + CONVERT(GUID,'System.String') + '%' ", sender.MultipleRecords)
 
-            Case enKeyType.ListParent
+            Case enKeyType.ParentList
                 whereClause = String.Format(" '{0}' LIKE '%' + CONVERT(GUIDP_Utente,'System.String') + '%' ", sender.MultipleRecords)
 
             Case Else

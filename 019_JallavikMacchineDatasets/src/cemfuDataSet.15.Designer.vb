@@ -17292,6 +17292,7 @@ Partial Public Class cemfuDataSet
             MyBase.Columns.Add(Me.columndtInizio)
             Me.columnflSelezione = New Global.System.Data.DataColumn("flSelezione", GetType(Boolean), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnflSelezione)
+            Me.Constraints.Add(New Global.System.Data.UniqueConstraint("Constraint1", New Global.System.Data.DataColumn() {Me.columnID}, true))
         End Sub
                 <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
