@@ -14,13 +14,13 @@ Imports Jallavik.Framework.Core.Log
 ''' The ID 39 and the product constants here must match IDAutoFix and ProductCode, which the
 ''' properties below return.
 ''' </summary>
-<AutoFix(39, "Versione 4.8.1 - Correzione raccolta EN ISO 12100 Pericoli", False, ProductCode, ProductMinVersion)> _
+<AutoFix(39, "Versione 4.8.1 - Correzione raccolta EN ISO 12100 Pericoli", False, patchDB_039_481.ProductCode, patchDB_039_481.ProductMinVersion)> _
 Public Class patchDB_039_481
     Inherits absPatchSQL
 
     Private Const IDAutoFix As Integer = 39
-    Private Const ProductCode As String = "CEMR02"
-    Private Const ProductMinVersion As String = "4.7.4"
+    Friend Const ProductCode As String = "CEMR02"
+    Friend Const ProductMinVersion As String = "4.7.4"
 
     Public Sub New()
     End Sub

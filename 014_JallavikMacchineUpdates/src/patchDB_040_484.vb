@@ -14,13 +14,13 @@ Imports Jallavik.Framework.Core.Log
 ''' The ID 40 and the product constants must match IDAutoFix and ProductCode, which the properties
 ''' below return.
 ''' </summary>
-<AutoFix(40, "Versione 4.8.4 - Didascalia e ordine immagini allegate", False, ProductCode, ProductMinVersion, True)> _
+<AutoFix(40, "Versione 4.8.4 - Didascalia e ordine immagini allegate", False, patchDB_040_484.ProductCode, patchDB_040_484.ProductMinVersion, True)> _
 Public Class patchDB_040_484
     Inherits absPatchSQL
 
     Private Const IDAutoFix As Integer = 40
-    Private Const ProductCode As String = "CEMR02"
-    Private Const ProductMinVersion As String = "4.7.4"
+    Friend Const ProductCode As String = "CEMR02"
+    Friend Const ProductMinVersion As String = "4.7.4"
 
     Public Sub New()
     End Sub

@@ -7,7 +7,7 @@ Namespace Sql
   '''     Classe che visualizza lo stato di avanzamento
   '''     del Backup o del Restore su Console
   ''' </summary>
-  Public Class clConsoleBackupRestoreProgress
+  Partial Public Class clConsoleBackupRestoreProgress
     Implements Jallavik.Framework.Core.Log.IGlobalLoggerExtendedListener,
                IBackupRestoreProgress
 
@@ -26,7 +26,7 @@ Namespace Sql
            Console.Write(e.Text)
          End Sub)
 
-    Public Property ActionDelegate As BackupRestoreRANUActionEventHandler(Of BackupRestoreRANUActionEventArgs)
+    Public Property ActionDelegate As BackupRestoreRANUActionEventHandler(Of BackupRestoreRANUActionEventArgs) Implements IBackupRestoreProgress.ActionDelegate
       Protected Get
         Return deleActionDelegate
       End Get
@@ -52,7 +52,7 @@ Namespace Sql
       TargetArea = sArea
     End Sub
 
-    Public Property LastStatus As enRANUActionStatus
+    Public Property LastStatus As enRANUActionStatus Implements IBackupRestoreProgress.LastStatus
       Get
         Return byLastStatus
       End Get
@@ -95,19 +95,19 @@ Namespace Sql
       Action = LastStatus
     End Function
 
-    Public ReadOnly Property ApplyFormatMask As Boolean Implements IGlobalLoggerListener.ApplyFormatMask
+    Public ReadOnly Property ApplyFormatMask As Boolean
       Get
         Return False
       End Get
     End Property
 
-    Public ReadOnly Property LogClearedDelegate As EventHandler(Of EventArgs(Of String)) Implements IGlobalLoggerListener.LogClearedDelegate
+    Public ReadOnly Property LogClearedDelegate As EventHandler(Of EventArgs(Of String)) Implements IGlobalLoggerExtendedListener.LogClearedDelegate
       Get
         Return Nothing
       End Get
     End Property
 
-    Public ReadOnly Property MinimalSeverity As enGlobalLoggerSeverity Implements IGlobalLoggerListener.MinimalSeverity
+    Public ReadOnly Property MinimalSeverity As enGlobalLoggerSeverity Implements IGlobalLoggerExtendedListener.MinimalSeverity
       Get
         ' Read on each access, so it follows later changes to the global logger's severity.
         Return BaseApp.Current.GlobalLogger.MinimalSeverity

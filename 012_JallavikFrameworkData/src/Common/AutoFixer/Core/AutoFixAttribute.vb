@@ -19,21 +19,14 @@ Namespace Common.AutoFixer.Core
             End Get
         End Property
 
-        Public Sub New(ByVal iid_new As Integer, ByVal sdescription_new As String, ByVal borestart_new As Boolean, ByVal sproduct_new As String)
-            Me.New(iid_new, sdescription_new, borestart_new, sproduct_new, String.Empty, False)
+        ''' <summary>Restart, product, minimal version and structure may be left out (some patches leave out the restart).</summary>
+        Public Sub New(ByVal iid_new As Integer, ByVal sdescription_new As String, Optional ByVal borestart_new As Boolean = False, Optional ByVal sproduct_new As String = "", Optional ByVal sminimalcompatibleVersion_new As String = "", Optional ByVal boisstructural_new As Boolean = False)
+            MyBase.New(iid_new, sdescription_new, borestart_new, sproduct_new, sminimalcompatibleVersion_new, enDBMSTypes.None)
+            boIsStructural = boisstructural_new
         End Sub
 
         Public Sub New(ByVal iid_new As Integer, ByVal sdescription_new As String, ByVal borestart_new As Boolean, ByVal sproduct_new As String, ByVal boisstructural_new As Boolean)
             Me.New(iid_new, sdescription_new, borestart_new, sproduct_new, String.Empty, boisstructural_new)
-        End Sub
-
-        Public Sub New(ByVal iid_new As Integer, ByVal sdescription_new As String, ByVal borestart_new As Boolean, ByVal sproduct_new As String, ByVal sminimalcompatibleVersion_new As String)
-            Me.New(iid_new, sdescription_new, borestart_new, sproduct_new, sminimalcompatibleVersion_new, False)
-        End Sub
-
-        Public Sub New(ByVal iid_new As Integer, ByVal sdescription_new As String, ByVal borestart_new As Boolean, ByVal sproduct_new As String, ByVal sminimalcompatibleVersion_new As String, ByVal boisstructural_new As Boolean)
-            MyBase.New(iid_new, sdescription_new, borestart_new, sproduct_new, sminimalcompatibleVersion_new, enDBMSTypes.None)
-            boIsStructural = boisstructural_new
         End Sub
 
         Public Sub New(ByVal iid_new As Integer, ByVal sdescription_new As String, ByVal borestart_new As Boolean, ByVal sproduct_new As String, ByVal idatabasetype_new As enDBMSTypes)
