@@ -2,6 +2,9 @@ Imports Jallavik.Framework.App
 Imports Jallavik.Framework.UI.DockingSuite.Docking
 Imports Jallavik.Framework.UI.FormManager.Events
 Imports Jallavik.Framework.UI.FormManager.Interfaces
+Imports Jallavik.Framework.UI.Navajo
+Imports Jallavik.Framework.UI.Navajo.Core.Events
+Imports Jallavik.Framework.UI.Navajo.Uri
 Imports Xunit
 Imports FM = Jallavik.Framework.UI.FormManager.FormManager
 
@@ -42,27 +45,40 @@ Namespace Jallavik.Tests
         End Function
     End Class
 
-    ''' <summary>A program's document window for the entity Etichetta, registered by its attribute.</summary>
+    ''' <summary>
+    ''' A program's document window for the entity Etichetta, registered by its attribute: a frmDoc, which reads its
+    ''' object in OnSync (a new one in OnNewItem), as the programs' document windows do.
+    ''' </summary>
     <CALVIVANWindow("Etichetta.doc", False)>
     Public Class frmDocEtichettaTest
-        Inherits DockContent
-        Implements IFormManagerSupport(Of OpenDocFormEventArgs)
+        Inherits Jallavik.Framework.UI.FormManager.Forms.frmDoc
 
-        Public Property Parameters As OpenDocFormEventArgs Implements IFormManagerSupport(Of OpenDocFormEventArgs).Parameters
-
+        ''' <summary>The objects read, in order (Guid.Empty for a new one).</summary>
+        Public ReadOnly Property Loaded As New List(Of Guid)
         Public ReadOnly Property Activations As New List(Of OpenDocFormEventArgs)
+        ''' <summary>What reading an object gives (False: it can't be read).</summary>
+        Public Shared Property SyncResult As Boolean = True
 
-        Public Function ActivateWithParameters(args As OpenDocFormEventArgs) As Boolean Implements IFormManagerSupport(Of OpenDocFormEventArgs).ActivateWithParameters
-            Activations.Add(args)
-            Parameters = args
+        Protected Overrides Function OnSync() As Boolean
+            Loaded.Add(Parameters.ObjectGUID)
+            Return SyncResult
+        End Function
+
+        Protected Overrides Function OnNewItem() As Boolean
+            Loaded.Add(Guid.Empty)
             Return True
+        End Function
+
+        Public Overrides Function ActivateWithParameters(args As OpenDocFormEventArgs) As Boolean
+            Activations.Add(args)
+            Return MyBase.ActivateWithParameters(args)
         End Function
     End Class
 
     ''' <summary>010: the FormManager opens a program's windows by entity name in the main window's dock panel.</summary>
     Public Class FormManagerTests
 
-        Private Shared Function StartedApp() As BaseApp
+        Friend Shared Function StartedApp() As BaseApp
             Dim app As BaseApp = BaseApp.Current(GetType(UiTestApp))
             app.Start(New String() {})
             Return app
@@ -87,6 +103,7 @@ Namespace Jallavik.Tests
                 Dim opened As New List(Of Object)
                 AddHandler fm.eOpenedForm, Sub(sender, e) opened.Add(sender)
                 Dim gEtichetta As Guid = Guid.NewGuid()
+                Dim iShownBefore As Integer = fm.MainDisplaySession.CurrentContent.Select("State = 'CRE' AND Key = 'etichetta.doc'").Length
 
                 Dim res As Tuple(Of Boolean, Form) = fm.OpenDOC(New OpenDocFormEventArgs("Etichetta", gEtichetta))
 
@@ -94,8 +111,11 @@ Namespace Jallavik.Tests
                 Dim doc As frmDocEtichettaTest = Assert.IsType(Of frmDocEtichettaTest)(res.Item2)
                 Assert.Same(fm.Parent, doc.DockPanel)
                 Assert.Equal(gEtichetta, doc.Parameters.ObjectGUID)
+                Assert.Equal(New Guid() {gEtichetta}, doc.Loaded.ToArray())
+                Assert.True(doc.isSync)
+                Assert.False(doc.isNew)
                 Assert.Equal(New Object() {doc}, opened.ToArray())
-                Assert.Equal(1, fm.MainDisplaySession.CurrentContent.Select("State = 'CRE' AND Key = 'etichetta.doc'").Length)
+                Assert.Equal(iShownBefore + 1, fm.MainDisplaySession.CurrentContent.Select("State = 'CRE' AND Key = 'etichetta.doc'").Length)
 
                 ' The same object again (any case of the name) activates that window with the new arguments.
                 Dim again As New OpenDocFormEventArgs("etichetta", gEtichetta)
@@ -103,6 +123,7 @@ Namespace Jallavik.Tests
                 Assert.True(res2.Item1)
                 Assert.Same(doc, res2.Item2)
                 Assert.Same(again, Assert.Single(doc.Activations))
+                Assert.Single(doc.Loaded)
 
                 ' Another object gets a window of its own.
                 Dim res3 As Tuple(Of Boolean, Form) = fm.OpenDOC(New OpenDocFormEventArgs("Etichetta", Guid.NewGuid()))
@@ -127,6 +148,43 @@ Namespace Jallavik.Tests
         End Sub
 
         <Fact>
+        Public Sub OpenDOC_NoObject_OpensANewItem()
+            StartedApp()
+            Using host As New Form With {.Width = 800, .Height = 600}
+                Dim fm As FM = InitManager(host)
+
+                Dim res As Tuple(Of Boolean, Form) = fm.OpenDOC(New OpenDocFormEventArgs("Etichetta", Guid.Empty))
+
+                Assert.True(res.Item1)
+                Dim doc As frmDocEtichettaTest = Assert.IsType(Of frmDocEtichettaTest)(res.Item2)
+                Assert.True(doc.isNew)
+                Assert.Equal(New Guid() {Guid.Empty}, doc.Loaded.ToArray())
+                Assert.True(doc.Visible)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub OpenDOC_ObjectThatCantBeRead_ClosesTheWindowAgain()
+            StartedApp()
+            Using host As New Form With {.Width = 800, .Height = 600}
+                Dim fm As FM = InitManager(host)
+                Dim opened As New List(Of Object)
+                AddHandler fm.eOpenedForm, Sub(sender, e) opened.Add(sender)
+                frmDocEtichettaTest.SyncResult = False
+                Try
+                    Dim res As Tuple(Of Boolean, Form) = fm.OpenDOC(New OpenDocFormEventArgs("Etichetta", Guid.NewGuid()))
+
+                    Assert.False(res.Item1)
+                    Assert.Null(res.Item2)
+                    Assert.Equal(0, fm.Parent.Contents.Count)
+                    Assert.Empty(opened)
+                Finally
+                    frmDocEtichettaTest.SyncResult = True
+                End Try
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub OnReload_RaisesTheApplicationsReloadEventForTheObject()
             Dim app As BaseApp = StartedApp()
             Dim got As OpenDocFormEventArgs = Nothing
@@ -140,6 +198,91 @@ Namespace Jallavik.Tests
             Finally
                 app.RemoveCustomHandler(Of OpenDocFormEventArgs)(FM.RELOAD_EVENT, handler)
             End Try
+        End Sub
+
+    End Class
+
+    ''' <summary>A page of the in-program web pages, registered by its attribute as the pages of 002 and 021 are.</summary>
+    <Jallavik.Framework.UI.Navajo.Attributes.NAVPage("/test/hello.html", "Hello")>
+    Public Class pageHelloTest
+        Inherits Jallavik.Framework.UI.Navajo.Pages.absPage
+
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        Protected Overrides Sub proAppendTagBody()
+            Using oBody As New Jallavik.Framework.UI.Navajo.Base.tagBody(Me)
+                oBody.Tags.Append("Hello " & Parameters("name"), Jallavik.Framework.UI.Navajo.Core.Enums.enStringContent.Dirty)
+            End Using
+        End Sub
+    End Class
+
+    ''' <summary>Stands where a program's Bridge class stands: a shared method a page's link names.</summary>
+    Public Class BridgeTargetTest
+        Public Shared Property LastTopic As String
+
+        Public Shared Sub ShowHelp(ByVal sTopic As String)
+            LastTopic = sTopic
+        End Sub
+    End Class
+
+    ''' <summary>010: the Navajo server serves the in-program web pages and runs their links, as the browser windows use it.</summary>
+    Public Class NavajoServerTests
+
+        Private Shared Function StartedServer(shown As List(Of Tuple(Of Object, NavigatingCancelEventArgs))) As clNavajoFakeWebServer
+            FormManagerTests.StartedApp()
+            Dim server As New clNavajoFakeWebServer()
+            server.AddPageTypes(GetType(pageHelloTest).Assembly)
+            AddHandler server.Navigating, Sub(sender, e) shown.Add(Tuple.Create(sender, e))
+            Return server
+        End Function
+
+        <Fact>
+        Public Sub Navigate_PageOfTheDomain_ShowsItsHtml_UnknownPageShows404()
+            Dim shown As New List(Of Tuple(Of Object, NavigatingCancelEventArgs))
+            Dim server As clNavajoFakeWebServer = StartedServer(shown)
+            Dim sURL As String = server.CreateDomainURL("test/hello.html", New clDictionaryResolver() From {{"name", "A & B"}})
+
+            Assert.True(server.Navigate(New System.Uri(sURL)))
+
+            Dim page As pageHelloTest = Assert.IsType(Of pageHelloTest)(shown(0).Item1)
+            Assert.Contains("Hello A &amp; B", shown(0).Item2.Value)
+            Assert.Same(server, page.Parent)
+            Assert.Equal(page.CurrentURL, server.Chronology.CurrentURL)
+
+            Assert.True(server.Navigate(New System.Uri("http://" & server.Domain & "/test/none.html")))
+            Assert.IsType(Of Jallavik.Framework.UI.Navajo.Pages.page404)(shown(1).Item1)
+            Assert.True(server.Chronology.CanGoBack)
+        End Sub
+
+        <Fact>
+        Public Sub Navigate_BridgeLinks_RunWhatTheyName()
+            Dim shown As New List(Of Tuple(Of Object, NavigatingCancelEventArgs))
+            Dim server As clNavajoFakeWebServer = StartedServer(shown)
+            Dim gObject As Guid = Guid.NewGuid()
+            Dim got As NavigatingDelegateCancelEventArgs(Of String) = Nothing
+
+            ' A delegate link, followed through the page's script (window.external.Navigate).
+            Dim uOpen As System.Uri = server.CreateDelegateURL(Of String)(Sub(sender, e) got = e, "Open", New clDictionaryResolver() From {{"gGUID", gObject.ToString()}}, "Etichetta")
+            Assert.True(server.Navigate(uOpen.ToString()))
+            Assert.Equal(gObject.ToString(), got.Parameters("gGUID"))
+            Assert.Equal("Etichetta", got.Value)
+            Assert.Equal("Open", server.URLDescription(uOpen.ToString()))
+
+            ' A delegate that fails reports it.
+            Dim uFail As System.Uri = server.CreateDelegateURL(Of Object)(Sub(sender, e) e.Cancel = True, "Fail")
+            Assert.False(server.Navigate(uFail))
+
+            ' A shared method named by type and method, its argument taken by name.
+            Dim sHelp As String = server.CreateBridgeURLForSharedMethod(GetType(BridgeTargetTest).FullName, "ShowHelp", "Help", New clDictionaryResolver() From {{"sTopic", "intro page"}})
+            Assert.True(server.Navigate(sHelp))
+            Assert.Equal("intro page", BridgeTargetTest.LastTopic)
+
+            ' A redirect leaves the program: the browser window gets the outside address with no page.
+            Assert.True(server.Navigate(server.CreateRedirectURL("http://example.org/a?b=c")))
+            Assert.Null(shown.Last().Item1)
+            Assert.Equal("http://example.org/a?b=c", shown.Last().Item2.Value)
         End Sub
 
     End Class

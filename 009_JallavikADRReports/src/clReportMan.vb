@@ -370,7 +370,7 @@ Public Class clReportMan
 							' whatever the answer, so the caller stops and the user has to start
 							' the selection again.
 							boReturn = False
-							If res = Framework.Core.Log.enMsgBoxResult.SI Then
+							If res = Framework.Core.Log.enMsgBoxResult.Yes Then
 								Dim si As ProcessStartInfo
 								si = New ProcessStartInfo(srtFullPath)
 								si.UseShellExecute = True

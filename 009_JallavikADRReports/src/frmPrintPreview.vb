@@ -74,11 +74,11 @@ Public Class frmPrintPreview
         uPrw.Init(ClasseReport)
 
         If Framework.App.BaseApp.Localisation.ToLowerInvariant = "en" Then
-            Dim titolo As String = uPrw.Localized("en")
+            Dim titolo As String = uPrw.ReportTitleLocale("en")
             titolo = titolo & " " & uPrw.ReportTitle
             If Not String.IsNullOrEmpty(titolo) Then Me.Text = "Print preview - " & titolo
         Else
-            Dim titolo As String = uPrw.Localized("it")
+            Dim titolo As String = uPrw.ReportTitleLocale("it")
             titolo = titolo & " " & uPrw.ReportTitle
             If Not String.IsNullOrEmpty(titolo) Then Me.Text = "Anteprima di stampa - " & titolo
         End If

@@ -254,7 +254,7 @@ Public Class rptCalcoloEsenzioneMod05
   ''' <summary>
   ''' Permette l'accesso ai parametri del report come proprietà
   ''' </summary>
-  Public Property Parameter(ByVal sName As String) As Object Implements IReportClassHelper.Parameter
+  Public Property Parameter(ByVal sName As String) As Object Implements IReportWithExtendedFunctions.Parameter
     Get
       Return Helper.ReportParameter(sName)
     End Get

@@ -265,7 +265,7 @@ Public Class rptClassificazioneMod01
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Function AutoTranslate() As Boolean
+    Function AutoTranslate() As Boolean Implements IReportWithExtendedFunctions.AutoTranslate
         ' Translation is delegated entirely to the helper, and its result is returned
         ' unchanged.
         Return Helper.TranslateReport()
@@ -279,7 +279,7 @@ Public Class rptClassificazioneMod01
     ''' This is the default query. It fills the shared datasets once and then binds them to the
     ''' report and its subreports.
     ''' </summary>
-    Function ExecuteQuery() As Boolean
+    Function ExecuteQuery() As Boolean Implements IReportWithExtendedFunctions.ExecuteQuery
         Try
 
             ' Acquisisce il dataset della sorgente dati
@@ -464,7 +464,7 @@ Public Class rptClassificazioneMod01
     ''' </summary>
     ''' <param name="sName">Nome del parametro</param>
     ''' <returns></returns>
-    Public Property Parameter(ByVal sName As String) As Object
+    Public Property Parameter(ByVal sName As String) As Object Implements IReportWithExtendedFunctions.Parameter
         Get
             ' Parameters are stored in the helper. ExecuteQuery reads "adrdata" through this
             ' property, so that key must be set before the query runs.

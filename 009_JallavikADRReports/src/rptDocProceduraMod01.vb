@@ -236,7 +236,7 @@ Public Class rptDocProceduraMod01
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function AutoTranslate() As Boolean
+    Public Function AutoTranslate() As Boolean Implements Interfaces.IReportWithExtendedFunctions.AutoTranslate
         ' The return value is whatever the helper reports for the translation.
         Return Me.Helper.TranslateReport()
     End Function
@@ -245,7 +245,7 @@ Public Class rptDocProceduraMod01
     ''' Execute the query in the DB for this report, populating the DS collection
     ''' </summary>
     ''' <remarks></remarks>
-    Public Function ExecuteQuery() As Boolean
+    Public Function ExecuteQuery() As Boolean Implements Interfaces.IReportWithExtendedFunctions.ExecuteQuery
 
         ' Any exception is logged and turned into False. Tables filled before the failure keep
         ' their rows, so a later call skips them and only retries the empty ones.
@@ -366,7 +366,7 @@ Public Class rptDocProceduraMod01
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Overloads Property Parameter(ByVal sName As String) As Object Implements Interfaces.IReportWithExtendedFunctions.ReportParameter
+    Public Overloads Property Parameter(ByVal sName As String) As Object Implements Interfaces.IReportWithExtendedFunctions.Parameter
         Get
             Return Helper.ReportParameter(sName)
         End Get
@@ -382,7 +382,7 @@ Public Class rptDocProceduraMod01
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public ReadOnly Property SupportedFunctions() As Enums.enReportExtendedFunctionType Implements Interfaces.IReportWithExtendedFunctions.ReportSupportedFunctions
+    Public ReadOnly Property SupportedFunctions() As Enums.enReportExtendedFunctionType Implements Interfaces.IReportWithExtendedFunctions.SupportedFunctions
         Get
             ' Query, translation and parameters are declared. Custom methods are not among the
             ' flags, which fits EvokeCustomMethod doing nothing.
@@ -396,7 +396,7 @@ Public Class rptDocProceduraMod01
     ''' <param name="sMethodName"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function EvokeCustomMethod(ByVal sMethodName As String) As Boolean Implements Interfaces.IReportWithExtendedFunctions.ReportEvokeCustomMethod
+    Public Function EvokeCustomMethod(ByVal sMethodName As String) As Boolean Implements Interfaces.IReportWithExtendedFunctions.EvokeCustomMethod
         ' No custom methods exist, so every name, including Nothing, returns False.
         Return False
     End Function

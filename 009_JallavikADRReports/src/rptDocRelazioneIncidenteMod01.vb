@@ -399,7 +399,7 @@ Public Class rptDocRelazioneIncidenteMod01
     ''' <summary>
     ''' Translation is done entirely by the helper, and its result is passed back unchanged.
     ''' </summary>
-    Public Function AutoTranslate() As Boolean
+    Public Function AutoTranslate() As Boolean Implements UI.Reports.Interfaces.IReportWithExtendedFunctions.AutoTranslate
         Return (Helper.TranslateReport())
     End Function
 
@@ -408,7 +408,7 @@ Public Class rptDocRelazioneIncidenteMod01
     ''' inputs have the expected types and no exception is raised. This is also True when nothing is
     ''' copied because the Doc table already has rows.
     ''' </summary>
-    Public Function ExecuteQuery() As Boolean
+    Public Function ExecuteQuery() As Boolean Implements UI.Reports.Interfaces.IReportWithExtendedFunctions.ExecuteQuery
         Dim bFlag As Boolean = False
 
 

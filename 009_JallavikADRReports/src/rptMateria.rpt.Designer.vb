@@ -45,7 +45,7 @@ Public Class rptMateria
 
     Private cHelper As clReportClassHelper = Nothing
 
-    Public Property Parameter(ByVal sName As String) As Object Implements IReport.Parameter
+    Public Property Parameter(ByVal sName As String) As Object Implements IReportWithExtendedFunctions.Parameter
         Get
             Return Helper.ReportParameter(sName)
         End Get
@@ -321,11 +321,11 @@ Public Class rptMateria
         End Get
     End Property
 
-    Public Function AutoTranslate() As Boolean Implements IReport.AutoTranslate
+    Public Function AutoTranslate() As Boolean Implements IReportWithExtendedFunctions.AutoTranslate
         Return Helper.TranslateReport()
     End Function
 
-    Public Function ExecuteQuery() As Boolean Implements IReport.ExecuteQuery
+    Public Function ExecuteQuery() As Boolean Implements IReportWithExtendedFunctions.ExecuteQuery
         Return False
     End Function
 

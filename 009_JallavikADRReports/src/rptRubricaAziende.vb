@@ -30,11 +30,11 @@ Partial Public Class rptRubricaAziende
 
 #Region " Public Methods "
 
-    Public Function AutoTranslate() As Boolean
+    Public Function AutoTranslate() As Boolean Implements IReportWithExtendedFunctions.AutoTranslate
       Return Me.Helper.TranslateReport
     End Function
 
-    Public Function ExecuteQuery() As Boolean
+    Public Function ExecuteQuery() As Boolean Implements IReportWithExtendedFunctions.ExecuteQuery
       Return False
     End Function
 
@@ -42,7 +42,7 @@ Partial Public Class rptRubricaAziende
 
 #Region " Public Parameter Properties "
 
-    Public Property Parameter(ByVal sName As String) As Object
+    Public Property Parameter(ByVal sName As String) As Object Implements IReportWithExtendedFunctions.Parameter
       Get
         Return Me.Helper.ReportParameter(sName)
       End Get

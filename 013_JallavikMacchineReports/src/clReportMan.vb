@@ -141,12 +141,12 @@ Public Class clReportMan
             End If
         Else
             ' Check for an override
-            If Not clReportMan.ReportTypesOverride.ContainsKey(sType.ToLowerInvariant) Then
+            If Not Me.ReportTypesOverride.ContainsKey(sType.ToLowerInvariant) Then
                 ' With boOverride False the call ends in the standard branch, so a name missing
                 ' from both tables still throws.
                 RetObj = CreateReportClass(sType, False)
             Else
-                RetObj = CType(Activator.CreateInstance(clReportMan.ReportTypesOverride.Item(sType.ToLowerInvariant), True), CrystalDecisions.CrystalReports.Engine.ReportClass)
+                RetObj = CType(Activator.CreateInstance(Me.ReportTypesOverride.Item(sType.ToLowerInvariant), True), CrystalDecisions.CrystalReports.Engine.ReportClass)
                 If RetObj IsNot Nothing AndAlso String.IsNullOrEmpty(Me.Parameters.ExportDefaultFileName) Then Me.Parameters.ExportDefaultFileName = proGetExportDefaultFileName(RetObj.SummaryInfo.ReportComments)
                 MyBase.OnReportCreating(RetObj)
             End If
@@ -484,7 +484,7 @@ Public Class clReportMan
                             ' Once the offer is shown, False is returned even after a successful
                             ' install, so the current report action does not go on.
                             RetValue = False
-                            If sDlgResult = Log.enMsgBoxResult.eYes Then
+                            If sDlgResult = Log.enMsgBoxResult.Yes Then
                                 Dim trd As Process = Process.Start(New ProcessStartInfo(sMSIFilename) With {.UseShellExecute = True})
                                 ' This blocks the calling thread until the installer exits.
                                 ' Int32.MaxValue milliseconds is about 24.8 days.

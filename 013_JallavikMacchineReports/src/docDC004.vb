@@ -73,7 +73,7 @@ Public Class docDC004
     ''' <summary>
     ''' Non ritorna alcunché. I report ereditati possono avere l'implementazione.
     ''' </summary>
-    Public Function EvokeCustomMethod(ByVal sMethodName As String) As Boolean
+    Public Function EvokeCustomMethod(ByVal sMethodName As String) As Boolean Implements IReportWithExtendedFunctions.EvokeCustomMethod
         ' This method is not bound to the interface, so callers reach it only through this class
         ' type. It returns False for every name, Nothing included.
         Return False

@@ -69,7 +69,7 @@ Public Class docDF001
     ''' <summary>
     ''' Non ritorna alcunché. I report ereditati possono avere l'implementazione.
     ''' </summary>
-    Public Function EvokeCustomMethod(ByVal sMethodName As String) As Boolean
+    Public Function EvokeCustomMethod(ByVal sMethodName As String) As Boolean Implements IReportWithExtendedFunctions.EvokeCustomMethod
         ' This method is not bound to the interface. It returns False for every name.
         Return False
     End Function

@@ -47,7 +47,7 @@ Public Class docFTVR2s001
   ''' Created on first use through Helper and kept for the life of the report.
   ''' </summary>
   Private cHelper As clReportClassHelper = Nothing
-  Public ReadOnly Property Helper() As clReportClassHelper Implements IReportWithExtendedFunctions.Helper
+  Public ReadOnly Property Helper() As clReportClassHelper
     Get
       If cHelper Is Nothing Then _
         cHelper = New clReportClassHelper(Me)

@@ -216,7 +216,7 @@ Public Class rptAX002
     ''' Lazy creation gives every caller the same helper, so values stored through Parameter are
     ''' seen by AutoTranslate and any later call.
     ''' </summary>
-    Public ReadOnly Property Helper() As clReportClassHelper Implements Interfaces.IReportWithExtendedFunctions.Helper
+    Public ReadOnly Property Helper() As clReportClassHelper
         Get
             If cHelper Is Nothing Then cHelper = New clReportClassHelper(Me)
             Return cHelper

@@ -116,7 +116,7 @@ Public Class rptCartelli
     ''' <summary>
     ''' One helper per report, so parameters set through Parameter remain for translation.
     ''' </summary>
-    Public ReadOnly Property Helper() As clReportClassHelper Implements Interfaces.IReportWithExtendedFunctions.Helper
+    Public ReadOnly Property Helper() As clReportClassHelper
         Get
             If cHelper Is Nothing Then cHelper = New clReportClassHelper(Me)
             Return cHelper

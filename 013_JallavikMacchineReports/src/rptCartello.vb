@@ -120,7 +120,7 @@ Partial Public Class rptCartello
 
 #Region "Methods"
 
-    Public ReadOnly Property Helper() As clReportClassHelper Implements Interfaces.IReportWithExtendedFunctions.Helper
+    Public ReadOnly Property Helper() As clReportClassHelper
         Get
             If cHelper Is Nothing Then cHelper = New clReportClassHelper(Me)
             Return cHelper

@@ -150,7 +150,7 @@ Public Class rptEventLog
     ''' <summary>
     ''' Shared helper, so values set through Parameter remain for AutoTranslate.
     ''' </summary>
-    Public ReadOnly Property Helper() As clReportClassHelper Implements Interfaces.IReportWithExtendedFunctions.Helper
+    Public ReadOnly Property Helper() As clReportClassHelper
         Get
             If cHelper Is Nothing Then cHelper = New clReportClassHelper(Me)
             Return cHelper

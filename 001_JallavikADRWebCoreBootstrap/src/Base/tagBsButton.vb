@@ -154,6 +154,12 @@ Public Class tagBsButton
         Me.New(bytype, byOptions, bySize, boActive, cParentTagNEW, sClassNEW, sIDNEW, String.Empty, cAttributesNEW)
     End Sub
     ''' <summary>
+    ''' A button not yet placed under a parent tag, with the given attributes.
+    ''' </summary>
+    Sub New(ByVal bytype As enButtonType, byOptions As Enums.enBsButtonOptions, bySize As Enums.enBsButtonSizes, ByVal ParamArray cAttributesNEW() As clNavajoTagAttribute)
+        Me.New(bytype, byOptions, bySize, False, Nothing, String.Empty, String.Empty, String.Empty, cAttributesNEW)
+    End Sub
+    ''' <summary>
     ''' Only this constructor reaches the base class. sClassNEW is folded into the computed class
     ''' string here instead of being passed on by itself, so the base receives a single merged class
     ''' value.

@@ -29,6 +29,9 @@ Namespace Components
         ''' Every shorter overload passes empty strings, and Nothing for attributes, to the full
         ''' constructor.
         ''' </summary>
+        Public Sub New(ByVal byOptionNEW As Core.Enums.enBsAlertOptions)
+            Me.New(byOptionNEW, Nothing, String.Empty, String.Empty, String.Empty, Nothing)
+        End Sub
         Public Sub New(ByVal byOptionNEW As Core.Enums.enBsAlertOptions, ByRef cParentTagNEW As INavajoTag)
             Me.New(byOptionNEW, cParentTagNEW, String.Empty, String.Empty, String.Empty, Nothing)
         End Sub

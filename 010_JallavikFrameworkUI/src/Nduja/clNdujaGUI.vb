@@ -17,7 +17,7 @@ Partial Public Class clNdujaGUI : Inherits clBaseNdujaGUI
     ''' <returns>Vero se il sistema può proseguire con l'apertura/caricamento o falso se il sistema deve essere chiuso.</returns>
     ''' <exception cref="Exception">Eccezioni non gestite</exception>
     ''' <remarks>Se sCustomInformationMessage è nullo o vuoto, il testo del messaggio viene selezionato automaticamente in base a bWasabiKeyStatus e cNdujaLicenceRow</remarks>
-    Public Overrides Function ShowAdvice(Optional ByVal sCustomInformationMessage As String = Nothing, Optional ByVal boIsModal As Boolean = True) As Boolean
+    Public Overrides Function ShowAdvice(ByVal sCustomInformationMessage As String, ByVal boIsModal As Boolean) As Boolean
         Dim boResult As Boolean = False ' di default dobbiamo uscire
         ' 255 means "no answer". Only 128 (cancel) stops the caller, so 255 and NotSet both let
         ' the program continue.
@@ -41,7 +41,7 @@ Partial Public Class clNdujaGUI : Inherits clBaseNdujaGUI
                     ' empty, so it shows a modal form and does not recurse again. Its result is
                     ' returned as is, and the Finally below cannot change a value already
                     ' returned.
-                    Return ShowAdvice(s)
+                    Return ShowAdvice(s, True)
                 ElseIf Nduja.LicenceRow IsNot Nothing Then
                     eResult = frmRegistraAvviso.ShowReNewMessageForm(Me)
 

@@ -87,7 +87,7 @@ Public Class tagBsATab
                    ByVal cAttributesNEW() As clNavajoTagAttribute)
         ' No Bootstrap class is added here. Class, id, style and attributes reach tagA exactly as
         ' given, and every overload ends in this call.
-        MyBase.New(cParentTagNEW, _
+        MyBase.New(CType(cParentTagNEW, Jallavik.Framework.UI.Navajo.Core.Interfaces.INavajoTag), _
                    sClassNEW, sIDNEW, sStyleNEW, _
                    cAttributesNEW)
     End Sub

@@ -15,6 +15,10 @@ Namespace Components
   Public Class tagBsDivModal
     Inherits tagDiv
 
+    ''' <summary>The id of the modal's title, from the modal's id (Bootstrap's "myModalLabel").</summary>
+    Private Const TITLE_LABEL_MASK As String = "{0}Label"
+    Private disposedValue As Boolean
+
     ''' <summary>
     ''' Uses the fade style by default, so GetClassName("x") gives "modal fade x".
     ''' </summary>
@@ -47,7 +51,7 @@ Namespace Components
         sb.Append(" ")
         sb.Append(byVerticalAlign.ToString.Replace("_"c, "-"c))
       End If
-      If bySize > enBsModalSizes._default Then
+      If bySize > enBsModalSizes.none Then
         sb.Append(" ")
         sb.Append(bySize.ToString.Replace("_"c, "-"c))
       End If
@@ -227,50 +231,50 @@ Namespace Components
     ''' </summary>
     Public Sub New(ByVal sClassNEW As String,
                    ByVal sIDNEW As String)
-      Me.New(enBsModalSizes._default, enBsModalVerticalAlign.none, enBsModalFade.fade,
+      Me.New(enBsModalSizes.none, enBsModalVerticalAlign.none, enBsModalFade.fade,
              sClassNEW, sIDNEW, String.Empty, Nothing)
     End Sub
     Public Sub New(ByRef cParentTagNEW As INavajoTag)
-      Me.New(enBsModalSizes._default, enBsModalVerticalAlign.none, enBsModalFade.fade,
+      Me.New(enBsModalSizes.none, enBsModalVerticalAlign.none, enBsModalFade.fade,
              cParentTagNEW, String.Empty, String.Empty, String.Empty, Nothing)
     End Sub
     Public Sub New(ByRef cParentTagNEW As INavajoTag,
                    ByVal sClassNEW As String)
-      Me.New(enBsModalSizes._default, enBsModalVerticalAlign.none, enBsModalFade.fade,
+      Me.New(enBsModalSizes.none, enBsModalVerticalAlign.none, enBsModalFade.fade,
              cParentTagNEW, sClassNEW, String.Empty, String.Empty, Nothing)
     End Sub
     Public Sub New(ByRef cParentTagNEW As INavajoTag,
                    ByVal sClassNEW As String, ByVal sIDNEW As String)
-      Me.New(enBsModalSizes._default, enBsModalVerticalAlign.none, enBsModalFade.fade,
+      Me.New(enBsModalSizes.none, enBsModalVerticalAlign.none, enBsModalFade.fade,
              cParentTagNEW, sClassNEW, sIDNEW, String.Empty, Nothing)
     End Sub
     Public Sub New(ByRef cParentTagNEW As INavajoTag,
                    ByVal sClassNEW As String, ByVal sIDNEW As String,
                    ByVal sStyleNEW As String)
-      Me.New(enBsModalSizes._default, enBsModalVerticalAlign.none, enBsModalFade.fade,
+      Me.New(enBsModalSizes.none, enBsModalVerticalAlign.none, enBsModalFade.fade,
              cParentTagNEW, sClassNEW, sIDNEW, sStyleNEW, Nothing)
     End Sub
     Public Sub New(ByRef cParentTagNEW As INavajoTag,
                    ByVal cAttributesNEW() As clNavajoTagAttribute)
-      Me.New(enBsModalSizes._default, enBsModalVerticalAlign.none, enBsModalFade.fade,
+      Me.New(enBsModalSizes.none, enBsModalVerticalAlign.none, enBsModalFade.fade,
              cParentTagNEW, String.Empty, String.Empty, String.Empty, cAttributesNEW)
     End Sub
     Public Sub New(ByRef cParentTagNEW As INavajoTag,
                    ByVal sClassNEW As String,
                    ByVal cAttributesNEW() As clNavajoTagAttribute)
-      Me.New(enBsModalSizes._default, enBsModalVerticalAlign.none, enBsModalFade.fade,
+      Me.New(enBsModalSizes.none, enBsModalVerticalAlign.none, enBsModalFade.fade,
              cParentTagNEW, sClassNEW, String.Empty, String.Empty, cAttributesNEW)
     End Sub
     Public Sub New(ByRef cParentTagNEW As INavajoTag,
                    ByVal sClassNEW As String, ByVal sIDNEW As String,
                    ByVal cAttributesNEW() As clNavajoTagAttribute)
-      Me.New(enBsModalSizes._default, enBsModalVerticalAlign.none, enBsModalFade.fade,
+      Me.New(enBsModalSizes.none, enBsModalVerticalAlign.none, enBsModalFade.fade,
              cParentTagNEW, sClassNEW, sIDNEW, String.Empty, cAttributesNEW)
     End Sub
     Public Sub New(ByRef cParentTagNEW As INavajoTag,
                    ByVal sClassNEW As String, ByVal sIDNEW As String, ByVal sStyleNEW As String,
                    ByVal cAttributesNEW() As clNavajoTagAttribute)
-      Me.New(enBsModalSizes._default, enBsModalVerticalAlign.none, enBsModalFade.fade,
+      Me.New(enBsModalSizes.none, enBsModalVerticalAlign.none, enBsModalFade.fade,
              cParentTagNEW, sClassNEW, sIDNEW, sStyleNEW, cAttributesNEW)
     End Sub
 
@@ -425,6 +429,10 @@ Namespace Components
                    ByRef cParentTagNEW As INavajoTag, ByVal sClassNEW As String, ByVal sIDNEW As String, ByVal cAttributesNEW() As clNavajoTagAttribute)
       Me.New(bySize, byVerticalAlign, byFade,
              cParentTagNEW, sClassNEW, sIDNEW, String.Empty, cAttributesNEW)
+    End Sub
+    Public Sub New(ByVal bySize As enBsModalSizes, ByVal byVerticalAlign As enBsModalVerticalAlign, ByVal byFade As enBsModalFade,
+                   ByVal sClassNEW As String, ByVal sIDNEW As String, ByVal sStyleNEW As String, ByVal cAttributesNEW() As clNavajoTagAttribute)
+      Me.New(bySize, byVerticalAlign, byFade, Nothing, sClassNEW, sIDNEW, sStyleNEW, cAttributesNEW)
     End Sub
     ''' <summary>
     ''' All parented overloads end here. The outer div must exist before the dialog div, and the

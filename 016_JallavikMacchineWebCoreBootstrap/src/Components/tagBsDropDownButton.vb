@@ -36,7 +36,7 @@ Namespace Components
 			Dim boFlag As Boolean = False
 
 			' A tag that never closes writes nothing here but still reports success.
-			If Me.Closing <> enClosingTag.NO Then
+			If Me.Closing <> enClosingTag.Empty Then
 				If Not sbSource Is Nothing Then
 					If Not Me.Tags Is Nothing Then
 						' The end tag moves to a new line and is indented to Level only when there

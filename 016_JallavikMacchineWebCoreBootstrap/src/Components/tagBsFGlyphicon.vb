@@ -18,12 +18,12 @@ Namespace Components
 		''' Builds "glyphicon " followed by the enum member name with underscores turned into
 		''' hyphens, then the extra class if one is given. For example, a member named a_b with
 		''' "pull-right" gives "glyphicon a-b pull-right". Renaming enum members therefore changes
-		''' the CSS emitted. NOT_SET returns sClass unchanged, which may be empty or Nothing.
+		''' the CSS emitted. none returns sClass unchanged, which may be empty or Nothing.
 		''' </summary>
 		Public Shared Function GetClassName(iSymbol As enBsGlyphicon, sClass As String) As String
 			Dim sbCLS As StringBuilder
 
-			If iSymbol = enBsGlyphicon.NOT_SET Then 
+			If iSymbol = enBsGlyphicon.none Then 
 				Return sClass
 			Else
 				sbCLS = New StringBuilder("glyphicon ")
@@ -43,7 +43,7 @@ Namespace Components
 		Public Overrides ReadOnly Property Closing() As enClosingTag
 			Get
 				' A separate closing tag is always written, even though the icon has no content.
-				Return enClosingTag.ALWAYS
+				Return enClosingTag.StartEnd
 			End Get
 		End Property
 		'- FIELDS
@@ -68,30 +68,40 @@ Namespace Components
 		'-/FIELDS
 
 		'-
+		' A glyph not yet placed under a parent tag.
+		Public Sub New(iSymbol As enBsGlyphicon)
+			Me.New(iSymbol, enFStyle.Italic, Nothing, String.Empty, String.Empty, String.Empty, Nothing)
+		End Sub
+		Public Sub New(iSymbol As enBsGlyphicon, sClassNEW As String)
+			Me.New(iSymbol, enFStyle.Italic, Nothing, sClassNEW, String.Empty, String.Empty, Nothing)
+		End Sub
+		Public Sub New(iSymbolNEW As enBsGlyphicon, iStyle As enFStyle, ParamArray cAttributesNEW() As clNavajoTagAttribute)
+			Me.New(iSymbolNEW, iStyle, Nothing, String.Empty, String.Empty, String.Empty, cAttributesNEW)
+		End Sub
 		Public Sub New(iSymbol As enBsGlyphicon , ByRef cParentTagNEW As INavajoTag)
-			' Overloads without a style use bsGLYPHICON.
-			Me.New(iSymbol, enFStyle.bsGLYPHICON, cParentTagNEW, String.Empty, String.Empty, String.Empty, Nothing)
+			' Overloads without a style use Italic (an i element, as Bootstrap writes its icons).
+			Me.New(iSymbol, enFStyle.Italic, cParentTagNEW, String.Empty, String.Empty, String.Empty, Nothing)
 		End Sub
 		Public Sub New(iSymbol As enBsGlyphicon , ByRef cParentTagNEW As INavajoTag, sClassNEW As String)
-			Me.New(iSymbol, enFStyle.bsGLYPHICON, cParentTagNEW, sClassNEW, String.Empty, String.Empty, Nothing)
+			Me.New(iSymbol, enFStyle.Italic, cParentTagNEW, sClassNEW, String.Empty, String.Empty, Nothing)
 		End Sub
 		Public Sub New(iSymbol As enBsGlyphicon , ByRef cParentTagNEW As INavajoTag, sClassNEW As String, sIDNEW As String)
-			Me.New(iSymbol, enFStyle.bsGLYPHICON, cParentTagNEW, sClassNEW, sIDNEW, String.Empty, Nothing)
+			Me.New(iSymbol, enFStyle.Italic, cParentTagNEW, sClassNEW, sIDNEW, String.Empty, Nothing)
 		End Sub
 		Public Sub New(iSymbol As enBsGlyphicon , ByRef cParentTagNEW As INavajoTag, sClassNEW As String, sIDNEW As String, sStyleNEW As String)
-			Me.New(iSymbol, enFStyle.bsGLYPHICON, cParentTagNEW, sClassNEW, sIDNEW, sStyleNEW, Nothing)
+			Me.New(iSymbol, enFStyle.Italic, cParentTagNEW, sClassNEW, sIDNEW, sStyleNEW, Nothing)
 		End Sub
 		Public Sub New(iSymbol As enBsGlyphicon , ByRef cParentTagNEW As INavajoTag, cAttributesNEW() As clNavajoTagAttribute)
-			Me.New(iSymbol, enFStyle.bsGLYPHICON, cParentTagNEW, String.Empty, String.Empty, String.Empty, cAttributesNEW)
+			Me.New(iSymbol, enFStyle.Italic, cParentTagNEW, String.Empty, String.Empty, String.Empty, cAttributesNEW)
 		End Sub
 		Public Sub New(iSymbol As enBsGlyphicon , ByRef cParentTagNEW As INavajoTag, sClassNEW As String, cAttributesNEW() As clNavajoTagAttribute)
-			Me.New(iSymbol, enFStyle.bsGLYPHICON, cParentTagNEW, sClassNEW, String.Empty, String.Empty, cAttributesNEW)
+			Me.New(iSymbol, enFStyle.Italic, cParentTagNEW, sClassNEW, String.Empty, String.Empty, cAttributesNEW)
 		End Sub
 		Public Sub New(iSymbol As enBsGlyphicon , ByRef cParentTagNEW As INavajoTag, sClassNEW As String, sIDNEW As String, cAttributesNEW() As clNavajoTagAttribute)
-			Me.New(iSymbol, enFStyle.bsGLYPHICON, cParentTagNEW, sClassNEW, sIDNEW, String.Empty, cAttributesNEW)
+			Me.New(iSymbol, enFStyle.Italic, cParentTagNEW, sClassNEW, sIDNEW, String.Empty, cAttributesNEW)
 		End Sub
 		Public Sub New(iSymbol As enBsGlyphicon , ByRef cParentTagNEW As INavajoTag, sClassNEW As String, sIDNEW As String, sStyleNEW As String, cAttributesNEW() As clNavajoTagAttribute)
-			Me.New(iSymbol, enFStyle.bsGLYPHICON, cParentTagNEW, sClassNEW, sIDNEW, sStyleNEW, cAttributesNEW)
+			Me.New(iSymbol, enFStyle.Italic, cParentTagNEW, sClassNEW, sIDNEW, sStyleNEW, cAttributesNEW)
 		End Sub
 
 		Public Sub New(iSymbolNEW As enBsGlyphicon , iStyle As enFStyle, ByRef cParentTagNEW As INavajoTag)

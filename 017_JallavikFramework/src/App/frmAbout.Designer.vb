@@ -41,7 +41,7 @@ Partial Class frmAbout
         Me.fraCopyRight = New System.Windows.Forms.GroupBox()
         Me.tabP2 = New System.Windows.Forms.TableLayoutPanel()
         Me.labAssistenza = New System.Windows.Forms.Label()
-        Me.grdSviluppatori = New Jallavik.Framework.UI.List.ucDataListView()
+        Me.grdSviluppatori = New Jallavik.Framework.UI.ucDataListView()
         Me.lnkEmail = New System.Windows.Forms.LinkLabel()
         Me.labCalvivan01 = New System.Windows.Forms.Label()
         Me.labCalvivan04 = New System.Windows.Forms.Label()
@@ -586,7 +586,7 @@ Partial Class frmAbout
     Friend WithEvents grdActivation As System.Windows.Forms.DataGridView
     Friend WithEvents colDato As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents colValore As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents grdSviluppatori As UI.List.ucDataListView
+    Friend WithEvents grdSviluppatori As UI.ucDataListView
     Friend WithEvents P4bis As System.Windows.Forms.TabPage
     Friend WithEvents txtDisclaimer As System.Windows.Forms.TextBox
     Friend WithEvents labDisclaimer As System.Windows.Forms.Label

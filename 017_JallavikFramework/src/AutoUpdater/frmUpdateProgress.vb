@@ -169,7 +169,7 @@ Public Class frmUpdateProgress
         End If
     End Sub
 
-    Sub InitializeAutoUpdate()
+    Sub InitializeAutoUpdate() Implements IAutoUpdaterBaseListener.InitializeAutoUpdate
         ' The field is replaced by its localized text. {0} receives the formatted elapsed time.
         sCompletedInText = BaseApp.GetString(sCompletedInText)
         ' The form does not react to changes in update availability.

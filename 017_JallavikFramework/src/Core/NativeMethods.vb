@@ -113,6 +113,10 @@ Namespace Jallavik.Framework
         Public Shared Function GetUserDefaultUILanguage() As UShort
         End Function
 
+        <DllImport("user32.dll")>
+        Public Shared Function LockWindowUpdate(ByVal hWndLock As IntPtr) As Boolean
+        End Function
+
         <DllImport("uxtheme.dll", CharSet:=CharSet.Unicode)>
         Public Shared Function SetWindowTheme(ByVal hWnd As IntPtr, ByVal pszSubAppName As String, ByVal pszSubIdList As String) As Integer
         End Function

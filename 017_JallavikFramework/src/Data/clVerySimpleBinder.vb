@@ -280,8 +280,8 @@ Namespace Jallavik.Framework.Data
                 dataBindMaster = New System.Windows.Forms.Binding("MyValue", bs, sField, True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged, Nothing)
             ElseIf TypeOf ctrlRef Is System.Windows.Forms.DateTimePicker Then
                 dataBindMaster = New System.Windows.Forms.Binding("Value", bs, sField, True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged, Nothing)
-            ElseIf TypeOf ctrlRef Is Jallavik.Framework.UI.List.ucDataListView Then
-                Dim ucLstCtrl As Jallavik.Framework.UI.List.ucDataListView = CType(ctrlRef, Jallavik.Framework.UI.List.ucDataListView)
+            ElseIf TypeOf ctrlRef Is Jallavik.Framework.UI.ucDataListView Then
+                Dim ucLstCtrl As Jallavik.Framework.UI.ucDataListView = CType(ctrlRef, Jallavik.Framework.UI.ucDataListView)
                 ' No null value is given, so DBNull reaches the control's Format handler
                 ' unchanged.
                 dataBindMaster = New System.Windows.Forms.Binding("SelectedIndex", bs, sField, True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged)

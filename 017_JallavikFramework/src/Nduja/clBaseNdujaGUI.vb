@@ -1019,7 +1019,7 @@ Namespace Jallavik.Framework.Nduja
         ''' <param name="sender"></param>
         ''' <param name="e"></param>
         ''' <remarks></remarks>
-        Protected Sub frmReg_StartCheckNdujaCredentials(ByVal sender As Object, ByVal e As StartCheckNdujaCredentialsCancelEventArgs)
+        Protected Sub frmReg_StartCheckNdujaCredentials(ByVal sender As Object, ByVal e As Global.Jallavik.Framework.Nduja.Core.Events.StartCheckNdujaCredentialsCancelEventArgs)
             Dim boReturn As Boolean = False
             If Me.Nduja.TestFiles Then
                 boReturn = Me.proStartGetLicenseList(e.UserName, e.Password)

@@ -29,7 +29,7 @@ Partial Class frmRevocaLicenza
         Me.picIco = New System.Windows.Forms.PictureBox()
         Me.panMain = New System.Windows.Forms.TableLayoutPanel()
         Me.labWarning1 = New System.Windows.Forms.Label()
-        Me.grdLicences = New Jallavik.Framework.UI.List.ucDataListView()
+        Me.grdLicences = New Jallavik.Framework.UI.ucDataListView()
         Me.panConsole = New System.Windows.Forms.TableLayoutPanel()
         Me.buOk = New System.Windows.Forms.Button()
         Me.buCancel = New System.Windows.Forms.Button()
@@ -211,7 +211,7 @@ Partial Class frmRevocaLicenza
     Friend WithEvents labWarning2 As System.Windows.Forms.Label
     Friend WithEvents panWarning As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents picWarning As System.Windows.Forms.PictureBox
-    Friend WithEvents grdLicences As Jallavik.Framework.UI.List.ucDataListView
+    Friend WithEvents grdLicences As Jallavik.Framework.UI.ucDataListView
     Friend WithEvents hlpProv As System.Windows.Forms.HelpProvider
 End Class
 End Namespace

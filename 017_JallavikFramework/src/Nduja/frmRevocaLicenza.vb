@@ -116,7 +116,7 @@ Public Class frmRevocaLicenza
         End Try
 
     End Sub
-    Private Sub grdLicences_CustomAspectToStringConverting(ByVal sender As Object, ByVal e As Jallavik.Framework.UI.List.Events.DataListViewValueEventArgs) Handles grdLicences.CustomAspectToStringConverting
+    Private Sub grdLicences_CustomAspectToStringConverting(ByVal sender As Object, ByVal e As Jallavik.Framework.UI.DataListViewValueEventArgs) Handles grdLicences.CustomAspectToStringConverting
         If Not e.Value Is Nothing Then
             If TypeOf e.Value Is DateTime Then
                 ' The activation date shows the date only, while other date columns show full

@@ -29,7 +29,7 @@ Partial Class frmScegliLicenza
         Me.picIco = New System.Windows.Forms.PictureBox()
         Me.panMain = New System.Windows.Forms.TableLayoutPanel()
         Me.labWarning1 = New System.Windows.Forms.Label()
-        Me.grdLicences = New Jallavik.Framework.UI.List.ucDataListView()
+        Me.grdLicences = New Jallavik.Framework.UI.ucDataListView()
         Me.panConsole = New System.Windows.Forms.TableLayoutPanel()
         Me.buOk = New System.Windows.Forms.Button()
         Me.buCancel = New System.Windows.Forms.Button()
@@ -175,7 +175,7 @@ Partial Class frmScegliLicenza
     Friend WithEvents buHelp As System.Windows.Forms.Button
     Friend WithEvents buCancel As System.Windows.Forms.Button
     Friend WithEvents buOk As System.Windows.Forms.Button
-    Friend WithEvents grdLicences As Framework.UI.List.ucDataListView
+    Friend WithEvents grdLicences As Framework.UI.ucDataListView
     Friend WithEvents buRevoke As System.Windows.Forms.Button
     Friend WithEvents hlpProv As System.Windows.Forms.HelpProvider
 End Class

@@ -70,7 +70,7 @@ Public Class frmScegliLicenza
         End Try
     End Sub
 
-    Private Sub grdLicences_CustomAspectToStringConverting(ByVal sender As Object, ByVal e As Framework.UI.List.Events.DataListViewValueEventArgs) Handles grdLicences.CustomAspectToStringConverting
+    Private Sub grdLicences_CustomAspectToStringConverting(ByVal sender As Object, ByVal e As Framework.UI.DataListViewValueEventArgs) Handles grdLicences.CustomAspectToStringConverting
         If Not e.Value Is Nothing AndAlso TypeOf e.Value Is DateTime Then
             ' DateTime.ToLocalTime treats Unspecified values as UTC before converting.
             e.Format = CDate(e.Value).ToLocalTime.ToShortDateString

@@ -41,6 +41,8 @@ Namespace Jallavik.Framework.UI
         Bottom
 
         Flat
+
+        NoBorder = None
     End Enum
 
 #End Region

@@ -35,7 +35,7 @@ Namespace Jallavik.Framework.UI
             Me.labText = New System.Windows.Forms.Label
             Me.T1 = New System.Windows.Forms.TabControl
             Me.P1 = New System.Windows.Forms.TabPage
-            Me.grdProgresso = New Jallavik.Framework.UI.List.ucDataListView
+            Me.grdProgresso = New Jallavik.Framework.UI.ucDataListView
             Me.P2 = New System.Windows.Forms.TabPage
             Me.txtLog = New System.Windows.Forms.TextBox
             Me.panTitolo.SuspendLayout()
@@ -286,6 +286,6 @@ Namespace Jallavik.Framework.UI
         Friend WithEvents labLink01 As System.Windows.Forms.LinkLabel
         Friend WithEvents txtLog As System.Windows.Forms.TextBox
         Friend WithEvents buCancel As System.Windows.Forms.Button
-        Friend WithEvents grdProgresso As Jallavik.Framework.UI.List.ucDataListView
+        Friend WithEvents grdProgresso As Jallavik.Framework.UI.ucDataListView
     End Class
 End Namespace

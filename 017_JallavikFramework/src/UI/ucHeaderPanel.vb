@@ -29,6 +29,21 @@ Namespace Jallavik.Framework.UI
         Public Property BorderColor As Color = SystemColors.ControlDark
         Public Shadows Property BorderStyle As BorderStyles = BorderStyles.SingleLine
         Public Property PanelIcon As Image
+        ''' <summary>Where the icon comes from when PanelIcon is not set: PanelIconImageList(PanelIconIndex).</summary>
+        Public Property PanelIconImageList As ImageList
+        Public Property PanelIconIndex As Integer
+        Public Property PanelIconVisible As Boolean = True
+        ''' <summary>Draws the caption text smoothed.</summary>
+        Public Property TextAntialias As Boolean = True
+
+        Private ReadOnly Property ShownIcon As Image
+            Get
+                If Not PanelIconVisible Then Return Nothing
+                If PanelIcon IsNot Nothing Then Return PanelIcon
+                If PanelIconImageList IsNot Nothing AndAlso PanelIconIndex >= 0 AndAlso PanelIconIndex < PanelIconImageList.Images.Count Then Return PanelIconImageList.Images(PanelIconIndex)
+                Return Nothing
+            End Get
+        End Property
 
         Private ReadOnly Property CaptionRectangle As Rectangle
             Get
@@ -73,10 +88,12 @@ Namespace Jallavik.Framework.UI
                         e.Graphics.FillRectangle(br, cr)
                     End Using
                     Dim x As Integer = cr.Left + 4
-                    If PanelIcon IsNot Nothing Then
-                        e.Graphics.DrawImage(PanelIcon, x, cr.Top + (cr.Height - PanelIcon.Height) \ 2)
-                        x += PanelIcon.Width + 4
+                    Dim icon As Image = ShownIcon
+                    If icon IsNot Nothing Then
+                        e.Graphics.DrawImage(icon, x, cr.Top + (cr.Height - icon.Height) \ 2)
+                        x += icon.Width + 4
                     End If
+                    e.Graphics.TextRenderingHint = If(TextAntialias, Drawing.Text.TextRenderingHint.AntiAlias, Drawing.Text.TextRenderingHint.SystemDefault)
                     If CaptionPosition = CaptionPositions.Top OrElse CaptionPosition = CaptionPositions.Bottom Then
                         TextRenderer.DrawText(e.Graphics, CaptionText, CaptionFont, New Rectangle(x, cr.Top, cr.Right - x, cr.Height), Me.ForeColor, TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis)
                     Else

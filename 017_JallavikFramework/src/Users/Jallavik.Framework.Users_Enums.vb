@@ -9,6 +9,12 @@ Namespace Jallavik.Framework.Users
         NonApplicato = 0
         Consenti = 1
         Nega = 2
+        ' Other names 010's lists and report manager use: the highest value grants everything
+        Nessuno = NonApplicato
+        Neutral = NonApplicato
+        Lettura = Consenti
+        Tutto = 255
+        Superuser = Tutto
     End Enum
 
     ''' <summary>
@@ -35,6 +41,7 @@ Namespace Jallavik.Framework.Users
         Configuratore = 6
         Amministratore = 7
         Sistema = 255
+        Operatore = Utente
     End Enum
 
     ''' <summary>
@@ -45,6 +52,10 @@ Namespace Jallavik.Framework.Users
         WriteOnlyAccess = 2
         ReadWriteAccess = 3
         Admin = 4
+        Lettura = ReadOnlyAccess
+        Scrittura = WriteOnlyAccess
+        LettraScrit = ReadWriteAccess
+        Amministr = Admin
     End Enum
 
     ''' <summary>
@@ -90,6 +101,8 @@ Namespace Jallavik.Framework.Users
         Sola_Scrittura = 2
         Lettura_Scrittura = 3
         Amministrazione = 4
+        Read = Sola_Lettura
+        [ReadOnly] = Sola_Lettura
     End Enum
 
     ''' <summary>Numbers (IDs in the authorization library of clUtente) of the authorizations the framework asks for.</summary>

@@ -26,7 +26,7 @@ Partial Class ucAutorizzazioni
         Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(ucAutorizzazioni))
         Me.panAut = New System.Windows.Forms.SplitContainer()
-        Me.grdAut = New Jallavik.Framework.UI.List.ucDataListView()
+        Me.grdAut = New Jallavik.Framework.UI.ucDataListView()
         Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel()
         Me.txtDS = New System.Windows.Forms.TextBox()
         Me.labID = New System.Windows.Forms.Label()
@@ -277,7 +277,7 @@ Partial Class ucAutorizzazioni
     Friend WithEvents P4 As Jallavik.Framework.UI.Tabs.TabStripButton
     Friend WithEvents P5 As Jallavik.Framework.UI.Tabs.TabStripButton
     Friend WithEvents P6 As Jallavik.Framework.UI.Tabs.TabStripButton
-    Friend WithEvents grdAut As Jallavik.Framework.UI.List.ucDataListView
+    Friend WithEvents grdAut As Jallavik.Framework.UI.ucDataListView
     Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents labOperazione As System.Windows.Forms.Label
     Friend WithEvents comValore As Jallavik.Framework.UI.ComboBoxes.ucComboBox

@@ -262,7 +262,7 @@ Public Class ucAutorizzazioni
         Me.IsModi = True
     End Sub
 
-    Private Sub grdAut_CustomAspectToStringConverting(ByVal sender As Object, ByVal e As Jallavik.Framework.UI.List.Events.DataListViewValueEventArgs) Handles grdAut.CustomAspectToStringConverting
+    Private Sub grdAut_CustomAspectToStringConverting(ByVal sender As Object, ByVal e As Jallavik.Framework.UI.DataListViewValueEventArgs) Handles grdAut.CustomAspectToStringConverting
         If e.Value IsNot Nothing Then
             If e.Column = "TipoAccesso" Then
                 ' A value that is not an enTipoAccesso, or a member not listed here, is shown

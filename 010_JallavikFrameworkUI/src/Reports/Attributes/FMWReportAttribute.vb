@@ -283,7 +283,7 @@ Namespace Reports.Attributes
         ''' <b>Attenzione</b> il parametro <c>Locazione</c> è formattato gerarchicamente separatore <c>|</c>
         ''' </para>
         ''' </remarks>
-        Public Sub New(ByVal ClassName As String, ByVal [Object] As String, ByVal Title As String, ByVal Description As String, ByVal Preview As String, ByVal SelectionFormula As String, ByVal DefaultFileName As String, ByVal Localisation As String)
+        Public Sub New(ByVal ClassName As String, ByVal [Object] As String, ByVal Title As String, ByVal Description As String, ByVal Preview As String, Optional ByVal SelectionFormula As String = "", Optional ByVal DefaultFileName As String = "", Optional ByVal Localisation As String = "")
             '
             ' chiamata al costruttore esteso
             '
@@ -340,7 +340,7 @@ Namespace Reports.Attributes
         ''' <b>Attenzione</b> il parametro <c>Locazione</c> è formattato gerarchicamente separatore <c>|</c>
         ''' </para>
         ''' </remarks>
-        Public Sub New(ByVal DBVersionRequired As Integer, ByVal ClassName As String, ByVal [Object] As String, ByVal Title As String, ByVal Description As String, ByVal Preview As String, ByVal SelectionFormula As String, ByVal DefaultFileName As String, ByVal Localisation As String)
+        Public Sub New(ByVal DBVersionRequired As Integer, ByVal ClassName As String, ByVal [Object] As String, ByVal Title As String, ByVal Description As String, ByVal Preview As String, Optional ByVal SelectionFormula As String = "", Optional ByVal DefaultFileName As String = "", Optional ByVal Localisation As String = "")
             '
             ' chiamata al costruttore esteso
             '

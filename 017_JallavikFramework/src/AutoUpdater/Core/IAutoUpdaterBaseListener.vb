@@ -1,4 +1,5 @@
-' Missing type of the first commit, written from its callers in this part.
+' Missing type of the first commit, written from its callers in this part and its implementers
+' (the main windows of 005 and 008, frmUpdateProgress).
 Imports Jallavik.Framework.AutoUpdater.Core.Enums
 Imports Jallavik.Framework.AutoUpdater.Core.Events
 
@@ -9,6 +10,8 @@ Namespace Jallavik.Framework.AutoUpdater.Core
     ''' updates become available and when the download state changes.
     ''' </summary>
     Public Interface IAutoUpdaterBaseListener
+        ''' <summary>Sets the two delegates below (the programs' main windows call it when they start following the updater).</summary>
+        Sub InitializeAutoUpdate()
         ReadOnly Property UpdatesAvailableChangedDelegate As UpdatesAvailableChangedEventHandler(Of EventArgs(Of Boolean))
         ReadOnly Property UpdatesStateChangedEventDelegate As StateChangedEventHandler(Of EventArgs(Of enDownloaderState))
     End Interface

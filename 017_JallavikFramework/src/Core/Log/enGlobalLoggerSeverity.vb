@@ -92,6 +92,13 @@ Namespace Jallavik.Framework.Core.Log
         ErrorWarning = Warning
         Info2 = DBGInfo
         LevelBUctrlrun = DBGInfo
+        Denied = Critical
+        Indicate = Info
+        Informational = Info
+        ''' <summary>Display level of the licence windows: messages meant for the user</summary>
+        User = 11
+        ''' <summary>Display level: every message</summary>
+        All = 255
     End Enum
 
 End Namespace

@@ -15,6 +15,11 @@ Namespace Jallavik.Framework.Core.Log
         Ok = 1
         Retry = 4
         Yes = 6
+        VBCancel = Cancel
+        ''' <summary>The answer that applies what is offered (an update, a patch)</summary>
+        Apply = Yes
+        ''' <summary>The answer that runs the second action a message offers</summary>
+        [Do] = 8
     End Enum
 
 End Namespace

@@ -164,6 +164,7 @@ Namespace Jallavik.Framework.Data.Entities
       Export = 2600
       Import = 2700
       Transfer = 2800
+      InMemory = Import
     End Enum
 
 #Region "Public Properties"

@@ -256,10 +256,12 @@ Namespace Jallavik.Framework.Data.LINQ
   ''' Extensions methods generic to all <see cref="IEnumerable" /> and collections.
   ''' </summary>
   Public Module DataSetLinqOperators
+    <System.Runtime.CompilerServices.Extension()>
     Public Function CopyToDataTable(Of T)(ByVal source As IEnumerable(Of T)) As DataTable
       Return New ObjectShredder(Of T)().Shred(source, Nothing, Nothing)
     End Function
 
+    <System.Runtime.CompilerServices.Extension()>
     Public Function CopyToDataTable(Of T)(ByVal source As IEnumerable(Of T),
                                               ByVal table As DataTable,
                                               ByVal options As LoadOption?) As DataTable

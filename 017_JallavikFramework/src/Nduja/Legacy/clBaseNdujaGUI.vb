@@ -436,7 +436,7 @@ Partial Public MustInherit Class clBaseNdujaGUI
         Return bReturn
     End Function
 
-    Protected Sub frmRegistra_StartCheckNdujaCredentials(sender As Object, e As StartCheckNdujaCredentialsCancelEventArgs)
+    Protected Sub frmRegistra_StartCheckNdujaCredentials(sender As Object, e As Global.Jallavik.Framework.Nduja.Core.Events.StartCheckNdujaCredentialsCancelEventArgs)
         'Approccio legacy: avvio a cascata il download delle informazioni dal WebServizio
         Dim bOK As Boolean = False
 

@@ -50,6 +50,10 @@ Namespace Jallavik.Framework.Nduja.Legacy
         Unknown = 255
         ' First status that the licence windows handle (the ones below it are valid keys)
         GUIBase = Expired
+        ' Other names 010's older licence window uses
+        OK = OKClassic
+        AHS_EMPTY = 130
+        Unpublished = 131
 
     End Enum
 

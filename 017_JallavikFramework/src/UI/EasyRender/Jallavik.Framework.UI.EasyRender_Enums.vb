@@ -23,6 +23,18 @@ Namespace Jallavik.Framework.UI.EasyRender
         MixedDisabled
         CaptionBeginColor
         CaptionEndColor
+        ' Elements that 010's windows, menus and lists ask the theme for
+        ContextMenu
+        DocumentsMenuStrip
+        DocumentsToolStrip
+        MenuSelectionBackColor
+        LabelBackColor
+        ucBEDate
+        MainWindow
+        Form
+        MenuStripCommon
+        ToolStripCommon
+        imagenopreview
     End Enum
 
     ''' <summary>

@@ -1,5 +1,6 @@
 ' Missing types of the first commit, written from their callers (absReportMan and frmTipoReport in
-' this part, the report manager events of 010 name them Reports.Enums.*).
+' this part, the report manager events of 010 name them Reports.Enums.*; the report classes of 009
+' and 013 implement Reports.Interfaces.IReportWithExtendedFunctions and name its Enums flags).
 Namespace Jallavik.Framework.UI.Reports.Enums
 
     ''' <summary>State of the report engine on this machine.</summary>
@@ -37,9 +38,16 @@ Namespace Jallavik.Framework.UI.Reports
 
 End Namespace
 
-Namespace Jallavik.Framework.UI.Reports
+Namespace Jallavik.Framework.UI.Reports.Enums
 
-    ''' <summary>What a report class can do beyond showing its data (flags).</summary>
+    ''' <summary>
+    ''' What a report class can do beyond showing its data (flags). The report manager acts on the
+    ''' first four (parameters, query, translation, custom methods, in that order); the report
+    ''' classes of 009 and 013 name the same flags under several names, which stand here as equal
+    ''' members. The report manager gives the report its data set unless DataSourceManagedExternally
+    ''' (or UseOLEDBConnection) is set; on a refresh the preview runs the query again when
+    ''' ClearAndPerformNewStatement (the query flag) is set.
+    ''' </summary>
     <Flags()>
     Public Enum enReportExtendedFunctionType As Integer
         None = 0
@@ -47,7 +55,55 @@ Namespace Jallavik.Framework.UI.Reports
         QueryGenerator = 2
         AutoTranslate = 4
         JallavikCustomMethods = 8
+        DataSourceManagedExternally = 16
+        RunInQueue = 32
+        DataSetTypeView = 64
+        AutoAssignDataSource = 128
+        AssignDefaultDataSet = 256
+        AssignDefaultLayoutPage = 512
+        LoadOptionsFromString = 1024
+        SaveOptionsToString = 2048
+
+        Parameter = Parameters
+        ReportParameters = Parameters
+        CustomReportParameters = Parameters
+        UseReportNamedParameters = Parameters
+        FunctionParameters = Parameters
+        enFunctionGetDynamicParameters = Parameters
+        enFunctionSetDynamicParameters = Parameters
+        enFunctionSilentApplyParameters = Parameters
+
+        ExecuteQuery = QueryGenerator
+        QueryExecution = QueryGenerator
+        QueryCapability = QueryGenerator
+        ExecuteSafeQuery = QueryGenerator
+        ExecuteMainQuery = QueryGenerator
+        ExecuteDefaultQuery = QueryGenerator
+        ReportQuery = QueryGenerator
+        ClearAndPerformNewStatement = QueryGenerator
+        __ExecuteQuery = QueryGenerator
+        __ReportQuery = QueryGenerator
+
+        Translation = AutoTranslate
+        Translate = AutoTranslate
+        TranslateReport = AutoTranslate
+        TranslateReportDocument = AutoTranslate
+        TranslateCaptions = AutoTranslate
+        AutoTranslateReport = AutoTranslate
+        AutoTranslationCapability = AutoTranslate
+        ReportTranslate = AutoTranslate
+        FunctionTranslations = AutoTranslate
+        __TranslateReport = AutoTranslate
+
+        ExecuteCustomMethod = JallavikCustomMethods
+        CustomMethodEvocation = JallavikCustomMethods
+
+        UseOLEDBConnection = DataSourceManagedExternally
     End Enum
+
+End Namespace
+
+Namespace Jallavik.Framework.UI.Reports.Interfaces
 
     ''' <summary>
     ''' A report that takes named parameters, builds its own data (ExecuteQuery), translates itself
@@ -55,7 +111,7 @@ Namespace Jallavik.Framework.UI.Reports
     ''' </summary>
     Public Interface IReportWithExtendedFunctions
         Default Property Parameter(ByVal sName As String) As Object
-        ReadOnly Property SupportedFunctions As enReportExtendedFunctionType
+        ReadOnly Property SupportedFunctions As Enums.enReportExtendedFunctionType
         Function ExecuteQuery() As Boolean
         Function AutoTranslate() As Boolean
         Function EvokeCustomMethod(ByVal sMethodName As String) As Boolean

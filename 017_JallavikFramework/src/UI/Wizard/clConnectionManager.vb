@@ -35,6 +35,15 @@ Namespace Jallavik.Framework.Data.Sql
       AskUserAndRetry = 12
       Aborted = 254
       Failed = 255
+      ' Other names 010's backup and restore wizards use
+      None = Unknown
+      Completed = OK
+      Success = OK
+      CriticalError = Failed
+      Unknow = Unknown
+      ErrorRetry = AskUserAndRetry
+      Abort = Aborted
+      Cancel = Aborted
    End Enum
 
 End Namespace

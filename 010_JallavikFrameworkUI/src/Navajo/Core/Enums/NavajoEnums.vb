@@ -45,6 +45,13 @@ Namespace Navajo.Core.Enums
     ''' <summary>
     ''' How appended text is written: Clean is encoded as HTML text, Dirty is written as it is.
     ''' </summary>
+    ''' <summary>
+    ''' What a link element (tagLink) links to: its rel attribute.
+    ''' </summary>
+    Public Enum enLinkRel As Byte
+        Stylesheet
+    End Enum
+
     Public Enum enStringContent
         Clean
         Dirty

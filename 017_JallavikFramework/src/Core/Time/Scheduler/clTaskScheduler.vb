@@ -2471,6 +2471,20 @@ Namespace Jallavik.Framework.Core.Time.Scheduler
         End Sub
 #End Region
 
+        ''' <summary>The program's one scheduler (see clTaskScheduler(Of T)); throws until Current(Type) has created it.</summary>
+        Public Shared ReadOnly Property Current As clTaskScheduler
+            Get
+                Return clTaskScheduler(Of clTaskScheduler).Current
+            End Get
+        End Property
+
+        ''' <summary>Creates the program's one scheduler of type t on first use and returns it.</summary>
+        Public Shared ReadOnly Property Current(ByVal t As Type) As clTaskScheduler
+            Get
+                Return clTaskScheduler(Of clTaskScheduler).Current(t)
+            End Get
+        End Property
+
         Public Sub New()
             Me.New(App.BaseApp.Localisation)
         End Sub

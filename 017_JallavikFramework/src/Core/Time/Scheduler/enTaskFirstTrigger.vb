@@ -50,6 +50,9 @@ Namespace Jallavik.Framework.Core.Time.Scheduler
         ''' The task will be launced when the application is closing
         ''' </summary>
         ApplicationExit = 128
+
+        ' The name 008's task targets use: run when the program starts, before its main window shows
+        OnBeforeMainFormShow = ApplicationLaunch
     End Enum
 
 End Namespace

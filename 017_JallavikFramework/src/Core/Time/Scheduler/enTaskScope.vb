@@ -28,6 +28,9 @@ Namespace Jallavik.Framework.Core.Time.Scheduler
         ''' Tasks running for every entity
         ''' </summary>
         [Global] = 255
+
+        ' The name 008's task targets use: every scope of the program
+        AllApplication = [Global]
     End Enum
 
 End Namespace

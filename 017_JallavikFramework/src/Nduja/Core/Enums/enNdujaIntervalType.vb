@@ -32,6 +32,14 @@ Namespace Jallavik.Framework.Nduja.Core.Enums
         DemoDate = Demo
         DemoTime = Demo
         RenewDate = Pending
+        ' Other names 010's licence windows use
+        ActivedLicence = Valid
+        Expiry = Valid
+        Solari = Valid
+        Lavorativi = Demo
+        Grace = Pending
+        Reminder = Pending
+        SolariGrace = Pending
     End Enum
 
 End Namespace

@@ -51,6 +51,11 @@ Namespace Jallavik.Framework.Nduja.Core.Enums
         Valid = OKClassic
         ' First status that the licence windows handle (the ones below it are valid licences)
         GUIBase = Expired
+        ' Other names 010's licence windows use (below ID_KEY_IS_ALMOST_OVER the key is valid)
+        ID_KEY_IS_RENEWED = OKRenewed
+        ID_KEY_IS_ALMOST_OVER = 2
+        ID_KEY_IS_MISSING_NEED_ACTIVATION = NotFound
+        ID_ALFRED_SOFTWARE_ERROR = WebServiceError
 
     End Enum
 

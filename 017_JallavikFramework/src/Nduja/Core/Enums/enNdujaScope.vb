@@ -37,6 +37,8 @@ Namespace Jallavik.Framework.Nduja.Core.Enums
         All = CheckUpdates Or CheckStatus Or Activation
         User = 8
         ProductUpdate = CheckUpdates
+        ''' <summary>The licence windows (the user's answers)</summary>
+        GUI = 16
 
     End Enum
 

@@ -24,6 +24,15 @@ Namespace Jallavik.Framework.Nduja.Core.Enums
         ''' Sconosciuto
         ''' </summary>
         Unknown = 255
+        ' Other names 010's licence windows use; 128 stops the program (the caller closes it)
+        [Continue] = ContinueUseSoftware
+        UterUseNotRegistered = ContinueUseSoftware
+        NotSet = 1
+        Activate = StartActivationWizard
+        AbortClick = StartActivationWizard
+        [Nothing] = StartActivationWizard
+        InvalidOperation = InvalidOperationException
+        Exception = Unknown
     End Enum
 
 End Namespace

@@ -164,6 +164,27 @@ Namespace Jallavik.Framework.Nduja.Core.Enums
         ''' Default action
         ''' </summary>
         [Default] = &HFF
+        ' Other names 010's licence windows use
+        LICENSE_LINKED = 35
+        Header = 36
+        NoSnipCode = 37
+        TapeTo = 38
+        ActivatedLicense = LicenseRow
+        ActivationStatus = LicenseState
+        RenewalStatus = LicenseLastState
+        LICENSE_KEY_ACCESSO = PurchaseAccessCode
+        LICENSE_NUMBER = LicenseKey
+        LICENSE_TYPE = LicenseType
+        STATE = LicenseStateLocale
+        NOTES = LicenseDetailedDescription
+        NDJ_VERSION = NdujaVersion
+        OFFER_START_DATE = LicenseStartedAt
+        OFFER_END_DATE = LicenseExpiredAt
+        RENEW_DAYS = LicensePendingDays
+        PRODUCT_NUMBER = ProductCode
+        TRIAL_START_DATE = DemoStartDate
+        TRIAL_END_DATE = DemoEndDate
+        Username = NdujaUserUsername
     End Enum
 
 End Namespace

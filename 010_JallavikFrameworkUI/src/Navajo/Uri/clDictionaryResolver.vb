@@ -1,4 +1,4 @@
-Namespace Jallavik.Framework.UI.Navajo.Uri
+Namespace Navajo.Uri
 
     ''' <summary>
     ''' URI Resolver using a Dictionary(of String, String)

@@ -1,6 +1,6 @@
 Option Strict On
 
-Namespace Jallavik.Framework.UI.Navajo.Uri
+Namespace Navajo.Uri
   ''' <summary>
   ''' Expands a pattern, taking the value for each key from Resolver.
   ''' </summary>

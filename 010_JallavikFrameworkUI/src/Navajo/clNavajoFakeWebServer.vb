@@ -3,12 +3,12 @@ Imports System.Reflection
 Imports System.Text
 
 Imports Jallavik.Framework.App
-Imports Jallavik.Framework.UI.Navajo.Core
+Imports Jallavik.Framework.UI.Navajo.Core.Interfaces
 Imports Jallavik.Framework.UI.Navajo.Attributes
 Imports Jallavik.Framework.UI.Navajo.Pages
 Imports Jallavik.Framework.UI.Navajo.Uri
 
-Namespace Jallavik.Framework.UI.Navajo
+Namespace Navajo
 ''' <summary>
 ''' Maps page names and error codes to page types found in add-on assemblies, and builds links on
 ''' its own domain or on BRIDGE_DOMAIN.
@@ -119,7 +119,8 @@ Public Class clNavajoFakeWebServer
 	''' </summary>
 	Public Overridable Function AddPageTypes(ByVal sPercorso As String) As Boolean
 		Dim boRet As Boolean = False
-		For Each sFILE In Directory.GetFiles(sPercorso, "Jallavik*web*.dll")
+		' Matched without regard to case, as on Windows (a file system such as Linux's tells JallavikADRWebPages.dll from *web*).
+		For Each sFILE In Directory.GetFiles(sPercorso, "*.dll").Where(Function(f) Path.GetFileName(f).ToLowerInvariant() Like "jallavik*web*.dll")
 			boRet = Me.AddPageTypes(sFILE, False) Or boRet
 		Next
 		'=======
@@ -200,9 +201,11 @@ Public Class clNavajoFakeWebServer
 	''' with non-public constructors allowed and must implement INavajoPage.
 	''' </summary>
 	Public Overridable Function CreatePage(ByVal sPage As String, ByVal dicParameters As Dictionary(Of String, String)) As INavajoPage
-		Dim cPageAttribute As New NAVPageAttribute(sPage)
+		' Pages are registered by domain, localisation and name: this language's page first, then the one for any language.
+		Dim cPageAttribute As New NAVPageAttribute(sPage, String.Empty, If(BaseApp.Localisation, String.Empty), Me.Domain, False)
 		Dim [cType] As Type = Nothing
 		Dim PAG As INavajoPage = Nothing
+		If Not Me.PageTypes.TryGetValue(cPageAttribute, [cType]) Then cPageAttribute = New NAVPageAttribute(sPage, String.Empty, String.Empty, Me.Domain, False)
 		If Not Me.PageTypes.TryGetValue(cPageAttribute, [cType]) Then
 			'not found
 			PAG = Me.ErrorPage(404)
@@ -237,15 +240,20 @@ Public Class clNavajoFakeWebServer
 #Region " Navigation "
 	Public Overridable Function Navigate(ByVal uURL As System.Uri) As Boolean
 		Dim boRet As Boolean = False
+		If uURL Is Nothing Then Return False
 		If uURL.Host = Me.Domain Then
 			' It's a page.
+			boRet = Me.proNavigatePage(uURL)
 		ElseIf uURL.Host = BRIDGE_DOMAIN Then
+			boRet = Me.proNavigateBridge(uURL)
+		ElseIf Not uURL.IsFile Then
+			boRet = Me.proNavigateOutside(uURL.ToString)
 		End If
 		'=====
 		Return boRet
 	End Function
-	Public Overridable Function Navigate(ByVal page As Core.INavajoPage) As Boolean
-		Return False
+	Public Overridable Function Navigate(ByVal page As Core.Interfaces.INavajoPage) As Boolean
+		Return Me.proShowPage(page)
 	End Function
 #End Region
 #Region " URL Virtual Methods "

@@ -2,7 +2,7 @@
 ' with UriTemplate.Expand): fills the "{key}" places of a pattern with URL-encoded values.
 Imports System.Text.RegularExpressions
 
-Namespace Jallavik.Framework.UI.Navajo.Uri
+Namespace Navajo.Uri
 
     Public Class UriTemplate
         Implements ITemplate

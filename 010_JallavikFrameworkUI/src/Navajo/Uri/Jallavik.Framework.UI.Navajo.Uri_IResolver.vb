@@ -1,6 +1,6 @@
 Option Strict On
 
-Namespace Jallavik.Framework.UI.Navajo.Uri
+Namespace Navajo.Uri
   ''' <summary>
   ''' Maps a key to the text that replaces it in a URI template.
   ''' </summary>
