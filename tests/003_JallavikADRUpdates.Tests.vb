@@ -1,6 +1,6 @@
 Imports System.Data.SQLite
+Imports Jallavik.Framework.App
 Imports Jallavik.Framework.Data.Entities.AutoFixer
-Imports Jallavik.Framework.Data.Sql
 Imports Xunit
 
 Namespace Jallavik.Tests
@@ -9,20 +9,7 @@ Namespace Jallavik.Tests
     Public Class AdrUpdatesTests
 
         Private Const PRODUCT As String = "Jallavik.ADR.Entities.Migrations.Configuration"
-
-        ''' <summary>
-        ''' The updater's autofixer with the patches of 003's assembly, added as its scan of the program folder
-        ''' adds those of each updates DLL it finds.
-        ''' </summary>
-        Private Class AdrAutoFixer
-            Inherits clAutoFixerEF
-
-            Public Sub New(cnn As clConnectionManager)
-                MyBase.New(cnn)
-                Product = AdrUpdatesTests.PRODUCT
-                AddPatchType(GetType(Global.Jallavik.ADR.Updates.SQLite.patch_201911291028500_InitialCreate).Assembly)
-            End Sub
-        End Class
+        Private Shared ReadOnly BlobGuid As New Guid("b4fd940d-7725-ed49-ab19-47c24cdcc71e")
 
         Private Shared Function Query(file As String, sql As String, ParamArray args() As Object) As List(Of String)
             Dim values As New List(Of String)
@@ -35,7 +22,7 @@ Namespace Jallavik.Tests
                     Next
                     Using rd = cmd.ExecuteReader()
                         While rd.Read()
-                            values.Add(CStr(rd(0)))
+                            values.Add(Convert.ToString(rd(0)))
                         End While
                     End Using
                 End Using
@@ -46,24 +33,50 @@ Namespace Jallavik.Tests
         <Fact>
         Public Sub SQLitePatchesRunInOrderOnANewDatabaseAndOnlyOnce()
             Dim file = AdrEntitiesTests.NewMainDatabase("adrupdates",
-                "CREATE TABLE DocRelazioneOnuPerClasse (GUID UNIQUEIDENTIFIER PRIMARY KEY, GUIDP_Doc UNIQUEIDENTIFIER, Ordine TINYINT)")
+                "CREATE TABLE DocRelazioneOnuPerClasse (GUID UNIQUEIDENTIFIER PRIMARY KEY, GUIDP_Doc UNIQUEIDENTIFIER, Ordine TINYINT)",
+                "CREATE TABLE Consulente (GUID UNIQUEIDENTIFIER PRIMARY KEY, Nome TEXT)",
+                "CREATE TABLE DocProcedura (GUID UNIQUEIDENTIFIER PRIMARY KEY, DS TEXT)",
+                "CREATE TABLE fraBLOB (GUID UNIQUEIDENTIFIER PRIMARY KEY, DS TEXT)",
+                "CREATE TABLE TipoContenitore (GUID UNIQUEIDENTIFIER PRIMARY KEY, Stato CHAR(3), ID INTEGER, DS TEXT, Note TEXT, Tipo TEXT, GUID_TipoUM UNIQUEIDENTIFIER, Localizzazione TEXT)",
+                "CREATE TABLE TipoVeicolo (GUID UNIQUEIDENTIFIER PRIMARY KEY, Stato CHAR(3), ID INTEGER, DS TEXT, Localizzazione TEXT)")
             Dim cnn = AdrEntitiesTests.MainConnection("adrman-updates", file)
             Dim history = Function() Query(file, "SELECT MigrationId FROM __MigrationHistory WHERE ContextKey = @key ORDER BY rowid", "@key", PRODUCT)
 
-            ' As the legacy update does: the revision check (which lays down __MigrationHistory), then the fix.
-            Dim fixer As New AdrAutoFixer(cnn)
-            Assert.Equal(0, fixer.RevisionCheck(PRODUCT))
-            Assert.True(fixer.RunFix())
+            ' Patch 2 copies the program's own fraBLOB row (from its local data set) into the database.
+            Dim locale As DataSet = BaseApp.Current.LocaleDataSet
+            Dim blob As New DataTable("fraBLOB")
+            blob.Columns.Add("GUID", GetType(Guid))
+            blob.Columns.Add("DS", GetType(String))
+            blob.PrimaryKey = {blob.Columns("GUID")}
+            blob.Rows.Add(BlobGuid, "logo")
+            locale.Tables.Add(blob)
+            Try
+                ' As the legacy update does: the revision check (which lays down __MigrationHistory), then the
+                ' fix, which reads the patches of the updates DLLs in the program folder.
+                Dim fixer As New clAutoFixerEF(cnn)
+                Assert.Equal(0, fixer.RevisionCheck(PRODUCT))
+                Assert.True(fixer.RunFix())
+            Finally
+                locale.Tables.Remove(blob)
+            End Try
 
-            Assert.Equal({"201911291028500_InitialCreate", "202003121651394_Add_DocRelazioneOnuPerClasse_CERDS"}, history().ToArray())
+            Assert.Equal({"201911291028500_InitialCreate", "201912061523391_Add_Consulente_Titolo_DocProcedura_Note_Columns",
+                          "202003121651394_Add_DocRelazioneOnuPerClasse_CERDS", "202207060816025_3216_Seed", "202212300958307_3238_Seed"}, history().ToArray())
+            Assert.Contains("Titolo", Query(file, "SELECT name FROM pragma_table_info('Consulente')"))
+            Assert.Contains("Note", Query(file, "SELECT name FROM pragma_table_info('DocProcedura')"))
             Assert.Contains("CERDS", Query(file, "SELECT name FROM pragma_table_info('DocRelazioneOnuPerClasse')"))
-            Assert.Equal(2, New AdrAutoFixer(cnn).RevisionCheck(PRODUCT))
+            Assert.Equal({"logo"}, Query(file, "SELECT DS FROM fraBLOB WHERE GUID = @g", "@g", BlobGuid).ToArray())
+            Assert.Equal({"16", "17", "18", "30", "31"}, Query(file, "SELECT ID FROM TipoContenitore ORDER BY ID").ToArray())
+            Assert.Equal({"(ADR 2023)"}, Query(file, "SELECT Note FROM TipoContenitore WHERE GUID = @g", "@g", New Guid("ffb9b86e-5c88-4fc9-b381-b9f80e3e66a4")).ToArray())
+            Assert.Equal({"Container cisterna extra-large"}, Query(file, "SELECT DS FROM TipoVeicolo WHERE ID = 24").ToArray())
+            Assert.Equal(5, New clAutoFixerEF(cnn).RevisionCheck(PRODUCT))
 
-            ' A second run finds every patch recorded and alters nothing (the ALTER TABLE would fail on the existing column).
-            Dim again As New AdrAutoFixer(cnn)
+            ' A second run finds every patch recorded and alters nothing (the ALTER TABLE and the INSERTs would fail).
+            Dim again As New clAutoFixerEF(cnn)
             again.RevisionCheck(PRODUCT)
             Assert.True(again.RunFix())
-            Assert.Equal(2, history().Count)
+            Assert.Equal(5, history().Count)
+            Assert.Equal(5, Query(file, "SELECT ID FROM TipoContenitore").Count)
         End Sub
 
     End Class

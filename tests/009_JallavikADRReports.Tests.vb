@@ -14,8 +14,7 @@ Namespace Jallavik.Tests
         Public Sub ReportONU_ExportsTheSubstancesItIsGiven()
             BaseApp.Current(GetType(UiTestApp)).Start(New String() {})
             Dim rptManager As New clReportMan("ONU", "it")
-            ' The program finds this library next to itself (AddReportTypes of its folder).
-            Assert.True(rptManager.AddReportTypes(GetType(clReportMan).Assembly.Location, True))
+            ' The program finds this library next to itself (the manager's scan of its folder, AddReportTypes()).
             ' The ONU list offers only its own reports in the program's language.
             Dim sReports As String() = rptManager.TipoReport.Tables("TipoReport").Rows.Cast(Of DataRow)().Select(Function(r) r("NomeClasse").ToString()).ToArray()
             Assert.Equal(New String() {"rptMateria"}, sReports)

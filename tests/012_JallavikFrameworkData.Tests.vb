@@ -79,6 +79,8 @@ Namespace Jallavik.Tests
 
             Assert.True(patch.RunFix())
             Assert.Equal(4L, CLng(Scalar("SELECT COUNT(*) FROM pragma_table_info('Norma')")))
+            ' One step, done: the script's two batches leave the patch's own count alone.
+            Assert.Equal({1, 1}, {patch.ItemCurrent, patch.ItemCount})
 
             ' The table now has its columns: the script (which would fail on a second ALTER) is not run again.
             Assert.True(patch.RunFix())

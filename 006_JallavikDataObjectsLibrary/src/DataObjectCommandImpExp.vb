@@ -56,7 +56,7 @@ Public Class DataObjectCommandImpExp
         End If
     End Sub
 
-    Public Shadows Custom Event OperationStateChanged As EventHandler(Of EventArgs)
+    Public Shadows Custom Event OperationStateChanged As EventHandler(Of EventArgs) Implements ICommandTransfer.OperationStateChanged
         AddHandler(ByVal value As EventHandler(Of EventArgs))
             Dim e As EventHandler(Of EventArgs) = CType(Events("OperationStateChanged"), EventHandler(Of EventArgs))
             If e Is Nothing Then
@@ -102,7 +102,7 @@ Public Class DataObjectCommandImpExp
         Return iPreviousFeedBack
     End Function
 
-    Public Shadows Custom Event RequestUserFeedBack As EventHandler(Of Jallavik.DataObjects.Library.Events.RequestUserFeedBackEventArgs)
+    Public Shadows Custom Event RequestUserFeedBack As EventHandler(Of Jallavik.DataObjects.Library.Events.RequestUserFeedBackEventArgs) Implements ICommandImporter.RequestUserFeedBack
         AddHandler(ByVal value As EventHandler(Of Jallavik.DataObjects.Library.Events.RequestUserFeedBackEventArgs))
             Dim e As EventHandler(Of Jallavik.DataObjects.Library.Events.RequestUserFeedBackEventArgs) = CType(Events("RequestUserFeedBack"), EventHandler(Of Jallavik.DataObjects.Library.Events.RequestUserFeedBackEventArgs))
             If e Is Nothing Then
@@ -640,7 +640,7 @@ Public Class DataObjectCommandImpExp
     End Property
     Private iExternalRecordCount As Integer = Integer.MinValue
 
-    Public Property ImportConfig(ByVal sKey As String) As String
+    Public Property ImportConfig(ByVal sKey As String) As String Implements ICommandImporter.ImportConfig
         Get
             Dim sRitorno As String = String.Empty
 

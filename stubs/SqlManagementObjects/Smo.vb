@@ -28,6 +28,17 @@ Namespace Microsoft.SqlServer.Management.Common
         End Property
     End Class
 
+    ' A message of the server (its SqlError), as backups and restores report them.
+    Public Class ServerMessageEventArgs
+        Inherits EventArgs
+        Public Sub New(ByVal err As SqlError)
+            [Error] = err
+        End Sub
+        Public ReadOnly Property [Error] As SqlError
+    End Class
+
+    Public Delegate Sub ServerMessageEventHandler(ByVal sender As Object, ByVal e As ServerMessageEventArgs)
+
 End Namespace
 
 Namespace Microsoft.SqlServer.Management.Smo
@@ -53,16 +64,8 @@ Namespace Microsoft.SqlServer.Management.Smo
         Truncate = 2
     End Enum
 
-    Public Class ServerMessageEventArgs
-        Inherits EventArgs
-        Public Sub New(ByVal err As SqlError)
-            [Error] = err
-        End Sub
-        Public ReadOnly Property [Error] As SqlError
-    End Class
-
     Public Class PercentCompleteEventArgs
-        Inherits ServerMessageEventArgs
+        Inherits Common.ServerMessageEventArgs
         Public Sub New(ByVal err As SqlError, ByVal percent As Integer)
             MyBase.New(err)
             Me.Percent = percent
@@ -75,10 +78,11 @@ Namespace Microsoft.SqlServer.Management.Smo
         End Property
     End Class
 
-    Public Delegate Sub ServerMessageEventHandler(ByVal sender As Object, ByVal e As ServerMessageEventArgs)
     Public Delegate Sub PercentCompleteEventHandler(ByVal sender As Object, ByVal e As PercentCompleteEventArgs)
 
     Public Class BackupDeviceItem
+        Public Sub New()
+        End Sub
         Public Sub New(ByVal name As String, ByVal deviceType As DeviceType)
             Me.Name = name
             Me.DeviceType = deviceType
@@ -177,8 +181,8 @@ Namespace Microsoft.SqlServer.Management.Smo
         Public Property Database As String
         Public Property PercentCompleteNotification As Integer = 10
 
-        Public Event Complete As ServerMessageEventHandler
-        Public Event Information As ServerMessageEventHandler
+        Public Event Complete As Common.ServerMessageEventHandler
+        Public Event Information As Common.ServerMessageEventHandler
         Public Event PercentComplete As PercentCompleteEventHandler
 
         Protected Function DatabaseClause() As String
@@ -196,7 +200,7 @@ Namespace Microsoft.SqlServer.Management.Smo
                                                                 If m.Success Then
                                                                     RaiseEvent PercentComplete(Me, New PercentCompleteEventArgs(er, Integer.Parse(m.Groups(1).Value)))
                                                                 Else
-                                                                    RaiseEvent Information(Me, New ServerMessageEventArgs(er))
+                                                                    RaiseEvent Information(Me, New Common.ServerMessageEventArgs(er))
                                                                 End If
                                                             Next
                                                         End Sub
@@ -209,7 +213,7 @@ Namespace Microsoft.SqlServer.Management.Smo
             Finally
                 RemoveHandler cn.InfoMessage, handler
             End Try
-            RaiseEvent Complete(Me, New ServerMessageEventArgs(lastError))
+            RaiseEvent Complete(Me, New Common.ServerMessageEventArgs(lastError))
         End Sub
     End Class
 

@@ -13,6 +13,10 @@ Namespace Interfaces
 
         Property IsSimulation As Boolean
         ReadOnly Property ExternalChildTables As Collections.Generic.IList(Of String)
+        ''' <summary>
+        ''' Import settings by name (read from the file's configuration); "*" gives the names joined by ",".
+        ''' </summary>
+        Property ImportConfig(sKey As String) As String
 
 #End Region
 
@@ -38,6 +42,9 @@ Namespace Interfaces
         ''' <param name="dicExt">Dictionary with values from file external to DB that are different from values in DB</param>
         ''' <param name="dicDB">Dictionary with values from DB that are different from values in file external to DB</param>
         ''' <returns>User feedback to apply to previously detected differences</returns>
+        ''' <summary>Raised by OnRequestUserFeedBack: the handler sets the user's answer in the arguments.</summary>
+        Event RequestUserFeedBack As EventHandler(Of Events.RequestUserFeedBackEventArgs)
+
         Function OnRequestUserFeedBack(dicExt As Dictionary(Of String, Object), dicDB As Dictionary(Of String, Object)) As enUserFeedback
 
         ''' <summary>

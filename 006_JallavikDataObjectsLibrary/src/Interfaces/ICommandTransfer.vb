@@ -11,5 +11,8 @@ Namespace Interfaces
 
         Property FileName() As String
 
+        ''' <summary>Raised when OperationState changes: the program's progress bars follow it.</summary>
+        Event OperationStateChanged As EventHandler(Of EventArgs)
+
     End Interface
 End Namespace

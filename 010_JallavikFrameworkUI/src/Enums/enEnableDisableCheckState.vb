@@ -1,6 +1,7 @@
 ' Missing type of the first commit, written from its callers (the check boxes of 008's trees, whose
 ' BaseTreeModelDataCheckStateCancelEventArgs reads a state of zero or above as set by the user and a
-' state below zero as locked, given by the parent node).
+' state below zero as locked, given by the parent node; and the check boxes of 005's trees, whose
+' NodeEnableDisableCheckBox draws checked, unchecked and indeterminate, each enabled or disabled).
 Namespace Enums
 
     ''' <summary>The check state of a node of a tree: set by the user (0 and above) or locked (below 0).</summary>
@@ -11,6 +12,32 @@ Namespace Enums
         LockedUncheckedImplicit = -1
         LockedCheckedImplicit = -2
         LockedUncheckedImplicitNoSelectable = -3
+        ' The names of 005's trees: the three states of a check box, enabled or disabled
+        Unchecked = UncheckedExplicit
+        Checked = CheckedExplicit
+        Indeterminate = 3
+        UncheckedDisabled = LockedUncheckedImplicit
+        ChechedDisabled = LockedCheckedImplicit
+        IndeterminateDisabled = -4
+        EnableUnchecked = Unchecked
+        EnableChecked = Checked
+        EnableIndeterminate = Indeterminate
+        DisableUnchecked = UncheckedDisabled
+        DisableChecked = ChechedDisabled
+        DisableIndeterminate = IndeterminateDisabled
+        ' A hazard of a requirement (NodeOrderedRequisito): applies, does not apply, not yet read from
+        ' the data, or changed and to be saved
+        Enabled = Checked
+        Disabled = Unchecked
+        EmptyNull = 4
+        EmptyToSave = 5
+        ' The answer of a marking step (NodeProcessoMarcatura)
+        Yes = Checked
+        No = Unchecked
+        Undefined = Indeterminate
+        YesWithPermission = 6
+        YesWithWarning = 7
+        YesWithError = 8
     End Enum
 
 End Namespace

@@ -37,6 +37,37 @@ Namespace Menu
         DeleteEnabled = &H100
         RenameEnabled = &H200
         PropertiesEnabled = &H400
+        ' The edit operations a node of 005's trees supports (SupportedEditOperations; NodeMacchina
+        ' gives 1840 = Cut, Copy, Delete, Rename and Properties): the same bits under the nodes' names,
+        ' and bits of their own for the operations the menu has no item for
+        Cut = CutEnabled
+        Copy = CopyEnabled
+        Paste = PasteEnabled
+        Delete = DeleteEnabled
+        Rename = RenameEnabled
+        ShowProperties = PropertiesEnabled
+        CanCopy = Copy
+        CanDelete = Delete
+        DeleteItem = Delete
+        Elimina = Delete
+        EditItem = &H800
+        Modifica = EditItem
+        CanEdit = EditItem
+        CanUpdate = EditItem
+        CanInsert = &H1000
+        CanOpen = &H2000
+        CanReadonly = &H4000
+        CanDisabled = &H8000
+        ModificaAllegati = &H10000
+        TabellaOperazioni = &H20000
+        EliminaSelezione = &H40000
+        CanBloccaBlindato = &H80000
+        CanSbloccaBlindato = &H100000
+        CanCreaArticolato = &H200000
+        CanGestisciArticolato = &H400000
+        ManageParameters = &H800000
+        Tag = &H1000000
+        Untag = &H2000000
     End Enum
 
 End Namespace

@@ -1633,7 +1633,8 @@ Namespace Reports
             Me.ReportManagerStatus = enReportManagerStatus.Installed
             ' Only the top folder is searched, using this name pattern. When no file matches, the
             ' table stays empty and the result is False.
-            Dim arrFiles As String() = Directory.GetFiles(sFolderPath, "Jallavik*reports*.dll")
+            ' Matched without regard to case, as on Windows (a file system such as Linux's tells JallavikADRReports.dll from *reports*).
+            Dim arrFiles As String() = Directory.GetFiles(sFolderPath, "*.dll").Where(Function(f) Path.GetFileName(f).ToLowerInvariant() Like "jallavik*reports*.dll").ToArray()
 
             If arrFiles IsNot Nothing AndAlso arrFiles.Length > 0 Then
                 For Each item As String In arrFiles

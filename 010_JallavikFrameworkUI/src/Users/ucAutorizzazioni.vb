@@ -16,7 +16,7 @@ Public Class ucAutorizzazioni
     Private dicLocalisationStrings As Dictionary(Of String, String)
 
     Private boReadOnlyTable As Boolean = False
-    Public Property ReadOnlyTable As Boolean Implements IUserSupportInterface.ReadOnlyTable
+    Public Property ReadOnlyTable As Boolean
         Get
             Return boReadOnlyTable
         End Get
@@ -47,7 +47,7 @@ Public Class ucAutorizzazioni
             End If
         End Set
     End Property
-    Public Custom Event ReadOnlyTableChanged As EventHandler(Of System.EventArgs) Implements IUserSupportInterface.ReadOnlyTableChanged
+    Public Custom Event ReadOnlyTableChanged As EventHandler(Of System.EventArgs)
         AddHandler(ByVal value As EventHandler(Of System.EventArgs))
             Dim handler As EventHandler(Of System.EventArgs) = CType(Me.Events("ReadOnlyTableChanged"), EventHandler(Of System.EventArgs))
             If handler Is Nothing Then
@@ -75,7 +75,7 @@ Public Class ucAutorizzazioni
     ''' <summary>
     ''' Icons for the value combo, indexed by the IconIndex column of AutorizzazioneValore.
     ''' </summary>
-    Public Property ImageList As ImageList Implements IUserSupportInterface.ImageList
+    Public Property ImageList As ImageList
         Get
             Return comValore.ImageList
         End Get
@@ -85,7 +85,7 @@ Public Class ucAutorizzazioni
     End Property
 
     Private cUtente As clUtente = Nothing
-    Public Property Utente() As clUtente Implements IUserSupportInterface.Utente
+    Public Property Utente() As clUtente
         Get
             Return cUtente
         End Get
@@ -97,7 +97,7 @@ Public Class ucAutorizzazioni
     End Property
 
     Private flModi As Boolean = False
-    Public Property IsModi() As Boolean Implements IUserSupportInterface.IsModi
+    Public Property IsModi() As Boolean
         Get
             Return flModi
         End Get
@@ -111,7 +111,7 @@ Public Class ucAutorizzazioni
             End If
         End Set
     End Property
-    Public Custom Event IsModiChangedTrue As EventHandler(Of System.EventArgs) Implements IUserSupportInterface.IsModiChangedTrue
+    Public Custom Event IsModiChangedTrue As EventHandler(Of System.EventArgs)
         AddHandler(ByVal value As EventHandler(Of System.EventArgs))
             Dim handler As EventHandler(Of System.EventArgs) = CType(Me.Events("IsModiChangedTrue"), EventHandler(Of System.EventArgs))
             If handler Is Nothing Then
@@ -136,7 +136,7 @@ Public Class ucAutorizzazioni
         End RaiseEvent
     End Event
 
-    Public Function Init(ByRef dicLocalisationStringsPara As Dictionary(Of String, String)) As Boolean Implements IUserSupportInterface.Init
+    Public Function Init(ByRef dicLocalisationStringsPara As Dictionary(Of String, String)) As Boolean
         dicLocalisationStrings = dicLocalisationStringsPara
         Return Init()
     End Function
@@ -145,7 +145,7 @@ Public Class ucAutorizzazioni
     ''' Runs once. Later calls return True without rebinding, even if the layout failed to load or
     ''' no user was set the first time.
     ''' </summary>
-    Public Function Init() As Boolean Implements IUserSupportInterface.Init
+    Public Function Init() As Boolean
         If boInit = False Then
             grdAut.ColumnCheckVisible = False
             grdAut.ColumnRadioVisible = False
@@ -352,7 +352,7 @@ Public Class ucAutorizzazioni
     ''' overwritten with "*" when the tab is visible and empty when hidden, replacing the designer's
     ''' filter Tags.
     ''' </summary>
-    Public Sub AbilitaControlli()
+    Public Sub AbilitaControlli() Implements IUserSupportInterface.AbilitaControlli
         ' If there is no user, pRuolo stays the enum's zero value and the table is forced
         ' read-only. That assignment bypasses the property, so ReadOnlyTableChanged is not raised.
         Dim pRuolo As enRuoliUtente = Nothing

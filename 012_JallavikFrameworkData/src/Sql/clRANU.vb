@@ -16,7 +16,7 @@ Namespace Sql
   ''' Rank: Major - Single - Generalization
   ''' </summary>
   ''' <remarks></remarks>
-  Public Class clRANU 'Resource Abstraction for Normal Use
+  Partial Public Class clRANU 'Resource Abstraction for Normal Use
 
 #Region " Constuctors "
 
@@ -736,7 +736,7 @@ Namespace Sql
           Dim sDbAlias As String = oConn.Database.ToString()
 
           'Wrap the created SqlConnection object into a ServerConnection object
-          Dim srvrConn As New Common.ServerConnection(oConn)
+          Dim srvrConn As New Microsoft.SqlServer.Management.Common.ServerConnection(oConn)
           'Create an SMO Server object based on the serverConnection object
           Dim smoServer As New SMO.Server(srvrConn)
 
@@ -913,7 +913,7 @@ Namespace Sql
           Dim sDbAlias As String = oConn.Database.ToString()
 
           'Wrap the created SqlConnection object into a ServerConnection object
-          Dim srvrConn As New Common.ServerConnection(oConn)
+          Dim srvrConn As New Microsoft.SqlServer.Management.Common.ServerConnection(oConn)
           'Create an SMO Server object based on the serverConnection object
           Dim smoServer As New SMO.Server(srvrConn)
 
@@ -1216,8 +1216,8 @@ Namespace Sql
     ''' Complete, Information and PercentComplete log only when the event carries a SqlError.
     ''' </summary>
     Private Sub BackupRestoreBase_Complete(ByVal sender As Object, ByVal e As System.EventArgs)
-      If TypeOf e Is Common.ServerMessageEventArgs Then
-        With DirectCast(e, Common.ServerMessageEventArgs)
+      If TypeOf e Is Microsoft.SqlServer.Management.Common.ServerMessageEventArgs Then
+        With DirectCast(e, Microsoft.SqlServer.Management.Common.ServerMessageEventArgs)
           If .Error IsNot Nothing Then
             proFillError(.Error.Source, .Error.Number, .Error.State, .Error.Class, .Error.Server, .Error.Message, .Error.Procedure, .Error.LineNumber)
           End If
@@ -1226,8 +1226,8 @@ Namespace Sql
     End Sub
 
     Private Sub BackupRestoreBase_Information(ByVal sender As Object, ByVal e As System.EventArgs)
-      If TypeOf e Is Common.ServerMessageEventArgs Then
-        With DirectCast(e, Common.ServerMessageEventArgs)
+      If TypeOf e Is Microsoft.SqlServer.Management.Common.ServerMessageEventArgs Then
+        With DirectCast(e, Microsoft.SqlServer.Management.Common.ServerMessageEventArgs)
           If .Error IsNot Nothing Then
             proFillError(.Error.Source, .Error.Number, .Error.State, .Error.Class, .Error.Server, .Error.Message, .Error.Procedure, .Error.LineNumber)
           End If

@@ -342,7 +342,7 @@ Public Class frmUpdateProgress
         End Get
     End Property
 
-    Public ReadOnly Property DumpContent As String Implements Log.IGlobalLoggerExtendedListener.DumpContent
+    Public ReadOnly Property DumpContent As String Implements Log.IGlobalLoggerDumper.DumpContent
         Get
             ' The updater's dump is preferred. The text box is used only when no updater is set.
             If AutoUpdater IsNot Nothing Then

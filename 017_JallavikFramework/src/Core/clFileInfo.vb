@@ -36,6 +36,8 @@ Namespace Jallavik.Framework.Core
             FileVersion
             FullFileName
             SupportedFileType
+            ' 005: the design type code of a file of the blob manager's statistics
+            DesignTypeCode
         End Enum
 
         ''' <summary>

@@ -35,6 +35,10 @@ Namespace Jallavik.Framework.Data
         ''' due to an internal error
         ''' </summary>
         EndedWithExceptions = 255
+        ' Other names 005's search uses; Starting: the engine is set going and has not run yet
+        runningEngine = Running
+        abortEngine = Aborting
+        Starting = 3
     End Enum
 
 End Namespace

@@ -134,11 +134,29 @@ Namespace Jallavik.Framework.UI
             buOK.Text = "OK"
             buOK.DialogResult = DialogResult.OK
             buOK.Dock = DockStyle.Bottom
+            buCancel.Text = App.BaseApp.GetString("Annulla")
+            buCancel.DialogResult = DialogResult.Cancel
+            buCancel.Dock = DockStyle.Bottom
+            buCancel.Visible = False
             Me.Controls.Add(txtInfo)
             Me.Controls.Add(buOK)
+            Me.Controls.Add(buCancel)
             Me.AcceptButton = buOK
             Me.CancelButton = buOK
         End Sub
+
+        Private ReadOnly buCancel As New Button()
+
+        ''' <summary>Shows a Cancel button beside OK (005's import asks to go on or stop); the window then returns Cancel when closed with Esc.</summary>
+        Public Property CancelVisible As Boolean
+            Get
+                Return buCancel.Visible
+            End Get
+            Set(value As Boolean)
+                buCancel.Visible = value
+                Me.CancelButton = If(value, buCancel, buOK)
+            End Set
+        End Property
 
         Public Property Info As String
             Get

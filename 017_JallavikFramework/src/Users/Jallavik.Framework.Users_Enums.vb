@@ -15,17 +15,38 @@ Namespace Jallavik.Framework.Users
         Lettura = Consenti
         Tutto = 255
         Superuser = Tutto
+        ' Other names 005 uses for the same values
+        Nessuna = NonApplicato
+        Concedi = Consenti
+        LetturaScrittura = Consenti
+        Negato = Nega
+        Vietata = Nega
+        Tutte = Tutto
+        Totale = Tutto
+        All = Tutto
+        COMPLETA = Tutto
+        ''' <summary>Granted with restrictions (CEMApp gives it to the temporary user for one authorization).</summary>
+        FX = 3
     End Enum
 
     ''' <summary>
-    ''' The answer to a request for an elevated (another user's) authorization.
+    ''' The answer to a request for an elevated (another user's) authorization. The callers compare
+    ''' with &gt;= (mdiMain: granted is &gt;= Concessa), so the grants stand above the refusal.
     ''' </summary>
     Public Enum enAutorizzazioneElevata As Byte
         NonApplicato = 0
-        Consenti = 1
-        ConsentiQuestaSessione = 2
-        ConsentiUnaVolta = 3
-        Nega = 4
+        Nega = 1
+        Consenti = 2
+        ConsentiQuestaSessione = 3
+        ConsentiUnaVolta = 4
+        ' Other names 005 uses for the same answers
+        Annullato = NonApplicato
+        Nessuna = NonApplicato
+        Negata = Nega
+        RichiestaNegata = Nega
+        Utente = Nega
+        Concessa = Consenti
+        ConcessaPerUnaSola = ConsentiUnaVolta
     End Enum
 
     ''' <summary>
@@ -42,6 +63,17 @@ Namespace Jallavik.Framework.Users
         Amministratore = 7
         Sistema = 255
         Operatore = Utente
+        ' Other names 005 uses for the same roles
+        Nessuno = Ospite
+        Guest = Ospite
+        Cliente = Ospite
+        Consulente = Tecnico
+        TESTER = Tecnico
+        Developer = Progettista
+        SuperVisor = Configuratore
+        Administrative = Amministratore
+        SuperUser = Sistema
+        SuperAdministrator = Sistema
     End Enum
 
     ''' <summary>
@@ -56,6 +88,11 @@ Namespace Jallavik.Framework.Users
         Scrittura = WriteOnlyAccess
         LettraScrit = ReadWriteAccess
         Amministr = Admin
+        ' Other names 005's windows use: the access a window needs to read, to create or to delete
+        Nessuno = 0
+        Read = ReadOnlyAccess
+        [New] = WriteOnlyAccess
+        Delete = Admin
     End Enum
 
     ''' <summary>
@@ -70,17 +107,11 @@ Namespace Jallavik.Framework.Users
     Public Delegate Sub ChangingConfigurationCancelEventHandler(Of T As EventArgs)(ByVal sender As Object, ByVal e As T)
 
     ''' <summary>
-    ''' A control that edits or shows one user's authorizations.
+    ''' A window or control whose use needs an authorization of the user: the form manager asks it
+    ''' for the minimum authorization before opening it, and it enables its controls from the user's.
     ''' </summary>
     Public Interface IUserSupportInterface
-        Event ReadOnlyTableChanged As EventHandler(Of System.EventArgs)
-        Event IsModiChangedTrue As EventHandler(Of System.EventArgs)
-        Property ReadOnlyTable() As Boolean
-        Property ImageList() As ImageList
-        Property Utente() As clUtente
-        Property IsModi() As Boolean
-        Function Init(ByRef dicLocalisationStringsPara As Generic.Dictionary(Of String, String)) As Boolean
-        Function Init() As Boolean
+        Sub AbilitaControlli()
         ReadOnly Property AutorizzazioneMinimaRichiesta() As clAutorizzazioneUtente
         Property AutorizzazioneUtente() As clAutorizzazioneUtente
         Function GeneraMostraErrore() As enAutorizzazioneElevata

@@ -5,7 +5,7 @@ Public Class ucAutorizzazioni
     Implements IUserSupportInterface
     Private dicLocalisationStrings As Generic.Dictionary(Of String, String)
 
-    Public Custom Event ReadOnlyTableChanged As EventHandler(Of System.EventArgs) Implements IUserSupportInterface.ReadOnlyTableChanged
+    Public Custom Event ReadOnlyTableChanged As EventHandler(Of System.EventArgs)
         AddHandler(ByVal value As EventHandler(Of System.EventArgs))
             ' Handlers are kept in the component's Events list under a string key. The same key is
             ' tested before raising at 356, 409 and 444, so the strings must stay identical.
@@ -32,7 +32,7 @@ Public Class ucAutorizzazioni
         End RaiseEvent
     End Event
 
-    Public Custom Event IsModiChangedTrue As EventHandler(Of System.EventArgs) Implements IUserSupportInterface.IsModiChangedTrue
+    Public Custom Event IsModiChangedTrue As EventHandler(Of System.EventArgs)
         AddHandler(ByVal value As EventHandler(Of System.EventArgs))
             Dim handler As EventHandler(Of System.EventArgs) = CType(Me.Events("IsModiChangedTrue"), EventHandler(Of System.EventArgs))
             If handler Is Nothing Then
@@ -93,7 +93,7 @@ Public Class ucAutorizzazioni
 
     Private boReadOnlyTable As Boolean = False
 
-    Public Property ReadOnlyTable() As Boolean Implements IUserSupportInterface.ReadOnlyTable
+    Public Property ReadOnlyTable() As Boolean
         Get
             Return boReadOnlyTable
         End Get
@@ -124,7 +124,7 @@ Public Class ucAutorizzazioni
         End Set
     End Property
 
-    Public Property ImageList() As ImageList Implements IUserSupportInterface.ImageList
+    Public Property ImageList() As ImageList
         Get
             Return Me.comValore.ImageList
         End Get
@@ -134,7 +134,7 @@ Public Class ucAutorizzazioni
     End Property
 
     Private cUtente As clUtente = Nothing
-    Public Property Utente() As clUtente Implements IUserSupportInterface.Utente
+    Public Property Utente() As clUtente
         Get
             Return cUtente
         End Get
@@ -148,7 +148,7 @@ Public Class ucAutorizzazioni
 
 
     Private flModi As Boolean = False
-    Public Property IsModi() As Boolean Implements IUserSupportInterface.IsModi
+    Public Property IsModi() As Boolean
         Get
             Return flModi
         End Get
@@ -169,12 +169,12 @@ Public Class ucAutorizzazioni
     ''' <summary>
     ''' The dictionary is kept by reference, not copied.
     ''' </summary>
-    Public Function Init(ByRef dicLocalisationStringsPara As Generic.Dictionary(Of String, String)) As Boolean Implements IUserSupportInterface.Init
+    Public Function Init(ByRef dicLocalisationStringsPara As Generic.Dictionary(Of String, String)) As Boolean
         dicLocalisationStrings = dicLocalisationStringsPara
         Return Init()
     End Function
 
-    Public Function Init() As Boolean Implements IUserSupportInterface.Init
+    Public Function Init() As Boolean
         ' The body runs only once. If the layout fails to load or Utente is still Nothing at that
         ' point, no data source or bindings are set, and a later call does not retry.
         If Not boInit Then
@@ -342,7 +342,7 @@ Public Class ucAutorizzazioni
 #End Region
 
 
-    Public Sub AbilitaControlli()
+    Public Sub AbilitaControlli() Implements IUserSupportInterface.AbilitaControlli
         Dim enRuoloUtente As enRuoliUtente = enRuoliUtente.Ospite
         Dim enRuoloAdmin As enRuoliUtente = enRuoliUtente.Amministratore
         ' Indexes 1 to 6 match the tab names P1 to P6. Index 0 is unused.

@@ -231,7 +231,8 @@ Namespace Jallavik.Framework.AutoUpdater.Core
             Dim bo As Boolean = False
             ' Only the top folder is searched. Returns True once any file matches, even if none of
             ' them loads.
-            Dim asFilePath() As String = IO.Directory.GetFiles(sFolderPath, "Jallavik*update*.dll")
+            ' Matched without regard to case, as on Windows (a file system such as Linux's tells JallavikADRUpdates.dll from *update*).
+            Dim asFilePath() As String = IO.Directory.GetFiles(sFolderPath, "*.dll").Where(Function(f) IO.Path.GetFileName(f).ToLowerInvariant() Like "jallavik*update*.dll").ToArray()
             If asFilePath Is Nothing OrElse Not asFilePath.Length > 0 Then
                 bo = False
             Else

@@ -233,7 +233,7 @@ Namespace Jallavik.Framework.AutoUpdater.Core
         ''' <summary>
         ''' Runs a SQL script shipped with the patch (a resource of the patch's assembly whose name ends
         ''' with sFileName, or a file of that name in the program folder), batch by batch ("GO" lines),
-        ''' in one transaction.
+        ''' in one transaction. The patch's own ItemCount and ItemCurrent are left as the patch set them.
         ''' </summary>
         Public Overridable Function RunScript(ByVal sFileName As String) As Boolean
             Dim sScript As String = proReadScript(sFileName)
@@ -288,7 +288,6 @@ Namespace Jallavik.Framework.AutoUpdater.Core
             Using cn As DbConnection = Factory.Activate(Of DbConnection)(ConnectionString)
                 cn.Open()
                 Using trans As DbTransaction = cn.BeginTransaction()
-                    ItemCount = batches.Length
                     For Each sBatch As String In batches
                         If sBatch.Trim().Length > 0 Then
                             CurrentCommand = sBatch
@@ -297,7 +296,6 @@ Namespace Jallavik.Framework.AutoUpdater.Core
                                 proRunCommand(cn, cmd)
                             End Using
                         End If
-                        ItemCurrent += 1
                     Next
                     If Not proRunFixOnTransaction(trans) Then
                         trans.Rollback()

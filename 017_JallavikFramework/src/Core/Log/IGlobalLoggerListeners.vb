@@ -47,7 +47,7 @@ Namespace Jallavik.Framework.Core.Log
 
     ''' <summary>A listener that receives the messages with all their details.</summary>
     Public Interface IGlobalLoggerExtendedListener
-        Inherits IGlobalLoggerBaseListener, ILogEventTriggeredReceiver, IGlobalLoggerDumper
+        Inherits IGlobalLoggerBaseListener, ILogEventTriggeredReceiver
     End Interface
 
 End Namespace

@@ -29,6 +29,9 @@ Namespace Jallavik.Framework.Core.Log
         ''' but is over the span of values allowed
         ''' </summary>
         WrongRangeValue = 2
+        ' Other names 005 uses
+        None = NullValue
+        Nessuno = NullValue
     End Enum
 
 End Namespace

@@ -22,6 +22,12 @@ Namespace Jallavik.Framework.Core.Log
         OnBufferFull = 2
 
         ''' <summary>
+        ''' The logger saver keeps the entries of the current session
+        ''' and writes them only when asked to save
+        ''' </summary>
+        SaverCurrentSessionMode = 4
+
+        ''' <summary>
         ''' The logger saver will work when the logger receives
         ''' a particular event
         ''' </summary>

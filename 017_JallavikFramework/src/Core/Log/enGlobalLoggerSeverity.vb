@@ -95,6 +95,15 @@ Namespace Jallavik.Framework.Core.Log
         Denied = Critical
         Indicate = Info
         Informational = Info
+        GravityInformationale = Info
+        GravityMedia = Warning
+        GravityAlta = Critical
+        enSev_Error = Critical
+        Task = Info
+        Unexpected = Critical
+        Avviso = Warning
+        AppWarning = Warning
+        AppCriticalError = Critical
         ''' <summary>Display level of the licence windows: messages meant for the user</summary>
         User = 11
         ''' <summary>Display level: every message</summary>

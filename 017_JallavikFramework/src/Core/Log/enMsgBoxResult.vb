@@ -20,6 +20,12 @@ Namespace Jallavik.Framework.Core.Log
         Apply = Yes
         ''' <summary>The answer that runs the second action a message offers</summary>
         [Do] = 8
+        ' Other names 005 uses for the same answers
+        mbrYes = Yes
+        btnYes = Yes
+        btnNo = No
+        btnCancel = Cancel
+        yOk = Ok
     End Enum
 
 End Namespace

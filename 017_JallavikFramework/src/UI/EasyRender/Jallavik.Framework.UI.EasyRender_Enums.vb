@@ -35,6 +35,29 @@ Namespace Jallavik.Framework.UI.EasyRender
         MenuStripCommon
         ToolStripCommon
         imagenopreview
+        ' Elements that 005's theme manager, trees, lists and login ask the theme for; the check box
+        ' images of its trees are those of the lists' check boxes, under the trees' names
+        CheckBoxEnabledEnabled = CheckedNormal
+        CheckBoxEnabledDisabled = CheckedDisabled
+        CheckBoxDisabledEnabled = UncheckedNormal
+        CheckBoxDisabledDisabled = UncheckedDisabled
+        CheckBoxIndeterminateEnabled = MixedNormal
+        CheckBoxIndeterminateDisabled = MixedDisabled
+        SelectorBack = Selected
+        ImageLoader01 = imagenopreview + 1
+        Loader04
+        ImageBackgroundWinTitle
+        ImageReportBase
+        DateFormatControl
+        RowEditorDateTime
+        ColorHighlight
+        ColorToolBarBackground
+        ColorButtonBorder
+        ColorDarkShadow
+        TextBase
+        TextSecondary
+        TextDisabled
+        BottoneMenuRibbonApplicazione_10_Evidenziato
     End Enum
 
     ''' <summary>

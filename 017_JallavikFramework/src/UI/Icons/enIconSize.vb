@@ -91,6 +91,11 @@ Namespace Jallavik.Framework.UI.Icons
         IconStateOver = 1
         OverlayOnly = 2
         StateOnly = 3
+        ' Other names 005 uses
+        Base = IconOnly
+        Normale = IconOnly
+        Forbidden = IconStateOver
+        Up = StateOnly
     End Enum
 
 End Namespace

@@ -55,6 +55,8 @@ Namespace Navajo.Core.Enums
     Public Enum enStringContent
         Clean
         Dirty
+        ' 005's previews: text from the data, treated as Dirty (encoded)
+        [Default] = Dirty
     End Enum
 
     ''' <summary>

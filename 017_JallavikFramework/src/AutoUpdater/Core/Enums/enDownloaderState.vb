@@ -53,6 +53,15 @@ Namespace Jallavik.Framework.AutoUpdater.Core.Enums
         ''' with failure
         ''' </summary>
         EndedWithError
+        ' Other names 005's main window uses (the states of the update download); Extracting: the download is unpacked
+        Idle = NeedToPrepare
+        Connecting = Preparing
+        Connected = Prepared
+        Downloading = Working
+        PauseRequired = Pausing
+        Complete = Ended
+        [Error] = EndedWithError
+        Extracting = 9
     End Enum
 
 End Namespace

@@ -31,6 +31,9 @@ Namespace Jallavik.Framework.Core.Time.Scheduler
 
         ' The name 008's task targets use: every scope of the program
         AllApplication = [Global]
+        ' 005's scopes: FIT, the program's own tasks; Temporary, tasks of this session only
+        FIT = 8
+        Temporary = 16
     End Enum
 
 End Namespace

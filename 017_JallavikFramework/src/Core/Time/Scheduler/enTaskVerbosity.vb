@@ -18,6 +18,8 @@ Namespace Jallavik.Framework.Core.Time.Scheduler
         ''' The task will feedback on a window
         ''' </summary>
         Window = 2
+        ' 005: a task that reports in the status bar
+        Status = 4
     End Enum
 
 End Namespace

@@ -57,6 +57,10 @@ Namespace Jallavik.Framework.Nduja.Core.Enums
         ID_KEY_IS_MISSING_NEED_ACTIVATION = NotFound
         ID_ALFRED_SOFTWARE_ERROR = WebServiceError
 
+        ' 005's main window: a status up to this one (valid, renewed, almost over) lets the key be refreshed
+
+        CanBeRefreshed = ID_KEY_IS_ALMOST_OVER
+
     End Enum
 
 End Namespace

@@ -185,6 +185,10 @@ Namespace Jallavik.Framework.Nduja.Core.Enums
         TRIAL_START_DATE = DemoStartDate
         TRIAL_END_DATE = DemoEndDate
         Username = NdujaUserUsername
+        ' Other names 005 uses
+        CodiceNdujaDiVersione = NdujaVersion
+        stringa_versione = LicenseProductVersion
+        data_rilascio = ProductBuildDate
     End Enum
 
 End Namespace

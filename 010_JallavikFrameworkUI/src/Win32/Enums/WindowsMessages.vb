@@ -1,0 +1,12 @@
+' Missing type of the first commit, written from its callers (005's floating document windows, 015's
+' documents): the Win32 window messages they name, with their Win32 values.
+Namespace Win32.Enums
+
+    ''' <summary>Win32 window messages (WM_*).</summary>
+    Public Enum WindowsMessages As Integer
+        WM_NCLBUTTONDOWN = &HA1
+        WM_NCLBUTTONUP = &HA2
+        WM_NCLBUTTONDBLCLK = &HA3
+    End Enum
+
+End Namespace
