@@ -725,6 +725,8 @@ Partial Public Class cemfuDataSet
         Private columnGUID As Global.System.Data.DataColumn
                 Private columnGUID_Norma As Global.System.Data.DataColumn
                 Private columnGruppoTematico As Global.System.Data.DataColumn
+        Private columnFirma As Global.System.Data.DataColumn
+        Private columnMansione As Global.System.Data.DataColumn
                 <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
         Public Event docFTASRowChanging As docFTASRowChangeEventHandler
                 <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
@@ -787,6 +789,20 @@ Partial Public Class cemfuDataSet
             End Get
         End Property
                 <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
+        Public ReadOnly Property FirmaColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnFirma
+            End Get
+        End Property
+                <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
+        Public ReadOnly Property MansioneColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnMansione
+            End Get
+        End Property
+                <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0"),  _
          Global.System.ComponentModel.Browsable(false)>  _
         Public ReadOnly Property Count() As Integer
@@ -844,6 +860,8 @@ Partial Public Class cemfuDataSet
             Me.columnGUID = MyBase.Columns("GUID")
             Me.columnGUID_Norma = MyBase.Columns("GUID_Norma")
             Me.columnGruppoTematico = MyBase.Columns("GruppoTematico")
+            Me.columnFirma = MyBase.Columns("Firma")
+            Me.columnMansione = MyBase.Columns("Mansione")
         End Sub
                 <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
@@ -854,6 +872,10 @@ Partial Public Class cemfuDataSet
             MyBase.Columns.Add(Me.columnGUID_Norma)
             Me.columnGruppoTematico = New Global.System.Data.DataColumn("GruppoTematico", GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnGruppoTematico)
+            Me.columnFirma = New Global.System.Data.DataColumn("Firma", GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.columnFirma)
+            Me.columnMansione = New Global.System.Data.DataColumn("Mansione", GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.columnMansione)
             Me.Constraints.Add(New Global.System.Data.UniqueConstraint("Constraint1", New Global.System.Data.DataColumn() {Me.columnGUID}, true))
             Me.columnGUID.AllowDBNull = false
             Me.columnGUID.Unique = true
@@ -986,6 +1008,10 @@ Partial Public Class cemfuDataSet
                 Private columnNormeBC As Global.System.Data.DataColumn
                 Private columnNormeC As Global.System.Data.DataColumn
                 Private columnNote As Global.System.Data.DataColumn
+        Private columnNormeCENELEC As Global.System.Data.DataColumn
+        Private columnFirma As Global.System.Data.DataColumn
+        Private columnMansione As Global.System.Data.DataColumn
+        Private columndtScheda As Global.System.Data.DataColumn
                 <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
         Public Event docFTASSchedaRowChanging As docFTASSchedaRowChangeEventHandler
                 <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
@@ -1090,6 +1116,34 @@ Partial Public Class cemfuDataSet
             End Get
         End Property
                 <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
+        Public ReadOnly Property NormeCENELECColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnNormeCENELEC
+            End Get
+        End Property
+                <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
+        Public ReadOnly Property FirmaColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnFirma
+            End Get
+        End Property
+                <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
+        Public ReadOnly Property MansioneColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnMansione
+            End Get
+        End Property
+                <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
+        Public ReadOnly Property dtSchedaColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columndtScheda
+            End Get
+        End Property
+                <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0"),  _
          Global.System.ComponentModel.Browsable(false)>  _
         Public ReadOnly Property Count() As Integer
@@ -1156,6 +1210,10 @@ Partial Public Class cemfuDataSet
             Me.columnNormeBC = MyBase.Columns("NormeBC")
             Me.columnNormeC = MyBase.Columns("NormeC")
             Me.columnNote = MyBase.Columns("Note")
+            Me.columnNormeCENELEC = MyBase.Columns("NormeCENELEC")
+            Me.columnFirma = MyBase.Columns("Firma")
+            Me.columnMansione = MyBase.Columns("Mansione")
+            Me.columndtScheda = MyBase.Columns("dtScheda")
         End Sub
                 <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
@@ -1178,6 +1236,14 @@ Partial Public Class cemfuDataSet
             MyBase.Columns.Add(Me.columnNormeC)
             Me.columnNote = New Global.System.Data.DataColumn("Note", GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnNote)
+            Me.columnNormeCENELEC = New Global.System.Data.DataColumn("NormeCENELEC", GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.columnNormeCENELEC)
+            Me.columnFirma = New Global.System.Data.DataColumn("Firma", GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.columnFirma)
+            Me.columnMansione = New Global.System.Data.DataColumn("Mansione", GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.columnMansione)
+            Me.columndtScheda = New Global.System.Data.DataColumn("dtScheda", GetType(Date), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.columndtScheda)
             Me.Constraints.Add(New Global.System.Data.UniqueConstraint("Constraint1", New Global.System.Data.DataColumn() {Me.columnGUID}, true))
             Me.columnGUID.AllowDBNull = false
             Me.columnGUID.Unique = true
@@ -11033,7 +11099,14 @@ Partial Public Class cemfuDataSet
                 <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
         Public Function FindByGUIDP_RTFFieldGUID_fraBLOB(ByVal GUIDP_RTFField As Global.System.Guid, ByVal GUID_fraBLOB As Global.System.Guid) As relRTFAllegatoRow
-            Return CType(Me.Rows.Find(New Object() {GUIDP_RTFField, GUID_fraBLOB}),relRTFAllegatoRow)
+            ' GUID_fraBLOB may be null (a file-sharing attachment has no fraBLOB row), so it is no part of a
+            ' primary key: the row is looked up by value, and Guid.Empty finds the row without a fraBLOB.
+            For Each row As relRTFAllegatoRow In Me.Rows
+                If row.RowState <> Global.System.Data.DataRowState.Deleted AndAlso row.GUIDP_RTFField = GUIDP_RTFField Then
+                    If If(row.IsGUID_fraBLOBNull, GUID_fraBLOB = Global.System.Guid.Empty, row.GUID_fraBLOB = GUID_fraBLOB) Then Return row
+                End If
+            Next
+            Return Nothing
         End Function
                 <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
@@ -11069,9 +11142,9 @@ Partial Public Class cemfuDataSet
             MyBase.Columns.Add(Me.columnNote)
             Me.columnOrdine = New Global.System.Data.DataColumn("Ordine", GetType(Integer), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnOrdine)
-            Me.Constraints.Add(New Global.System.Data.UniqueConstraint("Constraint1", New Global.System.Data.DataColumn() {Me.columnGUIDP_RTFField, Me.columnGUID_fraBLOB}, true))
+            Me.Constraints.Add(New Global.System.Data.UniqueConstraint("Constraint1", New Global.System.Data.DataColumn() {Me.columnGUIDP_RTFField, Me.columnGUID_fraBLOB}, false))
             Me.columnGUIDP_RTFField.AllowDBNull = false
-            Me.columnGUID_fraBLOB.AllowDBNull = false
+            Me.columnGUID_fraBLOB.AllowDBNull = true
         End Sub
                 <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
@@ -13494,6 +13567,7 @@ Partial Public Class cemfuDataSet
                 Private columnGUIDP_VRScheda As Global.System.Data.DataColumn
                 Private columnCI As Global.System.Data.DataColumn
                 Private columnRevisione As Global.System.Data.DataColumn
+        Private columnTitolo As Global.System.Data.DataColumn
                 <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
         Public Event docFTVRSchedaARRowChanging As docFTVRSchedaARRowChangeEventHandler
                 <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
@@ -13563,6 +13637,13 @@ Partial Public Class cemfuDataSet
             End Get
         End Property
                 <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
+        Public ReadOnly Property TitoloColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnTitolo
+            End Get
+        End Property
+                <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0"),  _
          Global.System.ComponentModel.Browsable(false)>  _
         Public ReadOnly Property Count() As Integer
@@ -13621,6 +13702,7 @@ Partial Public Class cemfuDataSet
             Me.columnGUIDP_VRScheda = MyBase.Columns("GUIDP_VRScheda")
             Me.columnCI = MyBase.Columns("CI")
             Me.columnRevisione = MyBase.Columns("Revisione")
+            Me.columnTitolo = MyBase.Columns("Titolo")
         End Sub
                 <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
@@ -13633,6 +13715,8 @@ Partial Public Class cemfuDataSet
             MyBase.Columns.Add(Me.columnCI)
             Me.columnRevisione = New Global.System.Data.DataColumn("Revisione", GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnRevisione)
+            Me.columnTitolo = New Global.System.Data.DataColumn("Titolo", GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.columnTitolo)
             Me.Constraints.Add(New Global.System.Data.UniqueConstraint("Constraint1", New Global.System.Data.DataColumn() {Me.columnGUID}, true))
             Me.columnGUID.AllowDBNull = false
             Me.columnGUID.Unique = true

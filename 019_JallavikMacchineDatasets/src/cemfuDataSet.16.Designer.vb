@@ -769,6 +769,34 @@ Partial Public Class cemfuDataSet
         End Property
                 <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
+        Public Property Firma() As String
+            Get
+                Try 
+                    Return CType(Me(Me.tabledocFTAS.FirmaColumn),String)
+                Catch e As Global.System.InvalidCastException
+                    Throw New Global.System.Data.StrongTypingException("The value for column 'Firma' in table 'docFTAS' is DBNull.", e)
+                End Try
+            End Get
+            Set
+                Me(Me.tabledocFTAS.FirmaColumn) = value
+            End Set
+        End Property
+                <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
+        Public Property Mansione() As String
+            Get
+                Try 
+                    Return CType(Me(Me.tabledocFTAS.MansioneColumn),String)
+                Catch e As Global.System.InvalidCastException
+                    Throw New Global.System.Data.StrongTypingException("The value for column 'Mansione' in table 'docFTAS' is DBNull.", e)
+                End Try
+            End Get
+            Set
+                Me(Me.tabledocFTAS.MansioneColumn) = value
+            End Set
+        End Property
+                <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
         Public Property FascicoloTecnicoRow() As FascicoloTecnicoRow
             Get
                 Return CType(Me.GetParentRow(Me.Table.ParentRelations("FK_docFTAS_FascicoloTecnico")),FascicoloTecnicoRow)
@@ -806,6 +834,26 @@ Partial Public Class cemfuDataSet
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
         Public Sub SetGruppoTematicoNull()
             Me(Me.tabledocFTAS.GruppoTematicoColumn) = Global.System.Convert.DBNull
+        End Sub
+                <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
+        Public Function IsFirmaNull() As Boolean
+            Return Me.IsNull(Me.tabledocFTAS.FirmaColumn)
+        End Function
+                <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
+        Public Sub SetFirmaNull()
+            Me(Me.tabledocFTAS.FirmaColumn) = Global.System.Convert.DBNull
+        End Sub
+                <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
+        Public Function IsMansioneNull() As Boolean
+            Return Me.IsNull(Me.tabledocFTAS.MansioneColumn)
+        End Function
+                <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
+        Public Sub SetMansioneNull()
+            Me(Me.tabledocFTAS.MansioneColumn) = Global.System.Convert.DBNull
         End Sub
                 <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
@@ -1000,6 +1048,62 @@ Partial Public Class cemfuDataSet
         End Property
                 <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
+        Public Property NormeCENELEC() As String
+            Get
+                Try 
+                    Return CType(Me(Me.tabledocFTASScheda.NormeCENELECColumn),String)
+                Catch e As Global.System.InvalidCastException
+                    Throw New Global.System.Data.StrongTypingException("The value for column 'NormeCENELEC' in table 'docFTASScheda' is DBNull.", e)
+                End Try
+            End Get
+            Set
+                Me(Me.tabledocFTASScheda.NormeCENELECColumn) = value
+            End Set
+        End Property
+                <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
+        Public Property Firma() As String
+            Get
+                Try 
+                    Return CType(Me(Me.tabledocFTASScheda.FirmaColumn),String)
+                Catch e As Global.System.InvalidCastException
+                    Throw New Global.System.Data.StrongTypingException("The value for column 'Firma' in table 'docFTASScheda' is DBNull.", e)
+                End Try
+            End Get
+            Set
+                Me(Me.tabledocFTASScheda.FirmaColumn) = value
+            End Set
+        End Property
+                <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
+        Public Property Mansione() As String
+            Get
+                Try 
+                    Return CType(Me(Me.tabledocFTASScheda.MansioneColumn),String)
+                Catch e As Global.System.InvalidCastException
+                    Throw New Global.System.Data.StrongTypingException("The value for column 'Mansione' in table 'docFTASScheda' is DBNull.", e)
+                End Try
+            End Get
+            Set
+                Me(Me.tabledocFTASScheda.MansioneColumn) = value
+            End Set
+        End Property
+                <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
+        Public Property dtScheda() As Date
+            Get
+                Try 
+                    Return CType(Me(Me.tabledocFTASScheda.dtSchedaColumn),Date)
+                Catch e As Global.System.InvalidCastException
+                    Throw New Global.System.Data.StrongTypingException("The value for column 'dtScheda' in table 'docFTASScheda' is DBNull.", e)
+                End Try
+            End Get
+            Set
+                Me(Me.tabledocFTASScheda.dtSchedaColumn) = value
+            End Set
+        End Property
+                <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
         Public Property docFTASRow() As docFTASRow
             Get
                 Return CType(Me.GetParentRow(Me.Table.ParentRelations("FK_docFTASScheda_docFTAS")),docFTASRow)
@@ -1107,6 +1211,46 @@ Partial Public Class cemfuDataSet
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
         Public Sub SetNoteNull()
             Me(Me.tabledocFTASScheda.NoteColumn) = Global.System.Convert.DBNull
+        End Sub
+                <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
+        Public Function IsNormeCENELECNull() As Boolean
+            Return Me.IsNull(Me.tabledocFTASScheda.NormeCENELECColumn)
+        End Function
+                <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
+        Public Sub SetNormeCENELECNull()
+            Me(Me.tabledocFTASScheda.NormeCENELECColumn) = Global.System.Convert.DBNull
+        End Sub
+                <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
+        Public Function IsFirmaNull() As Boolean
+            Return Me.IsNull(Me.tabledocFTASScheda.FirmaColumn)
+        End Function
+                <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
+        Public Sub SetFirmaNull()
+            Me(Me.tabledocFTASScheda.FirmaColumn) = Global.System.Convert.DBNull
+        End Sub
+                <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
+        Public Function IsMansioneNull() As Boolean
+            Return Me.IsNull(Me.tabledocFTASScheda.MansioneColumn)
+        End Function
+                <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
+        Public Sub SetMansioneNull()
+            Me(Me.tabledocFTASScheda.MansioneColumn) = Global.System.Convert.DBNull
+        End Sub
+                <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
+        Public Function IsdtSchedaNull() As Boolean
+            Return Me.IsNull(Me.tabledocFTASScheda.dtSchedaColumn)
+        End Function
+                <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
+        Public Sub SetdtSchedaNull()
+            Me(Me.tabledocFTASScheda.dtSchedaColumn) = Global.System.Convert.DBNull
         End Sub
                 <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
@@ -11776,12 +11920,26 @@ Partial Public Class cemfuDataSet
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
         Public Property GUID_fraBLOB() As Global.System.Guid
             Get
-                Return CType(Me(Me.tablerelRTFAllegato.GUID_fraBLOBColumn),Global.System.Guid)
+                Try 
+                    Return CType(Me(Me.tablerelRTFAllegato.GUID_fraBLOBColumn),Global.System.Guid)
+                Catch e As Global.System.InvalidCastException
+                    Throw New Global.System.Data.StrongTypingException("The value for column 'GUID_fraBLOB' in table 'relRTFAllegato' is DBNull.", e)
+                End Try
             End Get
             Set
                 Me(Me.tablerelRTFAllegato.GUID_fraBLOBColumn) = value
             End Set
         End Property
+                <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
+        Public Function IsGUID_fraBLOBNull() As Boolean
+            Return Me.IsNull(Me.tablerelRTFAllegato.GUID_fraBLOBColumn)
+        End Function
+                <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
+        Public Sub SetGUID_fraBLOBNull()
+            Me(Me.tablerelRTFAllegato.GUID_fraBLOBColumn) = Global.System.Convert.DBNull
+        End Sub
                 <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
         Public Property GUIDP_RTFField() As Global.System.Guid
@@ -13963,6 +14121,20 @@ Partial Public Class cemfuDataSet
         End Property
                 <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
+        Public Property Titolo() As String
+            Get
+                Try 
+                    Return CType(Me(Me.tabledocFTVRSchedaAR.TitoloColumn),String)
+                Catch e As Global.System.InvalidCastException
+                    Throw New Global.System.Data.StrongTypingException("The value for column 'Titolo' in table 'docFTVRSchedaAR' is DBNull.", e)
+                End Try
+            End Get
+            Set
+                Me(Me.tabledocFTVRSchedaAR.TitoloColumn) = value
+            End Set
+        End Property
+                <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
         Public Property docFTVRSchedaRow() As docFTVRSchedaRow
             Get
                 Return CType(Me.GetParentRow(Me.Table.ParentRelations("FK_docFTVRSchedaAR_docFTVRScheda")),docFTVRSchedaRow)
@@ -14010,6 +14182,16 @@ Partial Public Class cemfuDataSet
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
         Public Sub SetRevisioneNull()
             Me(Me.tabledocFTVRSchedaAR.RevisioneColumn) = Global.System.Convert.DBNull
+        End Sub
+                <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
+        Public Function IsTitoloNull() As Boolean
+            Return Me.IsNull(Me.tabledocFTVRSchedaAR.TitoloColumn)
+        End Function
+                <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
+        Public Sub SetTitoloNull()
+            Me(Me.tabledocFTVRSchedaAR.TitoloColumn) = Global.System.Convert.DBNull
         End Sub
                 <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _

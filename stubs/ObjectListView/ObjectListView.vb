@@ -220,7 +220,7 @@ Namespace BrightIdeasSoftware
         End Sub
 
         ''' <summary>The row that shows a model object.</summary>
-        Friend Function ModelToItem(ByVal modelObject As Object) As OLVListItem
+        Public Function ModelToItem(ByVal modelObject As Object) As OLVListItem
             If modelObject Is Nothing Then Return Nothing
             For Each item As ListViewItem In Me.Items
                 Dim olvi As OLVListItem = TryCast(item, OLVListItem)
@@ -228,6 +228,21 @@ Namespace BrightIdeasSoftware
             Next
             Return Nothing
         End Function
+
+        Private _freezeCount As Integer = 0
+
+        ''' <summary>Stops redrawing until the matching Unfreeze; calls nest.</summary>
+        Public Sub Freeze()
+            If _freezeCount = 0 Then Me.BeginUpdate()
+            _freezeCount += 1
+        End Sub
+
+        ''' <summary>Ends one Freeze; the last one redraws the list.</summary>
+        Public Sub Unfreeze()
+            If _freezeCount <= 0 Then Return
+            _freezeCount -= 1
+            If _freezeCount = 0 Then Me.EndUpdate()
+        End Sub
 
         Friend Function GetItem(ByVal index As Integer) As OLVListItem
             If index >= 0 AndAlso index < Me.Items.Count Then Return TryCast(Me.Items(index), OLVListItem)

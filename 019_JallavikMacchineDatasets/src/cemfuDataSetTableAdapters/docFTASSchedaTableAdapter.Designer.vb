@@ -118,6 +118,10 @@ Namespace cemfuDataSetTableAdapters
             tableMapping.ColumnMappings.Add("NormeBC", "NormeBC")
             tableMapping.ColumnMappings.Add("NormeC", "NormeC")
             tableMapping.ColumnMappings.Add("Note", "Note")
+            tableMapping.ColumnMappings.Add("NormeCENELEC", "NormeCENELEC")
+            tableMapping.ColumnMappings.Add("Firma", "Firma")
+            tableMapping.ColumnMappings.Add("Mansione", "Mansione")
+            tableMapping.ColumnMappings.Add("dtScheda", "dtScheda")
             Me._adapter.TableMappings.Add(tableMapping)
             Me._adapter.DeleteCommand = New Global.System.Data.SqlClient.SqlCommand()
             Me._adapter.DeleteCommand.Connection = Me.Connection
@@ -126,7 +130,7 @@ Namespace cemfuDataSetTableAdapters
             Me._adapter.DeleteCommand.Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@Original_GUID", Global.System.Data.SqlDbType.UniqueIdentifier, 0, Global.System.Data.ParameterDirection.Input, 0, 0, "GUID", Global.System.Data.DataRowVersion.Original, false, Nothing, "", "", ""))
             Me._adapter.InsertCommand = New Global.System.Data.SqlClient.SqlCommand()
             Me._adapter.InsertCommand.Connection = Me.Connection
-            Me._adapter.InsertCommand.CommandText = "INSERT INTO [dbo].[docFTASScheda] ([GUID], [GUIDP_DOC], [GUID_Requisito], [Applicabile], [Conforme], [NormeA], [NormeBC], [NormeC], [Note]) VALUES (@GUID, @GUIDP_DOC, @GUID_Requisito, @Applicabile, @Conforme, @NormeA, @NormeBC, @NormeC, @Note)"
+            Me._adapter.InsertCommand.CommandText = "INSERT INTO [dbo].[docFTASScheda] ([GUID], [GUIDP_DOC], [GUID_Requisito], [Applicabile], [Conforme], [NormeA], [NormeBC], [NormeC], [Note], [NormeCENELEC], [Firma], [Mansione], [dtScheda]) VALUES (@GUID, @GUIDP_DOC, @GUID_Requisito, @Applicabile, @Conforme, @NormeA, @NormeBC, @NormeC, @Note, @NormeCENELEC, @Firma, @Mansione, @dtScheda)"
             Me._adapter.InsertCommand.CommandType = Global.System.Data.CommandType.Text
             Me._adapter.InsertCommand.Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@GUID", Global.System.Data.SqlDbType.UniqueIdentifier, 0, Global.System.Data.ParameterDirection.Input, 0, 0, "GUID", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
             Me._adapter.InsertCommand.Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@GUIDP_DOC", Global.System.Data.SqlDbType.UniqueIdentifier, 0, Global.System.Data.ParameterDirection.Input, 0, 0, "GUIDP_DOC", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
@@ -137,9 +141,13 @@ Namespace cemfuDataSetTableAdapters
             Me._adapter.InsertCommand.Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@NormeBC", Global.System.Data.SqlDbType.NVarChar, 0, Global.System.Data.ParameterDirection.Input, 0, 0, "NormeBC", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
             Me._adapter.InsertCommand.Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@NormeC", Global.System.Data.SqlDbType.NVarChar, 0, Global.System.Data.ParameterDirection.Input, 0, 0, "NormeC", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
             Me._adapter.InsertCommand.Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@Note", Global.System.Data.SqlDbType.NVarChar, 0, Global.System.Data.ParameterDirection.Input, 0, 0, "Note", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
+            Me._adapter.InsertCommand.Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@NormeCENELEC", Global.System.Data.SqlDbType.NVarChar, 0, Global.System.Data.ParameterDirection.Input, 0, 0, "NormeCENELEC", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
+            Me._adapter.InsertCommand.Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@Firma", Global.System.Data.SqlDbType.NVarChar, 0, Global.System.Data.ParameterDirection.Input, 0, 0, "Firma", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
+            Me._adapter.InsertCommand.Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@Mansione", Global.System.Data.SqlDbType.NVarChar, 0, Global.System.Data.ParameterDirection.Input, 0, 0, "Mansione", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
+            Me._adapter.InsertCommand.Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@dtScheda", Global.System.Data.SqlDbType.DateTime, 0, Global.System.Data.ParameterDirection.Input, 0, 0, "dtScheda", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
             Me._adapter.UpdateCommand = New Global.System.Data.SqlClient.SqlCommand()
             Me._adapter.UpdateCommand.Connection = Me.Connection
-            Me._adapter.UpdateCommand.CommandText = "UPDATE [dbo].[docFTASScheda] SET [GUID] = @GUID, [GUIDP_DOC] = @GUIDP_DOC, [GUID_Requisito] = @GUID_Requisito, [Applicabile] = @Applicabile, [Conforme] = @Conforme, [NormeA] = @NormeA, [NormeBC] = @NormeBC, [NormeC] = @NormeC, [Note] = @Note WHERE (([GUID] = @Original_GUID))"
+            Me._adapter.UpdateCommand.CommandText = "UPDATE [dbo].[docFTASScheda] SET [GUID] = @GUID, [GUIDP_DOC] = @GUIDP_DOC, [GUID_Requisito] = @GUID_Requisito, [Applicabile] = @Applicabile, [Conforme] = @Conforme, [NormeA] = @NormeA, [NormeBC] = @NormeBC, [NormeC] = @NormeC, [Note] = @Note, [NormeCENELEC] = @NormeCENELEC, [Firma] = @Firma, [Mansione] = @Mansione, [dtScheda] = @dtScheda WHERE (([GUID] = @Original_GUID))"
             Me._adapter.UpdateCommand.CommandType = Global.System.Data.CommandType.Text
             Me._adapter.UpdateCommand.Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@GUID", Global.System.Data.SqlDbType.UniqueIdentifier, 0, Global.System.Data.ParameterDirection.Input, 0, 0, "GUID", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
             Me._adapter.UpdateCommand.Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@GUIDP_DOC", Global.System.Data.SqlDbType.UniqueIdentifier, 0, Global.System.Data.ParameterDirection.Input, 0, 0, "GUIDP_DOC", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
@@ -150,6 +158,10 @@ Namespace cemfuDataSetTableAdapters
             Me._adapter.UpdateCommand.Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@NormeBC", Global.System.Data.SqlDbType.NVarChar, 0, Global.System.Data.ParameterDirection.Input, 0, 0, "NormeBC", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
             Me._adapter.UpdateCommand.Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@NormeC", Global.System.Data.SqlDbType.NVarChar, 0, Global.System.Data.ParameterDirection.Input, 0, 0, "NormeC", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
             Me._adapter.UpdateCommand.Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@Note", Global.System.Data.SqlDbType.NVarChar, 0, Global.System.Data.ParameterDirection.Input, 0, 0, "Note", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
+            Me._adapter.UpdateCommand.Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@NormeCENELEC", Global.System.Data.SqlDbType.NVarChar, 0, Global.System.Data.ParameterDirection.Input, 0, 0, "NormeCENELEC", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
+            Me._adapter.UpdateCommand.Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@Firma", Global.System.Data.SqlDbType.NVarChar, 0, Global.System.Data.ParameterDirection.Input, 0, 0, "Firma", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
+            Me._adapter.UpdateCommand.Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@Mansione", Global.System.Data.SqlDbType.NVarChar, 0, Global.System.Data.ParameterDirection.Input, 0, 0, "Mansione", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
+            Me._adapter.UpdateCommand.Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@dtScheda", Global.System.Data.SqlDbType.DateTime, 0, Global.System.Data.ParameterDirection.Input, 0, 0, "dtScheda", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
             Me._adapter.UpdateCommand.Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@Original_GUID", Global.System.Data.SqlDbType.UniqueIdentifier, 0, Global.System.Data.ParameterDirection.Input, 0, 0, "GUID", Global.System.Data.DataRowVersion.Original, false, Nothing, "", "", ""))
         End Sub
         
@@ -166,37 +178,37 @@ Namespace cemfuDataSetTableAdapters
             Me._commandCollection = New Global.System.Data.SqlClient.SqlCommand(6) {}
             Me._commandCollection(0) = New Global.System.Data.SqlClient.SqlCommand()
             Me._commandCollection(0).Connection = Me.Connection
-            Me._commandCollection(0).CommandText = "SELECT GUID, GUIDP_DOC, GUID_Requisito, Applicabile, Conforme, NormeA, NormeBC, NormeC, Note FROM dbo.docFTASScheda"
+            Me._commandCollection(0).CommandText = "SELECT GUID, GUIDP_DOC, GUID_Requisito, Applicabile, Conforme, NormeA, NormeBC, NormeC, Note, NormeCENELEC, Firma, Mansione, dtScheda FROM dbo.docFTASScheda"
             Me._commandCollection(0).CommandType = Global.System.Data.CommandType.Text
             Me._commandCollection(1) = New Global.System.Data.SqlClient.SqlCommand()
             Me._commandCollection(1).Connection = Me.Connection
-            Me._commandCollection(1).CommandText = "SELECT GUID, GUIDP_DOC, GUID_Requisito, Applicabile, Conforme, NormeA, NormeBC, NormeC, Note FROM dbo.docFTASScheda WHERE (GUIDP_DOC = @ASGUID)"
+            Me._commandCollection(1).CommandText = "SELECT GUID, GUIDP_DOC, GUID_Requisito, Applicabile, Conforme, NormeA, NormeBC, NormeC, Note, NormeCENELEC, Firma, Mansione, dtScheda FROM dbo.docFTASScheda WHERE (GUIDP_DOC = @ASGUID)"
             Me._commandCollection(1).CommandType = Global.System.Data.CommandType.Text
             Me._commandCollection(1).Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@ASGUID", Global.System.Data.SqlDbType.UniqueIdentifier, 16, Global.System.Data.ParameterDirection.Input, 0, 0, "ASGUID", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
             Me._commandCollection(2) = New Global.System.Data.SqlClient.SqlCommand()
             Me._commandCollection(2).Connection = Me.Connection
-            Me._commandCollection(2).CommandText = "SELECT GUID, GUIDP_DOC, GUID_Requisito, Applicabile, Conforme, NormeA, NormeBC, NormeC, Note FROM dbo.docFTASScheda WHERE (GUID IN (SELECT CAST(Value AS uniqueidentifier) AS Expr1 FROM dbo.F_Split(@List, ';') AS F_Split_1))"
+            Me._commandCollection(2).CommandText = "SELECT GUID, GUIDP_DOC, GUID_Requisito, Applicabile, Conforme, NormeA, NormeBC, NormeC, Note, NormeCENELEC, Firma, Mansione, dtScheda FROM dbo.docFTASScheda WHERE (GUID IN (SELECT CAST(Value AS uniqueidentifier) AS Expr1 FROM dbo.F_Split(@List, ';') AS F_Split_1))"
             Me._commandCollection(2).CommandType = Global.System.Data.CommandType.Text
             Me._commandCollection(2).Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@List", Global.System.Data.SqlDbType.VarChar, 2147483647, Global.System.Data.ParameterDirection.Input, 0, 0, "List", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
             Me._commandCollection(3) = New Global.System.Data.SqlClient.SqlCommand()
             Me._commandCollection(3).Connection = Me.Connection
-            Me._commandCollection(3).CommandText = "SELECT GUID, GUIDP_DOC, GUID_Requisito, Applicabile, Conforme, NormeA, NormeBC, NormeC, Note FROM dbo.docFTASScheda WHERE (GUIDP_DOC IN (SELECT GUID FROM dbo.FascicoloTecnico WHERE GUIDP_Macchina = @MacchinaGUID))"
+            Me._commandCollection(3).CommandText = "SELECT GUID, GUIDP_DOC, GUID_Requisito, Applicabile, Conforme, NormeA, NormeBC, NormeC, Note, NormeCENELEC, Firma, Mansione, dtScheda FROM dbo.docFTASScheda WHERE (GUIDP_DOC IN (SELECT GUID FROM dbo.FascicoloTecnico WHERE GUIDP_Macchina = @MacchinaGUID))"
             Me._commandCollection(3).CommandType = Global.System.Data.CommandType.Text
             Me._commandCollection(3).Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@MacchinaGUID", Global.System.Data.SqlDbType.UniqueIdentifier, 16, Global.System.Data.ParameterDirection.Input, 0, 0, "MacchinaGUID", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
             Me._commandCollection(4) = New Global.System.Data.SqlClient.SqlCommand()
             Me._commandCollection(4).Connection = Me.Connection
-            Me._commandCollection(4).CommandText = "SELECT GUID, GUIDP_DOC, GUID_Requisito, Applicabile, Conforme, NormeA, NormeBC, NormeC, Note FROM dbo.docFTASScheda WHERE (GUIDP_DOC IN (SELECT CAST(Value AS uniqueidentifier) AS Expr1 FROM dbo.F_Split(@List, @Separator) AS F_Split_1))"
+            Me._commandCollection(4).CommandText = "SELECT GUID, GUIDP_DOC, GUID_Requisito, Applicabile, Conforme, NormeA, NormeBC, NormeC, Note, NormeCENELEC, Firma, Mansione, dtScheda FROM dbo.docFTASScheda WHERE (GUIDP_DOC IN (SELECT CAST(Value AS uniqueidentifier) AS Expr1 FROM dbo.F_Split(@List, @Separator) AS F_Split_1))"
             Me._commandCollection(4).CommandType = Global.System.Data.CommandType.Text
             Me._commandCollection(4).Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@List", Global.System.Data.SqlDbType.VarChar, 2147483647, Global.System.Data.ParameterDirection.Input, 0, 0, "List", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
             Me._commandCollection(4).Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@Separator", Global.System.Data.SqlDbType.VarChar, 1024, Global.System.Data.ParameterDirection.Input, 0, 0, "Separator", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
             Me._commandCollection(5) = New Global.System.Data.SqlClient.SqlCommand()
             Me._commandCollection(5).Connection = Me.Connection
-            Me._commandCollection(5).CommandText = "SELECT GUID, GUIDP_DOC, GUID_Requisito, Applicabile, Conforme, NormeA, NormeBC, NormeC, Note FROM dbo.docFTASScheda WHERE (GUID_Requisito = @RequisitoGUID)"
+            Me._commandCollection(5).CommandText = "SELECT GUID, GUIDP_DOC, GUID_Requisito, Applicabile, Conforme, NormeA, NormeBC, NormeC, Note, NormeCENELEC, Firma, Mansione, dtScheda FROM dbo.docFTASScheda WHERE (GUID_Requisito = @RequisitoGUID)"
             Me._commandCollection(5).CommandType = Global.System.Data.CommandType.Text
             Me._commandCollection(5).Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@RequisitoGUID", Global.System.Data.SqlDbType.UniqueIdentifier, 16, Global.System.Data.ParameterDirection.Input, 0, 0, "RequisitoGUID", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
             Me._commandCollection(6) = New Global.System.Data.SqlClient.SqlCommand()
             Me._commandCollection(6).Connection = Me.Connection
-            Me._commandCollection(6).CommandText = "SELECT GUID, GUIDP_DOC, GUID_Requisito, Applicabile, Conforme, NormeA, NormeBC, NormeC, Note FROM dbo.docFTASScheda WHERE (GUID = @SchedaGUID)"
+            Me._commandCollection(6).CommandText = "SELECT GUID, GUIDP_DOC, GUID_Requisito, Applicabile, Conforme, NormeA, NormeBC, NormeC, Note, NormeCENELEC, Firma, Mansione, dtScheda FROM dbo.docFTASScheda WHERE (GUID = @SchedaGUID)"
             Me._commandCollection(6).CommandType = Global.System.Data.CommandType.Text
             Me._commandCollection(6).Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@SchedaGUID", Global.System.Data.SqlDbType.UniqueIdentifier, 16, Global.System.Data.ParameterDirection.Input, 0, 0, "SchedaGUID", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
         End Sub

@@ -117,7 +117,7 @@ Namespace cemfuDataSetTableAdapters
             Me._adapter.TableMappings.Add(tableMapping)
             Me._adapter.DeleteCommand = New Global.System.Data.SqlClient.SqlCommand()
             Me._adapter.DeleteCommand.Connection = Me.Connection
-            Me._adapter.DeleteCommand.CommandText = "DELETE FROM [dbo].[relRTFAllegato] WHERE (([GUIDP_RTFField] = @Original_GUIDP_RTFField) AND ([GUID_fraBLOB] = @Original_GUID_fraBLOB))"
+            Me._adapter.DeleteCommand.CommandText = "DELETE FROM [dbo].[relRTFAllegato] WHERE (([GUIDP_RTFField] = @Original_GUIDP_RTFField) AND (([GUID_fraBLOB] = @Original_GUID_fraBLOB) OR ([GUID_fraBLOB] IS NULL AND @Original_GUID_fraBLOB IS NULL))))"
             Me._adapter.DeleteCommand.CommandType = Global.System.Data.CommandType.Text
             Me._adapter.DeleteCommand.Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@Original_GUIDP_RTFField", Global.System.Data.SqlDbType.UniqueIdentifier, 0, Global.System.Data.ParameterDirection.Input, 0, 0, "GUIDP_RTFField", Global.System.Data.DataRowVersion.Original, false, Nothing, "", "", ""))
             Me._adapter.DeleteCommand.Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@Original_GUID_fraBLOB", Global.System.Data.SqlDbType.UniqueIdentifier, 0, Global.System.Data.ParameterDirection.Input, 0, 0, "GUID_fraBLOB", Global.System.Data.DataRowVersion.Original, false, Nothing, "", "", ""))
@@ -132,7 +132,7 @@ Namespace cemfuDataSetTableAdapters
             Me._adapter.InsertCommand.Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@Ordine", Global.System.Data.SqlDbType.Int, 0, Global.System.Data.ParameterDirection.Input, 0, 0, "Ordine", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
             Me._adapter.UpdateCommand = New Global.System.Data.SqlClient.SqlCommand()
             Me._adapter.UpdateCommand.Connection = Me.Connection
-            Me._adapter.UpdateCommand.CommandText = "UPDATE [dbo].[relRTFAllegato] SET [GUID_fraBLOB] = @GUID_fraBLOB, [GUIDP_RTFField] = @GUIDP_RTFField, [DS] = @DS, [Note] = @Note, [Ordine] = @Ordine WHERE (([GUIDP_RTFField] = @Original_GUIDP_RTFField) AND ([GUID_fraBLOB] = @Original_GUID_fraBLOB))"
+            Me._adapter.UpdateCommand.CommandText = "UPDATE [dbo].[relRTFAllegato] SET [GUID_fraBLOB] = @GUID_fraBLOB, [GUIDP_RTFField] = @GUIDP_RTFField, [DS] = @DS, [Note] = @Note, [Ordine] = @Ordine WHERE (([GUIDP_RTFField] = @Original_GUIDP_RTFField) AND (([GUID_fraBLOB] = @Original_GUID_fraBLOB) OR ([GUID_fraBLOB] IS NULL AND @Original_GUID_fraBLOB IS NULL))))"
             Me._adapter.UpdateCommand.CommandType = Global.System.Data.CommandType.Text
             Me._adapter.UpdateCommand.Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@GUID_fraBLOB", Global.System.Data.SqlDbType.UniqueIdentifier, 0, Global.System.Data.ParameterDirection.Input, 0, 0, "GUID_fraBLOB", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
             Me._adapter.UpdateCommand.Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@GUIDP_RTFField", Global.System.Data.SqlDbType.UniqueIdentifier, 0, Global.System.Data.ParameterDirection.Input, 0, 0, "GUIDP_RTFField", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
