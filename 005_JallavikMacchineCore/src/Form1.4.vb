@@ -30,8 +30,8 @@ Partial Public Class Form1
   Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
     Try
 
-      Dim _obj As DataObjects.Library.Interfaces.IDataObject(Of cemfuDataSet) = factory.Create("Statistiche")
-      Dim _cmd As New DataObjects.Library.DataObjectCommand("CountDuplicates", Nothing, {"Statistiche"})
+      Dim _obj As Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of cemfuDataSet) = factory.Create("Statistiche")
+      Dim _cmd As New Global.Jallavik.DataObjects.Library.DataObjectCommand("CountDuplicates", Nothing, {"Statistiche"})
       _obj.Fill(dsCemFU, _cmd)
       MsgBox("" & _cmd.KeyValue.ToString & " " & _cmd.ReturnValue.ToString)
 
@@ -308,8 +308,8 @@ Partial Public Class Form1
 
   Private Sub buEsporta_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-    Dim _obj As DataObjects.Library.Interfaces.IDataObject(Of System.Data.DataSet) = factory.Create("Norma")
-    Dim _cmd As New DataObjects.Library.DataObjectCommand("GetNorma", BaseApp.Current.GlobalGUID("98/37/CE"), {"Norma", "Requisito", "Statistiche"})
+    Dim _obj As Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of System.Data.DataSet) = factory.Create("Norma")
+    Dim _cmd As New Global.Jallavik.DataObjects.Library.DataObjectCommand("GetNorma", BaseApp.Current.GlobalGUID("98/37/CE"), {"Norma", "Requisito", "Statistiche"})
     _obj.Fill(dsCemFU, _cmd)
 
     ' The document is synchronised with dsCemFU, so Save writes the dataset's current rows as XML.
@@ -323,8 +323,8 @@ Partial Public Class Form1
 
   Private Sub buImporta_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-    Dim _def As DataObjects.Library.Interfaces.IDataObject(Of System.Data.DataSet) = factory.Create("Norma")
-    Dim _defcmd As New DataObjects.Library.DataObjectCommand("GetNorma", BaseApp.Current.GlobalGUID("98/37/CE"), {"Norma", "Requisito", "Statistiche"})
+    Dim _def As Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of System.Data.DataSet) = factory.Create("Norma")
+    Dim _defcmd As New Global.Jallavik.DataObjects.Library.DataObjectCommand("GetNorma", BaseApp.Current.GlobalGUID("98/37/CE"), {"Norma", "Requisito", "Statistiche"})
 
 
     ' Elements loaded into the document are mapped onto the matching tables of dsCemFU.
@@ -335,10 +335,13 @@ Partial Public Class Form1
 
   End Sub
 
+  ''' <summary>The tree model Button13 builds once and the tree shows.</summary>
+  Private tree As Core.UI.Tree.Models.BaseTreeModel
+
   Private Sub Button13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-    Dim _obj As DataObjects.Library.Interfaces.IDataObject(Of System.Data.DataSet) = factory.Create("Azienda")
-    Dim _cmd As New DataObjects.Library.DataObjectCommand("GetAziende", Nothing, {"Azienda", "Statistiche"})
+    Dim _obj As Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of System.Data.DataSet) = factory.Create("Azienda")
+    Dim _cmd As New Global.Jallavik.DataObjects.Library.DataObjectCommand("GetAziende", Nothing, {"Azienda", "Statistiche"})
     _obj.Fill(dsCemFU, _cmd)
 
     ' The tree model is built once and reused on later clicks.
@@ -366,8 +369,8 @@ Partial Public Class Form1
 
   Private Sub Button16_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-    Dim _obj As DataObjects.Library.Interfaces.IDataObject(Of System.Data.DataSet) = factory.Create("Azienda")
-    Dim _cmd As New DataObjects.Library.DataObjectCommand("GetAziende", Nothing, {"Azienda", "Progetto", "Statistiche"})
+    Dim _obj As Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of System.Data.DataSet) = factory.Create("Azienda")
+    Dim _cmd As New Global.Jallavik.DataObjects.Library.DataObjectCommand("GetAziende", Nothing, {"Azienda", "Progetto", "Statistiche"})
 
 
     ' Constraints are enforced while filling, so rows that break keys or relations make the fill
@@ -524,14 +527,14 @@ Partial Public Class Form1
 
   Private Sub Button19_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button19.Click
 
-    Dim frm As New Users.frmEditorAutorizzazioni
+    Dim frm As New Framework.Users.frmEditorAutorizzazioni
     frm.Show()
 
   End Sub
 
   Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
 
-    Button20.Text = Time.TimeUtils.TimeSpanDS(dtTest)
+    Button20.Text = Framework.Core.Time.TimeUtils.TimeSpanDS(dtTest)
 
   End Sub
 
@@ -581,6 +584,7 @@ Partial Public Class Form1
 
         End Sub)
 
+    thrTest = thr
     Dim pb As New Framework.UI.frmGenericProgressLog("TEST")
     AddHandler pb.StartingAsyncOperation, AddressOf objPB_StartingAsyncOperation
     AddHandler pb.AbortingAsyncOperation, AddressOf objPB_AbortingAsyncOperation
@@ -588,6 +592,22 @@ Partial Public Class Form1
     RemoveHandler pb.StartingAsyncOperation, AddressOf objPB_StartingAsyncOperation
     RemoveHandler pb.AbortingAsyncOperation, AddressOf objPB_AbortingAsyncOperation
 
+  End Sub
+
+  ''' <summary>The progress test's worker thread, which the progress window starts and aborts.</summary>
+  Private thrTest As Thread
+
+  ''' <summary>The progress window opens: the test thread starts filling its bars.</summary>
+  Private Sub objPB_StartingAsyncOperation(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    If thrTest IsNot Nothing AndAlso thrTest.ThreadState = ThreadState.Unstarted Then
+      thrTest.IsBackground = True
+      thrTest.Start()
+    End If
+  End Sub
+
+  ''' <summary>The user stops the progress window: the test thread is ended.</summary>
+  Private Sub objPB_AbortingAsyncOperation(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    If thrTest IsNot Nothing AndAlso thrTest.IsAlive Then thrTest.Abort()
   End Sub
 
   Private Sub Button21_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button21.Click
@@ -656,7 +676,7 @@ Partial Public Class Form1
 
   Private Sub Button27_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button27.Click
 
-    If treo IsNot Nothing Then
+    If tree IsNot Nothing Then
 
     End If
 

@@ -476,4 +476,12 @@ Partial Public Class Form1
 
 #End Region
 
+    Private Sub buShowTooltip_Click(sender As System.Object, e As System.EventArgs) Handles buShowTooltip.Click
+        ' Shows the HTML of txtJSONText in the form's HTML tooltip (tip), with the preview stylesheet that
+        ' buMsgBoxExtraInfoHtml uses for the same text.
+        If tip Is Nothing Then tip = New Jallavik.Framework.UI.HtmlRenderer.WinForms.HtmlToolTip
+        tip.BaseStylesheet = Export.HTML.Tips.absPreviewHTML(Of DataRow).DefaultStyleSheet
+        tip.Show(txtJSONText.Text, buShowTooltip, New Point(0, buShowTooltip.Height))
+    End Sub
+
 End Class

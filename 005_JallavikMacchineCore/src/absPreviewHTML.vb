@@ -302,6 +302,54 @@ Namespace Export.HTML.Tips
         End Function
 #End Region
 
+#Region "Lists and plain text"
+        ' ----------------------------------------------------------------------
+        ''' <summary>The tips of several rows, one after the other.</summary>
+        '''  ----------------------------------------------------------------------
+        Public Overrides Function ToFormattedString(ByVal rowsSource() As TDataRow) As String
+            Dim sb As New StringBuilder()
+            If rowsSource IsNot Nothing Then
+                For Each rowSource As TDataRow In rowsSource
+                    sb.Append(Me.ToFormattedString(rowSource))
+                Next
+            End If
+            Return sb.ToString()
+        End Function
+
+        ' ----------------------------------------------------------------------
+        ''' <summary>The tip of a row as text: its caption, its sub-caption and, above Normal verbosity, one
+        ''' "name: value" line a detail.</summary>
+        '''  ----------------------------------------------------------------------
+        Public Overrides Function ToPlainTextString(ByVal rowSource As TDataRow) As String
+            Dim sb As New StringBuilder()
+            If TipVerbosity AndAlso rowSource IsNot Nothing Then
+                Dim sHeadText As String = proGetTipHeaderText(rowSource)
+                Dim sSubText As String = proGetTipHeaderSubText(rowSource)
+                If Not String.IsNullOrEmpty(sHeadText) Then sb.AppendLine(sHeadText)
+                If Not String.IsNullOrEmpty(sSubText) Then sb.AppendLine(sSubText)
+                If TipVerbosity > enTipVerbosity.Normal Then
+                    Dim dicToolTip As Dictionary(Of String, String) = proGetTipDetails(rowSource)
+                    If dicToolTip IsNot Nothing Then
+                        For Each kvDetail As KeyValuePair(Of String, String) In dicToolTip
+                            sb.AppendLine(String.Concat(kvDetail.Key, ": ", kvDetail.Value))
+                        Next
+                    End If
+                End If
+            End If
+            Return sb.ToString()
+        End Function
+
+        Public Overrides Function ToPlainTextString(ByVal rowsSource() As TDataRow) As String
+            Dim sb As New StringBuilder()
+            If rowsSource IsNot Nothing Then
+                For Each rowSource As TDataRow In rowsSource
+                    sb.Append(Me.ToPlainTextString(rowSource))
+                Next
+            End If
+            Return sb.ToString()
+        End Function
+#End Region
+
 #Region "Tip"
         ' ----------------------------------------------------------------------
         ''' <summary>Property used to get Each Class header as CAPTION Text.</summary>

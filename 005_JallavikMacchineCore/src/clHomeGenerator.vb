@@ -294,7 +294,7 @@ Public Class clHomeGenerator
                                                                                          "Statistiche"})
           cmdExec.LoadParameters.ClearBeforeFill = True
           cmdExec.LoadParameters("relMacchinaNorma").ClearBeforeFill = True
-          cmdExec.KeyType = enKeyType.NoGUID
+          cmdExec.KeyType = enKeyType.Unknown
           doMacchine.Fill(Me.DataSource, cmdExec)
         End Using
       Else
@@ -304,7 +304,7 @@ Public Class clHomeGenerator
         Using cmdExec As New DataObjectCommand("FillNorme", Nothing, New String() {"Norma", _
                                                                                    "Statistiche"})
           cmdExec.LoadParameters.ClearBeforeFill = True
-          cmdExec.KeyType = enKeyType.NoGUID
+          cmdExec.KeyType = enKeyType.Unknown
           doNormeANull.Fill(Me.DataSource, cmdExec)
         End Using
 
@@ -314,7 +314,7 @@ Public Class clHomeGenerator
           cmdExec.LoadParameters.ClearBeforeFill = True
           cmdExec.LoadParameters("relMacchinaNorma").ClearBeforeFill = True
           cmdExec.LoadParameters("FascicoloTecnico").ClearBeforeFill = True
-          cmdExec.KeyType = enKeyType.GUID
+          cmdExec.KeyType = enKeyType.Item
           doMacchine.Fill(Me.DataSource, cmdExec)
         End Using
 
@@ -331,7 +331,7 @@ Public Class clHomeGenerator
                                                                                              "Statistiche"})
               cmdExec.LoadParameters.ClearBeforeFill = False
               cmdExec.LoadParameters("FascicoloTecnico").ClearBeforeFill = False
-              cmdExec.KeyType = enKeyType.GUID
+              cmdExec.KeyType = enKeyType.Item
               doSchemaFT.Fill(Me.DataSource, cmdExec)
             End Using
 
@@ -347,7 +347,7 @@ Public Class clHomeGenerator
               cmdExec.LoadParameters("docFTVRScheda").ClearBeforeFill = True
               cmdExec.LoadParameters("docFTVRSchedaAR").ClearBeforeFill = True
               cmdExec.LoadParameters("docFTVRSchedaARCampo").ClearBeforeFill = True
-              cmdExec.KeyType = enKeyType.GUID
+              cmdExec.KeyType = enKeyType.Item
               doFT.Fill(Me.DataSource, cmdExec)
             End Using
           End If
@@ -678,10 +678,10 @@ Public Class clHomeGenerator
 
 #Region " Properites "
 
-  Protected Overrides ReadOnly Property Factory() As DataObjects.Library.DataObjectFactory
+  Protected Overrides ReadOnly Property Factory() As Global.Jallavik.DataObjects.Library.DataObjectFactory
     Get
       If Me.cFactory Is Nothing Then
-        Me.cFactory = New DataObjects.Library.DataObjectFactory("cemfu.sqlclient", My.Application.Info.DirectoryPath)
+        Me.cFactory = New Global.Jallavik.DataObjects.Library.DataObjectFactory("cemfu.sqlclient", My.Application.Info.DirectoryPath)
       End If
       Return Me.cFactory
     End Get

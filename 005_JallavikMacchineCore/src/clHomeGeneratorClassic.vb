@@ -320,7 +320,7 @@ Partial Public Class clHomeGeneratorClassic
                     'Imposto la proprieta' di parametro per pulire le tabelle prima del riempimento del dataset
                     doc.LoadParameters(String.Empty).ClearBeforeFill = True
                     doc.LoadParameters("relMacchinaNorma").ClearBeforeFill = True
-                    doc.KeyType = enKeyType.Null
+                    doc.KeyType = enKeyType.Unknown
                     'Richiedo un riempimento delle tabelle
                     doMacchina.Fill(DirectCast(DataSource, DataSet), doc)
                 End Using
@@ -330,7 +330,7 @@ Partial Public Class clHomeGeneratorClassic
                 Using doc As New DataObjectCommand("FillNorme", Nothing, "Norma", "Statistiche")
                     'Imposto la proprieta' di parametro per pulire le tabelle prima del riempimento del dataset
                     doc.LoadParameters(String.Empty).ClearBeforeFill = True
-                    doc.KeyType = enKeyType.Null
+                    doc.KeyType = enKeyType.Unknown
                     'Richiedo un riempimento delle tabelle
                     doNorma.Fill(DirectCast(DataSource, DataSet), doc)
                 End Using
@@ -341,7 +341,7 @@ Partial Public Class clHomeGeneratorClassic
                     doc.LoadParameters(String.Empty).ClearBeforeFill = True
                     doc.LoadParameters("relMacchinaNorma").ClearBeforeFill = True
                     doc.LoadParameters("FascicoloTecnico").ClearBeforeFill = True
-                    doc.KeyType = enKeyType.Id
+                    doc.KeyType = enKeyType.Item
                     'Richiedo un riempimento delle tabelle
                     doMacchina.Fill(DirectCast(DataSource, DataSet), doc)
                 End Using
@@ -356,7 +356,7 @@ Partial Public Class clHomeGeneratorClassic
                             'Imposto la proprieta' di parametro per pulire le tabelle prima del riempimento del dataset
                             doc.LoadParameters(String.Empty).ClearBeforeFill = False
                             doc.LoadParameters("FascicoloTecnico").ClearBeforeFill = False
-                            doc.KeyType = enKeyType.Id
+                            doc.KeyType = enKeyType.Item
                             'Richiedo un riempimento delle tabelle
                             doSchemaFT.Fill(DirectCast(DataSource, DataSet), doc)
                         End Using
@@ -368,7 +368,7 @@ Partial Public Class clHomeGeneratorClassic
                             doc.LoadParameters("docFTVRScheda").ClearBeforeFill = True
                             doc.LoadParameters("docFTVRSchedaAR").ClearBeforeFill = True
                             doc.LoadParameters("docFTVRSchedaARCampo").ClearBeforeFill = True
-                            doc.KeyType = enKeyType.Id
+                            doc.KeyType = enKeyType.Item
                             'Richiedo un riempimento delle tabelle
                             doFTVR.Fill(DirectCast(DataSource, DataSet), doc)
                         End Using

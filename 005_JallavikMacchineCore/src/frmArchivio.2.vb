@@ -32,13 +32,13 @@ Partial Public Class frmArchivio
         Try
             If nNode Is Nothing Then
                 If Me.ArchiveType = enArchiveType.Normativa Then
-                    buManage.Text = App.BaseApp.GetString("Gestione norme")
-                    buManage.ToolTipText = App.BaseApp.GetString("Apre la finestra di gestione di tutte le norme")
+                    buManage.Text = Framework.App.BaseApp.GetString("Gestione norme")
+                    buManage.ToolTipText = Framework.App.BaseApp.GetString("Apre la finestra di gestione di tutte le norme")
                     buManage.Image = Framework.UI.Icons.absIconManager.Current.GetSingleResourceImage("tbrManage", Framework.UI.Icons.enIconSize.SmallIcon, False)
                     Me.MenuLayoutManager = "ARC.MAN.NOR"
                 Else
-                    buManage.Text = App.BaseApp.GetString("Gestione aziende")
-                    buManage.ToolTipText = App.BaseApp.GetString("Apre la finestra di gestione di tutte le aziende")
+                    buManage.Text = Framework.App.BaseApp.GetString("Gestione aziende")
+                    buManage.ToolTipText = Framework.App.BaseApp.GetString("Apre la finestra di gestione di tutte le aziende")
                     buManage.Image = Me.SmallImageList.Images("AzZZZ")
                     Me.MenuLayoutManager = "ARC.MAN.GEN"
                 End If
@@ -54,33 +54,33 @@ Partial Public Class frmArchivio
                         proSetManButton(Nothing)
                     Case "Azienda"
                         'Progetti
-                        buManage.Text = App.BaseApp.GetString("Gestione progetti")
-                        buManage.ToolTipText = String.Format(App.BaseApp.GetString("Apre la finestra di gestione dei progetti dell'azienda '{0}'"), sValue)
+                        buManage.Text = Framework.App.BaseApp.GetString("Gestione progetti")
+                        buManage.ToolTipText = String.Format(Framework.App.BaseApp.GetString("Apre la finestra di gestione dei progetti dell'azienda '{0}'"), sValue)
                         buManage.Image = Me.SmallImageList.Images("PrZZZ")
                         Me.MenuLayoutManager = "ARC.MAN.EDIT"
                     Case "Progetto"
                         'Macchine
-                        buManage.Text = App.BaseApp.GetString("Gestione macchine")
-                        buManage.ToolTipText = String.Format(App.BaseApp.GetString("Apre la finestra di gestione delle macchine del progetto '{0}'"), sValue)
+                        buManage.Text = Framework.App.BaseApp.GetString("Gestione macchine")
+                        buManage.ToolTipText = String.Format(Framework.App.BaseApp.GetString("Apre la finestra di gestione delle macchine del progetto '{0}'"), sValue)
                         buManage.Image = Me.SmallImageList.Images("Ma0ZZZ")
                         Me.MenuLayoutManager = "ARC.MAN.EDIT"
                     Case "Macchina"
                         'Mi posiziono sulla home della macchina
-                        buManage.Text = App.BaseApp.GetString("Home")
-                        buManage.ToolTipText = String.Format(App.BaseApp.GetString("Apre la home della macchina '{0}'"), sValue)
+                        buManage.Text = Framework.App.BaseApp.GetString("Home")
+                        buManage.ToolTipText = String.Format(Framework.App.BaseApp.GetString("Apre la home della macchina '{0}'"), sValue)
                         buManage.Image = Core.Resources.Resources.tbrHomes16
                         Me.MenuLayoutManager = "ARC.MAN.EDIT"
                     Case "ListaComponenti"
                         'Gestione lista componenti
-                        buManage.Text = App.BaseApp.GetString("Gestione componenti")
-                        buManage.ToolTipText = App.BaseApp.GetString("Apre la finestra di gestione componenti della linea")
+                        buManage.Text = Framework.App.BaseApp.GetString("Gestione componenti")
+                        buManage.ToolTipText = Framework.App.BaseApp.GetString("Apre la finestra di gestione componenti della linea")
                         buManage.Image = Me.SmallImageList.Images("Ma2ZZZ")
                         Me.MenuLayoutManager = "ARC.MAN.EDIT"
                     Case "S10", "S30"
                         'Gestione valutazioni del rischio
-                        Dim bRiskOnly As Boolean = App.BaseApp.Current.GlobalGUID("Direttiva") = App.BaseApp.Current.GlobalGUID("98/37/CE")
-                        buManage.Text = App.BaseApp.GetString("Gestione valutazioni")
-                        buManage.ToolTipText = App.BaseApp.GetString("Apre la finestra di gestione valutazioni del rischio del Fascicolo Tecnico selezionato")
+                        Dim bRiskOnly As Boolean = Framework.App.BaseApp.Current.GlobalGUID("Direttiva") = Framework.App.BaseApp.Current.GlobalGUID("98/37/CE")
+                        buManage.Text = Framework.App.BaseApp.GetString("Gestione valutazioni")
+                        buManage.ToolTipText = Framework.App.BaseApp.GetString("Apre la finestra di gestione valutazioni del rischio del Fascicolo Tecnico selezionato")
                         If bRiskOnly = True Then
                             buManage.Image = Me.SmallImageList.Images("FTAS1ZZZ")
                         Else
@@ -89,48 +89,48 @@ Partial Public Class frmArchivio
                         Me.MenuLayoutManager = "ARC.MAN.EDIT"
                     Case "S20"
                         'Gestione dichiarazioni
-                        buManage.Text = App.BaseApp.GetString("Gestione dichiarazioni")
-                        buManage.ToolTipText = App.BaseApp.GetString("Apre la finestra di gestione dichiarazioni del Fascicolo Tecnico selezionato")
+                        buManage.Text = Framework.App.BaseApp.GetString("Gestione dichiarazioni")
+                        buManage.ToolTipText = Framework.App.BaseApp.GetString("Apre la finestra di gestione dichiarazioni del Fascicolo Tecnico selezionato")
                         buManage.Image = Me.SmallImageList.Images("FTDC2ZZZ")
                         Me.MenuLayoutManager = "ARC.MAN.EDIT"
                     Case "S40"
                         'Gestione targhe
-                        buManage.Text = App.BaseApp.GetString("Gestione targhe")
-                        buManage.ToolTipText = App.BaseApp.GetString("Apre la finestra di gestione targhe di Marcatura CE del Fascicolo Tecnico selezionato")
+                        buManage.Text = Framework.App.BaseApp.GetString("Gestione targhe")
+                        buManage.ToolTipText = Framework.App.BaseApp.GetString("Apre la finestra di gestione targhe di Marcatura CE del Fascicolo Tecnico selezionato")
                         buManage.Image = Me.SmallImageList.Images("FTMC2ZZZ")
                         Me.MenuLayoutManager = "ARC.MAN.EDIT"
                     Case "S50"
                         'Gestione valutazioni personalizzate
-                        buManage.Text = App.BaseApp.GetString("Gestione valutazioni")
-                        buManage.ToolTipText = App.BaseApp.GetString("Apre la finestra di gestione valutazioni del rischio personalizzate del Fascicolo Tecnico selezionato")
+                        buManage.Text = Framework.App.BaseApp.GetString("Gestione valutazioni")
+                        buManage.ToolTipText = Framework.App.BaseApp.GetString("Apre la finestra di gestione valutazioni del rischio personalizzate del Fascicolo Tecnico selezionato")
                         buManage.Image = Me.SmallImageList.Images("FTAX2ZZZ0")
                         Me.MenuLayoutManager = "ARC.MAN.EDIT"
                     Case "S60"
                         'Gestione check list personalizzate
-                        buManage.Text = App.BaseApp.GetString("Gestione check list")
-                        buManage.ToolTipText = App.BaseApp.GetString("Apre la finestra di gestione check list personalizzate del Fascicolo Tecnico selezionato")
+                        buManage.Text = Framework.App.BaseApp.GetString("Gestione check list")
+                        buManage.ToolTipText = Framework.App.BaseApp.GetString("Apre la finestra di gestione check list personalizzate del Fascicolo Tecnico selezionato")
                         buManage.Image = Me.SmallImageList.Images("FTCK2ZZZ0")
                         Me.MenuLayoutManager = "ARC.MAN.EDIT"
                     Case "NormaGruppo"
-                        buManage.Text = App.BaseApp.GetStringFormat("Gestione {0}", nNode.Text)
-                        buManage.ToolTipText = App.BaseApp.GetStringFormat("Apre la finestra di gestione delle norme di tipo '{0}'", nNode.Text)
+                        buManage.Text = Framework.App.BaseApp.GetStringFormat("Gestione {0}", nNode.Text)
+                        buManage.ToolTipText = Framework.App.BaseApp.GetStringFormat("Apre la finestra di gestione delle norme di tipo '{0}'", nNode.Text)
                         buManage.Image = Me.SmallImageList.Images(nNode.IconState)
                         Me.MenuLayoutManager = "ARC.MAN.EDIT.NOR"
                     Case "CheckListGruppo"
-                        buManage.Text = App.BaseApp.GetStringFormat("Gestione {0}", nNode.Text)
-                        buManage.ToolTipText = App.BaseApp.GetString("Apre la finestra di gestione delle check list di tipo selezionato")
+                        buManage.Text = Framework.App.BaseApp.GetStringFormat("Gestione {0}", nNode.Text)
+                        buManage.ToolTipText = Framework.App.BaseApp.GetString("Apre la finestra di gestione delle check list di tipo selezionato")
                         buManage.Image = Me.SmallImageList.Images(nNode.IconState)
                         Me.MenuLayoutManager = "ARC.MAN.EDIT.NOR"
                     Case Else
-                        buManage.Text = App.BaseApp.GetStringFormat("Apri '{0}'", nNode.Text)
-                        buManage.ToolTipText = App.BaseApp.GetString("Apre l'elemento selezionato")
+                        buManage.Text = Framework.App.BaseApp.GetStringFormat("Apri '{0}'", nNode.Text)
+                        buManage.ToolTipText = Framework.App.BaseApp.GetString("Apre l'elemento selezionato")
                         buManage.Image = Me.SmallImageList.Images(nNode.IconState)
                         ' Unlisted nodes use the .NOR edit layout only in the Normativa archive.
                         Me.MenuLayoutManager = If(Me.ArchiveType = enArchiveType.Normativa, "ARC.MAN.EDIT.NOR", "ARC.MAN.EDIT")
                 End Select
             End If
         Catch ex As Exception
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
     End Sub
     ''' <summary>
@@ -168,7 +168,7 @@ Partial Public Class frmArchivio
                 End Select
             End If
         Catch ex As Exception
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
     End Sub
 
@@ -301,7 +301,7 @@ Partial Public Class frmArchivio
     ''' Builds the toolbar from the layout for the archive type and wires the command events. The
     ''' handlers are removed again if setup fails, so a form that failed setup receives no commands.
     ''' </summary>
-    Public Sub InitializeCommands() Implements WinManager.Interfaces.IWinManagerHelper.InitializeCommands
+    Public Sub InitializeCommands()
         Try
             ' The context menu is reset here, so the tree menu handler has nothing to detach until
             ' a menu is assigned again.
@@ -338,7 +338,7 @@ Partial Public Class frmArchivio
             RemoveHandler Me.DropDownOpeningUICommand, AddressOf frmArchivio_DropDownOpeningUICommand
             RemoveHandler Me.ExecuteUICommand, AddressOf frmArchivio_ExecuteUICommand
             RemoveHandler Me.FormClosed, AddressOf frmArchivio_FormClosed_Commands
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
     End Sub
 

@@ -78,7 +78,7 @@ Partial Public Class frmArchivio
                 Dim sDO As String = "Progetto"
                 Using cmd As New DataObjectCommand(String.Format(sFillMethod, sDO), e.Node.GUID, sDO)
                   Dim dObj As IDataObject(Of DataSet) = Me.factory.Create(Of DataSet)(sDO, True, False)
-                  cmd.KeyType = enKeyType.GUIDP
+                  cmd.KeyType = enKeyType.Parent
                   ' ClearBeforeFill is off so the fill merges into the table. Otherwise rows
                   ' already loaded for other branches would be wiped.
                   cmd.LoadParameters(String.Empty).ClearBeforeFill = False
@@ -97,7 +97,7 @@ Partial Public Class frmArchivio
                 Dim sDO As String = "Macchina"
                 Using cmd As New DataObjectCommand(String.Format(sFillMethod, sDO), e.Node.GUID, sDO)
                   Dim dObj As IDataObject(Of DataSet) = Me.factory.Create(Of DataSet)(sDO, True, False)
-                  cmd.KeyType = enKeyType.GUIDP
+                  cmd.KeyType = enKeyType.Parent
                   cmd.LoadParameters(String.Empty).ClearBeforeFill = False
                   dObj.Fill(dat, cmd)
                 End Using
@@ -113,7 +113,7 @@ Partial Public Class frmArchivio
                 If (e.SourceRows.Length = 1) Then
                   Using cmd As New DataObjectCommand(String.Format(sFillMethod, "FascicoloTecnico"), e.SourceRows(0).Item("GUID"), "FascicoloTecnico", "docFTEsterno")
                     Dim dObj As IDataObject(Of DataSet) = Me.factory.Create(Of DataSet)("FascicoloTecnico", True, False)
-                    cmd.KeyType = enKeyType.GUIDP
+                    cmd.KeyType = enKeyType.Parent
                     cmd.LoadParameters(String.Empty).ClearBeforeFill = False
                     dObj.Fill(dat, cmd)
                   End Using
@@ -130,7 +130,7 @@ Partial Public Class frmArchivio
                   If Not (sGUIDs Is Nothing) Then
                     Using cmd As New DataObjectCommand(String.Format(sFillMethod, "FascicoloTecnico"), sGUIDs.ToString, "FascicoloTecnico", "docFTEsterno")
                       Dim dObj As IDataObject(Of DataSet) = Me.factory.Create(Of DataSet)("FascicoloTecnico", True, False)
-                      cmd.KeyType = enKeyType.GUIDPArray
+                      cmd.KeyType = enKeyType.ParentList
                       cmd.LoadParameters(String.Empty).ClearBeforeFill = False
                       dObj.Fill(dat, cmd)
                     End Using
@@ -159,7 +159,7 @@ Partial Public Class frmArchivio
                   Dim sDO As String = "FascicoloTecnico"
                   Using cmd As New DataObjectCommand(String.Format(sFillMethod, sDO), e.Node.GUID, sDO, "docFTEsterno")
                     Dim dObj As IDataObject(Of DataSet) = Me.factory.Create(Of DataSet)(sDO, True, False)
-                    cmd.KeyType = enKeyType.GUIDP
+                    cmd.KeyType = enKeyType.Parent
                     cmd.LoadParameters(String.Empty).ClearBeforeFill = False
                     dObj.Fill(dat, cmd)
                   End Using
@@ -182,7 +182,7 @@ Partial Public Class frmArchivio
                   ' loaded in one call, not just this node.
                   Using cmd As New DataObjectCommand(String.Format(sFillMethod, sDO), node.GUIDRoot, sDO)
                     Dim dObj As IDataObject(Of DataSet) = Me.factory.Create(Of DataSet)(sDO, True, False)
-                    cmd.KeyType = enKeyType.GUIDP
+                    cmd.KeyType = enKeyType.Parent
                     cmd.LoadParameters(String.Empty).ClearBeforeFill = False
                     dObj.Fill(dat, cmd)
                   End Using
@@ -202,7 +202,7 @@ Partial Public Class frmArchivio
       Catch expErr As Exception
         e.SourceRows = Nothing
         e.Cancel = True
-        App.BaseApp.Current.GlobalLogger.Append(expErr)
+        Framework.App.BaseApp.Current.GlobalLogger.Append(expErr)
       End Try
     End Sub
 
@@ -221,7 +221,7 @@ Partial Public Class frmArchivio
 
           Dim sNodeGroupName As String = e.Node.GroupName.ToLowerInvariant
           ' Timing is keyed by form name and group. On an exception, WatchStop is never reached.
-          App.BaseApp.Current.GlobalLogger.WatchStart(Me.Name & "." & sNodeGroupName, "Entering event 'model_DataLoading_Normativa'.")
+          Framework.App.BaseApp.Current.GlobalLogger.WatchStart(Me.Name & "." & sNodeGroupName, "Entering event 'model_DataLoading_Normativa'.")
 
           Select Case sNodeGroupName
             Case "Societa".ToLowerInvariant
@@ -380,13 +380,13 @@ ORDER BY  [dbo].[Norma].[CI] ASC;"
 
           e.DataReader = cmdNew.ExecuteReader(CommandBehavior.CloseConnection)
           e.Cancel = False
-          App.BaseApp.Current.GlobalLogger.WatchStop(Me.Name & "." & sNodeGroupName, "Exiting event 'model_DataLoading_Normativa'.")
+          Framework.App.BaseApp.Current.GlobalLogger.WatchStop(Me.Name & "." & sNodeGroupName, "Exiting event 'model_DataLoading_Normativa'.")
         End If
 
       Catch expErr As Exception
         e.DataReader = Nothing
         e.Cancel = True
-        App.BaseApp.Current.GlobalLogger.Append(expErr)
+        Framework.App.BaseApp.Current.GlobalLogger.Append(expErr)
       End Try
     End Sub
 
@@ -427,7 +427,7 @@ ORDER BY  [dbo].[Norma].[CI] ASC;"
 
       Catch expErr As Exception
         boRetVal = False
-        App.BaseApp.Current.GlobalLogger.Append(expErr)
+        Framework.App.BaseApp.Current.GlobalLogger.Append(expErr)
 
       Finally
         ' Detached in Finally whether or not the walk ran or failed.
@@ -556,7 +556,7 @@ ORDER BY  [dbo].[Norma].[CI] ASC;"
         boFound = (Not (Me.nNodeTarget Is Nothing))
 
       Catch expErr As Exception
-        App.BaseApp.Current.GlobalLogger.Append(expErr)
+        Framework.App.BaseApp.Current.GlobalLogger.Append(expErr)
 
       Finally
         If (Not (bindProcess Is Nothing)) Then
@@ -615,7 +615,7 @@ ORDER BY  [dbo].[Norma].[CI] ASC;"
     ''' Scopes depend on the archive type. If registration fails, both handlers are removed so the
     ''' form is not left half-subscribed.
     ''' </summary>
-    Public Sub InitializeReload() Implements IWinManagerHelper.InitializeReload
+    Public Sub InitializeReload()
       Try
         AddHandler Me.FormClosed, AddressOf frmArchivio_Closed_Reload
 
@@ -629,7 +629,7 @@ ORDER BY  [dbo].[Norma].[CI] ASC;"
 
       Catch expErr As Exception
         RemoveHandler Me.FormClosed, AddressOf frmArchivio_Closed_Reload
-        App.BaseApp.Current.GlobalLogger.Append(expErr)
+        Framework.App.BaseApp.Current.GlobalLogger.Append(expErr)
         BaseApp.Current.RemoveCustomHandler(Of OpenDocFormEventArgs)(
         "Reload", AddressOf BaseApp_Reload)
       End Try
@@ -688,7 +688,7 @@ ORDER BY  [dbo].[Norma].[CI] ASC;"
     <Browsable(False)>
     <EditorBrowsable(EditorBrowsableState.Never)>
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Overridable Property GroupNameScopes As List(Of String) Implements IWinManagerHelper.GroupNameScopes
+    Public Overridable Property GroupNameScopes As List(Of String)
       Get
         Return Me.lisGroupNameScopes
       End Get
@@ -702,14 +702,6 @@ ORDER BY  [dbo].[Norma].[CI] ASC;"
 #Region "Factory per Azioni"
 
 #End Region
-
-    Public Overridable ReadOnly Property CanCopy As Boolean Implements ISupportsEdit.CanCopy
-      Get
-        ' False without a selected node or when copying is disabled; otherwise the form's indexer
-        ' decides for the selected node.
-        Return If((Not Me.SelectedNode Is Nothing) AndAlso (Me.boCanCopy), Me(Me.SelectedNode), False)
-      End Get
-    End Property
 
 #End Region
 

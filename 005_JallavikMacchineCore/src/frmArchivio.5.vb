@@ -137,7 +137,7 @@ Render:
     <System.ComponentModel.Browsable(False), _
      System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never), _
      System.ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden)>
-    Public Overridable ReadOnly Property CanCopy(nNode As BaseNode) As Boolean Implements ISupportContextMenuClickAndOpening.CanCopy
+    Public Overridable ReadOnly Property CanCopy(nNode As BaseNode) As Boolean
         Get
             ' The node must list Copy among its edit operations and the user permission must be
             ' Allowed.
@@ -145,7 +145,7 @@ Render:
                    nNode.UserAllowedOperation = BaseNode.UserAllowedOperationEnum.Allowed
         End Get
     End Property
-    Public Overridable Sub Copy() Implements ISupportsEdit.Copy, ISupportContextMenuClickAndOpening.Copy
+    Public Overridable Sub Copy() Implements ISupportsEdit.Copy
         If Not Me.CanCopy Then Exit Sub
 
         Dim sDataMemberTable As String = Me.SelectedNode.GroupName
@@ -365,7 +365,7 @@ Render:
                    nNode.UserAllowedOperation = BaseNode.UserAllowedOperationEnum.Allowed
         End Get
     End Property
-    Public Overridable Sub Delete() Implements ISupportsEdit.Delete, ISupportContextMenuClickAndOpening.Delete
+    Public Overridable Sub Delete() Implements ISupportsEdit.Delete
         If Not Me.CanDelete Then Exit Sub
 
         Dim msgResult As DialogResult = DialogResult.None
@@ -384,7 +384,7 @@ Render:
         End If
     End Sub
 
-    Public ReadOnly Property CanPaste() As Boolean Implements ISupportsEdit.CanPaste, ISupportContextMenuClickAndOpening.CanPaste
+    Public ReadOnly Property CanPaste() As Boolean Implements ISupportsEdit.CanPaste
         Get
             ' This is always False, so the menu Paste command does nothing. Drops are checked
             ' through the two-node overload instead.
@@ -520,7 +520,7 @@ Render:
 
         End Get
     End Property
-    Public Sub Paste() Implements ISupportsEdit.Paste, ISupportContextMenuClickAndOpening.Paste
+    Public Sub Paste() Implements ISupportsEdit.Paste
         If Not Me.CanPaste Then Exit Sub
 
     End Sub
@@ -541,7 +541,7 @@ Render:
     Public Sub SelectAll() Implements ISupportsEdit.SelectAll
     End Sub
 
-    Public Overridable Property CanShowProperties() As Boolean Implements ISupportsEdit.CanShowProperties, ISupportContextMenuClickAndOpening.CanShowProperties
+    Public Overridable Property CanShowProperties() As Boolean Implements ISupportsEdit.CanShowProperties
         Get
             ' This checks only the form-level flag and the ShowProperties bit. The user permission
             ' is not consulted here, unlike copy, cut and delete.
@@ -553,7 +553,7 @@ Render:
             Me.boCanShowProperties = value
         End Set
     End Property
-    Public Overridable Sub ShowProperties() Implements ISupportsEdit.ShowProperties, ISupportContextMenuClickAndOpening.ShowProperties
+    Public Overridable Sub ShowProperties() Implements ISupportsEdit.ShowProperties
         If Not Me.CanShowProperties Then Exit Sub
 
         Dim sMemberTable As String = Me.DataMemberTable

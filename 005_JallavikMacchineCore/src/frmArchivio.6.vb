@@ -31,7 +31,7 @@ Partial Public Class frmArchivio
     Implements ISupportContextMenuClickAndOpening
     Implements ISupportsEdit
     Implements WinManager.Interfaces.IWinManagerHelper
-    Implements IFactoryConsumer
+    Implements Global.Jallavik.DataObjects.Library.Interfaces.IFactoryConsumer
 
 #Region " Drag & Drop "
 
@@ -147,7 +147,7 @@ Partial Public Class frmArchivio
     ''' Chooses the item to create and its parameters from the selected node. With no selection or
     ''' no match, it creates a Norma in the Normativa archive and an Azienda otherwise.
     ''' </summary>
-    Public Function NewItem() As Boolean Implements IWinManagerHelper.NewItem
+    Public Function NewItem() As Boolean
 
         Dim bResult = False
 
@@ -160,7 +160,7 @@ Partial Public Class frmArchivio
 
             If TypeOf SelectedNode Is NodeOrderedFT Then
 
-                Dim nAziende = CType(App.Current.GlobalGUID("Direttiva") = App.Current.GlobalGUID("98/37/CE"), Boolean)
+                Dim nAziende = CType(Framework.App.BaseApp.Current.GlobalGUID("Direttiva") = Framework.App.BaseApp.Current.GlobalGUID("98/37/CE"), Boolean)
                 Dim nNodeMacchina = proGetFTNodeMacchina(SelectedNode)
 
                 Dim sTPD_Principale = String.Empty
@@ -287,11 +287,11 @@ Partial Public Class frmArchivio
 
     End Function
 
-    Public Function NewItem(sObject As String) As Boolean Implements IWinManagerHelper.NewItem
+    Public Function NewItem(sObject As String) As Boolean
         Return NewItem(sObject, Nothing)
     End Function
 
-    Public Function NewItem(sObject As String, ByRef dicPara As Dictionary(Of String, Object)) As Boolean Implements IWinManagerHelper.NewItem
+    Public Function NewItem(sObject As String, ByRef dicPara As Dictionary(Of String, Object)) As Boolean
 
         Dim nEvent As New OpenProFormConsumerEventArgs(sObject, dicPara)
 
@@ -307,7 +307,7 @@ Partial Public Class frmArchivio
 
     End Function
 
-    Public Function Manage() As Boolean Implements IWinManagerHelper.Manage
+    Public Function Manage() As Boolean
 
         ' Opening the selected node takes precedence. The archive's default list opens only when
         ' no node could be opened.
@@ -321,7 +321,7 @@ Partial Public Class frmArchivio
 
     End Function
 
-    Public Function Manage(sOggetto As String) As Boolean Implements IWinManagerHelper.Manage
+    Public Function Manage(sOggetto As String) As Boolean
 
         Dim bResult As Boolean = True
         Dim objEvent As OpenFormEventArgs = Nothing
@@ -330,41 +330,41 @@ Partial Public Class frmArchivio
         Select Case sOggetto
             Case "Azienda"
                 Dim dicPara As New Dictionary(Of String, Object) From {
-                    {enDefaultParameters.ContainerDescription.ToString, App.GetString("Gestione aziende")},
-                    {enDefaultParameters.Description.ToString, App.GetString("Tutte le aziende")},
+                    {enDefaultParameters.ContainerDescription.ToString, Framework.App.BaseApp.GetString("Gestione aziende")},
+                    {enDefaultParameters.Description.ToString, Framework.App.BaseApp.GetString("Tutte le aziende")},
                     {"ORDER", " RagioneSociale ASC "},
                     {"ICON32", LargeImageList.Images("AzZZZ")}
                 }
-                objEvent = New OpenManFormEventArgs(sOggetto, dicPara)
+                objEvent = New Framework.UI.FormManager.Events.OpenManFormEventArgs(sOggetto, dicPara)
                 objEvent.ExcludeParameter("ICON32") = True
             Case "Progetto"
                 Dim TransPar As New Dictionary(Of String, Object) From {
-                    {enDefaultParameters.ContainerDescription.ToString, App.GetString("Gestione progetti")},
-                    {enDefaultParameters.Description.ToString, App.GetString("Tutti i progetti")},
+                    {enDefaultParameters.ContainerDescription.ToString, Framework.App.BaseApp.GetString("Gestione progetti")},
+                    {enDefaultParameters.Description.ToString, Framework.App.BaseApp.GetString("Tutti i progetti")},
                     {"ORDER", " CI ASC "},
                     {"ICON32", LargeImageList.Images("PrZZZ")}
                 }
                 ' Progetto and Macchina lists are opened with their parent object name as the
                 ' first argument.
-                objEvent = New OpenManFormEventArgs("Azienda", sOggetto, TransPar)
+                objEvent = New Framework.UI.FormManager.Events.OpenManFormEventArgs("Azienda", sOggetto, TransPar)
                 objEvent.ExcludeParameter("ICON32") = True
             Case "Macchina"
                 Dim TransPar As New Dictionary(Of String, Object) From {
-                    {enDefaultParameters.ContainerDescription.ToString, App.GetString("Gestione macchine")},
-                    {enDefaultParameters.Description.ToString, App.GetString("Tutte le macchine")},
+                    {enDefaultParameters.ContainerDescription.ToString, Framework.App.BaseApp.GetString("Gestione macchine")},
+                    {enDefaultParameters.Description.ToString, Framework.App.BaseApp.GetString("Tutte le macchine")},
                     {"ORDER", " CI ASC "},
                     {"ICON32", LargeImageList.Images("Ma0ZZZ")}
                 }
-                objEvent = New OpenManFormEventArgs("Progetto", sOggetto, TransPar)
+                objEvent = New Framework.UI.FormManager.Events.OpenManFormEventArgs("Progetto", sOggetto, TransPar)
                 objEvent.ExcludeParameter("ICON32") = True
             Case "Norma"
                 Dim TransPar As New Dictionary(Of String, Object) From {
-                    {enDefaultParameters.ContainerDescription.ToString, App.GetString("Gestione norme")},
-                    {enDefaultParameters.Description.ToString, App.GetString("Tutte le norme")},
+                    {enDefaultParameters.ContainerDescription.ToString, Framework.App.BaseApp.GetString("Gestione norme")},
+                    {enDefaultParameters.Description.ToString, Framework.App.BaseApp.GetString("Tutte le norme")},
                     {"ORDER", " CI ASC "},
                     {"ICON32", LargeImageList.Images("NorTEZZZZ")}
                 }
-                objEvent = New OpenManFormEventArgs(sOggetto, TransPar)
+                objEvent = New Framework.UI.FormManager.Events.OpenManFormEventArgs(sOggetto, TransPar)
                 objEvent.ExcludeParameter("ICON32") = True
         End Select
 

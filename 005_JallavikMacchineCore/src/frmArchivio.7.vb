@@ -57,10 +57,10 @@ Partial Public Class frmArchivio
             If TypeOf nNode Is NodeAzienda Then
                 ' The ICON32 image travels with the arguments but is marked as excluded, like
                 ' every other ICON32 in this file.
-                ofeArgs = New OpenManFormEventArgs("Azienda", "Progetto", New Dictionary(Of String, Object) From {{"GUIDP", nNode.GUID}, {enDefaultParameters.MT.ToString(), App.BaseApp.GetStringFormat("Gestione progetti di {0}", nNode.Text)}, {enDefaultParameters.MC.ToString(), App.BaseApp.GetStringFormat("Tutti i progetti dell'azienda {0}", String.Empty)}, {enDefaultParameters.SE.ToString(), nNode.Text}, {"ORDER", " CI ASC "}, {"ICON32", LargeImageList.Images("PrZZZ")}})
+                ofeArgs = New OpenManFormEventArgs("Azienda", "Progetto", New Dictionary(Of String, Object) From {{"GUIDP", nNode.GUID}, {enDefaultParameters.MT.ToString(), Framework.App.BaseApp.GetStringFormat("Gestione progetti di {0}", nNode.Text)}, {enDefaultParameters.MC.ToString(), Framework.App.BaseApp.GetStringFormat("Tutti i progetti dell'azienda {0}", String.Empty)}, {enDefaultParameters.SE.ToString(), nNode.Text}, {"ORDER", " CI ASC "}, {"ICON32", LargeImageList.Images("PrZZZ")}})
                 ofeArgs.ExcludeParameter("ICON32") = True
             ElseIf TypeOf nNode Is NodeProgetto Then
-                ofeArgs = New OpenManFormEventArgs("Progetto", "Macchina", New Dictionary(Of String, Object) From {{"GUIDP", nNode.GUID}, {enDefaultParameters.MT.ToString(), App.BaseApp.GetStringFormat("Gestione macchine in {0}", nNode.Text)}, {enDefaultParameters.MC.ToString(), App.BaseApp.GetStringFormat("Tutte le macchine del progetto {0}", String.Empty)}, {enDefaultParameters.SE.ToString(), nNode.Text}, {"ORDER", " CI ASC "}, {"ICON32", LargeImageList.Images("Ma0ZZZ")}})
+                ofeArgs = New OpenManFormEventArgs("Progetto", "Macchina", New Dictionary(Of String, Object) From {{"GUIDP", nNode.GUID}, {enDefaultParameters.MT.ToString(), Framework.App.BaseApp.GetStringFormat("Gestione macchine in {0}", nNode.Text)}, {enDefaultParameters.MC.ToString(), Framework.App.BaseApp.GetStringFormat("Tutte le macchine del progetto {0}", String.Empty)}, {enDefaultParameters.SE.ToString(), nNode.Text}, {"ORDER", " CI ASC "}, {"ICON32", LargeImageList.Images("Ma0ZZZ")}})
                 ofeArgs.ExcludeParameter("ICON32") = True
             ElseIf TypeOf nNode Is NodeMacchina Then
                 ofeArgs = New OpenDocFormEventArgs("HOME2.MACCHINA.0", nNode.GUID)
@@ -71,7 +71,7 @@ Partial Public Class frmArchivio
                 ' The list opened is Progetto/Macchina again, with GUIDP set to the owning project
                 ' while the condition uses this node's GUID and keeps only rows whose flLinea is
                 ' False. The titles use the parent node's text.
-                ofeArgs = New OpenManFormEventArgs("Progetto", "Macchina", sCondition, New Dictionary(Of String, Object) From {{"GUIDP", nNodeComponenti.Progetto.GUID}, {enDefaultParameters.MT.ToString(), App.BaseApp.GetStringFormat("Gestione componenti linea {0}", nNodeComponenti.Parent.Text)}, {enDefaultParameters.MC.ToString(), App.BaseApp.GetStringFormat("Tutti i componenti della linea {0}", String.Empty)}, {enDefaultParameters.SE.ToString(), nNodeComponenti.Parent.Text}, {"ORDER", " CI ASC "}, {"ICON32", LargeImageList.Images("Ma2ZZZ")}})
+                ofeArgs = New OpenManFormEventArgs("Progetto", "Macchina", sCondition, New Dictionary(Of String, Object) From {{"GUIDP", nNodeComponenti.Progetto.GUID}, {enDefaultParameters.MT.ToString(), Framework.App.BaseApp.GetStringFormat("Gestione componenti linea {0}", nNodeComponenti.Parent.Text)}, {enDefaultParameters.MC.ToString(), Framework.App.BaseApp.GetStringFormat("Tutti i componenti della linea {0}", String.Empty)}, {enDefaultParameters.SE.ToString(), nNodeComponenti.Parent.Text}, {"ORDER", " CI ASC "}, {"ICON32", LargeImageList.Images("Ma2ZZZ")}})
                 ofeArgs.ExcludeParameter("ICON32") = True
             ElseIf TypeOf nNode Is NodeOrderedFT Then
                 'FASCICOLO TECNICO
@@ -94,7 +94,7 @@ Partial Public Class frmArchivio
                 If nNode.GroupName = "CheckListGruppo" Then
                     Dim sCondition As String = If(String.IsNullOrEmpty(sCategoria), " Tipo = 'CKL' ", String.Format(" Tipo = 'CKL' AND TipoCheckList = '{0}' ", sCategoria))
 
-                    ofeArgs = New OpenManFormEventArgs("Norma", String.Empty, sCondition, New Dictionary(Of String, Object) From {{enDefaultParameters.MT.ToString(), App.BaseApp.GetStringFormat("Gestione {0}", nNode.Text)}, {enDefaultParameters.MC.ToString(), nNode.Text}, {"ORDER", " CI ASC "}, {"ICON32", LargeImageList.Images("NorCKLZZZ")}})
+                    ofeArgs = New OpenManFormEventArgs("Norma", String.Empty, sCondition, New Dictionary(Of String, Object) From {{enDefaultParameters.MT.ToString(), Framework.App.BaseApp.GetStringFormat("Gestione {0}", nNode.Text)}, {enDefaultParameters.MC.ToString(), nNode.Text}, {"ORDER", " CI ASC "}, {"ICON32", LargeImageList.Images("NorCKLZZZ")}})
                     ofeArgs.ExcludeParameter("ICON32") = True
                 Else
                     Dim sCondition As String = If(String.IsNullOrEmpty(sCategoria), " (Tipo <> 'CKL') AND ((SYS IS null) OR (SYS = 0)) ", String.Format(" (Tipo = '{0}') AND ((SYS IS null) OR (SYS = 0)) ", sCategoria))
@@ -102,7 +102,7 @@ Partial Public Class frmArchivio
                     ' "NorABZZZ".
                     Dim sIconKey As String = If(String.IsNullOrEmpty(sCategoria), "NorTEZZZZ", String.Format("Nor{0}ZZZ", sCategoria))
 
-                    ofeArgs = New OpenManFormEventArgs("Norma", String.Empty, sCondition, New Dictionary(Of String, Object) From {{enDefaultParameters.MT.ToString(), App.BaseApp.GetStringFormat("Gestione {0}", nNode.Text)}, {enDefaultParameters.MC.ToString(), nNode.Text}, {"ORDER", " Tipo ASC, CI ASC "}, {"ICON32", LargeImageList.Images(sIconKey)}})
+                    ofeArgs = New OpenManFormEventArgs("Norma", String.Empty, sCondition, New Dictionary(Of String, Object) From {{enDefaultParameters.MT.ToString(), Framework.App.BaseApp.GetStringFormat("Gestione {0}", nNode.Text)}, {enDefaultParameters.MC.ToString(), nNode.Text}, {"ORDER", " Tipo ASC, CI ASC "}, {"ICON32", LargeImageList.Images(sIconKey)}})
                     ofeArgs.ExcludeParameter("ICON32") = True
                 End If
             ElseIf TypeOf nNode Is NodeNorma Then
@@ -179,7 +179,7 @@ Partial Public Class frmArchivio
 
                         ' This takes the global directive, not the machine's, to choose between
                         ' MC1 and MC2.
-                        isMC1 = App.BaseApp.Current.GlobalGUID("Direttiva") = App.BaseApp.Current.GlobalGUID("98/37/CE")
+                        isMC1 = Framework.App.BaseApp.Current.GlobalGUID("Direttiva") = Framework.App.BaseApp.Current.GlobalGUID("98/37/CE")
                         sbCondition = New StringBuilder(" ( Stato <> 'HID' )  AND ( ( Tipo = 'MC1' ) OR ( Tipo = 'MC2' ) ) ")
                         dctParameters = New Dictionary(Of String, Object) From {{"ICON32", LargeImageList.Images("FTMC2ZZZ")}, {"Tipo", If(isMC1, "MC1", "MC2")}}
                     Case "S50"
@@ -267,7 +267,7 @@ Partial Public Class frmArchivio
     End Function
 
     Protected Overridable Function proGetTipoDichiarazione(ByVal lisSelectedSchemaFT As List(Of String)) As String
-        Return proGetTipoDichiarazione(lisSelectedSchemaFT, App.BaseApp.Current.GlobalGUID("Direttiva"))
+        Return proGetTipoDichiarazione(lisSelectedSchemaFT, Framework.App.BaseApp.Current.GlobalGUID("Direttiva"))
     End Function
 
     ''' <summary>
@@ -295,16 +295,16 @@ Partial Public Class frmArchivio
             ' Only with an empty or missing selection does the directive decide, and an empty GUID
             ' is replaced by the global directive. If two of the global GUIDs below are equal, the
             ' first matching case wins.
-            If gGUIDDirettiva = Guid.Empty Then gGUIDDirettiva = App.BaseApp.Current.GlobalGUID("Direttiva")
+            If gGUIDDirettiva = Guid.Empty Then gGUIDDirettiva = Framework.App.BaseApp.Current.GlobalGUID("Direttiva")
 
             Select Case gGUIDDirettiva
                 'LEGACY
-                Case App.BaseApp.Current.GlobalGUID("98/37/CE")
+                Case Framework.App.BaseApp.Current.GlobalGUID("98/37/CE")
                     sTipoDichiarazione = "DC1"
-                Case App.BaseApp.Current.GlobalGUID("2006/42/CE"), App.BaseApp.Current.GlobalGUID("2006/42/EC")
+                Case Framework.App.BaseApp.Current.GlobalGUID("2006/42/CE"), Framework.App.BaseApp.Current.GlobalGUID("2006/42/EC")
                     sTipoDichiarazione = "DC3"
                     'CURRENT
-                Case App.BaseApp.Current.GlobalGUID("Regolamento (UE) 2023/1230"), App.BaseApp.Current.GlobalGUID("Regulation (EU) 2023/1230")
+                Case Framework.App.BaseApp.Current.GlobalGUID("Regolamento (UE) 2023/1230"), Framework.App.BaseApp.Current.GlobalGUID("Regulation (EU) 2023/1230")
                     sTipoDichiarazione = "DC4"
                 Case Else
                     sTipoDichiarazione = "DC3"
@@ -377,7 +377,7 @@ Partial Public Class frmArchivio
                 cmd.LoadParameters.Configuration("Lite") = "LITE"
                 ' Filling without clearing keeps the blobs loaded earlier in the same table.
                 cmd.LoadParameters.ClearBeforeFill = False
-                cmd.KeyType = enKeyType.WithoutKey
+                cmd.KeyType = enKeyType.Unknown
 
                 dob.Fill(Me.ConsumerDataSource, cmd)
             End Using
@@ -385,7 +385,7 @@ Partial Public Class frmArchivio
         Catch ex As Exception
             ' Any failure cancels the load and is only logged, never rethrown to the control.
             e.Cancel = True
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
     End Sub
 

@@ -77,12 +77,12 @@ Partial Public Class frmArchivio
         Me.InitializeComponent()
 
         ' Skipped in design mode, where the application services used below are not set up.
-        If Not App.BaseApp.DesignMode Then
+        If Not Framework.App.BaseApp.DesignMode Then
 
             Me.InitializeMoreComponent()
 
             Me.InitializeCommands()
-            App.BaseApp.FixDefaultFont(Me.Controls)
+            Framework.App.BaseApp.FixDefaultFont(Me.Controls)
 
         End If
 
@@ -105,18 +105,18 @@ Partial Public Class frmArchivio
     ''' </summary>
     Private Sub tvStruttura_DrawControl(ByVal sender As Object, ByVal e As Aga.Controls.Tree.NodeControls.DrawEventArgs) Handles tvStruttura.DrawControl
 
-        If App.BaseApp.Current.ThemeMan IsNot Nothing Then
+        If Framework.App.BaseApp.Current.ThemeMan IsNot Nothing Then
 
             If (e.Context.DrawSelection = Aga.Controls.Tree.DrawSelectionMode.Active) Or (e.Context.DrawSelection = Aga.Controls.Tree.DrawSelectionMode.Inactive) Then
 
                 If e.Context.DrawSelection = Aga.Controls.Tree.DrawSelectionMode.Active Then
 
-                    e.BackgroundBrush = New SolidBrush(App.BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.SelectorBack))
+                    e.BackgroundBrush = New SolidBrush(Framework.App.BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.SelectorBack))
                     e.TextColor = Me.ForeColor
 
                 Else
 
-                    e.BackgroundBrush = New SolidBrush(App.BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.SelectorBack))
+                    e.BackgroundBrush = New SolidBrush(Framework.App.BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.SelectorBack))
 
                 End If
 
@@ -204,7 +204,7 @@ Partial Public Class frmArchivio
     End Sub
     Private Sub tvStruttura_RowDraw(ByVal sender As Object, ByVal e As Aga.Controls.Tree.TreeViewRowDrawEventArgs) Handles tvStruttura.RowDraw
 
-        If App.BaseApp.Current.ThemeMan IsNot Nothing Then
+        If Framework.App.BaseApp.Current.ThemeMan IsNot Nothing Then
 
             If (e.Context.DrawSelection = Aga.Controls.Tree.DrawSelectionMode.Active) Or (e.Context.DrawSelection = Aga.Controls.Tree.DrawSelectionMode.Inactive) Then
 
@@ -214,7 +214,7 @@ Partial Public Class frmArchivio
 
                 If e.Context.DrawSelection = Aga.Controls.Tree.DrawSelectionMode.Active Then
 
-                    Using x = New SolidBrush(App.BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.SelectorBack))
+                    Using x = New SolidBrush(Framework.App.BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.SelectorBack))
 
                         e.Graphics.FillRectangle(x, nRec)
 
@@ -222,7 +222,7 @@ Partial Public Class frmArchivio
 
                 Else
 
-                    Using x = New SolidBrush(App.BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.SelectorBack))
+                    Using x = New SolidBrush(Framework.App.BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.SelectorBack))
 
                         e.Graphics.FillRectangle(x, nRec)
 
@@ -255,13 +255,13 @@ Partial Public Class frmArchivio
     Private Sub colMoreData_DrawText(ByVal sender As Object, ByVal e As Aga.Controls.Tree.NodeControls.DrawEventArgs) Handles colMoreData.DrawText
 
         ' Fixed mid grey as the secondary text colour when no theme is loaded.
-        If App.BaseApp.Current.ThemeMan Is Nothing Then
+        If Framework.App.BaseApp.Current.ThemeMan Is Nothing Then
 
             e.TextColor = System.Drawing.Color.FromArgb(160, 160, 160)
 
         Else
 
-            e.TextColor = App.BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.TextSecondary)
+            e.TextColor = Framework.App.BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.TextSecondary)
 
         End If
 
@@ -274,13 +274,13 @@ Partial Public Class frmArchivio
             ' fixed grey when no theme is loaded.
             If CType(e.Node.Tag, BaseNode).UserAllowedOperation = BaseNode.UserAllowedOperationEnum.Deny Then
 
-                If App.BaseApp.Current.ThemeMan Is Nothing Then
+                If Framework.App.BaseApp.Current.ThemeMan Is Nothing Then
 
                     e.TextColor = System.Drawing.Color.FromArgb(160, 160, 160)
 
                 Else
 
-                    e.TextColor = App.BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.TextDisabled)
+                    e.TextColor = Framework.App.BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.TextDisabled)
 
                 End If
 
@@ -323,11 +323,11 @@ Partial Public Class frmArchivio
 
         Try
 
-            Me.Text = App.BaseApp.GetString(Me.ArchiveType.ToString)
+            Me.Text = Framework.App.BaseApp.GetString(Me.ArchiveType.ToString)
             Me.TabText = Me.Text
 
-            Me.colFirst.Header = App.BaseApp.GetString("Nome")
-            Me.colSecond.Header = App.BaseApp.GetString("Dati")
+            Me.colFirst.Header = Framework.App.BaseApp.GetString("Nome")
+            Me.colSecond.Header = Framework.App.BaseApp.GetString("Dati")
 
             Me.colStateIco.ImageList = Me.SmallImageList
 
@@ -335,7 +335,7 @@ Partial Public Class frmArchivio
 
             Me.tvStruttura.DisplayDraggingNodes = True
             Me.tvStruttura.AllowDrop = True
-            Me.tvStruttura.DragDropMarkColor = App.BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.TextBase)
+            Me.tvStruttura.DragDropMarkColor = Framework.App.BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.TextBase)
             Me.tvStruttura.DragDropMarkWidth = 3
 
             AddHandler Me.tvStruttura.ItemDrag, AddressOf tvStruttura_ItemDrag
@@ -396,7 +396,7 @@ Partial Public Class frmArchivio
         Catch ex As Exception
 
             InitializeMoreComponent = False
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
 
         Finally
 
@@ -409,7 +409,7 @@ Partial Public Class frmArchivio
     ''' <summary>
     ''' Returns False for anything that is not a node of this tree.
     ''' </summary>
-    Public Function EnsureVisibleInTree(ByVal nObject As Object) As Boolean
+    Public Function EnsureVisibleInTree(ByVal nObject As Object) As Boolean Implements IWinManagerHelper.EnsureVisibleInTree
 
         EnsureVisibleInTree = False
 
@@ -436,7 +436,7 @@ Partial Public Class frmArchivio
     ''' Dispatches on the tree type fixed at construction. boEspandi is ignored for the regulations
     ''' tree.
     ''' </summary>
-    Public Function EnsureVisibleInTree(ByVal sOggetto As String, ByVal gGUID As Guid, ByVal boEventi As Boolean, ByVal boEspandi As Boolean) As Boolean
+    Public Function EnsureVisibleInTree(ByVal sOggetto As String, ByVal gGUID As Guid, ByVal boEventi As Boolean, ByVal boEspandi As Boolean) As Boolean Implements IWinManagerHelper.EnsureVisibleInTree
 
         If Not Me.ArchiveType = enArchiveType.Normativa Then
 
@@ -640,7 +640,7 @@ Partial Public Class frmArchivio
 
                 Catch ex As Exception
 
-                    App.BaseApp.Current.GlobalLogger.Append(ex)
+                    Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
 
                 Finally
 
@@ -688,7 +688,7 @@ Partial Public Class frmArchivio
 
                 Catch ex As Exception
 
-                    App.BaseApp.Current.GlobalLogger.Append(ex)
+                    Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
 
                 Finally
 
@@ -711,7 +711,7 @@ Partial Public Class frmArchivio
             Return "cemfu.sqlclient"
         End Get
     End Property
-    Public Overridable ReadOnly Property DataMemberTable() As String
+    Public Overridable ReadOnly Property DataMemberTable() As String Implements Jallavik.DataObjects.Library.Interfaces.IFactoryConsumer.DataMemberTable
         Get
             Return Me.DataMemberTable(Me.SelectedNode)
         End Get

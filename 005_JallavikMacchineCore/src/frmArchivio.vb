@@ -35,6 +35,8 @@ Partial Public Class frmArchivio
 #Region " Controlli "
 
     Private components As System.ComponentModel.IContainer
+    ' The archive tree's model, built in frmArchivio.8 and shown by tvStruttura.
+    Private model As UI.Tree.Models.BaseTreeModel
     Private buAdd As ToolStripSplitButton
     Private buManage As ToolStripSplitButton
     Private mnuContextMenuTree As ContextMenuStrip
@@ -74,7 +76,7 @@ Partial Public Class frmArchivio
     Private gGUIDTarget As System.Guid
     Private nNodeTarget As Aga.Controls.Tree.TreeNodeAdv
 
-    Private factory As DataObjects.Library.DataObjectFactory
+    Private factory As Global.Jallavik.DataObjects.Library.DataObjectFactory
     Private byArchiveType As enArchiveType
 
     Private nSelectedNode As UI.Tree.BaseNode
@@ -83,7 +85,7 @@ Partial Public Class frmArchivio
 
 #Region " Eventi "
 
-    Protected Function OnExecuteUICommand(ByVal sender As Object, ByVal sName As String, ByVal objValue As Object) As Boolean
+    Protected Function OnExecuteUICommand(ByVal sender As Object, ByVal sName As String, ByVal objValue As Object) As Boolean Implements ISupportContextMenuClickAndOpening.OnExecuteUICommand
         Dim boResult As Boolean = False
         If Events("ExecuteUICommand") IsNot Nothing Then
             Dim eArgs As New ExecuteUICommandCancelEventArgs(sName, objValue)

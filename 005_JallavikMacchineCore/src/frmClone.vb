@@ -16,8 +16,7 @@ Public Class frmClone
     <ComponentModel.Browsable(False)> _
     <ComponentModel.EditorBrowsable(ComponentModel.EditorBrowsableState.Never)> _
     <ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden)> _
-    Public Overridable ReadOnly Property Parameters() As System.Collections.Generic.Dictionary(Of String, Object) _
-        Implements Framework.Core.IParameterProvider.Parameters
+    Public Overridable ReadOnly Property Parameters() As System.Collections.Generic.Dictionary(Of String, Object)
         Get
             ' Created on first access, so Parameters is never Nothing.
             If (dicPara Is Nothing) Then
@@ -33,16 +32,15 @@ Public Class frmClone
 
 #Region " ParentConsumer "
 
-    Private cParentConsumer As DataObjects.Library.Interfaces.IFactoryConsumer
+    Private cParentConsumer As Global.Jallavik.DataObjects.Library.Interfaces.IFactoryConsumer
     <ComponentModel.Browsable(False)> _
     <ComponentModel.EditorBrowsable(ComponentModel.EditorBrowsableState.Never)> _
     <ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden)> _
-    Public Overridable Property ParentConsumer() As DataObjects.Library.Interfaces.IFactoryConsumer _
-        Implements DataObjects.Library.Interfaces.IFactoryConsumer.ParentConsumer
+    Public Overridable Property ParentConsumer() As Global.Jallavik.DataObjects.Library.Interfaces.IFactoryConsumer
         Get
             Return cParentConsumer
         End Get
-        Protected Friend Set(ByVal value As DataObjects.Library.Interfaces.IFactoryConsumer)
+        Protected Friend Set(ByVal value As Global.Jallavik.DataObjects.Library.Interfaces.IFactoryConsumer)
             cParentConsumer = value
         End Set
     End Property
@@ -55,8 +53,7 @@ Public Class frmClone
     <ComponentModel.Browsable(False)> _
     <ComponentModel.EditorBrowsable(ComponentModel.EditorBrowsableState.Never)> _
     <ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden)> _
-    Public Overridable Property DataMemberTable() As String _
-        Implements DataObjects.Library.Interfaces.IFactoryConsumer.DataMemberTable
+    Public Overridable Property DataMemberTable() As String
         Get
             Return sDataMemberParentTable
         End Get
@@ -105,8 +102,7 @@ Public Class frmClone
     <ComponentModel.Browsable(False)> _
     <ComponentModel.EditorBrowsable(ComponentModel.EditorBrowsableState.Never)> _
     <ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden)> _
-    Public Overridable Property Icon32Key() As String _
-        Implements Framework.UI.Icons.IIconsManagerConsumer.Icon32Key
+    Public Overridable Property Icon32Key() As String
         Get
             Return sIcon32Key
         End Get
@@ -128,8 +124,7 @@ Public Class frmClone
     <ComponentModel.Browsable(False)> _
     <ComponentModel.EditorBrowsable(ComponentModel.EditorBrowsableState.Never)> _
     <ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden)> _
-    Public Overridable Property Icon32() As System.Drawing.Image _
-        Implements Framework.UI.Icons.IIconsManagerConsumer.Icon32
+    Public Overridable Property Icon32() As System.Drawing.Image
         Get
             Return Me.picIco.BackgroundImage
         End Get
@@ -256,12 +251,12 @@ Public Class frmClone
     Protected Overridable Sub proLoadFromDatabase()
 
         'Servizio di tabella
-        Dim dac As New DataObjects.Library.DataObjectFactory(Me.ParentConsumer.FactoryConfiguration, Me.ParentConsumer.FactoryDataPath)
-        Dim daoTable As DataObjects.Library.Interfaces.IDataObject(Of System.Data.DataSet) = dac.Create(Of System.Data.DataSet)(Me.DataMemberTable)
+        Dim dac As New Global.Jallavik.DataObjects.Library.DataObjectFactory(Me.ParentConsumer.FactoryConfiguration, Me.ParentConsumer.FactoryDataPath)
+        Dim daoTable As Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of System.Data.DataSet) = dac.Create(Of System.Data.DataSet)(Me.DataMemberTable)
 
         'Carica la tabella
         Dim sSyncCommand As String = String.Format("Sync{0}", Me.DataMemberTable)
-        Using dbcomm As New DataObjects.Library.DataObjectCommand(sSyncCommand, Nothing, New String() {Me.DataMemberTable})
+        Using dbcomm As New Global.Jallavik.DataObjects.Library.DataObjectCommand(sSyncCommand, Nothing, New String() {Me.DataMemberTable})
             daoTable.Fill(dsCEM, dbcomm)
         End Using
 
@@ -388,7 +383,7 @@ Public Class frmClone
 #End Region
 
     Public Sub New(ByVal sFilterNEW As String, _
-                   ByVal cParentConsumerNEW As DataObjects.Library.Interfaces.IFactoryConsumer)
+                   ByVal cParentConsumerNEW As Global.Jallavik.DataObjects.Library.Interfaces.IFactoryConsumer)
 
         Me.cParentConsumer = cParentConsumerNEW
 

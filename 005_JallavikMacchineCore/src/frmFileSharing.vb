@@ -110,11 +110,11 @@ Public Class frmFileSharing
         InitializeComponent()
 
         ' Aggiungere il codice qualsiasi successivo l'chiamata a InitializeComponent().
-        If (Not (App.BaseApp.DesignMode)) Then
+        If (Not (Framework.App.BaseApp.DesignMode)) Then
             HideOnClose = True
             clFileSharingConnectionManager.Traffic.ShowDownloadDelegate = New clFileSharingTraffic.ShowTrafficWindowDelegate(AddressOf ShowDownload)
             clFileSharingConnectionManager.Traffic.ShowUploadDelegate = New clFileSharingTraffic.ShowTrafficWindowDelegate(AddressOf ShowUpload)
-            App.BaseApp.FixDefaultFont(Controls)
+            Framework.App.BaseApp.FixDefaultFont(Controls)
             TabPageContextMenuStrip = Framework.UI.Menu.clContextMenuManager.CreateStrip("MAIN.DOCK", Nothing, Me)
         End If
     End Sub

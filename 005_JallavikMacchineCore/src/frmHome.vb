@@ -8,7 +8,7 @@ Public Class frmHome : Inherits DockContent
 #Region "Eventi Finestra"
     Private Sub frmHome_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ''io lo definirei come un'eccezione, is user specific feature quindi non lo aggiungo alla permissions
-        If Users.clUtente.CurrentUser.Configurazione("CEM475.System.Debug.Features").Contains("HOME1") Then
+        If Framework.Users.clUtente.CurrentUser.Configurazione("CEM475.System.Debug.Features").Contains("HOME1") Then
             htmGen = New clHomeGeneratorClassic
         ElseIf BaseApp.Current.EventMan.IEVersion.Major <= 5 Then
             ''compatibility mode setup in registry
@@ -87,7 +87,7 @@ Public Class frmHome : Inherits DockContent
 
             ' Without a "GUIDSEL" parameter, the tree is left unchanged.
             If e.Parameters.TryGetValue("GUIDSEL", gdGS) Then
-                WinManager.WinManager.Current.EnsureVisibleInTree(e.Object, gdGS, True, True)
+                DirectCast(WinManager.WinManager.Current, WinManager.WinManager).EnsureVisibleInTree(e.Object, gdGS, True, True)
             End If
         End If
 

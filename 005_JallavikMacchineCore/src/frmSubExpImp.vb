@@ -6,7 +6,7 @@ Public Class frmSubExpImp
 
     Private lisSubTabelle As List(Of String) = New List(Of String)
 
-    Public Property TitleWin As String Implements IAppWinStyle.TitleWin
+    Public Property TitleWin As String
         Get
             Return Me.labJunk.Text
         End Get

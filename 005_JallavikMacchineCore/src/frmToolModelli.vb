@@ -13,7 +13,7 @@ Imports System.Data.Common
 Imports System.Text
 
 Public Class frmToolModelli
-    Implements App.IAppWinStyle
+    Implements Global.Jallavik.Framework.App.IAppWinStyle
 
 #Region " Constants "
     ''' <summary>

@@ -169,7 +169,7 @@ Public Class frmToolRequisiti
                 Next
             End If
         Catch ex As Exception
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
     End Sub
 
@@ -209,7 +209,7 @@ Public Class frmToolRequisiti
             End If
         Catch ex As Exception
             Me.boInit = False
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
         Return Me.boInit
 
@@ -241,7 +241,7 @@ Public Class frmToolRequisiti
 
         Catch ex As Exception
             ris = False
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         Finally
             Me.buSelConformi.Visible = ris
         End Try
@@ -286,7 +286,7 @@ Public Class frmToolRequisiti
             End If
 
         Catch ex As Exception
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
         Return ris
     End Function
@@ -303,7 +303,7 @@ Public Class frmToolRequisiti
             End If
             Me.sbScarti = Nothing
         Catch ex As Exception
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
     End Sub
 
@@ -320,7 +320,7 @@ Public Class frmToolRequisiti
             End If
         Catch ex As Exception
             cDesc = String.Empty
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         Finally
             Try
                 If Not String.IsNullOrEmpty(cDesc) Then
@@ -333,7 +333,7 @@ Public Class frmToolRequisiti
             Catch ex As Exception
                 Me.rtfText.Text = String.Empty
                 Me.panMain.Panel2Collapsed = True
-                App.BaseApp.Current.GlobalLogger.Append(ex)
+                Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
             End Try
         End Try
     End Sub

@@ -753,6 +753,7 @@ Public Class DataObjectCommandImpExp
             ' they don't count as pending changes.
             dsSource.AcceptChanges()
             boRitorno = True
+            boLoaded = True
         Catch ex As Exception
             LastException = ex
             boRitorno = False
@@ -764,6 +765,30 @@ Public Class DataObjectCommandImpExp
             End If
         End Try
         Return boRitorno
+    End Function
+
+    ''' <summary>
+    ''' True once LoadFile has read the file. 005's collection import clears it before it loads
+    ''' another file: the version check cached for the file read before is then dropped too.
+    ''' </summary>
+    Public Property isLoaded As Boolean
+        Get
+            Return boLoaded
+        End Get
+        Set(value As Boolean)
+            boLoaded = value
+            If Not value Then LastCheckResult = enCheckFileVersion.Unknown
+        End Set
+    End Property
+    Private boLoaded As Boolean
+
+    ''' <summary>
+    ''' The version check as a yes or no (005's collection import): True for every result that
+    ''' the other imports accept, those below Unknown.
+    ''' </summary>
+    Public Function CheckVersion(dsDB As DataSet) As Boolean
+        Dim sDetails As String = String.Empty
+        Return CheckVersion(dsDB, sDetails) < enCheckFileVersion.Unknown
     End Function
 
     ''' <summary>

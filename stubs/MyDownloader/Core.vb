@@ -152,6 +152,10 @@ Namespace MyDownloader.Core
         Public Event SegmentStoped As EventHandler(Of SegmentEventArgs)
         Public Event SegmentFailed As EventHandler(Of SegmentEventArgs)
         Public Event RestartingSegment As EventHandler(Of SegmentEventArgs)
+        ''' <summary>The remote file's information (size, ranges) has been read.</summary>
+        Public Event InfoReceived As EventHandler
+        ''' <summary>The download is about to end, well or with an error.</summary>
+        Public Event Ending As EventHandler
 
         Public Property State As DownloaderState
             Get
@@ -163,6 +167,14 @@ Namespace MyDownloader.Core
                     RaiseEvent StateChanged(Me, EventArgs.Empty)
                 End If
             End Set
+        End Property
+
+        ''' <summary>Percentage of the file transferred (0 while the size is unknown).</summary>
+        Public ReadOnly Property Progress As Double
+            Get
+                Dim size As Long = FileSize
+                Return If(size <= 0, 0R, Math.Min(100.0R, Transfered * 100.0R / size))
+            End Get
         End Property
 
         Public ReadOnly Property FileSize As Long
@@ -226,6 +238,7 @@ Namespace MyDownloader.Core
             Dim s As Stream = Nothing
             RemoteFileInfo = provider.GetFileInfo(ResourceLocation, s)
             If s IsNot Nothing Then s.Dispose()
+            RaiseEvent InfoReceived(Me, EventArgs.Empty)
             SyncLock objLock
                 Segments.Clear()
                 Dim size As Long = RemoteFileInfo.FileSize
@@ -261,18 +274,22 @@ Namespace MyDownloader.Core
                 If boPauseRequested Then
                     State = DownloaderState.Paused
                 ElseIf LastError IsNot Nothing Then
+                    RaiseEvent Ending(Me, EventArgs.Empty)
                     State = DownloaderState.EndedWithError
                 Else
                     StatusMessage = String.Empty
+                    RaiseEvent Ending(Me, EventArgs.Empty)
                     State = DownloaderState.Ended
                 End If
             Catch ex As Exception
                 LastError = ex
                 StatusMessage = ex.Message
+                RaiseEvent Ending(Me, EventArgs.Empty)
                 State = DownloaderState.EndedWithError
             Finally
                 If provider IsNot Nothing Then provider.Finalize()
             End Try
+            If eState = DownloaderState.Ended OrElse eState = DownloaderState.EndedWithError Then DownloadManager.Instance.OnDownloadEnded(Me)
         End Sub
 
         ''' <summary>Copies one range; on a failed read the range is tried once again from where it stopped.</summary>
@@ -354,10 +371,27 @@ Namespace MyDownloader.Core
         Public ReadOnly Property Uploader As Uploader
     End Class
 
-    ''' <summary>Sends LocalFile to ResourceLocation (http or ftp upload through WebClient) on a worker thread.</summary>
+    Public Class UploaderSegmentEventArgs
+        Inherits EventArgs
+        Public Sub New(ByVal u As Uploader, ByVal s As Segment)
+            Uploader = u
+            Segment = s
+        End Sub
+        Public ReadOnly Property Uploader As Uploader
+        Public ReadOnly Property Segment As Segment
+    End Class
+
+    ''' <summary>
+    ''' Sends LocalFile to ResourceLocation (http or ftp upload through WebClient), in one segment, on
+    ''' a worker thread; Pause stops it, and Start sends the file again from its beginning.
+    ''' </summary>
     Public Class Uploader
 
+        Private ReadOnly objLock As New Object()
         Private eState As DownloaderState = DownloaderState.NeedToPrepare
+        Private wcCurrent As WebClient
+        Private boPauseRequested As Boolean
+        Private dtWorkStart As DateTime
 
         Public Sub New(ByVal rl As ResourceLocation, ByVal localFile As String)
             ResourceLocation = rl
@@ -371,9 +405,22 @@ Namespace MyDownloader.Core
         Public Property CreatedDateTime As DateTime
         Public Property TaskDescription As String
         Public Property LastError As Exception
+        Public Property StatusMessage As String
+        ''' <summary>An upload reads no remote file: always Nothing.</summary>
+        Public Property RemoteFileInfo As RemoteFileInfo
         Public ReadOnly Property Segments As List(Of Segment)
 
         Public Event StateChanged As EventHandler
+        ''' <summary>The size of the local file has been read.</summary>
+        Public Event InfoReceived As EventHandler
+        ''' <summary>The upload is about to end, well or with an error.</summary>
+        Public Event Ending As EventHandler
+        Public Event SegmentStarting As EventHandler(Of UploaderSegmentEventArgs)
+        Public Event SegmentStarted As EventHandler(Of UploaderSegmentEventArgs)
+        Public Event SegmentStoped As EventHandler(Of UploaderSegmentEventArgs)
+        Public Event SegmentFailed As EventHandler(Of UploaderSegmentEventArgs)
+        ''' <summary>Raised when a paused upload is started again (it restarts from the beginning).</summary>
+        Public Event RestartingSegment As EventHandler(Of UploaderSegmentEventArgs)
 
         Public Property State As DownloaderState
             Get
@@ -387,29 +434,128 @@ Namespace MyDownloader.Core
             End Set
         End Property
 
+        ''' <summary>Size of the file to send.</summary>
+        Public ReadOnly Property LocalFileSize As Long
+            Get
+                Try
+                    Return If(File.Exists(LocalFile), New FileInfo(LocalFile).Length, 0L)
+                Catch ex As IOException
+                    Return 0L
+                End Try
+            End Get
+        End Property
+
+        Public ReadOnly Property Transfered As Long
+            Get
+                Return Segments(0).Transfered
+            End Get
+        End Property
+
+        Public ReadOnly Property Progress As Double
+            Get
+                Dim size As Long = LocalFileSize
+                Return If(size <= 0, 0R, Math.Min(100.0R, Transfered * 100.0R / size))
+            End Get
+        End Property
+
+        ''' <summary>Bytes a second since the upload started.</summary>
+        Public ReadOnly Property Rate As Double
+            Get
+                If eState <> DownloaderState.Working Then Return 0
+                Dim secs As Double = (DateTime.Now - dtWorkStart).TotalSeconds
+                Return If(secs <= 0, 0, Transfered / secs)
+            End Get
+        End Property
+
+        Public ReadOnly Property Left As TimeSpan
+            Get
+                Dim r As Double = Rate
+                If r <= 0 Then Return TimeSpan.Zero
+                Return TimeSpan.FromSeconds(Math.Max(0L, LocalFileSize - Transfered) / r)
+            End Get
+        End Property
+
         Public Sub Start()
-            If eState = DownloaderState.Working Then Return
+            SyncLock objLock
+                If eState = DownloaderState.Working OrElse eState = DownloaderState.Pausing Then Return
+                boPauseRequested = False
+            End SyncLock
             Dim th As New Thread(AddressOf priRun) With {.IsBackground = True, .Name = "MyDownloader upload"}
             th.Start()
         End Sub
 
+        ''' <summary>Stops the upload under way; the state goes to Paused.</summary>
+        Public Sub Pause()
+            Dim wc As WebClient
+            SyncLock objLock
+                wc = wcCurrent
+                If wc Is Nothing Then
+                    If eState <> DownloaderState.Ended AndAlso eState <> DownloaderState.EndedWithError Then State = DownloaderState.Paused
+                    Return
+                End If
+                boPauseRequested = True
+            End SyncLock
+            State = DownloaderState.Pausing
+            wc.CancelAsync()
+        End Sub
+
         Private Sub priRun()
+            Dim seg As Segment = Segments(0)
+            Dim args As New UploaderSegmentEventArgs(Me, seg)
+            If seg.Transfered > 0 OrElse eState = DownloaderState.Paused Then RaiseEvent RestartingSegment(Me, args)
+            seg.Transfered = 0
+            seg.EndPosition = LocalFileSize
+            RaiseEvent InfoReceived(Me, EventArgs.Empty)
+            RaiseEvent SegmentStarting(Me, args)
+            Dim evDone As New ManualResetEvent(False)
+            Dim exResult As Exception = Nothing
+            Dim boCancelled As Boolean = False
             Try
                 LastError = Nothing
+                StatusMessage = String.Empty
+                dtWorkStart = DateTime.Now
                 State = DownloaderState.Working
                 Using wc As New WebClient()
                     If ResourceLocation.Authenticate AndAlso Not String.IsNullOrEmpty(ResourceLocation.Login) Then
                         wc.Credentials = New NetworkCredential(ResourceLocation.Login, ResourceLocation.Password)
                     End If
-                    wc.UploadFile(ResourceLocation.URL, LocalFile)
+                    AddHandler wc.UploadProgressChanged, Sub(sender As Object, e As UploadProgressChangedEventArgs) seg.Transfered = e.BytesSent
+                    AddHandler wc.UploadFileCompleted, Sub(sender As Object, e As UploadFileCompletedEventArgs)
+                                                           exResult = e.Error
+                                                           boCancelled = e.Cancelled
+                                                           evDone.Set()
+                                                       End Sub
+                    SyncLock objLock
+                        wcCurrent = wc
+                    End SyncLock
+                    RaiseEvent SegmentStarted(Me, args)
+                    wc.UploadFileAsync(New Uri(ResourceLocation.URL), LocalFile)
+                    evDone.WaitOne()
+                    SyncLock objLock
+                        wcCurrent = Nothing
+                    End SyncLock
                 End Using
-                Segments(0).Transfered = New FileInfo(LocalFile).Length
-                State = DownloaderState.Ended
             Catch ex As Exception
-                LastError = ex
-                Segments(0).LastError = ex
-                State = DownloaderState.EndedWithError
+                exResult = ex
             End Try
+            If boCancelled OrElse boPauseRequested Then
+                RaiseEvent SegmentStoped(Me, args)
+                State = DownloaderState.Paused
+                Return
+            End If
+            If exResult Is Nothing Then
+                seg.Transfered = LocalFileSize
+                RaiseEvent SegmentStoped(Me, args)
+                RaiseEvent Ending(Me, EventArgs.Empty)
+                State = DownloaderState.Ended
+            Else
+                LastError = exResult
+                seg.LastError = exResult
+                StatusMessage = exResult.Message
+                RaiseEvent SegmentFailed(Me, args)
+                RaiseEvent Ending(Me, EventArgs.Empty)
+                State = DownloaderState.EndedWithError
+            End If
             DownloadManager.Instance.OnUploadEnded(Me)
         End Sub
 
@@ -438,6 +584,30 @@ Namespace MyDownloader.Core
         Public Event UploadAdded As EventHandler(Of UploaderEventArgs)
         Public Event UploadRemoved As EventHandler(Of UploaderEventArgs)
         Public Event UploadEnded As EventHandler(Of UploaderEventArgs)
+        ''' <summary>A download has ended, well or with an error.</summary>
+        Public Event DownloadEnded As EventHandler(Of DownloaderEventArgs)
+
+        Friend Sub OnDownloadEnded(ByVal d As Downloader)
+            RaiseEvent DownloadEnded(Me, New DownloaderEventArgs(d))
+        End Sub
+
+        ''' <summary>Pauses every download and upload under way.</summary>
+        Public Sub PauseAll()
+            Dim arrDownloads As Downloader()
+            SyncLock lisDownloads
+                arrDownloads = lisDownloads.ToArray()
+            End SyncLock
+            For Each d As Downloader In arrDownloads
+                If d.State = DownloaderState.Working OrElse d.State = DownloaderState.Preparing Then d.Pause()
+            Next
+            Dim arrUploads As Uploader()
+            SyncLock lisUploads
+                arrUploads = lisUploads.ToArray()
+            End SyncLock
+            For Each u As Uploader In arrUploads
+                If u.State = DownloaderState.Working Then u.Pause()
+            Next
+        End Sub
 
         Private ReadOnly lisUploads As New List(Of Uploader)()
 

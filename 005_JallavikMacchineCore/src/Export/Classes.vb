@@ -84,6 +84,8 @@ Namespace Export.RTF
         ''' </summary>
         Property Parent() As IRTFExporter
         Property Zoom() As Integer 'from client
+        ''' <summary>The blob manager of the exporter; a nested exporter returns its parent's (absPreviewRTF).</summary>
+        ReadOnly Property BlobManager() As Global.Jallavik.Framework.Core.clBLOBMan
 
 #End Region
 

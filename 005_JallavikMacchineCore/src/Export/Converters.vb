@@ -67,6 +67,30 @@ Namespace UI
 
             Sub OnNodeRemoved(ByVal parent As BaseNode, ByVal index As Integer, ByVal node As BaseNode)
 
+#End Region
+
+#Region " Properties "
+
+            ''' <summary>
+            ''' The handler list that the models built on one root share (a model made for a subtree takes
+            ''' its parent's), and the switch that silences their events.
+            ''' </summary>
+            ReadOnly Property Events() As System.ComponentModel.EventHandlerList
+
+            Property SuspendEvents() As Boolean
+
+#End Region
+
+#Region " Events "
+
+            Event DataLoading As BaseTreeModelCancelEventHandler(Of BaseTreeModelDataLoadingCancelEventArgs)
+
+            Event DataSyncing As BaseTreeModelCancelEventHandler(Of BaseTreeModelDataSyncingCancelEventArgs)
+
+            Event CheckStateGetting As BaseTreeModelCancelEventHandler(Of BaseTreeModelDataCheckStateCancelEventArgs)
+
+            Event CheckStatePutting As BaseTreeModelCancelEventHandler(Of BaseTreeModelDataCheckStateCancelEventArgs)
+
 
 #End Region
 
@@ -183,7 +207,7 @@ Namespace Users
     Public Delegate Sub UserManInitCompletedEventHandler(Of TEventArgs As ComponentModel.CancelEventArgs)(ByVal sender As UserMan, ByVal e As TEventArgs)
     Public Delegate Sub UserManUserLoadedEventHandler(Of TEventArgs As CancelEventArgs(Of Framework.Users.clUtente))(ByVal sender As UserMan, ByVal e As TEventArgs)
 
-    Public Delegate Sub UserManExecutedCommandEventHandler(Of TEventArgs As CancelEventArgs(Of DataObjects.Library.DataObjectCommand))(ByVal sender As UserMan, ByVal e As TEventArgs)
+    Public Delegate Sub UserManExecutedCommandEventHandler(Of TEventArgs As CancelEventArgs(Of Global.Jallavik.DataObjects.Library.DataObjectCommand))(ByVal sender As UserMan, ByVal e As TEventArgs)
     Public Delegate Sub UserManExceptionThrownEventHandler(Of TEventArgs As CancelEventArgs(Of Exception))(ByVal sender As UserMan, ByVal e As TEventArgs)
 
     ''' <summary>

@@ -49,7 +49,7 @@ Namespace Export
 
 #Region " Eventi Private "
 
-        Private Sub command_ExceptionThrown(ByVal sender As DataObjectCommand, e As DataObjects.Library.Events.ExceptionThrownEventArgs)
+        Private Sub command_ExceptionThrown(ByVal sender As DataObjectCommand, e As Global.Jallavik.DataObjects.Library.Events.ExceptionThrownEventArgs)
             Dim cellCommand As ICommandImporter = CType(sender, ICommandExporter) '=> anche per ICommandExporter
 
             BaseApp.Current.EventMan.Generate(2602, e.Exception, cellCommand.FileName)
@@ -57,7 +57,7 @@ Namespace Export
 
             ' Forcing the state to Cancel makes priExport return Cancel, so buOk_Click skips the
             ' success message 2601 after an error.
-            cellCommand.OperationState = enImpExpOperationState.Cancel
+            cellCommand.OperationState = enImpExpOperationState.Aborted
 
         End Sub
 
@@ -68,7 +68,7 @@ Namespace Export
 
             Dim cellCommand As ICommandImporter = CType(sender, ICommandExporter) '=> anche per ICommandExporter
             Select Case cellCommand.OperationState
-                Case enImpExpOperationState.Cancel
+                Case enImpExpOperationState.Aborted
                     BaseApp.Current.GlobalLogger.AppendLine("Export", enGlobalLoggerSeverity.Error, BaseApp.GetString("Operazione di esportazione annullata."))
                     ' The message is displayed only when Generate returns True.
                     If BaseApp.Current.EventMan.Generate(2604) Then
@@ -81,14 +81,14 @@ Namespace Export
                 Case enImpExpOperationState.Completed 'Scrittura file effettuata con successo
                     BaseApp.Current.GlobalLogger.AppendLine("Export", enGlobalLoggerSeverity.Info, BaseApp.GetString("Esportazione effettuata con successo."))
 
-                Case enImpExpOperationState.Export, enImpExpOperationState.Import
+                Case enImpExpOperationState.ProcessingData, enImpExpOperationState.ProcessingData
                     BaseApp.Current.GlobalLogger.AppendLine("Export", enGlobalLoggerSeverity.Info, BaseApp.GetString("Esportazione elementi in corso..."))
 
-                Case enImpExpOperationState.Save
+                Case enImpExpOperationState.ProcessingFile
                     BaseApp.Current.GlobalLogger.AppendLine("Export", enGlobalLoggerSeverity.Info, BaseApp.GetString("Salvataggio del file..."))
 
                 ' The None state resets the labels to their initial prompts.
-                Case enImpExpOperationState.None
+                Case enImpExpOperationState.SubNew
                     labProgresso.Text = BaseApp.GetString("Scegli una o più macchine da esportare.")
                     labFileError.Text = BaseApp.GetString("Nessun file selezionato.")
                     picFileError.Image = clGlobalLogger.SeverityPictureSize16(enGlobalLoggerSeverity.Info)
@@ -405,7 +405,7 @@ Namespace Export
         Private Function priExport() As enImpExpOperationState
             ' Starts as Cancel, so a failure before the command exists is reported as a cancelled
             ' export.
-            Dim ggStatus As enImpExpOperationState = enImpExpOperationState.Cancel
+            Dim ggStatus As enImpExpOperationState = enImpExpOperationState.Aborted
             Dim cell As DataObjectCommand = Nothing
             Dim delePutHandler As EventHandler = Nothing
 
@@ -429,9 +429,9 @@ Namespace Export
                     ' click before or after that phase leaves the command alone.
                     delePutHandler = New EventHandler(Sub(sender, e)
 
-                                                          If cell IsNot Nothing AndAlso CType(CType(cell, DataObjects.Library.Interfaces.ICommandExporter), ICommandTransfer).OperationState = DataObjects.Library.Enums.enImpExpOperationState.Export Then
+                                                          If cell IsNot Nothing AndAlso CType(CType(cell, Global.Jallavik.DataObjects.Library.Interfaces.ICommandExporter), ICommandTransfer).OperationState = Global.Jallavik.DataObjects.Library.Enums.enImpExpOperationState.ProcessingData Then
                                                               cell.Canceled = True
-                                                              CType(CType(cell, DataObjects.Library.Interfaces.ICommandExporter), ICommandTransfer).OperationState = DataObjects.Library.Enums.enImpExpOperationState.Cancel
+                                                              CType(CType(cell, Global.Jallavik.DataObjects.Library.Interfaces.ICommandExporter), ICommandTransfer).OperationState = Global.Jallavik.DataObjects.Library.Enums.enImpExpOperationState.Aborted
                                                           End If
                                                       End Sub
                                         )
@@ -463,9 +463,9 @@ Namespace Export
                 If cell IsNot Nothing Then
                     ' The final state is read before the handlers are removed and the command is
                     ' disposed. The caller compares this value with Cancel.
-                    ggStatus = CType(CType(cell, DataObjects.Library.Interfaces.ICommandExporter), ICommandTransfer).OperationState
+                    ggStatus = CType(CType(cell, Global.Jallavik.DataObjects.Library.Interfaces.ICommandExporter), ICommandTransfer).OperationState
                     RemoveHandler cell.ExceptionThrown, AddressOf command_ExceptionThrown
-                    RemoveHandler CType(CType(cell, DataObjects.Library.Interfaces.ICommandExporter), ICommandTransfer).OperationStateChanged, AddressOf command_OperationStateChanged
+                    RemoveHandler CType(CType(cell, Global.Jallavik.DataObjects.Library.Interfaces.ICommandExporter), ICommandTransfer).OperationStateChanged, AddressOf command_OperationStateChanged
 
                     RemoveHandler cell.Progress.ExceptionThrown, AddressOf command_ExceptionThrown
                     RemoveHandler cell.Progress.ProgressChanged, AddressOf command_progress_ProgressChanged
@@ -652,7 +652,7 @@ Namespace Export
         End Sub
 
         Private Sub buOk_Click(sender As Object, e As EventArgs)
-            If Me.priExport() <> enImpExpOperationState.Cancel Then
+            If Me.priExport() <> enImpExpOperationState.Aborted Then
                 If BaseApp.Current.EventMan.Generate(2601, Me.FileName) Then
                     BaseApp.Current.EventMan.Display()
                 End If
@@ -719,7 +719,7 @@ Namespace Export
 
         Private Sub buDetail_Click(sender As Object, e As EventArgs) Handles buDetail.Click
             If Not String.IsNullOrEmpty(Me.DumpContent) Then
-                Dim cellForm As New frmMsgBoxExtraInfo With {.Info = Me.DumpContent, .ReadOnlyInfo = True, .CancelVisible = False}
+                Dim cellForm As New Framework.UI.frmMsgBoxExtraInfo With {.Info = Me.DumpContent, .ReadOnlyInfo = True, .CancelVisible = False}
                 cellForm.ShowDialog()
             End If
         End Sub
@@ -789,13 +789,13 @@ Namespace Export
 
 #Region " IGlobalLoggerExtendedListener "
 
-        Public ReadOnly Property LogClearedDelegate As EventHandler(Of Jallavik.Framework.EventArgs(Of String)) Implements IGlobalLoggerListener.LogClearedDelegate
+        Public ReadOnly Property LogClearedDelegate As EventHandler(Of Jallavik.Framework.EventArgs(Of String)) Implements IGlobalLoggerBaseListener.LogClearedDelegate
             Get
                 Return Me.deleLogClearedDelegate
             End Get
         End Property
 
-        Public ReadOnly Property MinimalSeverity As enGlobalLoggerSeverity Implements IGlobalLoggerListener.MinimalSeverity
+        Public ReadOnly Property MinimalSeverity As enGlobalLoggerSeverity Implements IGlobalLoggerBaseListener.MinimalSeverity
             Get
                 Return BaseApp.Current.GlobalLogger.MinimalSeverity
             End Get

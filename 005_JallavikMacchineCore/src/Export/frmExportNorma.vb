@@ -111,15 +111,15 @@ Partial Public Class frmExportNorma
             Case enImpExpOperationState.Aborted
                 BaseApp.Current.GlobalLogger.AppendLine("Export", enGlobalLoggerSeverity.Important, BaseApp.GetString("Operazione di esportazione annullata."))
                 If BaseApp.Current.EventMan.Generate(2604) Then BaseApp.Current.EventMan.Display()
-            Case enImpExpOperationState.Check
+            Case enImpExpOperationState.CheckFile
                 BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.Info, BaseApp.GetStringFormat("Controllo validità del file {0}...", txtFileName.Text))
-            Case enImpExpOperationState.Done
+            Case enImpExpOperationState.Completed
                 BaseApp.Current.GlobalLogger.AppendLine("Export", enGlobalLoggerSeverity.Info, BaseApp.GetString("Esportazione effettuata con successo."))
-            Case enImpExpOperationState.FillCurrent, enImpExpOperationState.FillReference
+            Case enImpExpOperationState.ProcessingData, enImpExpOperationState.ProcessingData
                 BaseApp.Current.GlobalLogger.AppendLine("Export", enGlobalLoggerSeverity.Info, BaseApp.GetString("Esportazione elementi in corso..."))
-            Case enImpExpOperationState.SaveFile
+            Case enImpExpOperationState.ProcessingFile
                 BaseApp.Current.GlobalLogger.AppendLine("Export", enGlobalLoggerSeverity.Info, BaseApp.GetString("Salvataggio del file..."))
-            Case enImpExpOperationState.Startup
+            Case enImpExpOperationState.SubNew
                 labProgresso.Text = BaseApp.GetString("Scegli una norma o check list per iniziare l'esportazione.")
                 labFileError.Text = BaseApp.GetString("Nessun file selezionato.")
                 picFileError.Image = clGlobalLogger.SeverityPictureSize16(enGlobalLoggerSeverity.Info)
@@ -470,7 +470,7 @@ Partial Public Class frmExportNorma
 
         ' Cancel only flags the command while it is in FillReference. In any other state it just
         ' closes the dialog through its DialogResult.
-        If Not InternalCommand Is Nothing AndAlso DirectCast(InternalCommand, ICommandTransfer).OperationState = enImpExpOperationState.FillReference Then
+        If Not InternalCommand Is Nothing AndAlso DirectCast(InternalCommand, ICommandTransfer).OperationState = enImpExpOperationState.ProcessingData Then
 
             InternalCommand.Canceled = True
             DirectCast(InternalCommand, ICommandTransfer).OperationState = enImpExpOperationState.Aborted
@@ -546,7 +546,7 @@ Partial Public Class frmExportNorma
 
         If Not String.IsNullOrEmpty(DumpContent) Then
 
-            Dim win As New frmMsgBoxExtraInfo With {
+            Dim win As New Framework.UI.frmMsgBoxExtraInfo With {
                 .Info = DumpContent,
                 .ReadOnlyInfo = True,
                 .CancelVisible = False
@@ -572,19 +572,19 @@ Partial Public Class frmExportNorma
 #Region "IGlobalLoggerListener"
 
     Private deleLogClearedDelegate As EventHandler(Of EventArgs(Of String)) = Nothing
-    Public ReadOnly Property LogClearedDelegate As EventHandler(Of EventArgs(Of String)) Implements IGlobalLoggerListener.LogClearedDelegate
+    Public ReadOnly Property LogClearedDelegate As EventHandler(Of EventArgs(Of String)) Implements IGlobalLoggerBaseListener.LogClearedDelegate
         Get
             Return deleLogClearedDelegate
         End Get
     End Property
 
-    Public ReadOnly Property MinimalSeverity As enGlobalLoggerSeverity Implements IGlobalLoggerListener.MinimalSeverity
+    Public ReadOnly Property MinimalSeverity As enGlobalLoggerSeverity Implements IGlobalLoggerBaseListener.MinimalSeverity
         Get
             Return BaseApp.Current.GlobalLogger.MinimalSeverity
         End Get
     End Property
 
-    Public ReadOnly Property TargetArea As String Implements IGlobalLoggerListener.TargetArea
+    Public ReadOnly Property TargetArea As String Implements IGlobalLoggerBaseListener.TargetArea
         Get
             ' Semicolon-separated areas. They must match the area names passed to AppendLine and
             ' checked in GlobalLogCleared and GlobalLogEventTriggered.

@@ -44,7 +44,7 @@ Partial Class frmExportRaccolta
         Me.fraPreview = New System.Windows.Forms.GroupBox()
         Me.panPreview = New System.Windows.Forms.TableLayoutPanel()
         Me.labRaccolta = New System.Windows.Forms.Label()
-        Me.comRaccolta = New Jallavik.Framework.UI.ucComboBox()
+        Me.comRaccolta = New Jallavik.Framework.UI.ComboBoxes.ucComboBox()
         Me.diaSave = New System.Windows.Forms.SaveFileDialog()
         Me.hlpProv = New System.Windows.Forms.HelpProvider()
         Me.panTitolo.SuspendLayout()
@@ -278,7 +278,7 @@ Partial Class frmExportRaccolta
     Friend WithEvents fraPreview As System.Windows.Forms.GroupBox
     Friend WithEvents panPreview As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents labRaccolta As System.Windows.Forms.Label
-    Friend WithEvents comRaccolta As Jallavik.Framework.UI.ucComboBox
+    Friend WithEvents comRaccolta As Global.Jallavik.Framework.UI.ComboBoxes.ucComboBox
     Friend WithEvents panOri As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents panProgresso As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents diaSave As System.Windows.Forms.SaveFileDialog

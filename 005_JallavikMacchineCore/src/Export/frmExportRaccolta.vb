@@ -17,11 +17,11 @@ Public Class frmExportRaccolta : Implements IAppWinStyle
     Private sSystemConfigValue As String = String.Empty
     Private sStatus As String = String.Empty
 
-    Private Sub command_ExceptionThrown(ByVal sender As Jallavik.DataObjects.Library.DataObjectCommand, ByVal e As Jallavik.DataObjects.Library.ExceptionThrownEventArgs)
+    Private Sub command_ExceptionThrown(ByVal sender As Jallavik.DataObjects.Library.DataObjectCommand, ByVal e As Global.Jallavik.DataObjects.Library.Events.ExceptionThrownEventArgs)
         BaseApp.Current.EventMan.Generate(2602, e.Exception, txtFileName.Text)
         BaseApp.Current.EventMan.Display()
         ' Marking the state as errore stops buOk_Click from reporting success.
-        CType(sender, ICommandExporter).OperationState = enImpExpOperationState.errore
+        CType(sender, Global.Jallavik.DataObjects.Library.Interfaces.ICommandExporter).OperationState = enImpExpOperationState.Aborted
 
     End Sub
     Private Sub command_OperationStateChanged(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -29,28 +29,28 @@ Public Class frmExportRaccolta : Implements IAppWinStyle
         ' the buOk click.
         Application.DoEvents()
         Dim osOperationState As enImpExpOperationState
-        osOperationState = CType(sender, ICommandExporter).OperationState
+        osOperationState = CType(sender, Global.Jallavik.DataObjects.Library.Interfaces.ICommandExporter).OperationState
         Select Case osOperationState
-            Case enImpExpOperationState.errore
+            Case enImpExpOperationState.Aborted
                 labProgresso.Text = BaseApp.GetString("Operazione di esportazione annullata.")
                 ' The event is shown only when Generate returns True.
                 If BaseApp.Current.EventMan.Generate(2604) Then
                     BaseApp.Current.EventMan.Display()
                 End If
 
-            Case enImpExpOperationState.controlloFile
+            Case enImpExpOperationState.CheckFile
                 labFileError.Text = BaseApp.GetString("Controllo validità del file...")
 
-            Case enImpExpOperationState.fineExpOp
+            Case enImpExpOperationState.Completed
                 labProgresso.Text = BaseApp.GetString("Esportazione effettuata con successo.")
 
-            Case enImpExpOperationState.expOp
+            Case enImpExpOperationState.ProcessingData
                 labProgresso.Text = BaseApp.GetString("Esportazione elementi in corso...")
 
-            Case enImpExpOperationState.salvataggioFile
+            Case enImpExpOperationState.ProcessingFile
                 labFileError.Text = BaseApp.GetString("Salvataggio del file...")
 
-            Case enImpExpOperationState.nessunaSelezione
+            Case enImpExpOperationState.SubNew
                 labProgresso.Text = BaseApp.GetString("Scegli una raccolta di cartelli da esportare.")
                 labFileError.Text = BaseApp.GetString("Nessun file selezionato.")
         End Select
@@ -74,7 +74,7 @@ Public Class frmExportRaccolta : Implements IAppWinStyle
         ' in every case.
         Try
             buOk.Enabled = False
-            Dim dobAgg As IDataObject(Of DataSet) = CType(factory.Create(sOggetto), IDataObject(Of DataSet))
+            Dim dobAgg As Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet) = CType(factory.Create(sOggetto), Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet))
             Dim myDS As New cemfuDataSet
             priCreateCommand(myDS)
 
@@ -105,11 +105,11 @@ Public Class frmExportRaccolta : Implements IAppWinStyle
 
             AddHandler c.OperationStateChanged, New EventHandler(Of System.EventArgs)(AddressOf command_OperationStateChanged)
 
-            AddHandler c.ExceptionThrown, New ExceptionThrownEventHandler(Of Jallavik.DataObjects.Library.ExceptionThrownEventArgs)(AddressOf command_ExceptionThrown)
+            AddHandler c.ExceptionThrown, New ExceptionThrownEventHandler(Of Jallavik.DataObjects.Library.Events.ExceptionThrownEventArgs)(AddressOf command_ExceptionThrown)
             c.FileName = txtFileName.Text
             c.dsExternal = dsExternal
 
-            AddHandler c.Progress.ExceptionThrown, New ExceptionThrownEventHandler(Of Jallavik.DataObjects.Library.ExceptionThrownEventArgs)(AddressOf command_ExceptionThrown)
+            AddHandler c.Progress.ExceptionThrown, New ExceptionThrownEventHandler(Of Jallavik.DataObjects.Library.Events.ExceptionThrownEventArgs)(AddressOf command_ExceptionThrown)
             AddHandler c.Progress.ProgressChanged, AddressOf command_progress_ProgressChanged
 
             ' FilterIndex is 1-based, so only the first filter entry produces a compressed file.
@@ -132,9 +132,9 @@ Public Class frmExportRaccolta : Implements IAppWinStyle
     Private Function priLoadRaccolte() As Boolean
         Dim bRes As Boolean = False
         Dim cm As DataObjectCommand
-        Dim dobAgg As IDataObject(Of DataSet)
+        Dim dobAgg As Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet)
         Try
-            dobAgg = CType(factory.Create(sOggetto), IDataObject(Of DataSet))
+            dobAgg = CType(factory.Create(sOggetto), Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet))
             cm = New DataObjectCommand("FillRaccolte", Nothing)
             dobAgg.Execute(dsCEM, cm)
             ' Cleared before refilling so a reload does not duplicate entries.
@@ -143,14 +143,14 @@ Public Class frmExportRaccolta : Implements IAppWinStyle
             End If
             If dsCEM.norCartelloGruppoView.Rows.Count > 0 Then
                 Dim sRaccolta As String
-                Dim cbItem As ucComboBox.ImageComboBoxItem
+                Dim cbItem As Framework.UI.ComboBoxes.ImageComboBoxItem
                 For Each rwRaccolta As cemfuDataSet.norCartelloGruppoViewRow In dsCEM.norCartelloGruppoView.Rows
                     ' Rows whose GruppoTematico is null, empty or blank after trimming are left
                     ' out of the list.
                     If Not rwRaccolta.IsGruppoTematicoNull Then
                         sRaccolta = rwRaccolta.GruppoTematico.Trim
                         If Not String.IsNullOrEmpty(sRaccolta) Then
-                            cbItem = New ucComboBox.ImageComboBoxItem
+                            cbItem = New Framework.UI.ComboBoxes.ImageComboBoxItem
                             cbItem.Text = sRaccolta
                             cbItem.Item = sRaccolta
                             comRaccolta.Items.Add(cbItem)
@@ -181,7 +181,7 @@ Public Class frmExportRaccolta : Implements IAppWinStyle
     Private Sub buOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buOk.Click
         priEsporta()
         ' Success is reported unless the exception handler or Cancel left the state at errore.
-        If Not CType(command, ICommandExporter).OperationState = enImpExpOperationState.errore Then
+        If Not CType(command, Global.Jallavik.DataObjects.Library.Interfaces.ICommandExporter).OperationState = enImpExpOperationState.Aborted Then
             If BaseApp.Current.EventMan.Generate(2601, txtFileName.Text) Then
                 BaseApp.Current.EventMan.Display()
             End If
@@ -194,10 +194,10 @@ Public Class frmExportRaccolta : Implements IAppWinStyle
         If command IsNot Nothing Then
             ' Cancel only interrupts while items are being exported. The button's DialogResult
             ' still closes a modal dialog after this handler.
-            If CType(command, ICommandExporter).OperationState = enImpExpOperationState.expOp Then
+            If CType(command, Global.Jallavik.DataObjects.Library.Interfaces.ICommandExporter).OperationState = enImpExpOperationState.ProcessingData Then
                 command.Canceled = True
                 ' Forced to errore so the success message after priEsporta is skipped.
-                CType(command, ICommandExporter).OperationState = enImpExpOperationState.errore
+                CType(command, Global.Jallavik.DataObjects.Library.Interfaces.ICommandExporter).OperationState = enImpExpOperationState.Aborted
             End If
         End If
     End Sub

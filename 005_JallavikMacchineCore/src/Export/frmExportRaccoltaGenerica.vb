@@ -49,7 +49,7 @@ Public Class frmExportRaccoltaGenerica
     Framework.App.BaseApp.Current.EventMan.Display()
     ' Any exception, from the command or from its progress, ends the operation as ABORTED_BY_USER.
     ' buOk_Click uses that state to suppress the success message.
-    CType(sender, ICommandTransfer).OperationState = enImpExpOperationState.ABORTED_BY_USER
+    CType(sender, ICommandTransfer).OperationState = enImpExpOperationState.Aborted
   End Sub
 
   Private Sub command_OperationStateChanged(ByVal sender As Object, ByVal e As EventArgs)
@@ -57,21 +57,21 @@ Public Class frmExportRaccoltaGenerica
     ' labels repaint, and lets a Cancel click reach buCancel_Click while the export is PERSISTING.
     Application.DoEvents()
     Select Case CType(sender, ICommandTransfer).OperationState
-      Case enImpExpOperationState.ABORTED_BY_USER
+      Case enImpExpOperationState.Aborted
         Framework.App.BaseApp.Current.GlobalLogger.AppendLine("Export", Framework.Core.Log.enGlobalLoggerSeverity.WARNING, Framework.App.BaseApp.GetString("Operazione di esportazione annullata."))
         If Framework.App.BaseApp.Current.EventMan.Generate(2604) Then
           Framework.App.BaseApp.Current.EventMan.Display()
         End If
-      Case enImpExpOperationState.OPENING
+      Case enImpExpOperationState.ProcessingFile
         Framework.App.BaseApp.Current.GlobalLogger.AppendLine("CheckFile", Framework.Core.Log.enGlobalLoggerSeverity.SUCCESS, Framework.App.BaseApp.GetStringFormat("Controllo validità del file {0}...", txtFileName.Text))
-      Case enImpExpOperationState.DONE
+      Case enImpExpOperationState.Completed
         Framework.App.BaseApp.Current.GlobalLogger.AppendLine("Export", Framework.Core.Log.enGlobalLoggerSeverity.SUCCESS, Framework.App.BaseApp.GetString("Esportazione effettuata con successo."))
-      Case enImpExpOperationState.PERSISTING, enImpExpOperationState.WORKING
+      Case enImpExpOperationState.UpdatingDatabase, enImpExpOperationState.ProcessingData
         Framework.App.BaseApp.Current.GlobalLogger.AppendLine("Export", Framework.Core.Log.enGlobalLoggerSeverity.SUCCESS, Framework.App.BaseApp.GetString("Esportazione elementi in corso..."))
-      Case enImpExpOperationState.CLOSING
+      Case enImpExpOperationState.Completed
         Framework.App.BaseApp.Current.GlobalLogger.AppendLine("Export", Framework.Core.Log.enGlobalLoggerSeverity.SUCCESS, Framework.App.BaseApp.GetString("Salvataggio del file..."))
       ' IDLE restores the initial prompts and the success icon.
-      Case enImpExpOperationState.IDLE
+      Case enImpExpOperationState.SubNew
         labProgresso.Text = Framework.App.BaseApp.GetString("Scegli una raccolta da esportare.")
         labFileError.Text = Framework.App.BaseApp.GetString("Nessun file selezionato.")
         picFileError.Image = Framework.Core.Log.clGlobalLogger.SeverityPictureSize16(Framework.Core.Log.enGlobalLoggerSeverity.SUCCESS)
@@ -181,10 +181,10 @@ Public Class frmExportRaccoltaGenerica
       il16.ColorDepth = ColorDepth.Depth32Bit
 
       ' The order of these images fixes the indices 0 to 3 used in grdPreview_ImageGetting.
-      Framework.UI.Narbware.ImagelistFixed.AddFromImage(Framework.UI.Icons.absIconManager.Current.GetSingleResourceImage("Per", Framework.UI.Icons.enIconSize.Size16x16), il16)
-      Framework.UI.Narbware.ImagelistFixed.AddFromImage(Framework.UI.Icons.absIconManager.Current.GetSingleResourceImage("Ca1", Framework.UI.Icons.enIconSize.Size16x16), il16)
-      Framework.UI.Narbware.ImagelistFixed.AddFromImage(Framework.UI.Icons.absIconManager.Current.GetSingleResourceImage("FTVRSC1ZZZ", Framework.UI.Icons.enIconSize.Size16x16), il16)
-      Framework.UI.Narbware.ImagelistFixed.AddFromImage(Framework.UI.Icons.absIconManager.Current.GetSingleResourceImage("FTVRSC2ZZZ", Framework.UI.Icons.enIconSize.Size16x16), il16)
+      Framework.UI.Icons.ImagelistFixed.AddFromImage(Framework.UI.Icons.absIconManager.Current.GetSingleResourceImage("Per", Framework.UI.Icons.enIconSize.Size16x16), il16)
+      Framework.UI.Icons.ImagelistFixed.AddFromImage(Framework.UI.Icons.absIconManager.Current.GetSingleResourceImage("Ca1", Framework.UI.Icons.enIconSize.Size16x16), il16)
+      Framework.UI.Icons.ImagelistFixed.AddFromImage(Framework.UI.Icons.absIconManager.Current.GetSingleResourceImage("FTVRSC1ZZZ", Framework.UI.Icons.enIconSize.Size16x16), il16)
+      Framework.UI.Icons.ImagelistFixed.AddFromImage(Framework.UI.Icons.absIconManager.Current.GetSingleResourceImage("FTVRSC2ZZZ", Framework.UI.Icons.enIconSize.Size16x16), il16)
       grdPreview.SmallImageList = il16
       grdPreview.AllowWordWrap = False
       hlpProv.HelpNamespace = Framework.App.BaseApp.HelpFile
@@ -321,7 +321,7 @@ Public Class frmExportRaccoltaGenerica
             ' Guid.Parse throws on text that is not a GUID. The Catch below then makes this
             ' function return False, so priEsporta does not call Execute.
             .KeyValue = Guid.Parse(sGruppoTematico)
-            .KeyType = enKeyType.GUID
+            .KeyType = enKeyType.Item
           Else
             .KeyValue = sGruppoTematico
           End If
@@ -640,7 +640,7 @@ Public Class frmExportRaccoltaGenerica
   Private Sub buOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buOk.Click
     priEsporta()
     ' Event 2601 is raised unless the command ended aborted, whether by an exception or by Cancel.
-    If CType(InternalCommand, ICommandTransfer).OperationState <> enImpExpOperationState.ABORTED_BY_USER Then
+    If CType(InternalCommand, ICommandTransfer).OperationState <> enImpExpOperationState.Aborted Then
       If Framework.App.BaseApp.Current.EventMan.Generate(2601, txtFileName.Text) Then
         Framework.App.BaseApp.Current.EventMan.Display()
       End If
@@ -650,9 +650,9 @@ Public Class frmExportRaccoltaGenerica
   Private Sub buCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buCancel.Click
     ' Cancel only flags an abort while the export is PERSISTING. In any other state it just
     ' returns the button's DialogResult, Cancel.
-    If InternalCommand IsNot Nothing AndAlso CType(InternalCommand, ICommandTransfer).OperationState = enImpExpOperationState.PERSISTING Then
+    If InternalCommand IsNot Nothing AndAlso CType(InternalCommand, ICommandTransfer).OperationState = enImpExpOperationState.UpdatingDatabase Then
       InternalCommand.Canceled = True
-      CType(InternalCommand, ICommandTransfer).OperationState = enImpExpOperationState.ABORTED_BY_USER
+      CType(InternalCommand, ICommandTransfer).OperationState = enImpExpOperationState.Aborted
     End If
   End Sub
 
@@ -717,7 +717,7 @@ Public Class frmExportRaccoltaGenerica
   Private Sub buDetail_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buDetail.Click
     ' Nothing is shown while the log dump is empty.
     If Not String.IsNullOrEmpty(Me.DumpContent) Then
-      Dim f As New Framework.App.frmMsgBoxExtraInfo()
+      Dim f As New Framework.UI.frmMsgBoxExtraInfo()
       f.Info = Me.DumpContent
       f.ReadOnlyInfo = True
       f.CancelVisible = False
@@ -741,7 +741,7 @@ Public Class frmExportRaccoltaGenerica
 
   Private deleLogClearedDelegate As EventHandler(Of Framework.EventArgs(Of String)) = Nothing
 #Disable Warning IDE1006 ' Naming Styles
-  ReadOnly Property LogClearedDelegate() As EventHandler(Of Framework.EventArgs(Of String)) Implements Framework.Core.Log.IGlobalLoggerListener.LogClearedDelegate
+  ReadOnly Property LogClearedDelegate() As EventHandler(Of Framework.EventArgs(Of String)) Implements Framework.Core.Log.IGlobalLoggerBaseListener.LogClearedDelegate
     Get
       Return deleLogClearedDelegate
     End Get
@@ -757,13 +757,13 @@ Public Class frmExportRaccoltaGenerica
   End Property
 #Enable Warning IDE1006 ' Naming Styles
 
-  ReadOnly Property MinimalSeverity() As Framework.Core.Log.enGlobalLoggerSeverity Implements Framework.Core.Log.IGlobalLoggerListener.MinimalSeverity
+  ReadOnly Property MinimalSeverity() As Framework.Core.Log.enGlobalLoggerSeverity Implements Framework.Core.Log.IGlobalLoggerBaseListener.MinimalSeverity
     Get
       Return Framework.App.BaseApp.Current.GlobalLogger.MinimalSeverity
     End Get
   End Property
 
-  ReadOnly Property TargetArea() As String Implements Framework.Core.Log.IGlobalLoggerListener.TargetArea
+  ReadOnly Property TargetArea() As String Implements Framework.Core.Log.IGlobalLoggerBaseListener.TargetArea
     Get
       ' Only log lines appended under "Export" or "CheckFile" reach this form; these are the two
       ' areas used by the handlers above.

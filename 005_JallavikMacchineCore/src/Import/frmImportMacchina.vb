@@ -30,7 +30,7 @@ Namespace Import
 
             ' Forcing ALL_ERROR makes priImport return ALL_ERROR, which skips the closing message
             ' and event 2701.
-            cmdImportCommand.OperationState = enImpExpOperationState.ALL_ERROR
+            cmdImportCommand.OperationState = enImpExpOperationState.Aborted
 
         End Sub
 
@@ -43,25 +43,25 @@ Namespace Import
 
             Dim cmdImportCommand As ICommandImporter = DirectCast(sender, ICommandImporter)
             Select Case cmdImportCommand.OperationState
-                Case enImpExpOperationState.ALL_ERROR
+                Case enImpExpOperationState.Aborted
                     BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.critical, BaseApp.GetString("Operazione di importazione annullata."))
                     If BaseApp.Current.EventMan.Generate(2704) Then BaseApp.Current.EventMan.Display()
-                Case enImpExpOperationState.ALL_ISDATAVALID
+                Case enImpExpOperationState.CheckFile
                     BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.result, BaseApp.GetStringFormat("Controllo validità del file {0}...", cmdImportCommand.FileName))
-                Case enImpExpOperationState.ALL_OK
+                Case enImpExpOperationState.Completed
                     If Not cmdImportCommand.IsSimulation Then
                         BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.result, BaseApp.GetString("Importazione effettuata con successo."))
                     Else
                         BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.result, BaseApp.GetString("La simulazione dell'importazione è stata completata con successo."))
                     End If
-                Case enImpExpOperationState.IMPORT_LOADREFERENCE
+                Case enImpExpOperationState.ProcessingData
                     BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.result, BaseApp.GetString("Importazione elementi in corso..."))
-                Case enImpExpOperationState.IMPORT_SAVEPERSON
+                Case enImpExpOperationState.UpdatingDatabase
                     BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.result, BaseApp.GetString("Salvataggio elementi in corso..."))
-                Case enImpExpOperationState.ALL_LOADFILE
+                Case enImpExpOperationState.ProcessingFile
                     BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.result, BaseApp.GetStringFormat("Caricamento del file {0}...", cmdImportCommand.FileName))
                 ' The idle state: prompts for a file and clears the error icon to the neutral one.
-                Case enImpExpOperationState.ALL_NONE
+                Case enImpExpOperationState.SubNew
                     labProgresso.Text = BaseApp.GetString("Scegli un file per iniziare l'importazione.")
                     labFileError.Text = BaseApp.GetString("Nessun file selezionato.")
                     picFileError.Image = clGlobalLogger.SeverityPictureSize16(enGlobalLoggerSeverity.result)
@@ -106,7 +106,7 @@ Namespace Import
 
             Else
 
-                DirectCast(sender, DataObjectCommandImpExp).OperationState = enImpExpOperationState.ALL_ERROR
+                DirectCast(sender, DataObjectCommandImpExp).OperationState = enImpExpOperationState.Aborted
                 DirectCast(sender, DataObjectCommandImpExp).Canceled = True
 
             End If
@@ -122,15 +122,15 @@ Namespace Import
         <System.ComponentModel.Browsable(False)> _
         <System.ComponentModel.Localizable(False)> _
         <System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> _
-        Public Property Factory() As DataObjects.Library.DataObjectFactory Implements Interfaces.IFactoryConsumer.Factory
+        Public Property Factory() As Global.Jallavik.DataObjects.Library.DataObjectFactory
             Get
                 ' Created on first use from the fixed configuration name and the application
                 ' folder. A value set from outside replaces it.
                 If cFactory Is Nothing Then _
-                    cFactory = New DataObjects.Library.DataObjectFactory(FactoryConfiguration, FactoryDataPath)
+                    cFactory = New Global.Jallavik.DataObjects.Library.DataObjectFactory(FactoryConfiguration, FactoryDataPath)
                 Return cFactory
             End Get
-            Set(ByVal value As DataObjects.Library.DataObjectFactory)
+            Set(ByVal value As Global.Jallavik.DataObjects.Library.DataObjectFactory)
                 cFactory = value
             End Set
         End Property
@@ -283,7 +283,7 @@ Namespace Import
         <System.ComponentModel.Browsable(False)> _
         <System.ComponentModel.Localizable(False)> _
         <System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> _
-        Public ReadOnly Property Parameters() As System.Collections.Generic.Dictionary(Of String, Object) Implements Interfaces.IFactoryConsumer.Parameters
+        Public ReadOnly Property Parameters() As System.Collections.Generic.Dictionary(Of String, Object)
             Get
 
                 ' Keys are added only when a value is set, so consumers must treat a missing key
@@ -340,7 +340,7 @@ Namespace Import
         Private lisSelectedKeys As List(Of Guid) = Nothing
         Private sSystemConfigValue As String = String.Empty
         Private sStatus As String = String.Empty
-        Private cFactory As DataObjects.Library.DataObjectFactory = Nothing
+        Private cFactory As Global.Jallavik.DataObjects.Library.DataObjectFactory = Nothing
         Private boCompress As Boolean
         Private boSimulation As Boolean
         Private dsExternal As Jallavik.Macchine.Datasets.cemfuDataSet
@@ -546,7 +546,7 @@ Namespace Import
 
                     ' This relies on the enum ordering every acceptable result below ERROR. Only
                     ' those results reach the preview, and the branches below tell them apart.
-                    If enCheckVersionResult < enCheckFileVersion.ERROR Then
+                    If enCheckVersionResult < enCheckFileVersion.Unknown Then
 
                         ' A missing view counts as zero machines.
                         Dim iRowCount As Integer = If(Me.DataSourceExternal.Tables.Contains("MacchinaProgettoView"), Me.DataSourceExternal.Tables("MacchinaProgettoView").Rows.Count, 0)
@@ -562,11 +562,11 @@ Namespace Import
                             ' preview rows.
                             labPreview.Text = String.Format(BaseApp.GetString("Scegliere le macchine da importare. In totale il file contiene {0} elementi."), cmdImportCommand.Progress.ItemCount)
 
-                            If enCheckVersionResult = enCheckFileVersion.VALID Then
+                            If enCheckVersionResult = enCheckFileVersion.SameVersion Then
                                 BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.result, BaseApp.GetString("Il file è valido."))
-                            ElseIf enCheckVersionResult = enCheckFileVersion.WARNING Then
+                            ElseIf enCheckVersionResult = enCheckFileVersion.NextVersion Then
                                 BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.warning, BaseApp.GetString("Il file è valido, ma è stato generato da una vecchia versione."))
-                            ElseIf enCheckVersionResult = enCheckFileVersion.ERROR_ISPREVIOUS Then
+                            ElseIf enCheckVersionResult = enCheckFileVersion.PreviousVersion Then
                                 BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.warning, BaseApp.GetStringFormat("Il file è stato generato da una versione successiva: alcune funzioni potrebbero non essere disponibili! {0}Fai click sul pulsante 'Dettagli' per maggiori informazioni.", Environment.NewLine))
                                 ' Assigned after the warning is logged. Logging appends to
                                 ' DumpContent through priLogEventTriggered, so this assignment
@@ -644,7 +644,7 @@ Namespace Import
         ''' </summary>
         Private Function priImport() As enImpExpOperationState
 
-            Dim enOpState As enImpExpOperationState = enImpExpOperationState.ALL_ERROR
+            Dim enOpState As enImpExpOperationState = enImpExpOperationState.Aborted
 
             Dim cmdImportCommand As DataObjectCommandImpExp = Nothing
             Dim pDeleCancel As EventHandler = Nothing
@@ -661,9 +661,9 @@ Namespace Import
                     ' IMPORT_LOADREFERENCE. In every other state the click is ignored by this
                     ' handler. It is removed in Finally, so it lives only for this run.
                     pDeleCancel = Sub(ByVal sender As Object, ByVal e As EventArgs)
-                                      If cmdImportCommand.OperationState = enImpExpOperationState.IMPORT_LOADREFERENCE Then
+                                      If cmdImportCommand.OperationState = enImpExpOperationState.ProcessingData Then
                                           cmdImportCommand.Canceled = True
-                                          cmdImportCommand.OperationState = enImpExpOperationState.ALL_ERROR
+                                          cmdImportCommand.OperationState = enImpExpOperationState.Aborted
                                       End If
                                   End Sub
                     AddHandler buCancel.Click, pDeleCancel
@@ -690,7 +690,7 @@ Namespace Import
                             If cmdImportCommand.Canceled Then Exit For
 
                             cmdImportCommand.KeyValue = gKey
-                            cmdImportCommand.KeyType = enKeyType.PrimaryKey
+                            cmdImportCommand.KeyType = enKeyType.Item
 
                             objImp.Execute(Me.ConsumerDataSource, cmdImportCommand)
 
@@ -719,7 +719,7 @@ Namespace Import
                     ' ALL_ERROR, and ALL_ERROR also suppresses the closing message.
                     enOpState = cmdImportCommand.OperationState
 
-                    If enOpState <> enImpExpOperationState.ALL_ERROR Then _
+                    If enOpState <> enImpExpOperationState.Aborted Then _
                         priShowImportMessage(cmdImportCommand, "CEM464.import:config.Execute.Finally.Message")
 
                     RemoveHandler cmdImportCommand.ExceptionThrown, AddressOf command_ExceptionThrown
@@ -777,7 +777,7 @@ Namespace Import
                 cmdImportCommand.ChildTables.Add("Statistiche")
 
                 cmdImportCommand.KeyValue = Nothing
-                cmdImportCommand.KeyType = enKeyType.None
+                cmdImportCommand.KeyType = enKeyType.Unknown
 
                 objImp.Execute(Me.ConsumerDataSource, cmdImportCommand)
 
@@ -857,7 +857,7 @@ Namespace Import
 
                 If Not String.IsNullOrEmpty(sImportMessage) Then
 
-                    Dim frmMsgBox As frmMsgBoxExtraInfo = New frmMsgBoxExtraInfo()
+                    Dim frmMsgBox As Framework.UI.frmMsgBoxExtraInfo = New Framework.UI.frmMsgBoxExtraInfo()
 
                     frmMsgBox.Info = sImportMessage
                     frmMsgBox.ReadOnlyInfo = True
@@ -1116,7 +1116,7 @@ Namespace Import
         Private Sub buOk_Click(ByVal sender As Object, ByVal e As EventArgs)
 
             ' Event 2701 fires only when the import did not end in ALL_ERROR.
-            If priImport() <> enImpExpOperationState.ALL_ERROR Then
+            If priImport() <> enImpExpOperationState.Aborted Then
                 If BaseApp.Current.EventMan.Generate(2701) Then
                     BaseApp.Current.EventMan.Display()
                 End If
@@ -1240,7 +1240,7 @@ Namespace Import
 
             If Not String.IsNullOrEmpty(Me.DumpContent) Then
 
-                Dim msg As frmMsgBoxExtraInfo = New frmMsgBoxExtraInfo()
+                Dim msg As Framework.UI.frmMsgBoxExtraInfo = New Framework.UI.frmMsgBoxExtraInfo()
                 msg.Info = Me.DumpContent
                 msg.ReadOnlyInfo = True
                 msg.CancelVisible = False

@@ -7,7 +7,7 @@ Imports Jallavik.Framework
 Namespace Import
 Public Class frmImportMessage
 	Inherits Form
-    Implements App.IAppWinStyle
+    Implements Global.Jallavik.Framework.App.IAppWinStyle
 
 	Public Property UserFeedback As enUserFeedback
 		Get
@@ -18,19 +18,19 @@ Public Class frmImportMessage
 			' on a new form the enum's default value leaves no option selected.
 			If (value = iUserFeedBack) Then Exit Property
 			iUserFeedBack = value
-			' Each radio's CheckedChanged handler writes the field again: all is create copy, yes
-			' is overwrite, force is overwrite if newer, no is skip.
+			' Each radio's CheckedChanged handler writes the field again: CreateCopy, Overwrite,
+			' OverwriteIfNewer or Skip.
 			Select Case iUserFeedBack
-				Case enUserFeedback.all
+				Case enUserFeedback.CreateCopy
                     opiCreateCopy.Checked = True
 
-				Case enUserFeedback.yes
+				Case enUserFeedback.Overwrite
                     opiOverwrite.Checked = True
 
-				Case enUserFeedback.force
+				Case enUserFeedback.OverwriteIfNewer
                     opiOverwriteNew.Checked = True
 
-				Case enUserFeedback.no
+				Case enUserFeedback.Skip
                     opiSkip.Checked = True
 
 			End Select
@@ -114,22 +114,22 @@ Public Class frmImportMessage
 	''' Any choice enables OK.
 	''' </summary>
 	Private Sub opiSkip_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles opiSkip.CheckedChanged
-		iUserFeedBack = enUserFeedback.no
+		iUserFeedBack = enUserFeedback.Skip
 		Me.buOk.Enabled = True
 	End Sub
 
 	Private Sub opiOverwrite_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles opiOverwrite.CheckedChanged
-		iUserFeedBack = enUserFeedback.yes
+		iUserFeedBack = enUserFeedback.Overwrite
 		Me.buOk.Enabled = True
 	End Sub
 
 	Private Sub opiOverwriteNew_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles opiOverwriteNew.CheckedChanged
-		iUserFeedBack = enUserFeedback.force
+		iUserFeedBack = enUserFeedback.OverwriteIfNewer
 		Me.buOk.Enabled = True
 	End Sub
 
 	Private Sub opiCreateCopy_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles opiCreateCopy.CheckedChanged
-		iUserFeedBack = enUserFeedback.all
+		iUserFeedBack = enUserFeedback.CreateCopy
 		Me.buOk.Enabled = True
 	End Sub
 

@@ -22,7 +22,7 @@ Namespace Import
 
 #Region "Variables"
 
-        Protected factory As DataObjects.Library.DataObjectFactory
+        Protected factory As Global.Jallavik.DataObjects.Library.DataObjectFactory
         Private sSystemConfigValue As String = String.Empty
 
 #End Region
@@ -47,7 +47,7 @@ Namespace Import
 
             ' Marks the whole import as cancelled after any exception from the command or from its
             ' progress object. Both events are routed here.
-            InternalCommand.OperationState = enImpExpOperationState.OperationCancelled
+            InternalCommand.OperationState = enImpExpOperationState.Aborted
         End Sub
 
         ''' <summary>
@@ -62,34 +62,34 @@ Namespace Import
             Windows.Forms.Application.DoEvents()
             Select Case InternalCommand.OperationState
 
-                Case enImpExpOperationState.OperationCancelled
+                Case enImpExpOperationState.Aborted
 
                     ' Event 2704 is displayed only if Generate returns True.
                     BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.Error, BaseApp.GetString("Operazione di importazione annullata."))
                     If BaseApp.Current.EventMan.Generate(2704) Then BaseApp.Current.EventMan.Display()
 
-                Case enImpExpOperationState.CheckingFile
+                Case enImpExpOperationState.CheckFile
 
                     BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.Info, BaseApp.GetStringFormat("Controllo validità del file {0}...", txtFileName.Text))
 
-                Case enImpExpOperationState.OperationSuccessfull
+                Case enImpExpOperationState.Completed
                     If Not InternalCommand.IsSimulation Then
                         BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.Info, BaseApp.GetString("Importazione effettuata con successo."))
                     Else
                         BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.Info, BaseApp.GetString("La simulazione dell'importazione è stata completata con successo."))
                     End If
 
-                Case enImpExpOperationState.Importing
+                Case enImpExpOperationState.ProcessingData
                     BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.Info, BaseApp.GetString("Importazione elementi in corso..."))
 
-                Case enImpExpOperationState.Saving
+                Case enImpExpOperationState.ProcessingFile
                     BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.Info, BaseApp.GetString("Salvataggio elementi in corso..."))
 
-                Case enImpExpOperationState.LoadingFile
+                Case enImpExpOperationState.ProcessingFile
                     BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.Info, BaseApp.GetStringFormat("Caricamento del file {0}...", txtFileName.Text))
 
                 ' Resets the labels and the icon to the state before a file is chosen.
-                Case enImpExpOperationState.NoOperation
+                Case enImpExpOperationState.SubNew
                     labProgresso.Text = BaseApp.GetString("Scegli un file per iniziare l'importazione.")
                     labFileError.Text = BaseApp.GetString("Nessun file selezionato.")
                     picFileError.Image = clGlobalLogger.SeverityPictureSize16(enGlobalLoggerSeverity.Info)
@@ -101,7 +101,7 @@ Namespace Import
             'Eseguilo l'aggiornamento e poi continua
 
             Windows.Forms.Application.DoEvents()
-            If InternalCommand.OperationState = enImpExpOperationState.Importing Then
+            If InternalCommand.OperationState = enImpExpOperationState.ProcessingData Then
                 ' Progress lines are logged only in the Importing state. Saving and other states
                 ' update the bar only.
                 BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.Info, String.Format(sStatus, InternalCommand.Progress.GlobalProgress))
@@ -130,7 +130,7 @@ Namespace Import
                 e.UserFeedBack = FormMessage.UserFeedback
             Else
                 ' Any result other than OK cancels the whole operation, not just this record.
-                InternalCommand.OperationState = enImpExpOperationState.OperationCancelled
+                InternalCommand.OperationState = enImpExpOperationState.Aborted
                 InternalCommand.Canceled = True
             End If
 
@@ -265,7 +265,7 @@ Namespace Import
                     ' This test depends on the order of the enum: every value below Wrong
                     ' (VersionOK, OutOfDate, MajorVersion) is accepted. A new member must be
                     ' placed on the correct side of Wrong.
-                    If enVersion < enCheckFileVersion.Wrong Then
+                    If enVersion < enCheckFileVersion.Unknown Then
 
                         ' Visibility is decided in Load from the system configuration. A hidden
                         ' button is never enabled.
@@ -280,11 +280,11 @@ Namespace Import
                             'Aspetta di scegliere un record prima di importare
 
                             labPreview.Text = String.Format(BaseApp.GetString("Scegliere una norma da importare. In totale il file contiene {0} elementi."), InternalCommand.Progress.ItemCount)
-                            If enVersion = enCheckFileVersion.VersionOK Then
+                            If enVersion = enCheckFileVersion.SameVersion Then
                                 BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.Info, BaseApp.GetString("Il file è valido."))
-                            ElseIf enVersion = enCheckFileVersion.OutOfDate Then
+                            ElseIf enVersion = enCheckFileVersion.PreviousVersion Then
                                 BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.Warning, BaseApp.GetString("Il file è valido, ma è stato generato da una vecchia versione."))
-                            ElseIf enVersion = enCheckFileVersion.MajorVersion Then
+                            ElseIf enVersion = enCheckFileVersion.NextVersion Then
                                 BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.Warning, BaseApp.GetStringFormat("Il file è stato generato da una versione successiva: alcune funzioni potrebbero non essere disponibili! {0}" & _
                                                                                                                         "Fai click sul pulsante 'Dettagli' per maggiori informazioni.", Environment.NewLine))
                                 ' AppendLine above also reaches logHandler, which appends to
@@ -360,7 +360,7 @@ Namespace Import
 
                         ' Execute runs synchronously, and the progress, state and feedback events
                         ' arrive in the handlers above while it runs.
-                        CType(factory.Create("Norma"), DataObjects.Library.Interfaces.IDataObject(Of DataSet)).Execute(DataSource, InternalCommand)
+                        CType(factory.Create("Norma"), Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet)).Execute(DataSource, InternalCommand)
 
 
                         'verifica se una o più norme si compongono di almeno un allegato RTF e almeno un BLOB
@@ -372,7 +372,7 @@ Namespace Import
                                 If InternalCommand.dsExternal.Tables("fraBLOB").Rows.Count > 0 AndAlso InternalCommand.dsExternal.Tables("relRTFAllegato").Rows.Count > 0 Then
                                     'inserisce i blob
                                     If Not InternalCommand.Canceled Then
-                                        Dim fp As DataObjects.Library.Interfaces.IDataObject(Of DataSet) = CType(factory.Create("fraBLOB"), DataObjects.Library.Interfaces.IDataObject(Of DataSet))
+                                        Dim fp As Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet) = CType(factory.Create("fraBLOB"), Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet))
                                         InternalCommand.ChildTables.Clear()
                                         InternalCommand.ChildTables.Add("fraBLOB")
                                         InternalCommand.ChildTables.Add("Statistiche")
@@ -386,7 +386,7 @@ Namespace Import
 
                                     'Inserisce gli allegati RTF
                                     If Not InternalCommand.Canceled Then
-                                        Dim fp As DataObjects.Library.Interfaces.IDataObject(Of DataSet) = CType(factory.Create("relRTFAllegato"), DataObjects.Library.Interfaces.IDataObject(Of DataSet))
+                                        Dim fp As Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet) = CType(factory.Create("relRTFAllegato"), Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet))
                                         InternalCommand.ChildTables.Clear()
                                         InternalCommand.ChildTables.Add("relRTFAllegato")
                                         InternalCommand.ChildTables.Add("Statistiche")
@@ -446,11 +446,11 @@ Namespace Import
                 strMsg = InternalCommand.ImportConfig(sKey)
 
                 If Not String.IsNullOrEmpty(strMsg) Then
-                    Dim f As frmMsgBoxExtraInfo
+                    Dim f As Framework.UI.frmMsgBoxExtraInfo
 
                     ' Cancel is shown only for the Execute key. For other keys the result matters
                     ' only if the user closes the dialog.
-                    f = New frmMsgBoxExtraInfo With {.Info = strMsg, .ReadOnlyInfo = True, .CancelVisible = (sKey = "CEM464.import:config.Execute.Message")}
+                    f = New Framework.UI.frmMsgBoxExtraInfo With {.Info = strMsg, .ReadOnlyInfo = True, .CancelVisible = (sKey = "CEM464.import:config.Execute.Message")}
 
                     bOK = (f.ShowDialog(Me) = DialogResult.OK)
 
@@ -469,7 +469,7 @@ Namespace Import
         ''' <remarks>         
         ''' </remarks>
         ''' -------------------------------------------------------------
-        Private Sub priLogOverWrite(ByVal e As DataObjects.Library.Events.RequestUserFeedBackEventArgs)
+        Private Sub priLogOverWrite(ByVal e As Global.Jallavik.DataObjects.Library.Events.RequestUserFeedBackEventArgs)
 
             Dim strText As String
 
@@ -627,7 +627,7 @@ Namespace Import
                 If factory Is Nothing Then
                     ' The factory creates the "Norma", "fraBLOB" and "relRTFAllegato" data objects
                     ' used by priImporta.
-                    factory = New DataObjects.Library.DataObjectFactory("cemfu.sqlclient", My.Application.Info.DirectoryPath)
+                    factory = New Global.Jallavik.DataObjects.Library.DataObjectFactory("cemfu.sqlclient", My.Application.Info.DirectoryPath)
                 End If
 
             End If
@@ -825,7 +825,7 @@ Namespace Import
 
             ' Success event 2701 is raised only when the import returned True and was not
             ' cancelled.
-            If InternalCommand.OperationState <> enImpExpOperationState.OperationCancelled Then
+            If InternalCommand.OperationState <> enImpExpOperationState.Aborted Then
                 If bOk AndAlso BaseApp.Current.EventMan.Generate(2701) Then BaseApp.Current.EventMan.Display()
             End If
 
@@ -835,9 +835,9 @@ Namespace Import
 
             ' buCancel also carries DialogResult.Cancel from the designer, so a click closes a
             ' modal dialog in any state. This handler only adds the cancel flags while importing.
-            If InternalCommand.OperationState = enImpExpOperationState.Importing Then
+            If InternalCommand.OperationState = enImpExpOperationState.ProcessingData Then
                 InternalCommand.Canceled = True
-                InternalCommand.OperationState = enImpExpOperationState.OperationCancelled
+                InternalCommand.OperationState = enImpExpOperationState.Aborted
             End If
 
         End Sub
@@ -952,12 +952,12 @@ Namespace Import
 
         Private Sub buDetail_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buDetail.Click
 
-            Dim nf As frmMsgBoxExtraInfo
+            Dim nf As Framework.UI.frmMsgBoxExtraInfo
 
             If Not String.IsNullOrEmpty(DumpContent) Then
 
 
-                nf = New frmMsgBoxExtraInfo With {.Info = DumpContent, .ReadOnlyInfo = True, .CancelVisible = False}
+                nf = New Framework.UI.frmMsgBoxExtraInfo With {.Info = DumpContent, .ReadOnlyInfo = True, .CancelVisible = False}
 
                 nf.ShowDialog()
 

@@ -32,7 +32,7 @@ Partial Class frmImportRaccolta
         Me.fraPreview = New System.Windows.Forms.GroupBox()
         Me.panPreview = New System.Windows.Forms.TableLayoutPanel()
         Me.labRaccolta = New System.Windows.Forms.Label()
-        Me.comRaccolta = New Jallavik.Framework.UI.ucComboBox()
+        Me.comRaccolta = New Jallavik.Framework.UI.ComboBoxes.ucComboBox()
         Me.panProgresso = New System.Windows.Forms.TableLayoutPanel()
         Me.cheSimulation = New System.Windows.Forms.CheckBox()
         Me.panTitolo = New System.Windows.Forms.Panel()
@@ -290,7 +290,7 @@ Partial Class frmImportRaccolta
     Friend WithEvents fraPreview As System.Windows.Forms.GroupBox
     Friend WithEvents panPreview As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents labRaccolta As System.Windows.Forms.Label
-    Friend WithEvents comRaccolta As Jallavik.Framework.UI.ucComboBox
+    Friend WithEvents comRaccolta As Global.Jallavik.Framework.UI.ComboBoxes.ucComboBox
     Protected WithEvents panTitolo As System.Windows.Forms.Panel
     Protected WithEvents labJunk As System.Windows.Forms.Label
     Protected WithEvents picIco As System.Windows.Forms.PictureBox

@@ -35,14 +35,14 @@ Public Class frmImportRaccolta
         InitializeComponent()
         ' Add any initialization after the InitializeComponent() call.
         ' Applica lo stile
-        App.BaseApp.Current.ApplyStyle(Me)
+        Framework.App.BaseApp.Current.ApplyStyle(Me)
 
         ' The current user's setting takes precedence. An empty or missing value falls back to the
         ' system user's setting.
-        If String.IsNullOrEmpty(Users.clUtente.CurrentUser.Configurazione("CEM464.ExpImp.System.Config")) Then
-            sSystemConfigValue = Users.clUtente.SystemUser.Configurazione("CEM464.ExpImp.System.Config")
+        If String.IsNullOrEmpty(Framework.Users.clUtente.CurrentUser.Configurazione("CEM464.ExpImp.System.Config")) Then
+            sSystemConfigValue = Framework.Users.clUtente.SystemUser.Configurazione("CEM464.ExpImp.System.Config")
         Else
-            sSystemConfigValue = Users.clUtente.CurrentUser.Configurazione("CEM464.ExpImp.System.Config")
+            sSystemConfigValue = Framework.Users.clUtente.CurrentUser.Configurazione("CEM464.ExpImp.System.Config")
         End If
 
         ' Inizializza
@@ -65,11 +65,11 @@ Public Class frmImportRaccolta
         End With
 
         ' Aiuto
-        Me.hlpProv.HelpNamespace = App.BaseApp.HelpFile
+        Me.hlpProv.HelpNamespace = Framework.App.BaseApp.HelpFile
 
-        Me.diaOpen.Filter = App.BaseApp.Current.GetDialogFilter("CEM")
+        Me.diaOpen.Filter = Framework.App.BaseApp.Current.GetDialogFilter("CEM")
 
-        sStatus = App.GetString("Importazione elementi in corso ({0}%)...")
+        sStatus = Framework.App.BaseApp.GetString("Importazione elementi in corso ({0}%)...")
 
         ' Init
         Me.diaOpen.FilterIndex = 1
@@ -96,10 +96,10 @@ Public Class frmImportRaccolta
     Private Sub command_ExceptionThrown(ByVal sender As DataObjectCommand, ByVal e As ExceptionThrownEventArgs)
         ' Errors raised by the command and by its progress object both end here. They report event
         ' 2702 with the file name and then cancel the operation.
-        App.BaseApp.Current.EventMan.Generate(2702, e.Exception, Me.InternalCommand.FileName)
-        App.BaseApp.Current.EventMan.Display()
+        Framework.App.BaseApp.Current.EventMan.Generate(2702, e.Exception, Me.InternalCommand.FileName)
+        Framework.App.BaseApp.Current.EventMan.Display()
         ' Stato: Operazione annullata
-        Me.InternalCommand.OperationState = enImpExpOperationState.Canceled
+        Me.InternalCommand.OperationState = enImpExpOperationState.Aborted
     End Sub
 
     ''' <summary>
@@ -113,41 +113,41 @@ Public Class frmImportRaccolta
         Application.DoEvents()
 
         Select Case Me.InternalCommand.OperationState
-            Case enImpExpOperationState.Canceled
+            Case enImpExpOperationState.Aborted
                 ' Stato: Operazione annulata
-                Me.labProgresso.Text = App.GetString("Operazione di importazione annullata.")
+                Me.labProgresso.Text = Framework.App.BaseApp.GetString("Operazione di importazione annullata.")
                 ' Display is called only when Generate returns True.
-                If (App.BaseApp.Current.EventMan.Generate(2704)) Then
-                    App.BaseApp.Current.EventMan.Display()
+                If (Framework.App.BaseApp.Current.EventMan.Generate(2704)) Then
+                    Framework.App.BaseApp.Current.EventMan.Display()
                 End If
 
-            Case enImpExpOperationState.Checking
+            Case enImpExpOperationState.CheckFile
                 ' Stato: Controllo della versione del file
-                Me.labFileError.Text = App.GetString("Controllo validità del file...")
+                Me.labFileError.Text = Framework.App.BaseApp.GetString("Controllo validità del file...")
 
             Case enImpExpOperationState.Completed
                 ' The same Completed state is reached by a simulation and by a real import, so the
                 ' message depends on the flag.
                 If (Not Me.InternalCommand.IsSimulation) Then
                     ' Stato: Importazione completata
-                    Me.labProgresso.Text = App.GetString("Importazione effettuata con successo.")
+                    Me.labProgresso.Text = Framework.App.BaseApp.GetString("Importazione effettuata con successo.")
                 Else
-                    Me.labProgresso.Text = App.GetString("La simulazione dell'importazione è stata completata con successo.")
+                    Me.labProgresso.Text = Framework.App.BaseApp.GetString("La simulazione dell'importazione è stata completata con successo.")
                 End If
 
 
-            Case enImpExpOperationState.Execution
+            Case enImpExpOperationState.ProcessingData
                 ' Stato: Esecuzione dell'operazione
-                Me.labProgresso.Text = App.GetString("Importazione elementi in corso...")
+                Me.labProgresso.Text = Framework.App.BaseApp.GetString("Importazione elementi in corso...")
 
-            Case enImpExpOperationState.Loading
+            Case enImpExpOperationState.ProcessingFile
                 ' Stato: Caricamento del file
-                Me.labFileError.Text = App.GetString("Caricamento del file...")
+                Me.labFileError.Text = Framework.App.BaseApp.GetString("Caricamento del file...")
 
-            Case enImpExpOperationState.Ready
+            Case enImpExpOperationState.SubNew
                 ' Stato: Pronto
-                Me.labProgresso.Text = App.GetString("Scegli un file per iniziare l'importazione.")
-                Me.labFileError.Text = App.GetString("Nessun file selezionato.")
+                Me.labProgresso.Text = Framework.App.BaseApp.GetString("Scegli un file per iniziare l'importazione.")
+                Me.labFileError.Text = Framework.App.BaseApp.GetString("Nessun file selezionato.")
         End Select
 
         Application.DoEvents()
@@ -162,7 +162,7 @@ Public Class frmImportRaccolta
         ' DoEvents lets the progress bar and label repaint during a long import.
         Application.DoEvents()
 
-        If (Me.InternalCommand.OperationState = enImpExpOperationState.Execution) Then
+        If (Me.InternalCommand.OperationState = enImpExpOperationState.ProcessingData) Then
             ' sStatus holds a {0} placeholder that receives the global progress.
             Me.labProgresso.Text = String.Format(Me.sStatus, Me.InternalCommand.Progress.GlobalProgress)
         End If
@@ -194,7 +194,7 @@ Public Class frmImportRaccolta
             e.UserFeedBack = FormMessage.UserFeedback
         Else
             ' Stato: Operazione annullata
-            Me.InternalCommand.OperationState = enImpExpOperationState.Canceled
+            Me.InternalCommand.OperationState = enImpExpOperationState.Aborted
             Me.InternalCommand.Canceled = True
         End If
     End Sub
@@ -262,7 +262,7 @@ Public Class frmImportRaccolta
             ' Clearing isLoaded makes LoadFile read the file again even if the same name is
             ' chosen.
             Me.InternalCommand.isLoaded = False
-            Me.labRaccolta.Text = App.GetString("Raccolte contenute nel file:")
+            Me.labRaccolta.Text = Framework.App.BaseApp.GetString("Raccolte contenute nel file:")
             If Me.InternalCommand.LoadFile Then
                 ' The file's version is checked against the local dataset before any collection is
                 ' listed.
@@ -278,7 +278,7 @@ Public Class frmImportRaccolta
                             If (grpRow.IsGruppoTematicoNull = False) Then
                                 Dim gruppo As String = grpRow.GruppoTematico.Trim
                                 If (String.IsNullOrEmpty(gruppo) = False) Then
-                                    Dim item As New UI.ucComboBox.ImageComboBoxItem
+                                    Dim item As New Framework.UI.ComboBoxes.ImageComboBoxItem
                                     item.Text = gruppo
                                     item.Item = gruppo
                                     Me.comRaccolta.Items.Add(item)
@@ -286,29 +286,29 @@ Public Class frmImportRaccolta
                             End If
                         Next
                         ' ItemCount is the total for the whole file, not for one collection.
-                        Me.labRaccolta.Text = String.Format(App.GetString("Scegliere una raccolta da importare. In totale il file contiene {0} elementi."), Me.InternalCommand.Progress.ItemCount)
-                        Me.labFileError.Text = App.GetString("Il file è valido.")
-                        Me.labProgresso.Text = App.GetString("Scegliere una raccolta dal menù a tendina per iniziare l'importazione.")
+                        Me.labRaccolta.Text = String.Format(Framework.App.BaseApp.GetString("Scegliere una raccolta da importare. In totale il file contiene {0} elementi."), Me.InternalCommand.Progress.ItemCount)
+                        Me.labFileError.Text = Framework.App.BaseApp.GetString("Il file è valido.")
+                        Me.labProgresso.Text = Framework.App.BaseApp.GetString("Scegliere una raccolta dal menù a tendina per iniziare l'importazione.")
                     Else
-                        Me.labFileError.Text = App.GetString("Questo file non contiene alcuna raccolta.")
-                        Me.labProgresso.Text = App.GetString("Scegli un file per iniziare l'importazione.")
+                        Me.labFileError.Text = Framework.App.BaseApp.GetString("Questo file non contiene alcuna raccolta.")
+                        Me.labProgresso.Text = Framework.App.BaseApp.GetString("Scegli un file per iniziare l'importazione.")
                     End If
 
                     'visualizzo configurazione
                     priShowMessage("CEM464.import:config.CheckVersion.Message")
 
                 Else
-                    Me.labFileError.Text = App.GetString("Il formato o la versione del file non è valido.")
+                    Me.labFileError.Text = Framework.App.BaseApp.GetString("Il formato o la versione del file non è valido.")
                 End If
             Else
-                Me.labFileError.Text = App.GetString("Non è stato possibile caricare il file.")
+                Me.labFileError.Text = Framework.App.BaseApp.GetString("Non è stato possibile caricare il file.")
             End If
             ' The bar is reset on every path except an exception.
             Me.proProgresso.Value = 0
         Catch ex As Exception
             ' On an exception only the label reports it, and Ok and the options button stay
             ' disabled.
-            Me.labFileError.Text = App.GetString("Si è verificata un'eccezione non prevista.")
+            Me.labFileError.Text = Framework.App.BaseApp.GetString("Si è verificata un'eccezione non prevista.")
         End Try
     End Sub
 
@@ -331,8 +331,8 @@ Public Class frmImportRaccolta
                 AndAlso Me.InternalCommand.dsExternal.Tables.Contains("fraBLOB") _
                 AndAlso Me.InternalCommand.dsExternal.Tables("fraBLOB").Rows.Count > 0 _
                 AndAlso Me.InternalCommand.Canceled = False) Then
-                    Dim Obj As IDataObject(Of DataSet) = DirectCast(factory.Create("fraBLOB"),  _
-                                                                    IDataObject(Of DataSet))
+                    Dim Obj As Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet) = DirectCast(factory.Create("fraBLOB"),  _
+                                                                    Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet))
                     ' The same command object is reused for both steps, so its child table list is
                     ' rebuilt each time.
                     Me.InternalCommand.ChildTables.Clear()
@@ -356,8 +356,8 @@ Public Class frmImportRaccolta
                     Me.InternalCommand.KeyValue = " GruppoTematico = '" & nome.Replace("'", "''") & "' "
                     ' Ok stays disabled after an import until a collection is selected again.
                     Me.buOk.Enabled = False
-                    Dim Obj As IDataObject(Of DataSet) = DirectCast(factory.Create("norCartello"),  _
-                                                                    IDataObject(Of DataSet))
+                    Dim Obj As Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet) = DirectCast(factory.Create("norCartello"),  _
+                                                                    Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet))
                     Obj.Execute(Me.DataSource, Me.InternalCommand)
                 End If
 
@@ -384,7 +384,7 @@ Public Class frmImportRaccolta
 
             If (Not String.IsNullOrEmpty(sMessage)) Then
 
-                With New frmMsgBoxExtraInfo
+                With New Framework.UI.frmMsgBoxExtraInfo
 
                     .Info = sMessage
                     .ReadOnlyInfo = True
@@ -457,9 +457,9 @@ Public Class frmImportRaccolta
         Me.priImporta()
         ' Event 2701 is raised after a simulation as well as after a real import, but not after a
         ' cancel.
-        If (Me.InternalCommand.OperationState <> enImpExpOperationState.Canceled) Then
-            If (App.BaseApp.Current.EventMan.Generate(2701)) Then
-                App.BaseApp.Current.EventMan.Display()
+        If (Me.InternalCommand.OperationState <> enImpExpOperationState.Aborted) Then
+            If (Framework.App.BaseApp.Current.EventMan.Generate(2701)) Then
+                Framework.App.BaseApp.Current.EventMan.Display()
             End If
         End If
     End Sub
@@ -468,10 +468,10 @@ Public Class frmImportRaccolta
     Private Sub buCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles buCancel.Click
         ' Cancel only sets the flag while an import is executing. At any other time the button's
         ' DialogResult simply closes the dialog.
-        If (Me.InternalCommand.OperationState = enImpExpOperationState.Execution) Then
+        If (Me.InternalCommand.OperationState = enImpExpOperationState.ProcessingData) Then
             ' priImporta checks this flag between its steps.
             Me.InternalCommand.Canceled = True
-            Me.InternalCommand.OperationState = enImpExpOperationState.Canceled
+            Me.InternalCommand.OperationState = enImpExpOperationState.Aborted
         End If
     End Sub
 
@@ -491,9 +491,9 @@ Public Class frmImportRaccolta
         Me.labAvvisoSimulato.Visible = Me.InternalCommand.IsSimulation
 
         If Me.InternalCommand.IsSimulation Then
-            Me.buOk.Text = App.GetString("&Simula")
+            Me.buOk.Text = Framework.App.BaseApp.GetString("&Simula")
         Else
-            Me.buOk.Text = App.GetString("&Importa")
+            Me.buOk.Text = Framework.App.BaseApp.GetString("&Importa")
         End If
     End Sub
 
@@ -505,7 +505,7 @@ Public Class frmImportRaccolta
                 .SetUnCheckAsStringEmpty = True
                 .Text = Me.buImportConfig.Text
                 ' TitleWin is itself a format string that takes the button text and the two verbs.
-                .TitleWin = String.Format(.TitleWin, Me.buImportConfig.Text, App.GetString("Importare").ToLower, App.GetString("Importati da").ToLower)
+                .TitleWin = String.Format(.TitleWin, Me.buImportConfig.Text, Framework.App.BaseApp.GetString("Importare").ToLower, Framework.App.BaseApp.GetString("Importati da").ToLower)
                 If Not String.IsNullOrEmpty(sImportConfigValue) Then
                     Dim sMakeArray() As String = sImportConfigValue.Split(CChar(","))
                     Dim iCounter As Integer = 1
@@ -521,7 +521,7 @@ Public Class frmImportRaccolta
 
                 'dati utente
                 Dim sSelect As String = " Dato LIKE '%export:config%' OR Dato LIKE '%import:config%' "
-                Dim rsDati() As DataRow = Users.clUtente.CurrentUser.EsportaConfigurazione(sSelect, DataViewRowState.None)
+                Dim rsDati() As DataRow = Framework.Users.clUtente.CurrentUser.EsportaConfigurazione(sSelect, DataViewRowState.None)
                 If Not rsDati Is Nothing AndAlso rsDati.Length > 0 Then
                     For Each dr As DataRow In rsDati
                         Dim sKey As String = If(dr.IsNull("Dato"), String.Empty, dr("Dato").ToString.Trim)

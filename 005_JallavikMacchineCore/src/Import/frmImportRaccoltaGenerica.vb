@@ -39,7 +39,7 @@ Public Class frmImportRaccoltaGenerica
     ''' Handles exceptions from both the command and its Progress object. Any exception aborts the
     ''' operation.
     ''' </summary>
-    Private Sub command_ExceptionThrown(ByVal sender As DataObjects.Library.DataObjectCommand, ByVal e As ExceptionThrownEventArgs)
+    Private Sub command_ExceptionThrown(ByVal sender As Global.Jallavik.DataObjects.Library.DataObjectCommand, ByVal e As Global.Jallavik.DataObjects.Library.Events.ExceptionThrownEventArgs)
         BaseApp.Current.EventMan.Generate(2702, e.Exception, {InternalCommand.FileName})
         BaseApp.Current.EventMan.Display()
         InternalCommand.OperationState = enImpExpOperationState.Aborted
@@ -58,7 +58,7 @@ Public Class frmImportRaccoltaGenerica
                 If BaseApp.Current.EventMan.Generate(2704) Then
                     BaseApp.Current.EventMan.Display()
                 End If
-            Case enImpExpOperationState.Validation
+            Case enImpExpOperationState.CheckFile
                 BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.Info, BaseApp.GetStringFormat("Controllo validità del file {0}...", txtFileName.Text))
             Case enImpExpOperationState.Completed
                 If Not InternalCommand.IsSimulation Then
@@ -67,13 +67,13 @@ Public Class frmImportRaccoltaGenerica
                 Else
                     BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.Info, BaseApp.GetString("La simulazione dell'importazione è stata completata con successo."))
                 End If
-            Case enImpExpOperationState.Importing
+            Case enImpExpOperationState.ProcessingData
                 BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.Info, BaseApp.GetString("Importazione elementi in corso..."))
-            Case enImpExpOperationState.Saving
+            Case enImpExpOperationState.ProcessingFile
                 BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.Info, BaseApp.GetString("Salvataggio elementi in corso..."))
-            Case enImpExpOperationState.Load
+            Case enImpExpOperationState.ProcessingFile
                 BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.Info, BaseApp.GetStringFormat("Caricamento del file {0}...", txtFileName.Text))
-            Case enImpExpOperationState.NULL
+            Case enImpExpOperationState.SubNew
                 labProgresso.Text = BaseApp.GetString("Scegli un file per iniziare l'importazione.")
                 labFileError.Text = BaseApp.GetString("Nessun file selezionato.")
                 picFileError.Image = clGlobalLogger.SeverityPictureSize16(enGlobalLoggerSeverity.Info)
@@ -85,7 +85,7 @@ Public Class frmImportRaccoltaGenerica
     Private Sub command_progress_ProgressChanged(ByVal sender As Object, ByVal e As EventArgs)
         Application.DoEvents()
 
-        If InternalCommand.OperationState = enImpExpOperationState.Importing Then
+        If InternalCommand.OperationState = enImpExpOperationState.ProcessingData Then
             ' sStatus has a single {0} for the percentage and is built in the constructor.
             BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.Info, String.Format(sStatus, InternalCommand.Progress.GlobalProgress))
         End If
@@ -209,7 +209,7 @@ Public Class frmImportRaccoltaGenerica
                 Dim enCheck As enCheckFileVersion = InternalCommand.CheckVersion(DataSource, sVersion)
                 ' Any result declared before Invalid in enCheckFileVersion counts as loadable.
                 ' Adding a new enum member before Invalid makes it acceptable here.
-                If enCheck < enCheckFileVersion.Invalid Then
+                If enCheck < enCheckFileVersion.Unknown Then
                     If buImportConfig.Visible Then
                         buImportConfig.Enabled = True
                     End If
@@ -298,11 +298,11 @@ Public Class frmImportRaccoltaGenerica
                         labPreview.Text = String.Format(BaseApp.GetString("Scegliere una raccolta da importare. In totale il file contiene {0} elementi."), InternalCommand.Progress.ItemCount)
 
                         Select Case enCheck
-                            Case enCheckFileVersion.Valid
+                            Case enCheckFileVersion.SameVersion
                                 BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.Info, BaseApp.GetString("Il file è valido."))
-                            Case enCheckFileVersion.OldButValid
+                            Case enCheckFileVersion.PreviousVersion
                                 BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.Warning, BaseApp.GetString("Il file è valido, ma è stato generato da una vecchia versione."))
-                            Case enCheckFileVersion.NewButValid
+                            Case enCheckFileVersion.NextVersion
                                 BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.Warning, BaseApp.GetStringFormat("Il file è stato generato da una versione successiva: alcune funzioni potrebbero non essere disponibili! {0}Fai click sul pulsante 'Dettagli' per maggiori informazioni.", Environment.NewLine))
                                 DumpContent = BaseApp.GetStringFormat("Funzioni non disponibili: {0}{1}", Environment.NewLine, sVersion)
                         End Select
@@ -384,7 +384,7 @@ Public Class frmImportRaccoltaGenerica
 
                         If sTabella = "docFTVR.SCX" Then
                             InternalCommand.KeyValue = System.Guid.Parse(sGruppoTematico)
-                            InternalCommand.KeyType = enKeyType.Primary
+                            InternalCommand.KeyType = enKeyType.Item
                             InternalCommand.ChildTables.Add("FascicoloTecnico")
                             InternalCommand.ChildTables.Add("docFTVR")
                             InternalCommand.ChildTables.Add("docFTVRScheda")
@@ -437,7 +437,7 @@ Public Class frmImportRaccoltaGenerica
             If Not String.IsNullOrEmpty(sConfig) Then
                 ' Only the pre-import prompt shows Cancel, so it is the only prompt meant to stop
                 ' the import. An empty config value shows no dialog and returns True.
-                bSuccess = (New frmMsgBoxExtraInfo With {.Info = sConfig, .ReadOnlyInfo = True, .CancelVisible = (sKey = "CEM464.import:config.Execute.Message")}).ShowDialog(Me) = System.Windows.Forms.DialogResult.OK
+                bSuccess = (New Framework.UI.frmMsgBoxExtraInfo With {.Info = sConfig, .ReadOnlyInfo = True, .CancelVisible = (sKey = "CEM464.import:config.Execute.Message")}).ShowDialog(Me) = System.Windows.Forms.DialogResult.OK
             End If
         End If
 
@@ -530,7 +530,7 @@ Public Class frmImportRaccoltaGenerica
     Private Sub buCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles buCancel.Click
         ' Outside the Importing state nothing is flagged. The button's DialogResult closes the
         ' dialog.
-        If InternalCommand.OperationState = enImpExpOperationState.Importing Then
+        If InternalCommand.OperationState = enImpExpOperationState.ProcessingData Then
             InternalCommand.Canceled = True
             InternalCommand.OperationState = enImpExpOperationState.Aborted
         End If
@@ -702,7 +702,7 @@ Public Class frmImportRaccoltaGenerica
 
     Private Sub buDetail_Click(sender As Object, e As EventArgs) Handles buDetail.Click
         If Not String.IsNullOrEmpty(DumpContent) Then
-            Dim frmView As New frmMsgBoxExtraInfo With {.Info = DumpContent, .ReadOnlyInfo = True, .CancelVisible = False}
+            Dim frmView As New Framework.UI.frmMsgBoxExtraInfo With {.Info = DumpContent, .ReadOnlyInfo = True, .CancelVisible = False}
             frmView.ShowDialog()
         End If
     End Sub

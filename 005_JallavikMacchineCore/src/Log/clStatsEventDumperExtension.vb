@@ -19,7 +19,7 @@ Public Class clStatsEventDumperExtension
         MyBase.New(cParentNEW)
 
         ' Nothing when no "Stats.DS" global object exists; every member below checks for that.
-        dicStats = App.BaseApp.Current.GlobalObject("Stats.DS")
+        dicStats = Framework.App.BaseApp.Current.GlobalObject("Stats.DS")
     End Sub
 
 

@@ -220,7 +220,7 @@ Namespace UI
 
             Catch ex As Exception
                 tabCellInfo = Nothing
-                App.BaseApp.Current.GlobalLogger.Append(ex)
+                Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
             End Try
 
             Return tabCellInfo
@@ -249,7 +249,7 @@ Namespace UI
         Private sPL As String = "00"
         Private sSIL As String = "00"
 
-        Private sName As String = App.BaseApp.GetString("ISO/TR 14121-2:2013 p. 6.5 Metodo ibrido")
+        Private sName As String = Framework.App.BaseApp.GetString("ISO/TR 14121-2:2013 p. 6.5 Metodo ibrido")
 
 #End Region
 
@@ -360,17 +360,17 @@ Namespace UI
             Get
                 Select Case SeValue
                     Case 0
-                        Return App.BaseApp.GetString("Non definito")
+                        Return Framework.App.BaseApp.GetString("Non definito")
                     Case 1, 16
-                        Return App.BaseApp.GetString("Reversibile, pronto soccorso")
+                        Return Framework.App.BaseApp.GetString("Reversibile, pronto soccorso")
                     Case 2, 32
-                        Return App.BaseApp.GetString("Reversibile, attenzione medica")
+                        Return Framework.App.BaseApp.GetString("Reversibile, attenzione medica")
                     Case 3, 48
-                        Return App.BaseApp.GetString("Permanente, perdita di dita")
+                        Return Framework.App.BaseApp.GetString("Permanente, perdita di dita")
                     Case 4, 64
-                        Return App.BaseApp.GetString("Morte, perdita di un occhio o di un braccio")
+                        Return Framework.App.BaseApp.GetString("Morte, perdita di un occhio o di un braccio")
                     Case Else
-                        Return App.BaseApp.GetStringFormat("Gravità: {0}", SeValue)
+                        Return Framework.App.BaseApp.GetStringFormat("Gravità: {0}", SeValue)
                 End Select
             End Get
         End Property
@@ -383,19 +383,19 @@ Namespace UI
             Get
                 Select Case FrValue
                     Case 0
-                        Return App.BaseApp.GetString("Non definito")
+                        Return Framework.App.BaseApp.GetString("Non definito")
                     Case 2
-                        Return App.BaseApp.GetString("Fr > 1a")
+                        Return Framework.App.BaseApp.GetString("Fr > 1a")
                     Case 3
-                        Return App.BaseApp.GetString("14gg < Fr <= 1a")
+                        Return Framework.App.BaseApp.GetString("14gg < Fr <= 1a")
                     Case 4
-                        Return App.BaseApp.GetString("24h < Fr <= 14gg")
+                        Return Framework.App.BaseApp.GetString("24h < Fr <= 14gg")
                     Case 5
-                        Return App.BaseApp.GetString("1h < Fr <= 24h")
+                        Return Framework.App.BaseApp.GetString("1h < Fr <= 24h")
                     Case 6
-                        Return App.BaseApp.GetString("Fr <= 1h")
+                        Return Framework.App.BaseApp.GetString("Fr <= 1h")
                     Case Else
-                        Return App.BaseApp.GetStringFormat("Frequenza: {0}", FrValue)
+                        Return Framework.App.BaseApp.GetStringFormat("Frequenza: {0}", FrValue)
                 End Select
             End Get
         End Property
@@ -404,19 +404,19 @@ Namespace UI
             Get
                 Select Case PrValue
                     Case 0
-                        Return App.BaseApp.GetString("Non definito")
+                        Return Framework.App.BaseApp.GetString("Non definito")
                     Case 1
-                        Return App.BaseApp.GetString("Trascurabile")
+                        Return Framework.App.BaseApp.GetString("Trascurabile")
                     Case 2
-                        Return App.BaseApp.GetString("Raramente")
+                        Return Framework.App.BaseApp.GetString("Raramente")
                     Case 3
-                        Return App.BaseApp.GetString("Possibile")
+                        Return Framework.App.BaseApp.GetString("Possibile")
                     Case 4
-                        Return App.BaseApp.GetString("Probabile")
+                        Return Framework.App.BaseApp.GetString("Probabile")
                     Case 5
-                        Return App.BaseApp.GetString("Molto alta")
+                        Return Framework.App.BaseApp.GetString("Molto alta")
                     Case Else
-                        Return App.BaseApp.GetStringFormat("Probabilità: {0}", PrValue)
+                        Return Framework.App.BaseApp.GetStringFormat("Probabilità: {0}", PrValue)
                 End Select
             End Get
         End Property
@@ -428,15 +428,15 @@ Namespace UI
             Get
                 Select Case AvValue
                     Case 0
-                        Return App.BaseApp.GetString("Non definito")
+                        Return Framework.App.BaseApp.GetString("Non definito")
                     Case 1
-                        Return App.BaseApp.GetString("Probabile")
+                        Return Framework.App.BaseApp.GetString("Probabile")
                     Case 3
-                        Return App.BaseApp.GetString("Possibile")
+                        Return Framework.App.BaseApp.GetString("Possibile")
                     Case 5
-                        Return App.BaseApp.GetString("Impossibile")
+                        Return Framework.App.BaseApp.GetString("Impossibile")
                     Case Else
-                        Return App.BaseApp.GetStringFormat("Evitabilità: {0}", AvValue)
+                        Return Framework.App.BaseApp.GetStringFormat("Evitabilità: {0}", AvValue)
                 End Select
             End Get
         End Property
@@ -456,9 +456,9 @@ Namespace UI
                     Dim sPLValue As String = sPL.Substring(1)
 
                     If (sDigit = "1") Then
-                        sPL = String.Format(FORMATMASK, App.BaseApp.GetString("PL (Performance Level) richiesto"), sPLValue)
+                        sPL = String.Format(FORMATMASK, Framework.App.BaseApp.GetString("PL (Performance Level) richiesto"), sPLValue)
                     ElseIf (sDigit = "9") Then
-                        sPL = String.Format(FORMATMASK, App.BaseApp.GetString("PL (Performance Level)"), sPLValue)
+                        sPL = String.Format(FORMATMASK, Framework.App.BaseApp.GetString("PL (Performance Level)"), sPLValue)
                     End If
 
                 End If
@@ -476,9 +476,9 @@ Namespace UI
                     Dim sSILValue As String = sSIL.Substring(1)
 
                     If (sDigit = "1") Then
-                        sSIL = String.Format(FORMATMASK, App.BaseApp.GetString("SIL (Safety Integrity Level) richiesto"), sSILValue)
+                        sSIL = String.Format(FORMATMASK, Framework.App.BaseApp.GetString("SIL (Safety Integrity Level) richiesto"), sSILValue)
                     ElseIf (sDigit = "9") Then
-                        sSIL = String.Format(FORMATMASK, App.BaseApp.GetString("SIL (Safety Integrity Level)"), sSILValue)
+                        sSIL = String.Format(FORMATMASK, Framework.App.BaseApp.GetString("SIL (Safety Integrity Level)"), sSILValue)
                     End If
                 Else
                     sSIL = Me.SILValue
@@ -607,11 +607,11 @@ Namespace UI
                     Case enISOActionRequired.OK
                         Return "OK"
                     Case enISOActionRequired.SafetySuggested
-                        Return App.BaseApp.GetString("Suggerite misure di sicurezza")
+                        Return Framework.App.BaseApp.GetString("Suggerite misure di sicurezza")
                     Case enISOActionRequired.SafetyRequired
-                        Return App.BaseApp.GetString("Richieste misure di sicurezza")
+                        Return Framework.App.BaseApp.GetString("Richieste misure di sicurezza")
                     Case Else
-                        Return App.BaseApp.GetString("N.D.")
+                        Return Framework.App.BaseApp.GetString("N.D.")
                 End Select
             End Get
         End Property
@@ -820,7 +820,7 @@ Namespace UI
 
             Catch ex As Exception
                 bOK = False
-                App.BaseApp.Current.GlobalLogger.Append(ex)
+                Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
             End Try
 
             Return bOK
@@ -834,7 +834,7 @@ Namespace UI
         Public Function DrawTable() As Image
             Dim imgInput As Image = Nothing
 
-            Dim objResources As Object = App.BaseApp.GetResource("SRShortTable")
+            Dim objResources As Object = Framework.App.BaseApp.GetResource("SRShortTable")
             If (objResources IsNot Nothing AndAlso TypeOf objResources Is Image) Then
                 imgInput = DirectCast(objResources, Image)
             End If
@@ -926,7 +926,7 @@ Namespace UI
 
             Catch ex As Exception
                 imgInput = Nothing
-                App.BaseApp.Current.GlobalLogger.Append(ex)
+                Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
             End Try
 
             Return imgInput
@@ -973,15 +973,15 @@ Namespace UI
                 Dim sField As String = String.Empty
                 Select Case iItem
                     Case enISOSingleItem.Severity
-                        sField = App.BaseApp.GetString("Gravità")
+                        sField = Framework.App.BaseApp.GetString("Gravità")
                     Case enISOSingleItem.Frequency
-                        sField = App.BaseApp.GetString("Frequenza")
+                        sField = Framework.App.BaseApp.GetString("Frequenza")
                     Case enISOSingleItem.Probability
-                        sField = App.BaseApp.GetString("Probabilità")
+                        sField = Framework.App.BaseApp.GetString("Probabilità")
                     Case enISOSingleItem.Avoidance
-                        sField = App.BaseApp.GetString("Evitabilità")
+                        sField = Framework.App.BaseApp.GetString("Evitabilità")
                     Case enISOSingleItem.ClassCL
-                        sField = App.BaseApp.GetString("Classe Cl")
+                        sField = Framework.App.BaseApp.GetString("Classe Cl")
                     Case Else
                         sField = String.Empty
                 End Select
@@ -1150,7 +1150,7 @@ Namespace UI
 
 
                 Catch ex As Exception
-                    App.BaseApp.Current.GlobalLogger.Append(ex)
+                    Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
                 End Try
 
 
@@ -1285,18 +1285,18 @@ Namespace UI
                                     Dim sActionDs As String = String.Empty
                                     Dim iClass As Integer = 0
                                     If (Not IsNumeric(sCopyItem)) Then
-                                        sActionDs = App.BaseApp.GetString("Non definito") & "."
+                                        sActionDs = Framework.App.BaseApp.GetString("Non definito") & "."
                                     Else
                                         iClass = CInt(sCopyItem)
                                         Select Case ActionRequired(iClass, sSeValue)
                                             Case enISOActionRequired.OK
                                                 sActionDs = "OK"
                                             Case enISOActionRequired.SafetySuggested
-                                                sActionDs = App.BaseApp.GetString("Suggerite misure di sicurezza")
+                                                sActionDs = Framework.App.BaseApp.GetString("Suggerite misure di sicurezza")
                                             Case enISOActionRequired.SafetyRequired
-                                                sActionDs = App.BaseApp.GetString("Richieste misure di sicurezza")
+                                                sActionDs = Framework.App.BaseApp.GetString("Richieste misure di sicurezza")
                                             Case Else
-                                                sActionDs = App.BaseApp.GetString("N.D.")
+                                                sActionDs = Framework.App.BaseApp.GetString("N.D.")
                                         End Select
                                     End If
 
@@ -1307,11 +1307,11 @@ Namespace UI
                                     Dim sPL As String = String.Empty
 
                                     If (Left$(sRawItem, 1) = "1") Then
-                                        sPL = " - " & App.BaseApp.GetString("PL (Performance Level) richiesto") & ": " & Right$(sRawItem, 1)
-                                        sSurvey = App.BaseApp.GetString("Prestazione richiesta della funzione di sicurezza per eliminare/ridurre il rischio") & sRet & System.Environment.NewLine & sPL
+                                        sPL = " - " & Framework.App.BaseApp.GetString("PL (Performance Level) richiesto") & ": " & Right$(sRawItem, 1)
+                                        sSurvey = Framework.App.BaseApp.GetString("Prestazione richiesta della funzione di sicurezza per eliminare/ridurre il rischio") & sRet & System.Environment.NewLine & sPL
                                     ElseIf (Left$(sRawItem, 1) = "9") Then
-                                        sPL = " - " & App.BaseApp.GetString("PL (Performance Level)") & ": " & Right$(sRawItem, 1)
-                                        sSurvey = App.BaseApp.GetString("Prestazione calcolata della funzione di sicurezza dopo la riduzione del rischio") & sRet & System.Environment.NewLine & sPL
+                                        sPL = " - " & Framework.App.BaseApp.GetString("PL (Performance Level)") & ": " & Right$(sRawItem, 1)
+                                        sSurvey = Framework.App.BaseApp.GetString("Prestazione calcolata della funzione di sicurezza dopo la riduzione del rischio") & sRet & System.Environment.NewLine & sPL
                                     End If
 
                                 Case enISOSingleItem.SIL
@@ -1319,19 +1319,19 @@ Namespace UI
                                     Dim sSIL As String = String.Empty
 
                                     If (Left$(sRawItem, 1) = "1") Then
-                                        sSIL = " - " & App.BaseApp.GetString("SIL (Safety Integrity Level) richiesto") & ": " & Right$(sRawItem, 1)
+                                        sSIL = " - " & Framework.App.BaseApp.GetString("SIL (Safety Integrity Level) richiesto") & ": " & Right$(sRawItem, 1)
                                         ' A SIL line joins the heading PL already set; if PL set
                                         ' none, SIL supplies its own. With PL required and SIL
                                         ' calculated, the heading stays the required one.
                                         If (sSurvey = String.Empty) Then
-                                            sSurvey = App.BaseApp.GetString("Prestazione richiesta della funzione di sicurezza per eliminare/ridurre il rischio") & sRet & System.Environment.NewLine & sSIL
+                                            sSurvey = Framework.App.BaseApp.GetString("Prestazione richiesta della funzione di sicurezza per eliminare/ridurre il rischio") & sRet & System.Environment.NewLine & sSIL
                                         Else
                                             sSurvey = sSurvey & sRet & System.Environment.NewLine & sSIL
                                         End If
                                     ElseIf (Left$(sRawItem, 1) = "9") Then
-                                        sSIL = " - " & App.BaseApp.GetString("SIL (Safety Integrity Level)") & ": " & Right$(sRawItem, 1)
+                                        sSIL = " - " & Framework.App.BaseApp.GetString("SIL (Safety Integrity Level)") & ": " & Right$(sRawItem, 1)
                                         If (sSurvey = String.Empty) Then
-                                            sSurvey = App.BaseApp.GetString("Prestazione calcolata della funzione di sicurezza dopo la riduzione del rischio") & sRet & System.Environment.NewLine & sSIL
+                                            sSurvey = Framework.App.BaseApp.GetString("Prestazione calcolata della funzione di sicurezza dopo la riduzione del rischio") & sRet & System.Environment.NewLine & sSIL
                                         Else
                                             sSurvey = sSurvey & sRet & System.Environment.NewLine & sSIL
                                         End If
@@ -1354,9 +1354,9 @@ Namespace UI
                     ' none.
                     Select Case sPeople.ToUpperInvariant
                         Case "P01"
-                            sTitle = String.Format(sTitle, App.BaseApp.GetString("Singolo operatore"), sRet, System.Environment.NewLine)
+                            sTitle = String.Format(sTitle, Framework.App.BaseApp.GetString("Singolo operatore"), sRet, System.Environment.NewLine)
                         Case "P99"
-                            sTitle = String.Format(sTitle, App.BaseApp.GetString("Più operatori"), sRet, System.Environment.NewLine)
+                            sTitle = String.Format(sTitle, Framework.App.BaseApp.GetString("Più operatori"), sRet, System.Environment.NewLine)
                         Case Else
                             sTitle = String.Empty
                     End Select
@@ -1375,7 +1375,7 @@ Namespace UI
 
             Catch ex As Exception
                 sResult = String.Empty
-                App.BaseApp.Current.GlobalLogger.Append(ex)
+                Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
             End Try
 
             Return sResult
@@ -1511,7 +1511,7 @@ Namespace UI
 
             Catch ex As Exception
                 iResult = Nothing
-                App.BaseApp.Current.GlobalLogger.Append(ex)
+                Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
             End Try
 
             Return iResult

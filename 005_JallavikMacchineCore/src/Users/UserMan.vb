@@ -13,7 +13,7 @@ Namespace Users
     ''' Classe contenente la logica di gestione dati per gli oggetti <see cref="clUtente">clUtente</see>
     ''' </summary>
     Public Class UserMan
-        Implements DataObjects.Library.Interfaces.IFactoryConsumer
+        Implements Global.Jallavik.DataObjects.Library.Interfaces.IFactoryConsumer
 
         ''' <summary>
         ''' Indica la versione minima suita cui far riferimento per attivare la
@@ -122,15 +122,15 @@ Namespace Users
         ''' </summary>
         ''' <remarks>Consente di gestire abilitazioni, valorizzazioni e calcoli durante
         ''' il processo di download</remarks>
-        Public Property ExecutedCommandDelegate As UserManExecutedCommandEventHandler(Of CancelEventArgs(Of DataObjects.Library.DataObjectCommand))
+        Public Property ExecutedCommandDelegate As UserManExecutedCommandEventHandler(Of CancelEventArgs(Of Global.Jallavik.DataObjects.Library.DataObjectCommand))
             Protected Get
                 Return deleExecutedCommand
             End Get
-            Set(value As UserManExecutedCommandEventHandler(Of CancelEventArgs(Of DataObjects.Library.DataObjectCommand)))
+            Set(value As UserManExecutedCommandEventHandler(Of CancelEventArgs(Of Global.Jallavik.DataObjects.Library.DataObjectCommand)))
                 deleExecutedCommand = value
             End Set
         End Property
-        Private deleExecutedCommand As UserManExecutedCommandEventHandler(Of CancelEventArgs(Of DataObjects.Library.DataObjectCommand)) = Nothing
+        Private deleExecutedCommand As UserManExecutedCommandEventHandler(Of CancelEventArgs(Of Global.Jallavik.DataObjects.Library.DataObjectCommand)) = Nothing
 
         ''' <summary>
         ''' Consente di gestire abilitazioni, valorizzazioni e calcoli prima della visualizzazione
@@ -218,7 +218,7 @@ Namespace Users
             If Not boInit Then
                 Try
 
-                    If (Factory Is Nothing) Then Factory = New DataObjects.Library.DataObjectFactory(FactoryConfiguration, FactoryDataPath)
+                    If (Factory Is Nothing) Then Factory = New Global.Jallavik.DataObjects.Library.DataObjectFactory(FactoryConfiguration, FactoryDataPath)
                     If (DataSource Is Nothing) Then DataSource = New Datasets.cemfuDataSet
                     If String.IsNullOrEmpty(CommandName) Then CommandName = "GetSocietaRow"
                     ' A caller-filled ChildTables list is kept as is. Defaults are added only to
@@ -319,9 +319,9 @@ Namespace Users
 
                 ' Before a successful Init nothing is read and False is returned.
                 If boInit Then
-                    Dim ido As DataObjects.Library.Interfaces.IDataObject(Of DataSet) = _
+                    Dim ido As Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet) = _
                         Factory.Create(Of DataSet)(Me.DataMemberTable)
-                    Using dbCommand As New DataObjects.Library.DataObjectCommand(Me.CommandName, Nothing, Me.ChildTables.ToArray)
+                    Using dbCommand As New Global.Jallavik.DataObjects.Library.DataObjectCommand(Me.CommandName, Nothing, Me.ChildTables.ToArray)
                         ' The comparison is exact and case-sensitive. Any value other than "Fill"
                         ' runs Execute.
                         If (Me.CommandMethod = "Fill") Then
@@ -415,7 +415,7 @@ Namespace Users
                     ElseIf (frmDialogResult = DialogResult.Cancel) AndAlso (frmLogindialog.ButtonClicked) Then
                         'Log in classico come utente Guest
                         Dim cGuestUser As Datasets.cemfuDataSet.UtenteRow
-                        cGuestUser = Me.DataSource.Utente.FindByGUID(App.BaseApp.Current.GlobalGUID("Guest"))
+                        cGuestUser = Me.DataSource.Utente.FindByGUID(Framework.App.BaseApp.Current.GlobalGUID("Guest"))
                         If (cGuestUser IsNot Nothing) AndAlso (Not cGuestUser.IsStatoNull) AndAlso (cGuestUser.Stato = "CRE") Then
                             ruwUserSelected = cGuestUser
                         End If
@@ -428,7 +428,7 @@ Namespace Users
                     'Autenticazione con gestione dati presenti su LDAP (ad Es. Active Directory)
                     Dim frmLogindialog As New Framework.UI.frmGenericCredentials
 
-                    frmLogindialog.Prompt = App.BaseApp.GetString("Inserisci le credenziali d'accesso così come configurate sul tuo server LDAP:")
+                    frmLogindialog.Prompt = Framework.App.BaseApp.GetString("Inserisci le credenziali d'accesso così come configurate sul tuo server LDAP:")
                     ' The directory dialog starts with the last name used, and always with an
                     ' empty password.
                     frmLogindialog.UserName = Me.PreviousUserName
@@ -449,7 +449,7 @@ Namespace Users
                         If (Me.PreviousUserName = "Amministratore") Then
                             'Log in classico con Super-Utente
                             Dim cSuperUser As Datasets.cemfuDataSet.UtenteRow
-                            cSuperUser = Me.DataSource.Utente.FindByGUID(App.BaseApp.Current.GlobalGUID("Admin"))
+                            cSuperUser = Me.DataSource.Utente.FindByGUID(Framework.App.BaseApp.Current.GlobalGUID("Admin"))
                             If (cSuperUser IsNot Nothing) AndAlso (Not cSuperUser.IsStatoNull) AndAlso (cSuperUser.Stato = "CRE") Then
                                 ruwUserSelected = cSuperUser
                                 'Impediamo quindi il Log in su LDAP
@@ -589,7 +589,7 @@ Namespace Users
                         'Messaggio relativo alla mancata lettura delle autorizzazioni utente
                         Me.LastError = 9604
                         BaseApp.Current.EventMan.Generate(Me.LastError, If(rowUserSelected Is Nothing, _
-                                                                           App.BaseApp.GetString("<sconosciuto>"), _
+                                                                           Framework.App.BaseApp.GetString("<sconosciuto>"), _
                                                                            rowUserSelected.CI))
                     End If
 
@@ -616,7 +616,7 @@ Namespace Users
                     'Messaggio relativo alla mancata sincronizzazione delle informazioni di base
                     Me.LastError = 9604
                     BaseApp.Current.EventMan.Generate(Me.LastError, If(rowUserSelected Is Nothing, _
-                                                                       App.BaseApp.GetString("<sconosciuto>"), _
+                                                                       Framework.App.BaseApp.GetString("<sconosciuto>"), _
                                                                        rowUserSelected.CI))
                 End If
 
@@ -625,7 +625,7 @@ Namespace Users
                 'Messaggio relativo alla mancata lettura delle autorizzazioni utente
                 Me.LastError = 9604
                 BaseApp.Current.EventMan.Generate(Me.LastError, If(rowUserSelected Is Nothing, _
-                                                                   App.BaseApp.GetString("<sconosciuto>"), _
+                                                                   Framework.App.BaseApp.GetString("<sconosciuto>"), _
                                                                    rowUserSelected.CI))
 
                 If Not Me.OnExceptionThrown(ex) Then Throw ex
@@ -659,8 +659,8 @@ Namespace Users
                     Dim rowUser As Datasets.cemfuDataSet.UtenteRow
                     rowUser = Me.DataSource.Utente.FindByGUID(cLoggedUser.UserGUID)
                     If (rowUser IsNot Nothing) Then
-                        Dim ido As DataObjects.Library.Interfaces.IDataObject(Of DataSet) = Me.Factory.Create(Of DataSet)("Utente")
-                        Using cCommand As New DataObjects.Library.DataObjectCommand("SaveUtenti", cLoggedUser.UserGUID, "Utente", "Statistiche")
+                        Dim ido As Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet) = Me.Factory.Create(Of DataSet)("Utente")
+                        Using cCommand As New Global.Jallavik.DataObjects.Library.DataObjectCommand("SaveUtenti", cLoggedUser.UserGUID, "Utente", "Statistiche")
                             ' The previous last-access value is moved to dtPenultimoAccesso before
                             ' being overwritten. On a first access it stays null.
                             If (Not rowUser.IsdtUltimoAccessoNull) Then rowUser.dtPenultimoAccesso = rowUser.dtUltimoAccesso
@@ -722,16 +722,16 @@ Namespace Users
                     If (rowaConfigs IsNot Nothing) AndAlso (rowaConfigs.Length > 0) Then
                         'Definiamo il dataset che sarà utilizzato
                         Dim dsNewData As New Datasets.cemfuDataSet
-                        Dim ido As DataObjects.Library.Interfaces.IDataObject(Of DataSet) = Me.Factory.Create(Of DataSet)("Utente")
+                        Dim ido As Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet) = Me.Factory.Create(Of DataSet)("Utente")
 
                         ' Rows are filled and new rows are keyed by clUtente.CurrentUser's GUID,
                         ' not by cSelectedUser's.
-                        Using dboComando As New DataObjects.Library.DataObjectCommand("FillConfigurazione", _
+                        Using dboComando As New Global.Jallavik.DataObjects.Library.DataObjectCommand("FillConfigurazione", _
                                                                 Jallavik.Framework.Users.clUtente.CurrentUser.UserGUID, _
                                                                 "UtenteConfigurazione", "Statistiche")
                             ' A fresh dataset is filled, so DataSource is not touched by this
                             ' save.
-                            dboComando.KeyType = DataObjects.Library.Enums.enKeyType.UKey
+                            dboComando.KeyType = Global.Jallavik.DataObjects.Library.Enums.enKeyType.Item
                             ido.Fill(dsNewData, dboComando)
 
                             Dim rowUserConfiguration As Datasets.cemfuDataSet.UtenteConfigurazioneRow
@@ -772,10 +772,10 @@ Namespace Users
                                 End If
                             Next
                         End Using
-                        Using dboComando As New DataObjects.Library.DataObjectCommand("UpdateConfigurazione", _
+                        Using dboComando As New Global.Jallavik.DataObjects.Library.DataObjectCommand("UpdateConfigurazione", _
                                                                 Jallavik.Framework.Users.clUtente.CurrentUser.UserGUID, _
                                                                 "UtenteConfigurazione", "Statistiche")
-                            dboComando.KeyType = DataObjects.Library.Enums.enKeyType.UKey
+                            dboComando.KeyType = Global.Jallavik.DataObjects.Library.Enums.enKeyType.Item
                             ido.Update(dsNewData, dboComando)
                         End Using
 
@@ -811,14 +811,14 @@ Namespace Users
                     (BaseApp.Current.EventMan.DBVersion >= SESSIONS_MIN_DBVERSION) Then
                     'Definiamo il dataset che sarà utilizzato
                     Dim dsNewData As New Datasets.cemfuDataSet
-                    Dim ido As DataObjects.Library.Interfaces.IDataObject(Of DataSet) = Me.Factory.Create(Of DataSet)("UtenteSessione")
+                    Dim ido As Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet) = Me.Factory.Create(Of DataSet)("UtenteSessione")
 
-                    Using dboComando As New DataObjects.Library.DataObjectCommand("FillSessione", _
+                    Using dboComando As New Global.Jallavik.DataObjects.Library.DataObjectCommand("FillSessione", _
                                                             cSelectedUser.UserGUID, _
                                                             "UtenteSessione", "Statistiche")
                         ' The fill is filtered on the user's GUID, so ExportSession sees only that
                         ' user's existing sessions.
-                        dboComando.KeyType = DataObjects.Library.Enums.enKeyType.Filtered
+                        dboComando.KeyType = Global.Jallavik.DataObjects.Library.Enums.enKeyType.Parent
                         ido.Fill(dsNewData, dboComando)
 
                     End Using
@@ -830,10 +830,10 @@ Namespace Users
                     ' True.
                     If (rowUserSession IsNot Nothing) Then
                         'Salviamo sul database la sessione utente
-                        Using dboComando As New DataObjects.Library.DataObjectCommand("UpdateSessione", _
+                        Using dboComando As New Global.Jallavik.DataObjects.Library.DataObjectCommand("UpdateSessione", _
                                                                 rowUserSession.GUID, _
                                                                 "UtenteSessione", "Statistiche")
-                            dboComando.KeyType = DataObjects.Library.Enums.enKeyType.UKey
+                            dboComando.KeyType = Global.Jallavik.DataObjects.Library.Enums.enKeyType.Item
                             ido.Update(dsNewData, dboComando)
                         End Using
 
@@ -1082,8 +1082,8 @@ Namespace Users
             If (Not proLoginLocalUser) Then
                 Me.LastError = 9601
                 BaseApp.Current.EventMan.Generate(Me.LastError, If(cLoggedUser Is Nothing, _
-                                                                   App.BaseApp.GetString("<sconosciuto>"), _
-                                                                   cLoggedUser.Campi("CI", App.BaseApp.GetString("<sconosciuto>")).ToString))
+                                                                   Framework.App.BaseApp.GetString("<sconosciuto>"), _
+                                                                   cLoggedUser.Campi("CI", Framework.App.BaseApp.GetString("<sconosciuto>")).ToString))
             End If
         End Function
 
@@ -1135,7 +1135,7 @@ Namespace Users
 
             If (Me.ExecutedCommandDelegate IsNot Nothing) Then
                 'Gestiamo l'evento all'esterno della classe
-                Dim ceaArgs As New CancelEventArgs(Of DataObjects.Library.DataObjectCommand)(commandref)
+                Dim ceaArgs As New CancelEventArgs(Of Global.Jallavik.DataObjects.Library.DataObjectCommand)(commandref)
 
                 Me.ExecutedCommandDelegate.Invoke(Me, ceaArgs)
 
@@ -1202,7 +1202,7 @@ Namespace Users
         ''' </summary>
         ''' <value>FactoryConfiguration</value>
         ''' <returns>FactoryConfiguration</returns>
-        Public ReadOnly Property FactoryConfiguration() As String Implements DataObjects.Library.Interfaces.IFactoryConsumer.FactoryConfiguration
+        Public ReadOnly Property FactoryConfiguration() As String Implements Global.Jallavik.DataObjects.Library.Interfaces.IFactoryConsumer.FactoryConfiguration
             Get
                 ' This is the connection configuration name passed to the DataObjectFactory that
                 ' Init creates.
@@ -1218,7 +1218,7 @@ Namespace Users
         ''' <remarks>Nella nuova architettura in uso, il nome della tabella
         ''' <strong>deve</strong> coincidere col nome della tabella memorizzata
         ''' nell'anagrafica documenti</remarks>
-        Public Property DataMemberTable() As String Implements DataObjects.Library.Interfaces.IFactoryConsumer.DataMemberTable
+        Public Property DataMemberTable() As String Implements Global.Jallavik.DataObjects.Library.Interfaces.IFactoryConsumer.DataMemberTable
             Get
                 Return sDataMemberTable
             End Get
@@ -1237,7 +1237,7 @@ Namespace Users
         ''' </summary>
         ''' <value>FactoryDataPath</value>
         ''' <returns>FactoryDataPath</returns>
-        Public ReadOnly Property FactoryDataPath() As String Implements DataObjects.Library.Interfaces.IFactoryConsumer.FactoryDataPath
+        Public ReadOnly Property FactoryDataPath() As String Implements Global.Jallavik.DataObjects.Library.Interfaces.IFactoryConsumer.FactoryDataPath
             Get
                 ' The application's own directory is used as the factory data path.
                 Return My.Application.Info.DirectoryPath
@@ -1251,7 +1251,7 @@ Namespace Users
         ''' <remarks><strong>Attenzione!!</strong> il tipo di ritorno deve
         ''' corrispondere al tipo di proprietà attribuita nel set-up della proprietà
         ''' sorgente dati nei componenti grafici relativi</remarks>
-        Public ReadOnly Property ConsumerDataSource() As DataSet Implements DataObjects.Library.Interfaces.IFactoryConsumer.ConsumerDataSource
+        Public ReadOnly Property ConsumerDataSource() As DataSet Implements Global.Jallavik.DataObjects.Library.Interfaces.IFactoryConsumer.ConsumerDataSource
             Get
                 Return Me.DataSource
             End Get

@@ -11,7 +11,7 @@ Public Class frmAutSistema
 #Region " Variabili private "
 
     ' Griglia autorizzazioni
-    Private grdAut As ucAutorizzazioni = Nothing
+    Private grdAut As Global.Jallavik.Framework.UI.Users.ucAutorizzazioni = Nothing
 
 #End Region
 
@@ -29,7 +29,7 @@ Public Class frmAutSistema
         If Not BaseApp.DesignMode Then
 
             ' Griglia autorizzazioni
-            grdAut = New ucAutorizzazioni
+            grdAut = New Framework.UI.Users.ucAutorizzazioni
 
             ' FIX font
             BaseApp.FixDefaultFont(Controls)
@@ -41,7 +41,7 @@ Public Class frmAutSistema
             If BaseApp.Current.ThemeMan IsNot Nothing Then BaseApp.Current.ThemeMan.ApplyApplicationStyle(Me)
 
             ' Icone nella grid
-            grdAut.ImageList = Icons.absIconManager.Current.CreateImageList("AutorizzazioneValore", Icons.enIconState.Normale, Icons.enIconSize.Icon_16x16, True)
+            grdAut.ImageList = Framework.UI.Icons.absIconManager.Current.CreateImageList("AutorizzazioneValore", Framework.UI.Icons.enIconState.Normale, Framework.UI.Icons.enIconSize.Icon_16x16, True)
 
         End If
     End Sub

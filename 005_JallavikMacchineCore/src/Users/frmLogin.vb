@@ -583,7 +583,7 @@ Public Class frmLogin
 
                 ' Hides the horizontal scroll bar (bar 0, show False). proRefreshUser repeats this
                 ' after every selection change.
-                NativeMethods.ShowScrollBar(grdUtenti.Handle, 0, 0)
+                Framework.NativeMethods.ShowScrollBar(grdUtenti.Handle, 0, 0)
 
                 boRet = True
             End If
@@ -685,7 +685,7 @@ Public Class frmLogin
                 cheAutologin.Enabled = False
                 labdtUltimoAccesso.Visible = False
             End If
-            NativeMethods.ShowScrollBar(grdUtenti.Handle, 0, 0)
+            Framework.NativeMethods.ShowScrollBar(grdUtenti.Handle, 0, 0)
         Catch ex As Exception
             boRet = False
             BaseApp.Current.GlobalLogger.Append(ex)

@@ -323,7 +323,7 @@ Namespace WinManager
 
                         ' Contents without open-form args are skipped entirely and cannot be
                         ' restored.
-                        Dim txArgs As Events.OpenFormEventArgs = If(rowContent.IsNull("Args"), Nothing, CType(rowContent("Args"), Events.OpenFormEventArgs))
+                        Dim txArgs As Framework.UI.FormManager.Events.OpenFormEventArgs = If(rowContent.IsNull("Args"), Nothing, CType(rowContent("Args"), Framework.UI.FormManager.Events.OpenFormEventArgs))
 
                         If txArgs IsNot Nothing Then
 
@@ -348,7 +348,7 @@ Namespace WinManager
                             If dtLastActivity <> Date.MinValue Then
                                 ' Stored as a UTC Unix timestamp in a Long column. Date.MinValue
                                 ' means unknown and leaves the column DBNull.
-                                rowContentNew("LastActivity") = Time.TimeUtils.FromDateTimeToUTCUnixTimeStamp(dtLastActivity)
+                                rowContentNew("LastActivity") = Framework.Core.Time.TimeUtils.FromDateTimeToUTCUnixTimeStamp(dtLastActivity)
                             End If
 
                             If Not String.IsNullOrEmpty(txArgs.Object) Then
@@ -363,9 +363,9 @@ Namespace WinManager
                             ' Filter is written. On restore the type is chosen from the Key
                             ' suffix, ".doc" or ".man", not from these columns, so the suffix must
                             ' match the args type.
-                            If TypeOf txArgs Is Events.OpenDocFormEventArgs Then
+                            If TypeOf txArgs Is Framework.UI.FormManager.Events.OpenDocFormEventArgs Then
 
-                                rowContentNew("ObjectGUID") = CType(txArgs, Events.OpenDocFormEventArgs).ObjectGUID
+                                rowContentNew("ObjectGUID") = CType(txArgs, Framework.UI.FormManager.Events.OpenDocFormEventArgs).ObjectGUID
 
                             ElseIf TypeOf txArgs Is Events.OpenManFormEventArgs Then
 
@@ -602,7 +602,7 @@ Namespace WinManager
             Dim sContentAriftFilter As String = String.Format(" GUIDP_Content = '{0}' ", gGUIDContent.ToString)
 
             'Creo l'oggetto EventArgs degli argomenti da passare al SessionManager
-            Dim ftxArgsForm As Events.OpenFormEventArgs = Nothing
+            Dim ftxArgsForm As Framework.UI.FormManager.Events.OpenFormEventArgs = Nothing
 
             Dim aContentArgs() As DataRow = tableContentsArgs.Select(sContentAriftFilter)
             'Creo una collezione di argomenti di tipo Key/Values pair
@@ -628,7 +628,7 @@ Namespace WinManager
                 ' A missing ObjectGUID is passed on as Guid.Empty.
                 Dim gObject As Guid = If(rowContent.IsNull("ObjectGUID"), Guid.Empty, CType(rowContent("ObjectGUID"), Guid))
 
-                ftxArgsForm = New Events.OpenDocFormEventArgs(sObject, sObjectParent, gObject, dictParameters)
+                ftxArgsForm = New Framework.UI.FormManager.Events.OpenDocFormEventArgs(sObject, sObjectParent, gObject, dictParameters)
 
             ElseIf sKey.EndsWith(".man") Then
 

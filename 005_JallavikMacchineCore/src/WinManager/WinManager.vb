@@ -197,7 +197,7 @@ Namespace WinManager
 
                         ' Every content in the panel must be a DockContent, and Contents must be a
                         ' ReadOnlyCollection of IDockContent; otherwise these conversions throw.
-                        For Each frmContent As Framework.UI.DockingSuite.Docking.DockContent In CType(Me.Parent.Contents, Global.System.Collections.ObjectModel.ReadOnlyCollection(Of Global.Jallavik.Framework.UI.DockingSuite.Docking.IDockContent))
+                        For Each frmContent As Framework.UI.DockingSuite.Docking.DockContent In CType(Me.Parent.Contents, Global.System.Collections.ObjectModel.ReadOnlyCollection(Of Global.WeifenLuo.WinFormsUI.Docking.IDockContent))
                             'Scorro tutte le finestre alla ricerca di quella desiderata
                             If frmContent.GetType Is TypeWantedType AndAlso TypeOf frmContent Is IFormManagerSupport(Of OpenDocFormEventArgs) AndAlso CType(frmContent, IFormManagerSupport(Of OpenDocFormEventArgs)).Parameters.ObjectGUID = args.ObjectGUID Then
                                 fndDoc = frmContent
@@ -943,25 +943,25 @@ Namespace WinManager
 
 #Region " OpenPerfDelete"
 
-        Public Function OpenPerfDelete(ByRef cConsumer As DataObjects.Library.Interfaces.IFactoryConsumer, _
+        Public Function OpenPerfDelete(ByRef cConsumer As Global.Jallavik.DataObjects.Library.Interfaces.IFactoryConsumer, _
                                        ByVal gGUID As Guid) As Boolean
             ' An empty object name means the consumer's DataMemberTable is used.
             Return Me.OpenPerfDelete(cConsumer, String.Empty, gGUID, Nothing)
         End Function
 
-        Public Function OpenPerfDelete(ByRef cConsumer As DataObjects.Library.Interfaces.IFactoryConsumer, _
+        Public Function OpenPerfDelete(ByRef cConsumer As Global.Jallavik.DataObjects.Library.Interfaces.IFactoryConsumer, _
                                        ByVal sObject As String, _
                                        ByVal gGUID As Guid) As Boolean
             Return Me.OpenPerfDelete(cConsumer, sObject, gGUID, Nothing)
         End Function
 
-        Public Function OpenPerfDelete(ByRef cConsumer As DataObjects.Library.Interfaces.IFactoryConsumer, _
+        Public Function OpenPerfDelete(ByRef cConsumer As Global.Jallavik.DataObjects.Library.Interfaces.IFactoryConsumer, _
                                        ByVal gGUID As Guid, _
                                        ByVal dicPara As Dictionary(Of String, Object)) As Boolean
             Return Me.OpenPerfDelete(cConsumer, String.Empty, gGUID, dicPara)
         End Function
 
-        Public Function OpenPerfDelete(ByVal cConsumer As DataObjects.Library.Interfaces.IFactoryConsumer, _
+        Public Function OpenPerfDelete(ByVal cConsumer As Global.Jallavik.DataObjects.Library.Interfaces.IFactoryConsumer, _
                                        ByVal sObject As String, _
                                        ByVal gGUID As Guid, _
                                        ByVal dicPara As Dictionary(Of String, Object)) As Boolean
@@ -1013,7 +1013,7 @@ Namespace WinManager
 
                     ' The data object is created on the calling thread before the command. A
                     ' failure here is logged and returns False, without any dialog.
-                    Dim dataobj As DataObjects.Library.Interfaces.IDataObject(Of DataSet) = factory.Create(Of DataSet)(sObject)
+                    Dim dataobj As Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet) = factory.Create(Of DataSet)(sObject)
 
                     ' The command covers the object's table and "Statistiche". Using disposes the
                     ' command once the dialog has closed.
@@ -1227,7 +1227,7 @@ Namespace WinManager
                         ' returns False.
                         If DataObjectCommandHelper.IsClone(cmdClone) Then
 
-                            Dim dataobj As DataObjects.Library.Interfaces.IDataObject(Of DataSet) = factory.Create(Of DataSet)(sObject)
+                            Dim dataobj As Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet) = factory.Create(Of DataSet)(sObject)
 
                             ' These defaults apply when the matching parameter is absent: one
                             ' repetition, no flags, an empty new father, an empty name,
@@ -1531,7 +1531,7 @@ Namespace WinManager
 
                         ' The main object's data object is created before the command is filled. A
                         ' failure here returns False without showing anything.
-                        Dim objectImp As DataObjects.Library.Interfaces.IDataObject(Of System.Data.DataSet) = factory.Create(Of DataSet)(sObject)
+                        Dim objectImp As Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of System.Data.DataSet) = factory.Create(Of DataSet)(sObject)
 
                         'Stabilisco se il file IMP è compresso
                         Dim IsCompress As Boolean = CType(args, FormManager.Events.OpenDocFormEventArgs).Parameters.ContainsKey("iscompress")
@@ -1597,8 +1597,8 @@ Namespace WinManager
                                                                       ' The command is seen through ICommandImporter to
                                                                       ' attach the feedback and state events, which are
                                                                       ' detached in Finally.
-                                                                      Dim cImporter As DataObjects.Library.Interfaces.ICommandImporter = cmdImport
-                                                                      Dim requestUserFeedBackHandler As EventHandler(Of DataObjects.Library.Events.RequestUserFeedBackEventArgs) = Nothing
+                                                                      Dim cImporter As Global.Jallavik.DataObjects.Library.Interfaces.ICommandImporter = cmdImport
+                                                                      Dim requestUserFeedBackHandler As EventHandler(Of Global.Jallavik.DataObjects.Library.Events.RequestUserFeedBackEventArgs) = Nothing
                                                                       Dim operationStateChangedHandler As EventHandler(Of EventArgs) = Nothing
                                                                       Try
                                                                           BaseApp.Current.GlobalLogger.AppendFormatLine("Import", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Debug, "{0} thread started", cmdImport.Name)
@@ -1609,7 +1609,7 @@ Namespace WinManager
 
                                                                           ' One message form serves every feedback request of
                                                                           ' this job.
-                                                                          requestUserFeedBackHandler = Sub(sender As Object, ev As DataObjects.Library.Events.RequestUserFeedBackEventArgs)
+                                                                          requestUserFeedBackHandler = Sub(sender As Object, ev As Global.Jallavik.DataObjects.Library.Events.RequestUserFeedBackEventArgs)
                                                                                                            msgForm.UserFeedback = ev.UserFeedBack
                                                                                                            msgForm.Init(ev.ExternalData, ev.DatabaseData)
                                                                                                            ' OK returns the skip flag and the feedback to the
@@ -1620,7 +1620,7 @@ Namespace WinManager
                                                                                                                ev.SkipFeedBack = msgForm.SkipWindows
                                                                                                                ev.UserFeedBack = msgForm.UserFeedback
                                                                                                            Else
-                                                                                                               cImporter.OperationState = DataObjects.Library.Enums.enImpExpOperationState.Abort
+                                                                                                               cImporter.OperationState = Global.Jallavik.DataObjects.Library.Enums.enImpExpOperationState.Aborted
                                                                                                                cmdImport.Canceled = True
                                                                                                            End If
                                                                                                        End Sub
@@ -1641,7 +1641,7 @@ Namespace WinManager
                                                                                   ' the bar always reaches its total.
                                                                                   If cmdImport.Canceled = False Then
 
-                                                                                      Dim childObjectDo As DataObjects.Library.Interfaces.IDataObject(Of DataSet) = factory.Create(Of DataSet)(sSubTable)
+                                                                                      Dim childObjectDo As Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet) = factory.Create(Of DataSet)(sSubTable)
 
                                                                                       ' ChildTables is rebuilt for each table. Child
                                                                                       ' tables import by name, with no key value.
@@ -1652,7 +1652,7 @@ Namespace WinManager
                                                                                       cmdImport.ChildTables.Add("Statistiche")
 
                                                                                       cmdImport.KeyValue = Nothing
-                                                                                      cmdImport.KeyType = DataObjects.Library.Enums.enKeyType.KeyName
+                                                                                      cmdImport.KeyType = Global.Jallavik.DataObjects.Library.Enums.enKeyType.Unknown
 
                                                                                       childObjectDo.Execute(args.ParentConsumer.ConsumerDataSource, cmdImport)
                                                                                   End If
@@ -1678,7 +1678,7 @@ Namespace WinManager
 
                                                                                   'Assegno come chiave solo la guid
                                                                                   cmdImport.KeyValue = key
-                                                                                  cmdImport.KeyType = DataObjects.Library.Enums.enKeyType.KeyValue
+                                                                                  cmdImport.KeyType = Global.Jallavik.DataObjects.Library.Enums.enKeyType.Item
 
                                                                                   objectImp.Execute(args.ParentConsumer.ConsumerDataSource, cmdImport)
                                                                               End If
@@ -1700,7 +1700,7 @@ Namespace WinManager
                                                                               For Each sSubTable As String In sPostSubTables
                                                                                   If cmdImport.Canceled = False Then
 
-                                                                                      Dim childObjectDo As DataObjects.Library.Interfaces.IDataObject(Of DataSet) = factory.Create(Of DataSet)(sSubTable)
+                                                                                      Dim childObjectDo As Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet) = factory.Create(Of DataSet)(sSubTable)
 
                                                                                       cmdImport.ChildTables.Clear()
 
@@ -1709,7 +1709,7 @@ Namespace WinManager
                                                                                       cmdImport.ChildTables.Add("Statistiche")
 
                                                                                       cmdImport.KeyValue = Nothing
-                                                                                      cmdImport.KeyType = DataObjects.Library.Enums.enKeyType.KeyName
+                                                                                      cmdImport.KeyType = Global.Jallavik.DataObjects.Library.Enums.enKeyType.Unknown
 
                                                                                       childObjectDo.Execute(args.ParentConsumer.ConsumerDataSource, cmdImport)
                                                                                   End If
@@ -1833,7 +1833,7 @@ Namespace WinManager
 
 
                             'Ricevo un messaggio.
-                            If cmdImport.OperationState <> DataObjects.Library.Enums.enImpExpOperationState.Abort Then
+                            If cmdImport.OperationState <> Global.Jallavik.DataObjects.Library.Enums.enImpExpOperationState.Aborted Then
                                 priShowImportMessage(cmdImport, "CEM464.import:config.Execute.Finally.Message")
                             End If
 
@@ -1987,7 +1987,7 @@ Namespace WinManager
                         Dim SelectedTables As List(Of String) = Nothing
                         Dim SelectedKeys As List(Of Guid) = Nothing
 
-                        Dim dataobj As DataObjects.Library.Interfaces.IDataObject(Of DataSet) = factory.Create(Of DataSet)(sObject)
+                        Dim dataobj As Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet) = factory.Create(Of DataSet)(sObject)
 
                         If Not args.Parameters.TryGetValue("selectedtables", SelectedTables) Then
                             SelectedTables = Nothing
@@ -2014,7 +2014,7 @@ Namespace WinManager
 
                                                                   Dim gGUIDLog As Guid = Guid.Empty
                                                                   Dim stwEsecuzione As Stopwatch = Stopwatch.StartNew
-                                                                  Dim cTransfer As DataObjects.Library.Interfaces.ICommandExporter = CType(cmdExport, DataObjects.Library.Interfaces.ICommandExporter)
+                                                                  Dim cTransfer As Global.Jallavik.DataObjects.Library.Interfaces.ICommandExporter = CType(cmdExport, Global.Jallavik.DataObjects.Library.Interfaces.ICommandExporter)
                                                                   Dim operationStateChangedHandler As EventHandler(Of EventArgs) = Nothing
 
                                                                   Try
@@ -2171,25 +2171,25 @@ Namespace WinManager
         ''' <param name="cmdPerfExport"></param>
         ''' <returns></returns>
         ''' <remarks></remarks>
-        Private Function priGetExportOperationState(ByRef cmdPerfExport As DataObjects.Library.Interfaces.ICommandExporter) As String
+        Private Function priGetExportOperationState(ByRef cmdPerfExport As Global.Jallavik.DataObjects.Library.Interfaces.ICommandExporter) As String
 
             ' States not listed give an empty text. Fill and FillIndex share one message for
             ' export.
             Select Case cmdPerfExport.OperationState
 
-                Case DataObjects.Library.Enums.enImpExpOperationState.Abort
+                Case Global.Jallavik.DataObjects.Library.Enums.enImpExpOperationState.Aborted
                     Return BaseApp.GetString("Operazione di esportazione annullata.")
 
-                Case DataObjects.Library.Enums.enImpExpOperationState.Check
+                Case Global.Jallavik.DataObjects.Library.Enums.enImpExpOperationState.CheckFile
                     Return BaseApp.GetStringFormat("Controllo validità del file {0}...", cmdPerfExport.FileName)
 
-                Case DataObjects.Library.Enums.enImpExpOperationState.End
+                Case Global.Jallavik.DataObjects.Library.Enums.enImpExpOperationState.Completed
                     Return BaseApp.GetString("Esportazione effettuata con successo.")
 
-                Case DataObjects.Library.Enums.enImpExpOperationState.Fill, DataObjects.Library.Enums.enImpExpOperationState.FillIndex
+                Case Global.Jallavik.DataObjects.Library.Enums.enImpExpOperationState.ProcessingData, Global.Jallavik.DataObjects.Library.Enums.enImpExpOperationState.ProcessingData
                     Return BaseApp.GetString("Esportazione elementi in corso...")
 
-                Case DataObjects.Library.Enums.enImpExpOperationState.Export
+                Case Global.Jallavik.DataObjects.Library.Enums.enImpExpOperationState.ProcessingData
                     Return BaseApp.GetString("Salvataggio del file...")
 
                 Case Else
@@ -2205,32 +2205,32 @@ Namespace WinManager
         ''' <param name="cmdPerfImport"></param>
         ''' <returns></returns>
         ''' <remarks></remarks>
-        Private Function priGetImportOperationState(ByRef cmdPerfImport As DataObjects.Library.Interfaces.ICommandImporter) As String
+        Private Function priGetImportOperationState(ByRef cmdPerfImport As Global.Jallavik.DataObjects.Library.Interfaces.ICommandImporter) As String
 
             ' States not listed give an empty text. The End message depends on whether the import
             ' is a simulation.
             Select Case cmdPerfImport.OperationState
 
-                Case DataObjects.Library.Enums.enImpExpOperationState.Abort
+                Case Global.Jallavik.DataObjects.Library.Enums.enImpExpOperationState.Aborted
                     Return BaseApp.GetString("Operazione di importazione annullata.")
 
-                Case DataObjects.Library.Enums.enImpExpOperationState.Check
+                Case Global.Jallavik.DataObjects.Library.Enums.enImpExpOperationState.CheckFile
                     Return BaseApp.GetStringFormat("Controllo validità del file {0}...", cmdPerfImport.FileName)
 
-                Case DataObjects.Library.Enums.enImpExpOperationState.End
+                Case Global.Jallavik.DataObjects.Library.Enums.enImpExpOperationState.Completed
                     If Not cmdPerfImport.IsSimulation Then
                         Return BaseApp.GetString("Importazione effettuata con successo.")
                     Else
                         Return BaseApp.GetString("La simulazione dell'importazione è stata completata con successo.")
                     End If
 
-                Case DataObjects.Library.Enums.enImpExpOperationState.Fill
+                Case Global.Jallavik.DataObjects.Library.Enums.enImpExpOperationState.ProcessingData
                     Return BaseApp.GetString("Importazione elementi in corso...")
 
-                Case DataObjects.Library.Enums.enImpExpOperationState.FillIndex
+                Case Global.Jallavik.DataObjects.Library.Enums.enImpExpOperationState.ProcessingData
                     Return BaseApp.GetString("Salvataggio elementi in corso...")
 
-                Case DataObjects.Library.Enums.enImpExpOperationState.Import
+                Case Global.Jallavik.DataObjects.Library.Enums.enImpExpOperationState.ProcessingData
                     Return BaseApp.GetStringFormat("Caricamento del file {0}...", cmdPerfImport.FileName)
 
                 Case Else
@@ -2247,7 +2247,7 @@ Namespace WinManager
         ''' <param name="sKey"></param>
         ''' <returns>Valori validi del msgbox: Yes or Ok </returns>
         ''' <remarks></remarks>
-        Private Function priShowImportMessage(ByRef cmdImportCommand As DataObjects.Library.Interfaces.ICommandImporter, _
+        Private Function priShowImportMessage(ByRef cmdImportCommand As Global.Jallavik.DataObjects.Library.Interfaces.ICommandImporter, _
                                               ByVal sKey As String) As Boolean
 
             ' With no command or no configured message, the method returns True and the import
@@ -2259,7 +2259,7 @@ Namespace WinManager
                 If Not String.IsNullOrEmpty(sMsg) Then
                     ' Cancel is offered only for the opening message, and only OK returns True.
                     ' The result of the closing message is ignored.
-                    boRet = (New frmMsgBoxExtraInfo With {.Info = sMsg, .ReadOnlyInfo = True, .CancelVisible = (sKey = "CEM464.import:config.Execute.Message")}).ShowDialog = Global.System.Windows.Forms.DialogResult.OK
+                    boRet = (New Framework.UI.frmMsgBoxExtraInfo With {.Info = sMsg, .ReadOnlyInfo = True, .CancelVisible = (sKey = "CEM464.import:config.Execute.Message")}).ShowDialog = Global.System.Windows.Forms.DialogResult.OK
                 End If
             End If
             Return boRet
@@ -2692,7 +2692,7 @@ Namespace WinManager
         ''' <param name="e"></param>
         ''' <remarks></remarks>
         Private Sub Parent_ContentAdded(ByVal sender As Object, _
-                                        ByVal e As Jallavik.Framework.UI.DockingSuite.Docking.DockContentEventArgs)
+                                        ByVal e As WeifenLuo.WinFormsUI.Docking.DockContentEventArgs)
 
 
             ' Each helper content is registered at most once, even if the panel raises
@@ -2710,7 +2710,7 @@ Namespace WinManager
         ''' <param name="e"></param>
         ''' <remarks></remarks>
         Private Sub Parent_ContentRemoved(ByVal sender As Object, _
-                                          ByVal e As Jallavik.Framework.UI.DockingSuite.Docking.DockContentEventArgs)
+                                          ByVal e As WeifenLuo.WinFormsUI.Docking.DockContentEventArgs)
 
             ' Only a registered helper is removed, so ContentRemoved for another content has no
             ' effect.
@@ -2745,7 +2745,7 @@ Namespace WinManager
 
 
         Public Function EnsureVisibleInTree(ByVal sObject As String, _
-                                            ByVal gGUID As System.Guid) As Boolean Implements Jallavik.Macchine.Core.WinManager.Interfaces.IWinManagerHelper.EnsureVisibleInTree
+                                            ByVal gGUID As System.Guid) As Boolean
             ' Activates the window and expands the node.
             Return Me.EnsureVisibleInTree(sObject, gGUID, True, True)
         End Function

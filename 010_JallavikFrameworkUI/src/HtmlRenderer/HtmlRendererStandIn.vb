@@ -129,6 +129,16 @@ Namespace HtmlRenderer.WinForms
             End Get
         End Property
 
+        ''' <summary>
+        ''' Whether the text can be selected and copied (Ctrl+A, Ctrl+C).
+        ''' </summary>
+        Public Property IsSelectionEnabled As Boolean = True
+
+        ''' <summary>
+        ''' The container of the document, which handles the keys of selection and copy.
+        ''' </summary>
+        Protected ReadOnly _htmlContainer As New HtmlContainer(Me)
+
         Friend Shared Function HtmlToText(ByVal sHtml As String) As String
             If String.IsNullOrEmpty(sHtml) Then Return String.Empty
             Dim s As String = Regex.Replace(sHtml, "<(script|style)[^>]*>.*?</\1>", String.Empty, RegexOptions.IgnoreCase Or RegexOptions.Singleline)
@@ -154,6 +164,30 @@ Namespace HtmlRenderer.WinForms
 
         Protected Overridable Sub OnStylesheetLoad(ByVal e As Core.Entities.HtmlStylesheetLoadEventArgs)
             RaiseEvent StylesheetLoad(Me, e)
+        End Sub
+
+    End Class
+
+    ''' <summary>
+    ''' The document of an HtmlPanel: Ctrl+A selects its whole text, Ctrl+C copies the selection
+    ''' (this stand-in selects the text only as a whole) to the clipboard.
+    ''' </summary>
+    Public Class HtmlContainer
+
+        Private ReadOnly panOwner As HtmlPanel
+        Private boAllSelected As Boolean
+
+        Public Sub New(ByVal panOwnerNEW As HtmlPanel)
+            panOwner = panOwnerNEW
+        End Sub
+
+        Public Sub HandleKeyDown(ByVal parent As Control, ByVal e As KeyEventArgs)
+            If Not panOwner.IsSelectionEnabled OrElse Not e.Control Then Return
+            If e.KeyCode = Keys.A Then
+                boAllSelected = True
+            ElseIf e.KeyCode = Keys.C AndAlso boAllSelected AndAlso Not String.IsNullOrEmpty(panOwner.PlainText) Then
+                Clipboard.SetText(panOwner.PlainText)
+            End If
         End Sub
 
     End Class

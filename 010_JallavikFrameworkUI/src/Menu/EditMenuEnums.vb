@@ -18,6 +18,11 @@ Namespace Menu
         SelectAll = 8
         Divider3 = 9
         Properties = 10
+        ' The areas of ADR's main window that its log messages name ("Indicate.Edit", "Indicate.Tools" ...)
+        Edit = 11
+        EditPopup = 12
+        FileNew = 13
+        Tools = 14
     End Enum
 
     ''' <summary>
@@ -68,6 +73,21 @@ Namespace Menu
         ManageParameters = &H800000
         Tag = &H1000000
         Untag = &H2000000
+        ' The operations ADR's archive nodes name: the menu's own bits under their names, and bits of their own
+        ' for harvesting a node, editing a document's revision and adding a file (BLOB) to a folder
+        ManageCut = Cut
+        ManageCopy = Copy
+        ManagePaste = Paste
+        ManageDelete = Delete
+        ManageUndo = UndoEnabled
+        ManageRedo = RedoEnabled
+        Remove = Delete
+        Properties = PropertiesEnabled
+        ClipOperations = Cut Or Copy Or Paste
+        Havest = &H4000000
+        EditDocRev = &H8000000
+        CanAddFraBLOB = &H10000000
+        All = -1
     End Enum
 
 End Namespace

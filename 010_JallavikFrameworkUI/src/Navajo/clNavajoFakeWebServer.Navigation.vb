@@ -90,6 +90,12 @@ Namespace Navajo
             Return Me.Navigate(uURL)
         End Function
 
+        ''' <summary>Shows the current page again, generated anew (005's bridge, after a window a link opened has changed the data).</summary>
+        Public Function ReloadCurrentPage() As Boolean
+            If Me.Chronology.CurrentURL Is Nothing Then Return False
+            Return Me.Navigate(Me.Chronology.CurrentURL)
+        End Function
+
         ''' <summary>The page named by the path of uURL on this server's domain, with the query as its parameters.</summary>
         Protected Overridable Function proNavigatePage(ByVal uURL As System.Uri) As Boolean
             Dim PAG As INavajoPage = Me.CreatePage(proPageName(uURL), proParseQuery(uURL))

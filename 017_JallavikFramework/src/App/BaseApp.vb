@@ -364,6 +364,18 @@ Public MustInherit Class BaseApp
     End Function
 
     ''' <summary>
+    ''' A file name proposed in the save dialogs (005's exports): the base name, the separator and
+    ''' today's date, without characters that a file name cannot hold.
+    ''' </summary>
+    Public Shared Function GetDefaultFileName(ByVal sBase As String, ByVal sSeparator As String) As String
+        Dim sName As String = String.Concat(sBase, sSeparator, Date.Today.ToString("yyyy-MM-dd"))
+        For Each c As Char In System.IO.Path.GetInvalidFileNameChars()
+            sName = sName.Replace(c, "_"c)
+        Next
+        Return sName
+    End Function
+
+    ''' <summary>
     ''' Function used to return a localized form of a resource indentified by a key
     ''' </summary>
     ''' <param name="sName">Name of resource</param>

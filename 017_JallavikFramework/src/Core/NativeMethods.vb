@@ -113,6 +113,11 @@ Namespace Jallavik.Framework
         Public Shared Function GetUserDefaultUILanguage() As UShort
         End Function
 
+        ''' <summary>Shows or hides a scroll bar of a window (005's login grid hides its horizontal one).</summary>
+        <DllImport("user32.dll")>
+        Public Shared Function ShowScrollBar(ByVal hWnd As IntPtr, ByVal wBar As Integer, <MarshalAs(UnmanagedType.Bool)> ByVal bShow As Boolean) As <MarshalAs(UnmanagedType.Bool)> Boolean
+        End Function
+
         <DllImport("user32.dll")>
         Public Shared Function LockWindowUpdate(ByVal hWndLock As IntPtr) As Boolean
         End Function

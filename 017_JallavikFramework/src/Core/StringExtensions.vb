@@ -7,6 +7,7 @@ Namespace Jallavik.Framework.Core
         ''' <summary>Returns a MD5 compliant GUID.</summary>
         ''' <param name="sSource" >String to cast to a MD5 compliant GUID</param>
         ''' <returns>System.Guid</returns>
+        <System.Runtime.CompilerServices.Extension()>
         Public Function CreateGuid(sSource As String) As System.Guid
             ' Equal strings always give equal Guids, because the 16 MD5 bytes exactly fill the 16
             ' bytes a Guid needs. A null sSource makes GetBytes throw.

@@ -23,6 +23,18 @@ Namespace Jallavik.Framework.Launcher
             Return boLaunched
         End Function
 
+        ''' <summary>True while the launcher is ready (LauncherLaunch was called): the program closes it on exit (005's CEMApp).</summary>
+        Public ReadOnly Property NeedClose As Boolean
+            Get
+                Return boLaunched
+            End Get
+        End Property
+
+        ''' <summary>Closes the launcher: LaunchFile is no longer served until LauncherLaunch.</summary>
+        Public Sub LauncherKill()
+            boLaunched = False
+        End Sub
+
         ''' <summary>Starts the file with the program the system gives it; False when it is missing or fails.</summary>
         Public Function LaunchFile(ByVal sFileName As String) As Boolean
             If Not boLaunched OrElse String.IsNullOrEmpty(sFileName) OrElse Not File.Exists(sFileName) Then Return False

@@ -43,6 +43,8 @@ Namespace Jallavik.Framework.UI
         Flat
 
         NoBorder = None
+        ' The name 005's panes use for a plain frame
+        Rectangle = SingleLine
     End Enum
 
 #End Region
@@ -85,6 +87,8 @@ Namespace Jallavik.Framework.UI
 
         ''' <summary>Didascalia posizionata a destra</summary>
         Right
+        ''' <summary>No caption: the pane shows its body only (005's panes).</summary>
+        _Off
     End Enum
 
 #End Region

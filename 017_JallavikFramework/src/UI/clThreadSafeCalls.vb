@@ -163,7 +163,7 @@ Namespace Jallavik.Framework.UI
         ''' With para Nothing, the parameterless overload is called. Otherwise the overload is
         ''' matched on the exact runtime types of the arguments.
         ''' </summary>
-        Function InvokeSafeMethod1(ByVal frm As Form, ByVal obj As Object, ByVal methodname As String, ByVal para() As Object) As Object
+        Function InvokeSafeMethod1(ByVal frm As Form, ByVal obj As Object, ByVal methodname As String, ByVal ParamArray para() As Object) As Object
             If frm.InvokeRequired Then
                 Dim d As New InvokeMethod1Callback(AddressOf InvokeSafeMethod1)
                 ' para is wrapped inside the argument array so it arrives as one array argument.

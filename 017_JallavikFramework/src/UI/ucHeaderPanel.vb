@@ -59,7 +59,7 @@ Namespace Jallavik.Framework.UI
         Public Overrides ReadOnly Property DisplayRectangle As Rectangle
             Get
                 Dim r As Rectangle = MyBase.DisplayRectangle
-                If Not CaptionVisible Then Return r
+                If Not CaptionVisible OrElse CaptionPosition = CaptionPositions._Off Then Return r
                 Select Case CaptionPosition
                     Case CaptionPositions.Left : r.X += CaptionHeight : r.Width -= CaptionHeight
                     Case CaptionPositions.Right : r.Width -= CaptionHeight
@@ -81,7 +81,7 @@ Namespace Jallavik.Framework.UI
                     e.Graphics.FillRectangle(tb, r)
                 End Using
             End If
-            If CaptionVisible Then
+            If CaptionVisible AndAlso CaptionPosition <> CaptionPositions._Off Then
                 Dim cr As Rectangle = CaptionRectangle
                 If cr.Width > 0 AndAlso cr.Height > 0 Then
                     Using br As New LinearGradientBrush(cr, CaptionBeginColor, CaptionEndColor, CaptionGradientDirection)

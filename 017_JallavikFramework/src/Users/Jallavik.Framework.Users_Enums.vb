@@ -93,6 +93,9 @@ Namespace Jallavik.Framework.Users
         Read = ReadOnlyAccess
         [New] = WriteOnlyAccess
         Delete = Admin
+        ' Other names ADR's archive tree uses: no access, and full read and write access
+        [Nothing] = Nessuno
+        WriteReadComplete = ReadWriteAccess
     End Enum
 
     ''' <summary>

@@ -15,7 +15,7 @@ Namespace Export.RTF
     ''' This abstract class represents an object able to generate the anteprima, shown in the module view, given a set of rows.
     ''' Every object deriving from this class is called "technical module". This is the equivalent to view the code behind of VB.Net
     ''' </summary>
-    Public MustInherit Class absPreviewRTF(Of TDataRow As Data.DataRow)
+    Public MustInherit Class absPreviewRTF(Of TDataRow As System.Data.DataRow)
         Inherits absPreview(Of TDataRow)
         Implements IRTFExporter
 
@@ -37,7 +37,7 @@ Namespace Export.RTF
                     ' The header is built once and cached in a Shared field, one per closed
                     ' generic type. The window title is therefore read only on the first call, and
                     ' later title changes are not picked up.
-                    sHeader = "{\rtf1\ansi\ansicpg1252\deff0\deflang1040{\fonttbl{\f0\fswiss\fprq2\fcharset0 Tahoma;}{\f1\fswiss\fcharset0 Arial;}}{\*\generator " & App.BaseApp.Current.WindowsTitle & ";}\viewkind4\uc1"
+                    sHeader = "{\rtf1\ansi\ansicpg1252\deff0\deflang1040{\fonttbl{\f0\fswiss\fprq2\fcharset0 Tahoma;}{\f1\fswiss\fcharset0 Arial;}}{\*\generator " & Framework.App.BaseApp.Current.WindowsTitle & ";}\viewkind4\uc1"
                 End If
                 Return sHeader
             End Get
@@ -183,7 +183,7 @@ Namespace Export.RTF
                 sDest = Converter.PlainText
             Catch ex As Exception
                 sDest = String.Empty
-                App.BaseApp.Current.GlobalLogger.Append(ex)
+                Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
             End Try
             Return sDest
         End Function
@@ -481,7 +481,7 @@ Namespace Export.RTF
         End Property
 
         Protected cBlobManager As clBLOBMan
-        Public Overridable Property BlobManager() As clBLOBMan
+        Public Overridable Property BlobManager() As clBLOBMan Implements IRTFExporter.BlobManager
             Get
                 ' When a parent is set, the parent's manager is returned. Otherwise a local one is
                 ' created on first read. The protected setter changes only the local field.

@@ -26,6 +26,30 @@ Public Class clDCPreviewRTF(Of TDataRow As docFTDCRow)
             Return sLocaleTableName
         End Get
     End Property
+
+    ''' <summary>
+    ''' One declaration of conformity as RTF: the form of Regulation (EU) 2023/1230 (a technical file of type DC4) through proAppendDC4, the directives' forms through proAppendDC3.
+    ''' </summary>
+    Public Overrides Function ToFormattedString(ByVal rowSource As TDataRow) As String
+        Dim sb As New System.Text.StringBuilder(1024)
+        If Parent Is Nothing Then sb.Append(Header)
+        Try
+            If rowSource Is Nothing Then Throw New ArgumentNullException("rowSource")
+            Dim dsCEM As cemfuDataSet = CType(rowSource.Table.DataSet, cemfuDataSet)
+            Dim rowDoc As cemfuDataSet.FascicoloTecnicoRow = rowSource.FascicoloTecnicoRow
+            Dim rowHeader As cemfuDataSet.ReportHeaderViewerRow = If(rowDoc Is Nothing, Nothing, dsCEM.ReportHeaderViewer.FindByDocGUID(rowDoc.GUID))
+            If rowDoc IsNot Nothing AndAlso Not rowDoc.IsTipoNull AndAlso rowDoc.Tipo = "DC4" Then
+                Me.proAppendDC4(sb, rowSource, dsCEM, rowDoc, rowHeader)
+            Else
+                Me.proAppendDC3(sb, rowSource, dsCEM, rowDoc, rowHeader)
+            End If
+        Catch ex As Exception When Parent Is Nothing
+            proAppendException(sb, ex)
+        Finally
+            If Parent Is Nothing Then sb.Append(Footer)
+        End Try
+        Return sb.ToString()
+    End Function
     ''' <summary>
     ''' Form 1 is 98/37/CE. Form 2 is 2006/42/CE. Form 3 is 2006/42/CE with a document of type
     ''' "DC3", whose directives come from dsCEM instead of the fixed list. Form 1 leaves out product

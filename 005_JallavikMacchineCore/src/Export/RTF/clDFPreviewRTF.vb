@@ -27,6 +27,30 @@ Namespace Export.RTF
       End Get
     End Property
 
+    ''' <summary>
+    ''' One declaration of incorporation as RTF: the form of a technical file of type DF3 through proAppendDF3, the directives' forms through proAppendDF2.
+    ''' </summary>
+    Public Overrides Function ToFormattedString(ByVal rowSource As TDataRow) As String
+        Dim sb As New System.Text.StringBuilder(1024)
+        If Parent Is Nothing Then sb.Append(Header)
+        Try
+            If rowSource Is Nothing Then Throw New ArgumentNullException("rowSource")
+            Dim dsCEM As cemfuDataSet = CType(rowSource.Table.DataSet, cemfuDataSet)
+            Dim rowDoc As cemfuDataSet.FascicoloTecnicoRow = rowSource.FascicoloTecnicoRow
+            Dim rowHeader As cemfuDataSet.ReportHeaderViewerRow = If(rowDoc Is Nothing, Nothing, dsCEM.ReportHeaderViewer.FindByDocGUID(rowDoc.GUID))
+            If rowDoc IsNot Nothing AndAlso Not rowDoc.IsTipoNull AndAlso rowDoc.Tipo = "DF3" Then
+                Me.proAppendDF3(sb, rowSource, dsCEM, rowDoc, rowHeader)
+            Else
+                Me.proAppendDF2(sb, rowSource, dsCEM, rowDoc, rowHeader)
+            End If
+        Catch ex As Exception When Parent Is Nothing
+            proAppendException(sb, ex)
+        Finally
+            If Parent Is Nothing Then sb.Append(Footer)
+        End Try
+        Return sb.ToString()
+    End Function
+
 #Region " Helpers "
 
     ''' <summary>
@@ -50,7 +74,7 @@ Namespace Export.RTF
       If Not rowSource.IsGUID_NormaNull() Then
         ' Only the 98/37/CE norm selects type 1. Any other non-null norm selects type 2, the
         ' 2006/42/CE layout for partly completed machinery.
-        If rowSource.GUID_Norma = App.BaseApp.Current.GlobalGUID("98/37/CE") Then
+        If rowSource.GUID_Norma = Framework.App.BaseApp.Current.GlobalGUID("98/37/CE") Then
           ivTipoDF = 1
           sLocaleTableName = "ReportDF1"
         Else
@@ -125,7 +149,7 @@ Namespace Export.RTF
         If Not rowHeader.IsdtRevisioneNull() Then
           ' The revision date is turned into text with the application's date format, the same one
           ' used for dtDoc.
-          vsMacc(4) = App.BaseApp.Current.ThemeMan.ApplyApplicationDateFormat(rowHeader.dtRevisione)
+          vsMacc(4) = Framework.App.BaseApp.Current.ThemeMan.ApplyApplicationDateFormat(rowHeader.dtRevisione)
         End If
         If Not rowSource.IsDenoCommercialeNull Then
           vsMacc(5) = rowSource.DenoCommerciale
@@ -281,7 +305,7 @@ Namespace Export.RTF
       vsNota = String.Empty
 
       If Not rowSource.IsLuogoNull Then vsNota = rowSource.Luogo & " "
-      If Not rowSource.IsdtDocNull Then vsNota &= App.BaseApp.Current.ThemeMan.ApplyApplicationDateFormat(rowSource.dtDoc)
+      If Not rowSource.IsdtDocNull Then vsNota &= Framework.App.BaseApp.Current.ThemeMan.ApplyApplicationDateFormat(rowSource.dtDoc)
       proAppendText(sb, vsNota, enStiliCorpo.Corpo10NonGrassetto)
 
     End Sub
@@ -381,7 +405,7 @@ Namespace Export.RTF
           vsMacc(3) = rowHeader.MacchinaAnno
         End If
         If Not rowHeader.IsdtRevisioneNull() Then
-          vsMacc(4) = App.BaseApp.Current.ThemeMan.ApplyApplicationDateFormat(rowHeader.dtRevisione)
+          vsMacc(4) = Framework.App.BaseApp.Current.ThemeMan.ApplyApplicationDateFormat(rowHeader.dtRevisione)
         End If
         If Not rowSource.IsDenoCommercialeNull Then
           vsMacc(5) = rowSource.DenoCommerciale
@@ -548,7 +572,7 @@ Namespace Export.RTF
       ' formatted date D and signature S give "Torino D S". With no signature, the text ends in a
       ' trailing space.
       If Not rowSource.IsLuogoNull Then vsLuogo = rowSource.Luogo & " "
-      If Not rowSource.IsdtDocNull Then vsLuogo &= App.BaseApp.Current.ThemeMan.ApplyApplicationDateFormat(rowSource.dtDoc) & " "
+      If Not rowSource.IsdtDocNull Then vsLuogo &= Framework.App.BaseApp.Current.ThemeMan.ApplyApplicationDateFormat(rowSource.dtDoc) & " "
       If Not rowSource.IsFirmaNull Then vsLuogo &= rowSource.Firma
       proAppendText(sb, vsLuogo, enStiliCorpo.Corpo10CorsivoSinistra2TAB)
 

@@ -30,6 +30,23 @@ Namespace Export.RTF
       End Get
     End Property
 
+    ''' <summary>
+    ''' One field of a risk assessment card as RTF (see proGetFieldFormattedValue).
+    ''' </summary>
+    Public Overrides Function ToFormattedString(ByVal rowSource As TDataRow) As String
+        Dim sb As New System.Text.StringBuilder(1024)
+        If Parent Is Nothing Then sb.Append(Header)
+        Try
+            If rowSource Is Nothing Then Throw New ArgumentNullException("rowSource")
+            sb.Append(Me.proGetFieldFormattedValue(rowSource))
+        Catch ex As Exception When Parent Is Nothing
+            proAppendException(sb, ex)
+        Finally
+            If Parent Is Nothing Then sb.Append(Footer)
+        End Try
+        Return sb.ToString()
+    End Function
+
     Private dicStimaParser As Dictionary(Of String, IStimaParser) = Nothing
 
     Default Public ReadOnly Property StimaParser(ByVal sFormat As String) As IStimaParser

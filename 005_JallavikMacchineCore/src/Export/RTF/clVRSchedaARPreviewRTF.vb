@@ -67,11 +67,11 @@ Namespace Export.RTF
         Public ReadOnly Property FieldGenerator As clVRSchedaARCampoPreviewRTF(Of cemfuDataSet.docFTVRSchedaARCampoRow)
             Get
                 ' Passing Nothing clears Parent, leaving the generator standalone.
-                Return Me(Nothing)
+                Return Me.FieldGenerator(Nothing)
             End Get
         End Property
 
-        Default Public ReadOnly Property FieldGenerator(cParent As IRTFExporter) As clVRSchedaARCampoPreviewRTF(Of cemfuDataSet.docFTVRSchedaARCampoRow)
+        Public ReadOnly Property FieldGenerator(cParent As IRTFExporter) As clVRSchedaARCampoPreviewRTF(Of cemfuDataSet.docFTVRSchedaARCampoRow)
             Get
                 ' One generator is created lazily and reused; every access overwrites its Parent.
                 If cFieldGenerator Is Nothing Then cFieldGenerator = New clVRSchedaARCampoPreviewRTF(Of cemfuDataSet.docFTVRSchedaARCampoRow)()

@@ -20,8 +20,8 @@ Namespace Export.ePUB
     ''' reports the operation state.
     ''' </summary>
     Public MustInherit Class commandEPUB
-        Inherits DataObjects.Library.DataObjectCommand
-        Implements DataObjects.Library.Interfaces.ICommandTransfer
+        Inherits Global.Jallavik.DataObjects.Library.DataObjectCommand
+        Implements Global.Jallavik.DataObjects.Library.Interfaces.ICommandTransfer
         Implements IRtfToSimpleHtmlConverter
 
 #Region "Components"
@@ -46,7 +46,7 @@ Namespace Export.ePUB
 
 #Region "Protected Properties"
 
-        Private iOperationState As DataObjects.Library.Enums.enImpExpOperationState
+        Private iOperationState As Global.Jallavik.DataObjects.Library.Enums.enImpExpOperationState
         Private dsext As DataSet
         Private sFileName As String
 
@@ -54,7 +54,7 @@ Namespace Export.ePUB
 
 #Region "Events"
 
-        Public Custom Event OperationStateChanged As EventHandler(Of EventArgs) Implements DataObjects.Library.Interfaces.ICommandTransfer.OperationStateChanged
+        Public Custom Event OperationStateChanged As EventHandler(Of EventArgs) Implements Global.Jallavik.DataObjects.Library.Interfaces.ICommandTransfer.OperationStateChanged
             AddHandler(ByVal value As EventHandler(Of EventArgs))
                 ' Handlers live in the component's Events list under this string key. Add, remove
                 ' and raise must all use the same key.
@@ -95,11 +95,11 @@ Namespace Export.ePUB
 
 #Region "Implementation of ICommandTransfer"
 
-        Public Overridable Property OperationState As DataObjects.Library.Enums.enImpExpOperationState Implements DataObjects.Library.Interfaces.ICommandTransfer.OperationState
+        Public Overridable Property OperationState As Global.Jallavik.DataObjects.Library.Enums.enImpExpOperationState Implements Global.Jallavik.DataObjects.Library.Interfaces.ICommandTransfer.OperationState
             Get
                 Return iOperationState
             End Get
-            Set(ByVal Value As DataObjects.Library.Enums.enImpExpOperationState)
+            Set(ByVal Value As Global.Jallavik.DataObjects.Library.Enums.enImpExpOperationState)
                 ' Nothing happens when the same state is assigned again, so the event fires only
                 ' on a real change.
                 If Value <> iOperationState Then
@@ -107,14 +107,14 @@ Namespace Export.ePUB
 
                     ' Canceled mirrors the Cancelled state: entering it sets the flag and any
                     ' other state clears it.
-                    If iOperationState = DataObjects.Library.Enums.enImpExpOperationState.Cancelled Then
+                    If iOperationState = Global.Jallavik.DataObjects.Library.Enums.enImpExpOperationState.Aborted Then
                         If Not Me.Canceled Then Me.Canceled = True
                     Else
                         If Me.Canceled Then Me.Canceled = False
                     End If
 
                     ' Progress is 100 only in Finished and is reset to 0 by every other state.
-                    If iOperationState = DataObjects.Library.Enums.enImpExpOperationState.Finished Then
+                    If iOperationState = Global.Jallavik.DataObjects.Library.Enums.enImpExpOperationState.Completed Then
                         Me.Progress.GlobalProgress = 100
                     Else
                         Me.Progress.GlobalProgress = 0
@@ -127,7 +127,7 @@ Namespace Export.ePUB
 
         End Property
 
-        Public Overridable Property dsExternal As DataSet Implements DataObjects.Library.Interfaces.ICommandTransfer.dsExternal
+        Public Overridable Property dsExternal As DataSet Implements Global.Jallavik.DataObjects.Library.Interfaces.ICommandTransfer.dsExternal
             Get
                 Return dsext
             End Get
@@ -136,7 +136,7 @@ Namespace Export.ePUB
             End Set
         End Property
 
-        Public Overridable Property FileName As String Implements DataObjects.Library.Interfaces.ICommandTransfer.FileName
+        Public Overridable Property FileName As String Implements Global.Jallavik.DataObjects.Library.Interfaces.ICommandTransfer.FileName
             Get
                 Return sFileName
             End Get
@@ -410,7 +410,7 @@ Namespace Export.ePUB
             boInitHTML = False
             txtConverter = Nothing
 
-            iOperationState = DataObjects.Library.Enums.enImpExpOperationState.Undefined
+            iOperationState = Global.Jallavik.DataObjects.Library.Enums.enImpExpOperationState.SubNew
             dsext = Nothing
             sFileName = String.Empty
         End Sub
@@ -429,7 +429,7 @@ Namespace Export.ePUB
             boInitHTML = False
             txtConverter = Nothing
 
-            iOperationState = DataObjects.Library.Enums.enImpExpOperationState.Undefined
+            iOperationState = Global.Jallavik.DataObjects.Library.Enums.enImpExpOperationState.SubNew
             dsext = Nothing
             sFileName = String.Empty
         End Sub

@@ -74,7 +74,7 @@ Namespace Export.ePUB
             MyBase.New(name, keyValue, childTables)
         End Sub
 
-        Public Shadows Property SuspendWriting As Boolean Implements DataObjects.Library.Interfaces.ICommandExporter.SuspendWriting
+        Public Shadows Property SuspendWriting As Boolean Implements Global.Jallavik.DataObjects.Library.Interfaces.ICommandExporter.SuspendWriting
             Get
                 Return boSuspendWriting
             End Get
@@ -89,13 +89,13 @@ Namespace Export.ePUB
             End Set
         End Property
 
-        Public ReadOnly Property OneByOne As Boolean Implements DataObjects.Library.Interfaces.ICommandExporter.OneByOne
+        Public ReadOnly Property OneByOne As Boolean Implements Global.Jallavik.DataObjects.Library.Interfaces.ICommandExporter.OneByOne
             Get
                 Return True
             End Get
         End Property
 
-        Public Property ExportConfig(sKey As String) As String Implements DataObjects.Library.Interfaces.ICommandExporter.ExportConfig
+        Public Property ExportConfig(sKey As String) As String Implements Global.Jallavik.DataObjects.Library.Interfaces.ICommandExporter.ExportConfig
             Get
                 Dim sValue As String = String.Empty
                 ' "*" returns all keys joined by commas, e.g. "a,b". An unknown key, or no

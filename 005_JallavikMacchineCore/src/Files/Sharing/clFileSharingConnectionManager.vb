@@ -242,16 +242,16 @@ Namespace Files.Sharing
 
                 Select Case currentProfile
 
-                    Case clFileSharingProfiles.cfspGeneric
+                    Case enProfileType.Generico
                         boResult = Generico.Sync(row)
 
-                    Case clFileSharingProfiles.cfspCartelli
+                    Case enProfileType.Cartelli
                         boResult = Cartelli.Sync(row)
 
-                    Case clFileSharingProfiles.cfspImmaginiVRQAllegate
+                    Case enProfileType.ImmaginiVRQAllegate
                         boResult = ImmaginiVRQAllegate.Sync(row)
 
-                    Case clFileSharingProfiles.cfspRisorseFTAllegate
+                    Case enProfileType.RisorseFTAllegate
                         boResult = RisorseFTAllegate.Sync(row)
 
                     Case Else : boResult = True

@@ -10,7 +10,7 @@ Imports Jallavik.Framework.Users
 Namespace Files.Sharing
 Public Class frmToolProfile
     Inherits Form
-    Implements App.IAppWinStyle, Users.IUserSupportInterface
+    Implements Global.Jallavik.Framework.App.IAppWinStyle, Global.Jallavik.Framework.Users.IUserSupportInterface
 
     Public Function Nuovo() As Boolean
         Nuovo = False
@@ -52,18 +52,18 @@ Public Class frmToolProfile
         Catch excPK As ConstraintException
             ' The descriptions are only for the warning text. When a lookup row or its DS is
             ' missing, the warning shows "<sconosciuto>" instead of failing.
-            Dim rowPT As DataRow = App.Current.LocaleDataSet.Tables("FileSharingProfileType").Rows.Find(rowProfile("ProfileType"))
-            Dim rowP As DataRow = App.Current.LocaleDataSet.Tables("FileSharingProtocol").Rows.Find(rowProfile("Protocol"))
-            Dim strPT As String = If(rowPT Is Nothing, App.GetString("<sconosciuto>"), App.NotNull(rowPT("DS"), App.GetString("<sconosciuto>")))
-            Dim strP As String = If(rowP Is Nothing, App.GetString("<sconosciuto>"), App.NotNull(rowP("DS"), App.GetString("<sconosciuto>")))
+            Dim rowPT As DataRow = Framework.App.BaseApp.Current.LocaleDataSet.Tables("FileSharingProfileType").Rows.Find(rowProfile("ProfileType"))
+            Dim rowP As DataRow = Framework.App.BaseApp.Current.LocaleDataSet.Tables("FileSharingProtocol").Rows.Find(rowProfile("Protocol"))
+            Dim strPT As String = If(rowPT Is Nothing, Framework.App.BaseApp.GetString("<sconosciuto>"), Framework.App.BaseApp.NotNull(rowPT("DS"), Framework.App.BaseApp.GetString("<sconosciuto>")))
+            Dim strP As String = If(rowP Is Nothing, Framework.App.BaseApp.GetString("<sconosciuto>"), Framework.App.BaseApp.NotNull(rowP("DS"), Framework.App.BaseApp.GetString("<sconosciuto>")))
             ' The sharing level reads "Globale" when the profile has no user (Guid.Empty) and
             ' "Utente" otherwise.
-            Dim strLivelloCondivisione As String = If(CType(rowProfile("GUIDP_Utente"), Guid) = Guid.Empty, App.GetString("Globale"), App.GetString("Utente"))
-            App.Current.EventMan.Generate(MacchinePredefinedMessage.WarningFileSharingProfiloEsistente, strLivelloCondivisione, strPT, strP)
+            Dim strLivelloCondivisione As String = If(CType(rowProfile("GUIDP_Utente"), Guid) = Guid.Empty, Framework.App.BaseApp.GetString("Globale"), Framework.App.BaseApp.GetString("Utente"))
+            Framework.App.BaseApp.Current.EventMan.Generate(MacchinePredefinedMessage.WarningFileSharingProfiloEsistente, strLivelloCondivisione, strPT, strP)
 
             Nuovo = False
         Catch exc As Exception
-            App.Current.EventMan.Generate(exc)
+            Framework.App.BaseApp.Current.EventMan.Generate(exc)
 
             Nuovo = False
         End Try
@@ -75,7 +75,7 @@ Public Class frmToolProfile
         Try
             Copia = True
         Catch exc As Exception
-            App.Current.EventMan.Generate(exc)
+            Framework.App.BaseApp.Current.EventMan.Generate(exc)
 
             Copia = False
         End Try
@@ -87,11 +87,11 @@ Public Class frmToolProfile
         Try
             If (grdProfiles.SelectedIndex >= 0) AndAlso (grdProfiles.BindingSourceInstance.Current IsNot Nothing) AndAlso (TypeOf grdProfiles.BindingSourceInstance.Current Is DataRowView) Then
                 Dim rowProfile As DataRow = CType(grdProfiles.BindingSourceInstance.Current, System.Data.DataRowView).Row
-                Dim strCI As String = App.NotNull(rowProfile("CI"), String.Empty)
+                Dim strCI As String = Framework.App.BaseApp.NotNull(rowProfile("CI"), String.Empty)
                 ' The row is deleted only when the confirmation message is generated and the user
                 ' answers Yes.
-                If App.Current.EventMan.Generate(MacchinePredefinedMessage.InfoFileSharingProfiloDaEliminare, strCI) Then
-                    If App.Current.EventMan.Display() = Windows.Forms.DialogResult.Yes Then
+                If Framework.App.BaseApp.Current.EventMan.Generate(MacchinePredefinedMessage.InfoFileSharingProfiloDaEliminare, strCI) Then
+                    If Framework.App.BaseApp.Current.EventMan.Display() = Windows.Forms.DialogResult.Yes Then
                         ' Delete only marks the row, or removes it at once if it was never saved.
                         ' The database changes only when OK saves the profiles.
                         rowProfile.Delete()
@@ -101,7 +101,7 @@ Public Class frmToolProfile
 
             Elimina = True
         Catch exc As Exception
-            App.Current.EventMan.Generate(exc)
+            Framework.App.BaseApp.Current.EventMan.Generate(exc)
 
             Elimina = False
         End Try
@@ -118,7 +118,7 @@ Public Class frmToolProfile
 
             Proprieta = True
         Catch exc As Exception
-            App.Current.EventMan.Generate(exc)
+            Framework.App.BaseApp.Current.EventMan.Generate(exc)
 
             Proprieta = False
         End Try
@@ -139,7 +139,7 @@ Public Class frmToolProfile
                 Proprieta = DialogResult.Cancel
             End If
         Catch exc As Exception
-            App.Current.EventMan.Generate(exc)
+            Framework.App.BaseApp.Current.EventMan.Generate(exc)
 
             Proprieta = DialogResult.Cancel
         End Try
@@ -175,7 +175,7 @@ Public Class frmToolProfile
 
             priLoadProfiles = True
         Catch exc As Exception
-            App.Current.EventMan.Generate(9809, exc)
+            Framework.App.BaseApp.Current.EventMan.Generate(9809, exc)
 
             priLoadProfiles = False
         End Try
@@ -198,7 +198,7 @@ Public Class frmToolProfile
 
             priSaveProfiles = True
         Catch exc As Exception
-            App.Current.EventMan.Generate(9859, exc)
+            Framework.App.BaseApp.Current.EventMan.Generate(9859, exc)
 
             priSaveProfiles = False
         End Try
@@ -206,7 +206,7 @@ Public Class frmToolProfile
 
     Private Sub buAdd_Click(ByVal sender As Object, ByVal e As EventArgs) Handles buAdd.Click
         If Nuovo() = False Then
-            App.Current.EventMan.Display()
+            Framework.App.BaseApp.Current.EventMan.Display()
         End If
     End Sub
 
@@ -230,12 +230,12 @@ Public Class frmToolProfile
 
         ' On a failed save the error is shown and the success message 9862 is skipped.
         If priSaveProfiles() = False Then
-            App.Current.EventMan.Display()
+            Framework.App.BaseApp.Current.EventMan.Display()
             Exit Sub
         End If
 
-        If App.Current.EventMan.Generate(9862) Then
-            App.Current.EventMan.Display()
+        If Framework.App.BaseApp.Current.EventMan.Generate(9862) Then
+            Framework.App.BaseApp.Current.EventMan.Display()
         End If
     End Sub
 
@@ -273,16 +273,16 @@ Public Class frmToolProfile
 
     Private Sub frmToolProfile_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         Try
-            If App.DesignMode Then Return
+            If Framework.App.BaseApp.DesignMode Then Return
             ' This must run before priLoadProfiles, whose command uses dsProfili.
             dsProfili = clFileSharingConnectionManager.InitDataset(True)
             ' Exiting here or on a failed layout load leaves the grid unbound and the filter combo
             ' empty.
-            If App.Current.LocaleDataSet.Tables.Count <= 0 Then Exit Sub
+            If Framework.App.BaseApp.Current.LocaleDataSet.Tables.Count <= 0 Then Exit Sub
             If grdProfiles.LoadLayout("FILESHARING.TOOL") = False Then Exit Sub
 
             If priLoadProfiles() = False Then
-                App.Current.EventMan.Display()
+                Framework.App.BaseApp.Current.EventMan.Display()
             End If
 
             ' The grid is bound even when loading failed, so it then shows whatever dsProfili
@@ -304,7 +304,7 @@ Public Class frmToolProfile
             End With
         Catch exc As Exception
             ' 2014/02/09: quasi simbolico... lo logga ma senza partecipare agli eventi? 
-            App.Current.GlobalLogger.Append(exc)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(exc)
         End Try
     End Sub
 
@@ -312,7 +312,7 @@ Public Class frmToolProfile
 
 #Region "App.IAppWinStyle"
 
-    Public ReadOnly Property TitleControls As System.Windows.Forms.Control() Implements App.IAppWinStyle.TitleControls
+    Public ReadOnly Property TitleControls As System.Windows.Forms.Control() Implements Global.Jallavik.Framework.App.IAppWinStyle.TitleControls
         Get
             Return New Control() {panTitolo}
         End Get
@@ -324,7 +324,7 @@ Public Class frmToolProfile
 
     Private factory As DataObjectFactory
 
-    Public Sub AbilitaControlli() Implements Users.IUserSupportInterface.AbilitaControlli
+    Public Sub AbilitaControlli() Implements Global.Jallavik.Framework.Users.IUserSupportInterface.AbilitaControlli
         ' Only the Developer role may add, delete, copy or edit profiles. The other buttons follow
         ' buAdd.
         buAdd.Enabled = clUtente.CurrentUser.Ruolo = enRuoliUtente.Developer
@@ -334,7 +334,7 @@ Public Class frmToolProfile
     End Sub
 
     Private cAutMin As clAutorizzazioneUtente = Nothing
-    Public ReadOnly Property AutorizzazioneMinimaRichiesta() As Users.clAutorizzazioneUtente Implements Users.IUserSupportInterface.AutorizzazioneMinimaRichiesta
+    Public ReadOnly Property AutorizzazioneMinimaRichiesta() As Global.Jallavik.Framework.Users.clAutorizzazioneUtente Implements Global.Jallavik.Framework.Users.IUserSupportInterface.AutorizzazioneMinimaRichiesta
         Get
             ' Looked up once and cached for later calls.
             If cAutMin Is Nothing Then cAutMin = clUtente.LibreriaAutorizzazioni(MacchinePredefinedAuthCodes.FileSharingVedere)
@@ -343,21 +343,21 @@ Public Class frmToolProfile
     End Property
 
     Private cAutorizzazioneUtente As clAutorizzazioneUtente = Nothing
-    Public Property AutorizzazioneUtente() As Users.clAutorizzazioneUtente Implements Users.IUserSupportInterface.AutorizzazioneUtente
+    Public Property AutorizzazioneUtente() As Global.Jallavik.Framework.Users.clAutorizzazioneUtente Implements Global.Jallavik.Framework.Users.IUserSupportInterface.AutorizzazioneUtente
         Get
             Return cAutorizzazioneUtente
         End Get
-        Set(ByVal value As Users.clAutorizzazioneUtente)
+        Set(ByVal value As Global.Jallavik.Framework.Users.clAutorizzazioneUtente)
             cAutorizzazioneUtente = value
         End Set
     End Property
 
-    Public Function ControllaCondizioni() As Boolean Implements Users.IUserSupportInterface.ControllaCondizioni
+    Public Function ControllaCondizioni() As Boolean Implements Global.Jallavik.Framework.Users.IUserSupportInterface.ControllaCondizioni
         ' No extra conditions apply, so access depends only on authorization.
         Return True
     End Function
 
-    Public Function GeneraMostraErrore() As Users.enAutorizzazioneElevata Implements Users.IUserSupportInterface.GeneraMostraErrore
+    Public Function GeneraMostraErrore() As Global.Jallavik.Framework.Users.enAutorizzazioneElevata Implements Global.Jallavik.Framework.Users.IUserSupportInterface.GeneraMostraErrore
         Return clUtente.CurrentUser.GetAuthorizationFromAnotherUser(MacchinePredefinedMessage.ErrorAutorizzazioneLivello, AutorizzazioneMinimaRichiesta, clUtente.CurrentUser.ToString)
     End Function
 
@@ -369,7 +369,7 @@ Public Class frmToolProfile
         InitializeComponent()
 
         ' Aggiungere le eventuali istruzioni di inizializzazione dopo la chiamata a InitializeComponent().
-        If App.Current.ThemeMan IsNot Nothing Then App.Current.ThemeMan.ApplyApplicationStyle(CType(Me, Control))
+        If Framework.App.BaseApp.Current.ThemeMan IsNot Nothing Then Framework.App.BaseApp.Current.ThemeMan.ApplyApplicationStyle(CType(Me, Control))
 
     End Sub
     

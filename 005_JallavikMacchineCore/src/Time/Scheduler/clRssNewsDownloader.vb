@@ -9,8 +9,8 @@ Imports Jallavik.Framework.Net.RSS
 
 Namespace Time.Scheduler
 
-	<TaskTargetAttribute("RSSNewsDownloader", "Download automatico feed RSS delle notizie Jallavik", "it", enTaskFirstTrigger.When_Session_Start, enTaskScope.System)>
-	<TaskTargetAttribute("RSSNewsDownloader", "Automatic Download of RSS feed for Jallavik News", "en", enTaskFirstTrigger.When_Session_Start, enTaskScope.System)>
+	<TaskTargetAttribute("RSSNewsDownloader", "Download automatico feed RSS delle notizie Jallavik", "it", enTaskFirstTrigger.ApplicationLaunch, enTaskScope.Computer)>
+	<TaskTargetAttribute("RSSNewsDownloader", "Automatic Download of RSS feed for Jallavik News", "en", enTaskFirstTrigger.ApplicationLaunch, enTaskScope.Computer)>
 	<TaskTargetConfigurationDefaultValuesAttribute("RSSNewsDownloader", "", "{""Scope"":2,""FirstTrigger"":21,""Interval"":36000000000,""InBackground"":true}", True)>
 	Public Class clRssNewsDownloader
 		Inherits clRSSChannel

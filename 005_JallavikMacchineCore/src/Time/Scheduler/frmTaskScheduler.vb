@@ -304,7 +304,7 @@ Public Class frmTaskScheduler
     ''' Only one task may exist per type Name. If one already exists, event 19761 is raised and
     ''' False is returned without creating a task.
     ''' </summary>
-    Public Overridable Function NewItem(rowType As DataRow) As Boolean Implements Framework.UI.Menu.ISupportsEdit.NewItem
+    Public Overridable Function NewItem(rowType As DataRow) As Boolean
         Dim boSuccess As Boolean = False
         Dim szItemDescription As String = BaseApp.GetString("<sconosciuto>")
 
@@ -349,7 +349,7 @@ Public Class frmTaskScheduler
     Public ReadOnly Property AutorizzazioneMinimaRichiesta() As clAutorizzazioneUtente Implements IUserSupportInterface.AutorizzazioneMinimaRichiesta
         Get
             ' Built once and cached; it always requires IMP_Utenti_Get.
-            If cAutMin Is Nothing Then cAutMin = clUtente.LibreriaAutorizzazioni(Jallavik.Macchine.Core.enAutorizzazioni.IMP_Utenti_Get)
+            If cAutMin Is Nothing Then cAutMin = clUtente.LibreriaAutorizzazioni(Jallavik.Framework.Users.enAutorizzazioni.IMP_Utenti_Get)
 
             Return cAutMin
         End Get

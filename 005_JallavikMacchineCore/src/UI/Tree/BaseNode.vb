@@ -422,7 +422,7 @@ Namespace UI.Tree
 
         Public Overridable ReadOnly Property ToolTip As String
             Get
-                Return Me.ToolTip(enTipVerbosity.Normale)
+                Return Me.ToolTip(enTipVerbosity.Normal)
             End Get
         End Property
 
@@ -431,7 +431,7 @@ Namespace UI.Tree
                 Dim sToolTip As String = String.Empty
 
                 ' ZeroDiscorsoCalma always reads as empty.
-                If byVerbosity = enTipVerbosity.ZeroDiscorsoCalma Then Return sToolTip
+                If byVerbosity = enTipVerbosity.None Then Return sToolTip
 
                 If Me.dicToolTip Is Nothing OrElse Not Me.dicToolTip.TryGetValue(byVerbosity, sToolTip) Then
                     Return String.Empty
@@ -444,7 +444,7 @@ Namespace UI.Tree
                 ' Writing with ZeroDiscorsoCalma clears every verbosity at once, which is how Sync
                 ' resets tooltips. An empty value deletes its entry, and the dictionary is created
                 ' only when the first non-empty value arrives.
-                If byVerbosity = enTipVerbosity.ZeroDiscorsoCalma AndAlso Me.dicToolTip IsNot Nothing Then
+                If byVerbosity = enTipVerbosity.None AndAlso Me.dicToolTip IsNot Nothing Then
                     Me.dicToolTip.Clear()
                     Me.dicToolTip = Nothing
                 ElseIf Me.dicToolTip Is Nothing Then
@@ -531,7 +531,7 @@ Namespace UI.Tree
             ' Cleared first so a failed Sync leaves no stale row or tooltips.
             Me.CurrentRow = Nothing
 
-            Me.ToolTip(enTipVerbosity.ZeroDiscorsoCalma) = String.Empty
+            Me.ToolTip(enTipVerbosity.None) = String.Empty
 
             If row IsNot Nothing Then
                 Me.CurrentRow = row
@@ -545,7 +545,7 @@ Namespace UI.Tree
             ' The reader path never keeps a row, so CurrentRow stays Nothing afterwards.
             Me.CurrentRow = Nothing
 
-            Me.ToolTip(enTipVerbosity.ZeroDiscorsoCalma) = String.Empty
+            Me.ToolTip(enTipVerbosity.None) = String.Empty
 
             If rdr IsNot Nothing Then
                 Return True

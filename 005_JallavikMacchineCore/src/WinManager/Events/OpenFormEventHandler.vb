@@ -4,5 +4,5 @@ Namespace WinManager.Events
     ''' <summary>
     ''' Represents the method that will handle the OpenForm event.
     ''' </summary>
-    Public Delegate Sub OpenFormEventHandler(Of TEventArgs As OpenFormEventArgs)(ByVal sender As Object, ByVal e As TEventArgs)
+    Public Delegate Sub OpenFormEventHandler(Of TEventArgs As Global.Jallavik.Framework.UI.FormManager.Events.OpenFormEventArgs)(ByVal sender As Object, ByVal e As TEventArgs)
 End Namespace

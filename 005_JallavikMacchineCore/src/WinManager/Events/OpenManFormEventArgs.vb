@@ -11,7 +11,7 @@ Namespace WinManager.Events
 ''' sync and update hooks a FactoryConsumerOperationEventArgs.
 ''' </summary>
 Public Class OpenManFormEventArgs
-    Inherits OpenFormEventArgs
+    Inherits Global.Jallavik.Framework.UI.FormManager.Events.OpenFormEventArgs
 
 #Region " DECLARATIONS "
 

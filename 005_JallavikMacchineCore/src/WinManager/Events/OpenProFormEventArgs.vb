@@ -11,7 +11,7 @@ Namespace WinManager.Events
 ''' instance can write the result back for the code that raised the event.
 ''' </summary>
 Public Class OpenProFormEventArgs
-    Inherits OpenDocFormEventArgs
+    Inherits Global.Jallavik.Framework.UI.FormManager.Events.OpenDocFormEventArgs
 
 #Region " DECLARATIONS "
 

@@ -165,6 +165,7 @@ Public Module clUtenteExtensions
     ''' <param name="sName"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
+    <System.Runtime.CompilerServices.Extension()>
     Public Function GetSession(ByRef cSelectedUser As clUtente, ByVal sName As String) As SesManPersistor
         ' Same key format as SetSession. A name with no stored session returns whatever Campi
         ' gives for a missing key.
@@ -203,6 +204,7 @@ Public Module clUtenteExtensions
     ''' <param name="cSelectedUser"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
+    <System.Runtime.CompilerServices.Extension()>
     Public Function GetLastRestoredSession(ByRef cSelectedUser As clUtente) As String
         ' Returns an empty string when no last session is stored.
         Return cSelectedUser.Campi("SESSIONLAST", String.Empty).ToString

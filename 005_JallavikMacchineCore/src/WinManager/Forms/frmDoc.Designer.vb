@@ -2,7 +2,7 @@ Imports Jallavik.Framework.UI.DockingSuite
 
 Namespace WinManager.Forms
     Partial Class frmDoc
-        Inherits Docking.DockContent
+        Inherits Framework.UI.DockingSuite.Docking.DockContent
 
         Protected Overrides Sub Dispose(ByVal disposing As Boolean)
             Try
@@ -81,17 +81,17 @@ Namespace WinManager.Forms
             Me.Controls.Add(Me.barMenu)
             Me.Controls.Add(Me.barMain)
             Me.Controls.Add(Me.barStatus)
-            Me.DockAreas = CType((((((Docking.DockAreas.Float Or Docking.DockAreas.DockLeft) _
-            Or Docking.DockAreas.DockRight) _
-            Or Docking.DockAreas.DockTop) _
-            Or Docking.DockAreas.DockBottom) _
-            Or Docking.DockAreas.Document), Docking.DockAreas)
+            Me.DockAreas = CType((((((WeifenLuo.WinFormsUI.Docking.DockAreas.Float Or WeifenLuo.WinFormsUI.Docking.DockAreas.DockLeft) _
+            Or WeifenLuo.WinFormsUI.Docking.DockAreas.DockRight) _
+            Or WeifenLuo.WinFormsUI.Docking.DockAreas.DockTop) _
+            Or WeifenLuo.WinFormsUI.Docking.DockAreas.DockBottom) _
+            Or WeifenLuo.WinFormsUI.Docking.DockAreas.Document), WeifenLuo.WinFormsUI.Docking.DockAreas)
             Me.Font = New System.Drawing.Font("Tahoma", 8.25!)
             Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
             Me.MainMenuStrip = Me.barMenu
             Me.Name = "frmDoc"
             Me.hlpProv.SetShowHelp(Me, True)
-            Me.ShowHint = Docking.DockState.Unknown
+            Me.ShowHint = WeifenLuo.WinFormsUI.Docking.DockState.Unknown
             Me.TabText = "frmDoc"
             Me.Text = "frmDoc"
             CType(Me.errProv, System.ComponentModel.ISupportInitialize).EndInit()

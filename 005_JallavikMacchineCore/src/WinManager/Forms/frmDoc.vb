@@ -100,7 +100,7 @@ Namespace WinManager.Forms
             End RaiseEvent
         End Event
 
-        Protected Function OnExecuteUICommand(sender As Object, sName As String, objValue As Object) As Boolean
+        Protected Function OnExecuteUICommand(sender As Object, sName As String, objValue As Object) As Boolean Implements ISupportContextMenuClickAndOpening.OnExecuteUICommand
             Dim boRet As Boolean = False
             ' With no subscribers the method returns False, the same as a cancelled command.
             If Not Me.Events("ExecuteUICommand") Is Nothing Then
@@ -133,13 +133,13 @@ Namespace WinManager.Forms
         Private mnuFileSave As System.Windows.Forms.ToolStripMenuItem
         Private tbrSave As System.Windows.Forms.ToolStripButton
 
-        Public Overridable ReadOnly Property MenuLayout As String Implements ISupportContextMenuClickAndOpening.MenuLayout
+        Public Overridable ReadOnly Property MenuLayout As String
             Get
                 Return "DOC.MENU"
             End Get
         End Property
 
-        Public Overridable ReadOnly Property BarLayout As String Implements ISupportContextMenuClickAndOpening.BarLayout
+        Public Overridable ReadOnly Property BarLayout As String
             Get
                 Return "DOC.BAR"
             End Get
@@ -327,7 +327,7 @@ Namespace WinManager.Forms
             End Set
         End Property
 
-        Public Overridable Property isNew As Boolean
+        Public Overridable Property isNew As Boolean Implements IDataCRUDOperations.isNew, IFactoryConsumerState.isNew
             Get
                 ' With no Parameters, or an empty ObjectGUID, the record is treated as new. The
                 ' setter ignores the value.
@@ -353,7 +353,7 @@ Namespace WinManager.Forms
             End Set
         End Property
 
-        Public Overridable Property isModi As Boolean
+        Public Overridable Property isModi As Boolean Implements IDataCRUDOperations.isModi, IFactoryConsumerState.isModi
             Get
                 ' The form counts as modified when the dataset has pending changes or when a field
                 ' edit set the manual flag. Without a dataset it is never modified.
@@ -368,7 +368,7 @@ Namespace WinManager.Forms
             End Set
         End Property
 
-        Public Overridable Property IsDel As Boolean
+        Public Overridable Property IsDel As Boolean Implements IDataCRUDOperations.isDel, IFactoryConsumerState.IsDel
             Get
                 If ConsumerDataSource Is Nothing Then
                     Return False
@@ -484,7 +484,7 @@ Namespace WinManager.Forms
                                         boCancel = False
                                     End If
                                 End Sub)
-                            cmdPar.KeyType = enKeyType.Objectguid
+                            cmdPar.KeyType = enKeyType.Item
                             AddHandler cmdPar.ExceptionThrown, ehExThrown
                             ' eUpdate handlers can adjust the command or the data object before
                             ' the update runs.
@@ -578,13 +578,13 @@ Namespace WinManager.Forms
         ''' <summary>
         ''' Returns empty here, so subclasses must override it to name their table.
         ''' </summary>
-        Public Overridable ReadOnly Property DataMemberTable() As String Implements IFactoryConsumerState.DataMemberTable
+        Public Overridable ReadOnly Property DataMemberTable() As String Implements IFactoryConsumer.DataMemberTable
             Get
                 Return String.Empty
             End Get
         End Property
 
-        Public Property ConsumerDataSource() As System.Data.DataSet Implements IFactoryConsumerState.ConsumerDataSource
+        Public Property ConsumerDataSource() As System.Data.DataSet Implements IFactoryConsumer.ConsumerDataSource
             Get
                 Return Me.dsConsumerDataSource
             End Get
@@ -600,12 +600,12 @@ Namespace WinManager.Forms
 #End Region
 
 #Region "Overridables"
-        Protected Overridable ReadOnly Property FactoryConfiguration() As String
+        Protected Overridable ReadOnly Property FactoryConfiguration() As String Implements IFactoryConsumer.FactoryConfiguration
             Get
                 Return String.Empty
             End Get
         End Property
-        Protected Overridable ReadOnly Property FactoryDataPath() As String
+        Protected Overridable ReadOnly Property FactoryDataPath() As String Implements IFactoryConsumer.FactoryDataPath
             Get
                 Return String.Empty
             End Get
@@ -614,7 +614,7 @@ Namespace WinManager.Forms
 
 #Region "Events"
 
-        Public Custom Event eInitExternal As EventHandler(Of System.ComponentModel.CancelEventArgs) Implements IFactoryConsumer.eInitExternal
+        Public Custom Event eInitExternal As EventHandler(Of System.ComponentModel.CancelEventArgs) Implements IFactoryConsumerState.eInitExternal
             AddHandler(value As EventHandler(Of System.ComponentModel.CancelEventArgs))
                 Dim d As EventHandler(Of System.ComponentModel.CancelEventArgs) = CType(Me.Events("eInitExternal"), EventHandler(Of System.ComponentModel.CancelEventArgs))
                 If d Is Nothing Then
@@ -639,7 +639,7 @@ Namespace WinManager.Forms
             End RaiseEvent
         End Event
 
-        Public Custom Event eBeforeNewItem As EventHandler(Of System.ComponentModel.CancelEventArgs) Implements IFactoryConsumer.eBeforeNewItem
+        Public Custom Event eBeforeNewItem As EventHandler(Of System.ComponentModel.CancelEventArgs) Implements IFactoryConsumerState.eBeforeNewItem
             AddHandler(value As EventHandler(Of System.ComponentModel.CancelEventArgs))
                 Dim d As EventHandler(Of System.ComponentModel.CancelEventArgs) = CType(Me.Events("eBeforeNewItem"), EventHandler(Of System.ComponentModel.CancelEventArgs))
                 If d Is Nothing Then
@@ -664,7 +664,7 @@ Namespace WinManager.Forms
             End RaiseEvent
         End Event
 
-        Public Custom Event eBeforeSync As EventHandler(Of System.ComponentModel.CancelEventArgs) Implements IFactoryConsumer.eBeforeSync
+        Public Custom Event eBeforeSync As EventHandler(Of System.ComponentModel.CancelEventArgs) Implements IFactoryConsumerState.eBeforeSync
             AddHandler(value As EventHandler(Of System.ComponentModel.CancelEventArgs))
                 Dim d As EventHandler(Of System.ComponentModel.CancelEventArgs) = CType(Me.Events("eBeforeSync"), EventHandler(Of System.ComponentModel.CancelEventArgs))
                 If d Is Nothing Then
@@ -689,7 +689,7 @@ Namespace WinManager.Forms
             End RaiseEvent
         End Event
 
-        Public Custom Event eBeforeUpdate As EventHandler(Of System.ComponentModel.CancelEventArgs) Implements IFactoryConsumer.eBeforeUpdate
+        Public Custom Event eBeforeUpdate As EventHandler(Of System.ComponentModel.CancelEventArgs) Implements IFactoryConsumerState.eBeforeUpdate
             AddHandler(value As EventHandler(Of System.ComponentModel.CancelEventArgs))
                 Dim d As EventHandler(Of System.ComponentModel.CancelEventArgs) = CType(Me.Events("eBeforeUpdate"), EventHandler(Of System.ComponentModel.CancelEventArgs))
                 If d Is Nothing Then
@@ -714,7 +714,7 @@ Namespace WinManager.Forms
             End RaiseEvent
         End Event
 
-        Public Custom Event eAfterNewItem As EventHandler(Of FactoryConsumerCancelEventArgs) Implements IFactoryConsumer.eAfterNewItem
+        Public Custom Event eAfterNewItem As EventHandler(Of FactoryConsumerCancelEventArgs) Implements IFactoryConsumerState.eAfterNewItem
             AddHandler(value As EventHandler(Of FactoryConsumerCancelEventArgs))
                 Dim d As EventHandler(Of FactoryConsumerCancelEventArgs) = CType(Me.Events("eAfterNewItem"), EventHandler(Of FactoryConsumerCancelEventArgs))
                 If d Is Nothing Then
@@ -739,7 +739,7 @@ Namespace WinManager.Forms
             End RaiseEvent
         End Event
 
-        Public Custom Event eAfterSync As EventHandler(Of FactoryConsumerCancelEventArgs) Implements IFactoryConsumer.eAfterSync
+        Public Custom Event eAfterSync As EventHandler(Of FactoryConsumerCancelEventArgs) Implements IFactoryConsumerState.eAfterSync
             AddHandler(value As EventHandler(Of FactoryConsumerCancelEventArgs))
                 Dim d As EventHandler(Of FactoryConsumerCancelEventArgs) = CType(Me.Events("eAfterSync"), EventHandler(Of FactoryConsumerCancelEventArgs))
                 If d Is Nothing Then
@@ -764,7 +764,7 @@ Namespace WinManager.Forms
             End RaiseEvent
         End Event
 
-        Public Custom Event eAfterUpdate As EventHandler(Of FactoryConsumerCancelEventArgs) Implements IFactoryConsumer.eAfterUpdate
+        Public Custom Event eAfterUpdate As EventHandler(Of FactoryConsumerCancelEventArgs) Implements IFactoryConsumerState.eAfterUpdate
             AddHandler(value As EventHandler(Of FactoryConsumerCancelEventArgs))
                 Dim d As EventHandler(Of FactoryConsumerCancelEventArgs) = CType(Me.Events("eAfterUpdate"), EventHandler(Of FactoryConsumerCancelEventArgs))
                 If d Is Nothing Then
@@ -789,7 +789,7 @@ Namespace WinManager.Forms
             End RaiseEvent
         End Event
 
-        Public Custom Event eSync As EventHandler(Of FactoryConsumerOperationEventArgs) Implements IFactoryConsumer.eSync
+        Public Custom Event eSync As EventHandler(Of FactoryConsumerOperationEventArgs) Implements IFactoryConsumerState.eSync
             AddHandler(value As EventHandler(Of FactoryConsumerOperationEventArgs))
                 Dim d As EventHandler(Of FactoryConsumerOperationEventArgs) = CType(Me.Events("eSync"), EventHandler(Of FactoryConsumerOperationEventArgs))
                 If d Is Nothing Then
@@ -814,7 +814,7 @@ Namespace WinManager.Forms
             End RaiseEvent
         End Event
 
-        Public Custom Event eUpdate As EventHandler(Of FactoryConsumerOperationEventArgs) Implements IFactoryConsumer.eUpdate
+        Public Custom Event eUpdate As EventHandler(Of FactoryConsumerOperationEventArgs) Implements IFactoryConsumerState.eUpdate
             AddHandler(value As EventHandler(Of FactoryConsumerOperationEventArgs))
                 Dim d As EventHandler(Of FactoryConsumerOperationEventArgs) = CType(Me.Events("eUpdate"), EventHandler(Of FactoryConsumerOperationEventArgs))
                 If d Is Nothing Then
@@ -971,7 +971,7 @@ Namespace WinManager.Forms
 
 #Region "Properties"
 
-        Public Property IsBound As Boolean
+        Public Property IsBound As Boolean Implements IFactoryConsumerState.IsBound
             Get
                 Return Me.boBound
             End Get
@@ -980,7 +980,7 @@ Namespace WinManager.Forms
             End Set
         End Property
 
-        Public Property IsModiChangedDelegate As EventHandler(Of EventArgs)
+        Public Property IsModiChangedDelegate As EventHandler(Of EventArgs) Implements IFactoryConsumerState.IsModiChangedDelegate
             Protected Get
                 Return Me.deleisModi
             End Get
@@ -1295,7 +1295,7 @@ Namespace WinManager.Forms
             Return boRet
         End Function
 
-        Public Function ShareMe() As Boolean Implements IReportSystemSupportBase.ShareMe
+        Public Function ShareMe() As Boolean Implements IReportSystemSupportBase.ShareMe, IReportSystemSupportExtended.ShareMe
             Dim boRet As Boolean = False
             'Verifico se utilizzare API Windows 8-10 (package)
             Dim dtmHelper As Win32.Classes.DataTransferManagerHelper = New Win32.Classes.DataTransferManagerHelper(Me)
@@ -1372,7 +1372,7 @@ Namespace WinManager.Forms
             Return boRet
         End Function
 
-        Public Function PrintMe(sNomeClasse As String) As Boolean Implements IReportSystemSupportExtended.PrintMe
+        Public Function PrintMe(sNomeClasse As String) As Boolean
             Dim boRet As Boolean = False
             ' An empty class name falls back to the interactive report choice.
             If String.IsNullOrEmpty(sNomeClasse) Then
@@ -1388,7 +1388,7 @@ Namespace WinManager.Forms
             End If
             Return boRet
         End Function
-        Public Function PrintPreview(sNomeClasse As String) As Boolean Implements IReportSystemSupportExtended.PrintPreview
+        Public Function PrintPreview(sNomeClasse As String) As Boolean
             Dim boRet As Boolean = False
             If String.IsNullOrEmpty(sNomeClasse) Then
                 boRet = Me.PrintPreview
@@ -1403,7 +1403,7 @@ Namespace WinManager.Forms
             End If
             Return boRet
         End Function
-        Public Function ExportMe(sNomeClasse As String) As Boolean Implements IReportSystemSupportExtended.ExportMe
+        Public Function ExportMe(sNomeClasse As String) As Boolean
             Dim boRet As Boolean = False
             If String.IsNullOrEmpty(sNomeClasse) Then
                 boRet = Me.ExportMe
@@ -1419,7 +1419,7 @@ Namespace WinManager.Forms
             Return boRet
         End Function
 
-        Public Function ShareMe(sNomeClasse As String) As Boolean Implements IReportSystemSupportExtended.ShareMe
+        Public Function ShareMe(sNomeClasse As String) As Boolean
             Dim boRet As Boolean = False
             If String.IsNullOrEmpty(sNomeClasse) Then
                 boRet = Me.ShareMe
@@ -1459,12 +1459,12 @@ Namespace WinManager.Forms
             Return boRet
         End Function
 
-        Public Overridable Function TranslateMe(tableSource As DataTable, sLocaleOUT As String) As Boolean Implements IReportSystemSupportBase.TranslateMe
+        Public Overridable Function TranslateMe(tableSource As DataTable, sLocaleOUT As String) As Boolean
             ' The source locale defaults to "EN".
             Return TranslateMe(tableSource, "EN", sLocaleOUT)
         End Function
 
-        Public Overridable Function TranslateMe(tableSource As DataTable, sLocaleIN As String, sLocaleOUT As String) As Boolean Implements IReportSystemSupportBase.TranslateMe
+        Public Overridable Function TranslateMe(tableSource As DataTable, sLocaleIN As String, sLocaleOUT As String) As Boolean
             Dim boRet As Boolean = False
             Try
 
@@ -1493,7 +1493,7 @@ Namespace WinManager.Forms
                     If Not boRet Then
                         'Pronto a eseguire traduzione
                         Dim cTranslator As New Framework.Localisation.clTranslatorAzure
-                        Dim frmTrans As UI.Localisation.frmTranslator
+                        Dim frmTrans As Framework.UI.Localisation.frmTranslator
                         'Init Translator (collect string)
                         Dim rowToTranslate As DataRow
                         Dim sName, sValue As String
@@ -1507,7 +1507,7 @@ Namespace WinManager.Forms
                                 cTranslator.SetWord(sValue)
                             End If
                         Next
-                        frmTrans = New UI.Localisation.frmTranslator(cTranslator)
+                        frmTrans = New Framework.UI.Localisation.frmTranslator(cTranslator)
                         'Show Dialog
                         frmTrans.LocaleIN = sLocaleIN
                         frmTrans.LocaleINEnabled = False
@@ -1613,17 +1613,17 @@ Namespace WinManager.Forms
             If Me.ReportManager.OnPreparingDataForReport(args) Then
                 Dim FilePDF As String
                 ' The PDF path is registered with the application's temporary files.
-                FilePDF = App.TempFiles.AddFile("PDF")
+                FilePDF = Framework.App.TempFiles.AddFile("PDF")
                 Try
                     'Carico la waitwin che coprira il tempo di generazione del file
-                    App.frmLoadingWaitWin.ShowWaitWin()
+                    Framework.App.frmLoadingWaitWin.ShowWaitWin()
                     boRet = ReportManager.ExportReport(FilePDF, ExportFormatType.PortableDocumentFormat)
                 Catch ex As Exception
                     boRet = False
                     BaseApp.Current.EventMan.Generate(ex)
                 Finally
                     'Chiudo sempre la waitwin
-                    App.frmLoadingWaitWin.CloseForm()
+                    Framework.App.frmLoadingWaitWin.CloseForm()
                     If boRet Then
                         Try
                             Dim sSubject As String = Me.TabText
@@ -1653,17 +1653,17 @@ Namespace WinManager.Forms
             Dim args As New ReportManagerParametersCancelEventArgs(rowReportTarget, Me.ConsumerDataSource)
             If Me.ReportManager.OnPreparingDataForReport(args) Then
                 Dim FilePDF As String
-                FilePDF = App.TempFiles.AddFile("PDF")
+                FilePDF = Framework.App.TempFiles.AddFile("PDF")
                 Try
                     'Carico la waitwin che coprira il tempo di generazione del file
-                    App.frmLoadingWaitWin.ShowWaitWin()
+                    Framework.App.frmLoadingWaitWin.ShowWaitWin()
                     boRet = ReportManager.ExportReport(FilePDF, ExportFormatType.PortableDocumentFormat)
                 Catch ex As Exception
                     boRet = False
                     BaseApp.Current.EventMan.Generate(ex)
                 Finally
                     'Chiudo sempre la waitwin
-                    App.frmLoadingWaitWin.CloseForm()
+                    Framework.App.frmLoadingWaitWin.CloseForm()
                     If boRet Then
                         Try
                             dtmHelper.DataPackageTitle = Me.TabText
@@ -2065,8 +2065,8 @@ Namespace WinManager.Forms
                 ' TextBoxes become read-only rather than disabled, so their text can still be
                 ' selected and copied.
                 CType(ctrl, TextBox).ReadOnly = Not Me.EnableControls
-            ElseIf TypeOf (ctrl) Is ucAutorizzazioni Then
-                CType(ctrl, ucAutorizzazioni).ReadOnlyTable = Not Me.EnableControls
+            ElseIf TypeOf (ctrl) Is Framework.UI.Users.ucAutorizzazioni Then
+                CType(ctrl, Framework.UI.Users.ucAutorizzazioni).ReadOnlyTable = Not Me.EnableControls
             Else
                 ctrl.Enabled = Me.EnableControls
             End If
@@ -2314,7 +2314,7 @@ Namespace WinManager.Forms
 
         Private Sub frmDoc_Activated(sender As Object, e As EventArgs) Handles Me.Activated
             ' Floating windows do not sync the tree selection on activation.
-            If Not Me.DockState = Docking.DockState.Float Then
+            If Not Me.DockState = WeifenLuo.WinFormsUI.Docking.DockState.Float Then
                 Me.proEnsureVisibleInTree()
             End If
         End Sub
@@ -2322,7 +2322,7 @@ Namespace WinManager.Forms
         Private Sub frmDoc_DockStateChanged(sender As Object, e As EventArgs) Handles Me.DockStateChanged
             ' The menu, tool bar and status bar are shown only while the window floats. Docked,
             ' they are hidden.
-            If Me.DockState = Docking.DockState.Float Then
+            If Me.DockState = WeifenLuo.WinFormsUI.Docking.DockState.Float Then
                 barMenu.Visible = True
                 barMenu.RenderMode = ToolStripRenderMode.ManagerRenderMode
                 barMain.Visible = True

@@ -548,7 +548,7 @@ Namespace WinManager.Forms
                 End If
             End RaiseEvent
         End Event
-        Friend Sub OnSync(ByRef command As DataObjects.Library.DataObjectCommand, ByRef oggetto As DataObjects.Library.Interfaces.IDataObject(Of DataSet))
+        Friend Sub OnSync(ByRef command As Global.Jallavik.DataObjects.Library.DataObjectCommand, ByRef oggetto As Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet))
             If Not Events("eSync") Is Nothing Then
                 RaiseEvent eSync(Me, New FactoryConsumerOperationEventArgs(command, oggetto))
             End If
@@ -597,7 +597,7 @@ Namespace WinManager.Forms
                 End If
             End RaiseEvent
         End Event
-        Friend Sub OnUpdate(ByRef command As DataObjects.Library.DataObjectCommand, ByRef oggetto As DataObjects.Library.Interfaces.IDataObject(Of DataSet))
+        Friend Sub OnUpdate(ByRef command As Global.Jallavik.DataObjects.Library.DataObjectCommand, ByRef oggetto As Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet))
             If Not Events("eUpdate") Is Nothing Then
                 RaiseEvent eUpdate(Me, New FactoryConsumerOperationEventArgs(command, oggetto))
             End If
@@ -729,19 +729,19 @@ Namespace WinManager.Forms
         ''' Returns True only when eBeforeNewItem does not cancel, the document form returns OK, and
         ''' eAfterNewItem does not cancel. Extra parameters are handed to the form unchanged.
         ''' </summary>
-        Public Overridable Function NewItem() As Boolean
+        Public Overridable Function NewItem() As Boolean Implements IFactoryConsumerState.NewItem
             Dim boOK As Boolean = False
             If OnBeforeNewItem() Then
                 Dim sChildTable As String = If(String.IsNullOrEmpty(DataMemberChildTable), DataMemberTable, DataMemberChildTable)
 
                 Dim e As New OpenProFormConsumerEventArgs(sChildTable, dicExtraParameters)
-                If FormManager.FormManager.Current.Open(e) Then
+                If Framework.UI.FormManager.FormManager.Current.Open(e) Then
                     If e.FormResult = System.Windows.Forms.DialogResult.OK Then
                         boOK = OnAfterNewItem()
                         ' After a successful add, the reload goes through FormManager, not
                         ' straight to Sync. Every window listening for this document is then
                         ' refreshed, this one included, through BaseApp_Reload.
-                        FormManager.FormManager.Current.OnReload(e)
+                        Framework.UI.FormManager.FormManager.Current.OnReload(e)
                     End If
                 End If
 
@@ -807,7 +807,7 @@ Namespace WinManager.Forms
         ''' eBeforeSync cancels, the data is not reloaded but the title still updates and eAfterSync
         ''' is still raised.
         ''' </summary>
-        Public Overridable Function Sync() As Boolean
+        Public Overridable Function Sync() As Boolean Implements IFactoryConsumerState.Sync
             Dim blnOK As Boolean = False
 
 
@@ -888,14 +888,14 @@ Namespace WinManager.Forms
                     ' are present the IDF key wins. Both values must hold a Guid for CType to
                     ' succeed.
                     KeyValue = Nothing
-                    KeyType = enKeyType.nessuna
+                    KeyType = enKeyType.Unknown
                     If Me("GUIDP") IsNot Nothing Then
                         KeyValue = CType(Me("GUIDP"), Guid)
-                        KeyType = enKeyType.IDP
+                        KeyType = enKeyType.Parent
                     End If
                     If Me("GUIDF") IsNot Nothing Then
                         KeyValue = CType(Me("GUIDF"), Guid)
-                        KeyType = enKeyType.IDF
+                        KeyType = enKeyType.Parent
                     End If
 
                     ' Stored procedure name built from the table. For example, DataMemberTable
@@ -941,7 +941,7 @@ Namespace WinManager.Forms
         End Property
 
         Private sDataMemberChildTable As String = String.Empty
-        Public Overridable Property DataMemberChildTable() As String Implements IFactoryConsumer.DataMemberChildTable
+        Public Overridable Property DataMemberChildTable() As String
             Set(ByVal value As String)
                 sDataMemberChildTable = value
             End Set
@@ -982,7 +982,7 @@ Namespace WinManager.Forms
         End Property
 
         Private objKeyValue As Object = Nothing
-        Public Property KeyValue() As Object Implements IFactoryConsumer.KeyValue
+        Public Property KeyValue() As Object
             Get
                 Return objKeyValue
             End Get
@@ -991,8 +991,8 @@ Namespace WinManager.Forms
             End Set
         End Property
 
-        Private byKeyType As enKeyType = enKeyType.nessuna
-        Public Property KeyType() As enKeyType Implements IFactoryConsumer.KeyType
+        Private byKeyType As enKeyType = enKeyType.Unknown
+        Public Property KeyType() As enKeyType
             Get
                 Return byKeyType
             End Get
@@ -1004,7 +1004,7 @@ Namespace WinManager.Forms
         ''' <summary>
         ''' Text form of KeyValue, or an empty string when Sync found neither GUIDP nor GUIDF.
         ''' </summary>
-        Public Overridable ReadOnly Property CI() As String Implements IFactoryConsumer.CI
+        Public Overridable ReadOnly Property CI() As String
             Get
                 If Not KeyValue Is Nothing Then
                     Return KeyValue.ToString
@@ -1132,7 +1132,7 @@ Namespace WinManager.Forms
         <Browsable(False), _
         Localizable(False), _
         DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> _
-        Default Public Overridable Property ExtraParameters(sKey As String) As Object Implements IFactoryConsumer.ExtraParameters
+        Default Public Overridable Property ExtraParameters(sKey As String) As Object
             Get
                 ' Returns Nothing both for a missing key and for a key stored with Nothing. Sync
                 ' cannot tell the two apart and applies its defaults in both cases.
@@ -1171,7 +1171,7 @@ Namespace WinManager.Forms
         ''' Cached tooltips are cleared first, so tips built from the old data are not shown after
         ''' the rows are refilled.
         ''' </summary>
-        Public Overridable Function OnReload() As Boolean Implements IFactoryConsumer.OnReload
+        Public Overridable Function OnReload() As Boolean
             Dim boOK As Boolean = False
             Using New clWaitCursor()
                 tipProvider.Clear()
@@ -1271,12 +1271,12 @@ Namespace WinManager.Forms
             If grdMan.SelectedISSYS Then
                 Return proERRDeleteSYS()
             Else
-                Return App.BaseApp.Current.EventMan.Generate(203, New String() {grdMan.SelectedCI})
+                Return Framework.App.BaseApp.Current.EventMan.Generate(203, New String() {grdMan.SelectedCI})
             End If
         End Function
 
         Protected Overridable Function proERRDeleteSYS() As Boolean
-            Return App.BaseApp.Current.EventMan.Generate(204, New String() {grdMan.SelectedCI})
+            Return Framework.App.BaseApp.Current.EventMan.Generate(204, New String() {grdMan.SelectedCI})
         End Function
 
         ''' <summary>
@@ -1365,7 +1365,7 @@ Namespace WinManager.Forms
                 ' Collegamento interno dell'elemento al servizio caricamento dati
                 ' durante i controlli di publishing o takeview, il form viene ricaricato
                 ' e questa riga di codice lo permette.
-                BaseApp.Current.AddCustomHandler(Of FormManager.Events.OpenDocFormEventArgs)("Reload", AddressOf BaseApp_Reload)
+                BaseApp.Current.AddCustomHandler(Of Framework.UI.FormManager.Events.OpenDocFormEventArgs)("Reload", AddressOf BaseApp_Reload)
                 ' Collegamento al cambiamento configurazione per gestire i TIP
                 AddHandler clUtente.CurrentUser.ChangingConfiguration, AddressOf CurrentUser_ChangingConfiguration
 
@@ -1424,7 +1424,7 @@ Namespace WinManager.Forms
         Private Sub frmMan_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
             ' Must mirror the handlers attached in frmMan_Load, otherwise the application-wide
             ' lists keep a reference to the closed form.
-            BaseApp.Current.RemoveCustomHandler(Of FormManager.Events.OpenDocFormEventArgs)("Reload", AddressOf BaseApp_Reload)
+            BaseApp.Current.RemoveCustomHandler(Of Framework.UI.FormManager.Events.OpenDocFormEventArgs)("Reload", AddressOf BaseApp_Reload)
             RemoveHandler clUtente.CurrentUser.ChangingConfiguration, AddressOf CurrentUser_ChangingConfiguration
 
         End Sub
@@ -1471,7 +1471,7 @@ Namespace WinManager.Forms
                         ' already loaded. The table acts as a cache, and Find hits it on the next
                         ' showing.
                         cmd.LoadParameters().ClearBeforeFill = False
-                        cmd.KeyType = enKeyType.IDF
+                        cmd.KeyType = enKeyType.Parent
                         obj.Fill(ConsumerDataSource, cmd)
                     End Using
                 End If
@@ -1487,7 +1487,7 @@ Namespace WinManager.Forms
 #Region " Logical Events Implementation "
 
         ' Gestione centralizzata della richiesta di reload (apertura documento)
-        Public Sub BaseApp_Reload(sender As Object, e As FormManager.Events.OpenDocFormEventArgs)
+        Public Sub BaseApp_Reload(sender As Object, e As Framework.UI.FormManager.Events.OpenDocFormEventArgs)
             ' An empty object name means "reload everything". Otherwise the request must name the
             ' main table or the child table.
             If String.IsNullOrEmpty(e.Object) _
@@ -1511,7 +1511,7 @@ Namespace WinManager.Forms
 #Region " IClpCopyPasteUndoRedoMenu Members "
 
         Private boCanCopy As Boolean = True
-        Public Overridable Property CanCopy() As Boolean Implements IClipboardOperation.CanCopy
+        Public Overridable Property CanCopy() As Boolean Implements ISupportsEdit.CanCopy
             Get
                 ' With no items or no selection this is False, whatever flag Sync stored.
                 If grdMan.Items.Count > 0 AndAlso grdMan.SelectedItems.Count > 0 Then
@@ -1526,7 +1526,7 @@ Namespace WinManager.Forms
         End Property
 
         Private boCanCut As Boolean = True
-        Public Overridable Property CanCut() As Boolean Implements IClipboardOperation.CanCut
+        Public Overridable Property CanCut() As Boolean Implements ISupportsEdit.CanCut
             Get
                 ' Always False. The flag written by Sync through the setter is stored but never
                 ' read.
@@ -1538,7 +1538,7 @@ Namespace WinManager.Forms
         End Property
 
         Private boCanDelete As Boolean = True
-        Public Overridable Property CanDelete() As Boolean Implements IClipboardOperation.CanDelete
+        Public Overridable Property CanDelete() As Boolean Implements ISupportsEdit.CanDelete
             Get
                 If grdMan.Items.Count > 0 AndAlso grdMan.SelectedItems.Count > 0 Then
                     Return boCanDelete
@@ -1551,26 +1551,26 @@ Namespace WinManager.Forms
             End Set
         End Property
 
-        Public ReadOnly Property CanPaste() As Boolean Implements IClipboardOperation.CanPaste
+        Public ReadOnly Property CanPaste() As Boolean Implements ISupportsEdit.CanPaste
             Get
                 Return False
             End Get
         End Property
 
-        Public ReadOnly Property CanRedo() As Boolean Implements ISupportsRedo.CanRedo
+        Public ReadOnly Property CanRedo() As Boolean Implements ISupportsEdit.CanRedo
             Get
                 Return False
             End Get
         End Property
 
-        Public ReadOnly Property CanSelectAll() As Boolean Implements IClipboardOperation.CanSelectAll
+        Public ReadOnly Property CanSelectAll() As Boolean Implements ISupportsEdit.CanSelectAll
             Get
                 Return False
             End Get
         End Property
 
         Private boCanShowProperties As Boolean = True
-        Public Overridable Property CanShowProperties() As Boolean
+        Public Overridable Property CanShowProperties() As Boolean Implements ISupportsEdit.CanShowProperties
             Get
                 ' Same rule as CanCopy. CanShowAction and the double-click check both depend on
                 ' it.
@@ -1585,17 +1585,17 @@ Namespace WinManager.Forms
             End Set
         End Property
 
-        Public ReadOnly Property CanUndo() As Boolean Implements ISupportsUndo.CanUndo
+        Public ReadOnly Property CanUndo() As Boolean Implements ISupportsEdit.CanUndo
             Get
                 Return False
             End Get
         End Property
 
-        Public Overridable Sub Copy() Implements IClipboardOperation.Copy
+        Public Overridable Sub Copy() Implements ISupportsEdit.Copy
 
         End Sub
 
-        Public Sub Cut() Implements IClipboardOperation.Cut
+        Public Sub Cut() Implements ISupportsEdit.Cut
 
         End Sub
 
@@ -1603,41 +1603,41 @@ Namespace WinManager.Forms
         ''' Deletion goes ahead only when the displayed event returns Yes. If proERRDelete returns
         ''' False, iSelect stays None and nothing is deleted.
         ''' </summary>
-        Public Overridable Sub Delete() Implements IClipboardOperation.Delete
+        Public Overridable Sub Delete() Implements ISupportsEdit.Delete
             If CanDelete Then
                 Dim iSelect As DialogResult = Windows.Forms.DialogResult.None
                 If proERRDelete() Then
-                    iSelect = App.BaseApp.Current.EventMan.Display()
+                    iSelect = Framework.App.BaseApp.Current.EventMan.Display()
                 End If
 
                 If iSelect = Windows.Forms.DialogResult.Yes Then
                     If Not proDelete() Then
-                        App.BaseApp.Current.EventMan.Display()
+                        Framework.App.BaseApp.Current.EventMan.Display()
                     Else
                         Dim doc As String = If(String.IsNullOrEmpty(DataMemberChildTable), DataMemberTable, DataMemberChildTable)
                         ' The reload is keyed on the document name with Guid.Empty, so open views
                         ' of that table refresh, this window included.
-                        FormManager.FormManager.Current.OnReload(doc, Guid.Empty)
+                        Framework.UI.FormManager.FormManager.Current.OnReload(doc, Guid.Empty)
                     End If
                 End If
             End If
         End Sub
 
-        Public Sub Paste() Implements IClipboardOperation.Paste
+        Public Sub Paste() Implements ISupportsEdit.Paste
 
         End Sub
 
-        Public Sub Redo() Implements ISupportsRedo.Redo
+        Public Sub Redo() Implements ISupportsEdit.Redo
 
         End Sub
 
-        Public ReadOnly Property RedoVisible() As Boolean Implements ISupportsRedo.RedoVisible
+        Public ReadOnly Property RedoVisible() As Boolean Implements ISupportsEdit.RedoVisible
             Get
                 Return False
             End Get
         End Property
 
-        Public Sub SelectAll() Implements IClipboardOperation.SelectAll
+        Public Sub SelectAll() Implements ISupportsEdit.SelectAll
 
         End Sub
 
@@ -1645,7 +1645,7 @@ Namespace WinManager.Forms
         ''' Guid.Empty means no usable selection, and nothing is opened. The form reloads the row
         ''' from the database on opening, so a stale grid row is not a problem.
         ''' </summary>
-        Public Overridable Sub ShowProperties() Implements ISupportsShowProperties.ShowProperties
+        Public Overridable Sub ShowProperties() Implements ISupportsEdit.ShowProperties
             If CanShowProperties Then
                 Dim g As Guid = grdMan.SelectedGUID
                 If g <> Guid.Empty Then
@@ -1653,30 +1653,30 @@ Namespace WinManager.Forms
 
                     ' Uso la versione che preleva la riga dal database al momento della richiesta di apertura
                     Dim e As New OpenProFormConsumerEventArgs(sChildTable, g)
-                    If FormManager.FormManager.Current.Open(e) Then
-                        If e.FormResult = System.Windows.Forms.DialogResult.OK Then FormManager.FormManager.Current.OnReload(e)
+                    If Framework.UI.FormManager.FormManager.Current.Open(e) Then
+                        If e.FormResult = System.Windows.Forms.DialogResult.OK Then Framework.UI.FormManager.FormManager.Current.OnReload(e)
                     End If
                 End If
             End If
         End Sub
 
-        Public Sub Undo() Implements ISupportsUndo.Undo
+        Public Sub Undo() Implements ISupportsEdit.Undo
 
         End Sub
 
-        Public ReadOnly Property UndoVisible() As Boolean Implements ISupportsUndo.UndoVisible
+        Public ReadOnly Property UndoVisible() As Boolean Implements ISupportsEdit.UndoVisible
             Get
                 Return False
             End Get
         End Property
 
-        Public Overridable ReadOnly Property ActionVisible() As Boolean Implements ISupportsEdit.ActionVisible
+        Public Overridable ReadOnly Property ActionVisible() As Boolean
             Get
                 Return False
             End Get
         End Property
 
-        Public Overridable ReadOnly Property CanShowAction() As Boolean Implements ISupportsEdit.CanShowAction
+        Public Overridable ReadOnly Property CanShowAction() As Boolean
             Get
                 Return CanShowProperties
             End Get

@@ -362,7 +362,7 @@ Namespace WinManager.Forms
 
         End Function
 
-        Public Custom Event eAfterNewItem As EventHandler(Of FactoryConsumerCancelEventArgs) Implements IFactoryConsumer.eAfterNewItem
+        Public Custom Event eAfterNewItem As EventHandler(Of FactoryConsumerCancelEventArgs) Implements IFactoryConsumerState.eAfterNewItem
             AddHandler(ByVal value As EventHandler(Of FactoryConsumerCancelEventArgs))
                 Dim d As EventHandler(Of FactoryConsumerCancelEventArgs) = CType(Me.Events("eAfterNewItem"), EventHandler(Of FactoryConsumerCancelEventArgs))
                 If d Is Nothing Then
@@ -411,7 +411,7 @@ Namespace WinManager.Forms
 
         End Function
 
-        Public Custom Event eAfterSync As EventHandler(Of FactoryConsumerCancelEventArgs) Implements IFactoryConsumer.eAfterSync
+        Public Custom Event eAfterSync As EventHandler(Of FactoryConsumerCancelEventArgs) Implements IFactoryConsumerState.eAfterSync
             AddHandler(ByVal value As EventHandler(Of FactoryConsumerCancelEventArgs))
                 Dim d As EventHandler(Of FactoryConsumerCancelEventArgs) = CType(Me.Events("eAfterSync"), EventHandler(Of FactoryConsumerCancelEventArgs))
                 If d Is Nothing Then
@@ -460,7 +460,7 @@ Namespace WinManager.Forms
 
         End Function
 
-        Public Custom Event eAfterUpdate As EventHandler(Of FactoryConsumerCancelEventArgs) Implements IFactoryConsumer.eAfterUpdate
+        Public Custom Event eAfterUpdate As EventHandler(Of FactoryConsumerCancelEventArgs) Implements IFactoryConsumerState.eAfterUpdate
             AddHandler(ByVal value As EventHandler(Of FactoryConsumerCancelEventArgs))
                 Dim d As EventHandler(Of FactoryConsumerCancelEventArgs) = CType(Me.Events("eAfterUpdate"), EventHandler(Of FactoryConsumerCancelEventArgs))
                 If d Is Nothing Then
@@ -498,7 +498,7 @@ Namespace WinManager.Forms
 
         End Function
 
-        Public Custom Event eBeforeNewItem As EventHandler(Of System.ComponentModel.CancelEventArgs) Implements IFactoryConsumer.eBeforeNewItem
+        Public Custom Event eBeforeNewItem As EventHandler(Of System.ComponentModel.CancelEventArgs) Implements IFactoryConsumerState.eBeforeNewItem
             AddHandler(ByVal value As EventHandler(Of System.ComponentModel.CancelEventArgs))
                 Dim d As EventHandler(Of System.ComponentModel.CancelEventArgs) = CType(Me.Events("eBeforeNewItem"), EventHandler(Of System.ComponentModel.CancelEventArgs))
                 If d Is Nothing Then
@@ -535,7 +535,7 @@ Namespace WinManager.Forms
 
         End Function
 
-        Public Custom Event eBeforeSync As EventHandler(Of System.ComponentModel.CancelEventArgs) Implements IFactoryConsumer.eBeforeSync
+        Public Custom Event eBeforeSync As EventHandler(Of System.ComponentModel.CancelEventArgs) Implements IFactoryConsumerState.eBeforeSync
             AddHandler(ByVal value As EventHandler(Of System.ComponentModel.CancelEventArgs))
                 Dim d As EventHandler(Of System.ComponentModel.CancelEventArgs) = CType(Me.Events("eBeforeSync"), EventHandler(Of System.ComponentModel.CancelEventArgs))
                 If d Is Nothing Then
@@ -572,7 +572,7 @@ Namespace WinManager.Forms
 
         End Function
 
-        Public Custom Event eBeforeUpdate As EventHandler(Of System.ComponentModel.CancelEventArgs) Implements IFactoryConsumer.eBeforeUpdate
+        Public Custom Event eBeforeUpdate As EventHandler(Of System.ComponentModel.CancelEventArgs) Implements IFactoryConsumerState.eBeforeUpdate
             AddHandler(ByVal value As EventHandler(Of System.ComponentModel.CancelEventArgs))
                 Dim d As EventHandler(Of System.ComponentModel.CancelEventArgs) = CType(Me.Events("eBeforeUpdate"), EventHandler(Of System.ComponentModel.CancelEventArgs))
                 If d Is Nothing Then
@@ -609,7 +609,7 @@ Namespace WinManager.Forms
 
         End Function
 
-        Public Custom Event eInitExternal As EventHandler(Of System.ComponentModel.CancelEventArgs) Implements IFactoryConsumer.eInitExternal
+        Public Custom Event eInitExternal As EventHandler(Of System.ComponentModel.CancelEventArgs) Implements IFactoryConsumerState.eInitExternal
             AddHandler(ByVal value As EventHandler(Of System.ComponentModel.CancelEventArgs))
                 Dim d As EventHandler(Of System.ComponentModel.CancelEventArgs) = CType(Me.Events("eInitExternal"), EventHandler(Of System.ComponentModel.CancelEventArgs))
                 If d Is Nothing Then
@@ -642,7 +642,7 @@ Namespace WinManager.Forms
             End If
         End Sub
 
-        Public Custom Event eSync As EventHandler(Of FactoryConsumerOperationEventArgs) Implements IFactoryConsumer.eSync
+        Public Custom Event eSync As EventHandler(Of FactoryConsumerOperationEventArgs) Implements IFactoryConsumerState.eSync
             AddHandler(ByVal value As EventHandler(Of FactoryConsumerOperationEventArgs))
                 Dim d As EventHandler(Of FactoryConsumerOperationEventArgs) = CType(Me.Events("eSync"), EventHandler(Of FactoryConsumerOperationEventArgs))
                 If d Is Nothing Then
@@ -674,7 +674,7 @@ Namespace WinManager.Forms
             End If
         End Sub
 
-        Public Custom Event eUpdate As EventHandler(Of FactoryConsumerOperationEventArgs) Implements IFactoryConsumer.eUpdate
+        Public Custom Event eUpdate As EventHandler(Of FactoryConsumerOperationEventArgs) Implements IFactoryConsumerState.eUpdate
             AddHandler(ByVal value As EventHandler(Of FactoryConsumerOperationEventArgs))
                 Dim d As EventHandler(Of FactoryConsumerOperationEventArgs) = CType(Me.Events("eUpdate"), EventHandler(Of FactoryConsumerOperationEventArgs))
                 If d Is Nothing Then
@@ -739,7 +739,7 @@ Namespace WinManager.Forms
         End Property
         Private boIsModi As Boolean = False
 
-        Public Property IsModiChangedDelegate As EventHandler(Of EventArgs)
+        Public Property IsModiChangedDelegate As EventHandler(Of EventArgs) Implements IFactoryConsumerState.IsModiChangedDelegate
             Protected Get
                 Return Me.deleisModi
             End Get
@@ -901,7 +901,7 @@ Namespace WinManager.Forms
         ''' <summary>
         ''' Aggiorna l'oggetto e ricarica tutte le relazioni, ovvero i campi ripresi.
         ''' </summary>
-        Public Overridable Function Sync() As Boolean Implements IFactoryConsumer.Sync
+        Public Overridable Function Sync() As Boolean Implements IFactoryConsumerState.Sync
 
             Dim boReturn As Boolean = False
             ' The shared case requires the very same DataSet instance, not an equal one.
@@ -956,7 +956,7 @@ Namespace WinManager.Forms
                         'Sarà compito della procedura remota determinare cosa fare e come.
                         Using command As New DataObjectCommand(sNamedConfiguration, Me.GUID, New String() {Me.DataMemberTable, "Statistiche"})
 
-                            command.KeyType = enKeyType.CollectionKey
+                            command.KeyType = enKeyType.Item
                             'Lanciato PRIMA dell'interrogazione al server
                             Me.OnSync(command, oggetto)
                             ' The command asks for the main table and "Statistiche" under the same
@@ -990,7 +990,7 @@ Namespace WinManager.Forms
         End Function
 
         ''' <summary>Salva i dati sul database.</summary>
-        Public Overridable Function UpdateItem() As Boolean Implements IFactoryConsumer.UpdateItem
+        Public Overridable Function UpdateItem() As Boolean Implements IFactoryConsumerState.UpdateItem
 
             Dim boReturn As Boolean = False
             Dim boParent As Boolean = (Me.ParentConsumer IsNot Nothing AndAlso Me.ParentConsumer.ConsumerDataSource Is Me.ConsumerDataSource)
@@ -1068,13 +1068,13 @@ Namespace WinManager.Forms
 
 #Region " IFactoryConsumer "
 
-        Protected Overridable ReadOnly Property FactoryConfiguration() As String
+        Protected Overridable ReadOnly Property FactoryConfiguration() As String Implements IFactoryConsumer.FactoryConfiguration
             Get
                 Return String.Empty
             End Get
         End Property
 
-        Protected Overridable ReadOnly Property DataMemberTable() As String
+        Protected Overridable ReadOnly Property DataMemberTable() As String Implements IFactoryConsumer.DataMemberTable
             Get
                 ' Subclasses must return the table name. It keys the DataSet table, the named
                 ' configurations, the title and the authorization.
@@ -1082,7 +1082,7 @@ Namespace WinManager.Forms
             End Get
         End Property
 
-        Protected Overridable ReadOnly Property FactoryDataPath() As String
+        Protected Overridable ReadOnly Property FactoryDataPath() As String Implements IFactoryConsumer.FactoryDataPath
             Get
                 Return String.Empty
             End Get
@@ -1272,7 +1272,7 @@ Namespace WinManager.Forms
         <System.ComponentModel.Browsable(False)> _
         <System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never)> _
         <System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> _
-        Public Overridable Property ParentConsumer() As IFactoryConsumer Implements Interfaces.IFactoryConsumer.ParentConsumer
+        Public Overridable Property ParentConsumer() As IFactoryConsumer
             Get
                 Return Me.cParentConsumer
             End Get
@@ -1722,8 +1722,8 @@ Namespace WinManager.Forms
                 ' selected and copied.
                 CType(ctrl, TextBox).ReadOnly = Not Me.EnableControls
 
-            ElseIf TypeOf (ctrl) Is ucAutorizzazioni Then
-                CType(ctrl, ucAutorizzazioni).ReadOnlyTable = Not Me.EnableControls
+            ElseIf TypeOf (ctrl) Is Framework.UI.Users.ucAutorizzazioni Then
+                CType(ctrl, Framework.UI.Users.ucAutorizzazioni).ReadOnlyTable = Not Me.EnableControls
 
             Else
                 ctrl.Enabled = Me.EnableControls

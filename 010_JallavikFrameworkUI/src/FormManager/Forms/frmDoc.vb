@@ -577,7 +577,7 @@ Namespace FormManager.Forms
             Return boRes
         End Function
 
-        Public Overridable Function ShareMe() As Boolean Implements IReportSystemSupportExtended.ShareMe
+        Public Overridable Function ShareMe() As Boolean Implements IReportSystemSupportExtended.ShareMe, IReportSystemSupportBase.ShareMe
             Dim boRes As Boolean = False
             Dim dtmHelper As New DataTransferManagerHelper(Me)
             ' Check the OS Support

@@ -156,7 +156,7 @@ Partial Class frmPro
     Friend WithEvents txtHint As TextBox
     Friend WithEvents buHelp As Button
     Friend WithEvents buCancel As Button
-    Friend WithEvents panTitolo As ucHeaderPanel
+    Protected Friend WithEvents panTitolo As ucHeaderPanel
     Friend WithEvents tipError As ToolTip
     Friend WithEvents panConsole As TableLayoutPanel
     Friend WithEvents errProv As ErrorProvider

@@ -152,9 +152,13 @@ Namespace Navajo.Base
 
                     sName = "i"
 
-                Case enFStyle.WeightNormal, enFStyle.StyleNormal
+                Case enFStyle.WeightNormal, enFStyle.StyleNormal, enFStyle.Null
 
                     sName = "span" ' There is no specific tag.
+
+                Case enFStyle.Bold
+
+                    sName = "b"
 
                 Case Else
 

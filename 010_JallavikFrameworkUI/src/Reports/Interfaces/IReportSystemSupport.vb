@@ -28,6 +28,11 @@ Namespace Reports.Interfaces
         ''' </summary>
         Function ExportMe() As Boolean
 
+        ''' <summary>
+        ''' Sends the report by mail.
+        ''' </summary>
+        Function ShareMe() As Boolean
+
     End Interface
 
     ''' <summary>

@@ -691,12 +691,15 @@ Namespace Jallavik.Framework.Core.ConsoleSupport
 		Protected Overridable Function proConsoleInit() As Boolean
 			Try
 				If Not Me.IsConsoleInit Then
-					AllocConsole()
+					' Outside Windows there is no kernel32 (AllocConsole) and no console window to
+					' size: the program's terminal is its console.
+					Dim boWindows As Boolean = (Environment.OSVersion.Platform = PlatformID.Win32NT)
+					If boWindows Then AllocConsole()
 					Console.Title = BaseApp.Current.WindowsTitle
 					' IsConsoleInit is still False here, so WindowWidth and WindowHeight return
 					' their fallback size of 80 x 43 rather than reading the window. That is why
 					' the flag is set only on the next line.
-					Console.SetWindowSize(Me.WindowWidth, Me.WindowHeight)
+					If boWindows Then Console.SetWindowSize(Me.WindowWidth, Me.WindowHeight)
 					Me.IsConsoleInit = True
 				End If
 			Catch ex As Exception

@@ -13,6 +13,12 @@ Namespace Jallavik.Framework.Core.Log
         Implements IGlobalLoggerSimplyListener
         Implements IDisposable
 
+        ''' <summary>Where the saver writes (the setting SaverMode of the logger): File writes each new entry to the log file, Database keeps the entries of the session until they are stored.</summary>
+        Public Enum enMode As Byte
+            File = enGlobalLoggerSaverMode.OnNewEntries
+            Database = enGlobalLoggerSaverMode.SaverCurrentSessionMode
+        End Enum
+
 #Region " Private internals"
 
         ''' <summary>

@@ -108,6 +108,33 @@ Namespace Jallavik.Framework.Core.Log
         User = 11
         ''' <summary>Display level: every message</summary>
         All = 255
+        ' Other names 005's windows and exports use for the same severities
+        DebugExtreme = DBGDebug
+        Trace = DBGDebug
+        Verbose = DBGDebug
+        DebugExtended = DBGInfo
+        debug_info = DBGInfo
+        Detail = DBGInfo
+        JustHere = DBGInfo
+        Hidden = DBGInfo
+        Status = Info
+        Message = Info
+        result = Info
+        Standard = Info
+        Regular = Info
+        [Public] = Info
+        Usage = Info
+        Audit = Info
+        Important = Warning
+        Minor = Warning
+        NonCriticalError = Warning
+        NotificationAlert = Warning
+        Alert = Critical
+        Emergency = Fatal
+        ProgramBug = Fatal
+        System = User
+        ' Other name ADR's window manager uses
+        Major = Critical
     End Enum
 
 End Namespace

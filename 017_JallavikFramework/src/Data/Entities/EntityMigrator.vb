@@ -165,6 +165,8 @@ Namespace Jallavik.Framework.Data.Entities
       Import = 2700
       Transfer = 2800
       InMemory = Import
+      ' ADR's migrator before it reads its arguments: no type given yet
+      Unknown = 0
     End Enum
 
 #Region "Public Properties"

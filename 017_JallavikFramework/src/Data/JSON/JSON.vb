@@ -15,6 +15,8 @@ Namespace Jallavik.Framework.Data.JSON
         Public Property UseUTCDateTime As Boolean = True
         ''' <summary>Write members whose value is Nothing.</summary>
         Public Property SerializeNullValues As Boolean = True
+        ''' <summary>Write each object's type (of an entity proxy: its base type) as "$type", so ToObject makes it again.</summary>
+        Public Property UseBaseType As Boolean = False
     End Class
 
     ''' <summary>
@@ -91,6 +93,8 @@ Namespace Jallavik.Framework.Data.JSON
                 sb.Append("]"c)
             Else
                 Dim dic As New Dictionary(Of String, Object)()
+                ' The object's type (of an entity proxy: the entity's own type) lets ToObject make it again
+                If p.UseBaseType Then dic("$type") = priBaseType(obj.GetType()).AssemblyQualifiedName
                 For Each pi As Reflection.PropertyInfo In obj.GetType().GetProperties()
                     If pi.CanRead AndAlso pi.GetIndexParameters().Length = 0 Then dic(pi.Name) = pi.GetValue(obj, Nothing)
                 Next
@@ -154,6 +158,52 @@ Namespace Jallavik.Framework.Data.JSON
                 Return CType(res, T)
             End If
             Return CType(Convert.ChangeType(o, target, CultureInfo.InvariantCulture), T)
+        End Function
+
+        ''' <summary>
+        ''' Reads JSON text as Parse does; an object written with UseBaseType becomes again an object of its
+        ''' type, with the properties that it can set.
+        ''' </summary>
+        Public Function ToObject(ByVal json As String) As Object
+            Return priToTyped(Parse(json))
+        End Function
+
+        Private Shared Function priToTyped(ByVal o As Object) As Object
+            Dim dic As Dictionary(Of String, Object) = TryCast(o, Dictionary(Of String, Object))
+            Dim sType As Object = Nothing
+            If dic Is Nothing OrElse Not dic.TryGetValue("$type", sType) Then Return o
+            Dim t As Type = Type.GetType(CStr(sType), False)
+            If t Is Nothing Then Return o
+            Dim res As Object = Activator.CreateInstance(t)
+            For Each pi As Reflection.PropertyInfo In t.GetProperties()
+                Dim v As Object = Nothing
+                If Not pi.CanWrite OrElse pi.GetIndexParameters().Length > 0 OrElse Not dic.TryGetValue(pi.Name, v) Then Continue For
+                Dim pt As Type = If(Nullable.GetUnderlyingType(pi.PropertyType), pi.PropertyType)
+                Try
+                    If v Is Nothing Then
+                        If Not pt.IsValueType OrElse pt IsNot pi.PropertyType Then pi.SetValue(res, Nothing, Nothing)
+                    ElseIf pt Is GetType(Guid) Then
+                        pi.SetValue(res, New Guid(CStr(v)), Nothing)
+                    ElseIf pt.IsEnum Then
+                        pi.SetValue(res, [Enum].Parse(pt, CStr(v)), Nothing)
+                    ElseIf pt Is GetType(DateTime) Then
+                        pi.SetValue(res, DateTime.Parse(CStr(v), CultureInfo.InvariantCulture, DateTimeStyles.AdjustToUniversal Or DateTimeStyles.AssumeUniversal), Nothing)
+                    ElseIf TypeOf v Is IConvertible AndAlso GetType(IConvertible).IsAssignableFrom(pt) Then
+                        pi.SetValue(res, Convert.ChangeType(v, pt, CultureInfo.InvariantCulture), Nothing)
+                    End If
+                Catch ex As Exception
+                    ' A value that doesn't fit its property is left out
+                End Try
+            Next
+            Return res
+        End Function
+
+        Private Shared Function priBaseType(ByVal t As Type) As Type
+            ' Entity Framework's proxies are types made at run time in an assembly of their own
+            While t.BaseType IsNot Nothing AndAlso t.Assembly.IsDynamic
+                t = t.BaseType
+            End While
+            Return t
         End Function
 
         ''' <summary>Reads JSON text; an object becomes Dictionary(Of String, Object), an array List(Of Object).</summary>

@@ -20,6 +20,15 @@ Namespace Jallavik.Framework.UI.ComboBoxes
         Public Property Text As String
         Public Property Indent As Integer
         Public Property Key As Object
+        ''' <summary>Another name of Key, which 005's collection lists use for the value of the item.</summary>
+        Public Property Item As Object
+            Get
+                Return Key
+            End Get
+            Set(value As Object)
+                Key = value
+            End Set
+        End Property
         Public Property Tag As Object
 
         Public Overrides Function ToString() As String

@@ -58,6 +58,33 @@ Namespace Jallavik.Framework.UI.EasyRender
         TextSecondary
         TextDisabled
         BottoneMenuRibbonApplicazione_10_Evidenziato
+        ' Elements that ADR's theme manager, main window, trees and tool bars ask the theme for
+        BaseText = TextBase
+        GreyText = TextDisabled
+        LineSelection = Selected
+        Window = BottoneMenuRibbonApplicazione_10_Evidenziato + 1
+        BackColor1
+        BackColor2
+        BackColor3
+        BackColor4
+        BarColor1
+        HeaderPanel
+        CaptionBorder
+        ExplorerHeaderStrip
+        ExplorerHeaderStripHot
+        ExplorerHeaderStripPressed
+        ExplorerTabStrip
+        MainLogo
+        AppLogoWait
+        AppLogoFull
+        MenuStripIcon
+        ToolStripIcon
+        ToolStripElement
+        Toolbar
+        DebugConsoleIcon
+        SmallPictureSize
+        StandardPictureSize
+        XSPictureSize
     End Enum
 
     ''' <summary>

@@ -44,6 +44,8 @@ Namespace Jallavik.Framework.Data.Sql
       ErrorRetry = AskUserAndRetry
       Abort = Aborted
       Cancel = Aborted
+       ' The name 005's main window uses
+       Complete = OK
    End Enum
 
 End Namespace

@@ -166,11 +166,11 @@ Namespace Global.Jallavik.Macchine.App
 			End Set
 		End Property
 
-		Public Property SearchConsumer() As DataObjects.Library.Interfaces.IFactoryConsumer
+		Public Property SearchConsumer() As Global.Jallavik.DataObjects.Library.Interfaces.IFactoryConsumer
 			Get
 				Return Me.cSearchConsumer
 			End Get
-			Friend Set(ByVal value As DataObjects.Library.Interfaces.IFactoryConsumer)
+			Friend Set(ByVal value As Global.Jallavik.DataObjects.Library.Interfaces.IFactoryConsumer)
 
 				' A consumer limits the search to the current document and drops the table list.
 				' Without a consumer, the scope depends on whether any tables are selected.
@@ -702,8 +702,8 @@ Namespace Global.Jallavik.Macchine.App
 					tempUserMan.ExceptionThrownDelegate = Sub(sender As UserMan, e As CancelEventArgs(Of Exception)) e.Cancel = True
 
 					tempUserMan.InitCompletedDelegate = Sub(sender As UserMan, e As System.ComponentModel.CancelEventArgs)
-															Dim diQueries As DataObjects.Library.Interfaces.IDataObject(Of DataSet) = CType(sender.Factory.Create("Queries"), DataObjects.Library.Interfaces.IDataObject(Of DataSet))
-															Using cCountAzienda As New DataObjects.Library.DataObjectCommand("CountAzienda", Nothing, {String.Empty})
+															Dim diQueries As Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet) = CType(sender.Factory.Create("Queries"), Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet))
+															Using cCountAzienda As New Global.Jallavik.DataObjects.Library.DataObjectCommand("CountAzienda", Nothing, {String.Empty})
 																diQueries.Execute(sender.DataSource, cCountAzienda)
 																Me.GlobalObject("CountAzienda") = cCountAzienda.ReturnValue
 																' Counts are nested. Projects are counted only when
@@ -711,11 +711,11 @@ Namespace Global.Jallavik.Macchine.App
 																' projects are non-zero. A deeper key keeps any
 																' earlier value.
 																If cCountAzienda.ReturnValue IsNot Nothing AndAlso CInt(cCountAzienda.ReturnValue) <> 0 Then
-																	Using cCountProgetto As New DataObjects.Library.DataObjectCommand("CountProgetto", Nothing, {String.Empty})
+																	Using cCountProgetto As New Global.Jallavik.DataObjects.Library.DataObjectCommand("CountProgetto", Nothing, {String.Empty})
 																		diQueries.Execute(sender.DataSource, cCountProgetto)
 																		Me.GlobalObject("CountProgetto") = cCountProgetto.ReturnValue
 																		If cCountProgetto.ReturnValue IsNot Nothing AndAlso CInt(cCountProgetto.ReturnValue) <> 0 Then
-																			Using cCountMacchina As New DataObjects.Library.DataObjectCommand("CountMacchina", Nothing, {String.Empty})
+																			Using cCountMacchina As New Global.Jallavik.DataObjects.Library.DataObjectCommand("CountMacchina", Nothing, {String.Empty})
 																				diQueries.Execute(sender.DataSource, cCountMacchina)
 																				Me.GlobalObject("CountMacchina") = cCountMacchina.ReturnValue
 																			End Using
@@ -725,7 +725,7 @@ Namespace Global.Jallavik.Macchine.App
 															End Using
 														End Sub
 
-					tempUserMan.ExecutedCommandDelegate = Sub(sender As UserMan, e As CancelEventArgs(Of DataObjects.Library.DataObjectCommand))
+					tempUserMan.ExecutedCommandDelegate = Sub(sender As UserMan, e As CancelEventArgs(Of Global.Jallavik.DataObjects.Library.DataObjectCommand))
 															  With e.Value
 																  ' Any executed command whose result is not a
 																  ' SocietaRow cancels and throws.
@@ -1216,10 +1216,10 @@ Namespace Global.Jallavik.Macchine.App
 					If Me.ShowSplashScreen Then SplashScreen.SplashScreen.SetStatus(GetString("Caricamento impostazioni globali..."))
 					Me.GlobalLogger.WatchStart(Me.ProductInternalCode, "Procedure proInitGlobalConfig started.")
 					Dim dsglobal As New cemfuDataSet
-					Dim diLoadTables As DataObjects.Library.Interfaces.IDataObject(Of DataSet) = New DataObjects.Library.DataObjectFactory("cemfu.sqlclient", My.Application.Info.DirectoryPath).Create(Of DataSet)("UtenteConfigurazione")
+					Dim diLoadTables As Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet) = New Global.Jallavik.DataObjects.Library.DataObjectFactory("cemfu.sqlclient", My.Application.Info.DirectoryPath).Create(Of DataSet)("UtenteConfigurazione")
 					Dim iTempConfigRowCount As Integer = 0
-					Using cCommand As New DataObjects.Library.DataObjectCommand("FillGlobal", Guid.NewGuid(), {"UtenteConfigurazione", "Statistiche"})
-						cCommand.KeyType = CType(1, DataObjects.Library.Enums.enKeyType)
+					Using cCommand As New Global.Jallavik.DataObjects.Library.DataObjectCommand("FillGlobal", Guid.NewGuid(), {"UtenteConfigurazione", "Statistiche"})
+						cCommand.KeyType = CType(1, Global.Jallavik.DataObjects.Library.Enums.enKeyType)
 						cCommand.LoadParameters("UtenteConfigurazione").Configuration("Global") = "GLOBAL"
 						cCommand.LoadParameters("UtenteConfigurazione").ClearBeforeFill = True
 						diLoadTables.Fill(dsglobal, cCommand)
@@ -1554,8 +1554,8 @@ Namespace Global.Jallavik.Macchine.App
 							clUtente.SystemUser.Configurazione(sKey) = sEncodedDemoStartTime
 
 							Dim dsTemp As New cemfuDataSet
-							Dim diTempUpdateTable As DataObjects.Library.Interfaces.IDataObject(Of DataSet) = CType(New DataObjects.Library.DataObjectFactory("cemfu.sqlclient", My.Application.Info.DirectoryPath).Create("UtenteConfigurazione"), DataObjects.Library.Interfaces.IDataObject(Of DataSet))
-							Dim cTempUpdateCommand As New DataObjects.Library.DataObjectCommand("SetDemoDate", sKey, {"UtenteConfigurazione"})
+							Dim diTempUpdateTable As Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet) = CType(New Global.Jallavik.DataObjects.Library.DataObjectFactory("cemfu.sqlclient", My.Application.Info.DirectoryPath).Create("UtenteConfigurazione"), Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet))
+							Dim cTempUpdateCommand As New Global.Jallavik.DataObjects.Library.DataObjectCommand("SetDemoDate", sKey, {"UtenteConfigurazione"})
 							diTempUpdateTable.Execute(dsTemp, cTempUpdateCommand)
 							boRetVal = CBool(cTempUpdateCommand.ReturnValue)
 						End If

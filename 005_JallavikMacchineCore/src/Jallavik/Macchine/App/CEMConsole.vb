@@ -113,8 +113,8 @@ Namespace Global.Jallavik.Macchine.App
             If iRet = 0 Then
                 Dim sConnectionKey As String = BaseApp.Current.ConnectionKey
                 If BaseApp.Current.ConnectionMan(sConnectionKey).LoadFromRegistry Then
-                    Dim oDO As DataObjects.Library.Interfaces.IDataObject(Of DataSet) = New DataObjects.Library.DataObjectFactory("cemfu.sqlclient", My.Application.Info.DirectoryPath).Create("UtenteConfigurazione")
-                    Using oCmd As New DataObjects.Library.DataObjectCommand("ResetDemoDate", AboutConfigKeys.UPDATER_DEMO_KEY, New String() {"UtenteConfigurazione"})
+                    Dim oDO As Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet) = New Global.Jallavik.DataObjects.Library.DataObjectFactory("cemfu.sqlclient", My.Application.Info.DirectoryPath).Create("UtenteConfigurazione")
+                    Using oCmd As New Global.Jallavik.DataObjects.Library.DataObjectCommand("ResetDemoDate", AboutConfigKeys.UPDATER_DEMO_KEY, New String() {"UtenteConfigurazione"})
                         ' The system user's configuration value is replaced before Execute runs.
                         ' It stays changed even if the save below reports failure.
                         clUtente.SystemUser.Configurazione(AboutConfigKeys.UPDATER_DEMO_KEY) = Nduja.EncodeDemoDefaultKey()

@@ -363,7 +363,7 @@ Namespace Global.Jallavik.Macchine.App
 					' NoKey loads every schema. ClearBeforeFill replaces whatever docFTVR already
 					' held.
 					Using ocmd As New DataObjectCommand("Fill", Nothing, "docFTVR", "FascicoloTecnico", "Statistiche") With {
-						.KeyType = enKeyType.NoKey
+						.KeyType = enKeyType.Unknown
 					}
 						ocmd.LoadParameters.ClearBeforeFill = True
 						If Not String.IsNullOrEmpty(sLocale) Then
@@ -374,7 +374,7 @@ Namespace Global.Jallavik.Macchine.App
 #End Region
 					If Not dicTipoSchemaProcessi Is Nothing Then
 						Using ocmd As New DataObjectCommand("LoadTipoSchemaProcesso", Nothing, "docFTVR", "norPericoloGruppoView") With {
-							.KeyType = enKeyType.NoKey,
+							.KeyType = enKeyType.Unknown,
 							.ReturnValue = dicTipoSchemaProcessi
 						}
 							oDao.Execute(ds, ocmd)
@@ -404,7 +404,7 @@ Namespace Global.Jallavik.Macchine.App
 					Dim rowSchemaVR As cemfuDataSet.docFTVRRow = dsCEM.docFTVR.FindByGUID(gGUIDSchemaVR)
 					If rowSchemaVR Is Nothing Then
 						Using ocmd As New DataObjectCommand("FillSchemaVR", gGUIDSchemaVR, "docFTVR", "FascicoloTecnico", "Statistiche") With {
-							.KeyType = enKeyType.Primary_Key
+							.KeyType = enKeyType.Item
 						}
 							ocmd.LoadParameters.ClearBeforeFill = False
 							ocmd.LoadParameters("FascicoloTecnico").ClearBeforeFill = False
@@ -417,7 +417,7 @@ Namespace Global.Jallavik.Macchine.App
 #End Region
 					If Not rowSchemaVR Is Nothing Then
 						Using ocmd As New DataObjectCommand("LoadTipoSchemaProcesso", gGUIDSchemaVR, "docFTVR") With {
-							.KeyType = enKeyType.Primary_Key,
+							.KeyType = enKeyType.Item,
 							.ReturnValue = Nothing
 						}
 							If Not boLoadDefault Then
@@ -453,7 +453,7 @@ Namespace Global.Jallavik.Macchine.App
 					Dim boAttach As Boolean = False
 					If rowSchemaVR Is Nothing Then
 						Using ocmd As New DataObjectCommand("FillSchemaVR", gGUIDSchemaVR, "docFTVR", "Statistiche") With {
-							.KeyType = enKeyType.Primary_Key
+							.KeyType = enKeyType.Item
 						}
 							ocmd.LoadParameters.ClearBeforeFill = False
 							oDao.Fill(dsCEM, ocmd)
@@ -464,7 +464,7 @@ Namespace Global.Jallavik.Macchine.App
 #End Region
 					If Not rowSchemaVR Is Nothing Then
 						Using ocmd As New DataObjectCommand("SaveTipoSchemaProcesso", gGUIDSchemaVR, "docFTVR") With {
-							.KeyType = enKeyType.Primary_Key,
+							.KeyType = enKeyType.Item,
 							.ReturnValue = dsProcessoMarcatura
 						}
 							oDao.Execute(dsCEM, ocmd)
@@ -480,7 +480,7 @@ Namespace Global.Jallavik.Macchine.App
 						If boRes Then
 							If boAttach Then
 								Using ocmd As New DataObjectCommand("UpdateSchemaVR", gGUIDSchemaVR, "docFTVR", "Statistiche") With {
-									.KeyType = enKeyType.Primary_Key
+									.KeyType = enKeyType.Item
 								}
 									oDao.Update(dsCEM, ocmd)
 								End Using
@@ -509,7 +509,7 @@ Namespace Global.Jallavik.Macchine.App
 						If rowFT Is Nothing Then
 							Dim oDao As IDataObject(Of DataSet) = DataObjectInstanceCache("docFTVR")
 							Using ocmd As New DataObjectCommand("FillSchemaVR", gGUIDSchemaVR, "docFTVR", "docFTVRScheda", "docFTVRSchedaAR", "docFTVRSchedaARCampo", "FascicoloTecnico") With {
-								.KeyType = enKeyType.Primary_Key
+								.KeyType = enKeyType.Item
 							}
 								ocmd.LoadParameters.ClearBeforeFill = False
 								ocmd.LoadParameters("FascicoloTecnico").ClearBeforeFill = False
@@ -561,7 +561,7 @@ Namespace Global.Jallavik.Macchine.App
 					Dim rowMacchina As cemfuDataSet.MacchinaRow = dsCEM.Macchina.FindByGUID(gGUIDMacchina)
 					If rowMacchina Is Nothing Then
 						Using ocmd As New DataObjectCommand("Fill", gGUIDMacchina, "Macchina", "Statistiche") With {
-							.KeyType = enKeyType.Primary_Key
+							.KeyType = enKeyType.Item
 						}
 							ocmd.LoadParameters.ClearBeforeFill = False
 							oDao.Fill(dsCEM, ocmd)
@@ -571,7 +571,7 @@ Namespace Global.Jallavik.Macchine.App
 #End Region
 					If Not rowMacchina Is Nothing Then
 						Using ocmd As New DataObjectCommand("LoadTipoSchemaProcesso", gGUIDMacchina, "Macchina") With {
-							.KeyType = enKeyType.Primary_Key,
+							.KeyType = enKeyType.Item,
 							.ReturnValue = Nothing
 						}
 							oDao.Execute(dsCEM, ocmd)
@@ -598,7 +598,7 @@ Namespace Global.Jallavik.Macchine.App
 					Dim boAttach As Boolean = False
 					If rowMacchina Is Nothing Then
 						Using ocmd As New DataObjectCommand("Fill", gGUIDMacchina, "Macchina", "Statistiche") With {
-							.KeyType = enKeyType.Primary_Key
+							.KeyType = enKeyType.Item
 						}
 							ocmd.LoadParameters.ClearBeforeFill = False
 							oDao.Fill(dsCEM, ocmd)
@@ -609,7 +609,7 @@ Namespace Global.Jallavik.Macchine.App
 #End Region
 					If Not rowMacchina Is Nothing Then
 						Using ocmd As New DataObjectCommand("SaveTipoSchemaProcesso", gGUIDMacchina, "Macchina") With {
-							.KeyType = enKeyType.Primary_Key,
+							.KeyType = enKeyType.Item,
 							.ReturnValue = dsProcessoMarcatura
 						}
 							oDao.Execute(dsCEM, ocmd)
@@ -620,7 +620,7 @@ Namespace Global.Jallavik.Macchine.App
 						If boRes Then
 							If boAttach Then
 								Using ocmd As New DataObjectCommand("Update", gGUIDMacchina, "Macchina", "Statistiche") With {
-									.KeyType = enKeyType.Primary_Key
+									.KeyType = enKeyType.Item
 								}
 									oDao.Update(dsCEM, ocmd)
 								End Using
@@ -659,13 +659,13 @@ Namespace Global.Jallavik.Macchine.App
 						' tables first, and the create step builds on the filled rows without
 						' clearing.
 						Using ocmdFill As New DataObjectCommand("Fill", gGUIDMacchina, "Macchina", "FascicoloTecnico", "Statistiche", "docFTAS", "docFTVR", "docFTDC", "docFTDF", "docFTMC", "docFTLM") With {
-							.KeyType = enKeyType.Default_Values
+							.KeyType = enKeyType.Parent
 						}
 							ocmdFill.LoadParameters.ClearBeforeFill = True
 							ftDao.Fill(dsCEM, ocmdFill)
 						End Using
 						Using ocmdCreateFT As New DataObjectCommand("CreateDefaultFT", gGUIDMacchina, "FascicoloTecnico", "Statistiche", "docFTAS", "docFTVR", "docFTDC", "docFTDF", "docFTMC", "docFTLM") With {
-							.KeyType = enKeyType.Default_Values
+							.KeyType = enKeyType.Parent
 						}
 							ocmdCreateFT.LoadParameters.ClearBeforeFill = False
 							ocmdCreateFT.ReturnValue = dsTipoSchemaProcesso
@@ -674,7 +674,7 @@ Namespace Global.Jallavik.Macchine.App
 						' The update covers more tables than the fill: the card tables and
 						' norPericolo. Pending changes there are saved too.
 						Using ocmdUpdate As New DataObjectCommand("Update", gGUIDMacchina, "FascicoloTecnico", "Statistiche", "docFTAS", "docFTVR", "docFTVRScheda", "docFTVRSchedaAR", "docFTVRSchedaARCampo", "docFTDC", "docFTDF", "docFTMC", "docFTLM", "norPericolo") With {
-							.KeyType = enKeyType.Default_Values
+							.KeyType = enKeyType.Parent
 						}
 							ftDao.Update(dsCEM, ocmdUpdate)
 						End Using
@@ -727,7 +727,7 @@ Namespace Global.Jallavik.Macchine.App
 					ftDao = DataObjectInstanceCache("FascicoloTecnico")
 					If Not ftDao Is Nothing Then
 						Using ocmd As New DataObjectCommand("Fill", gGUIDFT, "FascicoloTecnico", "Statistiche", "docFTEsterno") With {
-							.KeyType = enKeyType.Primary_Key
+							.KeyType = enKeyType.Item
 						}
 							ocmd.LoadParameters.ClearBeforeFill = True
 							ftDao.Fill(dsCEM, ocmd)
@@ -746,7 +746,7 @@ Namespace Global.Jallavik.Macchine.App
 						Dim oDao As IDataObject(Of DataSet) = DataObjectInstanceCache("fraBLOB")
 						If Not oDao Is Nothing Then
 							Using ocmd As New DataObjectCommand("Fill", gGUIDBLOBRes, "fraBLOB", "Statistiche") With {
-								.KeyType = enKeyType.Primary_Key
+								.KeyType = enKeyType.Item
 							}
 								ocmd.LoadParameters.ClearBeforeFill = True
 								ocmd.LoadParameters.Configuration("Lite") = "LITE"
@@ -865,7 +865,7 @@ Namespace Global.Jallavik.Macchine.App
 					' when this method loaded them itself.
 					If (Not ftDao Is Nothing AndAlso gGUIDBLOBRes <> Guid.Empty) Then
 						Using ocmd As New DataObjectCommand("Update", gGUIDFT, "FascicoloTecnico", "docFTEsterno", "fraBLOB", "Statistiche") With {
-							.KeyType = enKeyType.Primary_Key
+							.KeyType = enKeyType.Item
 						}
 							ftDao.Update(dsCEM, ocmd)
 						End Using

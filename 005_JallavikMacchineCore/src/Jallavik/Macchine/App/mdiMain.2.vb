@@ -139,7 +139,7 @@ Namespace Global.Jallavik.Macchine.App
                     End Try
                 End Sub
             ' Per la gestione della notifica di aggiornamento dello stato
-            UpdatesStateChangedEventDelegate = AddressOf Me.DisplayAndTrayShowEvent
+            UpdatesStateChangedEventDelegate = AddressOf Me.OnUpdatesStateChagned
         End Sub
 
         Public Property UpdatesAvailableChangedDelegate As UpdatesAvailableChangedEventHandler(Of Framework.EventArgs(Of Boolean)) _
@@ -465,7 +465,7 @@ Namespace Global.Jallavik.Macchine.App
                 If lblnRun Then
                     ' The command object and the form are disposed by the Using blocks before the
                     ' collection below, so their data can be reclaimed.
-                    Using lDOC As New DataObjects.Library.DataObjectCommandImpExp(
+                    Using lDOC As New Global.Jallavik.DataObjects.Library.DataObjectCommandImpExp(
                         "ImportNorma", Nothing, {"Norma", "Statistiche"})
                         Using frm As New Core.Import.frmImportNorma(lDOC)
                             ' Only forms bound to "Norma" are reloaded, and only on OK.
@@ -498,7 +498,7 @@ Namespace Global.Jallavik.Macchine.App
 
                 ' Si può procedere ?
                 If lblnRun Then
-                    Using lDOC As New DataObjects.Library.DataObjectCommandImpExp("ImportRaccolta", Nothing, {})
+                    Using lDOC As New Global.Jallavik.DataObjects.Library.DataObjectCommandImpExp("ImportRaccolta", Nothing, {})
                         Using frm As New Core.Import.frmImportRaccoltaGenerica(lDOC)
                             frm.ShowDialog(Me)
                         End Using
@@ -805,6 +805,8 @@ Namespace Global.Jallavik.Macchine.App
             Framework.App.BaseApp.Localisation = "en"
             Framework.App.BaseApp.Current.EventMan.Generate(110, New String() {"Inglese", "English"})
             Framework.App.BaseApp.Current.EventMan.Display()
+            mnuFileBackupDB.Enabled = True
+            mnuFileRestoreDB.Enabled = True
         End Sub
 #End Region
 

@@ -66,7 +66,7 @@ Partial Public Class mdiMain
     }
         ' The filter keeps only records of type CKL in the list, because check lists are stored as
         ' Norma records. The same type is set when a new check list is created from the menu.
-        Dim curArgs As OpenManFormEventArgs = New OpenManFormEventArgs("Norma", String.Empty, " Tipo = 'CKL' ",
+        Dim curArgs As Framework.UI.FormManager.Events.OpenManFormEventArgs = New Framework.UI.FormManager.Events.OpenManFormEventArgs("Norma", String.Empty, " Tipo = 'CKL' ",
                                                                        parList)
         FormManager.Current.Open(curArgs)
 
@@ -102,7 +102,7 @@ Partial Public Class mdiMain
             {enDefaultParameters.FORMTITLE.ToString, BaseApp.GetString("Gestione schemi")},
             {enDefaultParameters.TITLE.ToString, BaseApp.GetString("Tutti gli schemi di valutazione")}
         }
-        Dim curArgs As OpenManFormEventArgs = New OpenManFormEventArgs("docFTVR.SCX", parList)
+        Dim curArgs As Framework.UI.FormManager.Events.OpenManFormEventArgs = New Framework.UI.FormManager.Events.OpenManFormEventArgs("docFTVR.SCX", parList)
         FormManager.Current.Open(curArgs)
 
     End Sub
@@ -113,7 +113,7 @@ Partial Public Class mdiMain
             {enDefaultParameters.FORMTITLE.ToString, BaseApp.GetString("Gestione utenti")},
             {enDefaultParameters.TITLE.ToString, BaseApp.GetString("Tutti gli utenti")}
         }
-        Dim curArgs As OpenManFormEventArgs = New OpenManFormEventArgs("Utente", parList)
+        Dim curArgs As Framework.UI.FormManager.Events.OpenManFormEventArgs = New Framework.UI.FormManager.Events.OpenManFormEventArgs("Utente", parList)
         FormManager.Current.Open(curArgs)
 
     End Sub
@@ -206,7 +206,7 @@ Partial Public Class mdiMain
     Private Sub mnuHelpAbout_Click(sender As Object, e As EventArgs) _
         Handles mnuHelpAbout.Click
 
-        Dim curAboutDialog As frmAbout = New frmAbout()
+        Dim curAboutDialog As Framework.UI.App.frmAbout = New Framework.UI.App.frmAbout()
         curAboutDialog.SetImages(Core.Resources.Resources.CEM4v4s32, Core.Resources.Resources.CEM4v4s256)
         curAboutDialog.URL = BaseApp.GetString("Link.1")
         curAboutDialog.ShowDialog(Me)
@@ -323,7 +323,7 @@ Partial Public Class mdiMain
             {"ORDER", " RagioneSociale ASC "},
             {"ICON32", absIconManager.Current.Library(enIconSize.ICON32).Images.Item("AzZZZ")}
     }
-        Dim curArgs As OpenManFormEventArgs = New OpenManFormEventArgs("Azienda", parList)
+        Dim curArgs As Framework.UI.FormManager.Events.OpenManFormEventArgs = New Framework.UI.FormManager.Events.OpenManFormEventArgs("Azienda", parList)
         FormManager.Current.Open(curArgs)
 
     End Sub

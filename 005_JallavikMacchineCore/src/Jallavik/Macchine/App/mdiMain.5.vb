@@ -118,7 +118,7 @@ Namespace Global.Jallavik.Macchine.App
                 End Sub)
             ' Both delegates are set before Subscribe, so the logger never sees this listener with
             ' empty delegates.
-            Me.LogEventTriggeredDelegate = AddressOf LogEventTriggered
+            Me.LogEventTriggeredDelegate = AddressOf OnLogEventTriggered
             ' Subscribe logger
             BaseApp.Current.GlobalLogger.Subscribe(Me)
         End Sub

@@ -400,8 +400,8 @@ Namespace Global.Jallavik.Macchine.App
                 'Monitor changes for unsaved forms
                 Dim sCurrContent As IFactoryConsumerState = CType(sender, IFactoryConsumerState)
                 ' Change notifications for this document now go to
-                ' OnUnsavedFactoryConsumer_ModiChanged.
-                sCurrContent.IsModiChangedDelegate = AddressOf OnUnsavedFactoryConsumer_ModiChanged
+                ' hdlUnsavedFactoryConsumer_EditingChanged.
+                sCurrContent.IsModiChangedDelegate = AddressOf hdlUnsavedFactoryConsumer_EditingChanged
 
             End If
 
@@ -455,7 +455,7 @@ Namespace Global.Jallavik.Macchine.App
                 ' Clearing the field makes the PanelArchivio getter build a new panel for the new
                 ' dock panel.
                 frmPanelArchivio = Nothing
-                frmFileSharing = Nothing
+                frmPanelFileSharing = Nothing
 
                 'Init main controls
                 cDockPanel = New DockPanel With {

@@ -195,11 +195,13 @@ Partial Public Class mdiMain
 
         Finally
 
+            T_VisibleDoc = iCount
+
             ' The terminate delegate is restored only when the run was not cancelled. After an
             ' exception it stays Nothing, so the autosave terminate handler is not called for a
             ' failed run.
             If e.Cancel = False Then
-                TaskTerminateDelegate = New TaskEventHandler(Of CancelEventArgs(Of clTaskWrapper))(AddressOf target_TaskTerminate)
+                TaskTerminateDelegate = New TaskEventHandler(Of CancelEventArgs(Of clTaskWrapper))(AddressOf hdlOnDocumentsBackupRegistered)
             End If
 
         End Try

@@ -51,7 +51,7 @@ Namespace Global.Jallavik.Macchine.App
                     mnuLocaleENG.Enabled = False
                 End If
 
-                manEditMenu = New clEditMenuManager(mnuEdit, barMain)
+                manEditMenu = New Framework.UI.Menu.clEditMenuManager(mnuEdit, barMain)
                 SearchScope = CEMApp.enSearchScope.All
                 priRefreshUpdateMenu()
                 If BaseApp.Current.ConnectionMan.CheckDatabaseFile Then mnuToolManFileSharing.Visible = Macchine.Core.Files.Sharing.clFileSharingConnectionManager.IsSync
@@ -205,7 +205,7 @@ Namespace Global.Jallavik.Macchine.App
 
 #Region " IAutoUpdaterBaseListener "
 
-        Private Sub OnUpdatesAvailableChanged(sender As absAutoUpdater, e As Framework.EventArgs(Of Boolean)) Implements IAutoUpdaterBaseListener.OnUpdatesAvailableChanged
+        Private Sub OnUpdatesAvailableChanged(sender As absAutoUpdater, e As Framework.EventArgs(Of Boolean))
             If clThreadSafeCalls.InvokeRequired Then
                 ' Calls arriving from another thread are marshalled to the UI thread through the
                 ' stored delegate.
@@ -228,7 +228,7 @@ Namespace Global.Jallavik.Macchine.App
             End If
         End Sub
 
-        Private Sub OnUpdatesStateChagned(sender As absAutoUpdater, e As Framework.EventArgs(Of enDownloaderState)) Implements IAutoUpdaterBaseListener.OnUpdatesStateChagned
+        Private Sub OnUpdatesStateChagned(sender As absAutoUpdater, e As Framework.EventArgs(Of enDownloaderState))
             If clThreadSafeCalls.InvokeRequired Then
                 clThreadSafeCalls.Invoke(UpdatesStateChangedEventDelegate, New Object() {sender, e})
             Else
@@ -272,7 +272,7 @@ Namespace Global.Jallavik.Macchine.App
 
 #Region " IGlobalLoggerExtendedListener Implementation "
 
-        Private Sub OnLogCleared(sender As Object, e As Framework.EventArgs(Of String)) Implements IGlobalLoggerBaseListener.OnLogCleared
+        Private Sub OnLogCleared(sender As Object, e As Framework.EventArgs(Of String))
             If clThreadSafeCalls.InvokeRequired Then
                 clThreadSafeCalls.Invoke(LogClearedDelegate, New Object() {sender, e})
             Else
@@ -284,7 +284,7 @@ Namespace Global.Jallavik.Macchine.App
             End If
         End Sub
 
-        Private Sub OnLogEventTriggered(sender As Object, e As ExtendedLogEventArgs) Implements IGlobalLoggerExtendedListener.OnLogEventTriggered
+        Private Sub OnLogEventTriggered(sender As Object, e As ExtendedLogEventArgs)
             If clThreadSafeCalls.InvokeRequired Then
                 clThreadSafeCalls.Invoke(LogEventTriggeredDelegate, New Object() {sender, e})
             Else
@@ -349,12 +349,7 @@ Namespace Global.Jallavik.Macchine.App
         ''' <summary>
         ''' Switching locale re-enables database backup and restore.
         ''' </summary>
-        Private Sub mnuLocaleITE_Click(sender As Object, e As EventArgs)
-            mnuFileBackupDB.Enabled = True
-            mnuFileRestoreDB.Enabled = True
-        End Sub
-
-        Private Sub mnuLocaleENG_Click(sender As Object, e As EventArgs)
+        Private Sub mnuLocaleITE_Click(sender As Object, e As EventArgs) Handles mnuViewLocaleITA.Click, mnuLocaleITA.Click
             mnuFileBackupDB.Enabled = True
             mnuFileRestoreDB.Enabled = True
         End Sub
@@ -416,7 +411,7 @@ Namespace Global.Jallavik.Macchine.App
         ''' This is an Async Sub, so any exception that escaped here could not be caught by the
         ''' caller. The Try below handles every failure inside the method.
         ''' </summary>
-        Private Async Sub CheckUpdates_Command(sender As Object, e As EventArgs) Implements ITaskTarget.TaskCommand
+        Private Async Sub CheckUpdates_Command(sender As Object, e As EventArgs)
             If NdujaCheckStatusAsyncDelegate IsNot Nothing AndAlso BaseApp.Current.TasteSpicy IsNot Nothing AndAlso TypeOf BaseApp.Current.TasteSpicy Is absBaseSpicyGUI Then
                 With CType(BaseApp.Current.TasteSpicy, absBaseSpicyGUI)
                     Dim sUpdPrompt As String = BaseApp.GetString("Verifica degli aggiornamenti in corso...")

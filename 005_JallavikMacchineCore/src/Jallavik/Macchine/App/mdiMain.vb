@@ -209,7 +209,7 @@ Partial Public Class mdiMain
     ''' <summary>
     ''' Custom edit Menu
     ''' </summary>
-    Private manEditMenu As clEditMenuManager
+    Private manEditMenu As Framework.UI.Menu.clEditMenuManager
 
 #End Region
 

@@ -334,7 +334,7 @@ Public Class BaseOrderedTreeModel
             boSuspendEvents = value
         End Set
     End Property
-    Public Function ProcessChildren(ByVal tPath As TreePath) As System.Collections.IEnumerable Implements ITreeModel.ProcessChildren
+    Public Function ProcessChildren(ByVal tPath As TreePath) As System.Collections.IEnumerable Implements ITreeModelEventHelper.ProcessChildren
         Dim dmCollection As System.Collections.IEnumerable = Nothing
         'cerco il nodo
         Dim nParent As BaseNode = FindNode(tPath)
@@ -345,7 +345,7 @@ Public Class BaseOrderedTreeModel
     End Function
     Private Const EVENT_LOAD As String = "DataLoading"
     Private Const EVENT_SYNC As String = "DataSyncing"
-    Public Function ProcessChildren(ByVal nParent As BaseNode, ByVal delEvent As [Delegate]) As System.Collections.IEnumerable
+    Public Function ProcessChildren(ByVal nParent As BaseNode, ByVal delEvent As [Delegate]) As System.Collections.IEnumerable Implements ITreeModelEventHelper.ProcessChildren
         Dim dmChildren As IEnumerable = Nothing
         ' With no handler list there is no source of rows, so nothing is loaded or synced.
         If _events Is Nothing Then Return dmChildren
@@ -377,7 +377,7 @@ Public Class BaseOrderedTreeModel
     ''' Handlers are kept in Events under EVENT_LOAD. When Events is shared with another model,
     ''' handlers added on either one reach both.
     ''' </summary>
-    Public Shadows Custom Event DataLoading As BaseTreeModelCancelEventHandler(Of BaseTreeModelDataLoadingCancelEventArgs) Implements ITreeModel.DataLoading
+    Public Shadows Custom Event DataLoading As BaseTreeModelCancelEventHandler(Of BaseTreeModelDataLoadingCancelEventArgs) Implements ITreeModelEventHelper.DataLoading
         AddHandler(value As BaseTreeModelCancelEventHandler(Of BaseTreeModelDataLoadingCancelEventArgs))
             Events.AddHandler(EVENT_LOAD, value)
         End AddHandler
@@ -399,7 +399,7 @@ Public Class BaseOrderedTreeModel
         RaiseEvent DataSyncing(Me, e)
         Return If(e.Cancel, Nothing, e.SourceRows)
     End Function
-    Public Shadows Custom Event DataSyncing As BaseTreeModelCancelEventHandler(Of BaseTreeModelDataSyncingCancelEventArgs) Implements ITreeModel.DataSyncing
+    Public Shadows Custom Event DataSyncing As BaseTreeModelCancelEventHandler(Of BaseTreeModelDataSyncingCancelEventArgs) Implements ITreeModelEventHelper.DataSyncing
         AddHandler(value As BaseTreeModelCancelEventHandler(Of BaseTreeModelDataSyncingCancelEventArgs))
             Events.AddHandler(EVENT_SYNC, value)
         End AddHandler
@@ -425,7 +425,7 @@ Public Class BaseOrderedTreeModel
         ' Nothing means either no handler or a cancel, and callers cannot tell them apart.
         Return If(ev.Cancel, Nothing, ev)
     End Function
-    Public Shadows Custom Event CheckStateGetting As BaseTreeModelCancelEventHandler(Of BaseTreeModelDataCheckStateCancelEventArgs) Implements ITreeModel.CheckStateGetting
+    Public Shadows Custom Event CheckStateGetting As BaseTreeModelCancelEventHandler(Of BaseTreeModelDataCheckStateCancelEventArgs) Implements ITreeModelEventHelper.CheckStateGetting
         AddHandler(value As BaseTreeModelCancelEventHandler(Of BaseTreeModelDataCheckStateCancelEventArgs))
             ' The key "CheckStateGetting" is repeated as a literal in OnCheckStateGetting, and
             ' both must stay equal.
@@ -460,7 +460,7 @@ Public Class BaseOrderedTreeModel
         End If
         Return oretval
     End Function
-    Public Shadows Custom Event CheckStatePutting As BaseTreeModelCancelEventHandler(Of BaseTreeModelDataCheckStateCancelEventArgs) Implements ITreeModel.CheckStatePutting
+    Public Shadows Custom Event CheckStatePutting As BaseTreeModelCancelEventHandler(Of BaseTreeModelDataCheckStateCancelEventArgs) Implements ITreeModelEventHelper.CheckStatePutting
         AddHandler(value As BaseTreeModelCancelEventHandler(Of BaseTreeModelDataCheckStateCancelEventArgs))
             ' The key "CheckStatePutting" is repeated as a literal in OnCheckStatePutting, and
             ' both must stay equal.
@@ -509,7 +509,7 @@ Public Class BaseOrderedTreeModel
             If Not (d Is Nothing) Then d(sender, e)
         End RaiseEvent
     End Event
-    Public Sub OnStructureChanged(ByVal args As TreePathEventArgs)
+    Public Sub OnStructureChanged(ByVal args As TreePathEventArgs) Implements ITreeModelEventHelper.OnStructureChanged
         If _events IsNot Nothing AndAlso Not Events("StructureChanged") Is Nothing Then
             RaiseEvent StructureChanged(Me, args)
         End If

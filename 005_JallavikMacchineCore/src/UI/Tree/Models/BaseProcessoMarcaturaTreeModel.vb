@@ -156,7 +156,7 @@ Namespace UI.Tree.Models
             End If
         End Function
 
-        Public ReadOnly Property Events As System.ComponentModel.EventHandlerList
+        Public ReadOnly Property Events As System.ComponentModel.EventHandlerList Implements ITreeModelEventHelper.Events
             Get
                 ' The list is created on first access. The raisers test _events before reading
                 ' this property, so checking for handlers never allocates the list.
@@ -179,14 +179,14 @@ Namespace UI.Tree.Models
         ''' This does the same lookup as GetChildren but without suspending events on the owning
         ''' model. It returns Nothing when the path does not resolve.
         ''' </summary>
-        Public Function ProcessChildren(tPath As TreePath) As IEnumerable
+        Public Function ProcessChildren(tPath As TreePath) As IEnumerable Implements ITreeModelEventHelper.ProcessChildren
             Dim enumerChildren As IEnumerable = Nothing
             Dim nParent As BaseNode = Me.FindNode(tPath)
             If Not nParent Is Nothing Then enumerChildren = Me.ProcessChildren(nParent, Nothing)
             Return enumerChildren
         End Function
 
-        Public Function ProcessChildren(ByVal nParent As BaseNode, ByVal delEvent As [Delegate]) As IEnumerable
+        Public Function ProcessChildren(ByVal nParent As BaseNode, ByVal delEvent As [Delegate]) As IEnumerable Implements ITreeModelEventHelper.ProcessChildren
             Dim enumerChildren As IEnumerable = Nothing
             ' Only an exact "SC2" group name takes the overridable path; every other node returns
             ' its own Nodes collection.
@@ -418,7 +418,7 @@ Namespace UI.Tree.Models
         ''' Unlike the other raisers this one is Public, so code outside the assembly can request a
         ''' rebuild from a given path.
         ''' </summary>
-        Public Sub OnStructureChanged(ByVal args As Aga.Controls.Tree.TreePathEventArgs)
+        Public Sub OnStructureChanged(ByVal args As Aga.Controls.Tree.TreePathEventArgs) Implements ITreeModelEventHelper.OnStructureChanged
             If Not Me._events Is Nothing AndAlso Not Me.Events("StructureChanged") Is Nothing Then
                 RaiseEvent StructureChanged(Me, args)
             End If

@@ -21,6 +21,10 @@ Namespace UI.Tree.Models
 
         Private boSuspendEvents As Boolean = False
 
+        ' The keys of the DataLoading and DataSyncing handlers in Events (as in BaseOrderedTreeModel).
+        Private Const EVENT_LOAD As String = "DataLoading"
+        Private Const EVENT_SYNC As String = "DataSyncing"
+
         ''' <summary>
         ''' An empty name disables the fallback identity used when GUID is empty.
         ''' </summary>
@@ -198,7 +202,7 @@ Namespace UI.Tree.Models
 
 #Region "Load - Sync - Clean"
 
-        Public Function ProcessChildren(tPath As TreePath) As IEnumerable
+        Public Function ProcessChildren(tPath As TreePath) As IEnumerable Implements ITreeModelEventHelper.ProcessChildren
             Dim objValue As IEnumerable = Nothing
 
             Dim nParent As BaseNode = Me.FindNode(tPath)
@@ -215,7 +219,7 @@ Namespace UI.Tree.Models
         ''' in Events. A delegate matching neither does nothing and returns Nothing. With no events
         ''' list, nothing is loaded. Exceptions are logged and Nothing is returned.
         ''' </summary>
-        Public Function ProcessChildren(nParent As BaseNode, delEvent As [Delegate]) As IEnumerable
+        Public Function ProcessChildren(nParent As BaseNode, delEvent As [Delegate]) As IEnumerable Implements ITreeModelEventHelper.ProcessChildren
             Dim objValue As IEnumerable = Nothing
 
             Try

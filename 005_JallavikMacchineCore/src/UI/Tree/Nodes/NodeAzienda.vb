@@ -66,7 +66,7 @@ Namespace UI.Tree.Nodes
 
 #Region "Metodi Pubblici"
 
-        Public Overrides Function Sync(row As Data.DataRow) As Boolean
+        Public Overrides Function Sync(row As System.Data.DataRow) As Boolean
             If MyBase.Sync(row) Then
                 ' These columns are read without a null or presence check, so the row must contain
                 ' RagioneSociale, GUID, Stato and Tel, with a non-null GUID.
@@ -87,7 +87,7 @@ Namespace UI.Tree.Nodes
             Return False
         End Function
 
-        Public Overrides Function Sync(rdr As Data.Common.DbDataReader) As Boolean
+        Public Overrides Function Sync(rdr As System.Data.Common.DbDataReader) As Boolean
             If MyBase.Sync(rdr) Then
                 Dim sRagioneSociale = rdr("RagioneSociale").ToString
                 If sRagioneSociale <> Me.Text Then Me.Text = sRagioneSociale
@@ -158,14 +158,14 @@ Namespace UI.Tree.Nodes
             iTotProgettiPermessi = 0
         End Sub
 
-        Public Sub New(row As Data.DataRow)
+        Public Sub New(row As System.Data.DataRow)
             MyBase.New(row)
             ' Permission depends on GUID and TotProgettiPermessi, so it is computed after the base
             ' constructor. The parameterless constructor never computes it.
             proSetUserAllowedOperation()
         End Sub
 
-        Public Sub New(rdr As Data.Common.DbDataReader)
+        Public Sub New(rdr As System.Data.Common.DbDataReader)
             MyBase.New(rdr)
             proSetUserAllowedOperation()
         End Sub

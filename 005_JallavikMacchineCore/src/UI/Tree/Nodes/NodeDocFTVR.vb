@@ -75,7 +75,7 @@ Namespace UI.Tree.Nodes
 			Return MyBase.Sync(row)
 		End Function
 
-		Public Overrides Function Sync(rdr As Data.Common.DbDataReader) As Boolean
+		Public Overrides Function Sync(rdr As System.Data.Common.DbDataReader) As Boolean
 			Return MyBase.Sync(rdr)
 		End Function
 
@@ -91,7 +91,7 @@ Namespace UI.Tree.Nodes
 			MyBase.New(If(row.Table.TableName = "docFTVR", row.GetParentRow("FK_docFTVR_FascicoloTecnico"), row))
 		End Sub
 
-		Public Sub New(rdr As Data.Common.DbDataReader)
+		Public Sub New(rdr As System.Data.Common.DbDataReader)
 			MyBase.New(rdr)
 		End Sub
 

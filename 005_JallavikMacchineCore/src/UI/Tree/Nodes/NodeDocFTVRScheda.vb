@@ -53,15 +53,15 @@ Namespace UI.Tree.Nodes
 				Select Case Tipo
 					Case "SC1", "VR1"
 						Select Case Applicabile
-							Case &H1 : Return App.GetString("Applicabile")
-							Case &HFF : Return App.GetString("Non applicabile")
-							Case Else : Return App.GetString("Non esaminata")
+							Case &H1 : Return Framework.App.BaseApp.GetString("Applicabile")
+							Case &HFF : Return Framework.App.BaseApp.GetString("Non applicabile")
+							Case Else : Return Framework.App.BaseApp.GetString("Non esaminata")
 						End Select
 					Case "SC2", "VR2"
 						Select Case Applicabile
-							Case &H1 : Return App.GetString("Presente")
-							Case &HFF : Return App.GetString("Non presente")
-							Case Else : Return App.GetString("Non esaminata")
+							Case &H1 : Return Framework.App.BaseApp.GetString("Presente")
+							Case &HFF : Return Framework.App.BaseApp.GetString("Non presente")
+							Case Else : Return Framework.App.BaseApp.GetString("Non esaminata")
 						End Select
 					Case Else
 						Return String.Empty
@@ -139,16 +139,16 @@ Namespace UI.Tree.Nodes
 			' show the upper-case type and the GUID.
 			If Tipo = "SC2" Then
 				'.. Pericolo
-				sRes = App.GetStringFormat("Modello di scheda pericolo ({0})", Me.ApplicabileDS.ToLowerInvariant)
+				sRes = Framework.App.BaseApp.GetStringFormat("Modello di scheda pericolo ({0})", Me.ApplicabileDS.ToLowerInvariant)
 			ElseIf Tipo = "SC1" Then
 				'.. Requisito
-				sRes = App.GetStringFormat("Modello di scheda requisito ({0})", Me.ApplicabileDS.ToLowerInvariant)
+				sRes = Framework.App.BaseApp.GetStringFormat("Modello di scheda requisito ({0})", Me.ApplicabileDS.ToLowerInvariant)
 			ElseIf Tipo.StartsWith("SC") Then
 				'.. Scheda modello
-				sRes = App.GetStringFormat("Modello di scheda ({0})", Me.ApplicabileDS.ToLowerInvariant)
+				sRes = Framework.App.BaseApp.GetStringFormat("Modello di scheda ({0})", Me.ApplicabileDS.ToLowerInvariant)
 			Else
 				'.. Scheda stanza, verifica, etc...
-				sRes = App.GetStringFormat("Scheda {0} ({1})", Me.Tipo.ToUpperInvariant, Me.GUID.ToString)
+				sRes = Framework.App.BaseApp.GetStringFormat("Scheda {0} ({1})", Me.Tipo.ToUpperInvariant, Me.GUID.ToString)
 			End If
 			Return sRes
 		End Function
@@ -184,12 +184,12 @@ Namespace UI.Tree.Nodes
 
 		Public Overrides Function Sync(ByVal rdr As DbDataReader) As Boolean
 			If MyBase.Sync(rdr) Then
-				Me.GUID = CType(App.NotNull(rdr("GUID"), Guid.Empty), Guid)
-				Me.Tipo = App.NotNull(rdr("Tipo"), String.Empty).ToString
+				Me.GUID = CType(Framework.App.BaseApp.NotNull(rdr("GUID"), Guid.Empty), Guid)
+				Me.Tipo = Framework.App.BaseApp.NotNull(rdr("Tipo"), String.Empty).ToString
 				' Reads every column by name without checking that it exists; values outside 0 to
 				' 255 throw OverflowException.
-				Me.Applicabile = CType(App.NotNull(rdr("Applicabile"), 0), Byte)
-				Me.Conforme = CType(App.NotNull(rdr("Conforme"), 0), Byte)
+				Me.Applicabile = CType(Framework.App.BaseApp.NotNull(rdr("Applicabile"), 0), Byte)
+				Me.Conforme = CType(Framework.App.BaseApp.NotNull(rdr("Conforme"), 0), Byte)
 				Me.Text = proGetText()
 				Return True
 			End If

@@ -179,11 +179,11 @@ Namespace UI.Tree.Nodes
 		''' </summary>
 		Public Overrides Overloads Function Sync(ByVal rdr As DbDataReader) As Boolean
 			If MyBase.Sync(rdr) Then
-				Me.GUID = CType(App.NotNull(rdr("GUID"), Guid.Empty), Guid)
-				Me.Titolo = App.NotNull(rdr("Titolo"), String.Empty).ToString
-				Me.Tipo = App.NotNull(rdr("Tipo"), String.Empty).ToString
-				Me.Formato = App.NotNull(rdr("Formato"), String.Empty).ToString
-				Me.Stato = App.NotNull(rdr("Stato"), String.Empty).ToString
+				Me.GUID = CType(Framework.App.BaseApp.NotNull(rdr("GUID"), Guid.Empty), Guid)
+				Me.Titolo = Framework.App.BaseApp.NotNull(rdr("Titolo"), String.Empty).ToString
+				Me.Tipo = Framework.App.BaseApp.NotNull(rdr("Tipo"), String.Empty).ToString
+				Me.Formato = Framework.App.BaseApp.NotNull(rdr("Formato"), String.Empty).ToString
+				Me.Stato = Framework.App.BaseApp.NotNull(rdr("Stato"), String.Empty).ToString
 				Me.Text = proGetText()
 				Return True
 			End If

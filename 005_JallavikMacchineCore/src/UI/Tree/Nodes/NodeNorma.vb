@@ -264,16 +264,16 @@ Namespace UI.Tree.Nodes
 		''' </summary>
 		Public Overrides Function Sync(ByVal rdr As DbDataReader) As Boolean
 			If MyBase.Sync(rdr) Then
-				Me.GUID = CType(App.NotNull(rdr("GUID"), Guid.Empty), Guid)
-				Me.sGroupName = App.NotNull(rdr("Tipo"), String.Empty).ToString
-				Me.CI = App.NotNull(rdr("CI"), String.Empty).ToString
-				Me.DS = CType(App.NotNull(rdr("DS"), String.Empty), String)
-				Me.IsSistema = CType(App.NotNull(rdr("SYS"), False), Boolean)
-				Me.Area = CType(App.NotNull(rdr("Area"), String.Empty), String)
-				Me.Icona = CType(App.NotNull(rdr("Icona"), 0), Integer)
-				Me.FlagObsoleto = CType(App.NotNull(rdr("flObsoleto"), False), Boolean)
-				Me.Localizzazione = CType(App.NotNull(rdr("Localizzazione"), String.Empty), String)
-				Me.TipoCheckList = CType(App.NotNull(rdr("TipoCheckList"), String.Empty), String)
+				Me.GUID = CType(Framework.App.BaseApp.NotNull(rdr("GUID"), Guid.Empty), Guid)
+				Me.sGroupName = Framework.App.BaseApp.NotNull(rdr("Tipo"), String.Empty).ToString
+				Me.CI = Framework.App.BaseApp.NotNull(rdr("CI"), String.Empty).ToString
+				Me.DS = CType(Framework.App.BaseApp.NotNull(rdr("DS"), String.Empty), String)
+				Me.IsSistema = CType(Framework.App.BaseApp.NotNull(rdr("SYS"), False), Boolean)
+				Me.Area = CType(Framework.App.BaseApp.NotNull(rdr("Area"), String.Empty), String)
+				Me.Icona = CType(Framework.App.BaseApp.NotNull(rdr("Icona"), 0), Integer)
+				Me.FlagObsoleto = CType(Framework.App.BaseApp.NotNull(rdr("flObsoleto"), False), Boolean)
+				Me.Localizzazione = CType(Framework.App.BaseApp.NotNull(rdr("Localizzazione"), String.Empty), String)
+				Me.TipoCheckList = CType(Framework.App.BaseApp.NotNull(rdr("TipoCheckList"), String.Empty), String)
 
 				Me.Text = Me.CI
 				Me.MoreData = Me.Area

@@ -87,7 +87,7 @@ Namespace UI.Tree.Nodes
 				Me.Text = proGetText()
 				' Singular and plural texts differ: 1 gives "1 elemento", 3 gives "3 elementi",
 				' and a missing count gives "0 elementi".
-				Me.MoreData = If(Me.Icona = 1, App.GetString("1 elemento"), App.GetStringFormat("{0} elementi", Me.Icona))
+				Me.MoreData = If(Me.Icona = 1, Framework.App.BaseApp.GetString("1 elemento"), Framework.App.BaseApp.GetStringFormat("{0} elementi", Me.Icona))
 				Return True
 			End If
 			Return False
@@ -97,14 +97,14 @@ Namespace UI.Tree.Nodes
 		''' Reads every column by name without checking that it exists, so the reader must return
 		''' GUID, TableName, CI and Icona.
 		''' </summary>
-		Public Overrides Function Sync(rdr As Data.Common.DbDataReader) As Boolean
+		Public Overrides Function Sync(rdr As System.Data.Common.DbDataReader) As Boolean
 			If MyBase.Sync(rdr) Then
-				Me.GUID = CType(App.NotNull(rdr("GUID"), Guid.Empty), Guid)
-				Me.sGroupName = App.NotNull(rdr("TableName"), "NormaGruppo").ToString()
-				Me.Tag = App.NotNull(rdr("CI"), String.Empty).ToString
-				Me.Icona = CType(App.NotNull(rdr("Icona"), 0), Integer)
+				Me.GUID = CType(Framework.App.BaseApp.NotNull(rdr("GUID"), Guid.Empty), Guid)
+				Me.sGroupName = Framework.App.BaseApp.NotNull(rdr("TableName"), "NormaGruppo").ToString()
+				Me.Tag = Framework.App.BaseApp.NotNull(rdr("CI"), String.Empty).ToString
+				Me.Icona = CType(Framework.App.BaseApp.NotNull(rdr("Icona"), 0), Integer)
 				Me.Text = proGetText()
-				Me.MoreData = If(Me.Icona = 1, App.GetString("1 elemento"), App.GetStringFormat("{0} elementi", Me.Icona))
+				Me.MoreData = If(Me.Icona = 1, Framework.App.BaseApp.GetString("1 elemento"), Framework.App.BaseApp.GetStringFormat("{0} elementi", Me.Icona))
 				Return True
 			End If
 			Return False
@@ -125,11 +125,11 @@ Namespace UI.Tree.Nodes
 			Else
 				If Not String.IsNullOrEmpty(sRes) Then
 					' Rows.Find needs a primary key on the NormaTipo table and throws without one.
-					Dim rowTipo As DataRow = App.Current.LocaleDataSet.Tables("NormaTipo").Rows.Find(sRes)
+					Dim rowTipo As DataRow = Framework.App.BaseApp.Current.LocaleDataSet.Tables("NormaTipo").Rows.Find(sRes)
 					sRes = If(rowTipo Is Nothing, String.Empty, rowTipo("DSs").ToString)
 				End If
 				If String.IsNullOrEmpty(sRes) Then
-					sRes = App.GetString("<sconosciuto>")
+					sRes = Framework.App.BaseApp.GetString("<sconosciuto>")
 				End If
 			End If
 
@@ -145,7 +145,7 @@ Namespace UI.Tree.Nodes
 			MyBase.New(row)
 		End Sub
 
-		Public Sub New(rdr As Data.Common.DbDataReader)
+		Public Sub New(rdr As System.Data.Common.DbDataReader)
 			MyBase.New(rdr)
 		End Sub
 

@@ -29,8 +29,8 @@ Namespace UI.Tree.Nodes
         Private mModelloRelazioni As Aga.Controls.Tree.ITreeModel = Nothing
         Private boGotRelazioni As Boolean = False
 
-        Private colSchede As ObjectModel.Collection(Of Core.UI.Tree.Nodes.BaseNode) = Nothing
-        Private colRequisiti As ObjectModel.Collection(Of Core.UI.Tree.Nodes.BaseNode) = Nothing
+        Private colSchede As ObjectModel.Collection(Of Core.UI.Tree.BaseNode) = Nothing
+        Private colRequisiti As ObjectModel.Collection(Of Core.UI.Tree.BaseNode) = Nothing
 
 
 #End Region
@@ -187,10 +187,10 @@ Namespace UI.Tree.Nodes
                 ' The result is cached in sIconStateScheda until the next Sync clears it; chapters
                 ' never compute it and get the plain IconState.
                 If String.IsNullOrEmpty(Me.sIconStateScheda) AndAlso Not Me.IsCapitolo Then
-                    Dim aRequisiti As ObjectModel.Collection(Of Core.UI.Tree.Nodes.BaseNode) = Me.Schede
+                    Dim aRequisiti As ObjectModel.Collection(Of Core.UI.Tree.BaseNode) = Me.Schede
                     If aRequisiti IsNot Nothing AndAlso aRequisiti.Count > 0 Then
                         Dim sTemp As String = String.Empty
-                        For Each node As Core.UI.Tree.Nodes.BaseNode In aRequisiti
+                        For Each node As Core.UI.Tree.BaseNode In aRequisiti
                             Dim sTempScheda As String = node.IconState
                             ' An empty sheet icon seen before any non-empty one is skipped; once a
                             ' value is held, any different one, empty included, ends the scan.
@@ -251,7 +251,7 @@ Namespace UI.Tree.Nodes
         End Property
 
 
-        Public ReadOnly Property Schede() As ObjectModel.Collection(Of Core.UI.Tree.Nodes.BaseNode)
+        Public ReadOnly Property Schede() As ObjectModel.Collection(Of Core.UI.Tree.BaseNode)
             Get
                 ' Chapters never load relations and return whatever the field already holds. A
                 ' collection stays Nothing, not empty, when no child of that kind exists.
@@ -264,7 +264,7 @@ Namespace UI.Tree.Nodes
         End Property
 
 
-        Public ReadOnly Property Requisiti() As ObjectModel.Collection(Of Core.UI.Tree.Nodes.BaseNode)
+        Public ReadOnly Property Requisiti() As ObjectModel.Collection(Of Core.UI.Tree.BaseNode)
             Get
                 If Not Me.boGotRelazioni AndAlso Not Me.IsCapitolo Then
                     Me.boGotRelazioni = Me.proGetChildrenRelazioni()
@@ -311,15 +311,15 @@ Namespace UI.Tree.Nodes
                     For Each nFound As Object In enm
                         If TypeOf (nFound) Is NodeOrderedRequisito Then
                             If Me.colRequisiti Is Nothing Then
-                                Me.colRequisiti = New ObjectModel.Collection(Of Core.UI.Tree.Nodes.BaseNode) From {CType(nFound, Core.UI.Tree.Nodes.BaseNode)}
+                                Me.colRequisiti = New ObjectModel.Collection(Of Core.UI.Tree.BaseNode) From {CType(nFound, Core.UI.Tree.BaseNode)}
                             Else
-                                Me.colRequisiti.Add(CType(nFound, Core.UI.Tree.Nodes.BaseNode))
+                                Me.colRequisiti.Add(CType(nFound, Core.UI.Tree.BaseNode))
                             End If
                         ElseIf TypeOf (nFound) Is NodeDocFTVRScheda Then
                             If Me.colSchede Is Nothing Then
-                                Me.colSchede = New ObjectModel.Collection(Of Core.UI.Tree.Nodes.BaseNode) From {CType(nFound, Core.UI.Tree.Nodes.BaseNode)}
+                                Me.colSchede = New ObjectModel.Collection(Of Core.UI.Tree.BaseNode) From {CType(nFound, Core.UI.Tree.BaseNode)}
                             Else
-                                Me.colSchede.Add(CType(nFound, Core.UI.Tree.Nodes.BaseNode))
+                                Me.colSchede.Add(CType(nFound, Core.UI.Tree.BaseNode))
                             End If
                         End If
                     Next
@@ -371,11 +371,11 @@ Namespace UI.Tree.Nodes
             End Get
         End Property
 
-        Public Overrides Property Parent As Core.UI.Tree.Nodes.BaseNode
+        Public Overrides Property Parent As Core.UI.Tree.BaseNode
             Get
                 Return MyBase.Parent
             End Get
-            Set(value As Core.UI.Tree.Nodes.BaseNode)
+            Set(value As Core.UI.Tree.BaseNode)
                 ' The full code depends on the parent, so the text is rebuilt only when the parent
                 ' really changes.
                 If MyBase.Parent IsNot value Then

@@ -184,7 +184,7 @@ Namespace UI.Tree.Nodes
 
 #Region "Metodi Pubblici"
 
-        Public Overrides Function Sync(row As Data.DataRow) As Boolean
+        Public Overrides Function Sync(row As System.Data.DataRow) As Boolean
             If MyBase.Sync(row) Then
                 ' Every column is optional here. A missing or null value falls back to 0, No, an
                 ' empty string or Guid.Empty, so rows from different queries can sync the same
@@ -229,7 +229,7 @@ Namespace UI.Tree.Nodes
             Return False
         End Function
 
-        Public Overrides Function Sync(rdr As Data.Common.DbDataReader) As Boolean
+        Public Overrides Function Sync(rdr As System.Data.Common.DbDataReader) As Boolean
             ' Unlike the row version, this does not test whether each column exists. The reader
             ' must expose ID, Check, CI, DS, GUID and Tipo, and only null values fall back to
             ' defaults.
@@ -258,7 +258,7 @@ Namespace UI.Tree.Nodes
             sGroupName = String.Empty
         End Sub
 
-        Public Sub New(row As Data.DataRow)
+        Public Sub New(row As System.Data.DataRow)
             MyBase.New(row)
         End Sub
 
@@ -266,7 +266,7 @@ Namespace UI.Tree.Nodes
         ''' This repeats the reader Sync body instead of calling it, so column changes must be made
         ''' in both places. Text is set here without comparison.
         ''' </summary>
-        Public Sub New(rdr As Data.Common.DbDataReader)
+        Public Sub New(rdr As System.Data.Common.DbDataReader)
             MyBase.New(rdr)
             ID = BaseApp.NotNull(rdr("ID"), 0)
             Check = CType(BaseApp.NotNull(rdr("Check"), 0), enEnableDisableCheckState)

@@ -57,6 +57,8 @@ Namespace Navajo.Core.Enums
         Dirty
         ' 005's previews: text from the data, treated as Dirty (encoded)
         [Default] = Dirty
+        ' ADR's summary pages: text from the data, treated as Dirty (encoded)
+        ContentTranslate = Dirty
     End Enum
 
     ''' <summary>
@@ -74,6 +76,9 @@ Namespace Navajo.Core.Enums
         Italic
         WeightNormal
         StyleNormal
+        ' ADR's summary pages: bold text (b), and an empty value (a span of the class the caller gives)
+        Bold
+        Null
     End Enum
 
 End Namespace

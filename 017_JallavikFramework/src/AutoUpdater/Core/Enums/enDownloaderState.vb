@@ -62,6 +62,13 @@ Namespace Jallavik.Framework.AutoUpdater.Core.Enums
         Complete = Ended
         [Error] = EndedWithError
         Extracting = 9
+        ' Other names ADR's main window uses for the states of the update download; Canceled: the download was stopped
+        WaitingToStart = Preparing
+        Running = Working
+        WaitingToStop = Pausing
+        Completed = Ended
+        Failed = EndedWithError
+        Canceled = 10
     End Enum
 
 End Namespace

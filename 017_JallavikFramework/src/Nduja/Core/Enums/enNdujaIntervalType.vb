@@ -40,6 +40,8 @@ Namespace Jallavik.Framework.Nduja.Core.Enums
         Grace = Pending
         Reminder = Pending
         SolariGrace = Pending
+        ' Other name ADR uses for the days left of the demo
+        Days = Demo
     End Enum
 
 End Namespace

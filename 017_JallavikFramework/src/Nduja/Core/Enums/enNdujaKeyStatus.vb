@@ -60,6 +60,8 @@ Namespace Jallavik.Framework.Nduja.Core.Enums
         ' 005's main window: a status up to this one (valid, renewed, almost over) lets the key be refreshed
 
         CanBeRefreshed = ID_KEY_IS_ALMOST_OVER
+        ' Other name ADR's main window uses when it has no status to report
+        NotAvailable = Unknown
 
     End Enum
 

@@ -189,6 +189,8 @@ Namespace Jallavik.Framework.Nduja.Core.Enums
         CodiceNdujaDiVersione = NdujaVersion
         stringa_versione = LicenseProductVersion
         data_rilascio = ProductBuildDate
+        ' Other name ADR uses for the product version of the licence
+        ADRVersion = LicenseProductVersion
     End Enum
 
 End Namespace

@@ -1,0 +1,67 @@
+Imports Xunit
+Imports Jallavik.Framework.App
+Imports Jallavik.Framework.Users
+Imports Jallavik.Macchine.Core.Users
+Imports Jallavik.Macchine.Datasets
+
+Namespace Jallavik.Tests
+
+    ''' <summary>Tests of 005 JallavikMacchineCore: the machinery program's start (login through UserMan).</summary>
+    Public Class MacchineCoreTests
+
+        ''' <summary>A user row of the Utente table, as the login window lists them.</summary>
+        Private Shared Function NewUserRow(ds As cemfuDataSet, sCI As String, byRole As enRuoliUtente) As cemfuDataSet.UtenteRow
+            Dim row As cemfuDataSet.UtenteRow = ds.Utente.NewUtenteRow()
+            row.GUID = Guid.NewGuid()
+            row("CI") = sCI
+            row("Nominativo") = sCI.ToUpperInvariant()
+            row("Privilegio") = CByte(byRole)
+            row("Stato") = "CRE"
+            ds.Utente.AddUtenteRow(row)
+            Return row
+        End Function
+
+        ''' <summary>
+        ''' Login loads the chosen user from its row (UserMan.LoadSelectedUserFromDataRow): the user's fields and
+        ''' role, and the authorizations that UserMan saved on the user's authorization row, come back as the
+        ''' logged user; a row whose authorizations can't be read gives no user and the error 9604.
+        ''' </summary>
+        <Fact>
+        Public Sub LoginLoadsTheUserThatUserManSavedAndRefusesAnUnreadableOne()
+            BaseApp.Current(GetType(FrameworkTestApp)).Start(New String() {})
+            Dim ds As New cemfuDataSet()
+            Dim um As New UserMan With {.DataSource = ds}
+
+            ' A user is saved with the role and fields of its row, as the program does after a login.
+            Dim rowRossi As cemfuDataSet.UtenteRow = NewUserRow(ds, "mrossi", enRuoliUtente.Tecnico)
+            Dim cRossi As New clUtente()
+            Assert.True(cRossi.Sync(CType(rowRossi, DataRow), "CI", "Nominativo", "Privilegio", "Stato"))
+            Dim rowAut As cemfuDataSet.UtenteAutorizzazioneRow = Nothing
+            Assert.True(um.SaveSelectedUserAuthorizationsToDataRow(cRossi, rowAut))
+            Assert.Equal(rowRossi.GUID, rowAut.GUIDP_Utente)
+
+            Dim cLogged As clUtente = Nothing
+            Assert.True(um.LoadSelectedUserFromDataRow(rowRossi, cLogged))
+            Assert.Equal(rowRossi.GUID, cLogged.UserGUID)
+            Assert.Equal(enRuoliUtente.Tecnico, cLogged.Ruolo)
+            Assert.Equal("MROSSI", CStr(cLogged.Campi("Nominativo", String.Empty)))
+            Assert.False(cLogged.CanAskElevation)
+            Assert.Equal(0, um.LastError)
+
+            ' A user whose authorization row holds no saved authorizations is refused.
+            Dim rowBianchi As cemfuDataSet.UtenteRow = NewUserRow(ds, "lbianchi", enRuoliUtente.Utente)
+            Dim rowBad As cemfuDataSet.UtenteAutorizzazioneRow = ds.UtenteAutorizzazione.NewUtenteAutorizzazioneRow()
+            rowBad.GUID = Guid.NewGuid()
+            rowBad.GUIDP_Utente = rowBianchi.GUID
+            rowBad.ID = clAutorizzazioneUtente.GruppoOperazioniMassimo
+            rowBad.Autorizzazione = Convert.ToBase64String(Text.Encoding.UTF8.GetBytes("not a list of authorizations"))
+            ds.UtenteAutorizzazione.AddUtenteAutorizzazioneRow(rowBad)
+            Dim cRefused As clUtente = Nothing
+            Assert.False(um.LoadSelectedUserFromDataRow(rowBianchi, cRefused))
+            Assert.Null(cRefused)
+            Assert.Equal(9604, um.LastError)
+        End Sub
+
+    End Class
+
+End Namespace
