@@ -44,6 +44,19 @@ Namespace adrfuDataSetTableAdapters
             Return proFill(table, Nothing)
         End Function
 
+        ''' <summary>The rows (of a table keyed by an ONU ID) whose ONU entry is not deleted.</summary>
+        Protected Const cExistingONU As String = "[ID] IN (SELECT [ID] FROM [ONU] WHERE [Stato] IS NULL OR [Stato] <> 'DEL')"
+
+        ''' <summary>The ten most recent documents (dtDoc) that are not deleted, newest first.</summary>
+        Protected Function proFillRecent(table As TTable) As Integer
+            Using cmd As New SqlCommand("SELECT TOP 10 * FROM [" & TableName & "] WHERE [Stato] IS NULL OR [Stato] <> 'DEL' ORDER BY [dtDoc] DESC", Connection)
+                Using adapter As New SqlDataAdapter(cmd)
+                    If ClearBeforeFill Then table.Clear()
+                    Return adapter.Fill(table)
+                End Using
+            End Using
+        End Function
+
         Public Overridable Function Update(table As TTable) As Integer
             Return proUpdate(table.Select(Nothing, Nothing, DataViewRowState.Added Or DataViewRowState.ModifiedCurrent Or DataViewRowState.Deleted))
         End Function
@@ -106,6 +119,11 @@ Namespace adrfuDataSetTableAdapters
         Public Overridable Function FillByIDAlsoDeleted(table As adrfuDataSet.ONUDataTable, ID As Integer) As Integer
             Return proFill(table, "[ID] = @ID", "@ID", ID)
         End Function
+
+        ''' <summary>The ONU rows that are not deleted.</summary>
+        Public Overridable Function FillByExisting(table As adrfuDataSet.ONUDataTable) As Integer
+            Return proFill(table, "[Stato] IS NULL OR [Stato] <> 'DEL'")
+        End Function
     End Class
 
     Public Class CALVIVANTableAdapter
@@ -152,6 +170,11 @@ Namespace adrfuDataSetTableAdapters
         Public Overridable Function FillByID(table As adrfuDataSet.SafetyDataTable, ID As Integer) As Integer
             Return proFill(table, "[ID] = @ID", "@ID", ID)
         End Function
+
+        ''' <summary>The Safety rows of the ONU entries that are not deleted.</summary>
+        Public Overridable Function FillByExisting(table As adrfuDataSet.SafetyDataTable) As Integer
+            Return proFill(table, cExistingONU)
+        End Function
     End Class
 
     Public Class fraBLOBTableAdapter
@@ -166,6 +189,97 @@ Namespace adrfuDataSetTableAdapters
         Public Overridable Function FillByGUID(table As adrfuDataSet.fraBLOBDataTable, GUID As Guid) As Integer
             Return proFill(table, "[GUID] = @GUID", "@GUID", GUID)
         End Function
+    End Class
+
+    ''' <summary>The Security rows of the ONU entries that are not deleted.</summary>
+    Public Class SecurityTableAdapter
+        Inherits adrfuTableAdapterBase(Of adrfuDataSet.SecurityDataTable)
+
+        Protected Overrides ReadOnly Property TableName As String
+            Get
+                Return "Security"
+            End Get
+        End Property
+
+        Public Overridable Function FillByExisting(table As adrfuDataSet.SecurityDataTable) As Integer
+            Return proFill(table, cExistingONU)
+        End Function
+    End Class
+
+    Public Class AziendaTableAdapter
+        Inherits adrfuTableAdapterBase(Of adrfuDataSet.AziendaDataTable)
+
+        Protected Overrides ReadOnly Property TableName As String
+            Get
+                Return "Azienda"
+            End Get
+        End Property
+
+        Public Overridable Function FillByGUID(table As adrfuDataSet.AziendaDataTable, GUID As Guid) As Integer
+            Return proFill(table, "[GUID] = @GUID", "@GUID", GUID)
+        End Function
+    End Class
+
+    Public Class docRicercaTableAdapter
+        Inherits adrfuTableAdapterBase(Of adrfuDataSet.docRicercaDataTable)
+
+        Protected Overrides ReadOnly Property TableName As String
+            Get
+                Return "docRicerca"
+            End Get
+        End Property
+
+        Public Overridable Function FillByGUID(table As adrfuDataSet.docRicercaDataTable, GUID As Guid) As Integer
+            Return proFill(table, "[GUID] = @GUID", "@GUID", GUID)
+        End Function
+    End Class
+
+    Public Class docEsenzioneTableAdapter
+        Inherits adrfuTableAdapterBase(Of adrfuDataSet.docEsenzioneDataTable)
+
+        Protected Overrides ReadOnly Property TableName As String
+            Get
+                Return "docEsenzione"
+            End Get
+        End Property
+
+        Public Overridable Function FillByGUID(table As adrfuDataSet.docEsenzioneDataTable, GUID As Guid) As Integer
+            Return proFill(table, "[GUID] = @GUID", "@GUID", GUID)
+        End Function
+
+        ''' <summary>The most recent documents that are not deleted, newest first.</summary>
+        Public Overridable Function FillByRecenti(table As adrfuDataSet.docEsenzioneDataTable) As Integer
+            Return proFillRecent(table)
+        End Function
+    End Class
+
+    Public Class docSchedaTableAdapter
+        Inherits adrfuTableAdapterBase(Of adrfuDataSet.docSchedaDataTable)
+
+        Protected Overrides ReadOnly Property TableName As String
+            Get
+                Return "docScheda"
+            End Get
+        End Property
+
+        Public Overridable Function FillByGUID(table As adrfuDataSet.docSchedaDataTable, GUID As Guid) As Integer
+            Return proFill(table, "[GUID] = @GUID", "@GUID", GUID)
+        End Function
+
+        ''' <summary>The most recent documents that are not deleted, newest first.</summary>
+        Public Overridable Function FillByRecenti(table As adrfuDataSet.docSchedaDataTable) As Integer
+            Return proFillRecent(table)
+        End Function
+    End Class
+
+    Public Class fraVersioneTableAdapter
+        Inherits adrfuTableAdapterBase(Of adrfuDataSet.fraVersioneDataTable)
+
+        Protected Overrides ReadOnly Property TableName As String
+            Get
+                Return "fraVersione"
+            End Get
+        End Property
     End Class
 
 End Namespace

@@ -32,6 +32,9 @@ Namespace Aga.Controls.Tree
         Normal = 0
         NoBackground = 1
         Gradient = 2
+        ' Other names ADR's archive trees use: no background of its own; the items' backgrounds, then the control's
+        None = NoBackground
+        UseItemsThenControl = 3
     End Enum
 
     <Flags()>

@@ -29,17 +29,17 @@ Namespace Main
 			End Set
 		End Property
 
-		Public Property GUIDP_Indirizzo As Guid
+		Public Property GUIDP_Indirizzo As Guid Implements IRelEntitaIndirizzo(Of Azienda).GUIDP_Indirizzo
 
-		Public Property DS As String
+		Public Property DS As String Implements IRelEntitaIndirizzo(Of Azienda).DS
 
-		Public Property Ordine As Byte
+		Public Property Ordine As Byte Implements IRelEntitaIndirizzo(Of Azienda).Ordine
 
 		''' <summary>
 		''' Label for the link, built as trimmed DS, then ": ", then the address text. For example,
 		''' DS " Sede " with address "Via Roma 1" gives "Sede: Via Roma 1".
 		''' </summary>
-		Public ReadOnly Property DSComplete As String
+		Public ReadOnly Property DSComplete As String Implements IRelEntitaIndirizzo(Of Azienda).DSComplete
 
 			Get
 
@@ -79,7 +79,7 @@ Namespace Main
 			End Set
 		End Property
 
-		Public Overridable Property Indirizzo As Indirizzo
+		Public Overridable Property Indirizzo As Indirizzo Implements IRelEntitaIndirizzo(Of Azienda).Indirizzo
 
 	End Class
 

@@ -29,17 +29,17 @@ Namespace Main
 			End Set
 		End Property
 
-		Public Property GUIDP_Indirizzo As Guid
+		Public Property GUIDP_Indirizzo As Guid Implements IRelEntitaIndirizzo(Of Consulente).GUIDP_Indirizzo
 
-		Public Property DS As String
+		Public Property DS As String Implements IRelEntitaIndirizzo(Of Consulente).DS
 
-		Public Property Ordine As Byte
+		Public Property Ordine As Byte Implements IRelEntitaIndirizzo(Of Consulente).Ordine
 
 		''' <summary>
 		''' Label for the link, built as trimmed DS, then ": ", then the address text. For example,
 		''' DS " Studio " with address "Via Roma 1" gives "Studio: Via Roma 1".
 		''' </summary>
-		Public ReadOnly Property DSComplete As String
+		Public ReadOnly Property DSComplete As String Implements IRelEntitaIndirizzo(Of Consulente).DSComplete
 
 			Get
 
@@ -79,7 +79,7 @@ Namespace Main
 			End Set
 		End Property
 
-		Public Overridable Property Indirizzo As Indirizzo
+		Public Overridable Property Indirizzo As Indirizzo Implements IRelEntitaIndirizzo(Of Consulente).Indirizzo
 
 	End Class
 

@@ -29,16 +29,16 @@ Public Class relTrasportoIndirizzo
         End Set
     End Property
     <Key, Column(Order:=1)>
-    Public Property GUIDP_Indirizzo As Guid
+    Public Property GUIDP_Indirizzo As Guid Implements IRelEntitaIndirizzo(Of Trasporto).GUIDP_Indirizzo
 
-    Public Property DS As String
+    Public Property DS As String Implements IRelEntitaIndirizzo(Of Trasporto).DS
     ''' <summary>
     ''' Byte, so positions run from 0 to 255.
     ''' </summary>
-    Public Property Ordine As Byte
+    Public Property Ordine As Byte Implements IRelEntitaIndirizzo(Of Trasporto).Ordine
 
     <NotMapped>
-    Public ReadOnly Property DSComplete As String
+    Public ReadOnly Property DSComplete As String Implements IRelEntitaIndirizzo(Of Trasporto).DSComplete
         Get
             Dim sb As StringBuilder = Nothing
             ' A missing address or an empty address text shows as "<null>".
@@ -69,7 +69,7 @@ Public Class relTrasportoIndirizzo
     '---------------------------------------------------------
     '------- Navigation collection (una più una)
     '---------------------------------------------------------
-    Public Overridable Property Indirizzo As Indirizzo
+    Public Overridable Property Indirizzo As Indirizzo Implements IRelEntitaIndirizzo(Of Trasporto).Indirizzo
     ''' <summary>
     ''' Entità collegata in relazione uno a uno
     ''' </summary>    

@@ -19,9 +19,9 @@ Namespace App
 		''' </summary>
 		Default Public Overrides ReadOnly Property PreferredImageSize(ByVal byStyle As ApplicationUIElement) As enIconSize
 			Get
-				If (byStyle = ApplicationUIElement.ExplorerTabStrip) Then Return enIconSize.IconX32
+				If (byStyle = ApplicationUIElement.ExplorerTabStrip) Then Return enIconSize.Size32x32
 
-				Return enIconSize.IconX16
+				Return enIconSize.Size16x16
 			End Get
 		End Property
 

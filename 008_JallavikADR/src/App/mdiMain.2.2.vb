@@ -215,7 +215,7 @@ Partial Class mdiMain
                     ' entry is cleared only after ShowDialog returns.
                     BaseApp(Of ADRApp).Current.Indicate("HTML_frmAbout_Load")
 
-                    Dim frmAb As New frmAbout()
+                    Dim frmAb As New Jallavik.Framework.UI.App.frmAbout()
                     frmAb.SetImages(My.Resources.adrLogos32, My.Resources.adrLogos256)
 
                     frmAb.URL = BaseApp.GetString("Link.1")
@@ -357,7 +357,7 @@ Partial Class mdiMain
                     Case "mnuFileSaveAll"
                         mnuFileSaveAll = mnu
                     Case "mnuEdit"
-                        manEditMenu = New clEditMenuManager(mnu, barMain)
+                        manEditMenu = New Jallavik.Framework.UI.Menu.clEditMenuManager(mnu, barMain)
 
                     Case "mnuWindow"
                         barMenu.MdiWindowListItem = mnu

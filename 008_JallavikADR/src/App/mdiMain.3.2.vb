@@ -119,7 +119,7 @@ Partial Public Class mdiMain
     ''' enable/disable buttons, or using any other logic (configuration file, Registry, manual).
     ''' Ad esempio impostare a Application.Severity per vedere soltanto gli errori gestiti dall'utente e non quelli che rappresentano eventi inaspettati
     ''' </summary>
-    Public ReadOnly Property MinimalSeverity As enGlobalLoggerSeverity Implements IGlobalLoggerListener.MinimalSeverity
+    Public ReadOnly Property MinimalSeverity As enGlobalLoggerSeverity Implements IGlobalLoggerExtendedListener.MinimalSeverity
         Get
             ' Only messages at User severity or above reach this window.
             Return enGlobalLoggerSeverity.User
@@ -130,7 +130,7 @@ Partial Public Class mdiMain
     ''' When implemented by a derived class, it returns a string with the indication of the target logger area.
     ''' As default return nothing/null that means every area.
     ''' </summary>
-    Public ReadOnly Property TargetArea As String Implements IGlobalLoggerListener.TargetArea
+    Public ReadOnly Property TargetArea As String Implements IGlobalLoggerExtendedListener.TargetArea
         Get
             ' A semicolon-separated list of areas, for example
             ' "Indicate;Indicate.Tools;Indicate.FileNew".
@@ -141,7 +141,7 @@ Partial Public Class mdiMain
     ''' <summary>
     ''' When implemented by a derived class, it indicates if all the string that are going to be inserted into the log, will be managed with a format mask.
     ''' </summary>
-    Public ReadOnly Property ApplyFormatMask As Boolean Implements IGlobalLoggerExtendedListener.ApplyFormatMask
+    Public ReadOnly Property ApplyFormatMask As Boolean
         Get
             ' Log strings are passed through as they are, without a format mask.
             Return False

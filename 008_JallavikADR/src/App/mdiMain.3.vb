@@ -22,18 +22,25 @@ Partial Public Class mdiMain
 	Implements IGlobalLoggerExtendedListener
 
 	' Riferimento ai menu del form
-	Protected manEditMenu As clMenuItemEdit = Nothing
+	Protected manEditMenu As Jallavik.Framework.UI.Menu.clEditMenuManager = Nothing
 
 	' Riferimento alla toobar dei menu del form
 	Protected custxtSearch As ucCustomPaintTextBox = Nothing
 
-	Protected lisUnsavedCRUDEventsConsumers As List(Of String) = Nothing
+	Protected lisUnsavedCRUDEventsConsumers As List(Of Jallavik.Framework.Data.IDataCRUDEvents) = Nothing
 
 #Region "Costruttori"
 	Sub New()
 
 		' Chiamata richiesta da Progettazione.
 		InitializeComponent()
+
+		' The update items that InitializeComponent builds, under the names the update menu code reads
+		' (the menu layout's items, when there is one, take their place in InitializeCommands).
+		mnuHelpCheckUpdate = mnuCheckUpdate
+		mnuHelpFolderUpdate = mnuFolderUpdate
+		mnuHelpDelUpdate = mnuDelUpdate
+		mnuHelpDisableUpdate = mnuDisableUpdate
 
 		' In the designer, setup stops after InitializeComponent, so no application services are
 		' touched.
@@ -174,6 +181,11 @@ Partial Public Class mdiMain
 			' Inizializzazipme base del tasto Buy
 			priInitBuyButton()
 
+			' Menu Modifica, menu di debug e barra di navigazione dei menu del designer
+			manEditMenu = New Jallavik.Framework.UI.Menu.clEditMenuManager(mnuEdit, barMain)
+			mnuViewDebug.Visible = False
+			Navibar.Visible = Navibar.Init
+
 			' Inizializzazione Dock Panel
 			cDockPanel.Parent = Me
 
@@ -309,7 +321,7 @@ Partial Public Class mdiMain
 	''' <summary>
 	''' Enter runs the search and then clears both Text and Tag.
 	''' </summary>
-	Private Sub txtSearch_KeyDown(sender As Object, e As KeyEventArgs)
+	Private Sub txtSearch_KeyDown(sender As Object, e As KeyEventArgs) Handles txtSearch.KeyDown
 
 		If e.KeyCode = Keys.Enter Then
 			'----------------------------------
@@ -324,7 +336,7 @@ Partial Public Class mdiMain
 
 	End Sub
 
-	Private Sub mnuSearchAll_CheckedChanged(sender As Object, e As EventArgs)
+	Private Sub mnuSearchAll_CheckedChanged(sender As Object, e As EventArgs) Handles mnuSearchAll.CheckedChanged
 		'----------------------------------
 		' Controllo se devo cercare in tutti gli elmenti
 		' ed abilito una selezione degli obbligatori
@@ -351,17 +363,17 @@ Partial Public Class mdiMain
 
 #Region "Orologio"
 
-	Private Sub labTime_Click(sender As Object, e As EventArgs)
+	Private Sub labTime_Click(sender As Object, e As EventArgs) Handles labTime.Click
 		OpenNavajoBrowser("http://navajo.fws/home/tools/calendar.html")
 
 	End Sub
 
-	Private Sub timTime_Tick(sender As Object, e As EventArgs)
+	Private Sub timTime_Tick(sender As Object, e As EventArgs) Handles timTime.Tick
 		' The time is formatted with the current culture's default format.
 		labTime.Text = Now.ToString
 	End Sub
 
-	Private Sub labDemo_Click(sender As Object, e As EventArgs)
+	Private Sub labDemo_Click(sender As Object, e As EventArgs) Handles labDemo.Click
 		BaseApp.OpenURL(BaseApp.GetString("https://www.jallavik.com/it"))
 
 	End Sub
@@ -375,7 +387,7 @@ Partial Public Class mdiMain
 
 #Region "IAutoUpdaterBaseListener"
 
-	Private Sub priNotifyUpdatesStateChanged(sender As absAutoUpdater, e As EventArgs(Of enDownloaderState)) Implements IAutoUpdaterBaseListener.UpdatesStateChanged
+	Private Sub priNotifyUpdatesStateChanged(sender As absAutoUpdater, e As EventArgs(Of enDownloaderState))
 		' Listener calls can arrive off the UI thread, so they are re-dispatched through the
 		' stored delegate before touching controls.
 		If clThreadSafeCalls.InvokeRequired Then
@@ -420,7 +432,7 @@ Partial Public Class mdiMain
 		End If
 	End Sub
 
-	Private Sub priNotifyUpdatesAvailableChanged(sender As absAutoUpdater, e As EventArgs(Of Boolean)) Implements IAutoUpdaterBaseListener.UpdatesAvailableChanged
+	Private Sub priNotifyUpdatesAvailableChanged(sender As absAutoUpdater, e As EventArgs(Of Boolean))
 		If clThreadSafeCalls.InvokeRequired Then
 			clThreadSafeCalls.Invoke(UpdatesAvailableChangedDelegate, sender, e)
 		Else
@@ -456,7 +468,7 @@ Partial Public Class mdiMain
 
 #Region "LogCleared"
 
-	Private Sub priLogCleared(sender As Object, e As EventArgs(Of String)) Implements IGlobalLoggerExtendedListener.LogCleared
+	Private Sub priLogCleared(sender As Object, e As EventArgs(Of String))
 		If clThreadSafeCalls.InvokeRequired Then
 			clThreadSafeCalls.Invoke(LogClearedDelegate, sender, e)
 		Else
@@ -472,7 +484,7 @@ Partial Public Class mdiMain
 #End Region
 
 #Region "LogEvent"
-	Private Sub priLogEventTriggered(sender As Object, e As ExtendedLogEventArgs) Implements IGlobalLoggerExtendedListener.LogEventTriggered
+	Private Sub priLogEventTriggered(sender As Object, e As ExtendedLogEventArgs)
 		If clThreadSafeCalls.InvokeRequired Then
 			clThreadSafeCalls.Invoke(LogEventTriggeredDelegate, sender, e)
 		Else

@@ -3,11 +3,10 @@ Imports System.Windows.Forms
 
 Namespace App
 
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class mdiMain
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents cDockPanel As WeifenLuo.DockPanelSuite.DockPanel
+    Friend WithEvents cDockPanel As WeifenLuo.WinFormsUI.Docking.DockPanel
     Friend WithEvents imgIcons As System.Windows.Forms.ImageList
 
     Friend WithEvents hlpProv As System.Windows.Forms.HelpProvider
@@ -81,7 +80,7 @@ Partial Class mdiMain
     Friend WithEvents mnuWindowPrevForm As System.Windows.Forms.ToolStripMenuItem
 
     Friend WithEvents buZoom As System.Windows.Forms.ToolStripDropDownButton
-    Friend WithEvents buLocale As System.Windows.Forms.ToolStripButton
+    Friend WithEvents buLocale As System.Windows.Forms.ToolStripDropDownButton
     Friend WithEvents buAboutHelp As System.Windows.Forms.ToolStripDropDownButton
 
     Friend WithEvents panEditMenu As System.Windows.Forms.ToolStripMenuItem

@@ -40,13 +40,11 @@ Partial Public Class mdiMain
 
                                  End Try
                              End Sub
-        LogEventTriggeredDelegate = New ExtendedLogEventTriggeredEventHandler(Of ExtendedLogEventArgs)(AddressOf Me_LogEventTriggered)
+        LogEventTriggeredDelegate = New ExtendedLogEventTriggeredEventHandler(Of ExtendedLogEventArgs)(AddressOf priLogEventTriggered)
         'Attach self to Global Logger
         BaseApp.Current.GlobalLogger.Subscribe(Me)
     End Sub
 
-    Protected LogEventTriggeredDelegate As ExtendedLogEventTriggeredEventHandler(Of ExtendedLogEventArgs)
-    Protected LogClearedDelegate As EventHandler(Of EventArgs(Of String))
 
     Protected WithEvents frmPanelAnagrafica As frmPanelArchivio
     Private Sub FormManager_eInitDockPanel_Manager(sender As Object,

@@ -23,30 +23,7 @@ Partial Public Class mdiMain
         ' Guid.Empty opens nothing. A window already showing the same GUIDDoc is brought forward
         ' instead of opening a second one.
         If gGUID <> Guid.Empty Then
-            Dim frmTemp As frmEditRicerca = Nothing
-
-            For Each frm As System.Windows.Forms.Form In MdiChildren
-                If TypeOf frm Is frmEditRicerca Then
-                    Dim frmA As frmEditRicerca = frm
-                    If frmA.GUIDDoc = gGUID Then
-                        frmTemp = frmA
-                        Exit For
-                    End If
-                End If
-            Next
-
-            If frmTemp Is Nothing Then
-                frmTemp = New frmEditRicerca
-                frmTemp.MdiParent = Me
-                ' GUIDDoc is set before Show, so the form's Load, which runs on the first Show,
-                ' already sees it.
-                frmTemp.GUIDDoc = gGUID
-
-                frmTemp.WindowState = FormWindowState.Maximized
-                frmTemp.Show()
-            Else
-                Framework.App.BaseApp.ForcedShowForm(frmTemp)
-            End If
+            Global.Jallavik.Framework.UI.FormManager.FormManager.Current.OpenDOC(New Global.Jallavik.Framework.UI.FormManager.Events.OpenDocFormEventArgs("DocRicerca", gGUID))
         End If
     End Sub
 
@@ -67,29 +44,28 @@ Partial Public Class mdiMain
         If sCIAzienda = String.Empty Then
             sCIAzienda = My.Settings.AziendaCorrenteCI
         End If
-        frmChildMioArchivio.Reload(byFilterFlags, sFilterText, gGUIDAzienda, sCIAzienda)
-        Framework.App.BaseApp.ForcedShowForm(frmChildMioArchivio)
-    End Sub
-    Public Sub GoHome()
-        boSyncHome = True
-        Framework.App.BaseApp.ForcedShowForm(frmMiaHome)
+        ' The archive manager of the documents of the filter's kind (the object names of the archive panel's manager).
+        Select Case byFilterFlags
+            Case Core.UI.enFilterMode.TremcardsRifiuto : OpenManager("docScheda.CALVIVAN")
+            Case Core.UI.enFilterMode.TremcardsMateria : OpenManager("docScheda.ONU")
+            Case Core.UI.enFilterMode.Classificazioni : OpenManager("DocRicerca")
+            Case Core.UI.enFilterMode.CalcoliEsenzione : OpenManager("DocEsenzione")
+            Case Else : OpenManager("Doc")
+        End Select
     End Sub
 
     Public Sub OpenETI()
-        Framework.App.BaseApp.ForcedShowForm(frmChildEtichette)
+        Global.Jallavik.Framework.UI.FormManager.FormManager.Current.OpenDOC(New Global.Jallavik.Framework.UI.FormManager.Events.OpenDocFormEventArgs("Etichetta", Global.Jallavik.Framework.Core.StringExtensions.CreateGuid("Etichetta")))
     End Sub
 
     Public Sub OpenRSS(ByVal sURL As String)
         ' The URL is set before the window is shown and the channel is refreshed after. Every call
         ' therefore reloads, even when the window was already open.
-        frmChildRSS.URL = sURL
-        Framework.App.BaseApp.ForcedShowForm(frmChildRSS)
-
-        frmChildRSS.RefreshChannel()
+        Global.Jallavik.Framework.UI.FormManager.FormManager.Current.OpenDOC(New Global.Jallavik.Framework.UI.FormManager.Events.OpenDocFormEventArgs("RSS", Global.Jallavik.Framework.Core.StringExtensions.CreateGuid("RSS"), New Dictionary(Of String, Object) From {{"URL", sURL}}))
     End Sub
 
     Public Sub OpenRubrica()
-        Framework.App.BaseApp.ForcedShowForm(frmChildRubrica)
+        OpenManager("Azienda")
     End Sub
 
     Public Sub Login()
@@ -583,86 +559,6 @@ Partial Public Class mdiMain
 
 #Region " Inizializzazione del Form "
 
-    Private Sub mdiMain_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-        Try
-            AddHandler Framework.App.BaseApp.Current.MustCloseCall, AddressOf Me.priMustCloseCall
-            If Framework.App.BaseApp.Current.TasteSpicy IsNot Nothing Then
-                ' The registration handler is attached only when TasteSpicy is a clWasabiGUI.
-                ' AutoUpdater is checked separately and may be Nothing.
-                If TypeOf Framework.App.BaseApp.Current.TasteSpicy Is clWasabiGUI Then
-                    AddHandler CType(Framework.App.BaseApp.Current.TasteSpicy, clWasabiGUI).RegisterNewProductWasabi, AddressOf Me.TasteSpicy_RegisterNewProductWasabi
-                End If
-                If Framework.App.BaseApp.Current.TasteSpicy.AutoUpdater IsNot Nothing Then
-                    AddHandler Framework.App.BaseApp.Current.TasteSpicy.AutoUpdater.UpdatesAvailableChanged, AddressOf Me.AutoUpdater_UpdatesAvailableChanged
-                    AddHandler Framework.App.BaseApp.Current.TasteSpicy.AutoUpdater.StateChanged, AddressOf Me.AutoUpdater_StateChanged
-                    ' The change events fire only on later changes, so updates already known at
-                    ' startup are shown here.
-                    If Framework.App.BaseApp.Current.TasteSpicy.AutoUpdater.UpdatesAvailable Then
-                        RefreshUpdatesAvailable(Framework.App.BaseApp.Current.TasteSpicy.AutoUpdater)
-                    End If
-                End If
-            End If
-
-            hlpProv.HelpNamespace = Framework.App.BaseApp.HelpFile
-            Text = Framework.App.BaseApp.Current.WindowsTitle
-            mnuHelpAbout.Text &= " " & Framework.App.BaseApp.Current.WindowsTitle & "..."
-            'Update Menu
-            If Framework.App.BaseApp.Localisation.ToLowerInvariant = "it" Then
-                buLocale.Image = My.Resources.mnuLocaleITs16
-            Else
-                buLocale.Image = My.Resources.mnuLocaleENs16
-            End If
-
-            manEditMenu = New Framework.UI.Menu.clEditMenuManager(mnuEdit)
-
-            'Searchtext
-            Dim sT As String = Framework.App.BaseApp.GetString("Inserisci il testo da cercare")
-            ' When the native cue banner cannot be set, a custom-painted text box shows the same
-            ' hint text.
-            If Not Framework.UI.cCueBannerEditControlWindowsVista.SetCueBanner(txtSearch.TextBox, sT) Then
-                custxtSearch = New Framework.UI.ucCustomPaintTextBox(txtSearch.TextBox)
-                custxtSearch.ShadowText = sT
-            End If
-
-            If Framework.App.BaseApp.Current.LocaleDataSet.Tables.Contains("SearchTables") Then
-                Dim dtSearch As DataTable = Framework.App.BaseApp.Current.LocaleDataSet.Tables("SearchTables")
-                For Each drSearch As DataRow In dtSearch.Rows
-                    Dim sTableCode As String = drSearch.Item("Tabella").ToString
-                    Dim sTableDS As String = drSearch.Item("TabellaDS").ToString
-                    Dim mnF As ToolStripMenuItem
-                    mnF = New ToolStripMenuItem(sTableDS)
-                    ' Search recognises these items by the "mnuSearchIn" prefix and ORs the Tag
-                    ' into its filter. The Tabella code must therefore be numeric and fit in a
-                    ' Byte.
-                    mnF.Name = "mnuSearchIn" & sTableCode
-                    mnF.Tag = sTableCode
-                    mnF.CheckOnClick = True
-                    mnF.Enabled = False
-                    mnF.Font = Me.Font
-                    mnuSearchOptions.DropDownItems.Add(mnF)
-                Next
-            End If
-
-            priRefreshUpdateMenu()
-            priInitBuyButton()
-            mnuViewDebug.Visible = False
-
-            ' Exit Sub inside Try still runs Finally. The navibar, the optional home window and
-            ' closing the splash screen therefore happen on success and on error alike.
-            Exit Sub
-        Catch ex As Exception
-            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
-        Finally
-            Navibar.Visible = Navibar.Init
-            ' modif su richiesta
-            If My.Settings.MostraFrmHome Then
-                GoHome()
-            End If
-            ' aperitura home su setting
-            Framework.UI.SplashScreen.SplashScreen.CloseForm()
-            Framework.App.BaseApp.Current.GlobalLogger.AppendLine("Indicate.RTF", Framework.Core.Log.enGlobalLoggerSeverity.Indicate, Framework.App.BaseApp.GetString("RTF_mdiMain_Load"))
-        End Try
-    End Sub
 
 #End Region
 

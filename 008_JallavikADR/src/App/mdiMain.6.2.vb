@@ -15,35 +15,6 @@ Partial Public Class mdiMain
 
 #Region "Constructors / Destructors"
 
-    Public Sub New()
-        ' This call is required by the Windows Form Designer.
-        InitializeComponent()
-
-        ' Add any initialization after the InitializeComponent() call.
-        If Not BaseApp.DesignMode Then
-            '  Corregge font...
-            BaseApp.FixDefaultFont(Controls)
-
-            ' Mostro o meno la barra degli strumenti e lo status bar, se lo richiede l'utente...
-            barMain.Visible = My.Settings.MostraBarMain
-            barStatus.Visible = My.Settings.MostraBarStatus
-            ' The navibar layout comes from the theme renderer only when a theme manager is
-            ' enabled and the active renderer is an EasyRender; otherwise the designer layout
-            ' stays.
-            If BaseApp.Current.ThemeMan IsNot Nothing AndAlso BaseApp.Current.ThemeMan.Enabled AndAlso TypeOf ToolStripManager.Renderer Is EasyRender Then
-                Navibar.LayoutStyle = CType(ToolStripManager.Renderer, EasyRender).NaviBarLayout
-            End If
-
-            ' Marlett is a symbol font, so the text of the search options button is drawn as a
-            ' glyph; the width is fixed at 42 to fit that one glyph.
-            mnuSearchOptions.Font = New Drawing.Font("Marlett", 11.25!, FontStyle.Regular)
-            mnuSearchOptions.Width = 42
-            ' Set to the menu bar font so that only the options button uses the symbol font.
-            mnuSearchAll.Font = barMenu.Font
-
-            InitializeIndicate()
-        End If
-    End Sub
 
 #End Region
 
@@ -57,19 +28,6 @@ Partial Public Class mdiMain
 
 #Region "Search All"
 
-    Private Sub mnuSearchAll_CheckedChanged(sender As Object, e As System.EventArgs) Handles mnuSearchAll.CheckedChanged
-        Dim boCurState As Boolean
-
-        ' Abilita o disabilita le altre opzioni di ricerca...
-        boCurState = mnuSearchAll.CheckState = CheckState.Checked
-        ' Only items whose names start with "mnuSearchIn" follow the "search all" state; other
-        ' items in the drop-down stay as they are.
-        For Each it As ToolStripItem In mnuSearchOptions.DropDownItems
-            If it.Name.StartsWith("mnuSearchIn") Then
-                it.Enabled = Not boCurState
-            End If
-        Next
-    End Sub
 
 #End Region
 
@@ -106,10 +64,10 @@ Partial Public Class mdiMain
             Case "picReportONU", "labReportONU" : NewReportMateria()
             Case "picNewESE", "labNewESE" : NewCalcolo()
 
-            Case "picArchivioCALVIVAN", "labArchivioCALVIVAN" : ManageDocuments(Core.UI.enFilterMode.RIFIUTI, String.Empty, My.Settings.AziendaCorrenteGUID, String.Empty)
-            Case "picArchivioONU", "labArchivioONU" : ManageDocuments(Core.UI.enFilterMode.MATERIE, String.Empty, My.Settings.AziendaCorrenteGUID, String.Empty)
-            Case "picArchivioCLA", "labArchivioCLA" : ManageDocuments(Core.UI.enFilterMode.CLARIFICHE, String.Empty, My.Settings.AziendaCorrenteGUID, String.Empty)
-            Case "picArchivioESE", "labArchivioESE" : ManageDocuments(Core.UI.enFilterMode.CALCOLI, String.Empty, My.Settings.AziendaCorrenteGUID, String.Empty)
+            Case "picArchivioCALVIVAN", "labArchivioCALVIVAN" : ManageDocuments(Core.UI.enFilterMode.TremcardsRifiuto, String.Empty, My.Settings.AziendaCorrenteGUID, String.Empty)
+            Case "picArchivioONU", "labArchivioONU" : ManageDocuments(Core.UI.enFilterMode.TremcardsMateria, String.Empty, My.Settings.AziendaCorrenteGUID, String.Empty)
+            Case "picArchivioCLA", "labArchivioCLA" : ManageDocuments(Core.UI.enFilterMode.Classificazioni, String.Empty, My.Settings.AziendaCorrenteGUID, String.Empty)
+            Case "picArchivioESE", "labArchivioESE" : ManageDocuments(Core.UI.enFilterMode.CalcoliEsenzione, String.Empty, My.Settings.AziendaCorrenteGUID, String.Empty)
 
             Case "picInfoNor", "labInfoNor" : Help.ShowHelp(Me, BaseApp.HelpFile, "adr6_Rapida_Finestre_Home.htm")
             Case "picInfoEti", "labInfoEti" : OpenETI()
@@ -148,17 +106,11 @@ Partial Public Class mdiMain
 
 #Region "Form Caption"
 
-    Private Sub timTime_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles timTime.Tick
-        labTime.Text = Now.ToString
-    End Sub
 
 #End Region
 
 #Region "Demo Eventi"
 
-    Private Sub labDemo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles labDemo.Click
-        BaseApp.OpenURL(BaseApp.GetString("http://www.vendor.example/it"))
-    End Sub
 
     Private Sub Navibar_ExpandedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Navibar.ExpandedChanged
         ' The anchors are cut back to Left and Top while the panel width changes, so the navibar
@@ -250,7 +202,7 @@ Partial Public Class mdiMain
 
 #Region "Child Form Closed"
 
-    Private Sub frmChild_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles f_frmChildMioArchivio.FormClosed, f_frmMyHome.FormClosed, f_frmETI.FormClosed, f_frmRSS.FormClosed, f_frmAZI.FormClosed
+    Private Sub frmChild_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles f_frmMyHome.FormClosed
         sender = Nothing
     End Sub
 
@@ -258,62 +210,7 @@ Partial Public Class mdiMain
 
 #Region "Log Listener"
 
-    Private Sub LogCleared(sender As Object, e As Framework.EventArgs(Of String)) Implements IGlobalLoggerExtendedListener.LogCleared
-        ' Log events can arrive from other threads, so the call is run again on the UI thread
-        ' before the controls are touched.
-        If clThreadSafeCalls.InvokeRequired Then
-            clThreadSafeCalls.Invoke(LogClearedDelegate, New Object() {sender, e})
-        Else
-            Try
-                labInfo.Text = String.Empty
-                Navibar.HelpRTFText = String.Empty
-                labInfo.Image = Nothing
-            Catch ex As Exception
-            End Try
-        End If
-    End Sub
 
-    Private Sub LogEventTriggered(sender As Object, e As ExtendedLogEventArgs) Implements IGlobalLoggerExtendedListener.LogEventTriggered
-        If clThreadSafeCalls.InvokeRequired Then
-            clThreadSafeCalls.Invoke(LogEventTriggeredDelegate, New Object() {sender, e})
-        Else
-            Try
-                ' Text for "Indicate.RTF" goes to the navibar help pane and leaves the status
-                ' label and its icon unchanged.
-                If e.TargetArea = "Indicate.RTF" Then
-                    Navibar.HelpRTFText = e.Text
-                Else
-                    ' A single ampersand on a ToolStrip label is taken as a mnemonic prefix;
-                    ' doubling it shows it literally.
-                    Dim sText As String = e.Text.Replace("&", "&&")
-                    If sText.Contains(Environment.NewLine) Then
-                        ' With a count of 1 the split returns the whole text as one entry, so the
-                        ' Replace below is what removes the line breaks.
-                        Dim sLines() As String = sText.Split(CType(Environment.NewLine, Char()), 1, StringSplitOptions.RemoveEmptyEntries)
-                        If sLines IsNot Nothing AndAlso sLines.Length > 0 Then
-                            labInfo.Text = sLines(0).Replace(Environment.NewLine, String.Empty)
-                        Else
-                            labInfo.Text = String.Empty
-                        End If
-                    Else
-                        Dim sInfo As String = labInfo.Text
-                        ' The text is inserted at IndexPosition, capped at the current length, or
-                        ' appended when the position is negative; for example "Saved" with
-                        ' position 2 and "X" gives "SaXved", and position 99 appends at the end.
-                        If e.IndexPosition >= 0 Then
-                            sInfo = sInfo.Insert(Math.Min(e.IndexPosition, sInfo.Length), sText)
-                        Else
-                            sInfo &= sText
-                        End If
-                        labInfo.Text = sInfo
-                    End If
-                    ' The icon follows the severity of the latest event.
-                    labInfo.Image = clGlobalLogger.SeverityPictureSize16(e.Severity)
-                End If
-            Catch ex As Exception
-            End Try
-        End If
-    End Sub
 
 #End Region
 

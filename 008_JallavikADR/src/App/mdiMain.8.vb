@@ -6,7 +6,6 @@ Imports Jallavik.ADR.Datasets
 Imports Jallavik.Framework.Core.Log
 
 Namespace App
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class mdiMain
     Inherits System.Windows.Forms.Form
     Implements IGlobalLoggerExtendedListener

@@ -30,50 +30,6 @@ Namespace App
 			End Try
 		End Sub
 
-		Public Sub Search(ByVal sSearchedText As String)
-			Dim enFilterMode As Enums.enFilterMode = Enums.enFilterMode.Tutti
-			txtSearch.AutoCompleteCustomSource.Add(sSearchedText)
-
-			If (sSearchedText = "about:config") Then
-				' The search stops here only if the event is raised and answered SI; otherwise it
-				' goes on like any other text.
-				If (BaseApp.Current.EventMan.Generate(9701)) Then
-					If (BaseApp.Current.EventMan.Display() = enMsgBoxResult.SI) Then
-						Exit Sub
-					End If
-				End If
-			End If
-
-			If (sSearchedText.StartsWith("help:") = True) Then
-				'http://www.dotnetspider.com/forum/48130-Show-Helpfile-from-inside-MDI-VB-net.aspx
-
-				If (sSearchedText.EndsWith(".htm") = False) Then sSearchedText = sSearchedText & ".htm"
-
-				' For "help:intro" this gives 5, leaving the topic "intro.htm".
-				Dim iLen As Integer = sSearchedText.IndexOf(":") + 1
-
-				sSearchedText = sSearchedText.Substring(iLen)
-				Help.ShowHelp(Me, BaseApp.HelpFile, sSearchedText)
-			Else
-				If (mnuSearchAll.CheckState = CheckState.Unchecked) Then
-					For Each objItem As ToolStripItem In mnuSearchOptions.DropDownItems
-						If (objItem.Name.StartsWith("mnuSearchIn") = True) Then
-							Dim objTsMenuItem As ToolStripMenuItem = CType(objItem, ToolStripMenuItem)
-
-							If (objTsMenuItem.CheckState = CheckState.Checked) Then
-								If (objTsMenuItem.Tag IsNot Nothing) Then
-									If (IsNumeric(objTsMenuItem.Tag) = True) Then
-										' Each checked option with a numeric Tag adds its flag to
-										' the mode.
-										enFilterMode = enFilterMode Or CType(objTsMenuItem.Tag, Byte)
-									End If
-								End If
-							End If
-						End If
-					Next objItem
-				End If
-			End If
-		End Sub
 
 		''' <summary>
 		''' MDI children are searched before all open forms; returns Nothing if none match.

@@ -132,7 +132,7 @@ Partial Public Class mdiMain
 
     End Sub
 
-    Private Sub timUpd_Tick(sender As Object, e As EventArgs)
+    Private Sub timUpd_Tick(sender As Object, e As EventArgs) Handles timUpd.Tick
         ' The timer is stopped while the tick runs so that a slow state handler cannot be
         ' re-entered by the next tick. It is restarted at the end of the method.
         Me.timUpd.Enabled = False
@@ -147,7 +147,7 @@ Partial Public Class mdiMain
 
     End Sub
 
-    Private Sub panPro_Click(sender As Object, e As EventArgs)
+    Private Sub panPro_Click(sender As Object, e As EventArgs) Handles panProText.Click, panProText.DoubleClick, panProBar.Click, panProBar.DoubleClick
 
         If BaseApp.Current.TasteSpicy IsNot Nothing Then
             If BaseApp.Current.TasteSpicy.AutoUpdater IsNot Nothing Then
@@ -164,7 +164,7 @@ Partial Public Class mdiMain
         End If
     End Sub
 
-    Private Sub buBuy_Click(sender As Object, e As EventArgs)
+    Private Sub buBuy_Click(sender As Object, e As EventArgs) Handles buBuy.Click
         If BaseApp.Current.TasteSpicy IsNot Nothing AndAlso TypeOf BaseApp.Current.TasteSpicy Is absBaseSpicyGUI Then
             Dim oSpice As absBaseSpicyGUI = CType(BaseApp.Current.TasteSpicy, absBaseSpicyGUI)
             ' Info severity is used here, while the update checks use Warning.
@@ -243,7 +243,7 @@ Partial Public Class mdiMain
 
         ' This must be assigned for timUpd_Tick to do anything, because the tick skips the call
         ' while this delegate is Nothing.
-        UpdatesStateChangedEventDelegate = AddressOf ChangeState
+        UpdatesStateChangedEventDelegate = AddressOf priNotifyUpdatesStateChanged
 
     End Sub
 
@@ -271,7 +271,7 @@ Partial Public Class mdiMain
 
 #Region "Eventi menù"
 
-    Protected Function OnExecuteUICommand(sender As Object, sName As String, objValue As Object) As Boolean
+    Protected Function OnExecuteUICommand(sender As Object, sName As String, objValue As Object) As Boolean Implements ISupportContextMenuClick.OnExecuteUICommand
 
         Dim bRet As Boolean = False
 

@@ -68,11 +68,11 @@ Public Class frmHome
 
         ' Each key is set by index, so these adds must stay in this order; the image getter looks
         ' images up by these keys.
-        Jallavik.Framework.UI.Narbware.ImagelistFixed.AddFromImage(My.Resources.docONUs32, il32)
+        Jallavik.Framework.UI.Icons.ImagelistFixed.AddFromImage(My.Resources.docONUs32, il32)
         il32.Images.SetKeyName(0, "docONU")
-        Jallavik.Framework.UI.Narbware.ImagelistFixed.AddFromImage(My.Resources.docCERs32, il32)
+        Jallavik.Framework.UI.Icons.ImagelistFixed.AddFromImage(My.Resources.docCERs32, il32)
         il32.Images.SetKeyName(1, "docCALVIVAN")
-        Jallavik.Framework.UI.Narbware.ImagelistFixed.AddFromImage(My.Resources.docESEs32, il32)
+        Jallavik.Framework.UI.Icons.ImagelistFixed.AddFromImage(My.Resources.docESEs32, il32)
         il32.Images.SetKeyName(2, "docESE")
 
         lisRecenti.OwnerDraw = True

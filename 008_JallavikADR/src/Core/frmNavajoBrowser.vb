@@ -23,7 +23,7 @@ Public Class frmNavajoBrowser
     Private mnuViewPrevious As ToolStripMenuItem = Nothing
     Private mnuViewNext As ToolStripMenuItem = Nothing
 
-    Public Shadows Custom Event ExecuteUICommand As ExecuteUICommandCancelEventHandler(Of ExecuteUICommandCancelEventArgs)
+    Public Shadows Custom Event ExecuteUICommand As ExecuteUICommandCancelEventHandler(Of ExecuteUICommandCancelEventArgs) Implements ISupportContextMenuClick.ExecuteUICommand
         AddHandler(ByVal value As ExecuteUICommandCancelEventHandler(Of ExecuteUICommandCancelEventArgs))
             ' Handlers live in the Component.Events list under the same string key used by
             ' RemoveHandler and RaiseEvent. Changing one key breaks the others.
@@ -77,7 +77,7 @@ Public Class frmNavajoBrowser
     ''' Returns True only when at least one handler is attached and none cancelled. With no handlers
     ''' it returns False, as if cancelled.
     ''' </summary>
-    Protected Function OnExecuteUICommand(ByVal sender As Object, ByVal sName As String, ByVal objValue As Object) As Boolean
+    Protected Function OnExecuteUICommand(ByVal sender As Object, ByVal sName As String, ByVal objValue As Object) As Boolean Implements ISupportContextMenuClick.OnExecuteUICommand
         Dim boValue As Boolean = False
         If Not (Events("ExecuteUICommand") Is Nothing) Then
             Dim e As New ExecuteUICommandCancelEventArgs(sName, objValue)
@@ -279,7 +279,7 @@ Public Class frmNavajoBrowser
     Private boInit As Boolean = False
     Private sLastStatusText As String = String.Empty
     Private sTempFileName As String
-    Private uURL As Uri = Nothing
+    Private uURL As System.Uri = Nothing
     Private boPendingNavigation As Boolean = False
     Private delePendingEvents As EventHandler
     Private cReportSupportPage As IReportSystemSupportBase = Nothing
@@ -290,7 +290,7 @@ Public Class frmNavajoBrowser
     ''' Before Init the URL is only stored, and Load navigates to it. After Init a non-Nothing value
     ''' clears the history and navigates at once, so Back cannot return to the previous URL's pages.
     ''' </summary>
-    Public Property URL As Uri
+    Public Property URL As System.Uri
         Get
             Return uURL
         End Get

@@ -164,7 +164,7 @@ Namespace Core
       ' Null surnames are likewise sorted as empty, so they come first.
       Dim query = From dipendente In cContextSync.Dipendente
                   Where If(dipendente.Stato Is Nothing, String.Empty, dipendente.Stato) <> "DEL"
-                  Join rel In cContextSync.relAziendaDipendente On dipendente.GUID Equals rel.GUIDP_Dipendente
+                  Join rel In cContextSync.relAziendaDipendente On dipendente.GUID Equals rel.GUIDP_Entita
                   Where rel.GUIDP_Azienda = gAziendaGUID
                   Order By If(dipendente.Cognome Is Nothing, String.Empty, dipendente.Cognome)
                   Select dipendente

@@ -21,6 +21,9 @@ Partial Public Class frmPanelArchivio
     Inherits DockContent
     Implements ISupportContextMenuClick, ISupportsEdit
 
+    ' The tree model of the panel, built by InitializeModel (missing in the first commit: written from its users).
+    Protected model As BaseTreeModelEntityBase(Of adrman) = Nothing
+
     Private Sub model_DataSyncing(ByVal sender As Aga.Controls.Tree.ITreeModel, ByVal e As BaseTreeModelDataSyncingCancelEventArgs(Of adrman))
         Try
             ' A null node cancels the sync. Node types not listed below leave SourceEntities
@@ -274,7 +277,7 @@ Partial Public Class frmPanelArchivio
             Return CanPaste(Me.SelectedNode)
         End Get
     End Property
-    Public ReadOnly Property CanPaste(ByVal nDestinationNode As BaseNode) As Boolean Implements ISupportsEdit.CanPaste
+    Public ReadOnly Property CanPaste(ByVal nDestinationNode As BaseNode) As Boolean
         Get
             Dim boReturn As Boolean = False
             Try
@@ -302,7 +305,7 @@ Partial Public Class frmPanelArchivio
             Return boReturn
         End Get
     End Property
-    Public ReadOnly Property CanPaste(ByVal nSourceNode As BaseNode, ByVal nDestinationNode As BaseNode) As Boolean Implements ISupportsEdit.CanPaste
+    Public ReadOnly Property CanPaste(ByVal nSourceNode As BaseNode, ByVal nDestinationNode As BaseNode) As Boolean
         Get
             Return False
         End Get

@@ -67,7 +67,7 @@ Partial Public Class frmPanelArchivio
 	End Property
 #End Region
 
-	Public Overridable Sub ShowProperties() Implements ISupportContextMenuClick.ShowProperties
+	Public Overridable Sub ShowProperties() Implements ISupportsEdit.ShowProperties
 		If Me.CanShowProperties Then
 			Dim caseText As String = Me.SelectedNode.GroupName
 			' Document group names are mapped to the names their property forms are registered
@@ -357,7 +357,7 @@ Partial Public Class frmPanelArchivio
 
 	<Obsolete("Da eliminare!")>
 	Protected Overridable Function proGetManagerParametersWithQuery(ByVal nSelectedNode As BaseNode, ByVal gGuidAzienda As Guid) As OpenDocFormEventArgs
-		Return Me.proGetManagerParametersWithQuery(nSelectedNode, gGuidAzienda, String.Empty)
+		Return Me.proGetManagerParameters(nSelectedNode, gGuidAzienda, String.Empty)
 	End Function
 
 #End Region

@@ -46,7 +46,7 @@ Partial Public Class frmPanelArchivio
         Get
             ' Fetched lazily on first use. The constructor resets it, so each instance loads the
             ' 16-pixel library once.
-            If ilSmallImageList Is Nothing Then ilSmallImageList = Icons.absIconManager.Current.Library(Icons.enIconSize.Size16)
+            If ilSmallImageList Is Nothing Then ilSmallImageList = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.Size16x16)
             Return ilSmallImageList
         End Get
     End Property
@@ -124,7 +124,7 @@ Partial Public Class frmPanelArchivio
             ' Closing only hides the panel, so the same instance can be shown again.
             Me.HideOnClose = True
 
-            Me.TabPageContextMenuStrip = Menu.clContextMenuManager.CreateStrip("MAIN.DOCK", Nothing, Me)
+            Me.TabPageContextMenuStrip = Framework.UI.Menu.clContextMenuManager.CreateStrip("MAIN.DOCK", Nothing, Me)
 
             ' Raffinamenti grafici
 

@@ -28,7 +28,7 @@ Public Class frmPanelIndicate
 #Region "Properties"
 
     <Browsable(False), EditorBrowsable(EditorBrowsableState.Never), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Overridable Property Severity() As enGlobalLoggerSeverity Implements IGlobalLoggerExtendedListener.Severity
+    Public Overridable Property Severity() As enGlobalLoggerSeverity
         Protected Set(ByVal value As enGlobalLoggerSeverity)
             Me.bySeverity = value
         End Set
@@ -281,7 +281,7 @@ Public Class frmPanelIndicate
         End Get
     End Property
 
-    Property TargetArea As String
+    Property TargetArea As String Implements IGlobalLoggerExtendedListener.TargetArea
         Get
             Return sTargetArea
         End Get
@@ -290,7 +290,7 @@ Public Class frmPanelIndicate
         End Set
     End Property
 
-    Property LogClearedDelegate As System.EventHandler(Of EventArgs(Of String))
+    Property LogClearedDelegate As System.EventHandler(Of EventArgs(Of String)) Implements IGlobalLoggerExtendedListener.LogClearedDelegate
         Get
             Return deleLogClearedDelegate
         End Get

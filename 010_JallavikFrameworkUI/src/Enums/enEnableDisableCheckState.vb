@@ -38,6 +38,11 @@ Namespace Enums
         YesWithPermission = 6
         YesWithWarning = 7
         YesWithError = 8
+        ' The names of 015's requirement fields: checked, unchecked, or no check box to set (no row to link)
+        Check = Checked
+        UnCheck = Unchecked
+        NotAvailable = LockedUncheckedImplicitNoSelectable
+        None = LockedUncheckedImplicitNoSelectable
     End Enum
 
 End Namespace

@@ -71,6 +71,13 @@ Public MustInherit Class BaseApp
     ''' <value>Helper to current product's instance class of type BaseApp</value>
     ''' <returns>Current product instance of inherithed application</returns>
     ''' <remarks>Note: must have at least one constructor</remarks>
+    ''' <summary>True once the program's application object exists (Current would not throw).</summary>
+    Public Shared ReadOnly Property IsAvailable() As Boolean
+        Get
+            Return cCurrent IsNot Nothing
+        End Get
+    End Property
+
     Public Shared ReadOnly Property Current() As BaseApp
         Get
             ' In this class cCurrent is assigned only by Current(Type). Until that overload has

@@ -47,6 +47,7 @@ Namespace Jallavik.Framework.Core
         '''<param name="sSeparator">Separator to detect</param>
         '''<param name="sFallBack">Fall back result in case separator does not exist or invalid index position is found.</param>
         ''' <returns>System.string</returns>
+        <System.Runtime.CompilerServices.Extension()>
         Public Function SubStringFromSeparator(sSource As String, sSeparator As String, sFallBack As String) As String
             Dim sResult As String
             Dim IX As Integer

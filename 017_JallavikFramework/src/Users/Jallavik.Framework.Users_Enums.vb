@@ -27,6 +27,30 @@ Namespace Jallavik.Framework.Users
         COMPLETA = Tutto
         ''' <summary>Granted with restrictions (CEMApp gives it to the temporary user for one authorization).</summary>
         FX = 3
+        ' Other names 015's documents use for the same values
+        Indefinito = NonApplicato
+        NonDefinito = NonApplicato
+        Nullo = NonApplicato
+        Abilitato = Consenti
+        Read = Consenti
+        SoloLettura = Consenti
+        ScritturaLettura = Consenti
+        Modifica = Consenti
+        SiConDelega = Consenti
+        Deny = Nega
+        Disabilitato = Nega
+        NoAccess = Nega
+        NoConDelega = Nega
+        Limitata = FX
+        AvvisoConEccezioni = FX
+        Admin = Tutto
+        AllowAll = Tutto
+        Elevata = Tutto
+        Estesa = Tutto
+        FullControl = Tutto
+        Lettura_Scrittura_Eliminazione = Tutto
+        Massima = Tutto
+        RWCD = Tutto
     End Enum
 
     ''' <summary>
@@ -47,6 +71,11 @@ Namespace Jallavik.Framework.Users
         Utente = Nega
         Concessa = Consenti
         ConcessaPerUnaSola = ConsentiUnaVolta
+        ' Other names 015's documents use for the same answers
+        NoAuthorization = NonApplicato
+        Negato = Nega
+        PWD = Consenti
+        RowAuthorization = Consenti
     End Enum
 
     ''' <summary>
@@ -74,6 +103,26 @@ Namespace Jallavik.Framework.Users
         Administrative = Amministratore
         SuperUser = Sistema
         SuperAdministrator = Sistema
+        ' Other names 015's documents use: a project's and a company's restricted users (Config_1, Config_2), and the same roles
+        Utente1 = Utente
+        Utilizzatore = Utente
+        DataEntry = Utente
+        Redattore = Tecnico
+        TecnicoCerto = Tecnico
+        Progetto = Config_1
+        ProjectManager = Config_1
+        ResponsabileProgetto = Config_1
+        AziendaEProgetto = Config_1
+        Azienda = Config_2
+        CompanyManager = Config_2
+        ResponsabileAzienda = Config_2
+        SoloAzienda = Config_2
+        Manager = Configuratore
+        Supervisore = Configuratore
+        Admin = Amministratore
+        Administrator = Amministratore
+        Amministratori = Amministratore
+        DBOwner = Sistema
     End Enum
 
     ''' <summary>
@@ -96,6 +145,15 @@ Namespace Jallavik.Framework.Users
         ' Other names ADR's archive tree uses: no access, and full read and write access
         [Nothing] = Nessuno
         WriteReadComplete = ReadWriteAccess
+        ' Other names 015's documents use for the same access
+        NonSpecificato = Nessuno
+        SoloLettura = ReadOnlyAccess
+        [ReadOnly] = ReadOnlyAccess
+        Write = WriteOnlyAccess
+        SolaScrittura = WriteOnlyAccess
+        Full = ReadWriteAccess
+        All = Admin
+        Tutti = Admin
     End Enum
 
     ''' <summary>
@@ -146,6 +204,22 @@ Namespace Jallavik.Framework.Users
         UdATitolaritaCI = 3
         UdAPersonalizzazione = 4
         UdACreazioneModificaStampa = 5
+    End Enum
+
+    ''' <summary>
+    ''' Numbers (IDs in the authorization library of clUtente) of the machinery program's authorizations that 015's
+    ''' declaration of conformity names. Viewing and editing follow the numbers the other technical-file documents
+    ''' ask for (12354 restricted users' view, 12374 their edit, 12305 the technical file); the print, publish and
+    ''' translation numbers are written from the report pairs of the program (11134 preview, 11135 print).
+    ''' </summary>
+    Public Enum enAutUtenteMacchina As Integer
+        Fascicolo_Tecnico_Visualizza = 12305
+        Documento_DC_Visualizza = 12354
+        Documento_DC_Modifica = 12374
+        Documento_DC_Stampa = 12334
+        Allegato_Pubblica_per_Stampa = 12335
+        Localizzazione_Esportazione_Modifica_Bing = 12384
+        Localizzazione_Esportazione_Modifica_Tutte = 12385
     End Enum
 
 End Namespace

@@ -12,6 +12,11 @@ Namespace Main.Interfaces
 		''' </summary>
 		<Key(), Column(Order:=0)> Property GUIDP_Entita As Guid
 		Property Entita As TEntity
+		Property GUIDP_Indirizzo As Guid
+		Property DS As String
+		Property Ordine As Byte
+		ReadOnly Property DSComplete As String
+		Property Indirizzo As Indirizzo
 
 #End Region
 

@@ -72,7 +72,7 @@ Namespace Core.UI
 
 			' The builder is created only for the first non-empty item, so no leading separator is
 			' written. Null input, or input with only empty items, returns String.Empty.
-			Dim sb As Text.StringBuilder = Nothing
+			Dim sb As System.Text.StringBuilder = Nothing
 
 			If (rels IsNot Nothing) Then
 				' An empty or Nothing separator becomes ";".
@@ -86,7 +86,7 @@ Namespace Core.UI
 					If (Not String.IsNullOrEmpty(sDSIndirizzo)) Then
 
 						If (sb Is Nothing) Then
-							sb = New Text.StringBuilder(sDSIndirizzo)
+							sb = New System.Text.StringBuilder(sDSIndirizzo)
 						Else
 							' The separator is followed by a space. With the default ";", items A
 							' and B give "A; B".
@@ -124,7 +124,7 @@ Namespace Core.UI
 		''' <returns>L'elenco delle mansioni abilitate separate dal separatore specificato</returns>
 		Protected Overridable Function proGetFormat(ByVal rels As IEnumerable(Of relDipendenteTipoMansione), ByVal sSeparator As String) As String
 
-			Dim sb As Text.StringBuilder = Nothing
+			Dim sb As System.Text.StringBuilder = Nothing
 
 			If (rels IsNot Nothing) Then
 				If String.IsNullOrEmpty(sSeparator) Then sSeparator = ";"
@@ -137,7 +137,7 @@ Namespace Core.UI
 
 						If (Not String.IsNullOrEmpty(sDS)) Then
 							If (sb Is Nothing) Then
-								sb = New Text.StringBuilder(sDS)
+								sb = New System.Text.StringBuilder(sDS)
 							Else
 								sb.AppendFormat("{0} {1}", sSeparator, sDS)
 							End If
@@ -173,7 +173,7 @@ Namespace Core.UI
 		''' <returns>L'elenco delle persone associate</returns>
 		Protected Overridable Function proGetFormat(ByVal rels As IEnumerable(Of relTrasportoDipendente), ByVal sSeparator As String) As String
 
-			Dim sb As Text.StringBuilder = Nothing
+			Dim sb As System.Text.StringBuilder = Nothing
 
 			If (rels IsNot Nothing) Then
 				If String.IsNullOrEmpty(sSeparator) Then sSeparator = ";"
@@ -185,7 +185,7 @@ Namespace Core.UI
 
 						If (Not String.IsNullOrEmpty(sDSAutista)) Then
 							If (sb Is Nothing) Then
-								sb = New Text.StringBuilder(sDSAutista)
+								sb = New System.Text.StringBuilder(sDSAutista)
 							Else
 								sb.AppendFormat("{0} {1}", sSeparator, sDSAutista)
 							End If

@@ -143,12 +143,12 @@ Namespace Core.UI
             ' leave the node's cache alone.
             If node IsNot Nothing AndAlso node.Parent IsNot Nothing AndAlso 0 <> Me.TipVerbosity Then
                 Try
-                    ' node.Item acts as a per-verbosity cache. A folder with no text of its own
+                    ' node.ToolTip acts as a per-verbosity cache. A folder with no text of its own
                     ' falls back to its Current item.
-                    sToolTip = node.Item(Me.TipVerbosity)
+                    sToolTip = node.ToolTip(Me.TipVerbosity)
 
                     If String.IsNullOrEmpty(sToolTip) AndAlso TypeOf node Is Tree.Nodes.NodeFolder Then
-                        sToolTip = CType(node, Tree.Nodes.NodeFolder).Current.Item(Me.TipVerbosity)
+                        sToolTip = CType(node, Tree.Nodes.NodeFolder).Current.ToolTip(Me.TipVerbosity)
                     End If
 
                 Catch ex As Exception
@@ -157,7 +157,7 @@ Namespace Core.UI
                 Finally
                     ' Always written back, so the node keeps the result for this verbosity. After
                     ' an exception the empty string is stored.
-                    node.Item(Me.TipVerbosity) = sToolTip
+                    node.ToolTip(Me.TipVerbosity) = sToolTip
                 End Try
             End If
 

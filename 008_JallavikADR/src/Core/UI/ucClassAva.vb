@@ -492,7 +492,7 @@ Namespace Core.UI
             '----------------------------------------------------------------------------------------------------
             ' Imposto le descrizione e codice CALVIVAN
             MyBase.CALVIVAN = CStr(e.Value(enCALVIVANColIndex.CALVIVAN))
-            CERDS = CStr(e.Value(enCALVIVANColIndex.CERDS))
+            CERDS = CStr(e.Value(enCALVIVANColIndex.Rifiuto))
             '-------------------------------------------------------------------------------------------------------------------------------------------------------- 
             ' Segnalo alla classe esterna la selezione 
             OnCALVIVANSelectionDetails(e.Value)
@@ -500,7 +500,7 @@ Namespace Core.UI
         End Sub
         Private Sub grdONU_eSelectionDetails(ByVal sender As System.Object, ByVal e As Jallavik.Framework.EventArgs(Of System.Collections.Generic.Dictionary(Of Jallavik.ADR.Core.UI.Enums.enONUColIndex, Object))) Handles grdONU.eSelectionDetails
             '----------------------------------------------------------------------------------------------------
-            If (CStr(If(String.IsNullOrEmpty(CStr(e.Value(enONUColIndex.IsInCALVIVAN))), "1", e.Value(enONUColIndex.IsInCALVIVAN).ToString)) = "1") Then
+            If (CStr(If(String.IsNullOrEmpty(CStr(e.Value(enONUColIndex.Divieto))), "1", e.Value(enONUColIndex.Divieto).ToString)) = "1") Then
                 '----------------------------------------------------------------------------------------------------
                 ' Imposto l'id della ONU selezionata
                 Dim items As IList(Of Integer) = grdONU.SelectedItems()
@@ -517,7 +517,7 @@ Namespace Core.UI
                 CodiceRestrizioneGalleria = CStr(e.Value(enONUColIndex.CodiceRestrizioneGalleria))
                 CodiceClassificazione = CStr(e.Value(enONUColIndex.CodiceClassificazione))
                 DisposizioniSpeciali = CStr(e.Value(enONUColIndex.DisposizioniSpeciali))
-                QtaLimitate = CStr(e.Value(enONUColIndex.QtaLim))
+                QtaLimitate = CStr(e.Value(enONUColIndex.QTALimitate))
                 QtaEsenti = CStr(e.Value(enONUColIndex.QtaEsenti))
                 '-----------------------------------------------------------------------------------
             Else

@@ -1120,7 +1120,7 @@ Namespace Core.UI
 
             If Me.BoxDisclaimer Then
               Using bq1 As New tagBlockquote(body, "captionwar")
-                Using img As New tagImg("Warning", Framework.App.BaseApp.GetString("Attenzione!"))
+                Using img As New tagImg("Warning", Framework.App.BaseApp.GetString("Attenzione!"), bq1)
                 End Using
 
                 bq1.Tags.Append(Framework.App.BaseApp.GetString("Attenzione!"))
@@ -1425,7 +1425,7 @@ Namespace Core.UI
 
       Using bq1 As New tagBlockquote(body, "grayhole")
         Using table As New tagTable(bq1)
-          Using tel As New tagTElement(enTElement.Body, table)
+          Using tel As New tagTElement(enTElement.TBody, table)
             Dim sCurrGroup As String = String.Empty
 
             For Each rowCol As DataRow In Framework.App.BaseApp.Current.LocaleDataSet.Tables("adrCalvivanColumns").Select(String.Empty, " Order ASC ")
@@ -1529,7 +1529,7 @@ Namespace Core.UI
 
       Using bq1 As New tagBlockquote(body, "grayhole")
         Using table As New tagTable(bq1)
-          Using tel As New tagTElement(enTElement.Body, table)
+          Using tel As New tagTElement(enTElement.TBody, table)
             Dim sCurrGroup As String = String.Empty
 
             For Each rowCol As DataRow In Framework.App.BaseApp.Current.LocaleDataSet.Tables("adrOnuColumns").Select(String.Empty, " Order ASC ")
@@ -1608,7 +1608,7 @@ Namespace Core.UI
                   Using tr As New tagTr(tel)
                     Using td As New tagTd(2, tr)
                       Using table1 As New tagTable(td)
-                        Using tel1 As New tagTElement(enTElement.Body, table1)
+                        Using tel1 As New tagTElement(enTElement.TBody, table1)
                           Using tr1 As New tagTr(tel1)
                             Using th As New tagTh(tr1, "cellh")
                               If Not String.IsNullOrEmpty(sCaption) Then

@@ -115,7 +115,7 @@ Public Partial Class ucDatiScheda
     Private frmCurrentManager As IDataCRUDEvents = Nothing
 
     <Browsable(False), EditorBrowsable(EditorBrowsableState.Never), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Overridable Property CurrentManager As IDataCRUDEvents Implements IDataCRUDProperties(Of Jallavik.ADR.Entities.Main.DocScheda, Jallavik.ADR.Entities.Main.adrman).CurrentManager
+    Public Overridable Property CurrentManager As IDataCRUDEvents
         Get
             Return Me.frmCurrentManager
         End Get

@@ -11,11 +11,11 @@ Partial Public Class ucDocRelazioneIncidenteLuogo
         InitializeComponent()
         ' Skipped at design time, so the designer never runs the application's font and string
         ' setup.
-        If App.BaseApp.DesignMode = False Then
-            App.BaseApp.FixDefaultFont(Me.Controls)
+        If Framework.App.BaseApp.DesignMode = False Then
+            Framework.App.BaseApp.FixDefaultFont(Me.Controls)
             Dim frmCueBanner As String = "({0})"
 
-            Dim cueBanner As String = String.Format(frmCueBanner, App.BaseApp.GetString("Data dell'evento"))
+            Dim cueBanner As String = String.Format(frmCueBanner, Framework.App.BaseApp.GetString("Data dell'evento"))
 
             ' When the native cue banner is not applied, a custom-painted wrapper draws the same
             ' hint. cusdtEvento stays Nothing otherwise.
@@ -25,7 +25,7 @@ Partial Public Class ucDocRelazioneIncidenteLuogo
                 cusdtEvento.GetDateTimeValueFromDefaultProperty = False
             End If
 
-            cueBanner = String.Format(frmCueBanner, App.BaseApp.GetString("Orario dell'evento"))
+            cueBanner = String.Format(frmCueBanner, Framework.App.BaseApp.GetString("Orario dell'evento"))
 
             ' Same fallback for the time picker.
             If cCueBannerEditControlWindowsVista.SetCueBanner(Me.comdtEventoOrario, cueBanner) = False Then

@@ -33,7 +33,7 @@ Public Class ucIndirizzi(Of TEntityParent As EntityBase)
 	''' </summary>
 	''' <param name="sender"></param>
 	''' <param name="sName"></param>
-	Protected Function OnExecuteUICommand(sender As Object, sName As String, objValue As Object) As Boolean
+	Protected Function OnExecuteUICommand(sender As Object, sName As String, objValue As Object) As Boolean Implements ISupportContextMenuClickAndOpening.OnExecuteUICommand
 		' Returns False when nobody is subscribed. Otherwise it returns True unless a handler set
 		' Cancel.
 		OnExecuteUICommand = False
@@ -146,7 +146,7 @@ Public Class ucIndirizzi(Of TEntityParent As EntityBase)
 				End If
 			Catch ex As Exception
 				' A layout that fails to load is logged, and the bar keeps only its tabs.
-				App.BaseApp.Current.GlobalLogger.Append(ex)
+				Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
 			End Try
 		End If
 	End Sub
@@ -164,6 +164,9 @@ Public Class ucIndirizzi(Of TEntityParent As EntityBase)
 			Return bsSource
 		End Get
 	End Property
+
+	' The binder of the addresses' fields (missing in the first commit: the member its interface asks for).
+	Public Overridable Property Binder As Framework.UI.Data.clVerySimpleBinder Implements IVerySimpleBinderSource.Binder
 
 	''' <summary>
 	''' Collezione all'interno della quale cercare gli indirizzi
@@ -197,7 +200,7 @@ Public Class ucIndirizzi(Of TEntityParent As EntityBase)
 	''' <value></value>
 	''' <returns></returns>
 	''' <remarks></remarks>
-	Public Overridable Property ConnectionKey() As String
+	Public Overridable Property ConnectionKey() As String Implements IDataCRUDProperties(Of Indirizzo, adrman).ConnectionKey
 		Get
 			Return sConnectionKey
 		End Get
@@ -440,7 +443,7 @@ Public Class ucIndirizzi(Of TEntityParent As EntityBase)
 		InitializeComponent()
 
 		' Add any initialization after the InitializeComponent() call.
-		If (Not App.BaseApp.DesignMode) Then
+		If (Not Framework.App.BaseApp.DesignMode) Then
 			Me.barIndirizzi.ImageScalingSize = clContextMenuManager.DefaultImageScalingSize(BaseApp.Current.ThemeMan.PreferredImageSize(EasyRender.ApplicationUIElement.ToolStripElement))
 		End If
 

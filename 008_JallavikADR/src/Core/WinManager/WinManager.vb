@@ -153,9 +153,9 @@ Public Class WinManager
 								If oArchiveTyp <> iArchiveTypeDefault _
 									AndAlso CType(frm.CurrentSelection, Dictionary(Of Guid, Object)) IsNot Nothing _
 									AndAlso CType(frm.CurrentSelection, Dictionary(Of Guid, Object)).Count > 0 _
-									AndAlso App.BaseApp.Current.EventMan.Generate(2810, New String() {oArchiveTyp.ToString, iArchiveTypeDefault.ToString}) Then
+									AndAlso Framework.App.BaseApp.Current.EventMan.Generate(2810, New String() {oArchiveTyp.ToString, iArchiveTypeDefault.ToString}) Then
 
-									If App.BaseApp.Current.EventMan.Display() = enMsgBoxResult.btnYes Then
+									If Framework.App.BaseApp.Current.EventMan.Display() = enMsgBoxResult.btnYes Then
 										frm.CurrentSelection = Nothing
 									Else
 										e.Cancel = True
@@ -259,10 +259,10 @@ Public Class WinManager
 							' pops it, even with Guid.Empty when the push itself threw.
 							Try
 								' inizializza
-								App.BaseApp.Current.GlobalLogger.AppendFormatLine(ciThreadProcessName, enGlobalLoggerSeverity.Info, "{0} thread started", ciThreadProcessName)
+								Framework.App.BaseApp.Current.GlobalLogger.AppendFormatLine(ciThreadProcessName, enGlobalLoggerSeverity.Info, "{0} thread started", ciThreadProcessName)
 
 								' aggiunge indicatore di attività
-								guidLastOperation = App.BaseApp.Current.GlobalLogger.PushProgressBar(ciThreadProcessName, oMig.EntityTypes.Count)
+								guidLastOperation = Framework.App.BaseApp.Current.GlobalLogger.PushProgressBar(ciThreadProcessName, oMig.EntityTypes.Count)
 
 								If lisOriginal Is Nothing Then
 
@@ -278,19 +278,19 @@ Public Class WinManager
 
 								oErrex = ex
 
-								App.BaseApp.Current.GlobalLogger.Append(ciThreadProcessName, enGlobalLoggerSeverity.Major, ex)
+								Framework.App.BaseApp.Current.GlobalLogger.Append(ciThreadProcessName, enGlobalLoggerSeverity.Major, ex)
 
 							Finally
 
 								swcElaborationTime.Stop()
 
-								App.BaseApp.Current.GlobalLogger.AppendFormatLine(ciThreadProcessName, enGlobalLoggerSeverity.Info, "{0} thread ended. Elapsed time: {1}.",
+								Framework.App.BaseApp.Current.GlobalLogger.AppendFormatLine(ciThreadProcessName, enGlobalLoggerSeverity.Info, "{0} thread ended. Elapsed time: {1}.",
 									ciThreadProcessName, swcElaborationTime.Elapsed.ToString)
 
 								swcElaborationTime = Nothing
 
 								' completa le procedure
-								App.BaseApp.Current.GlobalLogger.PopProgressBar(guidLastOperation)
+								Framework.App.BaseApp.Current.GlobalLogger.PopProgressBar(guidLastOperation)
 
 							End Try
 
@@ -336,9 +336,9 @@ Public Class WinManager
 
 								' Event codes are offsets from the migration type: +1 done, +2
 								' error, +3 confirm stop, +4 cancelled.
-								App.BaseApp.Current.EventMan.Generate(iMigrationType + 3, New String() {})
+								Framework.App.BaseApp.Current.EventMan.Generate(iMigrationType + 3, New String() {})
 
-								If App.BaseApp.Current.EventMan.Display = enMsgBoxResult.btnYes Then
+								If Framework.App.BaseApp.Current.EventMan.Display = enMsgBoxResult.btnYes Then
 
 									e.Cancel = True
 
@@ -375,17 +375,17 @@ Public Class WinManager
 									frmProgress.OperationIcon = absIconManager.Current.GetSingleResourceImage(
 										If(iMigrationType = EntityMigrator.enMigrationType.Import, _
 											"tbrImportAbort", "tbrExportAbort"), _
-										enIconSize.Button32x32)
-									App.BaseApp.Current.EventMan.Generate(iMigrationType + 4, New String() {})
+										enIconSize.Size32x32)
+									Framework.App.BaseApp.Current.EventMan.Generate(iMigrationType + 4, New String() {})
 
 								Else
 
 									frmProgress.OperationIcon = absIconManager.Current.GetSingleResourceImage( _
 										If(iMigrationType = EntityMigrator.enMigrationType.Import, _
 											"tbrImportDone", "tbrExportDone"), _
-										enIconSize.Button32x32)
+										enIconSize.Size32x32)
 									' On success the generated file name is passed to the message.
-									App.BaseApp.Current.EventMan.Generate(iMigrationType + 1, New String() {sFileName})
+									Framework.App.BaseApp.Current.EventMan.Generate(iMigrationType + 1, New String() {sFileName})
 
 								End If
 
@@ -394,15 +394,15 @@ Public Class WinManager
 								frmProgress.OperationIcon = absIconManager.Current.GetSingleResourceImage( _
 									If(iMigrationType = EntityMigrator.enMigrationType.Import, _
 										"tbrImportAbort", "tbrExportAbort"), _
-									enIconSize.Button32x32)
+									enIconSize.Size32x32)
 
 								' The stored worker exception is attached to the error event.
-								App.BaseApp.Current.EventMan.Generate(iMigrationType + 2, oErrex, New String() {sFileName})
+								Framework.App.BaseApp.Current.EventMan.Generate(iMigrationType + 2, oErrex, New String() {sFileName})
 
 							End If
 
 							' show the logger
-							App.BaseApp.Current.EventMan.Display()
+							Framework.App.BaseApp.Current.EventMan.Display()
 
 						End Sub
 
@@ -415,7 +415,7 @@ Public Class WinManager
 					' cambia le impostazioni del fomr con le progressbar
 					frmProgress.OperationIcon = absIconManager.Current.GetSingleResourceImage( _
 						If(iMigrationType = EntityMigrator.enMigrationType.Import, _
-							"tbrImportRunning", "tbrExportRunning"), enIconSize.Button32x32)
+							"tbrImportRunning", "tbrExportRunning"), enIconSize.Size32x32)
 
 #End Region ' Configuration
 
@@ -460,7 +460,7 @@ Public Class WinManager
 
 					' Reached when no connection pair is available, for example when the dialog
 					' was dismissed. iMigrationType is still Unknown here.
-					App.BaseApp.Current.EventMan.Generate(iMigrationType + 4, New String() {})
+					Framework.App.BaseApp.Current.EventMan.Generate(iMigrationType + 4, New String() {})
 
 				End If
 
@@ -472,7 +472,7 @@ Public Class WinManager
 				' thread body.
 				Migrate = False
 
-				App.BaseApp.Current.EventMan.Generate(iMigrationType + 2, ex, New String() {sFileName})
+				Framework.App.BaseApp.Current.EventMan.Generate(iMigrationType + 2, ex, New String() {sFileName})
 
 			End Try
 
@@ -484,7 +484,7 @@ Public Class WinManager
 
 			' The current connection is both source and destination, so the copy stays within one
 			' database.
-			Dim cnnConnection As clConnectionManager = App.BaseApp.Current.ConnectionMan(App.BaseApp.Current.ConnectionKey)
+			Dim cnnConnection As clConnectionManager = Framework.App.BaseApp.Current.ConnectionMan(Framework.App.BaseApp.Current.ConnectionKey)
 
 			Return Copy(frmParent, cnnConnection, cnnConnection, lisOriginal, Nothing, Nothing)
 
@@ -494,7 +494,7 @@ Public Class WinManager
 		Public Overridable Function Copy( _
 			frmParent As System.Windows.Forms.Form, lisOriginal As IEnumerable, tableConfigs As DataTable()) As Boolean
 
-			Dim cnnConnection As clConnectionManager = App.BaseApp.Current.ConnectionMan(App.BaseApp.Current.ConnectionKey)
+			Dim cnnConnection As clConnectionManager = Framework.App.BaseApp.Current.ConnectionMan(Framework.App.BaseApp.Current.ConnectionKey)
 
 			Return Copy(frmParent, cnnConnection, cnnConnection, lisOriginal, tableConfigs, Nothing)
 
@@ -504,7 +504,7 @@ Public Class WinManager
 		Public Overridable Function Copy( _
 			frmParent As System.Windows.Forms.Form, lisOriginal As IEnumerable, cNewParent As Object) As Boolean
 
-			Dim cnnConnection As clConnectionManager = App.BaseApp.Current.ConnectionMan(App.BaseApp.Current.ConnectionKey)
+			Dim cnnConnection As clConnectionManager = Framework.App.BaseApp.Current.ConnectionMan(Framework.App.BaseApp.Current.ConnectionKey)
 
 			Return Copy(frmParent, cnnConnection, cnnConnection, lisOriginal, Nothing, cNewParent)
 
@@ -515,7 +515,7 @@ Public Class WinManager
 			frmParent As System.Windows.Forms.Form, lisOriginal As IEnumerable, tableConfigs As DataTable(), _
 			cNewParent As Object) As Boolean
 
-			Dim cnnConnection As clConnectionManager = App.BaseApp.Current.ConnectionMan(App.BaseApp.Current.ConnectionKey)
+			Dim cnnConnection As clConnectionManager = Framework.App.BaseApp.Current.ConnectionMan(Framework.App.BaseApp.Current.ConnectionKey)
 
 			Return Copy(frmParent, cnnConnection, cnnConnection, lisOriginal, tableConfigs, cNewParent)
 
@@ -606,10 +606,10 @@ Public Class WinManager
 
 							Try
 								' inizializza
-								App.BaseApp.Current.GlobalLogger.AppendFormatLine(ciThreadProcessName, enGlobalLoggerSeverity.Info, "{0} thread started", ciThreadProcessName)
+								Framework.App.BaseApp.Current.GlobalLogger.AppendFormatLine(ciThreadProcessName, enGlobalLoggerSeverity.Info, "{0} thread started", ciThreadProcessName)
 
 								' aggiunge indicatore di attività
-								guidLastOperation = App.BaseApp.Current.GlobalLogger.PushProgressBar(ciThreadProcessName, oMig.EntityTypes.Count)
+								guidLastOperation = Framework.App.BaseApp.Current.GlobalLogger.PushProgressBar(ciThreadProcessName, oMig.EntityTypes.Count)
 
 								' The overload taking a new parent is used only when one is given.
 								If cNewParent Is Nothing Then
@@ -626,19 +626,19 @@ Public Class WinManager
 
 								oErrex = ex
 
-								App.BaseApp.Current.GlobalLogger.Append(ciThreadProcessName, enGlobalLoggerSeverity.Major, ex)
+								Framework.App.BaseApp.Current.GlobalLogger.Append(ciThreadProcessName, enGlobalLoggerSeverity.Major, ex)
 
 							Finally
 
 								swcElaborationTime.Stop()
 
-								App.BaseApp.Current.GlobalLogger.AppendFormatLine(ciThreadProcessName, enGlobalLoggerSeverity.Info, "{0} thread ended. Elapsed time: {1}.",
+								Framework.App.BaseApp.Current.GlobalLogger.AppendFormatLine(ciThreadProcessName, enGlobalLoggerSeverity.Info, "{0} thread ended. Elapsed time: {1}.",
 									ciThreadProcessName, swcElaborationTime.Elapsed.ToString)
 
 								swcElaborationTime = Nothing
 
 								' completa le procedure
-								App.BaseApp.Current.GlobalLogger.PopProgressBar(guidLastOperation)
+								Framework.App.BaseApp.Current.GlobalLogger.PopProgressBar(guidLastOperation)
 
 							End Try
 
@@ -674,9 +674,9 @@ Public Class WinManager
 								' sospendilo per dare il tempo di rispondere alla domanda
 								thrCopying.Suspend()
 
-								App.BaseApp.Current.EventMan.Generate(2503, New String() {})
+								Framework.App.BaseApp.Current.EventMan.Generate(2503, New String() {})
 
-								If App.BaseApp.Current.EventMan.Display = enMsgBoxResult.btnYes Then
+								If Framework.App.BaseApp.Current.EventMan.Display = enMsgBoxResult.btnYes Then
 
 									e.Cancel = True
 
@@ -705,20 +705,20 @@ Public Class WinManager
 							If oErrex Is Nothing Then
 
 								If oMig.NeedCancel Then
-									frmProgress.OperationIcon = absIconManager.Current.GetSingleResourceImage("tbrCloneAbort", enIconSize.Button32x32)
-									App.BaseApp.Current.EventMan.Generate(2504, New String() {})
+									frmProgress.OperationIcon = absIconManager.Current.GetSingleResourceImage("tbrCloneAbort", enIconSize.Size32x32)
+									Framework.App.BaseApp.Current.EventMan.Generate(2504, New String() {})
 								Else
-									frmProgress.OperationIcon = absIconManager.Current.GetSingleResourceImage("tbrCloneDone", enIconSize.Button32x32)
-									App.BaseApp.Current.EventMan.Generate(2501, New String() {})
+									frmProgress.OperationIcon = absIconManager.Current.GetSingleResourceImage("tbrCloneDone", enIconSize.Size32x32)
+									Framework.App.BaseApp.Current.EventMan.Generate(2501, New String() {})
 								End If
 
 							Else
-								frmProgress.OperationIcon = absIconManager.Current.GetSingleResourceImage("tbrCloneAbort", enIconSize.Button32x32)
-								App.BaseApp.Current.EventMan.Generate(2502, oErrex, New String() {})
+								frmProgress.OperationIcon = absIconManager.Current.GetSingleResourceImage("tbrCloneAbort", enIconSize.Size32x32)
+								Framework.App.BaseApp.Current.EventMan.Generate(2502, oErrex, New String() {})
 							End If
 
 							' show the logger
-							App.BaseApp.Current.EventMan.Display()
+							Framework.App.BaseApp.Current.EventMan.Display()
 
 						End Sub
 
@@ -735,7 +735,7 @@ Public Class WinManager
 #Region " Show the Progress BarForm "
 
 					' cambia le impostazioni del fomr con le progressbar
-					frmProgress.OperationIcon = absIconManager.Current.GetSingleResourceImage("tbrCloneRunning", enIconSize.Button32x32)
+					frmProgress.OperationIcon = absIconManager.Current.GetSingleResourceImage("tbrCloneRunning", enIconSize.Size32x32)
 
 					' mostra il form che rappresenta la progress bar
 					If frmParent IsNot Nothing AndAlso frmParent.Visible Then
@@ -769,7 +769,7 @@ Public Class WinManager
 					' Missing connections are reported as a cancelled copy, not as an error.
 					Copy = False
 					
-					App.BaseApp.Current.EventMan.Generate(2504, New String() {})
+					Framework.App.BaseApp.Current.EventMan.Generate(2504, New String() {})
 
 				End If
 
@@ -779,7 +779,7 @@ Public Class WinManager
 
 				Copy = False
 
-				App.BaseApp.Current.EventMan.Generate(2502, ex, New String() {})
+				Framework.App.BaseApp.Current.EventMan.Generate(2502, ex, New String() {})
 
 			End Try
 
@@ -820,10 +820,10 @@ Public Class WinManager
 						' ---------------------------------------------------------
 
 						' verifica il tipo
-						If App.BaseApp.GenericInterfaceGetType(cOriginal.GetType, GetType(ISupportEditCutEntity(Of ))) Is oEntityType Then
+						If Framework.App.BaseApp.GenericInterfaceGetType(cOriginal.GetType, GetType(ISupportEditCutEntity(Of ))) Is oEntityType Then
 
 							Using oContext As adrman = CType( _
-								App.BaseApp.Current.ConnectionMan(App.BaseApp.Current.ConnectionKey).DbContextFactory.Create,
+								Framework.App.BaseApp.Current.ConnectionMan(Framework.App.BaseApp.Current.ConnectionKey).DbContextFactory.Create,
 								adrman)
 
 								' usa il DataSet con i riferimenti per aggiornare lo stato dell'Entity
@@ -857,7 +857,7 @@ Public Class WinManager
 							Clipboard.Clear()
 
 							' notification
-							App.BaseApp.Current.GlobalLogger.AppendLine(
+							Framework.App.BaseApp.Current.GlobalLogger.AppendLine(
 								String.Concat("Indicate.", enMenuIndex.Cut.ToString()),
 								String.Empty)
 
@@ -874,7 +874,7 @@ Public Class WinManager
 				bCutted = False
 
 				' Cut failures are reported with the same code as copy errors.
-				App.BaseApp.Current.EventMan.Generate(2502, ex, New String() {})
+				Framework.App.BaseApp.Current.EventMan.Generate(2502, ex, New String() {})
 
 			End Try
 

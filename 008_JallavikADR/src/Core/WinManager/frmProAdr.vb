@@ -22,7 +22,7 @@ Namespace Core.WinManager
           For Each cRow As DataRow In cTable.Rows
             Dim sCI As String = cRow("CI").ToString
             Dim sDS As String = cRow("DS").ToString
-            Dim cImage As System.Drawing.Image = Jallavik.Framework.UI.Icons.absIconManager.Current.GetSingleResourceImage(String.Format("Stato{0}", sCI), Jallavik.Framework.UI.Icons.enIconSize.Size16, False)
+            Dim cImage As System.Drawing.Image = Jallavik.Framework.UI.Icons.absIconManager.Current.GetSingleResourceImage(String.Format("Stato{0}", sCI), Jallavik.Framework.UI.Icons.enIconSize.Size16x16, False)
             ' sCI is declared inside the loop, so each handler keeps its own row's code.
             Dim cTSItem As New System.Windows.Forms.ToolStripMenuItem(sDS, cImage,
               Sub(sender As Object, e As System.EventArgs)
@@ -76,7 +76,7 @@ Namespace Core.WinManager
         Dim sCI As String = cCurrent.Stato
 
         If (Not String.IsNullOrEmpty(sCI)) Then
-          cImage = Jallavik.Framework.UI.Icons.absIconManager.Current.GetSingleResourceImage(String.Format("Stato{0}", sCI), Jallavik.Framework.UI.Icons.enIconSize.Size16, False)
+          cImage = Jallavik.Framework.UI.Icons.absIconManager.Current.GetSingleResourceImage(String.Format("Stato{0}", sCI), Jallavik.Framework.UI.Icons.enIconSize.Size16x16, False)
           cItem.Image = cImage
           cItem.Text = Jallavik.Framework.App.BaseApp.GetString(Me.Current.GetStatus())
         Else

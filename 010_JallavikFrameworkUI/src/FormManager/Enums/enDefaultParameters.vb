@@ -54,6 +54,8 @@ Namespace FormManager.Enums
         WinDocTitle
         guid
         subtitle
+        ' Other name 015 uses
+        EDP_OBJECTGUID = ObjectGUID
     End Enum
 
 End Namespace

@@ -7,6 +7,8 @@ Namespace Win32.Enums
         WM_NCLBUTTONDOWN = &HA1
         WM_NCLBUTTONUP = &HA2
         WM_NCLBUTTONDBLCLK = &HA3
+        ' A document's tool window was closed (015's requirement documents clear their tool windows on it; the value of WM_CLOSE)
+        WM_FORMCLOSED = &H10
     End Enum
 
 End Namespace

@@ -32,6 +32,12 @@ Namespace Jallavik.Framework.Core.Log
         ' Other names 005 uses
         None = NullValue
         Nessuno = NullValue
+        ' Other names 015 uses: a required field left empty
+        Empty = NullValue
+        Mandatory = NullValue
+        MissingInputData = NullValue
+        Required = NullValue
+        ValueRequired = NullValue
     End Enum
 
 End Namespace

@@ -135,6 +135,10 @@ Namespace Jallavik.Framework.Core.Log
         System = User
         ' Other name ADR's window manager uses
         Major = Critical
+        ' Other names 015 uses
+        Log = DBGInfo
+        OperationNote = Info
+        Unknown = None
     End Enum
 
 End Namespace

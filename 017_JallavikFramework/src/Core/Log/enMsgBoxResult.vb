@@ -26,6 +26,12 @@ Namespace Jallavik.Framework.Core.Log
         btnNo = No
         btnCancel = Cancel
         yOk = Ok
+        ' Other names 015 uses for the same answers
+        eYes = Yes
+        mbYes = Yes
+        vbYes = Yes
+        eNo = No
+        vbNo = No
     End Enum
 
 End Namespace

@@ -16,6 +16,11 @@ Namespace Jallavik.Framework.UI.ComboBoxes
             Me.Indent = indent
         End Sub
 
+        ''' <summary>An item of text and image, not indented (015's filter lists).</summary>
+        Public Sub New(ByVal text As String, ByVal imageIndex As Integer)
+            Me.New(imageIndex, text, 0)
+        End Sub
+
         Public Property ImageIndex As Integer
         Public Property Text As String
         Public Property Indent As Integer
@@ -62,6 +67,29 @@ Namespace Jallavik.Framework.UI.ComboBoxes
         <DefaultValue("")>
         Public Property DisplayIconMember As String = String.Empty
 
+        ''' <summary>Member of a bound item that holds its locale (e.g. it-IT): the item shows that flag after its image.</summary>
+        <DefaultValue("")>
+        Public Property LocaleColumnName As String = String.Empty
+
+        ''' <summary>Whose locale names LocaleColumnName holds (015 sets "BaseApp": the program's locales).</summary>
+        <DefaultValue("")>
+        Public Property LocaleCompatibility As String = String.Empty
+
+        ''' <summary>True: the images are the icon manager's 16-pixel library (bound items name an index of it).</summary>
+        Public Sub SetIconLibrary(ByVal boUseLibrary As Boolean)
+            Me.ImageList = If(boUseLibrary, Jallavik.Framework.UI.Icons.absIconManager.Current.Library(Jallavik.Framework.UI.Icons.enIconSize.Size16x16), Nothing)
+        End Sub
+
+        Private Function priLocaleImage(ByVal item As Object) As Image
+            If String.IsNullOrEmpty(LocaleColumnName) OrElse item Is Nothing Then Return Nothing
+            Dim il As ImageList = If(LocaleImageList, Jallavik.Framework.UI.Icons.absIconManager.Current.LibraryLocale(Jallavik.Framework.UI.Icons.enIconSize.Size16x16))
+            Dim pd As PropertyDescriptor = TypeDescriptor.GetProperties(item).Find(LocaleColumnName, True)
+            If il Is Nothing OrElse pd Is Nothing Then Return Nothing
+            Dim v As Object = pd.GetValue(item)
+            If v Is Nothing OrElse IsDBNull(v) OrElse Not il.Images.ContainsKey(v.ToString()) Then Return Nothing
+            Return il.Images(v.ToString())
+        End Function
+
         ''' <summary>Empties the list and the selection.</summary>
         Public Sub ComboBoxClear()
             Me.SelectedIndex = -1
@@ -97,6 +125,11 @@ Namespace Jallavik.Framework.UI.ComboBoxes
                 If ImageList IsNot Nothing AndAlso idx >= 0 AndAlso idx < ImageList.Images.Count Then
                     ImageList.Draw(e.Graphics, x, e.Bounds.Top + (e.Bounds.Height - ImageList.ImageSize.Height) \ 2, idx)
                     x += ImageList.ImageSize.Width + 2
+                End If
+                Dim imaLocale As Image = priLocaleImage(item)
+                If imaLocale IsNot Nothing Then
+                    e.Graphics.DrawImage(imaLocale, x, e.Bounds.Top + (e.Bounds.Height - imaLocale.Height) \ 2)
+                    x += imaLocale.Width + 2
                 End If
                 TextRenderer.DrawText(e.Graphics, Me.GetItemText(item), e.Font, New Point(x, e.Bounds.Top), e.ForeColor)
             End If

@@ -29,6 +29,27 @@ Namespace Jallavik.Framework.UI.DialogExtenders
         ''' <summary>The dialog being shown, while it is open.</summary>
         Public Property MSDialog As FileDialog
 
+        ''' <summary>The filter, filter index and file name ShowDialog gives its dialog; FileDlgFileName holds the chosen file after it.</summary>
+        Public Property FileDlgFilter As String = String.Empty
+        Public Property FileDlgFilterIndex As Integer = 1
+        Public Property FileDlgFileName As String = String.Empty
+
+        ''' <summary>Shows an open or save dialog (FileDlgType) made from the FileDlg* properties, with this panel beside it.</summary>
+        Public Function ShowDialog(ByVal owner As IWin32Window) As DialogResult
+            Using dialog As FileDialog = If(FileDlgType = FileDialogType.SAVE, CType(New SaveFileDialog(), FileDialog), New OpenFileDialog())
+                dialog.Filter = FileDlgFilter
+                dialog.FilterIndex = FileDlgFilterIndex
+                dialog.FileName = FileDlgFileName
+                If Not String.IsNullOrEmpty(FileDlgCaption) Then dialog.Title = FileDlgCaption
+                Dim result As DialogResult = ShowDialogExt(dialog, owner)
+                If result = DialogResult.OK Then
+                    FileDlgFileName = dialog.FileName
+                    FileDlgFilterIndex = dialog.FilterIndex
+                End If
+                Return result
+            End Using
+        End Function
+
         ''' <summary>Applies FileDlgOkCaption at once (the window title carries it here).</summary>
         Public Sub FileDlgOkCaptionForce()
             Dim frm As Form = Me.FindForm()

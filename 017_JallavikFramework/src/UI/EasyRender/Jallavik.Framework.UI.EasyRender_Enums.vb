@@ -85,6 +85,12 @@ Namespace Jallavik.Framework.UI.EasyRender
         SmallPictureSize
         StandardPictureSize
         XSPictureSize
+        ' Elements that 015's windows, trees and bars ask the theme for
+        Primary = Selected
+        Secondary = BackGround
+        Trees = BackGround
+        Data = Control
+        ToolBarAndButtons = Bar
     End Enum
 
     ''' <summary>

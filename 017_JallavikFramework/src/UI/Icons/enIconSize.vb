@@ -96,6 +96,14 @@ Namespace Jallavik.Framework.UI.Icons
         Normale = IconOnly
         Forbidden = IconStateOver
         Up = StateOnly
+        ' Other names 015 uses
+        Normal = IconOnly
+        eNormal = IconOnly
+        Enabled = IconOnly
+        Tiny = IconOnly
+        Active = IconStateOver
+        eHover = IconStateOver
+        Warning = IconStateOver
     End Enum
 
 End Namespace

@@ -273,6 +273,11 @@ Public Class rtfDataGridView
         mnuContesto = mnu
     End Sub
 
+    ''' <summary>The editors shown afterwards build their own context menu.</summary>
+    Public Sub SetMenu()
+        Me.SetMenu(Nothing)
+    End Sub
+
     ''' <summary>
     ''' Questo metodo permette di cambiare lo stato di visualizzazione della riga (visibile/nascosta) attraverso il
     ''' valore del proprio indice
@@ -390,6 +395,30 @@ Public Class rtfDataGridView
 #End Region
 
 #Region " Public Properties "
+
+    ''' <summary>The value of the first cell of the row (a field's row of an assessment grid).</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
+    Public Property CellValue(ByVal iRow As Integer) As Object
+        Get
+            Return Me.Rows(iRow).Cells(0).Value
+        End Get
+        Set(ByVal value As Object)
+            Me.Rows(iRow).Cells(0).Value = value
+        End Set
+    End Property
+
+    ''' <summary>The picture the first cell of the row shows in place of its text.</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
+    Public Property CellAlternativePicture(ByVal iRow As Integer) As Image
+        Get
+            Dim cell As DataGridViewGeneralCell = TryCast(Me.Rows(iRow).Cells(0), DataGridViewGeneralCell)
+            Return If(cell Is Nothing, Nothing, cell.AlternativeImage)
+        End Get
+        Set(ByVal value As Image)
+            Dim cell As DataGridViewGeneralCell = TryCast(Me.Rows(iRow).Cells(0), DataGridViewGeneralCell)
+            If cell IsNot Nothing Then cell.AlternativeImage = value
+        End Set
+    End Property
 
     <Browsable(False), Localizable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
     Public Overridable Property CellRTFEditor() As rtfEditor

@@ -928,6 +928,20 @@ Partial Public Class rtfEditor
 
 #Region " InsertPicture "
 
+    ''' <summary>Resizes (or otherwise prepares) a picture taken from a file before it goes into the text.</summary>
+    Public Delegate Function ResizePictureDelegate(ByVal imaSource As System.Drawing.Image, ByVal sNomeFile As String) As System.Drawing.Image
+
+    ''' <summary>Gives the text model to insert; boRTF tells whether it is RTF.</summary>
+    Public Delegate Function InsertTextModelDelegate(ByRef boRTF As Boolean) As String
+
+    ''' <summary>When set, a picture read from a file passes through it before it is inserted.</summary>
+    <System.ComponentModel.Browsable(False), System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)>
+    Public Property InsertPictureProvider As ResizePictureDelegate
+
+    ''' <summary>When set, InsertModel takes the model it gives (a command delegate's model, when given, comes first).</summary>
+    <System.ComponentModel.Browsable(False), System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)>
+    Public Property InsertTextModelProvider As InsertTextModelDelegate
+
     Public Overridable Sub InsertPicture()
         Dim delThisCommand As EventHandler(Of EventArgs) = Me.CommandDelegate("InsertPictureInSelection")
         If delThisCommand Is Nothing Then
@@ -958,6 +972,7 @@ Partial Public Class rtfEditor
         If Not String.IsNullOrEmpty(sNomeFile) Then
             'Controllo immagine trasparente o no e fondo selezione
             Dim img As System.Drawing.Image = System.Drawing.Image.FromFile(sNomeFile)
+            If Me.InsertPictureProvider IsNot Nothing Then img = Me.InsertPictureProvider(img, sNomeFile)
 
             If (Not img Is Nothing) Then
                 Me.InsertPicture(img)
@@ -988,6 +1003,7 @@ Partial Public Class rtfEditor
     Public Sub InsertModel()
         Dim sModel As String = String.Empty
         Dim boAlsoRTF As Boolean = True
+        If Me.InsertTextModelProvider IsNot Nothing Then sModel = Me.InsertTextModelProvider(boAlsoRTF)
 
         Dim delThisCommand As EventHandler(Of EventArgs) = Me.CommandDelegate("InsertModelInSelection")
         If delThisCommand IsNot Nothing Then
@@ -1294,6 +1310,11 @@ Partial Public Class rtfEditor
 #End Region
 
 #Region " SetMenu "
+
+    ''' <summary>Builds the context menu (the menu item is not used).</summary>
+    Public Sub SetMenu()
+        Me.SetMenu(Nothing)
+    End Sub
 
     Public Sub SetMenu(ByRef mnu As ToolStripMenuItem)
         'La prima volta che passo di qua

@@ -52,7 +52,7 @@ Namespace Core.UI.Enums
   ''' <remarks></remarks>
   Public Enum enONUColIndex As Byte
     ''' <summary>
-    ''' Only Divieto is numbered explicitly and the rest count up by one, ending at ID = 29.
+    ''' Only Divieto is numbered explicitly and the rest count up by one, ending at MOV = 30 (ID = 29).
     ''' Inserting a member shifts every later column index.
     ''' </summary>
     Divieto = 0
@@ -85,6 +85,8 @@ Namespace Core.UI.Enums
     DisposizioniSpecialiEsercizio
     Kemler
     ID
+    ' The column after ID in the ONU table of the data database: "1" where the entry's packing group (GI) is left open
+    MOV
   End Enum
 
   ''' <summary>

@@ -257,8 +257,8 @@ Namespace Core.UI.Grid
 
 			'-----------------------------------------------------------------------
 			If Not boInit Then
-				SmallImageList = absIconManager.Current.Library(enIconSize.x16)
-				LargeImageList = absIconManager.Current.Library(enIconSize.x32)
+				SmallImageList = absIconManager.Current.Library(enIconSize.Size16x16)
+				LargeImageList = absIconManager.Current.Library(enIconSize.Size32x32)
 				' boInit becomes True only if the layout loads, so a failed Init sets the image
 				' lists again on the next call.
 				boInit = LoadLayout("GrdAziende")
@@ -304,7 +304,7 @@ Namespace Core.UI.Grid
 				'----
 				boRet = True
 			Catch ex As Exception
-				App.BaseApp.Current.GlobalLogger.Append(ex)
+				Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
 				boRet = False
 			End Try
 

@@ -32,8 +32,8 @@ Namespace Core.UI.Grid
 
         Public Function Init() As Boolean
             If Not boInit Then
-                Me.SmallImageList = adrIconManager.Current.Library(16)
-                Me.LargeImageList = adrIconManager.Current.Library(32)
+                Me.SmallImageList = Framework.UI.Icons.absIconManager.Current.Library(16)
+                Me.LargeImageList = Framework.UI.Icons.absIconManager.Current.Library(32)
 
                 ' Init counts as done only if the layout loads; otherwise a later call repeats the
                 ' image list setup and retries.

@@ -99,8 +99,8 @@ Namespace Core.UI.Grid
             ' call reassigns the image lists and tries the layout again.
             If boInit Then Return boInit
 
-            Me.SmallImageList = absIconManager.Current.Library(enIconSize.sizSmall)
-            Me.LargeImageList = absIconManager.Current.Library(enIconSize.sizLarge)
+            Me.SmallImageList = absIconManager.Current.Library(enIconSize.Size16x16)
+            Me.LargeImageList = absIconManager.Current.Library(enIconSize.Size32x32)
 
             ' The control counts as initialised only if the saved layout loads.
             Me.boInit = Me.LoadLayout("GrdDipendenti")

@@ -499,8 +499,8 @@ Public Class ucGrdDocRelazionePage(Of TEntityParent As {EntityBase, IDocumentEnt
 			Me.RowHeight = 26
 
 			'Associazione delle icone alla view corrente
-			Me.SmallImageList = absIconManager.Current.Library(enIconSize._24x24)
-			Me.LargeImageList = absIconManager.Current.Library(enIconSize._48x48)
+			Me.SmallImageList = absIconManager.Current.Library(enIconSize.Size24x24)
+			Me.LargeImageList = absIconManager.Current.Library(enIconSize.Size48x48)
 
 			'Associazione dei flag standard
 			Me.CellEditActivation = CellEditActivateMode.SingleClick

@@ -534,8 +534,8 @@ Namespace Core.UI.Grid
 
                 Me.OwnerDraw = True
                 Me.RowHeight = 26
-                Me.SmallImageList = Jallavik.Framework.UI.Icons.absIconManager.Current.Library(Jallavik.Framework.UI.Icons.enIconSize.Icon24)
-                Me.LargeImageList = Jallavik.Framework.UI.Icons.absIconManager.Current.Library(Jallavik.Framework.UI.Icons.enIconSize.Icon48)
+                Me.SmallImageList = Jallavik.Framework.UI.Icons.absIconManager.Current.Library(Jallavik.Framework.UI.Icons.enIconSize.Size24x24)
+                Me.LargeImageList = Jallavik.Framework.UI.Icons.absIconManager.Current.Library(Jallavik.Framework.UI.Icons.enIconSize.Size48x48)
                 ' One click on a cell opens its editor; the custom editors come from
                 ' Me_CellEditStarting.
                 Me.CellEditActivation = CellEditActivateMode.SingleClick
@@ -547,7 +547,7 @@ Namespace Core.UI.Grid
                 Me.ModelFilter = Me
                 Me.ColumnRadioVisible = False
                 Me.ColumnIconVisible = True
-                Me.EmptyListMsg = App.BaseApp.GetString("Nessuna riga presente")
+                Me.EmptyListMsg = Framework.App.BaseApp.GetString("Nessuna riga presente")
 
                 '' carica il layout corretto
                 Me.LoadLayout(Me.DefaultTableLayout)
@@ -576,7 +576,7 @@ Namespace Core.UI.Grid
                     End If
                 Catch ex As Exception
                     Me.isNew = False
-                    App.BaseApp.Current.GlobalLogger.Append(ex)
+                    Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
                 Finally
                     If (Me.isNew) Then
                         Me.SetDataSource(bsItem)
@@ -615,7 +615,7 @@ Namespace Core.UI.Grid
                         End If
                     Catch ex As Exception
                         Me.isSync = False
-                        App.BaseApp.Current.GlobalLogger.Append(ex)
+                        Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
                     Finally
                         ' Runs after a cancel or an exception as well: any outcome other than
                         ' success clears the grid and Current.
@@ -644,7 +644,7 @@ Namespace Core.UI.Grid
         ''' - Se ritorna true allora i dati sono stati correttamente salvati su database
         ''' - Se ritorna false allora o non ci sono dati da salvare o si è verificato un errore in fase di Save DataBase
         ''' </remarks>
-        Public Overridable Function UpdateItem() As Boolean Implements IDataCRUDOperations.Update
+        Public Overridable Function UpdateItem() As Boolean Implements IDataCRUDOperations.UpdateItem
             If (Me.isInit AndAlso Me.isModi) Then
                 Try
                     If (Me.OnBeforeUpdate) Then
@@ -653,7 +653,7 @@ Namespace Core.UI.Grid
                         Me.isModi = Not (Me.OnUpdate)
                     End If
                 Catch ex As Exception
-                    App.BaseApp.Current.GlobalLogger.Append(ex)
+                    Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
                 Finally
                     ' Raised on every outcome, including cancel and exception.
                     Me.OnIsModiChanged()
@@ -868,7 +868,7 @@ Namespace Core.UI.Grid
                         e.Format = CType(e.Value, Date).ToShortDateString
                     End If
                 Catch ex As Exception
-                    App.BaseApp.Current.GlobalLogger.Append(ex)
+                    Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
                 End Try
             End If
         End Sub
@@ -878,7 +878,7 @@ Namespace Core.UI.Grid
             Dim sColumn As String = e.Column.AspectName
 
             ' Logs the column's tooltip text at Information level each time editing starts.
-            App.BaseApp.Current.GlobalLogger.AppendLine("Indicate", enGlobalLoggerSeverity.Information, e.Column.ToolTipText)
+            Framework.App.BaseApp.Current.GlobalLogger.AppendLine("Indicate", enGlobalLoggerSeverity.Information, e.Column.ToolTipText)
 
             Select Case sColumn
                 Case "StatoFisico"
@@ -886,7 +886,7 @@ Namespace Core.UI.Grid
                     Dim bindsourceTutti As New BindingSource
 
                     bindsourceTutti.DataMember = "adrStatoFisicoEsenzione"
-                    bindsourceTutti.DataSource = App.BaseApp.Current.LocaleDataSet
+                    bindsourceTutti.DataSource = Framework.App.BaseApp.Current.LocaleDataSet
                     ' Moves the list to the row whose DS equals the stored value, so the editor
                     ' opens on the current state.
                     bindsourceTutti.Position = bindsourceTutti.Find("DS", e.Value)
@@ -1009,7 +1009,7 @@ Namespace Core.UI.Grid
                     End If
                 Catch ex As Exception
                     Me.isNew = False
-                    App.BaseApp.Current.GlobalLogger.Append(ex)
+                    Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
                 Finally
                     If Not (bsItem Is Nothing) Then
                         Me.SetDataSource(bsItem)
@@ -1059,7 +1059,7 @@ Namespace Core.UI.Grid
 
             Catch ex As Exception
                 boReturn = False
-                App.BaseApp.Current.GlobalLogger.Append(ex)
+                Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
             Finally
                 '' verifica la necessità di ricalcolo della grid
                 If (Not (bsItem Is Nothing) AndAlso bsItem.Count > 0) Then

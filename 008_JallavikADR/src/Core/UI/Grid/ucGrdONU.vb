@@ -771,9 +771,9 @@ Public Class ucGrdONU
 
         If Not BaseApp.DesignMode Then
             Dim oBuilder As StringBuilder = Nothing
-            ' Field names come from the enum member names in enum order. The ONUDS entry is taken
+            ' Field names come from the enum member names in enum order (MOV included, which the GI column reads). The ONUDS entry is taken
             ' from GetString("ONUDS") instead of the member name.
-            For iIndex As enONUColIndex = enONUColIndex.Divieto To enONUColIndex.ID
+            For iIndex As enONUColIndex = enONUColIndex.Divieto To enONUColIndex.MOV
                 Dim sTemp As String = iIndex.ToString
                 If iIndex = enONUColIndex.ONUDS Then
                     sTemp = BaseApp.GetString("ONUDS")

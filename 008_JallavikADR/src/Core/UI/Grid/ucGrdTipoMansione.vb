@@ -237,8 +237,8 @@ Namespace Core.UI.Grid
                     ' match the stored codes, and "IT" is the default when it is empty.
                     sLocalizzazione = If(String.IsNullOrEmpty(BaseApp.Localisation), "IT", BaseApp.Localisation.ToUpperInvariant)
                 End If
-                SmallImageList = Jallavik.Framework.UI.Icons.absIconManager.Current.Library(Jallavik.Framework.UI.Icons.enIconSize.Small)
-                LargeImageList = Jallavik.Framework.UI.Icons.absIconManager.Current.Library(Jallavik.Framework.UI.Icons.enIconSize.Large)
+                SmallImageList = Jallavik.Framework.UI.Icons.absIconManager.Current.Library(Jallavik.Framework.UI.Icons.enIconSize.Size16x16)
+                LargeImageList = Jallavik.Framework.UI.Icons.absIconManager.Current.Library(Jallavik.Framework.UI.Icons.enIconSize.Size32x32)
                 ' boInit stays False if the layout fails to load, so a later Init call retries the
                 ' whole setup.
                 boInit = LoadLayout("GrdMansioni")

@@ -24,7 +24,7 @@ Namespace Core.UI.Grid
         ''' <summary>
         ''' Flag di stato automatizzato, =True quando il controllo è inizializzato, a False altrimenti.
         ''' </summary>
-        Public Overridable Property isInit() As Boolean
+        Public Overridable Property isInit() As Boolean Implements IDataCRUDOperations.isInit
             Get
                 Return boIsInit
             End Get
@@ -555,8 +555,8 @@ Namespace Core.UI.Grid
 
                 Me.OwnerDraw = True
                 Me.RowHeight = 26
-                Me.SmallImageList = absIconManager.Current.Library(enIconSize.Pics24)
-                Me.LargeImageList = absIconManager.Current.Library(enIconSize.Pics48)
+                Me.SmallImageList = absIconManager.Current.Library(enIconSize.Size24x24)
+                Me.LargeImageList = absIconManager.Current.Library(enIconSize.Size48x48)
                 Me.CellEditActivation = ObjectListView.CellEditActivateMode.SingleClick
                 Me.BorderStyle = BorderStyle.None
                 Me.UseFiltering = True
@@ -692,7 +692,7 @@ Namespace Core.UI.Grid
         ''' <summary>
         ''' Salva su db l'item appena modificato.
         ''' </summary>
-        Public Overridable Function UpdateItem() As Boolean Implements IDataCRUDOperations.Update
+        Public Overridable Function UpdateItem() As Boolean Implements IDataCRUDOperations.UpdateItem
             If Me.isInit Then
                 If Me.isModi Then
 

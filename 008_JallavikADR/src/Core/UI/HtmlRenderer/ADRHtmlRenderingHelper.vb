@@ -104,7 +104,7 @@ Namespace Core.UI.HtmlRenderer
 
           enSize = CType(CInt(sParts(1).Trim), App.enLabelSize)
           sKey = sParts(2).Trim
-          imgRet = App.ADRApp.Current.GetLabel(sKey, enSize)
+          imgRet = Framework.App.BaseApp(Of App.ADRApp).Current.GetLabel(sKey, enSize)
         End If
       Catch ex As Exception
         imgRet = Nothing

@@ -1003,6 +1003,12 @@ Namespace Core.UI.Tree
       MyBase.New(rdr)
     End Sub
 
+    ' The node of an entity, which the typed nodes build from (missing in the first commit: written from them).
+    Public Sub New(cCurrentNEW As TEntityBase)
+      MyBase.New()
+      Me.Sync(cCurrentNEW)
+    End Sub
+
   End Class
 
   Public Class BaseNodeDoc(Of TEntityBase As {EntityBase, IDocumentEntity})
@@ -1121,7 +1127,7 @@ Namespace Core.UI.Tree
       End Set
     End Property
 
-    Public Overridable Property LocalisationIconKey As String
+    Public Overridable Property LocalisationIconKey As String Implements INodeLocalisationSupport.LocalisationIconKey
       Get
         Return sLocalisationIconKey
       End Get

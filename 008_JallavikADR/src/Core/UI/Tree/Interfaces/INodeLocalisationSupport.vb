@@ -7,5 +7,6 @@ Namespace Core.UI.Tree.Interfaces
   Public Interface INodeLocalisationSupport
     Property Localisation As String
     Property LocalisationDS As String
+    ReadOnly Property LocalisationIconKey As String
   End Interface
 End Namespace

@@ -22,6 +22,11 @@ Namespace Core.UI.Tree.Interfaces
     Sub OnNodeInserted(ByVal parent As BaseNode, ByVal index As Integer, ByVal node As BaseNode)
     Sub OnNodeRemoved(ByVal parent As BaseNode, ByVal index As Integer, ByVal node As BaseNode)
 
+    Event CheckStateGetting As Jallavik.ADR.Core.UI.Tree.Events.BaseTreeModelCancelEventHandler(Of Jallavik.ADR.Core.UI.Tree.Events.BaseTreeModelDataCheckStateCancelEventArgs)
+    Event CheckStatePutting As Jallavik.ADR.Core.UI.Tree.Events.BaseTreeModelCancelEventHandler(Of Jallavik.ADR.Core.UI.Tree.Events.BaseTreeModelDataCheckStateCancelEventArgs)
+    ReadOnly Property Events As System.ComponentModel.EventHandlerList
+    Property SuspendEvents As Boolean
+
 #End Region
 
   End Interface

@@ -311,6 +311,12 @@ Namespace Core.UI.Tree.Models
     End Sub
 
     ' --- events
+    ' The event list of the model (shared with the root's model), and the keys under which the derived
+    ' models keep their data events.
+    Protected _events As System.ComponentModel.EventHandlerList = Nothing
+    Protected Const EVENT_SYNC As String = "DataSyncing"
+    Protected Const EVENT_LOAD As String = "DataLoading"
+
     Public ReadOnly Property Events As System.ComponentModel.EventHandlerList Implements Interfaces.ITreeModelEventHelper.Events
       Get
         ' Created on first access. A list passed to the constructor, or taken from the root's
@@ -361,7 +367,7 @@ Namespace Core.UI.Tree.Models
       Try
         iResponse = proProcessChildrenInternal(nParent)
       Catch ex As Exception
-        App.BaseApp.Current.GlobalLogger.Append(ex)
+        Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
       End Try
 
       Return iResponse

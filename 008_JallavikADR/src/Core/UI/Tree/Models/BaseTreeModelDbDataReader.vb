@@ -76,10 +76,10 @@ Namespace Core.UI.Tree.Models
           ' - ho cambiato il sistema di leggere il GUID dalla Datareader
           '       consentendo il return di un valore di default
           '       invece di un VbNO (che mi torna una callstack annidata)
-          Dim cGUID As Guid = CType(App.BaseApp.NotNull(Of Object)(cData.Item("GUID"), Guid.Empty), Guid)
+          Dim cGUID As Guid = CType(Framework.App.BaseApp.NotNull(Of Object)(cData.Item("GUID"), Guid.Empty), Guid)
 
           ' --- prendo LDM
-          Dim cLDM As DateTime = CType(App.BaseApp.NotNull(Of Object)(cData.Item("dtModifica"), DateTime.MinValue), DateTime)
+          Dim cLDM As DateTime = CType(Framework.App.BaseApp.NotNull(Of Object)(cData.Item("dtModifica"), DateTime.MinValue), DateTime)
 
           ' --- cerco se c'è il nodo con lo stesso GUID
           Dim nNode As BaseNode = proFindNodeByGUID(nParent, cGUID, False)

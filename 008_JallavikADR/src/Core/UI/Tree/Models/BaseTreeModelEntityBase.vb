@@ -187,6 +187,46 @@ Namespace Core.UI.Tree.Models
 #End Region
 
         Protected cDbContextFactory As DbContextFactory(Of TContext)
+        Private cSyncContext As TContext = Nothing
+
+        ''' <summary>
+        ''' The same sync as the non-generic model: the handlers read the entities from one context of the factory,
+        ''' which the model keeps for the nodes' entities.
+        ''' </summary>
+        Protected Overrides Function proProcessChildrenInternal(ByRef nParent As BaseNode) As IEnumerable
+            If cSyncContext Is Nothing AndAlso cDbContextFactory IsNot Nothing Then cSyncContext = cDbContextFactory.Create()
+            Dim cEntityList As EntityBase() = OnDataSyncing(nParent, cSyncContext)
+
+            If cEntityList Is Nothing OrElse cEntityList.Length = 0 Then
+                proCleanNode(nParent)
+                Return Nothing
+            End If
+
+            Dim iIndex As Integer = 0
+            Dim dUpdate As Date = Now
+            Dim iToDelete As Integer = nParent.Nodes.Count
+            For Each cEntity As EntityBase In cEntityList
+                Dim nChild As BaseNode = proFindNodeByGUID(nParent, cEntity.GUID, False)
+                If nChild Is Nothing Then
+                    nChild = Factory.Create(cEntity)
+                    nChild.Model = Me
+                    nChild.UltimoAggiornamento = dUpdate
+                    nParent.InsertChild(iIndex, nChild, True)
+                Else
+                    If TypeOf nChild Is BaseNode(Of EntityBase) Then
+                        CType(nChild, BaseNode(Of EntityBase)).Sync(cEntity)
+                    Else
+                        nChild.SyncObject(cEntity)
+                    End If
+                    nChild.UltimoAggiornamento = dUpdate
+                    iToDelete -= 1
+                End If
+                iIndex += 1
+            Next
+            proCleanNode(nParent, dUpdate, iToDelete)
+            Return nParent.Nodes
+        End Function
+
 
 #Region " PROPRIETA' "
         ''' <summary>

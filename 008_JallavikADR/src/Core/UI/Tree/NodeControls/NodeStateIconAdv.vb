@@ -34,7 +34,7 @@ Namespace Core.UI.Tree.NodeControls
       Get
         ' Loaded once from the icon manager at small size and cached; in design mode it stays
         ' Nothing unless set.
-        If Not BaseApp.DesignMode AndAlso ilLocaleImageList Is Nothing Then ilLocaleImageList = absIconManager.Current.LibraryLocale(enIconSize.SmallIcon)
+        If Not BaseApp.DesignMode AndAlso ilLocaleImageList Is Nothing Then ilLocaleImageList = absIconManager.Current.LibraryLocale(enIconSize.Size16x16)
         Return ilLocaleImageList
       End Get
       Set(value As ImageList)

@@ -160,17 +160,17 @@ Public Class NodeFolder : Inherits BaseNode(Of NodeFolder.FolderEntity)
 
         Default Public Overridable Property ToolTip(byVerbosity As enTipVerbosity) As String
             Get
-                ' Verbosity All, a missing dictionary or a missing key all give String.Empty.
+                ' Verbosity None, a missing dictionary or a missing key all give String.Empty.
                 Dim sToolTip As String = String.Empty
-                If byVerbosity <> enTipVerbosity.All AndAlso dicToolTip IsNot Nothing AndAlso Not dicToolTip.TryGetValue(byVerbosity, sToolTip) Then _
+                If byVerbosity <> enTipVerbosity.None AndAlso dicToolTip IsNot Nothing AndAlso Not dicToolTip.TryGetValue(byVerbosity, sToolTip) Then _
                     sToolTip = String.Empty
                 Return sToolTip
             End Get
             Friend Set(value As String)
-                ' Setting All drops every tip, but only when tips already exist. For other levels
+                ' Setting None drops every tip, but only when tips already exist. For other levels
                 ' an empty value removes the tip, and the dictionary is created on the first
                 ' non-empty value.
-                If byVerbosity = enTipVerbosity.All AndAlso dicToolTip IsNot Nothing Then
+                If byVerbosity = enTipVerbosity.None AndAlso dicToolTip IsNot Nothing Then
                     dicToolTip.Clear()
                     dicToolTip = Nothing
                 ElseIf dicToolTip Is Nothing Then

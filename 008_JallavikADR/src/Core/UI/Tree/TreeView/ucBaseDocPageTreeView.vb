@@ -477,7 +477,7 @@ Namespace Core.UI.Tree.TreeView
             Get
                 ' The image list is fetched once from the icon manager and then cached.
                 If Me.ilSmallImageList Is Nothing Then
-                    Me.ilSmallImageList = absIconManager.Current.Library(enIconSize.Small)
+                    Me.ilSmallImageList = absIconManager.Current.Library(enIconSize.Size16x16)
                 End If
 
                 Return Me.ilSmallImageList
@@ -652,7 +652,7 @@ Namespace Core.UI.Tree.TreeView
                         .IconIndex = iIconIndex,
                         .IsLeaf = bIsLeaf
                     }
-                    eFolder(enTipVerbosity.Minimal) = If(Not dataViewRow.IsNull("Tooltip"), dataViewRow.Item("Tooltip").ToString, String.Empty)
+                    eFolder(enTipVerbosity.Normal) = If(Not dataViewRow.IsNull("Tooltip"), dataViewRow.Item("Tooltip").ToString, String.Empty)
                     eFolder(enTipVerbosity.Details) = If(Not dataViewRow.IsNull("TooltipDetails"), dataViewRow.Item("TooltipDetails").ToString, String.Empty)
                     ' PictureAndDetails shows the same text as Details.
                     eFolder(enTipVerbosity.PictureAndDetails) = eFolder(enTipVerbosity.Details)
@@ -681,7 +681,7 @@ Namespace Core.UI.Tree.TreeView
                 lsEntity = (From rel In Me.Context.relItemFraBlob.Local
                             Where rel.fraBLOB IsNot Nothing AndAlso rel.GUIDP_Item = nParent.GUIDParent AndAlso rel.fraBLOB.CI = nParent.GroupName AndAlso (rel.fraBLOB.Tipo = "RAA" Or rel.fraBLOB.Tipo = "RAZ")
                             Order By rel.fraBLOB.Tipo, rel.Ordine
-                            Select rel.fraBLOB).ToArray(Of EntityBase)()
+                            Select rel.fraBLOB).Cast(Of EntityBase)().ToArray()
 
                 Dim eBlob As Nodes.NodeFolder.FolderEntity = Nothing
                 Select Case nParent.GroupName
@@ -708,7 +708,7 @@ Namespace Core.UI.Tree.TreeView
                 lsEntity = (From rel In Me.Context.relItemFraBlob.Local
                             Where rel.fraBLOB IsNot Nothing AndAlso rel.GUIDP_Item = nParent.GUIDParent AndAlso rel.fraBLOB.CI = nParent.GroupName AndAlso rel.fraBLOB.Tipo = nParent.Tag.ToString
                             Order By rel.Ordine
-                            Select rel.fraBLOB).ToArray(Of EntityBase)()
+                            Select rel.fraBLOB).Cast(Of EntityBase)().ToArray()
             End If
 
             Return lsEntity
@@ -879,7 +879,7 @@ Namespace Core.UI.Tree.TreeView
 
             ' NodeIcon
             Me.ncIconIndex.ImageList = Me.SmallImageList
-            Me.ncIconIndex.LocaleImageList = absIconManager.Current.LibraryLocale(enIconSize.Small)
+            Me.ncIconIndex.LocaleImageList = absIconManager.Current.LibraryLocale(enIconSize.Size16x16)
         End Sub
 
 #End Region

@@ -1,0 +1,28 @@
+' Missing type of the first commit, written from its caller (ADR's classification wizard frmCALVIVANClass, which
+' reaches it by its full name Jallavik.ADR.Core.UI.ucClassBase): the classification panel of the wizard's first page.
+' It classifies on the grids of the advanced panel (ucClassAva: waste code, then substance) and reports each step
+' reached: eAggiornaRiepilogo after a waste code (the physical state comes next) and after a substance (the
+' classification is complete). eRequestAva asks the wizard for the advanced panel.
+Imports Jallavik.ADR.Core.UI.Enums
+
+Namespace Core.UI
+
+    Public Class ucClassBase
+        Inherits ucClassAva
+
+        Public Event eAggiornaRiepilogo(ByVal byPasso As enStepType)
+        Public Event eRequestAva()
+
+        Protected Overrides Sub OnCALVIVANSelectionDetails(ByVal dicValues As Dictionary(Of enCALVIVANColIndex, Object))
+            MyBase.OnCALVIVANSelectionDetails(dicValues)
+            RaiseEvent eAggiornaRiepilogo(enStepType.P2BisognaScegliereStatoFisico)
+        End Sub
+
+        Protected Overrides Sub OnONUSelectionDetails(ByVal dicValues As Dictionary(Of enONUColIndex, Object))
+            MyBase.OnONUSelectionDetails(dicValues)
+            RaiseEvent eAggiornaRiepilogo(enStepType.P6ClassificazioneFinita)
+        End Sub
+
+    End Class
+
+End Namespace
