@@ -21,13 +21,13 @@ Partial Public Class frmProVRSchedaARCampoSCX
       Controls.SetChildIndex(panTitolo, 2)
 
       ' Aggiungere il codice di inizializzazione dopo la chiamata a InitializeComponent()
-      If Not App.BaseApp.DesignMode Then
-         App.BaseApp.FixDefaultFont(Controls)
+      If Not Framework.App.BaseApp.DesignMode Then
+         Framework.App.BaseApp.FixDefaultFont(Controls)
 
          ' With no local reference tables, the three combos stay unbound and the statistics grid
          ' is never added to P3.
-         If App.BaseApp.Current.LocaleDataSet.Tables.Count > 0 Then
-            bsLocaleStato.DataSource = App.BaseApp.Current.LocaleDataSet
+         If Framework.App.BaseApp.Current.LocaleDataSet.Tables.Count > 0 Then
+            bsLocaleStato.DataSource = Framework.App.BaseApp.Current.LocaleDataSet
             bsLocaleStato.DataMember = "StatoSchemaCampo"
             comStato.DisplayMember = "DS"
             comStato.ValueMember = "CI"
@@ -35,13 +35,13 @@ Partial Public Class frmProVRSchedaARCampoSCX
             ' with the right columns.
             comStato.DataSource = bsLocaleStato
 
-            bsLocaleTipo.DataSource = App.BaseApp.Current.LocaleDataSet
+            bsLocaleTipo.DataSource = Framework.App.BaseApp.Current.LocaleDataSet
             bsLocaleTipo.DataMember = "TipoSchemaCampo"
             comTipo.DisplayMember = "DS"
             comTipo.ValueMember = "CI"
             comTipo.DataSource = bsLocaleTipo
 
-            bsLocaleFormato.DataSource = App.BaseApp.Current.LocaleDataSet
+            bsLocaleFormato.DataSource = Framework.App.BaseApp.Current.LocaleDataSet
             bsLocaleFormato.DataMember = "FormatoSchemaCampo"
             comFormato.DisplayMember = "DS"
             comFormato.ValueMember = "CI"
@@ -101,27 +101,27 @@ Partial Public Class frmProVRSchedaARCampoSCX
    Protected Overrides Sub proUpdateTitle()
       Dim sTitle As String = "Proprietà campo {0}"
       Dim sCI As String = If(isNew, String.Empty, CI)
-      sTitle = App.BaseApp.GetStringFormat(sTitle, sCI)
+      sTitle = Framework.App.BaseApp.GetStringFormat(sTitle, sCI)
       Text = sTitle
    End Sub
 #End Region
 
 #Region "Errori"
    Protected Overrides Function proERRUnsaved() As Boolean
-      Return App.BaseApp.Current.EventMan.Generate(12350, CI)
+      Return Framework.App.BaseApp.Current.EventMan.Generate(12350, CI)
    End Function
    Protected Overrides Function proERRValidation(ByVal sDettagli As String) As Boolean
-      Return App.BaseApp.Current.EventMan.Generate(12360, sDettagli)
+      Return Framework.App.BaseApp.Current.EventMan.Generate(12360, sDettagli)
    End Function
    Protected Overrides Function proERRUpdateItem(ByVal ex As Exception) As Boolean
       ' A null exception raises its own event. The concurrency test must stay before the general
       ' branch, because any exception would match that.
       If ex Is Nothing Then
-         Return App.BaseApp.Current.EventMan.Generate(12345, CI)
+         Return Framework.App.BaseApp.Current.EventMan.Generate(12345, CI)
       ElseIf TypeOf (ex) Is DBConcurrencyException Then
-         Return App.BaseApp.Current.EventMan.Generate(12347, ex, CI)
+         Return Framework.App.BaseApp.Current.EventMan.Generate(12347, ex, CI)
       Else
-         Return App.BaseApp.Current.EventMan.Generate(12346, ex, CI)
+         Return Framework.App.BaseApp.Current.EventMan.Generate(12346, ex, CI)
       End If
    End Function
 #End Region

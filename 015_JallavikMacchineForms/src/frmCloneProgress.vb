@@ -60,23 +60,23 @@ Public Class frmCloneProgress : Implements IAppWinStyle
 
       Select Case command.OperationState
 
-         Case DataObjectCommandClone.enCloneOperationState.LoadData
+         Case enCloneOperationState.LoadData
             Me.proSafeSetLabel(labMessage, BaseApp.GetString("Caricamento dati dal database..."))
             Me.proSafeSetLabel(labJunk, BaseApp.GetString("Caricamento dati dal database..."))
-         Case DataObjectCommandClone.enCloneOperationState.SaveOnDB
+         Case enCloneOperationState.SaveOnDB
             Me.proSafeSetLabel(labMessage, BaseApp.GetString("Salvataggio dati sul database..."))
             Me.proSafeSetLabel(labJunk, BaseApp.GetString("Salvataggio dati sul database..."))
-         Case DataObjectCommandClone.enCloneOperationState.SaveCopyAll
+         Case enCloneOperationState.SaveCopyAll
             Me.proSafeSetLabel(labMessage, BaseApp.GetString("Copia in corso..."))
             Me.proSafeSetLabel(labJunk, BaseApp.GetString("Copia elementi in corso..."))
-         Case DataObjectCommandClone.enCloneOperationState.Canceled
+         Case enCloneOperationState.Canceled
             Me.proSafeSetLabel(labMessage, BaseApp.GetString("Operazione annullata"))
             Me.proSafeSetLabel(labJunk, BaseApp.GetString("Operazione annullata"))
             BaseApp.Current.EventMan.Generate(2504)
             BaseApp.Current.EventMan.Display()
             RaiseEvent eCancelled()
             Me.DialogResult = Windows.Forms.DialogResult.Cancel
-         Case DataObjectCommandClone.enCloneOperationState.Finished
+         Case enCloneOperationState.Finished
             Me.proSafeSetLabel(labMessage, BaseApp.GetString("Operazione completata"))
             Me.proSafeSetLabel(labJunk, BaseApp.GetString("Operazione completata"))
             BaseApp.Current.EventMan.Generate(2501)
@@ -201,7 +201,7 @@ Public Class frmCloneProgress : Implements IAppWinStyle
 
 #Region " IAppWin Implementation "
 
-   Public Overridable Property Icon32 As Image Implements IAppWin.Icon32
+   Public Overridable Property Icon32 As Image
       Get
          Return Me.picIco.BackgroundImage
       End Get

@@ -22,7 +22,7 @@ Partial Public Class frmDocAS
 
 #Region " Events "
 
-    Public Shadows Custom Event SelectedVRChanged As EventHandler(Of EventArgs(Of cemfuDataSet.docFTASSchedaVRRow))
+    Public Shadows Custom Event SelectedVRChanged As EventHandler(Of EventArgs(Of cemfuDataSet.docFTASSchedaVRRow)) Implements Core.WinManager.Interfaces.IWinManagerReferenceSelection(Of cemfuDataSet.docFTASSchedaVRRow).SelectedRowChanged
         AddHandler(ByVal value As EventHandler(Of EventArgs(Of cemfuDataSet.docFTASSchedaVRRow)))
             ' The handler list is keyed by the string literal "SelectedVRChanged".
             ' EventHandlerList compares keys by reference, so this works only because identical
@@ -316,11 +316,11 @@ Partial Public Class frmDocAS
         End Set
     End Property
 
-    Public Property SelectedNode() As Core.Content.clNodoNorma
+    Public Property SelectedNode() As clNodoNorma
         Get
             Return nSelectedNode
         End Get
-        Set(ByVal Value As Core.Content.clNodoNorma)
+        Set(ByVal Value As clNodoNorma)
             nSelectedNode = Value
             If nSelectedNode Is Nothing Then
             Else

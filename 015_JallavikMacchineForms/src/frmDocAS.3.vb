@@ -57,7 +57,7 @@ Partial Public Class frmDocAS
 	''' Setting a row first ends any grid edit in progress, so pending cell values are committed
 	''' before the selection moves. Reassigning the same row does not raise OnSelectedVRChanged.
 	''' </summary>
-	Private Property IWinManagerReferenceSelection_SelectedRow As cemfuDataSet.docFTASSchedaVRRow Implements IWinManagerReferenceSelection(Of cemfuDataSet.docFTASSchedaVRRow).SelectedRow
+	Private Property SelectedRow As cemfuDataSet.docFTASSchedaVRRow Implements IWinManagerReferenceSelection(Of cemfuDataSet.docFTASSchedaVRRow).SelectedRow
 		Get
 			Return Me.rowSelectedVR
 		End Get
@@ -371,14 +371,14 @@ Partial Public Class frmDocAS
 					boOK = False
 				End If
 				If boOK Then
-					rowS = Me.cBlob.FileStats.Stats.FindByID(clFileInfo.enInfoType.Ext.ToString)
+					rowS = Me.cBlob.FileStats.Stats.FindByID(clFileInfo.enInfoType.FileExtension.ToString)
 					Dim sNameLoc As String = String.Empty
 					Dim sExtLoc As String = String.Empty
 					Dim sTypeLoc As String = String.Empty
 
 					If boFileName Then
-						Dim rowSName As clFileStats.StatsRow = Me.cBlob.FileStats.Stats.FindByID(clFileInfo.enInfoType.Base.ToString)
-						Dim rowSType As clFileStats.StatsRow = Me.cBlob.FileStats.Stats.FindByID(clFileInfo.enInfoType.DatFile.ToString)
+						Dim rowSName As clFileStats.StatsRow = Me.cBlob.FileStats.Stats.FindByID(clFileInfo.enInfoType.FileName.ToString)
+						Dim rowSType As clFileStats.StatsRow = Me.cBlob.FileStats.Stats.FindByID(clFileInfo.enInfoType.FileType.ToString)
 
 						' Chiedere al CallerWindow...
 						sNameLoc = If(rowSName Is Nothing, String.Empty, rowSName.PropertyValue)

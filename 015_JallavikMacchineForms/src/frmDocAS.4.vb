@@ -86,7 +86,7 @@ Partial Public Class frmDocAS
             End If
         Catch ex As Exception
             bSuccess = False
-            Core.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
         Return bSuccess
     End Function
@@ -119,7 +119,7 @@ Partial Public Class frmDocAS
             End If
         Catch ex As Exception
             bSuccess = False
-            Core.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         Finally
             AddHandler txtNormeA.TextChanged, AddressOf txtNorme_TextChanged
             AddHandler txtNormeBC.TextChanged, AddressOf txtNorme_TextChanged
@@ -165,10 +165,10 @@ Partial Public Class frmDocAS
                     rowValue = rowValutazione
                     If Not rowValutazione.IsCINull Then
                         newItem.Text = rowValutazione.CI
-                        newItem.ToolTipText = BaseApp.GetStringFormat("Valutazione requisito '{0}'", rowValutazione.CI)
+                        newItem.ToolTipText = Framework.App.BaseApp.GetStringFormat("Valutazione requisito '{0}'", rowValutazione.CI)
                     Else
                         newItem.Text = CStr(iCounter)
-                        newItem.ToolTipText = BaseApp.GetStringFormat("Valutazione requisito '{0}'", iCounter.ToString)
+                        newItem.ToolTipText = Framework.App.BaseApp.GetStringFormat("Valutazione requisito '{0}'", iCounter.ToString)
                     End If
                     newItem.Tag = rowValutazione
                     If bIstanza Then tabVR.Items.Insert(iCounter, newItem)
@@ -195,7 +195,7 @@ Partial Public Class frmDocAS
             End If
         Catch ex As Exception
             bSuccess = False
-            Core.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         Finally
             ' ResumeLayout sits in Finally so layout resumes even after an exception.
             tabVR.ResumeLayout()
@@ -306,7 +306,7 @@ Partial Public Class frmDocAS
                     strValue = strRTFBefore & RTFGenerator.GetVRFieldRequisiti(SelectedRow, False) & strRTFAfter
             End Select
         End If
-        grdVR.set_CellValue(iCampo, strValue)
+        grdVR.CellValue(iCampo) = strValue
     End Sub
     ''' <summary>
     ''' Refreshes every grid field, or clears all of them when no assessment row is selected.
@@ -327,18 +327,18 @@ Partial Public Class frmDocAS
             priRefreshVRDetails(enASFieldTypes.Requisiti)
             priRefreshVRDetails(enASFieldTypes.Annotazioni)
         Else
-            grdVR.set_CellValue(enASFieldTypes.Condizioni, String.Empty)
-            grdVR.set_CellValue(enASFieldTypes.IndicazioniManuale, String.Empty)
-            grdVR.set_CellValue(enASFieldTypes.LocalizzazionePericolo, String.Empty)
-            grdVR.set_CellValue(enASFieldTypes.NoteValutazioneRischioResiduo, String.Empty)
-            grdVR.set_CellValue(enASFieldTypes.Pericoli, String.Empty)
-            grdVR.set_CellValue(enASFieldTypes.Provvedimenti, String.Empty)
-            grdVR.set_CellValue(enASFieldTypes.ValutazioneRischioResiduo, String.Empty)
-            grdVR.set_CellValue(enASFieldTypes.Segnaletica, String.Empty)
-            grdVR.set_CellValue(enASFieldTypes.ValutazioneRischioIniziale, String.Empty)
-            grdVR.set_CellValue(enASFieldTypes.ValutazioneRischioFinale, String.Empty)
-            grdVR.set_CellValue(enASFieldTypes.Requisiti, String.Empty)
-            grdVR.set_CellValue(enASFieldTypes.Annotazioni, String.Empty)
+            grdVR.CellValue(enASFieldTypes.Condizioni) = String.Empty
+            grdVR.CellValue(enASFieldTypes.IndicazioniManuale) = String.Empty
+            grdVR.CellValue(enASFieldTypes.LocalizzazionePericolo) = String.Empty
+            grdVR.CellValue(enASFieldTypes.NoteValutazioneRischioResiduo) = String.Empty
+            grdVR.CellValue(enASFieldTypes.Pericoli) = String.Empty
+            grdVR.CellValue(enASFieldTypes.Provvedimenti) = String.Empty
+            grdVR.CellValue(enASFieldTypes.ValutazioneRischioResiduo) = String.Empty
+            grdVR.CellValue(enASFieldTypes.Segnaletica) = String.Empty
+            grdVR.CellValue(enASFieldTypes.ValutazioneRischioIniziale) = String.Empty
+            grdVR.CellValue(enASFieldTypes.ValutazioneRischioFinale) = String.Empty
+            grdVR.CellValue(enASFieldTypes.Requisiti) = String.Empty
+            grdVR.CellValue(enASFieldTypes.Annotazioni) = String.Empty
         End If
 #Enable Warning BC42016
     End Sub
@@ -385,7 +385,7 @@ Partial Public Class frmDocAS
                 End If
             Catch ex As Exception
                 strFiltroValutazione = String.Empty
-                Core.BaseApp.Current.GlobalLogger.Append(ex)
+                Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
             End Try
 
             ' The NodoSX ascending order is required by the stack placement below. An empty filter
@@ -453,7 +453,7 @@ Partial Public Class frmDocAS
                 End If
             Next
         Catch ex As Exception
-            Core.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         Finally
             tvStruttura.ResumeLayout()
             ' Previous and next navigation, both buttons and menu items, are enabled only when at
@@ -543,7 +543,7 @@ Partial Public Class frmDocAS
             End If
             priRefreshCounters(iOldValue, nNodo.ImageIndex)
         Catch ex As Exception
-            Core.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
         Return bCancellato
     End Function

@@ -31,7 +31,7 @@ Partial Public Class frmDocAS
  ''' The update command also saves these related tables along with the document; a table left out
  ''' of this list is not part of that save.
  ''' </summary>
- Private Sub frmDocAS_eUpdate(ByVal sender As Object, ByVal e As Jallavik.DataObjects.Library.FactoryConsumerOperationEventArgs) Handles Me.eUpdate
+ Private Sub frmDocAS_eUpdate(ByVal sender As Object, ByVal e As Jallavik.DataObjects.Library.Events.FactoryConsumerOperationEventArgs) Handles Me.eUpdate
   e.Command.ChildTables.Add("FascicoloTecnico")
   e.Command.ChildTables.Add("Norma")
   e.Command.ChildTables.Add("docFTASScheda")
@@ -43,6 +43,46 @@ Partial Public Class frmDocAS
   e.Command.ChildTables.Add("relVRRequisito")
   e.Command.ChildTables.Add("relRTFAllegato")
   e.Command.ChildTables.Add("fraBLOB")
+ End Sub
+
+ ''' <summary>
+ ''' The load command brings the document's file, norm, requirements (with the group view that
+ ''' frmDocAS_Load lists in the group filter), cards, VR rows and their hazards, signs, blobs and the
+ ''' report header; relRTFAllegato is saved by frmDocAS_eUpdate but has no load step in docFTAS.
+ ''' </summary>
+ Private Sub frmDocAS_eSync(ByVal sender As Object, ByVal e As FactoryConsumerOperationEventArgs) Handles Me.eSync
+  e.Command.ChildTables.Add("FascicoloTecnico")
+  e.Command.ChildTables.Add("Norma")
+  e.Command.ChildTables.Add("Requisito")
+  e.Command.ChildTables.Add("docFTASScheda")
+  e.Command.ChildTables.Add("docFTASSchedaVR")
+  e.Command.ChildTables.Add("norPericolo")
+  e.Command.ChildTables.Add("relVRPericolo")
+  e.Command.ChildTables.Add("norCartello")
+  e.Command.ChildTables.Add("relVRCartello")
+  e.Command.ChildTables.Add("relVRRequisito")
+  e.Command.ChildTables.Add("fraBLOB")
+  e.Command.ChildTables.Add("ReportHeaderViewer")
+ End Sub
+
+ ''' <summary>
+ ''' After the load the document row gives SelectedDocument (CI, language and Tipologia, which
+ ''' priGetDS and the report key need), and the report manager is created for "docFTAS" or, for a
+ ''' check list, "docFTAS.CKL"; frmDocAS_FormClosed detaches its handler.
+ ''' </summary>
+ Private Sub frmDocAS_eAfterSync(ByVal sender As Object, ByVal e As FactoryConsumerCancelEventArgs) Handles Me.eAfterSync
+  Try
+   Dim dsAS As cemfuDataSet = CType(ConsumerDataSource, cemfuDataSet)
+   Dim rowAS As cemfuDataSet.docFTASRow = dsAS.docFTAS.FindByGUID(Parameters.ObjectGUID)
+
+   SelectedDocument = If(rowAS Is Nothing, Nothing, rowAS.FascicoloTecnicoRow)
+
+   MyBase.ReportManager = New Global.Jallavik.Macchine.Reports.clReportMan(If(Tipologia = "CKL", DataMemberTable & ".CKL", DataMemberTable),
+                                                                        If(String.IsNullOrEmpty(BaseApp.Localisation), "it", BaseApp.Localisation.ToLowerInvariant()))
+   AddHandler ReportManager.ePreparingDataForReport, AddressOf ReportManager_ePreparingDataForReport
+  Catch ex As Exception
+   BaseApp.Current.GlobalLogger.Append(ex)
+  End Try
  End Sub
 
 #Region "Form generale"

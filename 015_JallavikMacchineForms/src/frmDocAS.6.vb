@@ -145,6 +145,38 @@ Partial Public Class frmDocAS
         BaseApp.FixDefaultFont(Me.Controls)
     End Sub
 
+    ''' <summary>
+    ''' The largest picture, in bytes, that may be attached to a VR row: the current user's setting,
+    ''' else the system's, else no limit. A failure is logged and leaves the limit unread (-1).
+    ''' </summary>
+    Private Sub priInitPictureMaxSizeByte()
+        Try
+            Dim sVal As String = clUtente.CurrentUser.Configurazione("CEM41C.docFTASSchedaVR.Immagini.Max.Byte")
+            If String.IsNullOrEmpty(sVal) OrElse Not IsNumeric(sVal) Then
+                sVal = clUtente.SystemUser.Configurazione("CEM41C.docFTASSchedaVR.Immagini.Max.Byte")
+            End If
+            Me.iPictureMaxSizeByte = If(Not String.IsNullOrEmpty(sVal) AndAlso IsNumeric(sVal), CInt(sVal), Integer.MaxValue)
+        Catch ex As Exception
+            Me.iPictureMaxSizeByte = -1
+            BaseApp.Current.GlobalLogger.Append(ex)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Whether the rich text editors of the VR grid move back to their cell when a value changes: on,
+    ''' unless the current user or the system sets the key that turns it off (any value does).
+    ''' </summary>
+    Private Sub priInitRepositionEditingControlOnValueChange()
+        Try
+            Me.boRepositionEditingControlOnValueChange = _
+                String.IsNullOrEmpty(clUtente.CurrentUser.Configurazione("CEM4221100.Editor.RepositionEditingControlOnValueChange.False")) AndAlso _
+                String.IsNullOrEmpty(clUtente.SystemUser.Configurazione("CEM4221100.Editor.RepositionEditingControlOnValueChange.False"))
+        Catch ex As Exception
+            Me.boRepositionEditingControlOnValueChange = True
+            BaseApp.Current.GlobalLogger.Append(ex)
+        End Try
+    End Sub
+
     Private Sub mnuVRDelAll_Click(sender As Object, e As EventArgs) Handles mnuVRDelAll.Click
         BaseApp.Current.EventMan.Generate(13271, New String() {CStr(SelectedNode.Scheda), SelectedNode.Text})
         If BaseApp.Current.EventMan.Display() = enMsgBoxResult.Yes Then
@@ -232,7 +264,7 @@ Partial Public Class frmDocAS
     End Sub
 
     Private Sub mnuFileExportField_Click(sender As Object, e As EventArgs)
-        Dim frm As New frmToolExportAS
+        Dim frm As New frmToolExportAS(BaseApp.Current.LocaleDataSet)
         If frm.ShowDialog() = DialogResult.OK Then
             Dim sField As String = frm.SelectedFieldText
             Dim sFileName As String = frm.FileName

@@ -29,7 +29,7 @@ Partial Public Class frmDocAS
 
 #Region " Delete "
 
-    Public Sub Delete() Implements IWinManagerReferenceWindow.Delete
+    Public Sub Delete() Implements Framework.UI.Menu.ISupportsEdit.Delete
         If CanDelete Then
             ' The user is asked to confirm only when the event is generated; it carries the sheet
             ' number and the node text.
@@ -51,14 +51,14 @@ Partial Public Class frmDocAS
 
 #Region " Properties "
 
-    Public ReadOnly Property CanShowProperties() As Boolean
+    Public ReadOnly Property CanShowProperties() As Boolean Implements Framework.UI.Menu.ISupportsEdit.CanShowProperties
         Get
             If Not EnableControls Then Return False
             Return (SelectedNode IsNot Nothing) And (SelectedRow IsNot Nothing)
         End Get
     End Property
 
-    Public Sub ShowProperties() Implements IWinManagerReferenceWindow.ShowProperties
+    Public Sub ShowProperties() Implements Framework.UI.Menu.ISupportsEdit.ShowProperties
         If CanShowProperties Then
             ' With no current row, row 0 is used. It matches no case, so tab 0 is shown, as for
             ' any unlisted row.

@@ -337,10 +337,13 @@ Partial Public Class frmDocCartello
         End Set
     End Property
 
-    Public ReadOnly Property SelectedNode() As clNodoCartello
+    Public Property SelectedNode() As clNodoCartello
         Get
             Return Me.nSelectedNode
         End Get
+        Protected Set(ByVal Value As clNodoCartello)
+            Me.nSelectedNode = Value
+        End Set
     End Property
 
     Public Property SelectedCartello() As cemfuDataSet.norCartelloRow

@@ -40,7 +40,7 @@ Partial Class frmDocCartello
         mnuNumeriRomaLower.Tag = Core.UI.enTipoNumerazione.eRoma
         mnuNumeriRomaUpper.Tag = Core.UI.enTipoNumerazione.eRomaUpper
 
-        If Not Framework.App.BaseApp.DesignMode() Then
+        If Not Framework.App.BaseApp.DesignMode Then
             'Setta font
             Framework.App.BaseApp.FixDefaultFont(Me.Controls)
 

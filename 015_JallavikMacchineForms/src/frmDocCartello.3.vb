@@ -509,7 +509,7 @@ Partial Public Class frmDocCartello
             If boDownloadCheck Then
 
                 'Recupero i blob legati al preview
-                Dim rowStatsFileType As clFileStats.StatsRow = BlobManager.FileStats.Stats.FindByID(clFileInfo.enInfoType.Type.ToString)
+                Dim rowStatsFileType As clFileStats.StatsRow = BlobManager.FileStats.Stats.FindByID(clFileInfo.enInfoType.FileExtension.ToString)
                 Dim rowStatsFilePath As clFileStats.StatsRow = BlobManager.FileStats.Stats.FindByID("FS.URL")
 
                 ' Without a type entry in the file stats, the temporary file gets the .CAR
@@ -781,6 +781,67 @@ Partial Public Class frmDocCartello
         Next
 
         Me.IsTreeModi = False
+
+    End Sub
+
+    ''' <summary>
+    ''' Writes one node and its branch back to norCartello as nested intervals: iSX runs across the
+    ''' whole tree (NodoSX on entry, NodoDX after the children) and iDX keeps the last NodoDX written.
+    ''' A node without a row gets a new one in the working language. A CI typed on the node is
+    ''' stored as customised, otherwise the computed index is stored.
+    ''' </summary>
+    Private Sub priSetDS(ByRef rKeyMaster As cemfuDataSet, ByRef nNodo As clNodoCartello, ByRef iSX As Integer, ByRef iDX As Integer)
+
+        Dim boAddNode As Boolean = False
+        Dim rTable As cemfuDataSet.norCartelloDataTable = rKeyMaster.norCartello
+        Dim rRow As cemfuDataSet.norCartelloRow = rTable.FindByGUID(nNodo.GUID)
+
+        If rRow Is Nothing Then
+            rRow = rTable.NewnorCartelloRow
+            rRow.GUID = nNodo.GUID
+            rRow.SYS = False
+            If String.IsNullOrEmpty(BaseApp.Localisation) Then
+                rRow.Localizzazione = "IT"
+            Else
+                rRow.Localizzazione = BaseApp.Localisation.ToUpperInvariant
+            End If
+            boAddNode = True
+        End If
+
+        iSX += 1
+        If rRow.IsNodoSXNull OrElse rRow.NodoSX <> iSX Then rRow.NodoSX = iSX
+        If rRow.IsTipoNull OrElse rRow.Tipo <> nNodo.GroupName Then rRow.Tipo = nNodo.GroupName
+        If rRow.IsSYSNull OrElse rRow.SYS <> nNodo.IsSYS Then rRow.SYS = nNodo.IsSYS
+
+        Dim boCIPersonalizzato As Boolean = Not String.IsNullOrEmpty(nNodo.CI)
+        Dim sCI As String = If(boCIPersonalizzato, nNodo.CI.Trim, nNodo.CompleteIndex)
+        If rTable.CIColumn.MaxLength > 0 AndAlso sCI.Length > rTable.CIColumn.MaxLength Then sCI = sCI.Substring(0, rTable.CIColumn.MaxLength)
+        If rRow.IsCINull OrElse rRow.CI <> sCI Then rRow.CI = sCI
+        If rRow.IsflCIPersonalizzatoNull OrElse rRow.flCIPersonalizzato <> boCIPersonalizzato Then rRow.flCIPersonalizzato = boCIPersonalizzato
+
+        If rRow.IsTitoloNull OrElse rRow.Titolo <> nNodo.Title Then rRow.Titolo = nNodo.Title
+        If boAddNode OrElse rRow.NumerazioneInterna <> nNodo.InnerIndex Then rRow.NumerazioneInterna = nNodo.InnerIndex
+        If boAddNode OrElse rRow.NumerazioneInternaCopia <> nNodo.InnerIndexCopy Then rRow.NumerazioneInternaCopia = nNodo.InnerIndexCopy
+        Dim sTipoNumerazione As String = CStr(CInt(nNodo.TipoNumerazione))
+        If rRow.IsTipoNumerazioneNull OrElse rRow.TipoNumerazione <> sTipoNumerazione Then rRow.TipoNumerazione = sTipoNumerazione
+        If rRow.IsSeparatoreNull OrElse rRow.Separatore <> nNodo.Separator Then rRow.Separatore = nNodo.Separator
+        If rRow.IsGruppoTematicoNull OrElse rRow.GruppoTematico <> nNodo.GruppoTematico Then rRow.GruppoTematico = nNodo.GruppoTematico
+
+        If String.IsNullOrEmpty(nNodo.Stato) Then
+            If Not rRow.IsStatoNull Then rRow.SetStatoNull()
+        ElseIf rRow.IsStatoNull OrElse rRow.Stato <> nNodo.Stato Then
+            rRow.Stato = nNodo.Stato
+        End If
+
+        For Each nFiglio As clNodoCartello In nNodo.Nodes
+            Me.priSetDS(rKeyMaster, nFiglio, iSX, iDX)
+        Next
+
+        iSX += 1
+        If rRow.IsNodoDXNull OrElse rRow.NodoDX <> iSX Then rRow.NodoDX = iSX
+        iDX = iSX
+
+        If boAddNode Then rTable.AddnorCartelloRow(rRow)
 
     End Sub
 

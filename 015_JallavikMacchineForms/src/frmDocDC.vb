@@ -598,8 +598,8 @@ Partial Class frmDocDC
     Private Function priImpostaMacchina() As Boolean
         Dim lRit As Boolean = False
         Try
-            Dim doHeader As DataObjects.Library.Interfaces.IDataObject(Of DataSet) = factory.Create(Of DataSet)("ReportHeaderViewer")
-            Using cParDC As New DataObjects.Library.DataObjectCommand("SyncReportHeaderViewer", Me.Parameters.ObjectGUID, {"ReportHeaderViewer"})
+            Dim doHeader As Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet) = factory.Create(Of DataSet)("ReportHeaderViewer")
+            Using cParDC As New Jallavik.DataObjects.Library.DataObjectCommand("SyncReportHeaderViewer", Me.Parameters.ObjectGUID, {"ReportHeaderViewer"})
                 doHeader.Fill(Me.ConsumerDataSource, cParDC)
             End Using
 
@@ -652,7 +652,7 @@ Partial Class frmDocDC
     End Function
 
     'evento di processing piu' esterno rispetto al form associato (utilizzato per eventuali chiamate in inner form)
-    Private Sub frmDocDC_eAfterSync(sender As Object, e As DataObjects.Library.Events.FactoryConsumerCancelEventArgs) Handles Me.eAfterSync
+    Private Sub frmDocDC_eAfterSync(sender As Object, e As Jallavik.DataObjects.Library.Events.FactoryConsumerCancelEventArgs) Handles Me.eAfterSync
         If Not Me.ConsumerDataSource Is Nothing AndAlso
                 TypeOf ConsumerDataSource Is Datasets.cemfuDataSet Then
             Dim rowSelected As Datasets.cemfuDataSet.docFTDCRow = CType(ConsumerDataSource, Datasets.cemfuDataSet).docFTDC.FindByGUID(Parameters.ObjectGUID)
@@ -673,7 +673,7 @@ Partial Class frmDocDC
     End Sub
 
     <Obsolete("Use OpenDOC defined in WinManager")>
-    Private Sub frmDocDC_eAfterSync_Legacy(sender As Object, e As DataObjects.Library.Events.FactoryConsumerCancelEventArgs)
+    Private Sub frmDocDC_eAfterSync_Legacy(sender As Object, e As Jallavik.DataObjects.Library.Events.FactoryConsumerCancelEventArgs)
         If Not Me.ConsumerDataSource Is Nothing AndAlso
                 TypeOf ConsumerDataSource Is Datasets.cemfuDataSet Then
             Dim dsDatiMacchina As Datasets.cemfuDataSet = CType(ConsumerDataSource, Datasets.cemfuDataSet)
@@ -734,7 +734,7 @@ Partial Class frmDocDC
     End Sub
 
     'evento di processing piu' esterno rispetto al form associato (utilizzato per eventuali chiamate in inner form)
-    Private Sub frmDocDC_eAfterUpdate(sender As Object, e As DataObjects.Library.Events.FactoryConsumerCancelEventArgs) Handles Me.eAfterUpdate
+    Private Sub frmDocDC_eAfterUpdate(sender As Object, e As Jallavik.DataObjects.Library.Events.FactoryConsumerCancelEventArgs) Handles Me.eAfterUpdate
 
         'in caso di duplicazione: una volta create le copie associate al documento
         'deve verificare se è presente una localizzazione differente rispetto a quella
@@ -767,7 +767,7 @@ Partial Class frmDocDC
         Macchine.App.DataObjectFactoryAssistant.Instance(factory).FromView(Me.ConsumerDataSource, Me.SelectedDocument)
     End Sub
 
-    Private Sub frmDocDC_eSync(sender As Object, e As DataObjects.Library.Events.FactoryConsumerOperationEventArgs) Handles Me.eSync
+    Private Sub frmDocDC_eSync(sender As Object, e As Jallavik.DataObjects.Library.Events.FactoryConsumerOperationEventArgs) Handles Me.eSync
         'aggiungi le tabelle ai dati richiesti
         e.Command.ChildTables.Add("FascicoloTecnico")
         e.Command.ChildTables.Add("docFTDCDato")
@@ -776,7 +776,7 @@ Partial Class frmDocDC
 
     End Sub
 
-    Private Sub frmDocDC_eUpdate(sender As Object, e As DataObjects.Library.Events.FactoryConsumerOperationEventArgs) Handles Me.eUpdate
+    Private Sub frmDocDC_eUpdate(sender As Object, e As Jallavik.DataObjects.Library.Events.FactoryConsumerOperationEventArgs) Handles Me.eUpdate
         'aggiungi le tabelle ai dati inviati
         e.Command.ChildTables.Add("FascicoloTecnico")
         e.Command.ChildTables.Add("docFTDCDato")
@@ -854,11 +854,11 @@ Partial Class frmDocDC
         'Imposta sempre la tabella della formula di traduzione e invalida la relativa
         'riga di relazione in modo da NON effettuare alcuna traduzione da parte della
         'fuznione di export
-        Dim cemDS As Data.DataSet = CType(Framework.App.BaseApp.Current, Macchine.App.CEMApp).LocalReportDataSource
+        Dim cemDS As System.Data.DataSet = CType(Framework.App.BaseApp.Current, Macchine.App.CEMApp).LocalReportDataSource
         ' sLocaleTableName stays empty until the report manager is created, and either table may
         ' be missing. In those cases the variable is Nothing.
-        Dim tabDC As Data.DataTable = If(cemDS.Tables.Contains(sLocaleTableName), cemDS.Tables(sLocaleTableName), Nothing)
-        Dim tabFormule As Data.DataTable = If(cemDS.Tables.Contains("LocalReportFormula"), cemDS.Tables("LocalReportFormula"), Nothing)
+        Dim tabDC As System.Data.DataTable = If(cemDS.Tables.Contains(sLocaleTableName), cemDS.Tables(sLocaleTableName), Nothing)
+        Dim tabFormule As System.Data.DataTable = If(cemDS.Tables.Contains("LocalReportFormula"), cemDS.Tables("LocalReportFormula"), Nothing)
 
         ' Without LocalReportFormula nothing is set at all, and LocaleDestination keeps whatever
         ' value it had from a previous run.

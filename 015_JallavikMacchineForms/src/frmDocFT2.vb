@@ -81,12 +81,14 @@ Public Class frmDocFT2
 
     Private cMainSplitExtender As clSplitContainerExtender
     Private cNodeSplitExtender As clSplitContainerExtender
+    Private barStruttura As barGenericTreeStructureEditToolStrip
     Private tvStruttura As System.Windows.Forms.TreeView
     Private barTitolo As System.Windows.Forms.ToolStrip
     Private txtCodice As System.Windows.Forms.ToolStripTextBox
     Private txtTitolo As System.Windows.Forms.ToolStripTextBox
     Private barBlob As System.Windows.Forms.ToolStrip
     Private panNode As System.Windows.Forms.SplitContainer
+    Private uEditorAnteprima As UI.Controls.ucRisorsaAllegataDettagliEditor
     Private uEditorOggetto As UI.Controls.ucImmagineAllegataDescrizioneEditor
     Private rtfEditorNote As rtfEditor
     Private panFSInfo As System.Windows.Forms.ToolStripStatusLabel
@@ -2608,21 +2610,21 @@ Public Class frmDocFT2
                 rowBlob.SetDSNull()
                 Try
                     Dim fxRow As clFileStats.StatsRow
-                    fxRow = Me.Blob.FileStats.Stats.FindByID(clFileInfo.enInfoType.Dimension.ToString)
+                    fxRow = Me.Blob.FileStats.Stats.FindByID(clFileInfo.enInfoType.FileSize.ToString)
                     If Not fxRow Is Nothing Then
                         fxRow.PropertyValue = CStr(rowBlob.Oggetto.Length) & " byte"
                     Else
-                        Me.Blob.FileStats.Stats.AddStatsRow(clFileInfo.enInfoType.Dimension.ToString, _
+                        Me.Blob.FileStats.Stats.AddStatsRow(clFileInfo.enInfoType.FileSize.ToString, _
                                                             "Dimensioni", CStr(rowBlob.Oggetto.Length) & " byte")
                     End If
-                    fxRow = Me.Blob.FileStats.Stats.FindByID(clFileInfo.enInfoType.LastWriteDateTime.ToString)
+                    fxRow = Me.Blob.FileStats.Stats.FindByID(clFileInfo.enInfoType.FileModificationDate.ToString)
                     If Not fxRow Is Nothing Then
                         fxRow.PropertyValue = Now.ToString
                     Else
-                        Me.Blob.FileStats.Stats.AddStatsRow(clFileInfo.enInfoType.LastWriteDateTime.ToString, _
+                        Me.Blob.FileStats.Stats.AddStatsRow(clFileInfo.enInfoType.FileModificationDate.ToString, _
                                                             "Modificato", Now.ToString)
                     End If
-                    fxRow = Me.Blob.FileStats.Stats.FindByID(clFileInfo.enInfoType.Version.ToString)
+                    fxRow = Me.Blob.FileStats.Stats.FindByID(clFileInfo.enInfoType.FileVersion.ToString)
                     If Not fxRow Is Nothing Then
                         ' The version stat becomes the stored value plus one, so "3" becomes
                         ' "4". A non-numeric value gives 1, and a missing row starts at "1".
@@ -2632,7 +2634,7 @@ Public Class frmDocFT2
                         End If
                         fxRow.PropertyValue = iVersion.ToString
                     Else
-                        Me.Blob.FileStats.Stats.AddStatsRow(clFileInfo.enInfoType.Version.ToString, _
+                        Me.Blob.FileStats.Stats.AddStatsRow(clFileInfo.enInfoType.FileVersion.ToString, _
                                                             "Versione", "1")
                     End If
                     ' The updated stats are written back to the Note.
@@ -2918,7 +2920,7 @@ Public Class frmDocFT2
                 Else
                     ' Type and name come from the shared FileStats of the displayed blob.
                     ' Without a type the content cannot be opened.
-                    Dim rowStat As clFileStats.StatsRow = Me.Blob.FileStats.Stats.FindByID(clFileInfo.enInfoType.Type.ToString)
+                    Dim rowStat As clFileStats.StatsRow = Me.Blob.FileStats.Stats.FindByID(clFileInfo.enInfoType.FileExtension.ToString)
                     If Not rowStat Is Nothing AndAlso Not rowStat.IsPropertyValueNull Then
                         sType = rowStat.PropertyValue
                     End If
@@ -3025,7 +3027,7 @@ Public Class frmDocFT2
 
                 ' The original path of a linked file is read from the stats. A missing path
                 ' and a missing file each raise their own event.
-                Dim rowStat As clFileStats.StatsRow = Me.Blob.FileStats.Stats.FindByID(clFileInfo.enInfoType.LocalPath.ToString)
+                Dim rowStat As clFileStats.StatsRow = Me.Blob.FileStats.Stats.FindByID(clFileInfo.enInfoType.FullFileName.ToString)
                 If Not rowStat Is Nothing AndAlso Not rowStat.IsPropertyValueNull Then
                     sFileName = rowStat.PropertyValue
                     If IO.File.Exists(sFileName) Then
@@ -3475,8 +3477,8 @@ Public Class frmDocFT2
 
             If boCanPerform Then
                 Dim rowFileName As clFileStats.StatsRow = Me.Blob.FileStats.Stats.FindByID(clFileInfo.enInfoType.FileName.ToString)
-                Dim rowType As clFileStats.StatsRow = Me.Blob.FileStats.Stats.FindByID(clFileInfo.enInfoType.Type.ToString)
-                Dim rowTypeDescr As clFileStats.StatsRow = Me.Blob.FileStats.Stats.FindByID(clFileInfo.enInfoType.TypeDescription.ToString)
+                Dim rowType As clFileStats.StatsRow = Me.Blob.FileStats.Stats.FindByID(clFileInfo.enInfoType.FileExtension.ToString)
+                Dim rowTypeDescr As clFileStats.StatsRow = Me.Blob.FileStats.Stats.FindByID(clFileInfo.enInfoType.FileType.ToString)
                 Dim rowFSUrl As clFileStats.StatsRow = Me.Blob.FileStats.Stats.FindByID("FS.URL")
 
                 Dim sName As String = If(rowFileName Is Nothing, _

@@ -73,7 +73,7 @@ Partial Public Class frmDocFascicoloTecnico
                         .ForeColor = SystemColors.GrayText
                     End If
 
-                    .ImageIndex = Icons.absIconManager.Current.GetIconIndexFromLibraryForRow(rwNodoROW)
+                    .ImageIndex = Framework.UI.Icons.absIconManager.Current.GetIconIndexFromLibraryForRow(rwNodoROW)
                     .SelectedImageIndex = .ImageIndex
                 End With
 
@@ -720,7 +720,7 @@ Partial Public Class frmDocFascicoloTecnico
 
 #Region " Events "
 
-    Private Sub frmDocFascicoloTecnico_eAfterSync(ByVal sender As Object, ByVal e As DataObjects.Library.FactoryConsumerCancelEventArgs) Handles Me.eAfterSync
+    Private Sub frmDocFascicoloTecnico_eAfterSync(ByVal sender As Object, ByVal e As Jallavik.DataObjects.Library.Events.FactoryConsumerCancelEventArgs) Handles Me.eAfterSync
         '--
         Me.priGetDS()
         If Me.GUIDSelected <> Guid.Empty Then
@@ -730,7 +730,7 @@ Partial Public Class frmDocFascicoloTecnico
         End If
     End Sub
 
-    Private Sub frmDocFascicoloTecnico_eAfterUpdate(ByVal sender As System.Object, ByVal e As Jallavik.DataObjects.Library.FactoryConsumerCancelEventArgs) Handles Me.eAfterUpdate
+    Private Sub frmDocFascicoloTecnico_eAfterUpdate(ByVal sender As System.Object, ByVal e As Jallavik.DataObjects.Library.Events.FactoryConsumerCancelEventArgs) Handles Me.eAfterUpdate
         '--
         If Me.Parameters.ObjectGUID <> Guid.Empty Then
             Jallavik.Framework.UI.FormManager.FormManager.Current.OnReload("Macchina", Me.Parameters.ObjectGUID)

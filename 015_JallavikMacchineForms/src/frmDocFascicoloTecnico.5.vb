@@ -284,7 +284,7 @@ Partial Public Class frmDocFascicoloTecnico
         '-------------------------------------------------------------------------------------------------------
         If frmMod Is Nothing Then
             frmMod = New frmToolFT(factory)
-            frmMod.RefreshDatiFT()
+            frmMod.Sync()
         End If
         If Not frmMod.Visible Then
             frmMod.Show(Me)

@@ -77,7 +77,7 @@ Partial Public Class frmDocFascicoloTecnico
     ' size is 8 pt.
     sEmptyRTF = "{\rtf1\ansi\ansicpg1252\deff0\deflang1040{\fonttbl{\f0\fnil\fcharset0 Tahoma;}}" + System.Environment.NewLine + "{\*\generator CEM4;}\viewkind4\uc1\pard\qj\f0\fs16\par" + System.Environment.NewLine + "}"
 
-    Me.grdPro = New ucDataListView
+    Me.grdPro = New Framework.UI.List.ucDataListView
 
     ' The grid is built here instead of in the designer, and BeginInit/EndInit bracket its setup
     ' so the properties are applied as one batch.

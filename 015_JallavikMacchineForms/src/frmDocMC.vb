@@ -28,7 +28,7 @@ Partial Public Class frmDocMC
 
     Private bsFascicoloTecnico As BindingSource = Nothing
 
-    Private WithEvents grdDati As ucDataListView
+    Private WithEvents grdDati As Framework.UI.List.ucDataListView
 
     Private cusdtDoc As ucCustomPaintTextBox = Nothing
 
@@ -683,7 +683,7 @@ Partial Public Class frmDocMC
                 cusdtDoc.ShadowText = s
             End If
 
-            grdDati = New ucDataListView
+            grdDati = New Framework.UI.List.ucDataListView
             CType(Me.grdDati, System.ComponentModel.ISupportInitialize).BeginInit()
             Me.panMain.Panel2.Controls.Add(grdDati)
             'OLV START

@@ -632,6 +632,49 @@ Partial Public Class frmDocNorma
     End Sub
 
     ''' <summary>
+    ''' Shows the selected node's requirement: its row becomes rowRequisito, its text (DS) is loaded in
+    ''' the editor with RTFTextChanged detached (and attached once afterwards), and the norm fields
+    ''' follow. A chapter shows only the code and title bar. A requirement added since the last save
+    ''' gets its row now, so that its text is kept; the tree save renumbers it with the others.
+    ''' </summary>
+    Private Function priRefreshDatiRequisito() As Boolean
+        Dim Ret As Boolean = True
+        RemoveHandler rtfEditorRequisito.RTFTextChanged, AddressOf rtfEditorRequisito_RTFTextChanged
+        Try
+            rowRequisito = Nothing
+            If nSelectedNode Is Nothing Then
+                Me.panRequisito.Visible = False
+                Me.barTitolo.Visible = False
+                Return Ret
+            End If
+
+            Dim dsNorma As cemfuDataSet = DirectCast(ConsumerDataSource, cemfuDataSet)
+            rowRequisito = dsNorma.Requisito.FindByGUID(nSelectedNode.GUID)
+            If rowRequisito Is Nothing AndAlso Not nSelectedNode.IsCapitolo AndAlso Me.EnableControls Then
+                Dim iNodoSX As Integer = 0
+                Dim iNodoDX As Integer = 0
+                priSetDS(dsNorma, nSelectedNode, iNodoSX, iNodoDX)
+                rowRequisito = dsNorma.Requisito.FindByGUID(nSelectedNode.GUID)
+            End If
+
+            Me.barTitolo.Visible = True
+            Me.panRequisito.Visible = Not nSelectedNode.IsCapitolo
+            If rowRequisito IsNot Nothing AndAlso Not nSelectedNode.IsCapitolo Then
+                Me.rtfEditorRequisito.Rtf = If(rowRequisito.IsDSNull, String.Empty, rowRequisito.DS)
+            Else
+                Me.rtfEditorRequisito.Rtf = String.Empty
+            End If
+            Ret = priRefreshDatiRequisitoNorme()
+        Catch ex As Exception
+            Ret = False
+            BaseApp.Current.GlobalLogger.Append(ex)
+        Finally
+            AddHandler rtfEditorRequisito.RTFTextChanged, AddressOf rtfEditorRequisito_RTFTextChanged
+        End Try
+        Return Ret
+    End Function
+
+    ''' <summary>
     ''' Loads the norm fields from rowRequisito with TextChanged detached, so loading does not
     ''' write back into the row. RemoveHandler on a handler that is not attached does nothing,
     ''' so the Finally block also makes the first subscription and always leaves exactly one.
@@ -840,6 +883,57 @@ Partial Public Class frmDocNorma
             priSetDS(dsNorma, Nodo, iNodoSX, iNodoDX)
         Next
         Me.IsTreeModi = False
+    End Sub
+
+    ''' <summary>
+    ''' Writes one node and its branch back to Requisito as nested intervals: iNodoSX runs across the
+    ''' whole tree (NodoSX on entry, NodoDX after the children) and iNodoDX keeps the last NodoDX
+    ''' written. A node without a row gets a new requirement of this standard. A CI typed on the node
+    ''' is stored as customised, otherwise the computed index is stored.
+    ''' </summary>
+    Private Sub priSetDS(ByRef dsNorma As cemfuDataSet, ByRef nNodo As clNodoNorma, ByRef iNodoSX As Integer, ByRef iNodoDX As Integer)
+        Dim boAddNode As Boolean = False
+        Dim tabReq As cemfuDataSet.RequisitoDataTable = dsNorma.Requisito
+        Dim rowReq As cemfuDataSet.RequisitoRow = tabReq.FindByGUID(nNodo.GUID)
+
+        If rowReq Is Nothing Then
+            rowReq = tabReq.NewRequisitoRow
+            rowReq.GUID = nNodo.GUID
+            If Me.Parameters.ObjectGUID <> Guid.Empty Then rowReq.GUIDP_Norma = Me.Parameters.ObjectGUID
+            boAddNode = True
+        End If
+
+        iNodoSX += 1
+        If rowReq.IsNodoSXNull OrElse rowReq.NodoSX <> iNodoSX Then rowReq.NodoSX = iNodoSX
+        ' Only the kind is written back: a requirement row keeps whatever non-chapter type it has.
+        If rowReq.IsTipoNull OrElse (rowReq.Tipo = "CAP") <> nNodo.IsCapitolo Then rowReq.Tipo = If(nNodo.IsCapitolo, "CAP", "REQ")
+
+        Dim boCIPersonalizzato As Boolean = Not String.IsNullOrEmpty(nNodo.CI)
+        Dim sCI As String = If(boCIPersonalizzato, nNodo.CI.Trim, nNodo.CompleteIndex)
+        If tabReq.CIColumn.MaxLength > 0 AndAlso sCI.Length > tabReq.CIColumn.MaxLength Then sCI = sCI.Substring(0, tabReq.CIColumn.MaxLength)
+        If rowReq.IsCINull OrElse rowReq.CI <> sCI Then rowReq.CI = sCI
+        If rowReq.IsflCIPersonalizzatoNull OrElse rowReq.flCIPersonalizzato <> boCIPersonalizzato Then rowReq.flCIPersonalizzato = boCIPersonalizzato
+
+        If rowReq.IsTitoloNull OrElse rowReq.Titolo <> nNodo.Title Then rowReq.Titolo = nNodo.Title
+        If rowReq.IsNumerazioneInternaNull OrElse rowReq.NumerazioneInterna <> nNodo.InnerIndex Then rowReq.NumerazioneInterna = nNodo.InnerIndex
+        If rowReq.IsNumerazioneInternaCopiaNull OrElse rowReq.NumerazioneInternaCopia <> nNodo.InnerIndexCopy Then rowReq.NumerazioneInternaCopia = nNodo.InnerIndexCopy
+        Dim sTipoNumerazione As String = CStr(CInt(nNodo.TipoNumerazione))
+        If rowReq.IsTipoNumerazioneNull OrElse rowReq.TipoNumerazione <> sTipoNumerazione Then rowReq.TipoNumerazione = sTipoNumerazione
+        If rowReq.IsSeparatoreNull OrElse rowReq.Separatore <> nNodo.Separator Then rowReq.Separatore = nNodo.Separator
+        If Not nNodo.IsCapitolo AndAlso (rowReq.IsSchedaNull OrElse rowReq.Scheda <> nNodo.Scheda) Then rowReq.Scheda = CShort(nNodo.Scheda)
+
+        For Each nFiglio As clNodoNorma In nNodo.Nodes
+            priSetDS(dsNorma, nFiglio, iNodoSX, iNodoDX)
+        Next
+
+        iNodoSX += 1
+        If rowReq.IsNodoDXNull OrElse rowReq.NodoDX <> iNodoSX Then rowReq.NodoDX = iNodoSX
+        iNodoDX = iNodoSX
+        ' The node keeps the interval it was saved with.
+        nNodo.NodoSX = rowReq.NodoSX
+        nNodo.NodoDX = rowReq.NodoDX
+
+        If boAddNode Then tabReq.AddRequisitoRow(rowReq)
     End Sub
 
     ''' <summary>

@@ -1066,6 +1066,65 @@ Partial Public Class frmDocPericolo : Inherits Jallavik.Macchine.Core.WinManager
     End Sub
 
     ''' <summary>
+    ''' Writes one node and its branch back to norPericolo as nested intervals: iNodo runs across the
+    ''' whole tree (NodoSX on entry, NodoDX after the children) and iUltimoDX keeps the last NodoDX
+    ''' written. A node without a row gets a new one in the working language. A CI typed on the node
+    ''' is stored as customised, otherwise the computed index is stored.
+    ''' </summary>
+    Private Sub priSetDS(ByRef oDS As cemfuDataSet, ByRef nNodo As clNodoPericolo, ByRef iNodo As Integer, ByRef iUltimoDX As Integer)
+        Dim boAddNode As Boolean = False
+        Dim tabPer As cemfuDataSet.norPericoloDataTable = oDS.norPericolo
+        Dim rowPer As cemfuDataSet.norPericoloRow = tabPer.FindByGUID(nNodo.GUID)
+
+        If rowPer Is Nothing Then
+            rowPer = tabPer.NewnorPericoloRow
+            rowPer.GUID = nNodo.GUID
+            rowPer.SYS = False
+            If String.IsNullOrEmpty(BaseApp.Localisation) Then
+                rowPer.Localizzazione = "IT"
+            Else
+                rowPer.Localizzazione = BaseApp.Localisation.ToUpperInvariant
+            End If
+            boAddNode = True
+        End If
+
+        iNodo += 1
+        If rowPer.IsNodoSXNull OrElse rowPer.NodoSX <> iNodo Then rowPer.NodoSX = iNodo
+        If rowPer.IsTipoNull OrElse rowPer.Tipo <> nNodo.GroupName Then rowPer.Tipo = nNodo.GroupName
+        If rowPer.IsSYSNull OrElse rowPer.SYS <> nNodo.IsSYS Then rowPer.SYS = nNodo.IsSYS
+
+        Dim boCIPersonalizzato As Boolean = Not String.IsNullOrEmpty(nNodo.CI)
+        Dim sCI As String = If(boCIPersonalizzato, nNodo.CI.Trim, nNodo.CompleteIndex)
+        If tabPer.CIColumn.MaxLength > 0 AndAlso sCI.Length > tabPer.CIColumn.MaxLength Then sCI = sCI.Substring(0, tabPer.CIColumn.MaxLength)
+        If rowPer.IsCINull OrElse rowPer.CI <> sCI Then rowPer.CI = sCI
+        If rowPer.IsflCIPersonalizzatoNull OrElse rowPer.flCIPersonalizzato <> boCIPersonalizzato Then rowPer.flCIPersonalizzato = boCIPersonalizzato
+
+        If rowPer.IsTitoloNull OrElse rowPer.Titolo <> nNodo.Title Then rowPer.Titolo = nNodo.Title
+        If boAddNode OrElse rowPer.NumerazioneInterna <> nNodo.InnerIndex Then rowPer.NumerazioneInterna = nNodo.InnerIndex
+        If boAddNode OrElse rowPer.NumerazioneInternaCopia <> nNodo.InnerIndexCopy Then rowPer.NumerazioneInternaCopia = nNodo.InnerIndexCopy
+        Dim sTipoNumerazione As String = CStr(CInt(nNodo.TipoNumerazione))
+        If rowPer.IsTipoNumerazioneNull OrElse rowPer.TipoNumerazione <> sTipoNumerazione Then rowPer.TipoNumerazione = sTipoNumerazione
+        If rowPer.IsSeparatoreNull OrElse rowPer.Separatore <> nNodo.Separator Then rowPer.Separatore = nNodo.Separator
+        If rowPer.IsGruppoTematicoNull OrElse rowPer.GruppoTematico <> nNodo.GruppoTematico Then rowPer.GruppoTematico = nNodo.GruppoTematico
+
+        If String.IsNullOrEmpty(nNodo.Stato) Then
+            If Not rowPer.IsStatoNull Then rowPer.SetStatoNull()
+        ElseIf rowPer.IsStatoNull OrElse rowPer.Stato <> nNodo.Stato Then
+            rowPer.Stato = nNodo.Stato
+        End If
+
+        For Each nFiglio As clNodoPericolo In nNodo.Nodes
+            priSetDS(oDS, nFiglio, iNodo, iUltimoDX)
+        Next
+
+        iNodo += 1
+        If rowPer.IsNodoDXNull OrElse rowPer.NodoDX <> iNodo Then rowPer.NodoDX = iNodo
+        iUltimoDX = iNodo
+
+        If boAddNode Then tabPer.AddnorPericoloRow(rowPer)
+    End Sub
+
+    ''' <summary>
     ''' Check by Preliminaries, signal to user the result
     ''' </summary>
     Private Function priDelCheck() As Boolean

@@ -12,7 +12,7 @@ Imports Jallavik.Macchine.Core.WinManager.Events
 Imports Jallavik.Framework.UI.FormManager
 Imports System.Text
 
-<App.CALVIVANWindow("UtenteConfigurazione.doc", False)> Public Class frmDocUtenteConfigurazione
+<Framework.App.CALVIVANWindow("UtenteConfigurazione.doc", False)> Public Class frmDocUtenteConfigurazione
   Inherits frmDoc
   Implements ISupportsEdit
   Implements IAppWinStyle
@@ -80,7 +80,7 @@ Imports System.Text
     args.ParentConsumer = Me
 
     ' The result is True only when the form opened and was closed with OK.
-    If FormManager.FormManager.Current.Open(args) Then
+    If Jallavik.Framework.UI.FormManager.FormManager.Current.Open(args) Then
       If args.FormResult = Windows.Forms.DialogResult.OK Then boRet = True
     End If
 
@@ -189,9 +189,9 @@ Imports System.Text
              & " OR GUIDP_Norma = @Dir2 " _
              & " OR GUIDP_Norma = @Dir3 )")
 
-      Using cn As New Data.SqlClient.SqlConnection(strConnectionString)
+      Using cn As New System.Data.SqlClient.SqlConnection(strConnectionString)
         cn.Open()
-        Using cmdUpdate As New Data.SqlClient.SqlCommand(strCommand, cn)
+        Using cmdUpdate As New System.Data.SqlClient.SqlCommand(strCommand, cn)
           ' Each of the three directive keys is resolved through GlobalGUID and bound as a
           ' parameter. The query text itself never contains a GUID.
           cmdUpdate.Parameters.AddWithValue("@Dir1", BaseApp.Current.GlobalGUID("98/37/CE"))
@@ -203,6 +203,37 @@ Imports System.Text
           BaseApp.Current.EventMan.Generate(9711, CStr(intRowCount))
         End Using
       End Using
+    Catch ex As Exception
+      BaseApp.Current.EventMan.Generate(9709, ex)
+      boSuccess = False
+    End Try
+    Return boSuccess
+  End Function
+
+  ''' <summary>
+  ''' Checks the loaded configuration: a key (Dato) stands once for each user (or once globally). Repeated keys
+  ''' keep their first row (lowest ID) and the others are removed; the number removed is reported with the
+  ''' count message of ToolsDeleteComments (9711). The removals are saved with the document.
+  ''' </summary>
+  Public Overridable Function ToolsCheckIntegrity() As Boolean
+    Dim boSuccess As Boolean = False
+    Try
+      Dim tab As DataTable = DirectCast(ConsumerDataSource, DataSet).Tables("UtenteConfigurazione")
+      Dim intRowCount As Integer = 0
+      If tab IsNot Nothing Then
+        Dim lisKeys As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
+        For Each row As DataRow In tab.Select(String.Empty, "ID ASC")
+          If row.RowState <> DataRowState.Deleted Then
+            Dim strKey As String = String.Concat(If(row.IsNull("GUIDP_Utente"), "GLOBAL", row("GUIDP_Utente").ToString), "|", If(row.IsNull("Dato"), String.Empty, row("Dato").ToString.Trim))
+            If Not lisKeys.Add(strKey) Then
+              row.Delete()
+              intRowCount += 1
+            End If
+          End If
+        Next
+      End If
+      BaseApp.Current.EventMan.Generate(9711, CStr(intRowCount))
+      boSuccess = True
     Catch ex As Exception
       BaseApp.Current.EventMan.Generate(9709, ex)
       boSuccess = False
@@ -451,7 +482,7 @@ Imports System.Text
     ' The selected row's GUID and the current Wasabi flag go to the properties form.
     Dim openArgs As New OpenProFormConsumerEventArgs("UtenteConfigurazione", grdConfig.SelectedGUID(), param) With {.ParentConsumer = Me}
         'Aperta la form come proprietà dell'utente
-        FormManager.FormManager.Current.Open(openArgs)
+        Jallavik.Framework.UI.FormManager.FormManager.Current.Open(openArgs)
   End Sub
 
   ''' <summary>
@@ -569,7 +600,7 @@ End Sub
 
 #Region "Interfaccia IAppWinStyle"
 
-    Public ReadOnly Property TitleControls As Control() Implements App.IAppWinStyle.TitleControls
+    Public ReadOnly Property TitleControls As Control() Implements Framework.App.IAppWinStyle.TitleControls
     Get
       ' panTitolo is returned so the application style can treat it as the title area.
       Return { panTitolo }

@@ -224,7 +224,7 @@ Partial Public Class frmDocVRVR1
    ''' Copying needs the inner tree focused, a selected node and an applicable card (Applicabile =
    ''' 1, not null), plus a selected row.
    ''' </summary>
-   Public Shadows ReadOnly Property CanCopy() As Boolean
+   Public Shadows ReadOnly Property CanCopy() As Boolean Implements ISupportsEditExtended.CanCopy
       Get
          Return (Me.tvStruttura.tvStruttura.Focused) AndAlso Not (tvStruttura.SelectedNode Is Nothing) _
                                                      AndAlso Not (SelectedCard Is Nothing) AndAlso Not (SelectedCard.IsApplicabileNull) _
@@ -236,7 +236,7 @@ Partial Public Class frmDocVRVR1
    ''' <summary>
    ''' Cut is allowed only where both delete and copy are.
    ''' </summary>
-   Public Shadows ReadOnly Property CanCut() As Boolean
+   Public Shadows ReadOnly Property CanCut() As Boolean Implements ISupportsEditExtended.CanCut
       Get
          Return Me.CanDelete AndAlso Me.CanCopy
       End Get
@@ -245,7 +245,7 @@ Partial Public Class frmDocVRVR1
    ''' <summary>
    ''' Unlike copy and paste, delete does not require the tree to have focus.
    ''' </summary>
-   Public Shadows ReadOnly Property CanDelete() As Boolean
+   Public Shadows ReadOnly Property CanDelete() As Boolean Implements ISupportsEditExtended.CanDelete
       Get
          If Me.EnableControls = False Then
             Return False
@@ -259,7 +259,7 @@ Partial Public Class frmDocVRVR1
    ''' Clipboard access can throw, for example when another process holds the clipboard. The
    ''' exception is logged and paste is reported as unavailable.
    ''' </summary>
-   Public Shadows ReadOnly Property CanPaste() As Boolean
+   Public Shadows ReadOnly Property CanPaste() As Boolean Implements ISupportsEditExtended.CanPaste
       Get
          Dim result As Boolean = False
 
@@ -281,19 +281,19 @@ Partial Public Class frmDocVRVR1
       End Get
    End Property
 
-   Public Shadows ReadOnly Property CanRedo() As Boolean
+   Public Shadows ReadOnly Property CanRedo() As Boolean Implements ISupportsEditExtended.CanRedo
       Get
          Return False
       End Get
    End Property
 
-   Public Shadows ReadOnly Property CanSelectAll() As Boolean
+   Public Shadows ReadOnly Property CanSelectAll() As Boolean Implements ISupportsEditExtended.CanSelectAll
       Get
          Return (Me.tvStruttura.tvStruttura.Focused)
       End Get
    End Property
 
-   Public Shadows ReadOnly Property CanShowProperties() As Boolean
+   Public Shadows ReadOnly Property CanShowProperties() As Boolean Implements ISupportsEditExtended.CanShowProperties
       Get
          If Me.EnableControls = False Then
             Return False
@@ -346,19 +346,19 @@ Partial Public Class frmDocVRVR1
       End Get
    End Property
 
-   Public Shadows ReadOnly Property CanUndo() As Boolean
+   Public Shadows ReadOnly Property CanUndo() As Boolean Implements ISupportsEditExtended.CanUndo
       Get
          Return False
       End Get
    End Property
 
-   Public Shadows ReadOnly Property RedoVisible() As Boolean
+   Public Shadows ReadOnly Property RedoVisible() As Boolean Implements ISupportsEditExtended.RedoVisible
       Get
          Return False
       End Get
    End Property
 
-   Public Shadows ReadOnly Property UndoVisible() As Boolean
+   Public Shadows ReadOnly Property UndoVisible() As Boolean Implements ISupportsEditExtended.UndoVisible
       Get
          Return False
       End Get
@@ -368,7 +368,7 @@ Partial Public Class frmDocVRVR1
    ''' Builds a separate cemfuDataSet holding the selected row, its field rows and their linked
    ''' signs, standards, hazards, requirements and RTF attachments, and puts it on the clipboard.
    ''' </summary>
-   Public Overloads Sub Copy()
+   Public Overloads Sub Copy() Implements ISupportsEditExtended.Copy
 
       Try
          '--------------------------------------------------------------------------------------------------------
@@ -469,7 +469,7 @@ Partial Public Class frmDocVRVR1
    ''' Cut removes only the selected row, while Delete removes the whole card. A row with no CI is
    ''' named with the &lt;senzanome&gt; text in the confirmation message.
    ''' </summary>
-   Public Overloads Sub Cut()
+   Public Overloads Sub Cut() Implements ISupportsEditExtended.Cut
       Dim mrRes As enMsgBoxResult
       Dim bret As Boolean = False
 
@@ -510,7 +510,7 @@ Partial Public Class frmDocVRVR1
    ''' <summary>
    ''' Deletes the whole selected card after the user confirms with Yes.
    ''' </summary>
-   Public Overloads Sub Delete()
+   Public Overloads Sub Delete() Implements ISupportsEditExtended.Delete
       Dim mrRes As enMsgBoxResult
       Dim bret As Boolean = False
 

@@ -55,7 +55,7 @@ Partial Public Class frmDocVRVR1
             SelectedRequisito = Nothing
         Else
             'ATTENZIONE --> non riesco a riciclare la Parameters perchè essendo una proprietà non inizializzata dava una null-reference-exception
-            Dim args As New OpenFormEventArgs()
+            Dim args As New OpenDocFormEventArgs(String.Empty)
             args.Parameters(enDefaultParameters.SelectedGUID.ToString()) = gGuid
             ' If no window took the selection, this document is brought to the front, its
             ' floating window first when it floats.
@@ -564,7 +564,7 @@ Partial Public Class frmDocVRVR1
 
 #Region "IWinManagerReference"
 
-    Sub ShowToolWindowARCampo(ByVal gGUIDARCampo As Guid) Implements IWinManagerReferenceWindow.ShowToolWindow
+    Sub ShowToolWindowARCampo(ByVal gGUIDARCampo As Guid)
         Dim framePicker As IWinManagerToolWindow = ToolWindowARCampo
         ' Does nothing when the tool window could not be opened.
         If Not framePicker Is Nothing Then

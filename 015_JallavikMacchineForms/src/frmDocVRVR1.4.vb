@@ -40,7 +40,7 @@ Partial Public Class frmDocVRVR1
             {"DeletePicture", AddressOf command_DeletePicture}
         }
     End Sub
-    Public ReadOnly Property CommandDelegate(sCommand As String) As EventHandler(Of EventArgs)
+    Public ReadOnly Property CommandDelegate(sCommand As String) As EventHandler(Of EventArgs) Implements IWinManagerReferenceWindow.CommandDelegate
         Get
             Dim e As EventHandler(Of EventArgs) = Nothing
             ' Returns Nothing for an unknown command, or before priInitializeTools fills the
@@ -68,7 +68,7 @@ Partial Public Class frmDocVRVR1
             RaiseEvent SelectedARChanged(Me, e)
         End If
     End Sub
-    Public Custom Event SelectedARChanged As EventHandler(Of Framework.EventArgs(Of docFTVRSchedaARRow)) Implements IWinManagerReferenceSelection(Of docFTVRSchedaARRow).RowChanged
+    Public Custom Event SelectedARChanged As EventHandler(Of Framework.EventArgs(Of docFTVRSchedaARRow)) Implements IWinManagerReferenceSelection(Of docFTVRSchedaARRow).SelectedRowChanged
         AddHandler(ByVal value As EventHandler(Of Framework.EventArgs(Of docFTVRSchedaARRow)))
             Dim e As EventHandler(Of Framework.EventArgs(Of docFTVRSchedaARRow)) = CType(Events("SelectedARChanged"), EventHandler(Of Framework.EventArgs(Of docFTVRSchedaARRow)))
             ' Handlers live in the shared Events list under "SelectedARChanged". The first goes in
@@ -102,7 +102,7 @@ Partial Public Class frmDocVRVR1
 #Region " GESTIONE AL PASSAGGIO DELL'INTERFACCIA lSupportsEditState"
     ''' <summary>Bubbling event that will be risen when controls invoke "RequestEditState"</summary>
     ''' <remarks>Private to avoid accidental invoke from derivated class</remarks>
-    Public Custom Event GettingISupportsEditState As EventHandler(Of Framework.EventArgs(Of enEditMenuState)) Implements ISupportsEditExtended.GettingEditMenuState
+    Public Custom Event GettingISupportsEditState As EventHandler(Of Framework.EventArgs(Of enEditMenuState)) Implements ISupportsEditExtended.GettingISupportsEditState
         AddHandler(ByVal value As EventHandler(Of Framework.EventArgs(Of enEditMenuState)))
             Dim e As EventHandler(Of Framework.EventArgs(Of enEditMenuState)) = CType(Events("GettingISupportsEditState"), EventHandler(Of Framework.EventArgs(Of enEditMenuState)))
             ' Handlers live in the shared Events list under "GettingISupportsEditState". The first

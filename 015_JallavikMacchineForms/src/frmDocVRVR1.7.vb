@@ -29,7 +29,6 @@ Partial Public Class frmDocVRVR1
     Implements ISupportsEditExtended,
         IWinManagerReferenceWindow,
         IWinManagerReferenceSelection(Of cemfuDataSet.docFTVRSchedaARRow)
-    Protected WithEvents ToolWindowARCampo As IWinManagerToolWindow
 
 
 #Region "Utility methods"

@@ -44,20 +44,6 @@ Partial Public Class frmDocVRVR1
 
 #Region " Private Consts "
 
-    ''' <summary>
-    ''' The same field list is used both to create the join table and to fill it. The
-    ''' FK_docFTVR_FascicoloTecnico fields are read through the parent FascicoloTecnico row and
-    ''' aliased to plain names.
-    ''' </summary>
-    Private Const DOCFTVR_VIEW_FIELDS As String = "GUID, " &
-                                               "FK_docFTVR_FascicoloTecnico.Titolo Titolo, " &
-                                               "FK_docFTVR_FascicoloTecnico.Stato Stato, " &
-                                               "FK_docFTVR_FascicoloTecnico.Tipo Tipo, " &
-                                               "FK_docFTVR_FascicoloTecnico.Revisione Revisione, " &
-                                               "GUID_Norma, Firma, Mansione, " &
-                                               "FK_docFTVR_FascicoloTecnico.CI CI, " &
-                                               "FK_docFTVR_FascicoloTecnico.DS DS, " &
-                                               "FK_docFTVR_FascicoloTecnico.Localizzazione Localizzazione"
 #End Region
 
 #Region " Private Variables "
@@ -66,7 +52,6 @@ Partial Public Class frmDocVRVR1
 
 #Region " Controls "
 
-    Protected WithEvents ToolWindowDocumentDebugger As IWinManagerToolWindow
 
 #End Region
 
@@ -113,7 +98,7 @@ Partial Public Class frmDocVRVR1
                             End Select
                         End If
 
-                        c1.KeyType = enKeyType.GUID
+                        c1.KeyType = enKeyType.Item
 
                         ' The first command always sets both Raccolte parameters, even when
                         ' GruppoTematico is empty.
@@ -162,7 +147,7 @@ Partial Public Class frmDocVRVR1
 
                             End If
 
-                            ' Builds the semicolon list that enKeyType.GUIDList expects. For
+                            ' Builds the semicolon list that enKeyType.ItemList expects. For
                             ' example, three norms give "g1;g2;g3", with two separators.
                             If sbNorme Is Nothing Then
                                 sbNorme = New StringBuilder(guidNorma.ToString)
@@ -180,7 +165,7 @@ Partial Public Class frmDocVRVR1
                                 ' the Norma, Requisito and Statistiche rows loaded by the
                                 ' first command instead of replacing them.
                                 c2.LoadParameters(String.Empty).ClearBeforeFill = False
-                                c2.KeyType = enKeyType.GUIDList
+                                c2.KeyType = enKeyType.ItemList
 
                                 ' Il Fill aggiorna mydsReport al completamento
                                 If Not String.IsNullOrEmpty(GruppoTematico) Then
@@ -207,7 +192,7 @@ Partial Public Class frmDocVRVR1
             End If
         Catch ex As Exception
             bIsOk = False
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
 
         Return bIsOk
@@ -336,7 +321,7 @@ Partial Public Class frmDocVRVR1
                         ' This changes the shared BackGroundARFillCommand. KeyValue stays set
                         ' to this scheda list until the next call.
                         .KeyValue = sbGUIDs.ToString
-                        .KeyType = enKeyType.ParentKey
+                        .KeyType = enKeyType.Parent
                     End With
 
                     BackGroundARDataObject.Fill(ConsumerDataSource, BackGroundARFillCommand)
@@ -367,7 +352,7 @@ Partial Public Class frmDocVRVR1
             End If
         Catch ex As Exception
             aResult = Nothing
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
 
         Return aResult
@@ -405,7 +390,7 @@ Partial Public Class frmDocVRVR1
 
             If longFileMaxValue = 0 Then
                 ' Se non consentita caricare l'immagine, Genera errore ed annulla caricamento
-                App.BaseApp.Current.EventMan.Generate(14301 + iErrorCodeIncrement)
+                Framework.App.BaseApp.Current.EventMan.Generate(14301 + iErrorCodeIncrement)
                 boIsMaxValueOK = False
 
             ElseIf longFileMaxValue > 0 Then
@@ -417,7 +402,7 @@ Partial Public Class frmDocVRVR1
 
                 If longFileSelected > longFileMaxValue Then
                     ' La dimensione del file supera la dimensione massima consentita. Annulla caricamento
-                    App.BaseApp.Current.EventMan.Generate(14302 + iErrorCodeIncrement, CStr(longFileMaxValue), CStr(longFileSelected))
+                    Framework.App.BaseApp.Current.EventMan.Generate(14302 + iErrorCodeIncrement, CStr(longFileMaxValue), CStr(longFileSelected))
                     boIsMaxValueOK = False
                 End If
 
@@ -430,7 +415,7 @@ Partial Public Class frmDocVRVR1
 
         Else
             ' Cancelling the dialog also raises an event (14304 plus the offset).
-            App.BaseApp.Current.EventMan.Generate(14304 + iErrorCodeIncrement)
+            Framework.App.BaseApp.Current.EventMan.Generate(14304 + iErrorCodeIncrement)
         End If
 
         Return imaResult
@@ -596,7 +581,7 @@ Partial Public Class frmDocVRVR1
 
                                                                           Else
                                                                               ' L'errore 9916 indica che l'upload non è andato a buon fine
-                                                                              App.BaseApp.Current.EventMan.Generate(9916, e.Message)
+                                                                              Framework.App.BaseApp.Current.EventMan.Generate(9916, e.Message)
                                                                           End If
 
                                                                           ' Gestisce la fine della transazione su File Sharing
@@ -618,7 +603,7 @@ Partial Public Class frmDocVRVR1
 
         Else
             ' L'errore 9915 indica che l'utente non può caricare il file su File Sharing perché non possiede le credenziali di caricamento
-            App.BaseApp.Current.EventMan.Generate(9915, FSProfile.CI)
+            Framework.App.BaseApp.Current.EventMan.Generate(9915, FSProfile.CI)
         End If
 
         Return boResult
@@ -739,7 +724,7 @@ Partial Public Class frmDocVRVR1
             End If
         Catch ex As Exception
             strResult = String.Empty
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
 
         Return strResult
@@ -774,7 +759,7 @@ Partial Public Class frmDocVRVR1
         If objVR2GUID IsNot Nothing Then
             ' With a second VR, both rows are loaded in one command as "vr1;vr2".
             e.Command.KeyValue = Parameters.ObjectGUID.ToString() & ";" & objVR2GUID.ToString()
-            e.Command.KeyType = enKeyType.GUIDList
+            e.Command.KeyType = enKeyType.ItemList
         End If
 
         e.Command.ChildTables.Add("FascicoloTecnico")
@@ -843,7 +828,7 @@ Partial Public Class frmDocVRVR1
             mydsReport.AcceptChanges()
 
         Catch ex As Exception
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
 
     End Sub
@@ -889,7 +874,7 @@ Partial Public Class frmDocVRVR1
             priViewCounter()
 
         Catch ex As Exception
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
 
     End Sub

@@ -32,7 +32,6 @@ Partial Public Class frmDocVRVR1
 
 #Region " Declarations "
 
-    Public WithEvents ContextMenuTree As ContextMenuStrip
 
 #End Region
 
@@ -44,7 +43,7 @@ Partial Public Class frmDocVRVR1
         Dim oGuidVR2 As Object = ExtraParameters("VR2.GUID")
         If Not oGuidVR2 Is Nothing Then
             e.Command.KeyValue = Parameters.ObjectGUID.ToString & ";" & oGuidVR2.ToString
-            e.Command.KeyType = enKeyType.DoubleGuid
+            e.Command.KeyType = enKeyType.ItemList
         End If
         ' These child tables are saved along with the document in this update.
         e.Command.ChildTables.Add("docFTVRScheda")

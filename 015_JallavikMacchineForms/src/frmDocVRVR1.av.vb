@@ -521,7 +521,7 @@ Partial Public Class frmDocVRVR1
         Try
             sFilterApplicabili = " Tipo = '{0}' AND Applicabile = {1} "
 
-            rowsApplicabili = CType(ConsumerDataSource.docFTVRScheda.Select(String.Format(sFilterApplicabili, sTipoModello, 1)), cemfuDataSet.docFTVRSchedaRow())
+            rowsApplicabili = CType(CType(ConsumerDataSource, cemfuDataSet).docFTVRScheda.Select(String.Format(sFilterApplicabili, sTipoModello, 1)), cemfuDataSet.docFTVRSchedaRow())
 
             Dim bRowFirstRowFound As Boolean = False
 

@@ -5,7 +5,6 @@ Imports Jallavik.Framework.App
 Imports Jallavik.Framework.Core
 Imports Jallavik.Framework.Core.Log
 Imports Jallavik.Framework.Data
-Imports Jallavik.Framework.EventArgs
 Imports Jallavik.Framework.IO
 Imports Jallavik.Framework.UI
 Imports Jallavik.Framework.UI.Menu
@@ -116,8 +115,8 @@ Partial Public Class frmDocVRVR1
     Private cRTFGenerator As clVRSchedaARPreviewRTF(Of cemfuDataSet.docFTVRSchedaARRow)
     Private cBlob As clBLOBMan
 
-    Private doBackGroundARDataObject As DataObjects.Library.Interfaces.IDataObject(Of DataSet)
-    Private cmdBackGroundARFillCommand As DataObjects.Library.DataObjectCommand
+    Private doBackGroundARDataObject As Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet)
+    Private cmdBackGroundARFillCommand As Jallavik.DataObjects.Library.DataObjectCommand
 
     Private frmToolWindowDocumentDebugger As IWinManagerToolWindow
 

@@ -131,7 +131,7 @@ Partial Public Class frmDocVRVR2
             RemoveHandler barScheda.ExecuteUICommand, AddressOf Me.frmDocVRVR2_ExecuteUICommand
 
             RemoveHandler Me.FormClosed, AddressOf Me.frmDocVRVR2_FormClosed_Commands
-            App.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
     End Sub
 
@@ -332,7 +332,7 @@ Partial Public Class frmDocVRVR2
     ''' Copy does not look at EnableControls, so users without edit rights can still copy.
     ''' IsApplicabileNull is tested before Applicabile because reading a null typed column throws.
     ''' </summary>
-    Public Overloads ReadOnly Property CanCopy() As Boolean Implements Jallavik.Framework.UI.Menu.ICommandSupplierEdit.CanCopy
+    Public Overloads ReadOnly Property CanCopy() As Boolean Implements ISupportsEditExtended.CanCopy
         Get
             If tvStruttura.tvStruttura.Focused AndAlso tvStruttura.SelectedNode IsNot Nothing AndAlso _
                 Me.SelectedCard IsNot Nothing AndAlso Not Me.SelectedCard.IsApplicabileNull AndAlso Me.SelectedCard.Applicabile = enApplicabile.SI AndAlso Me.SelectedRow IsNot Nothing Then
@@ -348,7 +348,7 @@ Partial Public Class frmDocVRVR2
     ''' <summary>
     ''' Cut needs both delete rights and a copyable selection.
     ''' </summary>
-    Public Overloads ReadOnly Property CanCut() As Boolean Implements Jallavik.Framework.UI.Menu.ICommandSupplierEdit.CanCut
+    Public Overloads ReadOnly Property CanCut() As Boolean Implements ISupportsEditExtended.CanCut
         Get
             Return Me.CanDelete AndAlso Me.CanCopy
         End Get
@@ -358,7 +358,7 @@ Partial Public Class frmDocVRVR2
     ''' Delete depends on SelectedPericolo, not on SelectedCard. Delete then decides from
     ''' SelectedCard whether to remove the card or the hazard.
     ''' </summary>
-    Public Overloads ReadOnly Property CanDelete() As Boolean Implements Jallavik.Framework.UI.Menu.ICommandSupplierEdit.CanDelete
+    Public Overloads ReadOnly Property CanDelete() As Boolean Implements ISupportsEditExtended.CanDelete
         Get
             If Not Me.EnableControls Then
                 Return False
@@ -371,7 +371,7 @@ Partial Public Class frmDocVRVR2
     ''' Clipboard calls can throw when another process holds the clipboard. The exception is logged
     ''' and paste stays disabled.
     ''' </summary>
-    Public Overloads ReadOnly Property CanPaste() As Boolean Implements Jallavik.Framework.UI.Menu.ICommandSupplierEdit.CanPaste
+    Public Overloads ReadOnly Property CanPaste() As Boolean Implements ISupportsEditExtended.CanPaste
         Get
             Dim bRet As Boolean = False
             If Not Me.EnableControls Then
@@ -383,26 +383,26 @@ Partial Public Class frmDocVRVR2
                 AndAlso Me.SelectedCard.Applicabile = enApplicabile.SI
 
             Catch ex As Exception
-                App.Current.GlobalLogger.Append(ex)
+                Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
             End Try
             Return bRet
 
         End Get
     End Property
 
-    Public Overloads ReadOnly Property CanRedo() As Boolean Implements Jallavik.Framework.UI.Menu.ICommandSupplierEdit.CanRedo
+    Public Overloads ReadOnly Property CanRedo() As Boolean Implements ISupportsEditExtended.CanRedo
         Get
             Return False
         End Get
     End Property
 
-    Public Overloads ReadOnly Property CanSelectAll() As Boolean Implements Jallavik.Framework.UI.Menu.ICommandSupplierEdit.CanSelectAll
+    Public Overloads ReadOnly Property CanSelectAll() As Boolean Implements ISupportsEditExtended.CanSelectAll
         Get
             Return tvStruttura.tvStruttura.Focused
         End Get
     End Property
 
-    Public Overloads ReadOnly Property CanShowProperties() As Boolean Implements Jallavik.Framework.UI.Menu.ICommandSupplierEdit.CanShowProperties
+    Public Overloads ReadOnly Property CanShowProperties() As Boolean Implements ISupportsEditExtended.CanShowProperties
         Get
             If Not Me.EnableControls Then
                 Return False
@@ -462,19 +462,19 @@ Partial Public Class frmDocVRVR2
         End Get
     End Property
 
-    Public Overloads ReadOnly Property CanUndo() As Boolean Implements Jallavik.Framework.UI.Menu.ICommandSupplierEdit.CanUndo
+    Public Overloads ReadOnly Property CanUndo() As Boolean Implements ISupportsEditExtended.CanUndo
         Get
             Return False
         End Get
     End Property
 
-    Public Overloads ReadOnly Property RedoVisible() As Boolean Implements Jallavik.Framework.UI.Menu.ICommandSupplierEdit.RedoVisible
+    Public Overloads ReadOnly Property RedoVisible() As Boolean Implements ISupportsEditExtended.RedoVisible
         Get
             Return False
         End Get
     End Property
 
-    Public Overloads ReadOnly Property UndoVisible() As Boolean Implements Jallavik.Framework.UI.Menu.ICommandSupplierEdit.UndoVisible
+    Public Overloads ReadOnly Property UndoVisible() As Boolean Implements ISupportsEditExtended.UndoVisible
         Get
             Return False
         End Get
@@ -484,7 +484,7 @@ Partial Public Class frmDocVRVR2
     ''' Copia gli oggetti identificati nella form come selezionati
     ''' </summary>
     ''' <remarks></remarks>
-    Public Sub Copy() Implements Jallavik.Framework.UI.Menu.ICommandSupplierEdit.Copy
+    Public Sub Copy() Implements ISupportsEditExtended.Copy
         ' Builds a standalone cemfuDataSet with the selected AR row, its field rows and each
         ' field's linked rows. Norma and Requisito contribute only their relation rows; Cartello
         ' also brings its norCartello row and image blob, and Pericolo its norPericolo row.
@@ -571,7 +571,7 @@ Partial Public Class frmDocVRVR2
                 Clipboard.SetDataObject(data)
             End If
         Catch ex As Exception
-            App.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
     End Sub
 
@@ -580,12 +580,12 @@ Partial Public Class frmDocVRVR2
     ''' Taglia gli oggetti identificati nella form come selezionati
     ''' </summary>
     ''' <remarks></remarks>
-    Public Sub Cut() Implements Jallavik.Framework.UI.Menu.ICommandSupplierEdit.Cut
+    Public Sub Cut() Implements ISupportsEditExtended.Cut
         ' The confirmation uses <senzanome> when the row has no CI.
         If CanCut Then
-            If App.Current.EventMan.Generate(14273, New String() { _
-                If(Me.SelectedRow.IsCINull, App.GetString("<senzanome>"), Me.SelectedRow.CI), Me.TVStruttura.SelectedNode.Text, Me.CI}) Then
-                If App.Current.EventMan.Display() = enMsgBoxResult.Yes Then
+            If Framework.App.BaseApp.Current.EventMan.Generate(14273, New String() { _
+                If(Me.SelectedRow.IsCINull, Framework.App.BaseApp.GetString("<senzanome>"), Me.SelectedRow.CI), Me.TVStruttura.SelectedNode.Text, Me.CI}) Then
+                If Framework.App.BaseApp.Current.EventMan.Display() = enMsgBoxResult.Yes Then
                     Dim del As Boolean = False
                     ' Copy must run before priDelSchedaAR, because once the row is deleted Copy
                     ' returns without setting the clipboard.
@@ -599,7 +599,7 @@ Partial Public Class frmDocVRVR2
                         Me.priViewPericolo(SelectedPericolo)
                     Else
                         ' On failure Display is called again without a new Generate.
-                        App.Current.EventMan.Display()
+                        Framework.App.BaseApp.Current.EventMan.Display()
                     End If
 
                 End If
@@ -612,15 +612,15 @@ Partial Public Class frmDocVRVR2
     ''' Elimina gli oggetti identificati nella form come selezionati
     ''' </summary>
     ''' <remarks></remarks>
-    Public Sub Delete() Implements Jallavik.Framework.UI.Menu.ICommandSupplierEdit.Delete
+    Public Sub Delete() Implements ISupportsEditExtended.Delete
         ' With a card selected only the card is deleted and just the selected node is reloaded.
         ' Otherwise the selected node is taken as a NodeOrderedPericolo and the whole tree is
         ' reloaded.
         If CanDelete Then
             If Me.SelectedCard IsNot Nothing Then
                 'Elimino scheda
-                If App.Current.EventMan.Generate(15170, New String() {Me.TVStruttura.SelectedNode.Text, Me.CI}) Then
-                    If App.Current.EventMan.Display() = enMsgBoxResult.Yes Then
+                If Framework.App.BaseApp.Current.EventMan.Generate(15170, New String() {Me.TVStruttura.SelectedNode.Text, Me.CI}) Then
+                    If Framework.App.BaseApp.Current.EventMan.Display() = enMsgBoxResult.Yes Then
                         Dim del As Boolean = False
                         'commando DELETE
                         '1) sbianco la scheda
@@ -631,13 +631,13 @@ Partial Public Class frmDocVRVR2
                             tvStruttura.ReloadTree(tvStruttura.SelectedNode)
                             Me.priViewPericolo(SelectedPericolo)
                         Else
-                            App.Current.EventMan.Display()
+                            Framework.App.BaseApp.Current.EventMan.Display()
                         End If
                     End If
                 End If
             Else
-                If App.Current.EventMan.Generate(15172, New String() {Me.TVStruttura.SelectedNode.Text, Me.CI}) Then
-                    If App.Current.EventMan.Display() = enMsgBoxResult.Yes Then
+                If Framework.App.BaseApp.Current.EventMan.Generate(15172, New String() {Me.TVStruttura.SelectedNode.Text, Me.CI}) Then
+                    If Framework.App.BaseApp.Current.EventMan.Display() = enMsgBoxResult.Yes Then
                         Dim del As Boolean = False
                         'commando DELETE
                         '1) sbianco la scheda
@@ -647,7 +647,7 @@ Partial Public Class frmDocVRVR2
                         If del Then
                             tvStruttura.ReloadTree()
                         Else
-                            App.Current.EventMan.Display()
+                            Framework.App.BaseApp.Current.EventMan.Display()
                         End If
                     End If
                 End If

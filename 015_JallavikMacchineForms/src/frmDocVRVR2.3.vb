@@ -159,7 +159,7 @@ Partial Public Class frmDocVRVR2
 
             End If
         Catch ex As Exception
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
     End Sub
     Public Overloads Sub Undo() Implements ISupportsEditExtended.Undo
@@ -173,7 +173,7 @@ Partial Public Class frmDocVRVR2
             Dim cInfoTemp As cemfuDataSet.norPericoloRow()
             If CanSelectAll Then
                 ' An empty filter selects every hazard, sorted by NodoSX.
-                cInfoTemp = CType(ConsumerDataSource.norPericolo.Select(String.Empty, " NodoSX "), cemfuDataSet.norPericoloRow())
+                cInfoTemp = CType(CType(ConsumerDataSource, cemfuDataSet).norPericolo.Select(String.Empty, " NodoSX "), cemfuDataSet.norPericoloRow())
                 If cInfoTemp IsNot Nothing AndAlso cInfoTemp.Length > 0 Then
                     ' Existing selections are kept, and each GUID is added only once.
                     For Each docRow As cemfuDataSet.norPericoloRow In cInfoTemp
@@ -197,7 +197,7 @@ Partial Public Class frmDocVRVR2
                 End If
             End If
         Catch ex As Exception
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
     End Sub
     Public Overloads Sub ShowProperties() Implements ISupportsEditExtended.ShowProperties
@@ -402,17 +402,17 @@ Partial Public Class frmDocVRVR2
         If sender IsNot Nothing AndAlso TypeOf sender Is cemfuDataSet.relRTFAllegatoRow Then
             Dim rowAllegato As cemfuDataSet.relRTFAllegatoRow = sender
             ' The owning field is found through the attachment's GUIDP_RTFField.
-            Dim rowAR As cemfuDataSet.docFTVRSchedaARCampoRow = ConsumerDataSource.docFTVRSchedaARCampo.FindByGUID(rowAllegato.GUIDP_RTFField)
+            Dim rowAR As cemfuDataSet.docFTVRSchedaARCampoRow = CType(ConsumerDataSource, cemfuDataSet).docFTVRSchedaARCampo.FindByGUID(rowAllegato.GUIDP_RTFField)
             e.Cancel = Not priEditPictureText(rowAR, rowAllegato, e.Value)
             If Not e.Cancel Then
                 grdAR.RefreshSchema(rowAR.GUID)
             End If
         End If
     End Sub
-    Private Sub command_DeletePicture(ByVal sender As Object, ByVal e As CancelEventArgs)
+    Private Sub command_DeletePicture(ByVal sender As Object, ByVal e As ComponentModel.CancelEventArgs)
         If sender IsNot Nothing AndAlso TypeOf sender Is cemfuDataSet.relRTFAllegatoRow Then
             Dim rowAllegato As cemfuDataSet.relRTFAllegatoRow = sender
-            Dim rowAR As cemfuDataSet.docFTVRSchedaARCampoRow = ConsumerDataSource.docFTVRSchedaARCampo.FindByGUID(rowAllegato.GUIDP_RTFField)
+            Dim rowAR As cemfuDataSet.docFTVRSchedaARCampoRow = CType(ConsumerDataSource, cemfuDataSet).docFTVRSchedaARCampo.FindByGUID(rowAllegato.GUIDP_RTFField)
             e.Cancel = Not priDeletePicture(rowAR, rowAllegato)
             If Not e.Cancel Then
                 grdAR.RefreshSchema(rowAR.GUID)
@@ -434,13 +434,13 @@ Partial Public Class frmDocVRVR2
         End If
         If rowIndex >= 0 Then
             r = grdAR.Rows(rowIndex).Cells(0)
-            Dim rowAR As cemfuDataSet.docFTVRSchedaARCampoRow = ConsumerDataSource.docFTVRSchedaARCampo.FindByGUID(r.GUID)
+            Dim rowAR As cemfuDataSet.docFTVRSchedaARCampoRow = CType(ConsumerDataSource, cemfuDataSet).docFTVRSchedaARCampo.FindByGUID(r.GUID)
             ' The picture goes through the registered AddPicture command with the field row as
             ' sender, so the same checks apply as for a direct add.
             Dim handler As EventHandler(Of EventArgs) = CommandDelegate("AddPicture")
             If handler IsNot Nothing Then
                 handler(rowAR, e)
-                If e.Cancel Then App.BaseApp.Current.EventMan.Display() 'activates the mainform if we need to display a messagebox that might be behind the form or dockedwindows.(in case of slow response)
+                If e.Cancel Then Framework.App.BaseApp.Current.EventMan.Display() 'activates the mainform if we need to display a messagebox that might be behind the form or dockedwindows.(in case of slow response)
                 ' If rtfCampo is nothing, we are in text edit mode from the grdAR ObjectListView and we can reuse the same rtfCampo, otherwise we need to cancel
                 If rtfEditor IsNot Nothing Then
                     ' From the editor the event always returns cancelled, whatever AddPicture
@@ -463,7 +463,7 @@ Partial Public Class frmDocVRVR2
             End If
             If rowIndex >= 0 Then
                 Dim r As DataGridViewGeneralCell = grdAR.Rows(rowIndex).Cells(0)
-                Dim fRow As cemfuDataSet.docFTVRSchedaARCampoRow = ConsumerDataSource.docFTVRSchedaARCampo.FindByGUID(r.GUID)
+                Dim fRow As cemfuDataSet.docFTVRSchedaARCampoRow = CType(ConsumerDataSource, cemfuDataSet).docFTVRSchedaARCampo.FindByGUID(r.GUID)
                 If fRow IsNot Nothing AndAlso Not fRow.IsTitoloNull Then
                     ' Spaces are removed and the title is upper-cased. Both quote characters are
                     ' stripped because they are the filter's delimiters.
@@ -488,7 +488,7 @@ Partial Public Class frmDocVRVR2
             End If
         Catch ex As Exception
             e.Cancel = True
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
     End Sub
     ''' <summary>
@@ -509,7 +509,7 @@ Partial Public Class frmDocVRVR2
             ' Unlike the selection variant, no dialog opens at all without a current grid row.
             If rowIndex >= 0 Then
                 Dim r As DataGridViewGeneralCell = grdAR.Rows(rowIndex).Cells(0)
-                Dim fRow As cemfuDataSet.docFTVRSchedaARCampoRow = ConsumerDataSource.docFTVRSchedaARCampo.FindByGUID(r.GUID)
+                Dim fRow As cemfuDataSet.docFTVRSchedaARCampoRow = CType(ConsumerDataSource, cemfuDataSet).docFTVRSchedaARCampo.FindByGUID(r.GUID)
 
                 'Select the model in the dialog and activate the event handler
                 frmTool = New frmToolModelli()
@@ -531,7 +531,7 @@ Partial Public Class frmDocVRVR2
 
         Catch ex As Exception
             rtfModel = String.Empty
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
         Return rtfModel
     End Function

@@ -88,7 +88,7 @@ Partial Public Class frmDocVRVR2
             }
     End Sub
 
-    Public ReadOnly Property CommandDelegate(sCommand As String) As EventHandler(Of EventArgs)
+    Public ReadOnly Property CommandDelegate(sCommand As String) As EventHandler(Of EventArgs) Implements IWinManagerReferenceWindow.CommandDelegate
         Get
             Dim value As EventHandler(Of EventArgs) = Nothing
             ' Returns Nothing when the command is unknown or when priInitializeTools has not run

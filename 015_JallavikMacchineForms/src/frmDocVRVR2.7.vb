@@ -37,7 +37,6 @@ Partial Public Class frmDocVRVR2
 
 #Region " Properties "
 
-	Protected WithEvents ToolWindowARCampo As IWinManagerToolWindow
 
 #End Region
 
@@ -384,8 +383,6 @@ Partial Public Class frmDocVRVR2
 				For Each relation As cemfuDataSet.relARCampoRequisitoRow In rowCampo.GetrelARCampoRequisitoRows
 					relation.Delete()
 				Next
-				' ToolWindowARCampo is declared WithEvents, so setting it to Nothing also
-				' detaches its event handlers.
 				ToolWindowARCampo = Nothing
 				rowCampo.Delete()
 				rtn = True

@@ -595,7 +595,7 @@ Partial Public Class frmDocVRVR2
                 ' Carica i dati della norma
                 Dim oNorma As Library.Interfaces.IDataObject(Of DataSet) = factory.Create(Of DataSet)("Norma")
                 Dim oSourceNorma As New Library.DataObjectCommand("FillNorma", guidNorma, New String() {"Norma", "Requisito", "Statistiche"})
-                oSourceNorma.KeyType = Library.Enums.enKeyType.GUID
+                oSourceNorma.KeyType = Library.Enums.enKeyType.Item
                 ' The requirements are limited by the entry's GruppoTematico, which is empty
                 ' when null.
                 With oSourceNorma.LoadParameters("Requisito")

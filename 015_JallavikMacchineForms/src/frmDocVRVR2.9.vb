@@ -29,7 +29,6 @@ Partial Public Class frmDocVRVR2
 
     'Filtro per nodo
 
-    Public WithEvents ContextMenuTree As ContextMenuStrip
 
 #End Region
 
@@ -548,6 +547,152 @@ Partial Public Class frmDocVRVR2
             End With
         End If
 
+    End Sub
+
+#End Region
+
+#Region " Event Handlers "
+
+    ''' <summary>
+    ''' A docking change drops the tool window references, as the title bar double click does in
+    ''' frmDocVRVR2_ExecuteUICommand.
+    ''' </summary>
+    Private Sub frmDocVRVR2_DockStateChanged(sender As Object, e As EventArgs) Handles Me.DockStateChanged
+        ToolWindowARCampo = Nothing
+        ToolWindowDocumentDebugger = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' The header view must exist before the load, so that eAfterSync can fill it with the same
+    ''' field list.
+    ''' </summary>
+    Private Sub frmDocVRVR2_eBeforeSync(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.eBeforeSync
+        cDsHelper.CreateJoinDataTable(DOCFTVR_VIEW, ConsumerDataSource.Tables("docFTVR"), DOCFTVR_VIEW_FIELDS)
+    End Sub
+
+    ''' <summary>
+    ''' The VR2 is loaded with its hazards and cards; a linked CR2 (the "VR1.GUID" the WinManager
+    ''' hands over) comes in the same command as "vr2;cr2". The AR cards, fields, their relations
+    ''' and blobs are loaded up front only in FOREGROUND mode; in BACKGROUND mode
+    ''' priLoadPericoloSchede loads them per hazard.
+    ''' </summary>
+    Private Sub frmDocVRVR2_eSync(sender As Object, e As FactoryConsumerOperationEventArgs) Handles Me.eSync
+
+        Dim objVR1GUID As Object = ExtraParameters("VR1.GUID")
+
+        If objVR1GUID IsNot Nothing Then
+            e.Command.KeyValue = Parameters.ObjectGUID.ToString() & ";" & objVR1GUID.ToString()
+            e.Command.KeyType = enKeyType.ItemList
+        End If
+
+        e.Command.ChildTables.Add("FascicoloTecnico")
+        e.Command.ChildTables.Add("docFTEsterno")
+        e.Command.ChildTables.Add("norPericolo")
+        e.Command.ChildTables.Add("docFTVRScheda")
+        e.Command.ChildTables.Add("relVRSchedaPericolo")
+        e.Command.ChildTables.Add("relVRSchedaRequisito")
+
+        If SyncMode = "FOREGROUND" Then
+            e.Command.ChildTables.Add("docFTVRSchedaAR")
+            e.Command.ChildTables.Add("docFTVRSchedaARCampo")
+            e.Command.ChildTables.Add("relARCampoCartello")
+            e.Command.ChildTables.Add("relARCampoNorma")
+            e.Command.ChildTables.Add("relARCampoPericolo")
+            e.Command.ChildTables.Add("relARCampoRequisito")
+            e.Command.ChildTables.Add("norCartello")
+            e.Command.ChildTables.Add("relRTFAllegato")
+            e.Command.ChildTables.Add("fraBLOB")
+            e.Command.LoadParameters("fraBLOB").Configuration("Lite") = "LITE"
+        End If
+
+        e.Command.ChildTables.Add("ReportHeaderViewer")
+
+    End Sub
+
+    ''' <summary>
+    ''' VR2 and its CR2 are selected first, then the header view is filled, then SelectedDocument
+    ''' is set, since priLoadNorma reads the CR2's norm. AcceptChanges runs last, so the rows loaded
+    ''' here are not pending changes.
+    ''' </summary>
+    Private Sub frmDocVRVR2_eAfterSync(sender As Object, e As FactoryConsumerCancelEventArgs) Handles Me.eAfterSync
+
+        Try
+            Dim mydsReport As cemfuDataSet = CType(ConsumerDataSource, cemfuDataSet)
+            Dim objVR1GUID As Object = ExtraParameters("VR1.GUID")
+
+            SelectedVR2 = mydsReport.docFTVR.FindByGUID(Parameters.ObjectGUID)
+
+            If objVR1GUID IsNot Nothing Then
+                SelectedVR1 = mydsReport.docFTVR.FindByGUID(CType(objVR1GUID, Guid))
+            End If
+
+            cDsHelper.InsertJoinIntoDataTable(ConsumerDataSource.Tables(DOCFTVR_VIEW), mydsReport.docFTVR, DOCFTVR_VIEW_FIELDS)
+
+            SelectedDocument = If(SelectedVR2 Is Nothing, Nothing, SelectedVR2.FascicoloTecnicoRow)
+
+            priLoadNorma()
+
+            MyBase.ReportManager = New Global.Jallavik.Macchine.Reports.clReportMan(String.Format("{0}.{1}", DataMemberTable, Tipo),
+                                                   If(String.IsNullOrEmpty(BaseApp.Localisation), "it", BaseApp.Localisation.ToLowerInvariant()))
+            AddHandler ReportManager.ePreparingDataForReport, AddressOf ReportManager_ePreparingDataForReport
+
+            ReportManager.InitAutorizzazioni(14034, 14035, AutorizzazioneUtente)
+
+            mydsReport.AcceptChanges()
+
+        Catch ex As Exception
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    ''' The update saves the VR2 (with its CR2, keyed "vr2;cr2") and the tables the card editing
+    ''' changes.
+    ''' </summary>
+    Private Sub frmDocVRVR2_eUpdate(sender As Object, e As FactoryConsumerOperationEventArgs) Handles Me.eUpdate
+
+        Dim objVR1GUID As Object = ExtraParameters("VR1.GUID")
+
+        If objVR1GUID IsNot Nothing Then
+            e.Command.KeyValue = Parameters.ObjectGUID.ToString() & ";" & objVR1GUID.ToString()
+            e.Command.KeyType = enKeyType.ItemList
+        End If
+
+        e.Command.ChildTables.Add("docFTVRScheda")
+        e.Command.ChildTables.Add("relVRSchedaPericolo")
+        e.Command.ChildTables.Add("relVRSchedaRequisito")
+        e.Command.ChildTables.Add("docFTVRSchedaAR")
+        e.Command.ChildTables.Add("docFTVRSchedaARCampo")
+        e.Command.ChildTables.Add("relARCampoCartello")
+        e.Command.ChildTables.Add("relARCampoNorma")
+        e.Command.ChildTables.Add("relARCampoPericolo")
+        e.Command.ChildTables.Add("relARCampoRequisito")
+        e.Command.ChildTables.Add("norPericolo")
+        e.Command.ChildTables.Add("relRTFAllegato")
+        e.Command.ChildTables.Add("fraBLOB")
+        e.Command.ChildTables.Add("norCartello")
+
+        priViewCounter()
+
+    End Sub
+
+    ''' <summary>
+    ''' The tree is rooted at the VR2's hazard; its second column shows the header of the card
+    ''' model's requirement or hazard field.
+    ''' </summary>
+    Private Sub frmDocVRVR2_Load(sender As Object, e As EventArgs) Handles Me.Load
+        Try
+            Me.tvStruttura.ColumnSecondHeader = Me.priGetTreeSecondHeader()
+
+            Me.tvStruttura.ReloadTree(SelectedVR2)
+
+            ActivateWithParameters(Parameters)
+
+            priViewCounter()
+        Catch ex As Exception
+            BaseApp.Current.GlobalLogger.Append(ex)
+        End Try
     End Sub
 
 #End Region

@@ -40,7 +40,7 @@ Imports Jallavik.Macchine.Forms.UI.Trees
 ''' 3)	una volta che le VR in cospetto vengono spostate su "aggiornate", chi ne eredita delle schede valorizzate prende per buone quelle del padre
 ''' </remarks>
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-<App.CALVIVANWindow("docFTVR.VR2.doc", False)> _
+<Framework.App.CALVIVANWindow("docFTVR.VR2.doc", False)> _
 Partial Public Class frmDocVRVR2
 
 	Inherits frmDoc
@@ -181,7 +181,7 @@ Partial Public Class frmDocVRVR2
 		Catch ex As Exception
 			boResult = False
 			e.Cancel = True
-			App.BaseApp.Current.GlobalLogger.Append(ex)
+			Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
 		End Try
 		Return boResult
 	End Function
@@ -196,7 +196,7 @@ Partial Public Class frmDocVRVR2
 		Catch ex As Exception
 			boResult = False
 			e.Cancel = True
-			App.BaseApp.Current.GlobalLogger.Append(ex)
+			Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
 		End Try
 		Return boResult
 	End Function
@@ -208,7 +208,7 @@ Partial Public Class frmDocVRVR2
 		Catch ex As Exception
 			boResult = False
 			e.Cancel = True
-			App.BaseApp.Current.GlobalLogger.Append(ex)
+			Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
 		End Try
 		Return boResult
 	End Function
@@ -234,7 +234,7 @@ Partial Public Class frmDocVRVR2
 		Catch ex As Exception
 			boResult = False
 			e.Cancel = True
-			App.BaseApp.Current.GlobalLogger.Append(ex)
+			Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
 		End Try
 		Return boResult
 	End Function
@@ -264,7 +264,7 @@ Partial Public Class frmDocVRVR2
 		Catch ex As Exception
 			boResult = False
 			e.Cancel = True
-			App.BaseApp.Current.GlobalLogger.Append(ex)
+			Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
 		End Try
 		Return boResult
 	End Function
@@ -295,8 +295,8 @@ Partial Public Class frmDocVRVR2
 					If CanDelete AndAlso Me.SelectedRow IsNot Nothing Then
 						' A sub-entry with a null CI is named with the localized "<senzanome>"
 						' text in the confirmation.
-						App.BaseApp.Current.EventMan.Generate(15270, New String() {If(Me.SelectedRow.IsCINull(), App.BaseApp.GetString("<senzanome>"), Me.SelectedRow.CI), tvStruttura.SelectedNode.Text, CI})
-						If App.BaseApp.Current.EventMan.Display() = enMsgBoxResult.Yes Then
+						Framework.App.BaseApp.Current.EventMan.Generate(15270, New String() {If(Me.SelectedRow.IsCINull(), Framework.App.BaseApp.GetString("<senzanome>"), Me.SelectedRow.CI), tvStruttura.SelectedNode.Text, CI})
+						If Framework.App.BaseApp.Current.EventMan.Display() = enMsgBoxResult.Yes Then
 							Using New clWaitCursor()
 								boResult = priDelSchedaAR(Me.SelectedRow)
 							End Using
@@ -307,15 +307,15 @@ Partial Public Class frmDocVRVR2
 							boResult = True
 						End If
 					Else
-						App.BaseApp.Current.EventMan.Generate(15221, New String() {})
+						Framework.App.BaseApp.Current.EventMan.Generate(15221, New String() {})
 					End If
 				Case "mnuARDelAll"
 					boResult = False
 					' Same rule as single deletion, applied to every sub-entry of the selected
 					' card.
 					If CanDelete AndAlso SelectedCard IsNot Nothing Then
-						App.BaseApp.Current.EventMan.Generate(15171, New String() {tvStruttura.SelectedNode.Text, CI})
-						If App.BaseApp.Current.EventMan.Display() = enMsgBoxResult.Yes Then
+						Framework.App.BaseApp.Current.EventMan.Generate(15171, New String() {tvStruttura.SelectedNode.Text, CI})
+						If Framework.App.BaseApp.Current.EventMan.Display() = enMsgBoxResult.Yes Then
 							Using New clWaitCursor()
 								boResult = priDelSchedaAR(SelectedCard.GetdocFTVRSchedaARRows())
 							End Using
@@ -326,7 +326,7 @@ Partial Public Class frmDocVRVR2
 							boResult = True
 						End If
 					Else
-						App.BaseApp.Current.EventMan.Generate(15121, New String() {})
+						Framework.App.BaseApp.Current.EventMan.Generate(15121, New String() {})
 					End If
 				Case "mnuARRenSelected"
 					If SelectedPericolo IsNot Nothing AndAlso Me.SelectedRow IsNot Nothing Then
@@ -335,7 +335,7 @@ Partial Public Class frmDocVRVR2
 							priViewPericolo(SelectedPericolo)
 						End If
 					Else
-						App.BaseApp.Current.EventMan.Generate(15221, New String() {})
+						Framework.App.BaseApp.Current.EventMan.Generate(15221, New String() {})
 					End If
 				Case "mnuARRenAll"
 					If SelectedPericolo IsNot Nothing AndAlso SelectedCard IsNot Nothing Then
@@ -346,7 +346,7 @@ Partial Public Class frmDocVRVR2
 							priViewPericolo(SelectedPericolo)
 						End If
 					Else
-						App.BaseApp.Current.EventMan.Generate(15121, New String() {})
+						Framework.App.BaseApp.Current.EventMan.Generate(15121, New String() {})
 					End If
 				Case "mnuARShowToolTip"
 					' sender must be a ToolStripMenuItem, and its Checked state switches the
@@ -359,7 +359,7 @@ Partial Public Class frmDocVRVR2
 		Catch ex As Exception
 			boResult = False
 			e.Cancel = True
-			App.BaseApp.Current.GlobalLogger.Append(ex)
+			Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
 		End Try
 		Return boResult
 	End Function
@@ -399,7 +399,7 @@ Partial Public Class frmDocVRVR2
 		Catch ex As Exception
 			boResult = False
 			e.Cancel = True
-			App.BaseApp.Current.GlobalLogger.Append(ex)
+			Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
 		End Try
 		Return boResult
 	End Function
@@ -435,7 +435,7 @@ Partial Public Class frmDocVRVR2
 					' deletion is displayed directly.
 					If priDeleteRelARCampoRequisito() > 0 Then
 						priViewPericolo(SelectedPericolo)
-						App.BaseApp.Current.EventMan.Display()
+						Framework.App.BaseApp.Current.EventMan.Display()
 					Else
 						boResult = False
 					End If
@@ -446,7 +446,7 @@ Partial Public Class frmDocVRVR2
 		Catch ex As Exception
 			boResult = False
 			e.Cancel = True
-			App.BaseApp.Current.GlobalLogger.Append(ex)
+			Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
 		End Try
 		Return boResult
 	End Function
@@ -478,7 +478,7 @@ Partial Public Class frmDocVRVR2
 		Catch ex As Exception
 			boResult = False
 			e.Cancel = True
-			App.BaseApp.Current.GlobalLogger.Append(ex)
+			Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
 		End Try
 		Return boResult
 	End Function
@@ -537,7 +537,7 @@ Partial Public Class frmDocVRVR2
 			' the tree reload is skipped. Handlers that return True after the user declines a
 			' confirmation therefore avoid this path.
 			If Not boResult Then
-				App.BaseApp.Current.EventMan.Display()
+				Framework.App.BaseApp.Current.EventMan.Display()
 				e.Cancel = True
 				Return
 			End If

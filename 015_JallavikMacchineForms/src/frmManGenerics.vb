@@ -291,7 +291,7 @@ Public Class frmManGenerics
                     htPar.Add("ORDER", " CI ASC ")
                     htPar.Add("ICON32", Jallavik.Framework.UI.Icons.absIconManager.Current.Library(Jallavik.Framework.UI.Icons.enIconSize.Icon32).Images("PrZZZ"))
 
-                    frmEvent = New OpenManFormEventArgs("Azienda", "Progetto", htPar)
+                    frmEvent = New Global.Jallavik.Framework.UI.FormManager.Events.OpenManFormEventArgs("Azienda", "Progetto", htPar)
                     frmEvent.ExcludeParameter("ICON32") = True
                     ' Only company and project rows set this, so the tree is synced only for them
                     ' and only after the form opened.
@@ -306,7 +306,7 @@ Public Class frmManGenerics
                     htPar.Add("ORDER", " CI ASC ")
                     htPar.Add("ICON32", Jallavik.Framework.UI.Icons.absIconManager.Current.Library(Jallavik.Framework.UI.Icons.enIconSize.Icon32).Images("Ma0ZZZ"))
 
-                    frmEvent = New OpenManFormEventArgs("Progetto", "Macchina", htPar)
+                    frmEvent = New Global.Jallavik.Framework.UI.FormManager.Events.OpenManFormEventArgs("Progetto", "Macchina", htPar)
                     frmEvent.ExcludeParameter("ICON32") = True
                     guidMacSup = rProgetto.GUID
                 ElseIf TypeOf oRig Is MacchinaRow Then
@@ -344,7 +344,7 @@ Public Class frmManGenerics
         Return bRis
     End Function
 
-    Public Sub AbilitaControlli()
+    Public Sub AbilitaControlli() Implements IUserSupportInterface.AbilitaControlli
 
     End Sub
 
@@ -431,7 +431,7 @@ Public Class frmManGenerics
         Return True
     End Function
 
-    Public Function CheckAuthorization() As Boolean Implements IUserSupportInterface.CheckAuthorization
+    Public Function CheckAuthorization() As Boolean
         Dim cRis As Boolean = True
 
         Try

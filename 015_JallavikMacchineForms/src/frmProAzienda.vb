@@ -17,7 +17,7 @@ Imports Jallavik.Macchine.Core.Users
 
 Imports System.ComponentModel
 
-<App.CALVIVANWindow("Azienda.pro", False)> _
+<Framework.App.CALVIVANWindow("Azienda.pro", False)> _
 Public Class frmProAzienda
     Inherits WinManager.Forms.frmPro
 

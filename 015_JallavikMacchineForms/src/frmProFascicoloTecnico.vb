@@ -76,7 +76,7 @@ Imports System.ComponentModel
         ' di progress situato nella base frmPro sottostante al
         ' layout principale
         ' Vds. inoltre la procedura frmPro_Layout
-        MyBase.Controls.SetChildIndex(MyBase.panMain, 0)
+        MyBase.Controls.SetChildIndex(Me.panMain, 0)
         MyBase.Controls.SetChildIndex(MyBase.panConsole, 1)
         MyBase.Controls.SetChildIndex(MyBase.panTitolo, 2)
 
@@ -1860,6 +1860,90 @@ Imports System.ComponentModel
 #End Region
 
 #Region " Eventi locali "
+
+    ''' <summary>
+    ''' The window that asks for a new document hands over, besides its machine (GUIDP), the type of
+    ''' the document, the parent types whose children the type list offers and the norm; they are
+    ''' taken before the new row is made, since eAfterNewItem fills its defaults from them.
+    ''' </summary>
+    Private Sub frmProFascicoloTecnico_eBeforeNewItem( _
+    ByVal sender As Object, _
+    ByVal e As System.ComponentModel.CancelEventArgs)
+
+        Dim objTipo As Object = Me.ExtraParameters("Tipo")
+        If Not (objTipo Is Nothing) Then
+            Me.Tipo = objTipo.ToString
+        End If
+
+        Dim objTipoParent As Object = Me.ExtraParameters("TipoParent")
+        Me.TipoParent = If(objTipoParent Is Nothing, String.Empty, objTipoParent.ToString)
+
+        Dim objNorma As Object = Me.ExtraParameters("GUID_Norma")
+        If Not (objNorma Is Nothing) AndAlso TypeOf (objNorma) Is Guid Then
+            Me.GUID_Norma = CType(objNorma, Guid)
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' A document loaded again starts without the detail row of its previous load.
+    ''' </summary>
+    Private Sub frmProFascicoloTecnico_eBeforeSync( _
+    ByVal sender As Object, _
+    ByVal e As System.ComponentModel.CancelEventArgs)
+
+        Me.SelectedDocumentExternal = Nothing
+
+    End Sub
+
+    ''' <summary>
+    ''' The document row brings its detail row by type (docFTAS, docFTVR, docFTDC ...); the customer's
+    ''' own documents keep theirs in docFTEsterno.
+    ''' </summary>
+    Private Sub frmProFascicoloTecnico_eSync( _
+    ByVal sender As Object, _
+    ByVal e As Jallavik.DataObjects.Library.Events.FactoryConsumerOperationEventArgs)
+
+        e.Command.ChildTables.Add("docFTEsterno")
+
+    End Sub
+
+    ''' <summary>
+    ''' After the load the row gives the document, its type (which binds the detail controls), its
+    ''' machine (kept also as loaded, so a save that moves the document to another machine reorders
+    ''' both) and the detail row.
+    ''' </summary>
+    Private Sub frmProFascicoloTecnico_eAfterSync( _
+    ByVal sender As Object, _
+    ByVal e As Jallavik.DataObjects.Library.Events.FactoryConsumerCancelEventArgs)
+
+        Me.SelectedDocument = _
+        DirectCast(e.RowNew, _
+        cemfuDataSet.FascicoloTecnicoRow)
+
+        If Not (Me.SelectedDocument Is Nothing) Then
+            Me.GUIDP_Macchina = _
+            If(Me.SelectedDocument.IsGUIDP_MacchinaNull, Guid.Empty, Me.SelectedDocument.GUIDP_Macchina)
+            Me.gGUIDP_MacchinaOLD = _
+            Me.GUIDP_Macchina
+
+            Me.Tipo = _
+            If(Me.SelectedDocument.IsTipoNull, String.Empty, Me.SelectedDocument.Tipo.ToUpperInvariant)
+
+            If Not String.IsNullOrEmpty(Me.bsOggettoEsterno.DataMember) Then
+                Dim iPosition As Integer = _
+                Me.bsOggettoEsterno.Find("GUID", Me.GUID)
+                If (iPosition >= 0) Then
+                    Me.bsOggettoEsterno.Position = iPosition
+                    Me.SelectedDocumentExternal = _
+                    DirectCast(Me.bsOggettoEsterno.Current, DataRowView).Row
+                End If
+            End If
+        End If
+
+        Me.proUpdateTitle()
+
+    End Sub
 
     Private Sub frmProFascicoloTecnico_eInitExternal( _
     ByVal sender As Object, _

@@ -53,7 +53,7 @@ Partial Public Class frmProMacchina
     ''' the global CountMacchina.
     ''' </summary>
     Private iNewTot As Integer = 0
-    Private cDsHelper As Data.clDataSetHelper = Nothing
+    Private cDsHelper As Framework.Data.clDataSetHelper = Nothing
     Private Const DOCFTVR_VIEW As String = "docFTVRFascicoloTecnicoView"
     ''' <summary>
     ''' The aliases CI, Stato, Tipo, Revisione, DS and Localizzazione come from the parent
@@ -159,7 +159,7 @@ Partial Public Class frmProMacchina
     Protected Overrides Function proInit() As Boolean
         'Imposta la connessione al database e il dataadapter.
         Me.ConsumerDataSource = New Datasets.cemfuDataSet
-        Me.cDsHelper = New Data.clDataSetHelper(Me.ConsumerDataSource)
+        Me.cDsHelper = New Framework.Data.clDataSetHelper(Me.ConsumerDataSource)
         Return MyBase.proInit()
     End Function
 
@@ -472,11 +472,11 @@ Partial Public Class frmProMacchina
     ''' <returns></returns>
     ''' <remarks></remarks>
     <Browsable(False), Localizable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
-    Public Overloads Property ProcessoMarcatura() As Data.DataSet
+    Public Overloads Property ProcessoMarcatura() As System.Data.DataSet
         Get
             Return Me.dsProcessoMarcatura
         End Get
-        Protected Set(ByVal value As Data.DataSet)
+        Protected Set(ByVal value As System.Data.DataSet)
             'Visualizza i dati.
             If value Is Nothing Then
                 Me.uProcesso.LoadTable()
@@ -486,7 +486,7 @@ Partial Public Class frmProMacchina
                 ' the previous dataset stays assigned because the field is set after LoadTable.
                 If value IsNot Me.dsProcessoMarcatura Then
                     Try
-                        Dim dtSource As Data.DataTable = Nothing
+                        Dim dtSource As System.Data.DataTable = Nothing
                         Dim sFilter As String = String.Empty
                         ' The first table found wins, checked in this order: the 2023 regulation
                         ' schema, then TipoSchemaProcesso, then the two question tables. If none
@@ -890,7 +890,7 @@ Partial Public Class frmProMacchina
     Private Function priLoadNorme() As Boolean
         Dim boRetVal As Boolean = False
         Try
-            Dim localFactory As DataObjects.Library.Interfaces.IDataObject(Of DataSet) = [Factory].Create(Of DataSet)("Norma")
+            Dim localFactory As Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet) = [Factory].Create(Of DataSet)("Norma")
             Using dco As New DataObjectCommand("GetNorme", Nothing, New String() {"Norma", "Statistiche"})
                 localFactory.Fill(Me.ConsumerDataSource, dco)
             End Using
@@ -975,8 +975,8 @@ Partial Public Class frmProMacchina
             Me.grdLogo.RowHeight = 64
             ' If the layout does not load, no logos are fetched and the method returns False.
             If Me.grdLogo.LoadLayout("AZI.PRO.LOG") Then
-                Dim dcoPrData As DataObjects.Library.Interfaces.IDataObject(Of Data.DataSet) = Me.Factory.Create(Of Data.DataSet)("fraBLOB")
-                Using dcoCommand As New DataObjects.Library.DataObjectCommand("FillByLogo", Me.cStandards, New String() {"fraBLOB"})
+                Dim dcoPrData As Jallavik.DataObjects.Library.Interfaces.IDataObject(Of System.Data.DataSet) = Me.Factory.Create(Of System.Data.DataSet)("fraBLOB")
+                Using dcoCommand As New Jallavik.DataObjects.Library.DataObjectCommand("FillByLogo", Me.cStandards, New String() {"fraBLOB"})
                     dcoPrData.Execute(Me.ConsumerDataSource, dcoCommand)
                 End Using
                 Me.grdLogo.SetDataSource(Me.ConsumerDataSource, "fraBLOB")
@@ -997,8 +997,8 @@ Partial Public Class frmProMacchina
             Me.grdProgetto.ColumnIconVisible = True
             ' Inizializzazione della griglia progetti.
             If Me.grdProgetto.LoadLayout("MAC.PRO.PRJ", True) Then
-                Dim dcoPrData As DataObjects.Library.Interfaces.IDataObject(Of Data.DataSet) = Me.Factory.Create(Of Data.DataSet)(Me.DataMemberTable)
-                Dim ccParam As New DataObjects.Library.DataObjectCommand("GetProgetti", Nothing, New String() {"Progetto", "ProgettoLineaView", "Statistiche"})
+                Dim dcoPrData As Jallavik.DataObjects.Library.Interfaces.IDataObject(Of System.Data.DataSet) = Me.Factory.Create(Of System.Data.DataSet)(Me.DataMemberTable)
+                Dim ccParam As New Jallavik.DataObjects.Library.DataObjectCommand("GetProgetti", Nothing, New String() {"Progetto", "ProgettoLineaView", "Statistiche"})
                 dcoPrData.Execute(Me.ConsumerDataSource, ccParam)
                 If ccParam.ReturnValue IsNot Nothing Then
                     Me.grdProgetto.SetDataSource(CType(ccParam.ReturnValue, DataView), String.Empty)
@@ -1495,7 +1495,7 @@ Partial Public Class frmProMacchina
         Me.priLoadProgetti()
     End Sub
 
-    Private Sub frmProMacchina_eAfterNewItem(ByVal sender As Object, ByVal e As DataObjects.Library.Events.FactoryConsumerCancelEventArgs) Handles Me.eAfterNewItem
+    Private Sub frmProMacchina_eAfterNewItem(ByVal sender As Object, ByVal e As Jallavik.DataObjects.Library.Events.FactoryConsumerCancelEventArgs) Handles Me.eAfterNewItem
         Dim dsMain As Datasets.cemfuDataSet = Me.ConsumerDataSource
         Dim gDir As Guid = BaseApp.Current.GlobalGUID("Direttiva")
         'Inizializza.
@@ -1514,7 +1514,7 @@ Partial Public Class frmProMacchina
         End If
     End Sub
 
-    Private Sub frmProMacchina_eAfterSync(ByVal sender As Object, ByVal e As DataObjects.Library.Events.FactoryConsumerCancelEventArgs) Handles Me.eAfterSync
+    Private Sub frmProMacchina_eAfterSync(ByVal sender As Object, ByVal e As Jallavik.DataObjects.Library.Events.FactoryConsumerCancelEventArgs) Handles Me.eAfterSync
         Dim dsMain As Datasets.cemfuDataSet = Me.ConsumerDataSource
         ' A missing directive is treated as 98/37/CE.
         Dim gDir As Guid = If(e.RowNew.IsNull("GUIDDirettiva"), BaseApp.Current.GlobalGUID("98/37/CE"), CType(e.RowNew.Item("GUIDDirettiva"), Guid))
@@ -1529,7 +1529,7 @@ Partial Public Class frmProMacchina
                 Me.cuscomTipoProdotto.ShadowText = sDS
             End If
         End If
-        Dim dsProcesso As Data.DataSet = DataObjectFactoryAssistant.Instance(Me.Factory).SyncMacchinaProcessoMarcatura(dsMain, Me.GUID)
+        Dim dsProcesso As System.Data.DataSet = DataObjectFactoryAssistant.Instance(Me.Factory).SyncMacchinaProcessoMarcatura(dsMain, Me.GUID)
         If dsProcesso IsNot Nothing Then
             ' AcceptChanges keeps the freshly loaded process from counting as a user change.
             dsProcesso.AcceptChanges()
@@ -1551,12 +1551,12 @@ Partial Public Class frmProMacchina
         End If
     End Sub
 
-    Private Sub frmProMacchina_eUpdate(ByVal sender As Object, ByVal e As DataObjects.Library.Events.FactoryConsumerOperationEventArgs) Handles Me.eUpdate
+    Private Sub frmProMacchina_eUpdate(ByVal sender As Object, ByVal e As Jallavik.DataObjects.Library.Events.FactoryConsumerOperationEventArgs) Handles Me.eUpdate
         ' Logo rows are saved together with the machine.
         e.Command.ChildTables.Add("fraBLOB")
     End Sub
 
-    Private Sub frmProMacchina_eAfterUpdate(ByVal sender As System.Object, ByVal e As DataObjects.Library.Events.FactoryConsumerCancelEventArgs) Handles Me.eAfterUpdate
+    Private Sub frmProMacchina_eAfterUpdate(ByVal sender As System.Object, ByVal e As Jallavik.DataObjects.Library.Events.FactoryConsumerCancelEventArgs) Handles Me.eAfterUpdate
         'Apre una schermata di caricamento.
         If Me.IsProcessoMarcaturaModi Then
             frmLoadingWaitWin.ShowWaitWin()

@@ -198,7 +198,7 @@ Imports Jallavik.Macchine.Datasets
     End Function
 
     Private Sub frmProNorma_eAfterNewItem(sender As Object, e As FactoryConsumerCancelEventArgs) Handles Me.eAfterNewItem
-        Dim GUIDSOC As String
+        Dim GUIDSOC As Guid
 
         ' The company GUID and localisation are defaulted only when no company is set. An
         ' empty BaseApp.Localisation falls back to "IT".

@@ -21,7 +21,7 @@ Imports Jallavik.Framework.UI.SharpCtl.Classes
 
 Imports Jallavik.Macchine.Datasets
 
-<App.CALVIVANWindow("Societa.pro", False)>
+<Framework.App.CALVIVANWindow("Societa.pro", False)>
 Partial Public Class frmProSocieta
 
     Inherits Core.WinManager.Forms.frmPro

@@ -21,7 +21,7 @@ Public Class frmProUtente
 #Region " Variables "
     Private cUserMan As UserMan
     Private dicAutLocalisationStrings As Dictionary(Of String, String)
-    Private grdAut As ucAutorizzazioni
+    Private grdAut As Framework.UI.Users.ucAutorizzazioni
     Private cAutMin As clAutorizzazioneUtente
     Private cCurrentUser As clUtente
     Private sCurrentLDAPProfile As String = "*"
@@ -278,7 +278,7 @@ Public Class frmProUtente
             Dim sRuolo As String = (CType(CurrentUser.Ruolo, Byte)).ToString("000")
             Dim sStato As String = If(IsSystem, "SYS", CurrentUser.Campi("Stato", "CRE"))
             Dim sResName As String = String.Concat("Up", sRuolo, sStato)
-            Dim imaUp As Image = Icons.absIconManager.Current.Library(Icons.enIconSize.Icon32).Images(sResName)
+            Dim imaUp As Image = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.Icon32).Images(sResName)
             If Not imaUp Is Nothing Then picIco.BackgroundImage = imaUp
             ' Unknown role or state codes fall back to the "000" and "CRE" menu items. Those two
             ' items must exist in the drop-downs, because the indexer returns Nothing for a
@@ -801,7 +801,7 @@ Public Class frmProUtente
         ' grdAut exists only at runtime. Members that use it, such as AbilitaControlli, assume it
         ' is not Nothing.
         If Not BaseApp.DesignMode Then
-            grdAut = New ucAutorizzazioni()
+            grdAut = New Framework.UI.Users.ucAutorizzazioni()
             BaseApp.FixDefaultFont(Me.Controls)
             ' Without locale tables both drop-downs stay empty, and priChangeIcon's fallback keys
             ' then find no item.
@@ -815,7 +815,7 @@ Public Class frmProUtente
                     If Not String.IsNullOrEmpty(sDS) AndAlso Not String.IsNullOrEmpty(sCI) Then
                         ' State "CRE" uses the StatoTER icon. Every other state uses "Stato" plus
                         ' its CI.
-                        Dim imaIco As Image = Icons.absIconManager.Current.GetSingleResourceImage(String.Format("Stato{0}", If(sCI = "CRE", "TER", CType(sCI, String))), Icons.enIconSize.Icon24)
+                        Dim imaIco As Image = Framework.UI.Icons.absIconManager.Current.GetSingleResourceImage(String.Format("Stato{0}", If(sCI = "CRE", "TER", CType(sCI, String))), Framework.UI.Icons.enIconSize.Icon24)
                         Dim mnuSta As New ToolStripMenuItem(sDS, imaIco, AddressOf mnuSetStatoTo_Click)
                         mnuSta.Name = String.Concat("mnuSetStatoTo", sCI)
                         mnuSta.Tag = sCI ' OK
@@ -833,7 +833,7 @@ Public Class frmProUtente
                     ' "Up{0}ZZZ".
                     Dim sRes As String = If(drPri.IsNull("ResourceName"), "Up{0}ZZZ", drPri("ResourceName").ToString)
                     If Not String.IsNullOrEmpty(sDS) AndAlso Not String.IsNullOrEmpty(sValue) Then
-                        Dim imaPri As Image = Icons.absIconManager.Current.Library(Icons.enIconSize.Icon24).Images(String.Format(sRes, sCI))
+                        Dim imaPri As Image = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.Icon24).Images(String.Format(sRes, sCI))
                         Dim mnuPri As New ToolStripMenuItem(sDS, imaPri, AddressOf mnuSetPrivilegioTo_Click)
                         ' The menu name uses Value padded to three digits, so Value "2" gives
                         ' "mnuSetPrivilegioTo002". This must match the keys built in
@@ -845,7 +845,7 @@ Public Class frmProUtente
                         Continue For
                     End If
                 Next
-                grdAut.ImageList = Icons.absIconManager.Current.CreateImageList("AutorizzazioneValore", Icons.enIconState.Normal, Icons.enIconSize.Icon16, True)
+                grdAut.ImageList = Framework.UI.Icons.absIconManager.Current.CreateImageList("AutorizzazioneValore", Framework.UI.Icons.enIconState.Normal, Framework.UI.Icons.enIconSize.Icon16, True)
             End If
             P3.Controls.Add(grdStats)
             grdStats.Dock = DockStyle.Fill

@@ -396,7 +396,7 @@ Public Class frmProVRSCX
         '
     End Sub
 
-    Private Sub frmProVRSCX_eAfterNewItem(sender As Object, e As DataObjects.Library.Events.FactoryConsumerCancelEventArgs) Handles Me.eAfterNewItem
+    Private Sub frmProVRSCX_eAfterNewItem(sender As Object, e As Jallavik.DataObjects.Library.Events.FactoryConsumerCancelEventArgs) Handles Me.eAfterNewItem
         '
         ' GUID direttiva
         Dim nRow As Integer = bsNorma.Find("GUID", BaseApp.Current.GlobalGUID("Direttiva"))
@@ -428,7 +428,7 @@ Public Class frmProVRSCX
         '
     End Sub
 
-    Private Sub frmProVRSCX_eAfterSync(sender As Object, e As DataObjects.Library.Events.FactoryConsumerCancelEventArgs) Handles Me.eAfterSync
+    Private Sub frmProVRSCX_eAfterSync(sender As Object, e As Jallavik.DataObjects.Library.Events.FactoryConsumerCancelEventArgs) Handles Me.eAfterSync
         '
         Dim dsCEMFU As Jallavik.Macchine.Datasets.cemfuDataSet = CType(ConsumerDataSource, Jallavik.Macchine.Datasets.cemfuDataSet)
         Dim dt As DataSet = Jallavik.Macchine.App.DataObjectFactoryAssistant.Instance(factory).SyncSchemaProcessoMarcatura(dsCEMFU, GUID, False)
@@ -457,13 +457,13 @@ Public Class frmProVRSCX
         '
     End Sub
 
-    Private Sub frmProVRSCX_eSync(sender As Object, e As DataObjects.Library.Events.FactoryConsumerOperationEventArgs) Handles Me.eSync
+    Private Sub frmProVRSCX_eSync(sender As Object, e As Jallavik.DataObjects.Library.Events.FactoryConsumerOperationEventArgs) Handles Me.eSync
         ' FascicoloTecnico is requested as a child table on both sync and update, so
         ' bsOggettoEsterno has rows to show and save.
         e.Command.ChildTables.Add("FascicoloTecnico")
     End Sub
 
-    Private Sub frmProVRSCX_eUpdate(sender As Object, e As DataObjects.Library.Events.FactoryConsumerOperationEventArgs) Handles Me.eUpdate
+    Private Sub frmProVRSCX_eUpdate(sender As Object, e As Jallavik.DataObjects.Library.Events.FactoryConsumerOperationEventArgs) Handles Me.eUpdate
         e.Command.ChildTables.Add("FascicoloTecnico")
     End Sub
 

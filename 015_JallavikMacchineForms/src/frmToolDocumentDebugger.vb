@@ -41,7 +41,7 @@ Public Class frmToolDocumentDebugger
     <Browsable(False)> _
     <Localizable(False)> _
     <DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> _
-    Public Overridable Property Destination() As Object Implements IWinManagerToolWindow.Destination
+    Public Overridable Property Destination() As Object
         Get
             Return Me.objDestination
         End Get
@@ -54,7 +54,7 @@ Public Class frmToolDocumentDebugger
     ''' The result is True also when there is no master or no "SelectObject" command. It is False
     ''' only when an exception occurs.
     ''' </summary>
-    Public Overridable Function SelectDestination() As Boolean Implements IWinManagerToolWindow.SelectDestination
+    Public Overridable Function SelectDestination() As Boolean
         Dim boResult As Boolean = True
         Try
             'this handle select event from the current docked master...
@@ -265,7 +265,7 @@ Public Class frmToolDocumentDebugger
             'title...
             proRefreshFormTitle()
             'context menu...
-            MyBase.TabPageContextMenuStrip = Menu.clContextMenuManager.CreateStrip("MAIN.DOCK", Nothing, Me)
+            MyBase.TabPageContextMenuStrip = Framework.UI.Menu.clContextMenuManager.CreateStrip("MAIN.DOCK", Nothing, Me)
             ' The initial icon shows the severity of the last error reported.
             Me.Icon = clGlobalLogger.SeverityIcon(BaseApp.Current.EventMan.LastError.Severity)
             boResult = True
@@ -367,7 +367,7 @@ Public Class frmToolDocumentDebugger
 
     Private dicExtraParameters As Dictionary(Of String, Object) = Nothing
     'usato per settare contesti su strumenti o web browser !
-    Public Overridable Property ExtraParameters(ByVal sKey As String) As Object Implements Jallavik.Macchine.Core.WinManager.Interfaces.IWinManagerWindow.ExtraParameters
+    Public Overridable Property ExtraParameters(ByVal sKey As String) As Object Implements Jallavik.Macchine.Core.WinManager.Interfaces.IWinManagerToolWindow.ExtraParameters
         Get
             'cerca dictionary di settings......
             Dim objResult As Object = Nothing
@@ -451,7 +451,7 @@ Public Class frmToolDocumentDebugger
     ''' CloseReason.UserClosing, so the user-closing handler cancels it and only hides the window.
     ''' Close(True) swaps in the releasing handler first, so the window really closes.
     ''' </summary>
-    Public Shadows Sub Close(ByVal boForce As Boolean) Implements Jallavik.Macchine.Core.WinManager.Interfaces.IWinManagerWindow.Close
+    Public Shadows Sub Close(ByVal boForce As Boolean) Implements Jallavik.Macchine.Core.WinManager.Interfaces.IWinManagerToolWindow.Close
         'se deve chiudersi realmente, aggiunge un dispose diretto 
         If boForce Then
             RemoveHandler Me.FormClosing, AddressOf frmToolDocumentDebugger_FormClosing_UserClosing

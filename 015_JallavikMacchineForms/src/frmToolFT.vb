@@ -2,7 +2,7 @@ Public Class frmToolFT
 
 #Region " Private fields "
 
-    Private cFactory As DataObjects.Library.DataObjectFactory
+    Private cFactory As Jallavik.DataObjects.Library.DataObjectFactory
     Private dsCEM As New Datasets.cemfuDataSet
     Private comCollection As Framework.UI.ComboBoxes.ucComboBox
     Private bsRiepilogoRaccolte As BindingSource
@@ -189,13 +189,13 @@ Public Class frmToolFT
     ''' Prende e mette in sync la lista delle raccolte disponibili.
     ''' </summary>
     Public Sub Sync()
-        Dim cCmd As DataObjects.Library.DataObjectCommand
+        Dim cCmd As Jallavik.DataObjects.Library.DataObjectCommand
 
         With cFactory
-            With DirectCast(.Create(Of DataSet)("FascicoloTecnico"), DataObjects.Library.Interfaces.IDataObject(Of DataSet))
+            With DirectCast(.Create(Of DataSet)("FascicoloTecnico"), Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet))
                 ' One command fills the FascicoloTecnico, Raccolta and Statistiche tables of
                 ' dsCEM.
-                cCmd = New DataObjects.Library.DataObjectCommand("SyncFascicoloTecnicoRaccolta", _
+                cCmd = New Jallavik.DataObjects.Library.DataObjectCommand("SyncFascicoloTecnicoRaccolta", _
                                                                  Guid.Empty, _
                                                                  {"FascicoloTecnico", "Raccolta", "Statistiche"})
                 With cCmd.LoadParameters(String.Empty)
@@ -372,7 +372,7 @@ Public Class frmToolFT
     ''' <summary>
     ''' Standard constructor.
     ''' </summary>
-    Public Sub New(ByRef cFactoryNEW As DataObjects.Library.DataObjectFactory)
+    Public Sub New(ByRef cFactoryNEW As Jallavik.DataObjects.Library.DataObjectFactory)
         cFactory = cFactoryNEW
 
         InitializeComponent()

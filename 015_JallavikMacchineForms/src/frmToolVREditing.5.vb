@@ -47,7 +47,7 @@ Partial Public Class frmToolVREditing
                 OnRefreshPaneNode(P1.PaneNode)
             Else
                 ' On failure, the messages queued in EventMan are shown.
-                App.Current.EventMan.Display()
+                Framework.App.BaseApp.Current.EventMan.Display()
             End If
         End If
 
@@ -82,11 +82,11 @@ Partial Public Class frmToolVREditing
         Dim strGroup As String = String.Empty
 
         Try
-            If App.IsNull(groupKey) Then
+            If Framework.App.BaseApp.IsNull(groupKey) Then
                 If grdPericoliSelezione.Items.Count = 1 Then
-                    strGroup = GetString("1 pericolo selezionato")
+                    strGroup = Framework.App.BaseApp.GetString("1 pericolo selezionato")
                 Else
-                    strGroup = GetStringFormat("{0} pericoli selezionati", grdPericoliSelezione.Items.Count)
+                    strGroup = Framework.App.BaseApp.GetStringFormat("{0} pericoli selezionati", grdPericoliSelezione.Items.Count)
                 End If
             Else
                 strGroup = groupKey.ToString
@@ -106,7 +106,7 @@ Partial Public Class frmToolVREditing
             ' Refresh della grid dei pericoli della selezione
             OnRefreshPaneNode(P1.PaneNode)
         Else
-            App.Current.EventMan.Display()
+            Framework.App.BaseApp.Current.EventMan.Display()
         End If
 
     End Sub
@@ -118,7 +118,7 @@ Partial Public Class frmToolVREditing
             ' Refresh della grid dei pericoli della selezione
             OnRefreshPaneNode(P1.PaneNode)
         Else
-            App.Current.EventMan.Display()
+            Framework.App.BaseApp.Current.EventMan.Display()
         End If
 
     End Sub
@@ -147,7 +147,7 @@ Partial Public Class frmToolVREditing
             ' Refresh della grid dei cartelli della selezione
             OnRefreshPaneNode(P2.PaneNode)
         Else
-            App.Current.EventMan.Display()
+            Framework.App.BaseApp.Current.EventMan.Display()
         End If
 
     End Sub
@@ -162,7 +162,7 @@ Partial Public Class frmToolVREditing
             ' Refresh della grid dei cartelli della selezione
             OnRefreshPaneNode(P2.PaneNode)
         Else
-            App.Current.EventMan.Display()
+            Framework.App.BaseApp.Current.EventMan.Display()
         End If
 
     End Sub
@@ -174,7 +174,7 @@ Partial Public Class frmToolVREditing
                 ' Refresh della grid dei cartelli della selezione
                 OnRefreshPaneNode(P2.PaneNode)
             Else
-                App.Current.EventMan.Display()
+                Framework.App.BaseApp.Current.EventMan.Display()
             End If
         End If
 
@@ -213,7 +213,7 @@ Partial Public Class frmToolVREditing
             ' Refresh della grid dei cartelli della selezione
             OnRefreshPaneNode(P2.PaneNode)
         Else
-            App.Current.EventMan.Display()
+            Framework.App.BaseApp.Current.EventMan.Display()
         End If
 
     End Sub
@@ -228,7 +228,7 @@ Partial Public Class frmToolVREditing
             ' Refresh della grid dei cartelli della selezione
             OnRefreshPaneNode(P2.PaneNode)
         Else
-            App.Current.EventMan.Display()
+            Framework.App.BaseApp.Current.EventMan.Display()
         End If
 
     End Sub
@@ -240,7 +240,7 @@ Partial Public Class frmToolVREditing
                 ' Refresh della grid dei cartelli della selezione
                 OnRefreshPaneNode(P2.PaneNode)
             Else
-                App.Current.EventMan.Display()
+                Framework.App.BaseApp.Current.EventMan.Display()
             End If
         End If
 
@@ -267,11 +267,11 @@ Partial Public Class frmToolVREditing
         Dim strGroup As String = String.Empty
 
         Try
-            If App.IsNull(groupKey) Then
+            If Framework.App.BaseApp.IsNull(groupKey) Then
                 If grdCartelliSelezione.Items.Count = 1 Then
-                    strGroup = GetString("1 cartello selezionato")
+                    strGroup = Framework.App.BaseApp.GetString("1 cartello selezionato")
                 Else
-                    strGroup = GetStringFormat("{0} cartelli selezionati", grdCartelliSelezione.Items.Count)
+                    strGroup = Framework.App.BaseApp.GetStringFormat("{0} cartelli selezionati", grdCartelliSelezione.Items.Count)
                 End If
             Else
                 strGroup = groupKey.ToString
@@ -291,7 +291,7 @@ Partial Public Class frmToolVREditing
             ' Refresh della grid dei cartelli della selezione
             OnRefreshPaneNode(P2.PaneNode)
         Else
-            App.Current.EventMan.Display()
+            Framework.App.BaseApp.Current.EventMan.Display()
         End If
 
     End Sub
@@ -303,7 +303,7 @@ Partial Public Class frmToolVREditing
             ' Refresh della grid dei cartelli della selezione
             OnRefreshPaneNode(P2.PaneNode)
         Else
-            App.Current.EventMan.Display()
+            Framework.App.BaseApp.Current.EventMan.Display()
         End If
 
     End Sub
@@ -401,7 +401,7 @@ Partial Public Class frmToolVREditing
             End If
 
         Catch exGeneric As Exception
-            App.Current.GlobalLogger.Append(exGeneric)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(exGeneric)
         End Try
 
     End Sub
@@ -426,7 +426,7 @@ Partial Public Class frmToolVREditing
             AddHandler Me.FormClosing, AddressOf frmToolVREditing_FormClosing
 
         Catch exGeneric As Exception
-            App.Current.GlobalLogger.Append(exGeneric)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(exGeneric)
 
         Finally
             Me.Close()
@@ -558,7 +558,7 @@ Partial Public Class frmToolVREditing
             ' Disabilito il frame rich text
             rtfText.Text = String.Empty
 
-            App.Current.GlobalLogger.Append(exGeneric)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(exGeneric)
         End Try
 
     End Sub
@@ -640,9 +640,9 @@ Partial Public Class frmToolVREditing
         ' Verifica del guid
         If guID <> Guid.Empty Then
             ' Visualizzazione msg
-            If App.Current.EventMan.Generate(12073) Then
+            If Framework.App.BaseApp.Current.EventMan.Generate(12073) Then
                 ' Display
-                iRes = App.Current.EventMan.Display
+                iRes = Framework.App.BaseApp.Current.EventMan.Display
             End If
             ' Verifico se ok
             If iRes = enMsgBoxResult.Yes AndAlso CurrentMasterContent IsNot Nothing AndAlso TypeOf CurrentMasterContent Is IWinManagerReferenceWindow Then
@@ -706,9 +706,9 @@ Partial Public Class frmToolVREditing
         If cheDisablePicture.Checked Then
             ' The user setting is stored as "True" when checked and cleared to an empty string
             ' when unchecked, never as "False".
-            CurrentUser.Configurazione("CEM468.docFTASSchedaVR.Immagini.NascondiAllegati") = Boolean.TrueString
+            clUtente.CurrentUser.Configurazione("CEM468.docFTASSchedaVR.Immagini.NascondiAllegati") = Boolean.TrueString
         Else
-            CurrentUser.Configurazione("CEM468.docFTASSchedaVR.Immagini.NascondiAllegati") = String.Empty
+            clUtente.CurrentUser.Configurazione("CEM468.docFTASSchedaVR.Immagini.NascondiAllegati") = String.Empty
         End If
 
     End Sub
@@ -751,8 +751,8 @@ Partial Public Class frmToolVREditing
                 strNew = Replace(clISO.ToString, "\par", " ")
 
                 ' The message shows the old and new text. The field is updated only on Yes.
-                If App.Current.EventMan.Generate(13213, strOld, strNew) Then
-                    If App.Current.EventMan.Display = enMsgBoxResult.Yes Then
+                If Framework.App.BaseApp.Current.EventMan.Generate(13213, strOld, strNew) Then
+                    If Framework.App.BaseApp.Current.EventMan.Display = enMsgBoxResult.Yes Then
                         ' Aggiorno il contenuto del risk iniziale
                         SelectedVR.StimaRischioIniziale = clISO.Source
                         ' Editing speciale
@@ -781,8 +781,8 @@ Partial Public Class frmToolVREditing
 
                 ' Same confirmation for the final estimate. It is independent of the answer given
                 ' for the initial one.
-                If App.Current.EventMan.Generate(13215, strOld, strNew) Then
-                    If App.Current.EventMan.Display = enMsgBoxResult.Yes Then
+                If Framework.App.BaseApp.Current.EventMan.Generate(13215, strOld, strNew) Then
+                    If Framework.App.BaseApp.Current.EventMan.Display = enMsgBoxResult.Yes Then
                         ' Aggiorno il contenuto del risk finale
                         SelectedVR.StimaRischioFinale = clISO.Source
                         ' Editing speciale

@@ -112,7 +112,7 @@ Partial Public Class frmToolVREditing
     ''' </summary>
     ''' <param name="boForce">Forces the closing without asking to user</param>
     ''' <remarks></remarks>
-    Public Overloads Sub Close(ByVal boForce As Boolean)
+    Public Overloads Sub Close(ByVal boForce As Boolean) Implements IWinManagerToolWindow.Close
         ' The handler swap must happen before Close(), because FormClosing fires inside that call.
         ' The swap is never undone, so later closes also skip the user-closing handler.
         If boForce Then

@@ -1260,7 +1260,7 @@ Partial Class frmToolVREditing
         Me.hlpProv.SetHelpNavigator(Me.P1, System.Windows.Forms.HelpNavigator.Topic)
         Me.P1.ImageIndex = -1
         Me.P1.Name = "P1"
-        Me.P1.PanelIcon = CType(resources.GetObject("P1.PanelIcon"), System.Drawing.Icon)
+        Me.P1.PanelIcon = CType(resources.GetObject("P1.PanelIcon"), System.Drawing.Icon)?.ToBitmap()
         Me.P1.PanelIconVisible = False
         Me.P1.SelectedImageIndex = -1
         Me.hlpProv.SetShowHelp(Me.P1, True)
@@ -1467,7 +1467,7 @@ Partial Class frmToolVREditing
         Me.hlpProv.SetHelpNavigator(Me.P2, System.Windows.Forms.HelpNavigator.Topic)
         Me.P2.ImageIndex = -1
         Me.P2.Name = "P2"
-        Me.P2.PanelIcon = CType(resources.GetObject("P2.PanelIcon"), System.Drawing.Icon)
+        Me.P2.PanelIcon = CType(resources.GetObject("P2.PanelIcon"), System.Drawing.Icon)?.ToBitmap()
         Me.P2.PanelIconVisible = False
         Me.P2.SelectedImageIndex = -1
         Me.hlpProv.SetShowHelp(Me.P2, True)
@@ -1576,7 +1576,7 @@ Partial Class frmToolVREditing
         Me.hlpProv.SetHelpNavigator(Me.P3, System.Windows.Forms.HelpNavigator.Topic)
         Me.P3.ImageIndex = -1
         Me.P3.Name = "P3"
-        Me.P3.PanelIcon = CType(resources.GetObject("P3.PanelIcon"), System.Drawing.Icon)
+        Me.P3.PanelIcon = CType(resources.GetObject("P3.PanelIcon"), System.Drawing.Icon)?.ToBitmap()
         Me.P3.PanelIconVisible = False
         Me.P3.SelectedImageIndex = -1
         Me.hlpProv.SetShowHelp(Me.P3, True)
@@ -1625,7 +1625,7 @@ Partial Class frmToolVREditing
         Me.hlpProv.SetHelpNavigator(Me.P4, System.Windows.Forms.HelpNavigator.Topic)
         Me.P4.ImageIndex = -1
         Me.P4.Name = "P4"
-        Me.P4.PanelIcon = CType(resources.GetObject("P4.PanelIcon"), System.Drawing.Icon)
+        Me.P4.PanelIcon = CType(resources.GetObject("P4.PanelIcon"), System.Drawing.Icon)?.ToBitmap()
         Me.P4.PanelIconVisible = False
         Me.P4.SelectedImageIndex = -1
         Me.hlpProv.SetShowHelp(Me.P4, True)

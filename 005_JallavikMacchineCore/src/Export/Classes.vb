@@ -32,6 +32,20 @@ Namespace Export
         Note = 19
         Requisiti = 21
         Valutazione = 23
+        ' The names the risk-assessment windows give the same fields
+        Condizioni = CondizioneOperativa
+        LocalizzazionePericolo = Localizzazione
+        ValutazioneRischioIniziale = StimaRischio1
+        StimaRischioIniziale = StimaRischio1
+        txtStimaRischioIniziale = StimaRischio1
+        IndicazioniManuale = Indicazioni
+        Cartelli = Segnaletica
+        ValutazioneRischioFinale = StimaRischio2
+        StimaRischioFinale = StimaRischio2
+        txtStimaRischioFinale = StimaRischio2
+        ValutazioneRischioResiduo = RischioResiduo
+        NoteValutazioneRischioResiduo = Note
+        Annotazioni = Note
     End Enum 'Tipologie dei campi utilizzati per inserire valori nell'analisi prioristica
 
 #End Region
@@ -52,6 +66,9 @@ Namespace Export.Debugger
 
         Property CI() As String
         Property ReportTitle() As String
+        ' The checks' own input (the report's event, the error-code increment) and the rows they found.
+        Property Parameters(ByVal sKey As String) As Object
+        Property Results() As DataTable
 
 #End Region
 

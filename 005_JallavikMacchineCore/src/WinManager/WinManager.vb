@@ -118,6 +118,16 @@ Namespace WinManager
         Friend Sub New(ByVal sPercorso As String)
             MyBase.New(sPercorso)
         End Sub
+
+        ''' <summary>
+        ''' The program's window manager: FormManager.Current as a WinManager (the documents call its Legacy openers
+        ''' through WinManager.Current, as FormManager(Of WinManager).Current does).
+        ''' </summary>
+        Public Shared Shadows ReadOnly Property Current() As WinManager
+            Get
+                Return FormManager.FormManager(Of WinManager).Current
+            End Get
+        End Property
 #End Region ' Constructors 
 
 #Region " Methods "

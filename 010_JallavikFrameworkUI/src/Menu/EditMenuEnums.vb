@@ -23,6 +23,9 @@ Namespace Menu
         EditPopup = 12
         FileNew = 13
         Tools = 14
+        ' The names ADR's document manager gives its clipboard formats ("<code>.<object>.CopySelect")
+        CopySelect = 15
+        CutSelect = 16
     End Enum
 
     ''' <summary>

@@ -201,8 +201,8 @@ Public Class clNavajoFakeWebServer
 	''' with non-public constructors allowed and must implement INavajoPage.
 	''' </summary>
 	Public Overridable Function CreatePage(ByVal sPage As String, ByVal dicParameters As Dictionary(Of String, String)) As INavajoPage
-		' Pages are registered by domain, localisation and name: this language's page first, then the one for any language.
-		Dim cPageAttribute As New NAVPageAttribute(sPage, String.Empty, If(BaseApp.Localisation, String.Empty), Me.Domain, False)
+		' Pages are registered by domain, localisation and name: this language's page first (Italian when none is set, as absPage's lang), then the one for any language.
+		Dim cPageAttribute As New NAVPageAttribute(sPage, String.Empty, If(String.IsNullOrEmpty(BaseApp.Localisation), "it", BaseApp.Localisation), Me.Domain, False)
 		Dim [cType] As Type = Nothing
 		Dim PAG As INavajoPage = Nothing
 		If Not Me.PageTypes.TryGetValue(cPageAttribute, [cType]) Then cPageAttribute = New NAVPageAttribute(sPage, String.Empty, String.Empty, Me.Domain, False)
@@ -213,6 +213,8 @@ Public Class clNavajoFakeWebServer
 			PAG = Activator.CreateInstance([cType], True)
 			PAG.Parameters = dicParameters
 			PAG.Parent = Me
+			' The page reads its own marker (its description is its title).
+			PAG.ParentAttribute = Me.PageTypes.Keys.First(Function(k) k.Equals(cPageAttribute))
 		End If
 		'=========
 		Return PAG
@@ -260,17 +262,17 @@ Public Class clNavajoFakeWebServer
 	''' <summary>
 	''' CreateDomainURL links to this server's domain, and CreateBrideURL links to BRIDGE_DOMAIN.
 	''' </summary>
-	Public Overridable Function CreateDomainURL(ByVal sPageName As String) As String
-		Return Me.proCreateURL(String.Empty, sPageName, String.Empty, Nothing)
+	Public Overridable Function CreateDomainURL(ByVal sPageName As String) As System.Uri
+		Return proToUri(Me.proCreateURL(String.Empty, sPageName, String.Empty, Nothing))
 	End Function
-	Public Overridable Function CreateDomainURL(ByVal sPageName As String, ByVal dicParameters As clDictionaryResolver) As String
-		Return Me.proCreateURL(String.Empty, sPageName, String.Empty, dicParameters)
+	Public Overridable Function CreateDomainURL(ByVal sPageName As String, ByVal dicParameters As clDictionaryResolver) As System.Uri
+		Return proToUri(Me.proCreateURL(String.Empty, sPageName, String.Empty, dicParameters))
 	End Function
-	Public Overridable Function CreateDomainURL(ByVal sPageName As String, ByVal sDescription As String) As String
-		Return Me.proCreateURL(String.Empty, sPageName, sDescription, Nothing)
+	Public Overridable Function CreateDomainURL(ByVal sPageName As String, ByVal sDescription As String) As System.Uri
+		Return proToUri(Me.proCreateURL(String.Empty, sPageName, sDescription, Nothing))
 	End Function
-	Public Overridable Function CreateDomainURL(ByVal sPageName As String, ByVal sDescription As String, ByVal dicParameters As clDictionaryResolver) As String
-		Return Me.proCreateURL(String.Empty, sPageName, sDescription, dicParameters)
+	Public Overridable Function CreateDomainURL(ByVal sPageName As String, ByVal sDescription As String, ByVal dicParameters As clDictionaryResolver) As System.Uri
+		Return proToUri(Me.proCreateURL(String.Empty, sPageName, sDescription, dicParameters))
 	End Function
 
 	Public Overridable Function CreateBrideURL(ByVal sPageName As String) As String

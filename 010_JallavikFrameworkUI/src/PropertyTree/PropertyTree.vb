@@ -110,6 +110,14 @@ Namespace PropertyTree
     ''' </summary>
     Public Class PropertyTree
         Inherits UserControl
+        ' The windows' designers bracket its set-up with BeginInit and EndInit, as for the panes
+        Implements ISupportInitialize
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
 
         Private ReadOnly tvwPanes As New TreeView With {.Dock = DockStyle.Left, .Width = 160, .HideSelection = False}
         Private ReadOnly splPanes As New Splitter With {.Dock = DockStyle.Left, .Width = 4}

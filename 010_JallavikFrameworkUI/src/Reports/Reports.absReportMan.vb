@@ -1280,6 +1280,17 @@ Namespace Reports
 
         End Function
 
+        ''' <summary>The same by the name of the report's class (ADR's ONU search wizard).</summary>
+        Public Overridable Function OnPreparingDataForReport(ByVal sReportClassName As String) As Boolean
+            If [cEvents] IsNot Nothing AndAlso [Events]("ePreparingDataForReport") IsNot Nothing Then
+                Dim eCancelEventArgs As New PrepareDataForReportCancelEventArgs(sReportClassName)
+                RaiseEvent ePreparingDataForReport(Me, eCancelEventArgs)
+                Me.Parameters.ButtonToPress = Nothing
+                Return (Not eCancelEventArgs.Cancel)
+            End If
+            Return True
+        End Function
+
         Public Overridable Function OnPreparingDataForReport(ByVal rowSelectedReportClassName As DataRow) As Boolean
 
             If [cEvents] IsNot Nothing AndAlso [Events]("ePreparingDataForReport") IsNot Nothing Then

@@ -22,7 +22,7 @@ Namespace Documents
     ''' and company data come read-only from ReportHeaderViewer, and a read-only RTF preview follows
     ''' the data.
     ''' </summary>
-    <Framework.App.CALVIVANWindowAttribute("docFTDF.DF3.doc")> _
+    <Framework.App.CALVIVANWindowAttribute("docFTDF.DF3.doc", False)> _
     Public Class frmDocDFDF3
         Inherits Core.WinManager.Forms.frmDoc
         Implements ISupportsEdit
@@ -858,7 +858,7 @@ Namespace Documents
             Controls.SetChildIndex(Me.barMenu, 2)
 
             ' The runtime-only setup is skipped in the designer.
-            If (Not BaseApp.DesignMode()) Then
+            If (Not BaseApp.DesignMode) Then
 
                 BaseApp.FixDefaultFont(Controls)
 

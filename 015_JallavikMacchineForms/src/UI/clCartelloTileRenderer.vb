@@ -251,9 +251,9 @@ Public Class clCartelloTileRenderer
         Dim bSuccess As Boolean = False
         Try
             If String.IsNullOrEmpty(Me.NeedLoadingPictures) = False Then
-                Dim dobT As DataObjects.Library.IDataObject(Of System.Data.DataSet) = App.DataObjectFactoryAssistant.Instance("cemfu").DataObjectInstanceCache("fraBLOB")
+                Dim dobT As Jallavik.DataObjects.Library.Interfaces.IDataObject(Of System.Data.DataSet) = App.DataObjectFactoryAssistant.Instance("cemfu").DataObjectInstanceCache("fraBLOB")
                 If dobT IsNot Nothing Then
-                    Dim cmdF As New DataObjects.Library.DataObjectCommand("FillByGUIDList", Me.NeedLoadingPictures, New String() {"fraBLOB", "Statistiche"})
+                    Dim cmdF As New Jallavik.DataObjects.Library.DataObjectCommand("FillByGUIDList", Me.NeedLoadingPictures, New String() {"fraBLOB", "Statistiche"})
                     ' Rows already loaded are kept, and unsaved changes are not overwritten.
                     cmdF.LoadParameters(String.Empty).ClearBeforeFill = False
                     cmdF.LoadParameters(String.Empty).FillLoadOption = System.Data.LoadOption.PreserveChanges

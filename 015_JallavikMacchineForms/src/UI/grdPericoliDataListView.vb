@@ -64,7 +64,7 @@ Namespace UI
                 End If
             Catch ex As Exception
                 boInit = False
-                App.BaseApp.Current.GlobalLogger.Append(ex)
+                Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
             End Try
 
             Return boInit

@@ -24,10 +24,10 @@ Public Class ucStimaRischio
         InitializeComponent()
 
         ' If not design mode ...
-        If Not App.BaseApp.DesignMode Then
+        If Not Framework.App.BaseApp.DesignMode Then
 
             ' Card image lists
-            il16 = Icons.absIconManager.Current.CreateImageList("ValutazioneRischi", Icons.enIconState.Normal, Icons.enIconSize.Small16, True)
+            il16 = Framework.UI.Icons.absIconManager.Current.CreateImageList("ValutazioneRischi", Framework.UI.Icons.enIconState.Normal, Framework.UI.Icons.enIconSize.Small16, True)
 
             ' Card formati
             buCalcolo.DropDownDirection = ToolStripDropDownDirection.AboveRight
@@ -221,8 +221,8 @@ Public Class ucStimaRischio
     Private Function priBuildMenu() As Boolean
         Dim bRet As Boolean = False
         Try
-            If App.BaseApp.Current.LocaleDataSet.Tables.Contains("ValutazioneRischi") Then
-                tabVal = App.BaseApp.Current.LocaleDataSet.Tables("ValutazioneRischi")
+            If Framework.App.BaseApp.Current.LocaleDataSet.Tables.Contains("ValutazioneRischi") Then
+                tabVal = Framework.App.BaseApp.Current.LocaleDataSet.Tables("ValutazioneRischi")
                 ' The filter is cleared before sorting, so rows keep ID order whatever filter a
                 ' previous build left.
                 tabVal.DefaultView.RowFilter = Nothing
@@ -239,7 +239,7 @@ Public Class ucStimaRischio
                 Next
             End If
         Catch ex As Exception
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
         Return bRet
     End Function
@@ -380,7 +380,7 @@ Public Class ucStimaRischio
 
             End If
         Catch ex As Exception
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
         Return itmNew
     End Function
@@ -444,7 +444,7 @@ Public Class ucStimaRischio
                 If txt.Text = "0" Or Not IsNumeric(txt.Text) Then
                     REM "Valore non definito"
                     Dim sTitolo1 As String = sTitolo
-                    Dim sTitolo2 As String = App.BaseApp.GetString("Valore non definito").ToLower
+                    Dim sTitolo2 As String = Framework.App.BaseApp.GetString("Valore non definito").ToLower
                     sValue = sTitolo1 & ": " & sTitolo2 & "."
                     errProv.BlinkStyle = ErrorBlinkStyle.NeverBlink
                     errProv.SetIconAlignment(txt, ErrorIconAlignment.MiddleLeft)
@@ -471,7 +471,7 @@ Public Class ucStimaRischio
                     REM "Informazioni sul valore"
                     tipError.IsBalloon = False
                     tipError.ToolTipIcon = ToolTipIcon.Info
-                    tipError.ToolTipTitle = App.BaseApp.GetString("Informazioni sul valore")
+                    tipError.ToolTipTitle = Framework.App.BaseApp.GetString("Informazioni sul valore")
                     tipError.ShowAlways = True
                     tipError.SetToolTip(txt, sTitolo & ": " & Environment.NewLine & sValue)
                 Else
@@ -480,7 +480,7 @@ Public Class ucStimaRischio
                 End If
             End If
         Catch ex As Exception
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
     End Sub
 
@@ -494,7 +494,7 @@ Public Class ucStimaRischio
     End Sub
 
     Private Sub priTST(ByVal sender As Object, ByVal e As System.EventArgs)
-        App.BaseApp.Current.GlobalLogger.AppendLine("ucStimaRischio", Log.enGlobalLoggerSeverity.OperationNote, sender.ToString)
+        Framework.App.BaseApp.Current.GlobalLogger.AppendLine("ucStimaRischio", Log.enGlobalLoggerSeverity.OperationNote, sender.ToString)
     End Sub
 
     ''' <summary>

@@ -38,16 +38,6 @@ Namespace Jallavik.Framework.Core
             SupportedFileType
             ' 005: the design type code of a file of the blob manager's statistics
             DesignTypeCode
-            ' Other names 015's attachments use for the same rows
-            Base = FileName
-            Ext = FileExtension
-            Type = FileType
-            TypeDescription = SupportedFileType
-            LocalPath = FilePath
-            Dimension = FileSize
-            LastWriteDateTime = FileModificationDate
-            Version = FileVersion
-            DatFile = FullFileName
         End Enum
 
         ''' <summary>

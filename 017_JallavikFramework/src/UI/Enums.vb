@@ -45,6 +45,14 @@ Namespace Jallavik.Framework.UI
         NoBorder = None
         ' The name 005's panes use for a plain frame
         Rectangle = SingleLine
+        ' Other names ADR's document windows use
+        FixedSingle = SingleLine
+        [Single] = SingleLine
+        Simple = SingleLine
+        solid = SingleLine
+        FlatBorder = Flat
+        FlatThick = Flat
+        MyStyle = Flat
     End Enum
 
 #End Region
@@ -89,6 +97,8 @@ Namespace Jallavik.Framework.UI
         Right
         ''' <summary>No caption: the pane shows its body only (005's panes).</summary>
         _Off
+        ' The name ADR's material window uses for the caption at the top
+        CenterFirstString = Top
     End Enum
 
 #End Region

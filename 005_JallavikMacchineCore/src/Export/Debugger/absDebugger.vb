@@ -74,7 +74,7 @@ Namespace Export.Debugger
             End Set
         End Property
 
-        Public Overridable Property Results() As DataTable
+        Public Overridable Property Results() As DataTable Implements IDocumentDebugger(Of TDataRow).Results
             Get
                 ' Created on first read with five columns, and proGetLastError builds its rows
                 ' from this same schema.
@@ -112,7 +112,7 @@ Namespace Export.Debugger
                 End Select
             End Get
         End Property
-        Public Overridable Property Parameters(ByVal sKey As String) As Object
+        Public Overridable Property Parameters(ByVal sKey As String) As Object Implements IDocumentDebugger(Of TDataRow).Parameters
             Get
                 Dim obj As Object = Nothing
                 ' A missing key, or no parameters at all, reads as Nothing.

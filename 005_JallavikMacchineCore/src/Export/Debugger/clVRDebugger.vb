@@ -210,6 +210,13 @@ Namespace Export.Debugger
             cInternalDebugger = proInitSchedaDebugger()
         End Sub
 
+        ''' <summary>
+        ''' The two applications of a requirement (VR1, VR2) that the window has selected; Nothing stays out.
+        ''' </summary>
+        Public Sub New(ByVal rowVR1 As TDataRow, ByVal rowVR2 As TDataRow)
+            Me.New((New TDataRow() {rowVR1, rowVR2}).Where(Function(r) r IsNot Nothing).ToArray())
+        End Sub
+
 #End Region
 
     End Class

@@ -75,6 +75,20 @@ Namespace Files.Sharing
 			End Set
 		End Property
 
+		''' <summary> True when the task ended without an attached error. </summary>
+		Public ReadOnly Property Succeeded() As Boolean
+			Get
+				Return exError Is Nothing
+			End Get
+		End Property
+
+		''' <summary> The message of the attached error, or an empty string. </summary>
+		Public ReadOnly Property Message() As String
+			Get
+				Return If(exError Is Nothing, String.Empty, exError.Message)
+			End Get
+		End Property
+
 		' Data members
 
 		Private gGUID As Guid

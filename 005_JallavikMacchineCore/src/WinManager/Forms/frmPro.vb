@@ -35,8 +35,8 @@ Namespace WinManager.Forms
         ''' These hold the field and value from the last Parse until a successful BindingComplete
         ''' consumes them.
         ''' </summary>
-        Private sLastParseField As String = String.Empty
-        Private objLastParseValue As Object = Nothing
+        Protected sLastParseField As String = String.Empty
+        Protected objLastParseValue As Object = Nothing
 
 #End Region
 

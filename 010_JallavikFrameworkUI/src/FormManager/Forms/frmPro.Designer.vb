@@ -159,8 +159,8 @@ Partial Class frmPro
     Protected Friend WithEvents panTitolo As ucHeaderPanel
     Friend WithEvents tipError As ToolTip
     Friend WithEvents panConsole As TableLayoutPanel
-    Friend WithEvents errProv As ErrorProvider
-    Friend WithEvents hlpProv As HelpProvider
+    Protected Friend WithEvents errProv As ErrorProvider
+    Protected Friend WithEvents hlpProv As HelpProvider
 
 End Class
 End Namespace

@@ -71,7 +71,9 @@ Namespace Navajo.Core
         Public Sub New(ByRef cParentTagNEW As INavajoTag,
                           sClassNEW As String, sIDNEW As String, sStyleNEW As String,
                           cAttributesNEW As clNavajoTagAttribute())
-            MyBase.New(cParentTagNEW)
+            ' The base is made without the parent: this constructor checks, adds and streams the tag
+            ' itself once its class, id and style are set (else the start tag is written twice).
+            MyBase.New()
             ' A parent whose Closing lacks the Start flag cannot hold children. The exception is
             ' thrown before this tag is added to the parent's Tags.
             If (Not cParentTagNEW Is Nothing) AndAlso ((cParentTagNEW.Closing And enClosingTag.Start) <> enClosingTag.Start) Then

@@ -517,6 +517,17 @@ Namespace My.Resources
         End Property
         
         '''<summary>
+        '''  The "closed" overlay of the clone progress window's icon (frmCloneProgress), which the first commit names
+        '''  and does not hold: a blank placeholder.
+        '''</summary>
+        Friend ReadOnly Property StatoCLOOvers32() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("StatoCLOOvers32", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        '''<summary>
         '''  Cerca una risorsa localizzata di tipo System.Drawing.Bitmap.
         '''</summary>
         Friend ReadOnly Property StatoCon255s16() As System.Drawing.Bitmap

@@ -499,6 +499,14 @@ Namespace UI.Bars
         ''' <summary>
         ''' Componenti AddMenuLayout specifico del pulsante Add 
         ''' </summary>
+        ' The commands registered through Command(name), and the kinds disabled or hidden through CommandEnabled and
+        ' CommandVisible; Nothing until the first is set.
+        Private dicCommand As Dictionary(Of String, enGenericTreeStructureEditCommandTypes)
+
+        Private lisDisabled As List(Of enGenericTreeStructureEditCommandTypes)
+
+        Private lisHidden As List(Of enGenericTreeStructureEditCommandTypes)
+
         Private sAddMenuLayout As String
 
         ''' <summary>

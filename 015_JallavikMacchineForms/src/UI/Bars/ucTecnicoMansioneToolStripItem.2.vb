@@ -16,7 +16,7 @@ Namespace UI.Bars
 ''' <description/>
 ''' <limitations/>
 ''' <remarks/>
-Public Class ucTecnicoMansioneToolStripItem
+Partial Public Class ucTecnicoMansioneToolStripItem
     Inherits ToolStripControlHost
 
 #Region "Controls"

@@ -804,7 +804,7 @@ Partial Public Class ucCampoCAREditingControl
     ''' </summary>
     ''' <remarks></remarks>
     Private boControlRefreshed As Boolean = False
-    Public Property IsControlRefreshed() As Boolean
+    Public Property IsControlRefreshed() As Boolean Implements IWinManagerToolWindowEditingControl.IsControlRefreshed
         Get
             Return boControlRefreshed
         End Get
@@ -816,7 +816,7 @@ Partial Public Class ucCampoCAREditingControl
     ''' A request to enable is downgraded to IsEnabled. When disabled, the catalogue half is
     ''' collapsed and only the selection stays visible. Returns the state actually applied.
     ''' </summary>
-    Public Function OnEnableControl(ByVal boEnabled As Boolean) As Boolean
+    Public Function OnEnableControl(ByVal boEnabled As Boolean) As Boolean Implements IWinManagerToolWindowEditingControl.OnEnableControl
         If boEnabled Then
             boEnabled = IsEnabled
         End If
@@ -835,7 +835,7 @@ Partial Public Class ucCampoCAREditingControl
     ''' editable. On the first pass nothing is loaded yet, so the menu is built if no default exists
     ''' and the default collection is loaded. An empty default loads every group.
     ''' </summary>
-    Public Function OnRefreshControl() As Boolean
+    Public Function OnRefreshControl() As Boolean Implements IWinManagerToolWindowEditingControl.OnRefreshControl
         Dim result As Boolean = False
         Try
             result = ApplyFilterSelection()

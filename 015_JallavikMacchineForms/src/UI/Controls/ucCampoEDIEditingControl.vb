@@ -23,7 +23,7 @@ Public Class ucCampoEDIEditingControl
     ''' Localizes texts and builds the editor and split extender. Errors are logged and give False;
     ''' layout is resumed in every case.
     ''' </summary>
-    Private Function InitializeMoreComponent() As Boolean Implements IWinManagerToolWindowEditingControl.InitializeMoreComponent
+    Private Function InitializeMoreComponent() As Boolean
         Dim boRet As Boolean = False
 
         Me.SuspendLayout()
@@ -92,14 +92,14 @@ Public Class ucCampoEDIEditingControl
         End Set
     End Property
 
-    Protected Friend Sub OnSelectedARCampoChanged(ByVal row As Datasets.cemfuDataSet.docFTVRSchedaARCampoRow) Implements IWinManagerReferenceSelection(Of Datasets.cemfuDataSet.docFTVRSchedaARCampoRow).OnSelectedChanged
+    Protected Friend Sub OnSelectedARCampoChanged(ByVal row As Datasets.cemfuDataSet.docFTVRSchedaARCampoRow)
         ' Skips building the arguments when nobody is subscribed.
         If Events("SelectedARCampoChanged") IsNot Nothing Then
             Dim e As New Framework.EventArgs(Of Datasets.cemfuDataSet.docFTVRSchedaARCampoRow)(row)
             RaiseEvent SelectedARCampoChanged(Me, e)
         End If
     End Sub
-    Public Custom Event SelectedARCampoChanged As EventHandler(Of Framework.EventArgs(Of Datasets.cemfuDataSet.docFTVRSchedaARCampoRow)) Implements IWinManagerReferenceSelection(Of Datasets.cemfuDataSet.docFTVRSchedaARCampoRow).SelectedChanged
+    Public Custom Event SelectedARCampoChanged As EventHandler(Of Framework.EventArgs(Of Datasets.cemfuDataSet.docFTVRSchedaARCampoRow)) Implements IWinManagerReferenceSelection(Of Datasets.cemfuDataSet.docFTVRSchedaARCampoRow).SelectedRowChanged
         AddHandler(ByVal value As EventHandler(Of Framework.EventArgs(Of Datasets.cemfuDataSet.docFTVRSchedaARCampoRow)))
             ' Handlers live in the component's Events list. The string key must match the one used
             ' in OnSelectedARCampoChanged and RaiseEvent.
@@ -117,7 +117,7 @@ Public Class ucCampoEDIEditingControl
 #End Region
 
     Private frmReferenceForm As Form = Nothing
-    Public Property ReferenceForm() As Form Implements IWinManagerReferenceControl.ReferenceForm
+    Public Property ReferenceForm() As Form Implements IWinManagerToolWindowEditingControl.ReferenceForm
         Get
             Return frmReferenceForm
         End Get
@@ -142,7 +142,7 @@ Public Class ucCampoEDIEditingControl
     End Property
 
     Private boControlRefreshed As Boolean = False
-    Public Property IsControlRefreshed() As Boolean Implements IWinManagerReferenceControl.IsControlRefreshed
+    Public Property IsControlRefreshed() As Boolean Implements IWinManagerToolWindowEditingControl.IsControlRefreshed
         Get
             Return boControlRefreshed
         End Get
@@ -169,7 +169,7 @@ Public Class ucCampoEDIEditingControl
 
 #Region " Set/Get reference data "
     Private dsDataSourceReference As DataSet = Nothing
-    Public Property DataSourceReference() As DataSet Implements IWinManagerReferenceControl.DataSourceReference
+    Public Property DataSourceReference() As DataSet
         Get
             Return dsDataSourceReference
         End Get
@@ -187,7 +187,7 @@ Public Class ucCampoEDIEditingControl
         End Set
     End Property
     Private dsDataSourceInternal As Datasets.cemfuDataSet = Nothing
-    Public Property DataSourceInternal() As Datasets.cemfuDataSet Implements IWinManagerReferenceControl.DataSourceInternal
+    Public Property DataSourceInternal() As Datasets.cemfuDataSet
         Get
             Return dsDataSourceInternal
         End Get
@@ -247,7 +247,7 @@ Public Class ucCampoEDIEditingControl
 #End Region
 
 #Region " Enable/Refresh Control "
-    Public Function ApplyFilterCollection() As Boolean Implements IWinManagerReferenceControl.ApplyFilterCollection
+    Public Function ApplyFilterCollection() As Boolean
         Dim boRet As Boolean = False
 
         Try
@@ -270,11 +270,11 @@ Public Class ucCampoEDIEditingControl
 #End Region
 
 #Region " Base command "
-    Public Property Factory() As DataObjects.Library.DataObjectFactory Implements IWinManagerReferenceControl.Factory
+    Public Property Factory() As Jallavik.DataObjects.Library.DataObjectFactory
         Get
             Return cFactory
         End Get
-        Protected Set(ByVal value As DataObjects.Library.DataObjectFactory)
+        Protected Set(ByVal value As Jallavik.DataObjects.Library.DataObjectFactory)
             cFactory = value
         End Set
     End Property
@@ -489,7 +489,7 @@ Public Class ucCampoEDIEditingControl
 #End Region
 
 #Region " Enable Controls "
-    Public Function OnEnableControl(ByVal boEnabled As Boolean) As Boolean Implements IWinManagerReferenceControl.OnEnableControl
+    Public Function OnEnableControl(ByVal boEnabled As Boolean) As Boolean Implements IWinManagerToolWindowEditingControl.OnEnableControl
         ' The caller can only narrow the enabled state; IsEnabled can turn a True request into
         ' False, never the reverse.
         If boEnabled Then boEnabled = IsEnabled
@@ -512,7 +512,7 @@ Public Class ucCampoEDIEditingControl
     ''' because the filter can change the selection. IsControlRefreshed ends equal to the result, so
     ''' a failure leaves the control stale.
     ''' </summary>
-    Public Function OnRefreshControl() As Boolean Implements IWinManagerReferenceControl.OnRefreshControl
+    Public Function OnRefreshControl() As Boolean Implements IWinManagerToolWindowEditingControl.OnRefreshControl
         Dim boRet As Boolean = False
 
         Try

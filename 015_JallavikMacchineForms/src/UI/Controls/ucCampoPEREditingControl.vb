@@ -995,7 +995,7 @@ Namespace UI.Controls
             End If
         End Sub
 
-        Public Custom Event SelectedARCampoChanged As EventHandler(Of Jallavik.Framework.EventArgs(Of cemfuDataSet.docFTVRSchedaARCampoRow)) Implements IWinManagerToolWindowEditingControl.SelectedARCampoChanged
+        Public Custom Event SelectedARCampoChanged As EventHandler(Of Jallavik.Framework.EventArgs(Of cemfuDataSet.docFTVRSchedaARCampoRow)) Implements IWinManagerReferenceSelection(Of cemfuDataSet.docFTVRSchedaARCampoRow).SelectedRowChanged
             AddHandler(value As EventHandler(Of Jallavik.Framework.EventArgs(Of cemfuDataSet.docFTVRSchedaARCampoRow)))
                 ' Handlers are kept in the Component.Events list under the string key
                 ' "SelectedARCampoChanged". EventHandlerList compares keys by reference, and every
@@ -1031,7 +1031,7 @@ Namespace UI.Controls
 
 #Region " IWinManagerReferenceSelection(Of TRow) Implementations "
 
-        Public Property ReferenceForm() As Form Implements IWinManagerReferenceSelection(Of cemfuDataSet.docFTVRSchedaARCampoRow).ReferenceForm
+        Public Property ReferenceForm() As Form Implements IWinManagerToolWindowEditingControl.ReferenceForm
             Get
                 Return Me.frmReferenceForm
             End Get
@@ -1055,7 +1055,7 @@ Namespace UI.Controls
             End Set
         End Property
 
-        Public Property IsControlRefreshed() As Boolean Implements IWinManagerReferenceSelection(Of cemfuDataSet.docFTVRSchedaARCampoRow).IsControlRefreshed
+        Public Property IsControlRefreshed() As Boolean Implements IWinManagerToolWindowEditingControl.IsControlRefreshed
             Get
                 Return Me.boControlRefreshed
             End Get
@@ -1068,7 +1068,7 @@ Namespace UI.Controls
         ''' A request to enable is honoured only when IsEnabled is True. The returned value is the
         ''' state actually applied.
         ''' </summary>
-        Public Function OnEnableControl(boEnabled As Boolean) As Boolean Implements IWinManagerReferenceSelection(Of cemfuDataSet.docFTVRSchedaARCampoRow).OnEnableControl
+        Public Function OnEnableControl(boEnabled As Boolean) As Boolean Implements IWinManagerToolWindowEditingControl.OnEnableControl
             'Acceta il rispetto della selezione solo se abilitata
             If boEnabled Then
                 boEnabled = Me.IsEnabled
@@ -1096,7 +1096,7 @@ Namespace UI.Controls
         ''' The return value and IsControlRefreshed reflect only ApplyFilterSelection. Results of
         ''' the collection sync are not included.
         ''' </summary>
-        Public Function OnRefreshControl() As Boolean Implements IWinManagerReferenceSelection(Of cemfuDataSet.docFTVRSchedaARCampoRow).OnRefreshControl
+        Public Function OnRefreshControl() As Boolean Implements IWinManagerToolWindowEditingControl.OnRefreshControl
             Dim boExecuted As Boolean = False
 
             Try

@@ -9,7 +9,6 @@ Imports Jallavik.Macchine.Forms.UI.Bars
 Imports Jallavik.Macchine.Forms.UI.Trees
 Imports Jallavik.Framework
 Imports Jallavik.Framework.App
-Imports Jallavik.Framework.EventArgs
 Imports Jallavik.Framework.Users
 Imports Jallavik.Framework.UI
 Imports Jallavik.Framework.UI.Menu
@@ -28,7 +27,7 @@ Namespace UI.Controls
 
 
 #Region "Properties"
-    Public Property SelectedRow() As docFTVRSchedaARCampoRow
+    Public Property SelectedRow() As docFTVRSchedaARCampoRow Implements IWinManagerReferenceSelection(Of docFTVRSchedaARCampoRow).SelectedRow
       Get
         Return Me.rowSelectedARCampo
       End Get
@@ -776,7 +775,7 @@ Namespace UI.Controls
     ''' <summary>
     ''' Segnala la modifica del campo selezionato
     ''' </summary>
-    Public Custom Event SelectedARCampoChanged As EventHandler(Of EventArgs(Of docFTVRSchedaARCampoRow)) Implements IWinManagerToolWindowEditingControl.SelectedARCampoChanged
+    Public Custom Event SelectedARCampoChanged As EventHandler(Of EventArgs(Of docFTVRSchedaARCampoRow)) Implements IWinManagerReferenceSelection(Of docFTVRSchedaARCampoRow).SelectedRowChanged
       AddHandler(ByVal value As EventHandler(Of EventArgs(Of docFTVRSchedaARCampoRow)))
         ' Handlers are kept in the control's Events list under one key and combined by hand, so
         ' RaiseEvent invokes them all in order.

@@ -643,7 +643,7 @@ Namespace UI.Controls
             End RaiseEvent
         End Event
 
-        Public Property ReferenceForm As Form Implements IWinManagerReferenceSelection(Of cemfuDataSet.docFTVRSchedaARCampoRow).ReferenceForm
+        Public Property ReferenceForm As Form Implements IWinManagerToolWindowEditingControl.ReferenceForm
             Get
                 Return frmReferenceForm
             End Get
@@ -655,7 +655,7 @@ Namespace UI.Controls
             End Set
         End Property
 
-        Public Property IsControlRefreshed As Boolean Implements IWinManagerReferenceSelection(Of cemfuDataSet.docFTVRSchedaARCampoRow).IsControlRefreshed
+        Public Property IsControlRefreshed As Boolean Implements IWinManagerToolWindowEditingControl.IsControlRefreshed
             Get
                 Return boControlRefreshed
             End Get
@@ -668,7 +668,7 @@ Namespace UI.Controls
         ''' Enabling is AND-ed with IsEnabled, while disabling is always honoured. The effective
         ''' state is returned.
         ''' </summary>
-        Public Function OnEnableControl(boEnabled As Boolean) As Boolean Implements IWinManagerReferenceSelection(Of cemfuDataSet.docFTVRSchedaARCampoRow).OnEnableControl
+        Public Function OnEnableControl(boEnabled As Boolean) As Boolean Implements IWinManagerToolWindowEditingControl.OnEnableControl
             If boEnabled Then
                 boEnabled = IsEnabled
             End If
@@ -696,7 +696,7 @@ Namespace UI.Controls
         ''' aren't submitted back as edits. They are reattached only when IsEnabled; otherwise they
         ''' stay detached until a later refresh on an editable row.
         ''' </summary>
-        Public Function OnRefreshControl() As Boolean Implements IWinManagerReferenceSelection(Of cemfuDataSet.docFTVRSchedaARCampoRow).OnRefreshControl
+        Public Function OnRefreshControl() As Boolean Implements IWinManagerToolWindowEditingControl.OnRefreshControl
             Dim boRefreshed As Boolean = True
             Try
                 RemoveHandler cheP01.CheckedChanged, AddressOf chePeople_CheckedChanged

@@ -13,7 +13,7 @@ Public Class ucRisorsaAllegataDettagliEditor
     Implements ISupportContextMenuClick
 
     Const EVENT_EX_UI_CMD = "ExecuteUICommand"
-    Public Shadows Custom Event ExecuteUICommand As ExecuteUICommandCancelEventHandler(Of ExecuteUICommandCancelEventArgs)
+    Public Shadows Custom Event ExecuteUICommand As ExecuteUICommandCancelEventHandler(Of ExecuteUICommandCancelEventArgs) Implements ISupportContextMenuClick.ExecuteUICommand
         AddHandler(ByVal value As ExecuteUICommandCancelEventHandler(Of ExecuteUICommandCancelEventArgs))
             ' The handler list is keyed by the EVENT_EX_UI_CMD constant, so adding, removing and
             ' raising must all use that same key.

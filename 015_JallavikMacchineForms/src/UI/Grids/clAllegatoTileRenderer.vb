@@ -40,6 +40,16 @@ Namespace UI.Grids
 #Region " Properties "
 
         ''' <summary>
+        ''' The renderer itself, for a caller that creates it in a With block and hands it on (the
+        ''' attachment list makes it its item renderer and its second column's renderer).
+        ''' </summary>
+        Public ReadOnly Property This() As clAllegatoTileRenderer
+            Get
+                Return Me
+            End Get
+        End Property
+
+        ''' <summary>
         ''' Resolved once: the custom renderer list first, then the large list, then the small list.
         ''' A list assigned to the parent later is not picked up. CacheIndex needs one of these
         ''' lists to look in.
@@ -399,12 +409,12 @@ Namespace UI.Grids
 
             Try
                 If (Not String.IsNullOrEmpty(Me.NeedLoadingPictures)) Then
-                    Dim idoBLOB As DataObjects.Library.Interfaces.IDataObject(Of DataSet) = Jallavik.Macchine.App.DataObjectFactoryAssistant.Instance("cemfu.sqlclient").DataObjectInstanceCache("fraBLOB")
+                    Dim idoBLOB As Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet) = Jallavik.Macchine.App.DataObjectFactoryAssistant.Instance("cemfu.sqlclient").DataObjectInstanceCache("fraBLOB")
 
                     ' Without a data object the queue still counts as handled and is cleared
                     ' below.
                     If Not idoBLOB Is Nothing Then
-                        Dim cmd As New DataObjects.Library.DataObjectCommand("FillByGUIDList", Me.NeedLoadingPictures, New String() {"fraBLOB", "Statistiche"})
+                        Dim cmd As New Jallavik.DataObjects.Library.DataObjectCommand("FillByGUIDList", Me.NeedLoadingPictures, New String() {"fraBLOB", "Statistiche"})
 
                         cmd.LoadParameters(String.Empty).ClearBeforeFill = False
                         ' PreserveChanges asks that rows already present keep their current

@@ -335,10 +335,10 @@ Namespace UI.Grids
 
             Try
                 If (Not String.IsNullOrEmpty(Me.NeedLoadingPictures)) Then
-                    Dim idoBLOB As DataObjects.Library.Interfaces.IDataObject(Of DataSet) = Jallavik.Macchine.App.DataObjectFactoryAssistant.Instance("cemfu.sqlclient").DataObjectInstanceCache("fraBLOB")
+                    Dim idoBLOB As Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet) = Jallavik.Macchine.App.DataObjectFactoryAssistant.Instance("cemfu.sqlclient").DataObjectInstanceCache("fraBLOB")
 
                     If Not idoBLOB Is Nothing Then
-                        Dim cmd As New DataObjects.Library.DataObjectCommand("FillByGUIDList", Me.NeedLoadingPictures, New String() {"fraBLOB", "Statistiche"})
+                        Dim cmd As New Jallavik.DataObjects.Library.DataObjectCommand("FillByGUIDList", Me.NeedLoadingPictures, New String() {"fraBLOB", "Statistiche"})
 
                         cmd.LoadParameters(String.Empty).ClearBeforeFill = False
                         ' PreserveChanges asks that rows already present keep their current

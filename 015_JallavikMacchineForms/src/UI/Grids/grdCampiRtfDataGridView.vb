@@ -192,7 +192,7 @@ Namespace UI.Grids
           proRemoveSchema(RowIndex)
         Catch ex As Exception
           RefreshSchema = False
-          App.BaseApp.Current.GlobalLogger.Append(ex)
+          Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         Finally
           Me.ResumeLayout()
         End Try
@@ -220,7 +220,7 @@ Namespace UI.Grids
           Next
         Catch ex As Exception
           RefreshSchema = False
-          App.BaseApp.Current.GlobalLogger.Append(ex)
+          Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         Finally
           Me.ResumeLayout()
         End Try
@@ -235,7 +235,7 @@ Namespace UI.Grids
         RemoveSchema = proRemoveSchema()
       Catch ex As Exception
         RemoveSchema = False
-        App.BaseApp.Current.GlobalLogger.Append(ex)
+        Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
       Finally
         Me.ResumeLayout()
       End Try
@@ -452,9 +452,9 @@ Namespace UI.Grids
         ' Templates containing {0} are formatted with the title. Other templates go through
         ' GetString unchanged in form.
         If sNullText.Contains("{0}") Then
-          sNullText = App.BaseApp.GetStringFormat(sNullText, sTitolo)
+          sNullText = Framework.App.BaseApp.GetStringFormat(sNullText, sTitolo)
         Else
-          sNullText = App.BaseApp.GetString(sNullText)
+          sNullText = Framework.App.BaseApp.GetString(sNullText)
         End If
 
         priRefreshCellStato = True
@@ -466,7 +466,7 @@ Namespace UI.Grids
       MyBase.New()
 
       ' The state images are registered only at run time, never in the designer.
-      If Not App.BaseApp.DesignMode Then
+      If Not Framework.App.BaseApp.DesignMode Then
         MyBase.Resource("ImageStato.RO*") = Core.Bridge.StatoCellaROZ
         MyBase.Resource("ImageStato.RW*") = Core.Bridge.StatoCellaRWZ
         MyBase.Resource("ImageStato.*R") = Core.Bridge.StatoCellaZZR

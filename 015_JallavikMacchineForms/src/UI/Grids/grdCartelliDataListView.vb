@@ -59,7 +59,7 @@ Namespace UI.Grids
         End If
       Catch ex As Exception
         boInit = False
-        App.BaseApp.Current.GlobalLogger.Append(ex)
+        Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
       End Try
 
       Return boInit

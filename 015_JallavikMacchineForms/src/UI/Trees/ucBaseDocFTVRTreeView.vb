@@ -178,7 +178,7 @@ Partial Public Class ucBaseDocFTVRTreeView
             e.Cancel = True
 
             ' Log the error.
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
 
         End Try
     End Sub ' model_DataSyncing
@@ -223,7 +223,7 @@ Partial Public Class ucBaseDocFTVRTreeView
             lisSelected = Nothing
             e.Cancel = True
             ' Log the error.
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
 
         Finally
 
@@ -993,7 +993,7 @@ Partial Public Class ucBaseDocFTVRTreeView
             End If
         Catch ex As Exception
             ' Log the error.
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         Finally
             ' Removing a handler that was never added has no effect, so this also runs when the
             ' walk was skipped.
@@ -1136,7 +1136,7 @@ Partial Public Class ucBaseDocFTVRTreeView
 
         Catch ex As Exception
             ' Log the error.
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
 
         Return boResult
@@ -1230,7 +1230,7 @@ Partial Public Class ucBaseDocFTVRTreeView
                         Catch ex As Exception
                             ' Log the error.
                             boResult = False
-                            App.BaseApp.Current.GlobalLogger.Append(ex)
+                            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
                         Finally
                             If (Not boRaiseEvents) Then
                                 AddHandler Me.tvStruttura.SelectionChanged, AddressOf Me.tvStruttura_SelectionChanged
@@ -1245,7 +1245,7 @@ Partial Public Class ucBaseDocFTVRTreeView
         Catch ex As Exception
             ' Log the error.
             boResult = False
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
 
         Return boResult
@@ -1331,7 +1331,7 @@ Partial Public Class ucBaseDocFTVRTreeView
                         Catch ex As Exception
                             ' Log the error.
                             boResult = False
-                            App.BaseApp.Current.GlobalLogger.Append(ex)
+                            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
                         Finally
                             If (Not boRaiseEvents) Then
                                 AddHandler Me.tvStruttura.SelectionChanged, AddressOf Me.tvStruttura_SelectionChanged
@@ -1346,7 +1346,7 @@ Partial Public Class ucBaseDocFTVRTreeView
         Catch ex As Exception
             ' Log the error.
             boResult = False
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
 
         Return boResult

@@ -853,7 +853,7 @@ Namespace Jallavik.Framework.Core.Log
         End Function
 
 
-        Public Function ValidateField(ByVal boAssertion As Boolean, ByVal sOggetto As String, ByVal sCampo As String, ByVal iType As enFieldErrorType) As String
+        Public Function ValidateField(ByVal boAssertion As Boolean, ByVal sOggetto As String, ByVal sCampo As String, Optional ByVal iType As enFieldErrorType = enFieldErrorType.NullValue) As String
             Dim sError As String
 
             sError = String.Empty

@@ -38,6 +38,13 @@ Namespace Jallavik.Framework.Core.Log
         MissingInputData = NullValue
         Required = NullValue
         ValueRequired = NullValue
+        ' Other names ADR's property windows use: a required field left empty
+        Generic = NullValue
+        Standard = NullValue
+        NotNull = NullValue
+        Empty_Value = NullValue
+        EmptyOnNull = NullValue
+        Blank = NullValue
     End Enum
 
 End Namespace

@@ -40,6 +40,8 @@ Namespace Jallavik.Framework.Core.Log
         ' Other names ADR's main window uses
         FileBased = OnNewEntries
         Store = SaverCurrentSessionMode
+        ' Other name ADR's log window uses: a new stream written as entries come
+        NewStream = OnNewEntries
     End Enum
 
 End Namespace

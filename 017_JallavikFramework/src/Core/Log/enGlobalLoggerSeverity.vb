@@ -139,6 +139,12 @@ Namespace Jallavik.Framework.Core.Log
         Log = DBGInfo
         OperationNote = Info
         Unknown = None
+        ' Other names ADR's log window uses
+        Request = Info
+        Query = Info
+        Transaction = Info
+        Fault = Critical
+        Panic = Fatal
     End Enum
 
 End Namespace

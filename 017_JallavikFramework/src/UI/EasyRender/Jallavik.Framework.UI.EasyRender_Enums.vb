@@ -91,6 +91,12 @@ Namespace Jallavik.Framework.UI.EasyRender
         Trees = BackGround
         Data = Control
         ToolBarAndButtons = Bar
+        ' Elements that ADR's document and property windows ask the theme for
+        ToolStrip = ToolStripCommon
+        ToolBarMenuBar = MenuStripCommon
+        ContextMenuStrip = ContextMenu
+        ImageList = ToolStripIcon
+        MainForm = MainWindow
     End Enum
 
     ''' <summary>

@@ -1,0 +1,60 @@
+' Missing constructors of the first commit's anchor, div, span, paragraph, list and heading tags,
+' written from their callers (021's pages and bars): a tag made without a parent, with its class
+' (and attributes), placed later through the Tags of another tag.
+Imports Jallavik.Framework.UI.Navajo.Core
+
+Namespace Navajo.Base
+
+    Partial Public Class tagA
+        Public Sub New(ByVal sClassNEW As String, ByVal ParamArray cAttributesNEW() As clNavajoTagAttribute)
+            MyBase.New(Nothing, sClassNEW, String.Empty, String.Empty, cAttributesNEW)
+        End Sub
+
+        Public Sub New(ByVal href As System.Uri, ByVal sClassNEW As String)
+            Me.New(href, Nothing, sClassNEW, String.Empty, String.Empty, Nothing)
+        End Sub
+    End Class
+
+    Partial Public Class tagDiv
+        Public Sub New(ByVal sClassNEW As String, ByVal ParamArray cAttributesNEW() As clNavajoTagAttribute)
+            MyBase.New(Nothing, sClassNEW, String.Empty, String.Empty, cAttributesNEW)
+        End Sub
+
+        Public Sub New(ByVal sClassNEW As String, ByVal sIDNEW As String, ByVal sStyleNEW As String)
+            MyBase.New(Nothing, sClassNEW, sIDNEW, sStyleNEW, Nothing)
+        End Sub
+    End Class
+
+    Partial Public Class tagSpan
+        Public Sub New()
+            MyBase.New(Nothing, String.Empty, String.Empty, String.Empty, Nothing)
+        End Sub
+
+        Public Sub New(ByVal sClassNEW As String, ByVal ParamArray cAttributesNEW() As clNavajoTagAttribute)
+            MyBase.New(Nothing, sClassNEW, String.Empty, String.Empty, cAttributesNEW)
+        End Sub
+    End Class
+
+    Partial Public Class tagP
+        Public Sub New()
+            MyBase.New(Nothing, String.Empty, String.Empty, String.Empty, Nothing)
+        End Sub
+
+        Public Sub New(ByVal sClassNEW As String, ByVal ParamArray cAttributesNEW() As clNavajoTagAttribute)
+            MyBase.New(Nothing, sClassNEW, String.Empty, String.Empty, cAttributesNEW)
+        End Sub
+    End Class
+
+    Partial Public Class tagUl
+        Public Sub New(ByVal sClassNEW As String, ByVal ParamArray cAttributesNEW() As clNavajoTagAttribute)
+            MyBase.New(Nothing, sClassNEW, String.Empty, String.Empty, cAttributesNEW)
+        End Sub
+    End Class
+
+    Partial Public Class tagH
+        Public Sub New(ByVal bySize As Byte)
+            Me.New(bySize, Nothing, String.Empty, String.Empty, String.Empty, Nothing)
+        End Sub
+    End Class
+
+End Namespace

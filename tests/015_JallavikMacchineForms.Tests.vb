@@ -1,0 +1,48 @@
+Imports System.Reflection
+Imports Xunit
+Imports Jallavik.Framework.App
+Imports Jallavik.Framework.Core.Log
+Imports Jallavik.Macchine.Forms
+
+Namespace Jallavik.Tests
+
+    ''' <summary>Tests of 015 JallavikMacchineForms: the machinery program's document and property windows.</summary>
+    Public Class MacchineFormsTests
+
+        ''' <summary>
+        ''' The technical file's properties window checks each bound field before a save (frmPro's proValidateField
+        ''' hands the field and its value to the window's eValidateFieldValue): the state, the type, the machine and
+        ''' the norm are required, and an empty one gives the localised "required" message that blocks the save,
+        ''' while a filled one gives none.
+        ''' </summary>
+        <Fact>
+        Public Sub TheTechnicalFileRefusesASaveWithoutItsRequiredFields()
+            BaseApp.Current(GetType(FrameworkTestApp)).Start(New String() {})
+
+            ' The localised message of an empty field, as the program's locale data set holds it.
+            Dim tMessages As DataTable = BaseApp.Current.LocaleDataSet.Tables("FieldErrorMessage")
+            If tMessages Is Nothing Then
+                tMessages = BaseApp.Current.LocaleDataSet.Tables.Add("FieldErrorMessage")
+                tMessages.Columns.Add("ID", GetType(String))
+                tMessages.Columns.Add("DS", GetType(String))
+                tMessages.PrimaryKey = New DataColumn() {tMessages.Columns("ID")}
+            End If
+            For Each sField In {"TIPO", "STATO"}
+                Dim sKey = String.Format("FASCICOLOTECNICO.{0}.{1}", sField, CStr(enFieldErrorType.Empty))
+                If tMessages.Rows.Find(sKey) Is Nothing Then tMessages.Rows.Add(sKey, sField & " required")
+            Next
+
+            Using frm As New frmProFascicoloTecnico()
+                Dim validate As MethodInfo = GetType(Global.Jallavik.Macchine.Core.WinManager.Forms.frmPro).GetMethod("OnValidateFieldValue", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
+
+                Assert.Equal("TIPO required", CStr(validate.Invoke(frm, New Object() {"Tipo", String.Empty})))
+                Assert.Equal("TIPO required", CStr(validate.Invoke(frm, New Object() {"Tipo", "   "})))
+                Assert.Equal("STATO required", CStr(validate.Invoke(frm, New Object() {"Stato", Nothing})))
+                Assert.Equal(String.Empty, CStr(validate.Invoke(frm, New Object() {"Tipo", "VR2"})))
+                Assert.Equal(String.Empty, CStr(validate.Invoke(frm, New Object() {"Stato", "CRE"})))
+            End Using
+        End Sub
+
+    End Class
+
+End Namespace
