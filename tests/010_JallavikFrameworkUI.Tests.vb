@@ -242,9 +242,9 @@ Namespace Jallavik.Tests
         Public Sub Navigate_PageOfTheDomain_ShowsItsHtml_UnknownPageShows404()
             Dim shown As New List(Of Tuple(Of Object, NavigatingCancelEventArgs))
             Dim server As clNavajoFakeWebServer = StartedServer(shown)
-            Dim sURL As String = server.CreateDomainURL("test/hello.html", New clDictionaryResolver() From {{"name", "A & B"}})
+            Dim uURL As System.Uri = server.CreateDomainURL("test/hello.html", New clDictionaryResolver() From {{"name", "A & B"}})
 
-            Assert.True(server.Navigate(New System.Uri(sURL)))
+            Assert.True(server.Navigate(uURL))
 
             Dim page As pageHelloTest = Assert.IsType(Of pageHelloTest)(shown(0).Item1)
             Assert.Contains("Hello A &amp; B", shown(0).Item2.Value)
