@@ -149,7 +149,7 @@ Partial Public Class pageHomeDashboard : Inherits pageHomeEmpty
         Dim tagDiv As tagDiv = e.Value
         If Not e.Cancel AndAlso tagDiv IsNot Nothing Then
             Using cSection As New tagSection(tagDiv, "content")
-                Using cContainer As New tagBsDivContainer(enBsDivContainerClass.Fluid, cSection)
+                Using cContainer As New tagBsDivContainer(enBsDivContainerClass.container_fluid, cSection)
                     If cDocumentCounts IsNot Nothing AndAlso cDocumentCounts.Count > 0 Then
                         ' Element 0 is taken to be the "ALL" total, the first entry added to coll
                         ' in proInitTiles.
@@ -221,12 +221,12 @@ Partial Public Class pageHomeDashboard : Inherits pageHomeEmpty
             Dim iDiff = iCurrYear - iVersionYear
             'massimo una versione indietro
             If iDiff >= 2 Then
-                tagAlert = New tagBsDivAlert(enBsAlertOptions.WarningColor)
+                tagAlert = New tagBsDivAlert(enBsAlertOptions.alert_warning)
                 Dim tagIcon As New tagAdFAwesome(enSymbolsAwesome.fa_exclamation_triangle)
                 Dim tagTitle As New tagH(4)
                 Dim tagText As New tagP
                 Dim tagLinkIcon As New tagAdFAwesome(enSymbolsAwesome.fa_external_link_alt)
-                Dim tagLink As New tagBsButton(enButtonType.link, enBsButtonOptions.Primary, enBsButtonSizes.Normal, New clNavajoTagAttribute("onclick", tagButton.OnClickNavigateNavajo("https://www.regulation-updates.example")))
+                Dim tagLink As New tagBsButton(enButtonType.button, enBsButtonOptions.btn_primary, enBsButtonSizes.Normal, New clNavajoTagAttribute("onclick", tagButton.OnClickNavigateNavajo("https://www.regulation-updates.example")))
                 tagTitle.Tags.Add(tagIcon)
                 tagTitle.Tags.Append(" " & BaseApp.GetStringFormat("La normativa {0} non è recente", sCaption))
                 tagText.Tags.Append(BaseApp.GetStringFormat("{0} sta utilizzando la normativa {1} rilasciata già da parecchio tempo e che potrebbe non essere più valida.", BaseApp.Current.PublicName, sCaption))
@@ -243,7 +243,7 @@ Partial Public Class pageHomeDashboard : Inherits pageHomeEmpty
                 Dim sVersionSaved = BaseApp(Of App.ADRApp).Current.ADRInternalSaved
                 If sVersion <> sVersionSaved Then
 
-                    tagAlert = New tagBsDivAlert(enBsAlertOptions.InfoColor)
+                    tagAlert = New tagBsDivAlert(enBsAlertOptions.alert_info)
                     Dim tagIcon As New tagAdFAwesome(enSymbolsAwesome.fa_check)
                     Dim tagTitle As New tagH(4)
                     Dim tagText As New tagP
@@ -251,7 +251,7 @@ Partial Public Class pageHomeDashboard : Inherits pageHomeEmpty
                     ' revision_Save persists.
                     Dim sOnClick As String = tagButton.OnClickNavigateNavajo(Parent.CreateDelegateURL(Of Object)(AddressOf revision_Save, BaseApp.GetString("Conferma aggiornamento"), New clDictionaryResolver From {{"ADRInternal", sVersion}}))
                     Dim tagOkIcon As New tagAdFAwesome(enSymbolsAwesome.fa_check_circle)
-                    Dim tagOk As New tagBsButton(enButtonType.link, enBsButtonOptions.Primary, enBsButtonSizes.Normal, New clNavajoTagAttribute("onclick", sOnClick))
+                    Dim tagOk As New tagBsButton(enButtonType.button, enBsButtonOptions.btn_primary, enBsButtonSizes.Normal, New clNavajoTagAttribute("onclick", sOnClick))
                     tagTitle.Tags.Add(tagIcon)
                     tagTitle.Tags.Append(" " & BaseApp.GetStringFormat("Software aggiornato ad {0}", sCaption))
                     tagText.Tags.Append(BaseApp.GetStringFormat("{0} è stato aggiornato correttamente alla revisione {1} di {2}.", BaseApp.Current.PublicName, sVersion, sCaption))
@@ -296,7 +296,7 @@ Partial Public Class pageHomeDashboard : Inherits pageHomeEmpty
         Dim bRet As Boolean = False
         Dim lstFavouritesAdd As List(Of CALVIVANWindowDescription) = Nothing
         Try
-            Dim bFullMana = BaseApp(Of App.ADRApp).Current.EnabledFeatures.HasFlag(App.enAppAvailableFeatures.MANAAvailable)
+            Dim bFullMana = BaseApp(Of App.ADRApp).Current.EnabledFeatures.HasFlag(App.enAppAvailableFeatures.Manager)
             Dim sInEvidenza = BaseApp.GetString("In evidenza")
 
             For Each cDesc In FormManager.FormManager.Current.FormDescription

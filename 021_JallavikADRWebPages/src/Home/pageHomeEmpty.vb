@@ -341,7 +341,7 @@ Namespace Home
             Dim oP As New Navajo.Base.tagP
             Dim oHTitle As New Navajo.Base.tagH(4)
             Dim oIcon As New AdminLTE.Base.tagAdFAwesome(AdminLTE.Core.Enums.enSymbolsAwesome.fa_exclamation_triangle)
-            Dim oTag As New Bootstrap.Components.tagBsDivAlert(Bootstrap.Core.Enums.enBsAlertOptions.danger)
+            Dim oTag As New Bootstrap.Components.tagBsDivAlert(Bootstrap.Core.Enums.enBsAlertOptions.alert_danger)
 
             oP.Tags.Append(sMessage)
             oHTitle.Tags.Add(oIcon)

@@ -58,3 +58,25 @@ Namespace Navajo.Base
     End Class
 
 End Namespace
+
+Namespace Navajo.Base
+
+    Partial Public Class tagH
+        Public Sub New(ByVal bySize As Byte, ByVal sClassNEW As String)
+            Me.New(bySize, Nothing, sClassNEW, String.Empty, String.Empty, Nothing)
+        End Sub
+    End Class
+
+    Partial Public Class tagF
+        Public Sub New(ByVal iStyle As Core.Enums.enFStyle, ByVal sClassNEW As String)
+            Me.New(iStyle, Nothing, sClassNEW, String.Empty, String.Empty, Nothing)
+        End Sub
+    End Class
+
+    Partial Public Class tagImg
+        Public Sub New(ByVal src As String, ByVal alt As String, ByVal sClassNEW As String)
+            Me.New(src, alt, Nothing, sClassNEW, String.Empty, String.Empty, Nothing)
+        End Sub
+    End Class
+
+End Namespace

@@ -66,10 +66,10 @@ Namespace AdminLTE.Base
         ''' </summary>
         Public Overrides Property RenderMode As enTagRenderMode
             Get
-                Return enTagRenderMode.HTML_Internal
+                Return enTagRenderMode.Dynamic
             End Get
             Set(value As enTagRenderMode)
-                MyBase.RenderMode = enTagRenderMode.HTML_Internal
+                MyBase.RenderMode = enTagRenderMode.Dynamic
             End Set
         End Property
 

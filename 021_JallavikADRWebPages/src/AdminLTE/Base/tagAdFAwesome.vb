@@ -22,10 +22,10 @@ Namespace AdminLTE.Base
 		''' <summary>
 		''' Builds the icon class list: "fas ", then the symbol name with underscores turned into
 		''' hyphens, then sClass if one is given. For example, fa_angle_left with "right" gives "fas
-		''' fa-angle-left right". The __ symbol adds no icon classes and returns sClass unchanged.
+		''' fa-angle-left right". The none symbol adds no icon classes and returns sClass unchanged.
 		''' </summary>
 		Public Shared Function GetClassName(iSymbol As enSymbolsAwesome, sClass As String) As String
-			If iSymbol = enSymbolsAwesome.__ Then
+			If iSymbol = enSymbolsAwesome.none Then
 				Return sClass
 
 			Else
@@ -49,7 +49,7 @@ Namespace AdminLTE.Base
 		''' </summary>
 		Public Overrides ReadOnly Property Closing As enClosingTag
 			Get
-				Return enClosingTag.Closed
+				Return enClosingTag.StartEnd
 			End Get
 		End Property
 
@@ -74,30 +74,36 @@ Namespace AdminLTE.Base
 
 #Region " Constructors "
 		''' <summary>
+		''' An icon not yet placed under a parent tag.
+		''' </summary>
+		Sub New(ByVal iSymbol As enSymbolsAwesome)
+			Me.New(iSymbol, enFStyle.Italic, Nothing, String.Empty, String.Empty, String.Empty, Nothing)
+		End Sub
+		''' <summary>
 		''' Explicit call for creation.
 		''' </summary>
 		Sub New(ByVal iSymbol As enSymbolsAwesome, <NAVParentAttribute()> ByRef cParentTagNEW As INavajoTag)
-			' Every overload without a style argument uses enFStyle.fa and forwards to the full
+			' Every overload without a style argument uses enFStyle.Italic and forwards to the full
 			' constructor with empty strings and no attributes for the parts it omits.
-			Me.New(iSymbol, enFStyle.fa, cParentTagNEW, String.Empty, String.Empty, String.Empty, Nothing)
+			Me.New(iSymbol, enFStyle.Italic, cParentTagNEW, String.Empty, String.Empty, String.Empty, Nothing)
 		End Sub
 		''' <summary>
 		''' Explicit call for creation.
 		''' </summary>
 		Sub New(ByVal iSymbol As enSymbolsAwesome, <NAVParentAttribute()> ByRef cParentTagNEW As INavajoTag, ByVal sClassNEW As String)
-			Me.New(iSymbol, enFStyle.fa, cParentTagNEW, sClassNEW, String.Empty, String.Empty, Nothing)
+			Me.New(iSymbol, enFStyle.Italic, cParentTagNEW, sClassNEW, String.Empty, String.Empty, Nothing)
 		End Sub
 		''' <summary>
 		''' Explicit call for creation.
 		''' </summary>
 		Sub New(ByVal iSymbol As enSymbolsAwesome, <NAVParentAttribute()> ByRef cParentTagNEW As INavajoTag, ByVal sClassNEW As String, ByVal sIDNEW As String)
-			Me.New(iSymbol, enFStyle.fa, cParentTagNEW, sClassNEW, sIDNEW, String.Empty, Nothing)
+			Me.New(iSymbol, enFStyle.Italic, cParentTagNEW, sClassNEW, sIDNEW, String.Empty, Nothing)
 		End Sub
 		''' <summary>
 		''' Explicit call for creation.
 		''' </summary>
 		Sub New(ByVal iSymbol As enSymbolsAwesome, <NAVParentAttribute()> ByRef cParentTagNEW As INavajoTag, ByVal sClassNEW As String, ByVal sIDNEW As String, ByVal sStyleNEW As String)
-			Me.New(iSymbol, enFStyle.fa, cParentTagNEW, sClassNEW, sIDNEW, sStyleNEW, Nothing)
+			Me.New(iSymbol, enFStyle.Italic, cParentTagNEW, sClassNEW, sIDNEW, sStyleNEW, Nothing)
 		End Sub
 		''' <summary>
 		''' Explicit call for creation.
@@ -105,7 +111,7 @@ Namespace AdminLTE.Base
 		Sub New(ByVal iSymbol As enSymbolsAwesome,
 			<NAVParentAttribute()> ByRef cParentTagNEW As INavajoTag,
 			ByVal cAttributesNEW() As clNavajoTagAttribute)
-			Me.New(iSymbol, enFStyle.fa, cParentTagNEW, String.Empty, String.Empty, String.Empty, cAttributesNEW)
+			Me.New(iSymbol, enFStyle.Italic, cParentTagNEW, String.Empty, String.Empty, String.Empty, cAttributesNEW)
 		End Sub
 		''' <summary>
 		''' Explicit call for creation.
@@ -114,7 +120,7 @@ Namespace AdminLTE.Base
 			<NAVParentAttribute()> ByRef cParentTagNEW As INavajoTag,
 			ByVal sClassNEW As String,
 			ByVal cAttributesNEW() As clNavajoTagAttribute)
-			Me.New(iSymbol, enFStyle.fa, cParentTagNEW, sClassNEW, String.Empty, String.Empty, cAttributesNEW)
+			Me.New(iSymbol, enFStyle.Italic, cParentTagNEW, sClassNEW, String.Empty, String.Empty, cAttributesNEW)
 		End Sub
 		''' <summary>
 		''' Explicit call for creation.
@@ -124,7 +130,7 @@ Namespace AdminLTE.Base
 			ByVal sClassNEW As String,
 			ByVal sIDNEW As String,
 			ByVal cAttributesNEW() As clNavajoTagAttribute)
-			Me.New(iSymbol, enFStyle.fa, cParentTagNEW, sClassNEW, sIDNEW, String.Empty, cAttributesNEW)
+			Me.New(iSymbol, enFStyle.Italic, cParentTagNEW, sClassNEW, sIDNEW, String.Empty, cAttributesNEW)
 		End Sub
 		''' <summary>
 		''' Explicit call for creation.
@@ -135,7 +141,7 @@ Namespace AdminLTE.Base
 			ByVal sIDNEW As String,
 			ByVal sStyleNEW As String,
 			ByVal cAttributesNEW() As clNavajoTagAttribute)
-			Me.New(iSymbol, enFStyle.fa, cParentTagNEW, sClassNEW, sIDNEW, sStyleNEW, cAttributesNEW)
+			Me.New(iSymbol, enFStyle.Italic, cParentTagNEW, sClassNEW, sIDNEW, sStyleNEW, cAttributesNEW)
 		End Sub
 		''' <summary>
 		''' Explicit call for creation.

@@ -65,7 +65,7 @@ Namespace AdminLTE.Core
         ''' Indexes 1 to 4 select StatoCRE, StatoTER, StatoBLO and StatoDEL. The setter silently
         ''' ignores any other index, while the getter returns StatoTOT for it.
         ''' </summary>
-        Public Property Stato(ByVal iIndex As Integer) As Integer
+        Default Public Property Stato(ByVal iIndex As Integer) As Integer
             Set(value As Integer)
                 Select Case iIndex
                     Case 1 : Me.StatoCRE = value

@@ -60,7 +60,7 @@ Namespace Home.Misc
             Dim tagMain As Navajo.Base.tagDiv = e.Value
             If Not e.Cancel AndAlso tagMain IsNot Nothing Then
                 Using tagContent As New Navajo.Base.tagSection(tagMain, "content")
-                    Using tagContainer As New tagBsDivContainer(enBsDivContainerClass.Fixed, tagContent)
+                    Using tagContainer As New tagBsDivContainer(enBsDivContainerClass.container, tagContent)
                         If tableSites IsNot Nothing AndAlso tableSites.Rows.Count > 0 Then
                             Dim lastIndex As Integer = tableSites.Rows.Count - 1
                             ' Sites are laid out two per row. With 5 rows, index is 0, 2 and 4,

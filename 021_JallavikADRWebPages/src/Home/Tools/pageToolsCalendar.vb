@@ -267,6 +267,29 @@ Namespace Home.Tools
             e.BreadCrumbs(e.Header) = Parent.CreateDomainURL("/home/tools/calendar.html", BaseApp.GetString("Visualizza gli eventi e le scadenze"))
         End Sub
 
+        ''' <summary>
+        ''' Writes the calendar: the configured header (HTML) above the element that the FullCalendar
+        ''' script (CalendarScriptPath, written in Init) fills with the events.
+        ''' </summary>
+        Private Sub pageToolsCalendar_GeneratingContent(sender As Object, e As Jallavik.Framework.CancelEventArgs(Of tagDiv))
+            If e.Cancel OrElse e.Value Is Nothing Then Exit Sub
+            Using tagContent As New tagSection(e.Value, "content")
+                Using tagContainer As New tagDiv(tagContent, "container-fluid")
+                    Using tagCard As New tagDiv(tagContainer, "card card-primary")
+                        If Not String.IsNullOrEmpty(CalendarHeader) Then
+                            Using tagHeader As New tagDiv(tagCard, "card-header")
+                                tagHeader.Tags.Append(CalendarHeader, enStringContent.Clean)
+                            End Using
+                        End If
+                        Using tagBody As New tagDiv(tagCard, "card-body p-0")
+                            Using New tagDiv(tagBody, String.Empty, "calendar")
+                            End Using
+                        End Using
+                    End Using
+                End Using
+            End Using
+        End Sub
+
         Private Sub pageToolsCalendar_GeneratingHead(sender As Object, e As Jallavik.Framework.CancelEventArgs(Of tagHead)) Handles MyBase.GeneratingHead
             ' When the head is cancelled, no FullCalendar stylesheet is added.
             If e.Cancel Then Exit Sub
@@ -376,16 +399,16 @@ Namespace Home.Tools
 
                             ' Without a licence data row no subscription events are added. A
                             ' missing date still produces an event dated Date.MinValue.
-                            Dim datasource = .GetLicenseValue(Of DataRow)(enNdujaValueType.DataSource, Nothing)
+                            Dim datasource = .GetLicenseValue(Of DataRow)(enNdujaValueType.LicenseRow, Nothing)
                             If datasource IsNot Nothing Then
                                 ' Licence events are not filtered by DateStart and DateEnd, yet
                                 ' they still count towards iTotEvents.
                                 arNduja = New ArrayList From {
                                             New clCalendarEvent(BaseApp.GetString(Nothing, "Data di inizio abbonamento", String.Empty),
-                                                                .GetLicenseValue(Of Date)(enNdujaValueType.AccountDateStart, Date.MinValue, datasource),
+                                                                .GetLicenseValue(Of Date)(enNdujaValueType.LicenseStartedAt, Date.MinValue, datasource),
                                                                 "#28a745"),
                                             New clCalendarEvent(BaseApp.GetString(Nothing, "Data di fine abbonamento", String.Empty),
-                                                                .GetLicenseValue(Of Date)(enNdujaValueType.AccountDateEnd, Date.MinValue, datasource),
+                                                                .GetLicenseValue(Of Date)(enNdujaValueType.LicenseExpiredAt, Date.MinValue, datasource),
                                                                 "#dc3545")
                                              }
                             End If
@@ -394,10 +417,10 @@ Namespace Home.Tools
 
                             arNduja = New ArrayList From {
                                         New clCalendarEvent(BaseApp.GetString(Nothing, "Data inizio periodo di prova", String.Empty),
-                                                            .GetLicenseValue(Of Date)(enNdujaValueType.StartTrialDate, Date.MinValue),
+                                                            .GetLicenseValue(Of Date)(enNdujaValueType.DemoStartDate, Date.MinValue),
                                                             "#28a745"),
                                         New clCalendarEvent(BaseApp.GetString(Nothing, "Data termine periodo di prova", String.Empty),
-                                                            .GetLicenseValue(Of Date)(enNdujaValueType.EndTrialDate, Date.MinValue),
+                                                            .GetLicenseValue(Of Date)(enNdujaValueType.DemoEndDate, Date.MinValue),
                                                             "#dc3545")
                                          }
 

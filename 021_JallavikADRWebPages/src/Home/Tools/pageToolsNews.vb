@@ -167,7 +167,7 @@ Namespace Home.Tools
             Dim tagMain As Navajo.Base.tagDiv = e.Value
             If Not e.Cancel AndAlso tagMain IsNot Nothing Then
                 Using tagContent As New Navajo.Base.tagSection(tagMain, "content")
-                    Using tagContainer As New tagBsDivContainer(enBsDivContainerClass.Fixed, tagContent)
+                    Using tagContainer As New tagBsDivContainer(enBsDivContainerClass.container, tagContent)
                         If Me.feedItems IsNot Nothing AndAlso Me.feedItems.Count > 0 AndAlso Me.IndexLower >= 0 Then
                             For index As Integer = Me.IndexLower To Me.IndexUpper
                                 ' Every cached item must be a clRSSItem, or this cast throws.

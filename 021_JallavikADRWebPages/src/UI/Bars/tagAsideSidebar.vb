@@ -115,7 +115,7 @@ Namespace UI.Bars
 					If bEnabled Then
 						Dim sUrl As String = If(rowCurrent.IsNull("Tag"), String.Empty, rowCurrent.Item("Tag").ToString.Trim)
 						Dim sToolTipText As String = If(rowCurrent.IsNull("ToolTipText"), String.Empty, rowCurrent.Item("ToolTipText").ToString.Trim)
-						Dim uriNEW As Uri = proGetUri(sUrl, sToolTipText)
+						Dim uriNEW As System.Uri = proGetUri(sUrl, sToolTipText)
 
 						If uriNEW IsNot Nothing Then
 							cLinkTagNEW = New tagA(uriNEW, cLiTagNEW, "nav-link")
@@ -126,7 +126,7 @@ Namespace UI.Bars
 					End If
 
 					If Not String.IsNullOrEmpty(sImageLibraryKey) Then
-						Dim fawesome As New tagF(enFStyle.fa, "nav-icon " & sImageLibraryKey)
+						Dim fawesome As New tagF(enFStyle.Italic, "nav-icon " & sImageLibraryKey)
 
 						If cLinkTagNEW IsNot Nothing Then
 							cLinkTagNEW.Tags.Add(fawesome)
@@ -206,7 +206,7 @@ Namespace UI.Bars
 						If bEnabled Then
 							Dim sUrl As String = If(rowCurrent.IsNull("Tag"), String.Empty, rowCurrent.Item("Tag").ToString.Trim)
 							Dim sToolTipText As String = If(rowCurrent.IsNull("ToolTipText"), String.Empty, rowCurrent.Item("ToolTipText").ToString.Trim)
-							Dim uriNEW As Uri = proGetUri(sUrl, sToolTipText)
+							Dim uriNEW As System.Uri = proGetUri(sUrl, sToolTipText)
 
 							If uriNEW IsNot Nothing Then
 								cLinkTagNEW = New tagA(uriNEW, cLiTagNEW, "nav-link")
@@ -223,7 +223,7 @@ Namespace UI.Bars
 						End If
 
 						If Not String.IsNullOrEmpty(sImageLibraryKey) Then
-							Dim fawesome As New tagF(enFStyle.fa, "nav-icon " & sImageLibraryKey)
+							Dim fawesome As New tagF(enFStyle.Italic, "nav-icon " & sImageLibraryKey)
 
 							If cLinkTagNEW IsNot Nothing Then
 								cLinkTagNEW.Tags.Add(fawesome)
@@ -259,8 +259,8 @@ Namespace UI.Bars
 		''' MenuLinkArguments when they are set; for example, "orders/{0}" with {"42"} gives
 		''' "orders/42". Any failure returns Nothing, so the link is rendered without an address.
 		''' </summary>
-		Protected Overridable Function proGetUri(sMask As String, sToolTipText As String) As Uri
-			Dim uriNEW As Uri = Nothing
+		Protected Overridable Function proGetUri(sMask As String, sToolTipText As String) As System.Uri
+			Dim uriNEW As System.Uri = Nothing
 
 			Try
 				If Not String.IsNullOrEmpty(sMask) Then
@@ -268,7 +268,7 @@ Namespace UI.Bars
 						If Not String.IsNullOrEmpty(sToolTipText) Then
 							cEngine.URLDescription(sMask) = sToolTipText
 						End If
-						uriNEW = New Uri(sMask)
+						uriNEW = New System.Uri(sMask)
 					ElseIf sMask.Contains("{0}") AndAlso MenuLinkArguments IsNot Nothing Then
 						' String.Format throws when the mask refers to more arguments than
 						' MenuLinkArguments holds. The catch below then turns that into Nothing.
@@ -299,7 +299,7 @@ Namespace UI.Bars
 			cUser = cUserNEW
 
 			' Load Cards
-			tableMenuLayout = App.BaseApp.Current.LocaleDataSet.Tables("MenuLayout")
+			tableMenuLayout = Framework.App.BaseApp.Current.LocaleDataSet.Tables("MenuLayout")
 
 			' Append Cards
 			proAppendMenuSections(sLayoutNameNEW)

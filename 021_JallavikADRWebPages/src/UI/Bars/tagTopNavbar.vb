@@ -25,7 +25,7 @@ Namespace UI.Bars
         Public ReadOnly Property Scheduler As clTaskScheduler
             Get
                 If cScheduler Is Nothing Then
-                    cScheduler = App.BaseApp(Of ADR.App.ADRApp).Current.Scheduler
+                    cScheduler = Framework.App.BaseApp(Of ADR.App.ADRApp).Current.Scheduler
                 End If
                 Return cScheduler
             End Get
@@ -62,11 +62,11 @@ Namespace UI.Bars
 
         Public Overrides Property RenderMode As enTagRenderMode
             Get
-                Return enTagRenderMode.InnerAndOuterHTML
+                Return enTagRenderMode.Dynamic
             End Get
             Set(value As enTagRenderMode)
                 ' Whatever value is assigned, the tag always renders with its outer element.
-                MyBase.RenderMode = enTagRenderMode.InnerAndOuterHTML
+                MyBase.RenderMode = enTagRenderMode.Dynamic
             End Set
         End Property
 
@@ -97,8 +97,8 @@ Namespace UI.Bars
             cHref.Tags.Add(cSymbol)
             ' NoEncode keeps the two non-breaking spaces as entities, which leaves a gap between
             ' the icon and the badge.
-            cHref.Tags.Append($"&nbsp;", enStringContent.NoEncode)
-            cHref.Tags.Append($"&nbsp;", enStringContent.NoEncode)
+            cHref.Tags.Append($"&nbsp;", enStringContent.Clean)
+            cHref.Tags.Append($"&nbsp;", enStringContent.Clean)
             ' The badge and the drop-down are created on first use here, so the lazy properties do
             ' the building.
             cHref.Tags.Add(TagBadge)
@@ -124,7 +124,7 @@ Namespace UI.Bars
                     {"index", iCount.ToString}
                 }
 
-                cTagAnchor = New tagA(cEngine.CreateDomainURL("/home/tools/news.html", App.BaseApp.GetString("Visualizza la notizia selezionata"), cResolver), "dropdown-item")
+                cTagAnchor = New tagA(cEngine.CreateDomainURL("/home/tools/news.html", Framework.App.BaseApp.GetString("Visualizza la notizia selezionata"), cResolver), "dropdown-item")
 
                 cDivMedia = New tagDiv("media")
 
@@ -139,16 +139,16 @@ Namespace UI.Bars
                 cTagHead = New tagH(3, "dropdown-item-title")
                 ' Category and title come from the feed and are HTML-encoded before they are
                 ' written out.
-                cTagHead.Tags.Append(cNews.Category, enStringContent.HtmlEncode)
+                cTagHead.Tags.Append(cNews.Category, enStringContent.Dirty)
 
                 cTabBody = New tagP("text-sm")
-                cTabBody.Tags.Append(cNews.Title, enStringContent.HtmlEncode)
+                cTabBody.Tags.Append(cNews.Title, enStringContent.Dirty)
 
                 cTabDate = Nothing
                 ' MinValue marks an item with no publication date, so no date line is shown.
                 If cNews.pubDate <> DateTime.MinValue Then
                     cTabDate = New tagP("text-sm text-muted")
-                    cTabDate.Tags.Append(cNews.pubDate.ToShortDateString, enStringContent.NoEncode)
+                    cTabDate.Tags.Append(cNews.pubDate.ToShortDateString, enStringContent.Clean)
                 End If
 
                 cDivBody.Tags.Add(cTagHead)
@@ -167,7 +167,7 @@ Namespace UI.Bars
 
                 Return cTagAnchor
             Catch errEX As Exception
-                App.BaseApp.Current.GlobalLogger.Append(errEX)
+                Framework.App.BaseApp.Current.GlobalLogger.Append(errEX)
                 ' Returning Nothing lets the caller skip this item and keep building the rest of
                 ' the list.
                 Return Nothing
@@ -220,7 +220,7 @@ Namespace UI.Bars
                 End If
             Catch errEX As Exception
                 bResult = False
-                App.BaseApp.Current.GlobalLogger.Append(errEX)
+                Framework.App.BaseApp.Current.GlobalLogger.Append(errEX)
             End Try
 
             Return bResult
@@ -276,7 +276,7 @@ Namespace UI.Bars
 
         Private Sub badge_Provider(sender As INavajoTag, e As CancelEventArgs(Of Integer))
 
-            Dim objCollection As Object = App.BaseApp.Current.GlobalObject($"{TASK_NAME}.Items")
+            Dim objCollection As Object = Framework.App.BaseApp.Current.GlobalObject($"{TASK_NAME}.Items")
             Dim objArray As ArrayList
 
             If objCollection IsNot Nothing AndAlso TypeOf objCollection Is ArrayList Then
@@ -306,7 +306,7 @@ Namespace UI.Bars
 
             Try
                 iCount = 0
-                objCollection = App.BaseApp.Current.GlobalObject($"{TASK_NAME}.Items")
+                objCollection = Framework.App.BaseApp.Current.GlobalObject($"{TASK_NAME}.Items")
                 If objCollection IsNot Nothing AndAlso TypeOf objCollection Is ArrayList Then
                     objArray = DirectCast(objCollection, ArrayList)
                     If objArray.Count > 0 Then
@@ -344,14 +344,14 @@ Namespace UI.Bars
                     ' Se iCount e' rimasto a 0 vuol dire che non ho visualizzato alcuna notizia:
                     ' devo visualizzare un messaggio
                     Dim cTagAnchor As New tagA("dropdown-item dropdown-footer")
-                    cTagAnchor.Tags.Append(sResourceNoNotizie, enStringContent.NoEncode)
+                    cTagAnchor.Tags.Append(sResourceNoNotizie, enStringContent.Clean)
                     cCollection.Add(cTagAnchor)
                 Else
                     ' Se iCount e' maggiore di 0 vuol dire che ci sono state notizie visualizzate:
                     ' devo visualizzare il link per la visualizzazione di tutte le notizie
-                    Dim uriHref As System.Uri = cEngine.CreateDomainURL("/home/tools/news.html", App.BaseApp.GetString("Visualizza tutte le notizie"))
+                    Dim uriHref As System.Uri = cEngine.CreateDomainURL("/home/tools/news.html", Framework.App.BaseApp.GetString("Visualizza tutte le notizie"))
                     Dim cTagAnchor As New tagA(uriHref, "dropdown-item dropdown-footer")
-                    cTagAnchor.Tags.Append(sResourceTutteNotizie, enStringContent.NoEncode)
+                    cTagAnchor.Tags.Append(sResourceTutteNotizie, enStringContent.Clean)
                     cCollection.Add(New tagDiv("dropdown-divider"))
                     cCollection.Add(cTagAnchor)
                 End If
@@ -388,10 +388,10 @@ Namespace UI.Bars
             cUser = cUserNEW
             ' The resource strings and the menu table must be loaded before the append methods
             ' below, which use them.
-            sResourceTutteNotizie = App.BaseApp.GetString("Tutte le notizie")
-            sResourceNoNotizie = App.BaseApp.GetString("Nessuna notizia presente")
+            sResourceTutteNotizie = Framework.App.BaseApp.GetString("Tutte le notizie")
+            sResourceNoNotizie = Framework.App.BaseApp.GetString("Nessuna notizia presente")
 
-            tableMenuLayout = App.BaseApp.Current.LocaleDataSet.Tables("MenuLayout")
+            tableMenuLayout = Framework.App.BaseApp.Current.LocaleDataSet.Tables("MenuLayout")
 
             Dim cTagLeftMenu As New tagUl("navbar-nav")
             proAppendMenuToggle(cTagLeftMenu)

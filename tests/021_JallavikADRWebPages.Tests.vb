@@ -1,0 +1,117 @@
+Imports Jallavik.Framework.App
+Imports Jallavik.Framework.UI.Navajo
+Imports Jallavik.Framework.UI.Navajo.Core.Events
+Imports Xunit
+
+Namespace Jallavik.Tests
+
+    ''' <summary>
+    ''' 021: the ADR program's browser form (008's frmNavajoBrowser) asks its page server for a page
+    ''' and shows the HTML that the server hands to its Navigating event.
+    ''' </summary>
+    Public Class ADRWebPagesTests
+
+        ''' <summary>The locale tables that the ADR pages read: the menus (none here) and the official sites.</summary>
+        Private Shared Sub FillLocaleTables(ds As DataSet)
+            For Each sName As String In New String() {"MenuLayout", "HomeSites"}
+                If ds.Tables.Contains(sName) Then ds.Tables.Remove(sName)
+            Next
+            Dim tMenu As DataTable = ds.Tables.Add("MenuLayout")
+            tMenu.Columns.Add("ID", GetType(Integer))
+            tMenu.Columns.Add("Layout", GetType(String))
+            tMenu.Columns.Add("Visible", GetType(Boolean))
+            Dim tSites As DataTable = ds.Tables.Add("HomeSites")
+            tSites.Columns.Add("Text", GetType(String))
+            tSites.Columns.Add("Tag", GetType(String))
+            tSites.Columns.Add("ToolTipText", GetType(String))
+            tSites.Rows.Add("Ministero delle Infrastrutture", "https://www.mit.example/adr", "Accordo <ADR> & circolari")
+            tSites.Rows.Add("UNECE", "https://unece.example/adr", "Testo consolidato")
+            tSites.Rows.Add("Senza indirizzo", DBNull.Value, DBNull.Value)
+        End Sub
+
+        ''' <summary>
+        ''' The ADR program's application, started in a domain of its own (the other parts' tests start
+        ''' another application in this one), rendering a page the way its browser form does.
+        ''' </summary>
+        Public Class AdrPageRenderer
+            Inherits MarshalByRefObject
+
+            ''' <summary>
+            ''' What the browser form does on its (STA) window thread: the page server with the pages,
+            ''' the HTML from its Navigating event. Returns the HTML and the edition's caption.
+            ''' </summary>
+            Public Function Navigate(sPage As String) As String()
+                Dim app As BaseApp = BaseApp.Current(GetType(Jallavik.ADR.App.ADRApp))
+                app.Start(New String() {})
+                FillLocaleTables(app.LocaleDataSet)
+                Dim sHtml As String = Nothing
+                Dim exError As Exception = Nothing
+                Dim t As New Threading.Thread(
+                    Sub()
+                        Try
+                            Dim server As New clNavajoFakeWebServer()
+                            server.AddPageTypes(GetType(Jallavik.ADR.Web.Pages.Home.Misc.pageMiscSites).Assembly)
+                            AddHandler server.Navigating, Sub(sender As Object, e As NavigatingCancelEventArgs) sHtml = e.Value
+                            server.Navigate(New System.Uri("http://" & server.Domain & sPage))
+                        Catch ex As Exception
+                            exError = ex
+                        End Try
+                    End Sub)
+                t.SetApartmentState(Threading.ApartmentState.STA)
+                t.Start()
+                t.Join()
+                If exError IsNot Nothing Then Throw New Exception("Navigation failed: " & exError.ToString())
+                Return New String() {sHtml, BaseApp(Of Jallavik.ADR.App.ADRApp).Current.ADRCaption}
+            End Function
+        End Class
+
+        Private Shared Function Navigate(sPage As String, ByRef sCaption As String) As String
+            Dim sDll As String = GetType(AdrPageRenderer).Assembly.Location
+            Dim setup As New AppDomainSetup With {.ApplicationBase = IO.Path.GetDirectoryName(sDll), .ConfigurationFile = sDll & ".config"}
+            Dim domain As AppDomain = AppDomain.CreateDomain("adr-pages", Nothing, setup)
+            Try
+                Dim r = CType(domain.CreateInstanceAndUnwrap(GetType(AdrPageRenderer).Assembly.FullName, GetType(AdrPageRenderer).FullName), AdrPageRenderer)
+                Dim sRet As String() = r.Navigate(sPage)
+                sCaption = sRet(1)
+                Return sRet(0)
+            Finally
+                AppDomain.Unload(domain)
+            End Try
+        End Function
+
+        <Fact>
+        Public Sub SitesPage_ShowsEachSiteOfTheLocaleTable_TwoToARow()
+            Dim sCaption As String = Nothing
+            Dim sHtml As String = Navigate("/home/misc/sites.html", sCaption)
+
+            Assert.NotNull(sHtml)
+            Assert.StartsWith("<!DOCTYPE html>", sHtml)
+            ' The three sites, two to a Bootstrap row: rows of 2 and 1.
+            Assert.Equal(2, CountOf(sHtml, "class=""row"""))
+            Assert.Equal(3, CountOf(sHtml, "col-md-6"))
+            ' A site with an address links to it; its description is written as text, not markup.
+            Assert.Contains("href=""https://www.mit.example/adr""", sHtml)
+            Assert.Contains("Ministero delle Infrastrutture", sHtml)
+            Assert.Contains("Accordo &lt;ADR&gt; &amp; circolari", sHtml)
+            Assert.DoesNotContain("<ADR>", sHtml)
+            ' A site without an address has a title and no link.
+            Assert.Contains("Senza indirizzo", sHtml)
+            ' The content header: the page's title and the breadcrumb trail ending in it.
+            Assert.Contains("breadcrumb-item active", sHtml)
+            ' The footer names the ADR edition of the program.
+            Assert.Contains(sCaption, sHtml)
+        End Sub
+
+        Private Shared Function CountOf(sText As String, sPart As String) As Integer
+            Dim n As Integer = 0
+            Dim i As Integer = sText.IndexOf(sPart, StringComparison.Ordinal)
+            While i >= 0
+                n += 1
+                i = sText.IndexOf(sPart, i + sPart.Length, StringComparison.Ordinal)
+            End While
+            Return n
+        End Function
+
+    End Class
+
+End Namespace
