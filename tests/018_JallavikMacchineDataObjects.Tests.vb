@@ -108,6 +108,69 @@ Namespace Jallavik.Tests
             Assert.Null(ds.docFTDCDatoView.GetChanges())
         End Sub
 
+        ''' <summary>
+        ''' FillIndex on the SQL Server stand-in, whose database is made from the schema that 005 ships: the
+        ''' "Azienda" data object, given a ";" list of companies as 005's copy and delete run it, indexes those
+        ''' found (each with a new GUID) and queues their deletes; the other companies stay out of the index.
+        ''' </summary>
+        <Fact>
+        Public Sub FillIndex_IndexesTheListedCompaniesFromTheDatabase()
+            Dim app As BaseApp = BaseApp.Current(GetType(FrameworkTestApp))
+            If app.GlobalLogger Is Nothing Then app.Start(New String() {})
+            Dim root As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+            While Not IO.File.Exists(IO.Path.Combine(root.FullName, "stubs", "SqlServer", "bin", "Debug", "SqlServerStandIn.exe"))
+                root = root.Parent
+            End While
+            Dim folder As String = NewTempFolder("t018")
+            Dim port As Integer = FreePort()
+            Dim args As String = String.Format("""{0}"" --port {1} --db ""{2}"" --schema ""{3}""",
+                                               IO.Path.Combine(root.FullName, "stubs", "SqlServer", "bin", "Debug", "SqlServerStandIn.exe"), port,
+                                               IO.Path.Combine(folder, "cem.sqlite"), IO.Path.Combine(root.FullName, "005_JallavikMacchineCore", "src", "Resources", "cemfu.sql"))
+            Dim cs As String = String.Format("Data Source=127.0.0.1,{0};Initial Catalog=cemfu;User ID=cem;Password=cem", port)
+            Dim cm As Global.Jallavik.Framework.Data.Sql.clConnectionManager = app.ConnectionMan(app.ConnectionKey)
+            Dim previousType = cm.DatabaseType, previous As String = If(cm.MyConnection Is Nothing, Nothing, cm.MyConnection.ConnectionString)
+            Using server As Process = Process.Start(New ProcessStartInfo("mono", args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .CreateNoWindow = True})
+                Try
+                    Do : Loop Until server.StandardOutput.ReadLine().Contains("listening")
+                    Dim g1 = Guid.NewGuid(), g2 = Guid.NewGuid(), gOther = Guid.NewGuid()
+                    Using cn As New SqlClient.SqlConnection(cs)
+                        cn.Open()
+                        For Each g In {g1, g2, gOther}
+                            Using cmd As New SqlClient.SqlCommand("INSERT INTO Azienda (GUID, RagioneSociale) VALUES (@g, 'Ditta')", cn)
+                                cmd.Parameters.AddWithValue("@g", g)
+                                cmd.ExecuteNonQuery()
+                            End Using
+                        Next
+                    End Using
+                    ' FillIndex connects through the program's connection manager.
+                    cm.DatabaseType = Global.Jallavik.Framework.Data.enDBMSTypes.SQLClient
+                    cm.MyConnection.ConnectionString = cs
+
+                    Dim factory As New DataObjectFactory("cemfu.sqlclient", IO.Path.GetDirectoryName(GetType(Global.Jallavik.Macchine.DataObjects.doDocFTDCDato).Assembly.Location))
+                    Using ocmd As New DataObjectCommand("FillIndex", g1.ToString() & ";" & g2.ToString(), "Azienda")
+                        factory.Create(Of DataSet)("Azienda").Execute(New cemfuDataSet(), ocmd)
+                        Dim index = CType(ocmd.ReturnValue, clIndexDataset)
+                        Assert.Equal({g1, g2}.OrderBy(Function(g) g), index.IndexTable.Rows.Cast(Of DataRow)().Select(Function(r) CType(r("GUID"), Guid)).OrderBy(Function(g) g))
+                        Assert.NotEqual(g1, index.FindReplaceGUID(g1))
+                        Assert.Equal(gOther, index.FindReplaceGUID(gOther))
+                        Assert.Equal(3, index.DeleteCommandsTable.Rows.Count)
+                    End Using
+                Finally
+                    cm.DatabaseType = previousType
+                    If previous IsNot Nothing Then cm.MyConnection.ConnectionString = previous
+                    If Not server.HasExited Then server.Kill()
+                End Try
+            End Using
+        End Sub
+
+        Private Shared Function FreePort() As Integer
+            Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+            l.Start()
+            Dim port As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+            l.Stop()
+            Return port
+        End Function
+
         ''' <summary>The "docFTDCDato" data object, as 005 gets it from the factory of the program's folder.</summary>
         Private Shared Function DocFTDCDato() As IDataObject(Of DataSet)
             Dim factory As New DataObjectFactory("cemfu.sqlclient", IO.Path.GetDirectoryName(GetType(Global.Jallavik.Macchine.DataObjects.doDocFTDCDato).Assembly.Location))
