@@ -98,7 +98,7 @@ Partial Public Class frmDocEtichetta
                     Dim rT As adrdataDataSet.EtichettaRow
                     For Each rT In Me.DataSource.Etichetta.Rows
                         Dim oImg As Image = Nothing
-                        If Not rT.IsNomeNull Then oImg = ADRApp.Current.GetLabel(rT.Nome, enLabelSize.S100)
+                        If Not rT.IsNomeNull Then oImg = BaseApp(Of ADRApp).Current.GetLabel(rT.Nome, enLabelSize.S100)
                         ' The print filter reads the code from Cells(0), so the code must stay the
                         ' first value added here and colCI the first grid column.
                         grdEtichetta.Rows.Add(rT.CI, oImg, rT.Item(BaseApp.GetString("DS")))
@@ -106,7 +106,7 @@ Partial Public Class frmDocEtichetta
                         ' the DataSet, which becomes the report's data source, while the grid
                         ' shows the 100-size one.
                         If rT.IsImmagineNull AndAlso Not rT.IsNomeNull Then
-                            oImg = ADRApp.Current.GetLabel(rT.Nome, enLabelSize.S50)
+                            oImg = BaseApp(Of ADRApp).Current.GetLabel(rT.Nome, enLabelSize.S50)
                             If Not oImg Is Nothing Then
                                 rT.Immagine = Me.BlobManager.ConvertToByte(oImg)
                             End If
@@ -149,13 +149,13 @@ Partial Public Class frmDocEtichetta
 
 #Region " frmDoc Events "
     Private Sub frmDocEtichetta_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
-        ADRApp.Current.Indicate("HTML_frmETI_Load")
+        BaseApp(Of ADRApp).Current.Indicate("HTML_frmETI_Load")
     End Sub
 
     Private Sub frmDocEtichetta_Activated(sender As Object, e As System.EventArgs) Handles MyBase.Activated
         ' Also raised on Activated, because Deactivate clears the indication each time the form
         ' loses focus.
-        ADRApp.Current.Indicate("HTML_frmETI_Load")
+        BaseApp(Of ADRApp).Current.Indicate("HTML_frmETI_Load")
     End Sub
 
     Private Sub frmDocEtichetta_Deactivate(sender As Object, e As System.EventArgs) Handles MyBase.Deactivate
@@ -200,7 +200,7 @@ Partial Public Class frmDocEtichetta
             ' The manager is reused, so a report without ".en" overwrites the localisation with
             ' Nothing to drop an "en" set by an earlier run.
             If e.ReportClassName.EndsWith(".en") Then
-                Me.ReportManager.ReportParameter(enDefaultReportParameters.X.ToString.ToLowerInvariant) = ADRApp.Current.LocalReportDataSource.Tables("LocalReportX")
+                Me.ReportManager.ReportParameter(enDefaultReportParameters.X.ToString.ToLowerInvariant) = BaseApp(Of ADRApp).Current.LocalReportDataSource.Tables("LocalReportX")
                 Me.ReportManager.ReportParameter(enDefaultReportParameters.Localisation.ToString.ToLowerInvariant) = "en"
             Else
                 Me.ReportManager.ReportParameter(enDefaultReportParameters.Localisation.ToString.ToLowerInvariant) = Nothing

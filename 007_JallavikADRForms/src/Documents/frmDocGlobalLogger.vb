@@ -132,7 +132,7 @@ Public Class frmDocGlobalLogger
         For Each by As IGlobalLoggerBaseListener In lsInstances
           If by IsNot cGlobalLoggerSaver Then
             Dim dcDefault As New Dictionary(Of Object, Object) From {
-              {"ApplyFormatMask", by.ApplyFormatMask},
+              {"ApplyFormatMask", TypeOf by Is IGlobalLoggerSimplyListener AndAlso DirectCast(by, IGlobalLoggerSimplyListener).ApplyFormatMask},
               {"MinimalSeverity", by.MinimalSeverity},
               {"TargetArea", by.TargetArea}
             }

@@ -30,7 +30,7 @@ Namespace Documents
 <CALVIVANWindow("DocManager.doc", False)> _
 Partial Public Class frmDocManager
     Inherits Jallavik.ADR.Forms.Documents.Helpers.frmDocManager
-    Implements ISupportsEditExtended, IAppWinStyle
+    Implements ISupportsEditExtended, IAppWinStyle, ISupportEditCopyCutCurrent
 
 
 #Region "AREA ISUPPORTSEDIT"
@@ -498,8 +498,7 @@ Partial Public Class frmDocManager
         End Get
     End Property
 
-    Public Overridable ReadOnly Property CanShowAction As Boolean _
-       Implements ISupportsEdit.CanShowAction
+    Public Overridable ReadOnly Property CanShowAction As Boolean
         Get
             Return Me.CanShowProperties
 
@@ -530,8 +529,7 @@ Partial Public Class frmDocManager
         End Get
     End Property
 
-    Public Overridable ReadOnly Property ActionVisible As Boolean _
-      Implements ISupportsEdit.ActionVisible
+    Public Overridable ReadOnly Property ActionVisible As Boolean
         Get
             Dim boResult As Boolean
 
@@ -797,19 +795,19 @@ Partial Public Class frmDocManager
 
                         If arrConfigDataTables IsNot Nothing Then
                             If Me.CurrentParent Is Nothing Then
-                                boCheck = FormManager.FormManager(Of WinManager).Current.Copy(Me, objPasteModels, arrConfigDataTables)
+                                boCheck = Framework.UI.FormManager.FormManager(Of WinManager).Current.Copy(Me, objPasteModels, arrConfigDataTables)
 
                             Else
-                                boCheck = FormManager.FormManager(Of WinManager).Current.Copy(Me, objPasteModels, arrConfigDataTables, Me.CurrentParent)
+                                boCheck = Framework.UI.FormManager.FormManager(Of WinManager).Current.Copy(Me, objPasteModels, arrConfigDataTables, Me.CurrentParent)
 
                             End If
 
                         Else
                             If Me.CurrentParent Is Nothing Then
-                                boCheck = FormManager.FormManager(Of WinManager).Current.Copy(Me, objPasteModels)
+                                boCheck = Framework.UI.FormManager.FormManager(Of WinManager).Current.Copy(Me, objPasteModels)
 
                             Else
-                                boCheck = FormManager.FormManager(Of WinManager).Current.Copy(Me, objPasteModels, Me.CurrentParent)
+                                boCheck = Framework.UI.FormManager.FormManager(Of WinManager).Current.Copy(Me, objPasteModels, Me.CurrentParent)
 
                             End If
                         End If
@@ -821,10 +819,10 @@ Partial Public Class frmDocManager
 
                         If arrConfigDataTables IsNot Nothing Then
                             ' Cut always passes CurrentParent, which may be Nothing.
-                            boCheck = FormManager.FormManager(Of WinManager).Current.Cut(jsonModel, arrConfigDataTables, Me.CurrentParent)
+                            boCheck = Framework.UI.FormManager.FormManager(Of WinManager).Current.Cut(jsonModel, arrConfigDataTables, Me.CurrentParent)
 
                         Else
-                            boCheck = FormManager.FormManager(Of WinManager).Current.Cut(jsonModel, Me.CurrentParent)
+                            boCheck = Framework.UI.FormManager.FormManager(Of WinManager).Current.Cut(jsonModel, Me.CurrentParent)
 
                         End If
 
@@ -890,7 +888,7 @@ Partial Public Class frmDocManager
 
     End Sub
 
-    Public Overridable Function ActionItem() As Boolean Implements ISupportsEdit.ActionItem
+    Public Overridable Function ActionItem() As Boolean
         Dim cEvent As OpenDocFormEventArgs
         Dim boOk As Boolean
 
@@ -1763,7 +1761,7 @@ Partial Public Class frmDocManager
             Me.uHeaderPage.Dock = DockStyle.Top
             Me.uHeaderPage.Name = "uHeaderPage"
 
-            Me.grdManager = New ucDataListView
+            Me.grdManager = New Framework.UI.List.ucDataListView
 
             Me.grdManager.Name = "grdManager"
             Me.grdManager.BorderStyle = BorderStyle.None
@@ -1816,7 +1814,7 @@ Partial Public Class frmDocManager
     End Sub
 
     Private uHeaderPage As ucHeaderPanel
-    Private grdManager As ucDataListView
+    Private grdManager As Framework.UI.List.ucDataListView
     Private cFormatter As DataListViewEntityFormatter
 
 #End Region

@@ -217,9 +217,9 @@ Partial Public Class frmDocProcedura
     Protected Overridable Function OnSetRelMansione(ByRef cTipoMansione As TipoMansione) As Boolean
         Dim relDPTM As New relDocProceduraTipoMansione
         relDPTM.GUIDP_TipoMansione = cTipoMansione.GUID
-        relDPTM.GUIDP_DocProcedura = Me.Current.GUID
+        relDPTM.GUIDP_Entita = Me.Current.GUID
         relDPTM.TipoMansione = cTipoMansione
-        relDPTM.DocProcedura = Me.Current
+        relDPTM.Entita = Me.Current
         Me.Context.relDocProceduraTipoMansione.Add(relDPTM)
         Return True
     End Function
@@ -595,7 +595,7 @@ Partial Public Class frmDocProcedura
     Private Sub frmDocProcedura_eBeforeUpdate(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
     End Sub
 
-    Private Sub frmDocProcedura_Closed(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmDocProcedura_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
         If Not Me.ReportManager Is Nothing Then RemoveHandler Me.ReportManager.ePreparingDataForReport, AddressOf Me.ReportManager_ePreparingDataForReport
         RemoveHandler Me.eIsModiChanged, AddressOf Me.frmDocProcedura_eIsModiChanged
         RemoveHandler Me.eBeforeUpdate, AddressOf Me.frmDocProcedura_eBeforeUpdate

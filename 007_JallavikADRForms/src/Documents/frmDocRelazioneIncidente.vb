@@ -86,7 +86,7 @@ Namespace Documents
         End Select
       Catch ex As Exception
         bRet = False
-        App.BaseApp.Current.EventMan.Generate(ex)
+        Framework.App.BaseApp.Current.EventMan.Generate(ex)
       Finally
         If bRet Then Me.OnIsModiChanged()
       End Try
@@ -112,7 +112,7 @@ Namespace Documents
       End If
       If Not (bRet) Then
         e.Cancel = True
-        If DisplayEventManager Then App.BaseApp.Current.EventMan.Display()
+        If DisplayEventManager Then Framework.App.BaseApp.Current.EventMan.Display()
       Else
         e.Cancel = False
       End If
@@ -149,7 +149,7 @@ Namespace Documents
         ' form does not handle commands without its toolbar.
         RemoveHandler MyClass.ExecuteUICommand, AddressOf Me.frmDocRelazioneIncidente_ExecuteUICommand
         RemoveHandler MyClass.FormClosed, AddressOf Me.frmDocRelazioneIncidente_FormClosed_Commands
-        App.BaseApp.Current.GlobalLogger.Append(ex)
+        Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
       End Try
     End Sub
 
@@ -187,7 +187,7 @@ Namespace Documents
         ' the next access tries again.
         If frmSelectorTool Is Nothing Then
           Dim e As New OpenToolsFormEventArgs(Me, "ONUDocRelazioneIncidenteRiga")
-          e.Description = App.BaseApp.GetString("Seleziona ed aggiungi una o più materie ONU coinvolte")
+          e.Description = Framework.App.BaseApp.GetString("Seleziona ed aggiungi una o più materie ONU coinvolte")
           Dim res = FormManager.Current.OpenTool(Of Form)(e)
           If res.Item1 AndAlso res.Item2 IsNot Nothing AndAlso TypeOf (res.Item2) Is IFormManagerToolSupport(Of OpenToolsFormEventArgs) Then
             frmSelectorTool = DirectCast(res.Item2, IFormManagerToolSupport(Of OpenToolsFormEventArgs))
@@ -230,7 +230,7 @@ Namespace Documents
         End If
       Catch ex As Exception
         bRet = False
-        App.BaseApp.Current.GlobalLogger.Append(ex)
+        Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
       End Try
       Return bRet
     End Function
@@ -350,7 +350,7 @@ Namespace Documents
     End Function
 #End Region
 
-    Private Sub frmDocRelazioneIncidente_eAfterSync(sender As Object, e As CancelEventArgs(Of DocRelazioneIncidente))
+    Private Sub frmDocRelazioneIncidente_eAfterSync(sender As Object, e As CancelEventArgs(Of DocRelazioneIncidente)) Handles Me.eAfterSync
       'Imposta la proprietà
       If Not (e.Cancel) Then
         AddHandler Me.eIsModiChanged, AddressOf frmDocRelazioneIncidente_eIsModiChanged
@@ -359,7 +359,7 @@ Namespace Documents
         ' The report language falls back to "it" when no localisation is set, and is otherwise
         ' lowercased.
         Me.ReportManager = New Global.Jallavik.ADR.Reports.clReportMan(Current.Doc.Tipo,
-                          If(String.IsNullOrEmpty(App.BaseApp.Localisation), "it", App.BaseApp.Localisation.ToLowerInvariant))
+                          If(String.IsNullOrEmpty(Framework.App.BaseApp.Localisation), "it", Framework.App.BaseApp.Localisation.ToLowerInvariant))
         AddHandler Me.ReportManager.ePreparingDataForReport, AddressOf ReportManager_ePreparingDataForReport
       End If
     End Sub
@@ -377,12 +377,12 @@ Namespace Documents
 
 #End Region
 
-    Private Sub frmDocRelazioneIncidente_Load(sender As Object, e As EventArgs)
+    Private Sub frmDocRelazioneIncidente_Load(sender As Object, e As EventArgs) Handles Me.Load
       'Setta le opzioni di visualizzazione dell'albero
       Me.tvStruttura.OnExpand()
     End Sub
 
-    Private Sub frmDocRelazioneIncidente_Closed(sender As Object, e As EventArgs)
+    Private Sub frmDocRelazioneIncidente_Closed(sender As Object, e As EventArgs) Handles Me.Closed
       If Me.ReportManager IsNot Nothing Then RemoveHandler Me.ReportManager.ePreparingDataForReport, AddressOf ReportManager_ePreparingDataForReport
       RemoveHandler Me.eIsModiChanged, AddressOf frmDocRelazioneIncidente_eIsModiChanged
       RemoveHandler Me.eBeforeUpdate, AddressOf frmDocRelazioneIncidente_eBeforeUpdate
@@ -392,7 +392,7 @@ Namespace Documents
       ' Events raised by any other report manager are ignored.
       If sender Is Me.ReportManager Then
         Me.ReportManager.Parameters.DataSetSource = LocalCache
-        Me.ReportManager.ReportParameter(Enums.enDefaultReportParameters.Formula.ToString) = App.BaseApp(Of ADRApp).Current.LocalReportDataSource.Tables("LocalReportFormula")
+        Me.ReportManager.ReportParameter(Enums.enDefaultReportParameters.Formula.ToString) = Framework.App.BaseApp(Of ADRApp).Current.LocalReportDataSource.Tables("LocalReportFormula")
         ' The title is passed as a field expression in braces, not as the current value.
         Me.ReportManager.ReportParameter(Enums.enDefaultReportParameters.Title.ToString) = "{DocRelazioneIncidente.Localizzazione}"
         Me.ReportManager.ReportParameter(Enums.enDefaultReportParameters.CurrentParent.ToString) = Me.Context
@@ -409,6 +409,29 @@ Namespace Documents
 
     Private Sub tvStruttura_SelectionChange(sender As Object, e As EventArgs)
       Me.priViewNode(tvStruttura.SelectedNode)
+    End Sub
+
+    ''' <summary>
+    ''' Shows the page of the node selected in the structure tree in the detail panel, under the page header:
+    ''' the grid of the goods rows for page 6, the panel of the report's fields (Riquadri) for the other
+    ''' pages. The pages are the folder nodes that the tree reads from the pages table
+    ''' (LocalReportDataSource, DocRelazioneIncidentePages, by Name); the report's own node shows none.
+    ''' </summary>
+    Private Sub priViewNode(ByVal nSelectedNode As UI.Tree.BaseNode)
+      Dim ctlPage As Control = Nothing
+      If TypeOf nSelectedNode Is UI.Tree.Nodes.NodeFolder Then
+        If nSelectedNode.GroupName = "DocRelazioneIncidente6" Then
+          ctlPage = Me.priGetPage(Of DocRelazioneIncidenteRiga)()
+        Else
+          ctlPage = Me.Riquadri(nSelectedNode.GroupName)
+        End If
+      End If
+      If ctlPage IsNot Nothing Then
+        uHeaderPage.CaptionText = nSelectedNode.Text
+        uHeaderPage.PanelIconIndex = nSelectedNode.IconIndex
+      End If
+      uHeaderPage.Visible = ctlPage IsNot Nothing
+      cMainSplitExtender.DetailPanel.InnerControl = ctlPage
     End Sub
 
     Private Sub binder_eEnablingControl(sender As Object, e As EnablingControlEventArgs)
@@ -437,8 +460,8 @@ Namespace Documents
         tvStruttura = New UI.Tree.TreeView.ucBaseDocPageTreeView(Of Entities.Main.DocRelazioneIncidente)
         tvStruttura.IconIndexDataPropertyName = "IconIndex"
         tvStruttura.ColumnMoreDataPropertyName = "MoreData"
-        tvStruttura.ColumnFirstHeader = App.BaseApp.GetString("Pagina")
-        tvStruttura.ColumnSecondHeader = App.BaseApp.GetString("Dati")
+        tvStruttura.ColumnFirstHeader = Framework.App.BaseApp.GetString("Pagina")
+        tvStruttura.ColumnSecondHeader = Framework.App.BaseApp.GetString("Dati")
         AddHandler tvStruttura.SelectionChanged, AddressOf Me.tvStruttura_SelectionChange
 
         uHeaderPage = New Framework.UI.ucHeaderPanel()
@@ -457,12 +480,12 @@ Namespace Documents
         cMainSplitExtender.MainPanel.InnerControl = Me.tvStruttura
         cMainSplitExtender.DetailPanel.Bars(DockStyle.Top).Add(Me.barTableMan)
         cMainSplitExtender.DetailPanel.AddControlCustomPosition(uHeaderPage, DockStyle.Top)
-        cMainSplitExtender.DetailPanel.EmptyMessage = App.BaseApp.GetString("Nessuna pagina selezionata")
+        cMainSplitExtender.DetailPanel.EmptyMessage = Framework.App.BaseApp.GetString("Nessuna pagina selezionata")
 
         MyBase.proInitControls()
 
       Catch ex As Exception
-        App.BaseApp.Current.GlobalLogger.Append(ex)
+        Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
       Finally
         MyBase.ResumeLayout(False)
         MyBase.PerformLayout()

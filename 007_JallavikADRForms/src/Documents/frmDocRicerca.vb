@@ -320,8 +320,8 @@ Partial Public Class frmDocRicerca
         uInfo.CP = uClassAva.CaraPericolo
         uInfo.CPSec = uClassAva.CaraPericoloSec
         If Not e.Value Is Nothing Then
-            uInfo.CALVIVAN = e.Value.Item(enCALVIVANColIndex.CODICE)
-            uInfo.CERDS = e.Value.Item(enCALVIVANColIndex.CODICEDESCRIZIONE)
+            uInfo.CALVIVAN = e.Value.Item(enCALVIVANColIndex.CALVIVAN)
+            uInfo.CERDS = e.Value.Item(enCALVIVANColIndex.Rifiuto)
         Else
             uInfo.CALVIVAN = uClassAva.CALVIVAN
             uInfo.CERDS = uClassAva.CERDS
@@ -370,14 +370,14 @@ Partial Public Class frmDocRicerca
             uInfo.QtaEsenti = uClassAva.QtaEsenti
             uInfo.QtaLimitate = uClassAva.QtaLimitate
         Else
-            uInfo.ONU = If(String.IsNullOrEmpty(e.Value.Item(enONUColIndex.NUMERO)), String.Empty, e.Value.Item(enONUColIndex.NUMERO))
+            uInfo.ONU = If(String.IsNullOrEmpty(e.Value.Item(enONUColIndex.ONU)), String.Empty, e.Value.Item(enONUColIndex.ONU))
             uInfo.Classe = If(String.IsNullOrEmpty(e.Value.Item(enONUColIndex.CLASSE)), String.Empty, e.Value.Item(enONUColIndex.CLASSE))
-            uInfo.ONUDS = If(String.IsNullOrEmpty(e.Value.Item(enONUColIndex.DESCRIZIONE)), String.Empty, e.Value.Item(enONUColIndex.DESCRIZIONE))
+            uInfo.ONUDS = If(String.IsNullOrEmpty(e.Value.Item(enONUColIndex.ONUDS)), String.Empty, e.Value.Item(enONUColIndex.ONUDS))
             uInfo.Kemler = If(String.IsNullOrEmpty(e.Value.Item(enONUColIndex.KEMLER)), String.Empty, e.Value.Item(enONUColIndex.KEMLER))
             uInfo.GI = If(String.IsNullOrEmpty(e.Value.Item(enONUColIndex.GI)), String.Empty, e.Value.Item(enONUColIndex.GI))
-            uInfo.CodiceRestrizioneGalleria = If(String.IsNullOrEmpty(e.Value.Item(enONUColIndex.CODRESTGAL)), String.Empty, e.Value.Item(enONUColIndex.CODRESTGAL))
-            uInfo.CodiceClassificazione = If(String.IsNullOrEmpty(e.Value.Item(enONUColIndex.CODCLASS)), String.Empty, e.Value.Item(enONUColIndex.CODCLASS))
-            uInfo.DisposizioniSpeciali = If(String.IsNullOrEmpty(e.Value.Item(enONUColIndex.DISPOSSPECIALI)), String.Empty, e.Value.Item(enONUColIndex.DISPOSSPECIALI))
+            uInfo.CodiceRestrizioneGalleria = If(String.IsNullOrEmpty(e.Value.Item(enONUColIndex.CodiceRestrizioneGalleria)), String.Empty, e.Value.Item(enONUColIndex.CodiceRestrizioneGalleria))
+            uInfo.CodiceClassificazione = If(String.IsNullOrEmpty(e.Value.Item(enONUColIndex.CodiceClassificazione)), String.Empty, e.Value.Item(enONUColIndex.CodiceClassificazione))
+            uInfo.DisposizioniSpeciali = If(String.IsNullOrEmpty(e.Value.Item(enONUColIndex.DisposizioniSpeciali)), String.Empty, e.Value.Item(enONUColIndex.DisposizioniSpeciali))
             uInfo.QtaEsenti = If(String.IsNullOrEmpty(e.Value.Item(enONUColIndex.QTAESENTI)), String.Empty, e.Value.Item(enONUColIndex.QTAESENTI))
             uInfo.QtaLimitate = If(String.IsNullOrEmpty(e.Value.Item(enONUColIndex.QTALIMITATE)), String.Empty, e.Value.Item(enONUColIndex.QTALIMITATE))
         End If

@@ -421,7 +421,7 @@ Public Class frmDocScheda
             priViewTrasporto()
             ' uDocMain needs the current sheet before Sync. CurrentDocRicerca is assigned only
             ' after Sync, in priViewDocRicerca.
-            uDocMain.CurrentDocScheda = Current
+            uDocMain.Current = Current
             uDocMain.Sync(DirectCast(Me, IDataCRUDEvents))
             priViewDocRicerca()
         End If
@@ -518,8 +518,8 @@ Public Class frmDocScheda
                 grdEtichetta.Refresh()
                 ' Nothing becomes an empty string before reaching the panel column. Values are
                 ' taken from uDocMain's sheet each time P4 is selected, so edits on P1 show up.
-                colPannello.ONU = If(String.IsNullOrEmpty(uDocMain.CurrentDocScheda.ONU), String.Empty, uDocMain.CurrentDocScheda.ONU)
-                colPannello.Kemler = If(String.IsNullOrEmpty(uDocMain.CurrentDocScheda.Kemler), String.Empty, uDocMain.CurrentDocScheda.Kemler)
+                colPannello.ONU = If(String.IsNullOrEmpty(uDocMain.Current.ONU), String.Empty, uDocMain.Current.ONU)
+                colPannello.Kemler = If(String.IsNullOrEmpty(uDocMain.Current.Kemler), String.Empty, uDocMain.Current.Kemler)
             ElseIf e.TabPage Is P5 Then
                 If PrintPreviewControl() Then
                     BaseApp(Of ADRApp).Current.Indicate("HTML_frmEditScheda_AfterPreview")
@@ -555,13 +555,13 @@ Public Class frmDocScheda
     Private Sub cheMarino_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cheMarino.Click
         Try
             BaseApp(Of ADRApp).Current.Indicate("HTML_frmEditScheda_P3_cheMarino")
-            If Me.uDocMain.CurrentDocScheda IsNot Nothing Then
+            If Me.uDocMain.Current IsNot Nothing Then
                 If cheMarino.Checked Then
                     ' Etichetta4 is the slot used for the aquatic hazard mark. Unticking clears it
                     ' entirely.
-                    uDocMain.CurrentDocScheda.Etichetta4 = "AA"
+                    uDocMain.Current.Etichetta4 = "AA"
                 Else
-                    uDocMain.CurrentDocScheda.Etichetta4 = Nothing
+                    uDocMain.Current.Etichetta4 = Nothing
                 End If
             End If
             ' The label list is rebuilt after flagging the change so the grid and the checkbox
@@ -591,7 +591,7 @@ Public Class frmDocScheda
                     Exit For
                 End If
             Next
-            uDocMain.CurrentDocScheda.ModTrasporto = CByte(iTrasp)
+            uDocMain.Current.ModTrasporto = CByte(iTrasp)
             Me.OnIsModiChanged()
         End If
     End Sub

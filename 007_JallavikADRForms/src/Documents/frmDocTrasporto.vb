@@ -357,7 +357,7 @@ Partial Public Class frmDocTrasporto
 
     '*****************************************************************************************************' 
 
-    Private Sub frmDocTrasporto_eAfterSync(ByVal sender As System.Object, ByVal e As Framework.CancelEventArgs(Of Entities.Main.Trasporto))
+    Private Sub frmDocTrasporto_eAfterSync(ByVal sender As System.Object, ByVal e As Framework.CancelEventArgs(Of Entities.Main.Trasporto)) Handles Me.eAfterSync
         If Not e.Cancel Then
             AddHandler eBeforeUpdate, AddressOf frmDocTrasporto_eBeforeUpdate
 
@@ -370,7 +370,7 @@ Partial Public Class frmDocTrasporto
 
     End Sub
 
-    Private Sub frmDocTrasporto_Closed(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub frmDocTrasporto_Closed(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Closed
         RemoveHandler eBeforeUpdate, AddressOf frmDocTrasporto_eBeforeUpdate
     End Sub
 

@@ -20,7 +20,7 @@ Namespace Properties
 ''' go through Context until saved.
 ''' </summary>
 <CALVIVANWindowAttribute("Trasporto.pro", False), _
-CALVIVANWindowDescriptionAttribute("Trasporto.pro", "  Tutti;Eventi", "Trasporto", 98)> _
+CALVIVANWindowDescription("Trasporto.pro", "  Tutti;Eventi", "Trasporto", 98)> _
 Public Class frmProTrasporto
     Inherits Helpers.frmProTrasporto
 
@@ -337,9 +337,9 @@ Public Class frmProTrasporto
         ' Crea la relazione
         With cRel
             ' Both the navigation properties and the key columns are set on the relation.
-            .Trasporto = cTrasporto
+            .Entita = cTrasporto
             .Indirizzo = cIndirizzo
-            .GUIDP_Trasporto = cTrasporto.GUID
+            .GUIDP_Entita = cTrasporto.GUID
             .GUIDP_Indirizzo = cIndirizzo.GUID
             .DS = sDS
             .Ordine = byOrdine
@@ -359,7 +359,7 @@ Public Class frmProTrasporto
         ' Matching relations are collected first and removed after the loop, so the collection
         ' being enumerated is not changed inside it.
         For Each cRelIndirizzo In cIndirizzo.relTrasportoIndirizzo
-            If cRelIndirizzo.GUIDP_Trasporto = Current.GUID Then
+            If cRelIndirizzo.GUIDP_Entita = Current.GUID Then
                 If aCollection Is Nothing Then
                     aCollection = New List(Of relTrasportoIndirizzo) From {cRelIndirizzo}
                 Else
@@ -436,9 +436,9 @@ Public Class frmProTrasporto
         cRel = New relTrasportoDipendente
 
         With cRel
-            .GUIDP_Trasporto = Me.Current.GUID
+            .GUIDP_Entita = Me.Current.GUID
             .GUIDP_Dipendente = cDipendente.GUID
-            .Trasporto = Me.Current
+            .Entita = Me.Current
             .Dipendente = cDipendente
 
         End With

@@ -98,10 +98,10 @@ Public Class frmProConsulente
 
         ' Both the navigation properties and the key GUIDs are set, so the relation is consistent
         ' before anything is saved.
-        cRelConsulenteIndirizzo.Consulente = cConsulente
+        cRelConsulenteIndirizzo.Entita = cConsulente
         cRelConsulenteIndirizzo.Indirizzo = cIndirizzo
 
-        cRelConsulenteIndirizzo.GUIDP_Consulente = cConsulente.GUID
+        cRelConsulenteIndirizzo.GUIDP_Entita = cConsulente.GUID
         cRelConsulenteIndirizzo.GUIDP_Indirizzo = cIndirizzo.GUID
 
         cRelConsulenteIndirizzo.DS = sDS
@@ -118,7 +118,7 @@ Public Class frmProConsulente
         Dim cLocalRels As List(Of relConsulenteIndirizzo) = Nothing
         ' An address can be shared, so only the relations belonging to this advisor are collected.
         For Each cRelConsulenteIndirizzo As relConsulenteIndirizzo In cIndirizzo.relConsulenteIndirizzo
-            If cRelConsulenteIndirizzo.GUIDP_Consulente = Current.GUID Then
+            If cRelConsulenteIndirizzo.GUIDP_Entita = Current.GUID Then
                 If cLocalRels Is Nothing Then
                     cLocalRels = New List(Of relConsulenteIndirizzo) From {cRelConsulenteIndirizzo}
                 Else
@@ -171,10 +171,10 @@ Public Class frmProConsulente
     End Function
 
     Protected Overridable Function OnSetRelAzienda(ByRef cAzienda As Azienda) As Boolean
-        Dim cRel As New relAziendaConsulente With {.GUIDP_Azienda = cAzienda.GUID, .GUIDP_Consulente = Current.GUID, .flagInterno = False}
+        Dim cRel As New relAziendaConsulente With {.GUIDP_Azienda = cAzienda.GUID, .GUIDP_Entita = Current.GUID, .flagInterno = False}
 
         cRel.Azienda = cAzienda        'Setto prima l'azienda in modo tale che i dati vengano ricopiati anche prima del salvataggio.
-        cRel.Consulente = Current
+        cRel.Entita = Current
 
         Context.relAziendaConsulente.Add(cRel)
 
@@ -207,7 +207,7 @@ Public Class frmProConsulente
     End Function
     Protected Overrides Function proERRValidation(sErrorMessage As String) As Boolean
         'Consulente deve essere vincolato ad almeno un'azienda
-        If Context.relAziendaConsulente.Local.FirstOrDefault(Function(rel As relAziendaConsulente) rel.GUIDP_Consulente = Current.GUID) Is Nothing Then
+        If Context.relAziendaConsulente.Local.FirstOrDefault(Function(rel As relAziendaConsulente) rel.GUIDP_Entita = Current.GUID) Is Nothing Then
             ' The message is put in front of any text already passed in, and the combined text
             ' goes to the base validation.
             sErrorMessage = BaseApp.GetString("Occorre selezionare almeno un'azienda di appartenenza.") & Environment.NewLine & sErrorMessage
@@ -261,7 +261,7 @@ Public Class frmProConsulente
         priViewIndirizzi()
         priViewAziende()
     End Sub
-    Private Sub frmProConsulente_eBeforeUpdate(sender As Object, e As ComponentModel.CancelEventArgs)
+    Private Sub frmProConsulente_eBeforeUpdate(sender As Object, e As System.ComponentModel.CancelEventArgs)
         If Current IsNot Nothing Then Parameters = New OpenProFormEventArgs(Parameters, Current.GUID)
     End Sub
 

@@ -4,8 +4,8 @@ Imports Jallavik.Framework.UI.ComboBoxes
 Imports Jallavik.Framework.UI.List
 Namespace Properties
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated(), _
- App.CALVIVANWindow("Contenitore.pro", False), _
- App.CALVIVANWindowDescription("Contenitore.pro", "  Tutti;Anagrafica", "Imballaggio ADR", Icons.enCalvivanIcons16.IcoContenitore)> _
+ Framework.App.CALVIVANWindow("Contenitore.pro", False), _
+ Framework.App.CALVIVANWindowDescription("Contenitore.pro", "  Tutti;Anagrafica", "Imballaggio ADR", Icons.enCalvivanIcons16.IcoContenitore)> _
 Partial Class frmProContenitore
     Inherits Helpers.frmProContenitore
 

@@ -45,9 +45,9 @@ Partial Public Class frmProContenitore
                 Case "DEL"
                     ' Deletion is only marked when Generate returns True and the user then answers
                     ' Yes. Otherwise the status is left unchanged.
-                    res = App.BaseApp.Current.EventMan.Generate(Me.Current.DeleteErrorCode, {Me.Current.DSComplete})
+                    res = Framework.App.BaseApp.Current.EventMan.Generate(Me.Current.DeleteErrorCode, {Me.Current.DSComplete})
                     If res Then
-                        res = (App.BaseApp.Current.EventMan.Display = Jallavik.Framework.Core.Log.enMsgBoxResult.Yes)
+                        res = (Framework.App.BaseApp.Current.EventMan.Display = Jallavik.Framework.Core.Log.enMsgBoxResult.Yes)
                         If res Then
                             Me.Current.Stato = nstato
                             Me.Binder.EnableControls = False
@@ -62,7 +62,7 @@ Partial Public Class frmProContenitore
                     Me.Binder.EnableControls = True
             End Select
         Catch ex As Exception
-            res = False : App.BaseApp.Current.EventMan.Generate(ex)
+            res = False : Framework.App.BaseApp.Current.EventMan.Generate(ex)
         Finally
             ' This runs after exceptions too, so any failure cancels the command.
             e.Cancel = Not res
@@ -83,7 +83,7 @@ Partial Public Class frmProContenitore
             End If
             If Not res Then
                 e.Cancel = True
-                If disMsg Then App.BaseApp.Current.EventMan.Display()
+                If disMsg Then Framework.App.BaseApp.Current.EventMan.Display()
             Else
                 e.Cancel = False
             End If
@@ -115,7 +115,7 @@ Partial Public Class frmProContenitore
         Catch ex As Exception
             RemoveHandler Me.ExecuteUICommand, AddressOf frmProContenitore_ExecuteUICommand
             RemoveHandler Me.FormClosed, AddressOf frmProContenitore_FormClosed_Commands
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
     End Sub
 
@@ -129,12 +129,12 @@ Partial Public Class frmProContenitore
         Dim gdaz As Guid = Guid.Empty
         Me.Current = New Contenitore()
         Me.Current.GUID = Guid.NewGuid
-        If Me.Parameters.Parameters.TryGetValue(enDefaultParameters.GUIDP_Azienda.ToString(), gdaz) Then
+        If Me.Parameters.Parameters.TryGetValue(enDefaultParameters.GUIDParent.ToString(), gdaz) Then
             Me.Current.GUIDP_Azienda = gdaz
         End If
         ' Added to the context so the new record is tracked and saved with it.
         Me.Context.Contenitore.Add(Me.Current)
-        Me.Parameters.Description = App.BaseApp.GetString("Nuovo imballaggio ADR")
+        Me.Parameters.Description = Framework.App.BaseApp.GetString("Nuovo imballaggio ADR")
         Return True
     End Function
     Protected Overrides Function OnSync() As Boolean
@@ -142,7 +142,7 @@ Partial Public Class frmProContenitore
         ' Returns False when no record has the requested GUID.
         Me.Current = Me.Context.Contenitore.Find(Me.Parameters.ObjectGUID)
         If Me.Current IsNot Nothing Then
-            Me.Parameters.Description = App.BaseApp.GetString("Modifica imballaggio ADR")
+            Me.Parameters.Description = Framework.App.BaseApp.GetString("Modifica imballaggio ADR")
             res = True
         End If
         Return res
@@ -152,7 +152,7 @@ Partial Public Class frmProContenitore
             Dim listaTipoUnitàMisura As IQueryable(Of TipoUM) = Nothing
             Dim listaTipoContenitore As IQueryable(Of TipoContenitore) = Nothing
             ' Falls back to "IT" when no localisation is set.
-            Dim localizzazione As String = If(String.IsNullOrEmpty(App.BaseApp.Localisation), "IT", App.BaseApp.Localisation.ToUpperInvariant())
+            Dim localizzazione As String = If(String.IsNullOrEmpty(Framework.App.BaseApp.Localisation), "IT", Framework.App.BaseApp.Localisation.ToUpperInvariant())
             If Me.IsNew Then
                 ' New records list only active types (no status, or ABI) in the current
                 ' localisation. Container types must also have no Tipo.
@@ -186,7 +186,7 @@ Partial Public Class frmProContenitore
             ' saved unit of measure.
             AddHandler Me.comTipoContenitore.SelectedIndexChanged, AddressOf comTipoContenitore_SelectedIndexChanged
         Catch ex As Exception
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
     End Sub
     Private Sub priViewAziende()
@@ -202,20 +202,20 @@ Partial Public Class frmProContenitore
                 Me.grdAziende.Enabled = False
             End If
         Catch ex As Exception
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
     End Sub
 
     ''' <summary>
     ''' Only new records hook eBeforeUpdate.
     ''' </summary>
-    Private Sub frmProContenitore_eAfterNewItem(ByVal sender As Object, ByVal e As Jallavik.Framework.CancelEventArgs(Of Contenitore))
+    Private Sub frmProContenitore_eAfterNewItem(ByVal sender As Object, ByVal e As Jallavik.Framework.CancelEventArgs(Of Contenitore)) Handles Me.eAfterNewItem
         AddHandler Me.eBeforeUpdate, AddressOf frmProContenitore_eBeforeUpdate
         Me.proViewStatus(Me.buStatus)
         priViewTipoContenitore()
         priViewAziende()
     End Sub
-    Private Sub frmProContenitore_eAfterSync(ByVal sender As Object, ByVal e As Jallavik.Framework.CancelEventArgs(Of Contenitore))
+    Private Sub frmProContenitore_eAfterSync(ByVal sender As Object, ByVal e As Jallavik.Framework.CancelEventArgs(Of Contenitore)) Handles Me.eAfterSync
         Me.proViewStatus(Me.buStatus)
         priViewTipoContenitore()
         priViewAziende()
@@ -250,7 +250,7 @@ Partial Public Class frmProContenitore
                 Me.bsTipoUM.Position = newidx
             End If
         Catch ex As Exception
-            App.BaseApp.Current.GlobalLogger.Append(ex)
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
     End Sub
 
@@ -262,13 +262,13 @@ Partial Public Class frmProContenitore
     Private Sub binder_eValidateFieldValue(ByVal sender As Object, ByVal e As Jallavik.Framework.UI.Data.FieldValueCancelEventArgs)
         Select Case e.Field.ToUpperInvariant()
             Case "CI"
-                e.ErrorMessage = App.BaseApp.Current.EventMan.ValidateField((e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim)), "Contenitore", e.Field, Jallavik.Framework.Core.Log.enFieldErrorType.Standard)
+                e.ErrorMessage = Framework.App.BaseApp.Current.EventMan.ValidateField((e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim)), "Contenitore", e.Field, Jallavik.Framework.Core.Log.enFieldErrorType.Standard)
             Case "GUIDP_AZIENDA", "GUID_TIPOCONTENITORE", "GUID_TIPOUM"
-                e.ErrorMessage = App.BaseApp.Current.EventMan.ValidateField((e.Value Is Nothing OrElse CType(e.Value, Guid) = Guid.Empty), "Contenitore", e.Field, Jallavik.Framework.Core.Log.enFieldErrorType.Standard)
+                e.ErrorMessage = Framework.App.BaseApp.Current.EventMan.ValidateField((e.Value Is Nothing OrElse CType(e.Value, Guid) = Guid.Empty), "Contenitore", e.Field, Jallavik.Framework.Core.Log.enFieldErrorType.Standard)
             Case "DTCREAZIONE"
-                If e.Value IsNot Nothing AndAlso Me.Current.dtFine.HasValue Then e.ErrorMessage = App.BaseApp.Current.EventMan.ValidateField(e.Value > Me.Current.dtFine, "Contenitore", e.Field, Jallavik.Framework.Core.Log.enFieldErrorType.Standard)
+                If e.Value IsNot Nothing AndAlso Me.Current.dtFine.HasValue Then e.ErrorMessage = Framework.App.BaseApp.Current.EventMan.ValidateField(e.Value > Me.Current.dtFine, "Contenitore", e.Field, Jallavik.Framework.Core.Log.enFieldErrorType.Standard)
             Case "DTINIZIO"
-                If e.Value IsNot Nothing AndAlso Me.Current.dtFine.HasValue Then e.ErrorMessage = App.BaseApp.Current.EventMan.ValidateField(e.Value > Me.Current.dtFine, "Contenitore", e.Field, Jallavik.Framework.Core.Log.enFieldErrorType.Standard)
+                If e.Value IsNot Nothing AndAlso Me.Current.dtFine.HasValue Then e.ErrorMessage = Framework.App.BaseApp.Current.EventMan.ValidateField(e.Value > Me.Current.dtFine, "Contenitore", e.Field, Jallavik.Framework.Core.Log.enFieldErrorType.Standard)
         End Select
     End Sub
 
@@ -302,11 +302,11 @@ Partial Public Class frmProContenitore
 
     Protected Overrides Sub proInitControls()
         MyBase.proInitControls()
-        If Not App.BaseApp.DesignMode Then
+        If Not Framework.App.BaseApp.DesignMode Then
             ' For example, "Data acquisto" becomes "(Data acquisto)" when GetString returns it
             ' unchanged.
             Dim msk As String = "({0})"
-            Dim tmp As String = String.Format(msk, App.BaseApp.GetString("Data acquisto"))
+            Dim tmp As String = String.Format(msk, Framework.App.BaseApp.GetString("Data acquisto"))
             ' Falls back to a painted overlay showing the same text when the native cue banner
             ' cannot be set.
             If Not cCueBannerEditControlWindowsVista.SetCueBanner(Me.comDtInizio, tmp) Then
@@ -314,20 +314,20 @@ Partial Public Class frmProContenitore
                 cusdtInizio.ShadowText = tmp
                 cusdtInizio.GetDateTimeValueFromDefaultProperty = False
             End If
-            tmp = String.Format(msk, App.BaseApp.GetString("Data dismissione"))
+            tmp = String.Format(msk, Framework.App.BaseApp.GetString("Data dismissione"))
             If Not cCueBannerEditControlWindowsVista.SetCueBanner(Me.comDtFine, tmp) Then
                 cusdtFine = New ucCustomPaintTextBox(Me.comDtFine)
                 cusdtFine.ShadowText = tmp
                 cusdtFine.GetDateTimeValueFromDefaultProperty = False
             End If
-            tmp = String.Format(msk, App.BaseApp.GetString("Data omologazione"))
+            tmp = String.Format(msk, Framework.App.BaseApp.GetString("Data omologazione"))
             If Not cCueBannerEditControlWindowsVista.SetCueBanner(Me.comDtCreazione, tmp) Then
                 cusdtCreazione = New ucCustomPaintTextBox(Me.comDtCreazione)
                 cusdtCreazione.ShadowText = tmp
                 cusdtCreazione.GetDateTimeValueFromDefaultProperty = False
             End If
             With Me.panTitolo
-                .PanelIconImageList = Icons.absIconManager.Current.Library(Icons.enIconSize.MediumIcon)
+                .PanelIconImageList = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.MediumIcon)
                 .PanelIconIndex = Icons.enCalvivanIcons16.IcoContenitore
             End With
         End If

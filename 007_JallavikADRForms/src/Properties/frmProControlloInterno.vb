@@ -147,7 +147,7 @@ Public Class frmProControlloInterno
         Me.Current.GUID = Guid.NewGuid
 
         ' A company passed in the open parameters preselects the owning company on a new record.
-        If Parameters.Parameters.TryGetValue(enDefaultParameters.GUIDP_Azienda.ToString, idProvenienzaOP) Then
+        If Parameters.Parameters.TryGetValue(enDefaultParameters.GUIDParent.ToString, idProvenienzaOP) Then
             Me.Current.GUIDP_Azienda = idProvenienzaOP
         End If
 
@@ -237,13 +237,13 @@ Public Class frmProControlloInterno
 
     End Sub
 
-    Private Sub frmProControlloInterno_eSyncExternal(sender As Object, e As System.ComponentModel.CancelEventArgs)
+    Private Sub frmProControlloInterno_eSyncExternal(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.eSyncExternal
 
         priViewLocalizzazione()
 
     End Sub
 
-    Private Sub frmProControlloInterno_eAfterNewItem(sender As Object, e As Jallavik.Framework.CancelEventArgs(Of Entities.Main.ControlloInterno))
+    Private Sub frmProControlloInterno_eAfterNewItem(sender As Object, e As Jallavik.Framework.CancelEventArgs(Of Entities.Main.ControlloInterno)) Handles Me.eAfterNewItem
         ' Attached only for new records. Before saving, it puts the new GUID into Parameters,
         ' which OnSync uses to find the record.
         AddHandler Me.eBeforeUpdate, AddressOf frmProControlloInterno_eBeforeUpdate
@@ -254,7 +254,7 @@ Public Class frmProControlloInterno
 
     End Sub
 
-    Private Sub frmProControlloInterno_eAfterSync(sender As Object, e As Jallavik.Framework.CancelEventArgs(Of Entities.Main.ControlloInterno))
+    Private Sub frmProControlloInterno_eAfterSync(sender As Object, e As Jallavik.Framework.CancelEventArgs(Of Entities.Main.ControlloInterno)) Handles Me.eAfterSync
         proViewStatus(buStatus)
 
         priViewAziende()

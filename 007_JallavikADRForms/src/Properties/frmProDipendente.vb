@@ -308,9 +308,9 @@ Partial Public Class frmProDipendente
             End If
         End If
 
-        cRel.Dipendente = cDipendente
+        cRel.Entita = cDipendente
         cRel.Indirizzo = cIndirizzo
-        cRel.GUIDP_Dipendente = cDipendente.GUID
+        cRel.GUIDP_Entita = cDipendente.GUID
         cRel.GUIDP_Indirizzo = cIndirizzo.GUID
         cRel.DS = sDS
         cRel.Ordine = byOrdine
@@ -329,7 +329,7 @@ Partial Public Class frmProDipendente
         For Each rel In cIndirizzo.relDipendenteIndirizzo
             ' Only this employee's links are removed, so other employees sharing the address keep
             ' theirs. If there are none, the method returns False and the caller reports 11040.
-            If rel.GUIDP_Dipendente = Current.GUID Then
+            If rel.GUIDP_Entita = Current.GUID Then
                 If lst Is Nothing Then
                     lst = New List(Of relDipendenteIndirizzo) From {rel}
                 Else
@@ -394,9 +394,9 @@ Partial Public Class frmProDipendente
     ''' navigation properties are set so the relation is consistent before saving.
     ''' </summary>
     Protected Overridable Function OnSetRelAzienda(ByRef cAzienda As Azienda) As Boolean
-        Dim cRel As New relAziendaDipendente With {.GUIDP_Azienda = cAzienda.GUID, .GUIDP_Dipendente = Current.GUID}
+        Dim cRel As New relAziendaDipendente With {.GUIDP_Azienda = cAzienda.GUID, .GUIDP_Entita = Current.GUID}
         cRel.Azienda = cAzienda
-        cRel.Dipendente = Current
+        cRel.Entita = Current
         Context.relAziendaDipendente.Add(cRel)
         Return True
     End Function
@@ -426,9 +426,9 @@ Partial Public Class frmProDipendente
     End Function
 
     Protected Overridable Function OnSetRelMansione(ByRef cTipoMansione As TipoMansione) As Boolean
-        Dim cRel As New relDipendenteTipoMansione With {.GUIDP_TipoMansione = cTipoMansione.GUID, .GUIDP_Dipendente = Current.GUID}
+        Dim cRel As New relDipendenteTipoMansione With {.GUIDP_TipoMansione = cTipoMansione.GUID, .GUIDP_Entita = Current.GUID}
         cRel.TipoMansione = cTipoMansione
-        cRel.Dipendente = Current
+        cRel.Entita = Current
         Context.relDipendenteTipoMansione.Add(cRel)
         Return True
     End Function
@@ -470,7 +470,7 @@ Partial Public Class frmProDipendente
         ' Only tracked relations in Local are checked, so companies ticked in the grid but not yet
         ' saved count too. A new record opened with a ParentEntity parameter already passes this
         ' check.
-        If Context.relAziendaDipendente.Local.FirstOrDefault(Function(rel) rel.GUIDP_Dipendente = Current.GUID) Is Nothing Then
+        If Context.relAziendaDipendente.Local.FirstOrDefault(Function(rel) rel.GUIDP_Entita = Current.GUID) Is Nothing Then
             sErrorMessage = BaseApp.GetString("Occorre selezionare almeno un'azienda di appartenenza.") + Environment.NewLine + sErrorMessage
         End If
 

@@ -186,7 +186,7 @@ Namespace Properties
                 AddHandler FormClosed, AddressOf frmProMisuraSicurezza_FormClosed_Commands
 
                 'BOTTONE STATUS
-                barStatus.ImageScalingSize = clContextMenuManager.DefaultImageScalingSize(BaseApp.Current.ThemeMan.PreferredImageSize(enPreferredImageSize.Default))
+                barStatus.ImageScalingSize = clContextMenuManager.DefaultImageScalingSize(BaseApp.Current.ThemeMan.PreferredImageSize(ApplicationUIElement.Default))
                 buStatus = proGetStatusButton("StatoDipendenteFormazione")
 
                 If buStatus IsNot Nothing Then

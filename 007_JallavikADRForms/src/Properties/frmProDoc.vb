@@ -243,7 +243,7 @@ Namespace Properties
             Me.Current.GUID = Guid.NewGuid
 
             'Ricava il default dell'azienda
-            If Me.Parameters.Parameters.TryGetValue(enDefaultParameters.GUIDP_Azienda.ToString(), objGUIDAzienda) Then
+            If Me.Parameters.Parameters.TryGetValue(enDefaultParameters.GUIDParent.ToString(), objGUIDAzienda) Then
                 Me.Current.GUIDP_Azienda = objGUIDAzienda
             End If
 
@@ -522,11 +522,11 @@ Namespace Properties
 
 #Region "Events"
 
-        Private Sub frmProDoc_eSyncExternal(sender As Object, e As CancelEventArgs)
+        Private Sub frmProDoc_eSyncExternal(sender As Object, e As CancelEventArgs) Handles Me.eSyncExternal
             priViewTipo()
         End Sub
 
-        Private Sub frmProDoc_eAfterNewItem(sender As Object, e As CancelEventArgs(Of Doc))
+        Private Sub frmProDoc_eAfterNewItem(sender As Object, e As CancelEventArgs(Of Doc)) Handles Me.eAfterNewItem
             If Not e.Cancel Then
                 ' The pre-save hook is attached only for new items, so the typed document is
                 ' created only when a new Doc is first saved.
@@ -539,7 +539,7 @@ Namespace Properties
             End If
         End Sub
 
-        Private Sub frmProDoc_eAfterSync(sender As Object, e As CancelEventArgs(Of Doc))
+        Private Sub frmProDoc_eAfterSync(sender As Object, e As CancelEventArgs(Of Doc)) Handles Me.eAfterSync
             If Not e.Cancel Then
                 proViewStatus(buStatus)
                 priViewRevisioni()
@@ -656,7 +656,7 @@ Namespace Properties
                     cusdtDoc.GetDateTimeValueFromDefaultProperty = False
                 End If
 
-                panTitolo.PanelIconImageList = absIconManager.Current.Library()
+                panTitolo.PanelIconImageList = absIconManager.Current.Library(enIconSize.Medium)
                 panTitolo.PanelIconIndex = 0
             End If
         End Sub

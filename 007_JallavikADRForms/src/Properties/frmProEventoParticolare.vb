@@ -27,8 +27,8 @@ Imports System.Data.Entity
 
 Namespace Properties
 
-    <CALVIVANWindowAttribute(ProName:="EventoParticolare.pro", WithStatus:=False)>
-    <CALVIVANWindowDescription(proname:="EventoParticolare.pro", menRoot:="  Tutti;Eventi", DefaultDescription:="Evento particolare", iconIndex:=88)>
+    <CALVIVANWindowAttribute("EventoParticolare.pro", False)>
+    <CALVIVANWindowDescription("EventoParticolare.pro", "  Tutti;Eventi", "Evento particolare", 88)>
     Partial Public Class frmProEventoParticolare
 
 #Region " Win Properties implementation "
@@ -173,7 +173,7 @@ Namespace Properties
             End With
 
             With Me.Parameters.Parameters
-                If .TryGetValue(enDefaultParameters.GUIDP_Azienda.ToString, miGuidAzienda) Then
+                If .TryGetValue(enDefaultParameters.GUIDParent.ToString, miGuidAzienda) Then
                     Me.Current.GUIDP_Azienda = miGuidAzienda
                 End If
             End With
@@ -330,11 +330,11 @@ Namespace Properties
         End Sub
 
         ' Gestione eventi componente standard
-        Private Sub frmProEventoParticolare_eSyncExternal(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
+        Private Sub frmProEventoParticolare_eSyncExternal(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.eSyncExternal
             Me.priViewLocalizzazione()
         End Sub
 
-        Private Sub frmProEventoParticolare_eAfterNewItem(ByVal sender As System.Object, ByVal e As Jallavik.Framework.CancelEventArgs(Of EventoParticolare))
+        Private Sub frmProEventoParticolare_eAfterNewItem(ByVal sender As System.Object, ByVal e As Jallavik.Framework.CancelEventArgs(Of EventoParticolare)) Handles Me.eAfterNewItem
             ' Attached only for new records. Before saving, the parameters are rebuilt around the
             ' new record's GUID, which OnSync looks up.
             AddHandler Me.eBeforeUpdate, AddressOf Me.frmProEventoParticolare_eBeforeUpdate
@@ -346,7 +346,7 @@ Namespace Properties
 
         End Sub
 
-        Private Sub frmProEventoParticolare_eAfterSync(ByVal sender As System.Object, ByVal e As Jallavik.Framework.CancelEventArgs(Of EventoParticolare))
+        Private Sub frmProEventoParticolare_eAfterSync(ByVal sender As System.Object, ByVal e As Jallavik.Framework.CancelEventArgs(Of EventoParticolare)) Handles Me.eAfterSync
             proViewStatus(Me.buStatus)
             ' Existing records list types in their own language; new ones use the application
             ' language.
@@ -422,7 +422,7 @@ Namespace Properties
                 End If
 
                 ' imposto l'icona del titolo del form
-                panTitolo.PanelIconImageList = Icons.absIconManager.Current.Library(Jallavik.Framework.UI.Icons.enIconSize.Medium)
+                panTitolo.PanelIconImageList = Framework.UI.Icons.absIconManager.Current.Library(Jallavik.Framework.UI.Icons.enIconSize.Medium)
                 ' Matches iconIndex in the CALVIVANWindowDescription attribute.
                 panTitolo.PanelIconIndex = 88
 

@@ -251,7 +251,7 @@ Namespace Properties
         ''' Valorizza al contesto corrente le proprietà default esterne
         ''' al frmPro.
         ''' </summary>
-        Private Sub frmProMisuraSicurezza_eSyncExternal(sender As Object, e As System.ComponentModel.CancelEventArgs)
+        Private Sub frmProMisuraSicurezza_eSyncExternal(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.eSyncExternal
             ' Only the language list depends on external data. The grids are loaded after a new
             ' item or a sync.
             priViewLocalizzazione()
@@ -263,7 +263,7 @@ Namespace Properties
         ''' </summary>
         ''' <param name="sender">Proprietaria dell'evento</param>
         ''' <param name="e">Argomenti dell'evento</param>
-        Private Sub frmProMisuraSicurezza_eAfterNewItem(sender As Object, e As Framework.CancelEventArgs(Of MisuraSicurezza))
+        Private Sub frmProMisuraSicurezza_eAfterNewItem(sender As Object, e As Framework.CancelEventArgs(Of MisuraSicurezza)) Handles Me.eAfterNewItem
             ' This runs only for new records. Before saving, the parameters are rebuilt with the
             ' new GUID so later syncs can find the record.
             AddHandler Me.eBeforeUpdate, AddressOf frmProMisuraSicurezza_eBeforeUpdate
@@ -280,7 +280,7 @@ Namespace Properties
         ''' </summary>
         ''' <param name="sender">Proprietaria dell'evento</param>
         ''' <param name="e">Argomenti dell'evento</param>
-        Private Sub frmProMisuraSicurezza_eAfterSync(sender As Object, e As Framework.CancelEventArgs(Of MisuraSicurezza))
+        Private Sub frmProMisuraSicurezza_eAfterSync(sender As Object, e As Framework.CancelEventArgs(Of MisuraSicurezza)) Handles Me.eAfterSync
             proViewStatus(buStatus)
             priViewAziende()
             priViewConsulenti()

@@ -15,9 +15,9 @@ Namespace Tools
 ''' The same class is registered under three tool names; its toolbar layout comes from
 ''' Parameters.Object.
 ''' </summary>
-<CALVIVANWindow("ONUDocRelazioneIncidenteRiga.tool")>
-<CALVIVANWindow("ONUDocRelazioneOnuPerClasse.tool")>
-<CALVIVANWindow("ONUDocEsenzione.tool")>
+<CALVIVANWindow("ONUDocRelazioneIncidenteRiga.tool", False)>
+<CALVIVANWindow("ONUDocRelazioneOnuPerClasse.tool", False)>
+<CALVIVANWindow("ONUDocEsenzione.tool", False)>
 Public Class frmToolONUSelector
     Inherits DockContent
     Implements ISupportContextMenuClickAndOpening
@@ -35,7 +35,7 @@ Public Class frmToolONUSelector
     ''' literal string. Literals are interned; a key string built at run time would not find the
     ''' entry.
     ''' </summary>
-    Public Custom Event ExecuteUICommand As ExecuteUICommandCancelEventHandler(Of ExecuteUICommandCancelEventArgs) Implements IRESUICommandsClient.ExecuteUICommand
+    Public Custom Event ExecuteUICommand As ExecuteUICommandCancelEventHandler(Of ExecuteUICommandCancelEventArgs) Implements ISupportContextMenuClick.ExecuteUICommand
         AddHandler(value As ExecuteUICommandCancelEventHandler(Of ExecuteUICommandCancelEventArgs))
             Dim handler As ExecuteUICommandCancelEventHandler(Of ExecuteUICommandCancelEventArgs) = CType(Events("ExecuteUICommand"), ExecuteUICommandCancelEventHandler(Of ExecuteUICommandCancelEventArgs))
             If handler Is Nothing Then
@@ -60,7 +60,7 @@ Public Class frmToolONUSelector
         End RaiseEvent
     End Event
 
-    Public Custom Event DropDownOpeningUICommand As ExecuteUICommandCancelEventHandler(Of ExecuteUICommandCancelEventArgs) Implements IRESUICommandsClient.DropDownOpeningUICommand
+    Public Custom Event DropDownOpeningUICommand As ExecuteUICommandCancelEventHandler(Of ExecuteUICommandCancelEventArgs) Implements ISupportContextMenuClickAndOpening.DropDownOpeningUICommand
         AddHandler(value As ExecuteUICommandCancelEventHandler(Of ExecuteUICommandCancelEventArgs))
             Dim handler As ExecuteUICommandCancelEventHandler(Of ExecuteUICommandCancelEventArgs) = CType(Events("DropDownOpeningUICommand"), ExecuteUICommandCancelEventHandler(Of ExecuteUICommandCancelEventArgs))
             If handler Is Nothing Then
@@ -86,7 +86,7 @@ Public Class frmToolONUSelector
     End Event
 
     Protected Function OnExecuteUICommand(sender As Object, sName As String,
-                                          objValue As Object) As Boolean
+                                          objValue As Object) As Boolean Implements ISupportContextMenuClick.OnExecuteUICommand
         Dim blnManaged As Boolean = False
         ' With no subscriber the command counts as not managed and no args object is created.
         ' Otherwise it is managed unless a handler set Cancel.
@@ -500,7 +500,7 @@ Public Class frmToolONUSelector
     ''' <summary>
     ''' objItem is ignored; this only reshows the window with its current Parameters.
     ''' </summary>
-    Public Function ShowItem(objItem As Object) As Boolean
+    Public Function ShowItem(objItem As Object) As Boolean Implements IFormManagerToolSupport(Of OpenToolsFormEventArgs).ShowItem
         Return ActivateWithParameters(Parameters)
     End Function
 

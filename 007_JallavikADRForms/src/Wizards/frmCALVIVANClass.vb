@@ -774,7 +774,7 @@ Public Class frmCALVIVANClass
         Return Not (Me.isModi)
     End Function
 
-    Public Overridable Function RollBack() As Boolean Implements IDataCRUDOperations.RollBack
+    Public Overridable Function RollBack() As Boolean
         ' This stays True. An exception during rollback is only logged, so the Cancel button still
         ' sets DialogResult Cancel.
         Dim booResult As Boolean = True
@@ -882,7 +882,7 @@ Public Class frmCALVIVANClass
         'Rebind the sources controls binder
         If Me.Binder Is Nothing Then 'Control are not bind to an object the bind the form to the source
             If Not (Me.Source Is Nothing) Then
-                Me.Binder = New clVerySimpleBinder(Me, Me.Source)
+                Me.Binder = New Framework.UI.Data.clVerySimpleBinder(Me, Me.Source)
 
                 AddHandler Me.Binder.eValidatedFieldValue, AddressOf Me.binder_eValidateFieldValue
                 AddHandler Me.Binder.eValidationCompleted, AddressOf Me.binder_eValidationCompleted
@@ -960,7 +960,7 @@ Public Class frmCALVIVANClass
 
     '   AppWinStyle
     Public ReadOnly Property TitleControls() As System.Windows.Forms.Control() _
-      Implements IFormManagerSupport(Of OpenProFormEventArgs).TitleControls, Framework.App.IAppWinStyle.TitleControls
+      Implements Framework.App.IAppWinStyle.TitleControls
         Get
             Return New Control() {Me.uHeaderPage}
         End Get
@@ -1065,7 +1065,7 @@ Public Class frmCALVIVANClass
 #End Region
 
 #Region " Proprieta' public "
-    Dim cBinder As clVerySimpleBinder = Nothing
+    Dim cBinder As Framework.UI.Data.clVerySimpleBinder = Nothing
     Protected bsSource As BindingSource
 
     'Flag of the advanced classification mode
@@ -1073,11 +1073,11 @@ Public Class frmCALVIVANClass
     'Flag that triggers to dispose context
     Dim boMustDisposeContext As Boolean = False
 
-    Public Overridable Property Binder() As clVerySimpleBinder
+    Public Overridable Property Binder() As Framework.UI.Data.clVerySimpleBinder Implements IVerySimpleBinderSource.Binder
         Get
             Return Me.cBinder
         End Get
-        Protected Set(ByVal value As clVerySimpleBinder)
+        Protected Set(ByVal value As Framework.UI.Data.clVerySimpleBinder)
             Me.cBinder = value
         End Set
     End Property
@@ -1121,7 +1121,7 @@ Public Class frmCALVIVANClass
         Try
             ' Nothing below runs in the designer. bsSource, commands and theming exist only at run
             ' time.
-            If Not (BaseApp.DesignMode()) Then
+            If Not (BaseApp.DesignMode) Then
                 'Change the header panel
                 Me.uHeaderPage.Size = New Size(Me.uHeaderPage.Width, 48)
                 Me.uHeaderPage.CaptionHeight = 46
@@ -1366,7 +1366,7 @@ Public Class frmCALVIVANClass
             ' When a row is supplied, the waste code and description come from that row rather
             ' than from the control's current values.
             Me.uInfo.CALVIVAN = CStr(e.Value.Item(enCALVIVANColIndex.CALVIVAN))
-            Me.uInfo.CERDS = CStr(e.Value.Item(enCALVIVANColIndex.Desc))
+            Me.uInfo.CERDS = CStr(e.Value.Item(enCALVIVANColIndex.Rifiuto))
         Else
             Me.uInfo.CALVIVAN = Me.uClassAva.CALVIVAN
             Me.uInfo.CERDS = Me.uClassAva.CERDS
@@ -1421,16 +1421,16 @@ Public Class frmCALVIVANClass
             Me.uInfo.QtaLimitate = Me.uClassAva.QtaLimitate
         Else
             ' A column holding Nothing or an empty value becomes String.Empty in the summary.
-            Me.uInfo.ONU = If(String.IsNullOrEmpty(e.Value.Item(enONUColIndex.Codice)), String.Empty, e.Value.Item(enONUColIndex.Codice))
+            Me.uInfo.ONU = If(String.IsNullOrEmpty(e.Value.Item(enONUColIndex.ONU)), String.Empty, e.Value.Item(enONUColIndex.ONU))
             Me.uInfo.Classe = If(String.IsNullOrEmpty(e.Value.Item(enONUColIndex.Classe)), String.Empty, e.Value.Item(enONUColIndex.Classe))
-            Me.uInfo.ONUDS = If(String.IsNullOrEmpty(e.Value.Item(enONUColIndex.Denominazione)), String.Empty, e.Value.Item(enONUColIndex.Denominazione))
+            Me.uInfo.ONUDS = If(String.IsNullOrEmpty(e.Value.Item(enONUColIndex.ONUDS)), String.Empty, e.Value.Item(enONUColIndex.ONUDS))
             Me.uInfo.Kemler = If(String.IsNullOrEmpty(e.Value.Item(enONUColIndex.KEMLER)), String.Empty, e.Value.Item(enONUColIndex.KEMLER))
             Me.uInfo.GI = If(String.IsNullOrEmpty(e.Value.Item(enONUColIndex.GI)), String.Empty, e.Value.Item(enONUColIndex.GI))
             Me.uInfo.CodiceRestrizioneGalleria = If(String.IsNullOrEmpty(e.Value.Item(enONUColIndex.CodiceRestrizioneGalleria)), String.Empty, e.Value.Item(enONUColIndex.CodiceRestrizioneGalleria))
             Me.uInfo.CodiceClassificazione = If(String.IsNullOrEmpty(e.Value.Item(enONUColIndex.CodiceClassificazione)), String.Empty, e.Value.Item(enONUColIndex.CodiceClassificazione))
-            Me.uInfo.DisposizioniSpeciali = If(String.IsNullOrEmpty(e.Value.Item(enONUColIndex.DispSpeciali)), String.Empty, e.Value.Item(enONUColIndex.DispSpeciali))
+            Me.uInfo.DisposizioniSpeciali = If(String.IsNullOrEmpty(e.Value.Item(enONUColIndex.DisposizioniSpeciali)), String.Empty, e.Value.Item(enONUColIndex.DisposizioniSpeciali))
             Me.uInfo.QtaEsenti = If(String.IsNullOrEmpty(e.Value.Item(enONUColIndex.QtaEsenti)), String.Empty, e.Value.Item(enONUColIndex.QtaEsenti))
-            Me.uInfo.QtaLimitate = If(String.IsNullOrEmpty(e.Value.Item(enONUColIndex.QLimitate)), String.Empty, e.Value.Item(enONUColIndex.QLimitate))
+            Me.uInfo.QtaLimitate = If(String.IsNullOrEmpty(e.Value.Item(enONUColIndex.QTALimitate)), String.Empty, e.Value.Item(enONUColIndex.QTALimitate))
         End If
 
         ' The rule is the same as for a CALVIVAN selection, but Divieto here is taken from the UN row.

@@ -41,7 +41,7 @@ Partial Public Class frmONUSearch
     Private rptReportManager As absReportMan = Nothing
     Private sDefaultReport As String = String.Empty
     Private rowSelectedONU As adrdataDataSet.ONURow = Nothing
-    Private cBinder As clVerySimpleBinder = Nothing
+    Private cBinder As Framework.UI.Data.clVerySimpleBinder = Nothing
     Private cParameters As OpenProFormEventArgs = Nothing
     Private boEnableControls As Boolean = True
     Private cContext As adrman = Nothing
@@ -227,11 +227,11 @@ Partial Public Class frmONUSearch
     End Property
 
     <Browsable(False), EditorBrowsable(EditorBrowsableState.Never), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Overridable Property Binder As clVerySimpleBinder
+    Public Overridable Property Binder As Framework.UI.Data.clVerySimpleBinder Implements IVerySimpleBinderSource.Binder
         Get
             Return Me.cBinder
         End Get
-        Protected Set(value As clVerySimpleBinder)
+        Protected Set(value As Framework.UI.Data.clVerySimpleBinder)
             Me.cBinder = value
         End Set
     End Property
@@ -759,7 +759,7 @@ Partial Public Class frmONUSearch
     Protected Overridable Sub proBindControls()
         ' The binder is created once. Later NewItem or Sync calls reuse it.
         If Me.Binder Is Nothing AndAlso Me.Source IsNot Nothing Then
-            Me.Binder = New clVerySimpleBinder(Me, Me.Source)
+            Me.Binder = New Framework.UI.Data.clVerySimpleBinder(Me, Me.Source)
 
             AddHandler Me.Binder.eValidatedFieldValue, AddressOf Me.binder_eValidateFieldValue
             AddHandler Me.Binder.eValidationCompleted, AddressOf Me.binder_eValidationCompleted
@@ -1372,7 +1372,7 @@ Partial Public Class frmONUSearch
 
 #Region " RollBack "
 
-    Public Overridable Function RollBack() As Boolean Implements IDataCRUDOperations.RollBack
+    Public Overridable Function RollBack() As Boolean
 
         ' Always returns True, even when an exception is logged, so Cancel always closes the
         ' dialog.
@@ -1554,7 +1554,7 @@ Partial Public Class frmONUSearch
 
 #End Region
 
-    Public Overridable ReadOnly Property Source As System.Windows.Forms.BindingSource Implements IFormManagerSupport(Of OpenProFormEventArgs).Source
+    Public Overridable ReadOnly Property Source As System.Windows.Forms.BindingSource Implements IVerySimpleBinderSource.Source
         Get
             Return Me.bsSource
         End Get

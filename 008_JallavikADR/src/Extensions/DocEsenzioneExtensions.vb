@@ -95,6 +95,7 @@ Namespace Extensions
     ''' le eventuali eccezioni riscontrate.
     ''' </returns>
     ''' <remarks></remarks>
+    <System.Runtime.CompilerServices.Extension>
     Public Function CheckCompatibility(ByVal lisSource As ICollection(Of DocEsenzione), ByVal rowONU As adrdataDataSet.ONURow) As DocEsenzioneCheckResult
       Dim chkRes As DocEsenzioneCheckResult = DocEsenzioneCheckResult.Empty
 
@@ -308,6 +309,7 @@ Namespace Extensions
     ''' <param name="lisSource"></param>
     ''' <param name="boForceUpdate"></param>
     ''' <remarks></remarks>
+    <System.Runtime.CompilerServices.Extension>
     Public Function UpdateHeader(ByVal lisSource As ICollection(Of DocEsenzione), ByVal boForceUpdate As Boolean) As Tuple(Of Integer, Byte)
       Dim rowHeader As DocEsenzione = Nothing
       Dim decQTATot,

@@ -247,6 +247,11 @@ Namespace Navajo
             Return dicRet
         End Function
 
+        ''' <summary>The parameters of a query string ("?a=1&amp;b=2") as name and value pairs (the pages' managers read them).</summary>
+        Public Function GetURLQueryParameters(ByVal sQuery As String) As Dictionary(Of String, String)
+            Return proParseQuery(New System.Uri("http://localhost/" & If(sQuery, String.Empty)))
+        End Function
+
         ''' <summary>A type by its full name, in any assembly the program has loaded.</summary>
         Protected Shared Function proFindType(ByVal sTypeName As String) As Type
             For Each asm As Assembly In AppDomain.CurrentDomain.GetAssemblies()

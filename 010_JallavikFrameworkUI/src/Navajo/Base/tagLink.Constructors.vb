@@ -10,6 +10,13 @@ Namespace Navajo.Base
                                                                        New Core.clNavajoTagAttribute("href", sHref)})
         End Sub
 
+        ''' <summary>A link element in cParentTagNEW for one media: rel="..." href="sHref" media="sMedia" (002's print style sheet).</summary>
+        Public Sub New(ByRef cParentTagNEW As Core.Interfaces.INavajoTag, ByVal enRel As Core.Enums.enLinkRel, ByVal sHref As String, ByVal sMedia As String)
+            MyBase.New(cParentTagNEW, New Core.clNavajoTagAttribute() {New Core.clNavajoTagAttribute("rel", enRel.ToString().ToLowerInvariant()),
+                                                                       New Core.clNavajoTagAttribute("href", sHref),
+                                                                       New Core.clNavajoTagAttribute("media", sMedia)})
+        End Sub
+
     End Class
 
 End Namespace

@@ -68,12 +68,18 @@ Namespace Navajo.Base
     End Class
 
     Partial Public Class tagF
+        Public Sub New(ByVal iStyle As Core.Enums.enFStyle)
+            Me.New(iStyle, Nothing, String.Empty, String.Empty, String.Empty, Nothing)
+        End Sub
         Public Sub New(ByVal iStyle As Core.Enums.enFStyle, ByVal sClassNEW As String)
             Me.New(iStyle, Nothing, sClassNEW, String.Empty, String.Empty, Nothing)
         End Sub
     End Class
 
     Partial Public Class tagImg
+        Public Sub New(ByVal src As String, ByVal alt As String)
+            Me.New(src, alt, Nothing, String.Empty, String.Empty, String.Empty, Nothing)
+        End Sub
         Public Sub New(ByVal src As String, ByVal alt As String, ByVal sClassNEW As String)
             Me.New(src, alt, Nothing, sClassNEW, String.Empty, String.Empty, Nothing)
         End Sub

@@ -97,6 +97,11 @@ Namespace Jallavik.Framework.UI.EasyRender
         ContextMenuStrip = ContextMenu
         ImageList = ToolStripIcon
         MainForm = MainWindow
+        ' Elements whose date format the machinery program's pages (002) ask the theme for
+        NavTopNewsPubbDate = MenuStripIcon + 100
+        DataRecord
+        Grid
+        TableCell
     End Enum
 
     ''' <summary>
