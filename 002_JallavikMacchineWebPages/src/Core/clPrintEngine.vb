@@ -854,7 +854,7 @@ Namespace Core
                                 ' ObjectGUID.
                                 boReportExecuted = (Global.Jallavik.Macchine.App.DataObjectFactoryAssistant.Instance("cemfu.sqlclient").AttachExternalFileToFTDocument(cReport.Parent.Parameters.ObjectGUID, cReport.ExportFileName, False, True) <> Guid.Empty)
 
-                            ElseIf (cReport.CurrentOperation <= enPrintReportOperations.Prepare) Then
+                            ElseIf (cReport.CurrentOperation <= enPrintReportOperations.UserSelection) Then
 
                                 ' Operations at or below Prepare need no work and count as
                                 ' executed. This relies on the declared order of
@@ -1036,7 +1036,7 @@ Namespace Core
                         For Each cMac As clPrintMachinery In cMachines
                             ' Each machinery is rebuilt with its own CurrentOperation and is set
                             ' to Waiting. The return value is the total number of reports queued.
-                            RebuildPrintReportQueueOperationState = RebuildPrintReportQueueOperationState + Me.RebuildPrintReportQueueOperationState(cMac, cMac.CurrentOperation, enPrintReportState.Waiting)
+                            RebuildPrintReportQueueOperationState = RebuildPrintReportQueueOperationState + Me.RebuildPrintReportQueueOperationState(cMac, cMac.CurrentOperation, enPrintReportState.InQueue)
                         Next
 
                     End If
@@ -1254,19 +1254,19 @@ Namespace Core
                         ' the Merge operation, so that each exported PDF is appended to
                         ' ExportFileName. This pass reuses the documents that the export pass just
                         ' produced.
-                        RebuildPrintReportQueueOperationState(cMac, enPrintReportOperations.Merge, enPrintReportState.Waiting)
+                        RebuildPrintReportQueueOperationState(cMac, enPrintReportOperations.Merge, enPrintReportState.InQueue)
                         proRebuildReportQueueForNextOperation = If(cPrintReportQueueOwner.PrintReportQueue Is Nothing, 0, cPrintReportQueueOwner.PrintReportQueue.Count)
                     End If
                 Else
                     If (cPrintReportQueueOwner.CurrentOperation.HasFlag(enPrintReportOperations.SaveToDB)) Then
                         If (TypeOf (cPrintReportQueueOwner) Is clPrintMachinery) Then
                             Dim cMac As clPrintMachinery = CType(cPrintReportQueueOwner, clPrintMachinery)
-                            RebuildPrintReportQueueOperationState(cMac, enPrintReportOperations.SaveToDB, enPrintReportState.Waiting)
+                            RebuildPrintReportQueueOperationState(cMac, enPrintReportOperations.SaveToDB, enPrintReportState.InQueue)
                         Else
                             ' When the owner is not a machinery, the whole job is rebuilt for
                             ' SaveToDB. That resets the job queue and the state of every filtered
                             ' machinery.
-                            RebuildPrintReportQueueOperationState(enPrintReportOperations.SaveToDB, enPrintReportState.Waiting)
+                            RebuildPrintReportQueueOperationState(enPrintReportOperations.SaveToDB, enPrintReportState.InQueue)
                         End If
                         proRebuildReportQueueForNextOperation = If(cPrintReportQueueOwner.PrintReportQueue Is Nothing, 0, cPrintReportQueueOwner.PrintReportQueue.Count)
                     End If

@@ -119,15 +119,15 @@ Public Class clPrintMachinery
             Select Case ExportFileFormat
                 Case ExportFormatType.CrystalReport
                     result = ".rpt"
-                Case ExportFormatType.Excel, ExportFormatType.ExcelAsData
+                Case ExportFormatType.Excel, ExportFormatType.ExcelRecord
                     result = ".xls"
                 Case ExportFormatType.HTML40, ExportFormatType.HTML32
                     result = ".htm"
-                Case ExportFormatType.PDF
+                Case ExportFormatType.PortableDocFormat
                     result = ".pdf"
                 Case ExportFormatType.RichText
                     result = ".rtf"
-                Case ExportFormatType.WordDocument
+                Case ExportFormatType.WordForWindows
                     result = ".doc"
                 Case Else
                     result = ""
@@ -218,7 +218,7 @@ Public Class clPrintMachinery
         iCurrentOperation = Enums.enPrintReportOperations.None
         quPrintReportQueue = Nothing
         sExportFileName = String.Empty
-        iExportFileFormat = ExportFormatType.PDF
+        iExportFileFormat = ExportFormatType.PortableDocFormat
         sExportFolder = String.Empty
         sExportSubFolder = String.Empty
     End Sub
@@ -273,9 +273,9 @@ Public Class clPrintMachinery
     Public Overridable ReadOnly Property IsProcessable As Boolean Implements ISupportPrintReportQueue.IsProcessable
         Get
             ' The inclusive range relies on the numeric order of enPrintReportState: every state
-            ' from None to Stop counts as processable.
+            ' from None to Aborting counts as processable.
             Return CurrentState >= Enums.enPrintReportState.None AndAlso
-                    CurrentState <= Enums.enPrintReportState.Stop
+                    CurrentState <= Enums.enPrintReportState.Aborting
         End Get
     End Property
     ''' <summary>
@@ -283,10 +283,10 @@ Public Class clPrintMachinery
     ''' </summary>
     Public Overridable ReadOnly Property IsReadOnly As Boolean Implements ISupportPrintReportQueue.IsReadOnly
         Get
-            ' Operations up to Query never lock the record; for later operations it stays
-            ' read-only until the state reaches Completed or beyond.
-            Return If(CurrentOperation <= Enums.enPrintReportOperations.Query, False,
-                   If(CurrentState < Enums.enPrintReportState.Completed, True, False))
+            ' Operations up to UserSelection never lock the record; for later operations it stays
+            ' read-only until the state reaches Ended or beyond.
+            Return If(CurrentOperation <= Enums.enPrintReportOperations.UserSelection, False,
+                   If(CurrentState < Enums.enPrintReportState.Ended, True, False))
         End Get
     End Property
 #End Region 'State machine helper properties

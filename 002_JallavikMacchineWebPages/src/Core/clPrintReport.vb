@@ -150,7 +150,7 @@ Public Class clPrintReport
     Public Overridable ReadOnly Property IsProcessable As Boolean
         Get
             Return CurrentState >= Enums.enPrintReportState.None AndAlso
-                    CurrentState <= Enums.enPrintReportState.Stop
+                    CurrentState <= Enums.enPrintReportState.Aborting
         End Get
     End Property
     ''' <summary>
@@ -399,7 +399,7 @@ Public Class clPrintReportCollection
             ' collection stays at its limit. The removal also happens when the row is Nothing or
             ' already present, and then the count goes down by one.
             Dim oldest As KeyValuePair(Of Guid, clPrintReport)
-            For Each item In Me.dicInternal
+            For Each item As KeyValuePair(Of Guid, clPrintReport) In Me.dicInternal
                 oldest = item
                 Exit For
             Next item

@@ -184,7 +184,7 @@ Namespace Home
                 End Using
                 ' The Bootstrap clearfix ends the title block's floats, so the news start below
                 ' it.
-                divMain.Tags.Append("<div class=""clearfix""></div>", enStringContent.Text_HTML)
+                divMain.Tags.Append("<div class=""clearfix""></div>", enStringContent.Clean)
                 ' 
                 ' Genera le notizie
                 ' 

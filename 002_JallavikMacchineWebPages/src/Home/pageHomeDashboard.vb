@@ -109,7 +109,7 @@ Namespace Home
 
                     'se non trova il dato utente allora legge dalla configurazione...
                     If String.IsNullOrEmpty(sDashboardTiles) Then
-                        sDashboardTiles = App.BaseApp.GetString(CFG_DASHBOARD_TILES)
+                        sDashboardTiles = Framework.App.BaseApp.GetString(CFG_DASHBOARD_TILES)
 
                         'se appstring non trova la chiave allora ritorna la chiave stessa, siano in false e ritorna vuota
                         If sDashboardTiles = CFG_DASHBOARD_TILES Then sDashboardTiles = String.Empty
@@ -172,26 +172,26 @@ Namespace Home
                     Using New tagBsButtonClose(dg.Header)
                     End Using
 
-                    dg.HeaderH4.Tags.Append(App.BaseApp.GetString("Informativa Privacy"), enStringContent.Html)
+                    dg.HeaderH4.Tags.Append(Framework.App.BaseApp.GetString("Informativa Privacy"), enStringContent.Clean)
 
-                    dg.Body.Tags.Append("<form>", enStringContent.Html)
+                    dg.Body.Tags.Append("<form>", enStringContent.Clean)
 
                     Using h As New tagDiv(dg.Body, "form-group")
-                        h.Tags.Append("<textarea readonly rows=""15"" class=""form-control"" id=""privacy"">", enStringContent.Html)
-                        h.Tags.Append(App.BaseApp.GetString(CType(Nothing, Reflection.Assembly), "privacy", String.Empty), enStringContent.Html)
-                        h.Tags.Append("</textarea>", enStringContent.Html)
+                        h.Tags.Append("<textarea readonly rows=""15"" class=""form-control"" id=""privacy"">", enStringContent.Clean)
+                        h.Tags.Append(Framework.App.BaseApp.GetString(CType(Nothing, Reflection.Assembly), "privacy", String.Empty), enStringContent.Clean)
+                        h.Tags.Append("</textarea>", enStringContent.Clean)
                     End Using
 
-                    dg.Body.Tags.Append("</form>", enStringContent.Html)
+                    dg.Body.Tags.Append("</form>", enStringContent.Clean)
 
-                    Using a As New tagBsButton(enButtonType.button, enBsButtonOptions.[default], dg.Footer, jsBsModals.DataDismissModal)
-                        a.Tags.Append(App.BaseApp.GetString("Annulla"), enStringContent.Html)
+                    Using a As New tagBsButton(enButtonType.button, enBsButtonOptions.btn_default, dg.Footer, jsBsModals.DataDismissModal)
+                        a.Tags.Append(Framework.App.BaseApp.GetString("Annulla"), enStringContent.Clean)
                     End Using
 
                     ' The id "privacyAccept" is the element the click script below binds to;
                     ' changing one requires changing the other.
-                    Using a As New tagBsButton(enButtonType.button, enBsButtonOptions.primary, dg.Footer, String.Empty, "privacyAccept")
-                        a.Tags.Append(App.BaseApp.GetString("Accetto le condizioni"), enStringContent.Html)
+                    Using a As New tagBsButton(enButtonType.button, enBsButtonOptions.btn_primary, dg.Footer, String.Empty, "privacyAccept")
+                        a.Tags.Append(Framework.App.BaseApp.GetString("Accetto le condizioni"), enStringContent.Clean)
                     End Using
 
                 End Using
@@ -202,7 +202,7 @@ Namespace Home
                 Dim sBuilder As New StringBuilder("$(""#privacyAccept"").click(function(){")
                 ' The parameter value must contain the marker checked in proInitPrivacyBanner;
                 ' privacy_ModalAccept stores it as the current user's configuration.
-                sBuilder.Append(tagButton.OnClickNavigateNavajo(Me.Parent.CreateDelegateURL(Of Object)(AddressOf privacy_ModalAccept, App.BaseApp.GetString("Accetto le condizioni"), New clDictionaryResolver From {{"CEM4180500.Utente.Privacy.Ok", "UE2016/679;"}})))
+                sBuilder.Append(tagButton.OnClickNavigateNavajo(Me.Parent.CreateDelegateURL(Of Object)(AddressOf privacy_ModalAccept, Framework.App.BaseApp.GetString("Accetto le condizioni"), New clDictionaryResolver From {{"CEM4180500.Utente.Privacy.Ok", "UE2016/679;"}})))
                 sBuilder.AppendLine(";")
                 sBuilder.AppendLine("$('#showPrivacy').modal('hide');")
                 ' Reloading reruns Init, which re-reads the stored value and leaves out the banner
@@ -255,7 +255,7 @@ Namespace Home
         Protected Function proInitSpamBanner() As tagBsDivAlert
             Dim dialog As tagBsDivAlert = Nothing
             Try
-                dialog = New tagBsDivAlert(enBsAlertOptions.info)
+                dialog = New tagBsDivAlert(enBsAlertOptions.alert_info)
 
                 Dim dire As Guid = Jallavik.Framework.App.BaseApp.Current.GlobalGUID("Direttiva")
                 'Mostra informazioni informative al cambiamento della Direttiva alternativa abilitata
@@ -264,32 +264,32 @@ Namespace Home
                 Dim h As New tagH(4), pr As New tagP
                 ' The button opens the properties of the current Societa object, passing the tab
                 ' page as a string parameter.
-                Dim sUrlProp As Uri = Me.Parent.CreateDelegateURL(Of Object)(AddressOf Jallavik.Macchine.Core.Bridge.WinManager_OpenPro, App.BaseApp.GetString("Proprietà"),
+                Dim sUrlProp As Uri = Me.Parent.CreateDelegateURL(Of Object)(AddressOf Jallavik.Macchine.Core.Bridge.WinManager_OpenPro, Framework.App.BaseApp.GetString("Proprietà"),
                                                                   New clDictionaryResolver From {
                                                                     {"sObject", "Societa"},
-                                                                    {"gGUID", App.BaseApp.Current.GlobalGUID("Societa").ToString},
+                                                                    {"gGUID", Framework.App.BaseApp.Current.GlobalGUID("Societa").ToString},
                                                                     {enDefaultParameters.TabPages.ToString, "3"}})
 
-                Dim sign As New tagBsFGlyphicon(enBsGlyphicon.edit)
-                Dim btn As New tagBsButton(enButtonType.button, enBsButtonOptions.primary, enBsButtonSizes.[Default], New clNavajoTagAttribute("onclick", tagButton.OnClickNavigateNavajo(sUrlProp)))
+                Dim sign As New tagBsFGlyphicon(enBsGlyphicon.glyphicon_edit)
+                Dim btn As New tagBsButton(enButtonType.button, enBsButtonOptions.btn_primary, enBsButtonSizes.NOT_SET, New clNavajoTagAttribute("onclick", tagButton.OnClickNavigateNavajo(sUrlProp)))
 
                 h.Tags.Add(symb)
                 ' Both the Italian and English names are checked, so either regulation entry
                 ' counts as the regulation being active and the banner offers the way back to the
                 ' directive. Any other GUID, including an empty one, takes the Else branch.
-                If dire = App.BaseApp.Current.GlobalGUID("Regolamento (UE) 2023/1230") Or dire = App.BaseApp.Current.GlobalGUID("Regulation (EU) 2023/1230") Then
-                    h.Tags.Append(" " & App.BaseApp.GetString("Direttiva 2006/42/CE"), enStringContent.Html)
-                    pr.Tags.Append(App.BaseApp.GetStringFormat("{0} è stato configurato con il nuovo Regolamento (UE) 2023/1230, fai click sul pulsante sottostante se vuoi tornare alla Direttiva 2006/42/CE.", App.BaseApp.Current.PublicName), enStringContent.Html)
+                If dire = Framework.App.BaseApp.Current.GlobalGUID("Regolamento (UE) 2023/1230") Or dire = Framework.App.BaseApp.Current.GlobalGUID("Regulation (EU) 2023/1230") Then
+                    h.Tags.Append(" " & Framework.App.BaseApp.GetString("Direttiva 2006/42/CE"), enStringContent.Clean)
+                    pr.Tags.Append(Framework.App.BaseApp.GetStringFormat("{0} è stato configurato con il nuovo Regolamento (UE) 2023/1230, fai click sul pulsante sottostante se vuoi tornare alla Direttiva 2006/42/CE.", Framework.App.BaseApp.Current.PublicName), enStringContent.Clean)
                     pr.Tags.AppendRow()
                     btn.Tags.Add(sign)
 
-                    btn.Tags.Append(App.BaseApp.GetString("Seleziona Direttiva 2006/42/CE"), enStringContent.Html)
+                    btn.Tags.Append(Framework.App.BaseApp.GetString("Seleziona Direttiva 2006/42/CE"), enStringContent.Clean)
                 Else
-                    h.Tags.Append(" " & App.BaseApp.GetString("Regolamento (UE) 2023/1230"), enStringContent.Html)
-                    pr.Tags.Append(App.BaseApp.GetStringFormat("{0} è stato aggiornato al nuovo Regolamento (UE) 2023/1230, fai click sul pulsante sottostante per passare dalla Direttiva 2006/42/CE al Regolamento (UE) 2023/1230.", App.BaseApp.Current.PublicName), enStringContent.Html)
+                    h.Tags.Append(" " & Framework.App.BaseApp.GetString("Regolamento (UE) 2023/1230"), enStringContent.Clean)
+                    pr.Tags.Append(Framework.App.BaseApp.GetStringFormat("{0} è stato aggiornato al nuovo Regolamento (UE) 2023/1230, fai click sul pulsante sottostante per passare dalla Direttiva 2006/42/CE al Regolamento (UE) 2023/1230.", Framework.App.BaseApp.Current.PublicName), enStringContent.Clean)
                     pr.Tags.AppendRow()
                     btn.Tags.Add(sign)
-                    btn.Tags.Append(App.BaseApp.GetString("Seleziona Regolamento (UE) 2023/1230"), enStringContent.Html)
+                    btn.Tags.Append(Framework.App.BaseApp.GetString("Seleziona Regolamento (UE) 2023/1230"), enStringContent.Clean)
                 End If
                 dialog.Tags.AddRange(New Object() {h, pr, btn}, False)
 
@@ -315,23 +315,23 @@ Namespace Home
                 ' Nothing, and neither the banner nor the modal is produced. Any value containing
                 ' the marker "UE2016/679;" hides the banner, wherever it sits in the string.
                 If Not sConfig.Contains("UE2016/679;") Then
-                    privacybox = New tagBsDivAlert(enBsAlertOptions.warning)
+                    privacybox = New tagBsDivAlert(enBsAlertOptions.alert_warning)
                     Dim symb As New tagGnFAwesome(enSymbolsAwesome.fa_exclamation_circle)
                     Dim h As New tagH(4), pr As New tagP
 
                     Dim sign As New tagGnFAwesome(enSymbolsAwesome.fa_legal)
 
-                    Dim btn As New tagBsButton(enButtonType.button, enBsButtonOptions.primary, enBsButtonSizes.[Default], jsBsModals.GetAttributes("#showPrivacy"))
+                    Dim btn As New tagBsButton(enButtonType.button, enBsButtonOptions.btn_primary, enBsButtonSizes.NOT_SET, jsBsModals.GetAttributes("#showPrivacy"))
 
                     h.Tags.Add(symb)
-                    h.Tags.Append(" " & App.BaseApp.GetString("Regolamento (UE) 2016/679 GDPR (General Data Protection Regulation)"), enStringContent.Html)
+                    h.Tags.Append(" " & Framework.App.BaseApp.GetString("Regolamento (UE) 2016/679 GDPR (General Data Protection Regulation)"), enStringContent.Clean)
 
-                    pr.Tags.Append(App.BaseApp.GetString("tagPrivacyDivAlert"), enStringContent.Text)
+                    pr.Tags.Append(Framework.App.BaseApp.GetString("tagPrivacyDivAlert"), enStringContent.Dirty)
                     pr.Tags.AppendRow()
 
                     btn.Tags.Add(sign)
 
-                    btn.Tags.Append(App.BaseApp.GetString("Informativa Privacy"), enStringContent.Html)
+                    btn.Tags.Append(Framework.App.BaseApp.GetString("Informativa Privacy"), enStringContent.Clean)
 
                     privacybox.Tags.AddRange(New Object() {h, pr, btn}, False)
 

@@ -288,7 +288,7 @@ Public MustInherit Class pageHomeEmpty
                 tagReturn = New tagDiv("navbar nav_title", String.Empty, "border: 0;")
                 Dim tagTitleLink As New tagA(Parent.CreateDomainURL("/home/dashboard.html", GetString("Mostra la dashboard")), "site_title")
                 Dim tagTitleText As New tagSpan()
-                tagTitleText.Tags.Append(String.Concat(BaseApp.Current.PublicName, " Home"), enStringContent.Text)
+                tagTitleText.Tags.Append(String.Concat(BaseApp.Current.PublicName, " Home"), enStringContent.Dirty)
                 tagTitleLink.Tags.Add(tagTitleText)
                 tagReturn.Tags.Add(tagTitleLink)
                 Parent.Library("/home/*.*:LeftColumnTitle") = tagReturn
@@ -357,10 +357,10 @@ Public MustInherit Class pageHomeEmpty
                 Dim tagSites As New tagA(Parent.CreateDomainURL("/home/sites.html", GetString("Collegamenti esterni")), jsBsTooltips.GetAttributes(enBsTooltipsPlacement.Top, String.Empty, GetString("Siti")))
                 Dim tagLogOut As New tagA(Parent.CreateBridgeURLForPublicMethodInSharedProperty("Jallavik.Framework.Users.clUtente", "CurrentUser", "Logout", GetString("Cambia utente")), jsBsTooltips.GetAttributes(enBsTooltipsPlacement.Top, String.Empty, GetString("Logout")))
                 Dim attrHidden As New clNavajoTagAttribute("aria-hidden", "true")
-                Dim glyphSettings As New tagBsFGlyphicon(enBsGlyphicon.gc_wrench, enFStyle.s16, attrHidden)
-                Dim glyphHelp As New tagBsFGlyphicon(enBsGlyphicon.gc_question_sign, enFStyle.s16, attrHidden)
-                Dim glyphSites As New tagBsFGlyphicon(enBsGlyphicon.gc_globe, enFStyle.s16, attrHidden)
-                Dim glyphLogOut As New tagBsFGlyphicon(enBsGlyphicon.gc_off, enFStyle.s16, attrHidden)
+                Dim glyphSettings As New tagBsFGlyphicon(enBsGlyphicon.glyphicon_wrench, enFStyle.Italic, attrHidden)
+                Dim glyphHelp As New tagBsFGlyphicon(enBsGlyphicon.glyphicon_question_sign, enFStyle.Italic, attrHidden)
+                Dim glyphSites As New tagBsFGlyphicon(enBsGlyphicon.glyphicon_globe, enFStyle.Italic, attrHidden)
+                Dim glyphLogOut As New tagBsFGlyphicon(enBsGlyphicon.glyphicon_off, enFStyle.Italic, attrHidden)
 
                 tagSettings.Tags.Add(glyphSettings)
                 tagHelp.Tags.Add(glyphHelp)
@@ -428,7 +428,7 @@ Public MustInherit Class pageHomeEmpty
                     Dim tagText As New tagP()
                     Dim tagHeader As New tagH(4)
                     Dim tagIcon As New Gentelella.Base.tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fa_exclamation_circle)
-                    Dim tagAlert As New tagBsDivAlert(enBsAlertOptions.danger)
+                    Dim tagAlert As New tagBsDivAlert(enBsAlertOptions.alert_danger)
                     tagText.Tags.Append(sBrowsing)
                     tagHeader.Tags.Add(tagIcon)
                     tagHeader.Tags.Append(String.Concat(" ", sTitle))
@@ -452,7 +452,7 @@ Public MustInherit Class pageHomeEmpty
     Protected Overrides Sub proAppendTagBody()
         Using tagBody As New tagBody(Me, "nav-md")
             'Inserisce il div contenitore del tema
-            Using divContainer As New tagBsDivContainer(enBsDivContainerClass.Standard, tagBody, "body")
+            Using divContainer As New tagBsDivContainer(enBsDivContainerClass.container, tagBody, "body")
                 'Inserisce il div contenitore principale del tema
                 Using divMain As New tagDiv(divContainer, "main_container")
                     'La barra laterale 
@@ -477,9 +477,9 @@ Public MustInherit Class pageHomeEmpty
                         End Using
                     End Using
                     'Contenitore principale
-                    Using divRightCol As New tagDiv(divMain, "right_col", New clNavajoTagAttribute("role", "main"))
+                    Using divRightCol As New tagDiv(divMain, "right_col", New clNavajoTagAttribute() {New clNavajoTagAttribute("role", "main")})
                         'Contenitore del contenuto della pagina
-                        Using divContent As New tagBsDivContainer(enBsDivContainerClass.Fluid, divRightCol)
+                        Using divContent As New tagBsDivContainer(enBsDivContainerClass.container_fluid, divRightCol)
                             proAppendAlerts(divContent)
                             ' The returned value is not read, so a handler that sets Cancel does
                             ' not stop the footer, the modals or the scripts from being added.

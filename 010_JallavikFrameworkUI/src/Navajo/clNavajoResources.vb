@@ -125,6 +125,11 @@ Namespace Navajo
             Return sResult
         End Function
 
+        ''' <summary>The address of an icon of the library in its smallest size (16x16, as in a table row).</summary>
+        Public Function WriteIconIndex(ByVal iIconIndex As Integer) As String
+            Return WriteIconIndex(iIconIndex, enIconSize.Size16x16)
+        End Function
+
         Public Function WriteIconIndex(ByVal iIconIndex As Integer, ByVal iSize As enIconSize) As String
             Dim sResult As String = String.Empty
             Try

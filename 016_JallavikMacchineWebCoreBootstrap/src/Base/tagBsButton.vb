@@ -115,7 +115,7 @@ Namespace Base
 
         End Sub
 
-        Public Sub New(ByVal bytype As enButtonType, byOptions As enBsButtonOptions, ByRef cParentTagNEW As INavajoTag, ByVal cAttributesNEW As clNavajoTagAttribute())
+        Public Sub New(ByVal bytype As enButtonType, byOptions As enBsButtonOptions, ByRef cParentTagNEW As INavajoTag, ByVal ParamArray cAttributesNEW() As clNavajoTagAttribute)
 
             Me.New(bytype, byOptions, 0, False, cParentTagNEW, String.Empty, String.Empty, String.Empty, cAttributesNEW)
 
@@ -173,8 +173,15 @@ Namespace Base
         End Sub
 
 
+        ''' <summary>A button without a parent (added later to a parent's Tags), with its attributes.</summary>
+        Public Sub New(ByVal bytype As enButtonType, byOptions As enBsButtonOptions, bySize As enBsButtonSizes, ByVal ParamArray cAttributesNEW() As clNavajoTagAttribute)
+
+            Me.New(bytype, byOptions, bySize, False, Nothing, String.Empty, String.Empty, String.Empty, cAttributesNEW)
+
+        End Sub
+
         Public Sub New(ByVal bytype As enButtonType, byOptions As enBsButtonOptions, bySize As enBsButtonSizes, ByRef cParentTagNEW As INavajoTag,
-                       ByVal cAttributesNEW As clNavajoTagAttribute())
+                       ByVal ParamArray cAttributesNEW() As clNavajoTagAttribute)
 
             Me.New(bytype, byOptions, bySize, False, cParentTagNEW, String.Empty, String.Empty, String.Empty, cAttributesNEW)
 
@@ -195,8 +202,15 @@ Namespace Base
 
         End Sub
 
+        ''' <summary>A button in cParentTagNEW that navigates to uNavigateNEW when clicked.</summary>
+        Public Sub New(ByVal bytype As enButtonType, byOptions As enBsButtonOptions, bySize As enBsButtonSizes, ByRef cParentTagNEW As INavajoTag, ByVal uNavigateNEW As System.Uri)
+
+            Me.New(bytype, byOptions, bySize, cParentTagNEW, New clNavajoTagAttribute("onclick", tagButton.OnClickNavigateNavajo(uNavigateNEW)))
+
+        End Sub
+
         Public Sub New(ByVal bytype As enButtonType, byOptions As enBsButtonOptions, bySize As enBsButtonSizes, ByRef cParentTagNEW As INavajoTag,
-                       sClassNEW As String, sIDNEW As String, sStyleNEW As String, ByVal cAttributesNEW As clNavajoTagAttribute())
+                       sClassNEW As String, sIDNEW As String, sStyleNEW As String, ByVal ParamArray cAttributesNEW() As clNavajoTagAttribute)
 
             Me.New(bytype, byOptions, bySize, False, cParentTagNEW, sClassNEW, sIDNEW, sStyleNEW, cAttributesNEW)
 

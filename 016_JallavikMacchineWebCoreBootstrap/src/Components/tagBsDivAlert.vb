@@ -45,6 +45,10 @@ Public Class tagBsDivAlert
 
 #Region " Constructors "
 
+    ''' <summary>New instance of a tagBsDivAlert without a parent (added later to a parent's Tags)</summary>
+    Public Sub New(ByVal byOptionNEW As enBsAlertOptions)
+        Me.New(byOptionNEW, Nothing, String.Empty, String.Empty, String.Empty, Nothing)
+    End Sub
     ''' <summary>New instance of a tagBsDivAlert</summary>
     ''' <param name="byOptionNEW">enBsAlertOptions</param>
     ''' <param name="cParentTagNEW">ParentTag</param>

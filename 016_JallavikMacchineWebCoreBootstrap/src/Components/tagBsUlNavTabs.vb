@@ -22,6 +22,9 @@ Namespace Components
         Public Sub New(ByRef cParentTagNEW As INavajoTag, ByVal sClassNEW As String, ByVal sIDNEW As String)
             Me.New(cParentTagNEW, sClassNEW, sIDNEW, String.Empty, Nothing)
         End Sub
+        Public Sub New(ByRef cParentTagNEW As INavajoTag, ByVal sClassNEW As String, ByVal sIDNEW As String, ByVal sStyleNEW As String)
+            Me.New(cParentTagNEW, sClassNEW, sIDNEW, sStyleNEW, Nothing)
+        End Sub
         Public Sub New(ByRef cParentTagNEW As INavajoTag, ByVal sClassNEW As String, ByVal sIDNEW As String, ByVal sStyleNEW As String, ByVal cAttributesNEW() As clNavajoTagAttribute)
             MyBase.New(cParentTagNEW, $"nav nav-tabs {sClassNEW}".TrimEnd, sIDNEW, sStyleNEW,
                        absTagGlobalAttributes.AttributeMixer(cAttributesNEW, New clNavajoTagAttribute("role", "tablist")))

@@ -308,14 +308,15 @@ Namespace Gentelella.Base
 
         End Property
 
-        Private uURL As Uri
+        Private uURL As System.Uri
+        Private disposedValue As Boolean
 
-        Public Overridable Property URL As Uri
+        Public Overridable Property URL As System.Uri
             Get
                 Return uURL
             End Get
 
-            Protected Set(ByVal value As Uri)
+            Protected Set(ByVal value As System.Uri)
                 uURL = value
 
             End Set
@@ -502,7 +503,7 @@ Namespace Gentelella.Base
             Catch ex As Exception
                 e.Value = "0"
 
-                App.BaseApp.Current.GlobalLogger.Append(ex)
+                Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
 
             End Try
 

@@ -122,6 +122,7 @@ Namespace Gentelella.Base
         End Property
 
         Private sPanelID As String
+        Private disposedValue As Boolean
 
         Public Overridable Property PanelID As String
             Get
@@ -188,7 +189,7 @@ Namespace Gentelella.Base
 
             ' The clearfix follows the header. A header added later through the Header setter goes
             ' after it.
-            tagDivXTitle.Tags.Append("<div class=""clearfix""></div>", Navajo.Core.Enums.enStringContent.Html)
+            tagDivXTitle.Tags.Append("<div class=""clearfix""></div>", Navajo.Core.Enums.enStringContent.Clean)
 
             ' The title is added before the content div is created, so the title renders first.
             Me.Tags.Add(tagDivXTitle)

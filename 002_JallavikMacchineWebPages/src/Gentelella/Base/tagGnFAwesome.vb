@@ -68,7 +68,7 @@ Namespace Gentelella.Base
 		
 		Public Overrides ReadOnly Property Closing() As enClosingTag 
 			Get 
-				Return Navajo.Core.Enums.enClosingTag.NonSpecified 
+				Return Navajo.Core.Enums.enClosingTag.StartEnd 
 			End Get 
 		End Property
 		
@@ -98,38 +98,48 @@ Namespace Gentelella.Base
 		''' missing class, ID and style text become empty strings, and missing attributes become
 		''' Nothing.
 		''' </summary>
+		' An icon not yet placed under a parent tag.
+		Public Sub New(ByVal iSymbol As enSymbolsAwesome)
+			Me.New(iSymbol, Navajo.Core.Enums.enFStyle.Italic, Nothing, String.Empty, String.Empty, String.Empty, Nothing)
+		End Sub
+		Public Sub New(ByVal iSymbol As enSymbolsAwesome, ByVal sClassNEW As String)
+			Me.New(iSymbol, Navajo.Core.Enums.enFStyle.Italic, Nothing, sClassNEW, String.Empty, String.Empty, Nothing)
+		End Sub
+		Public Sub New(ByVal iSymbolNEW As enSymbolsAwesome, ByVal iStyle As Navajo.Core.Enums.enFStyle)
+			Me.New(iSymbolNEW, iStyle, Nothing, String.Empty, String.Empty, String.Empty, Nothing)
+		End Sub
 		Public Sub New (ByVal iSymbol As enSymbolsAwesome, ByRef cParentTagNEW As INavajoTag) 
-			Me.New (iSymbol, Navajo.Core.Enums.enFStyle.NonSpecified, cParentTagNEW, String.Empty, String.Empty, String.Empty, Nothing)
+			Me.New (iSymbol, Navajo.Core.Enums.enFStyle.Italic, cParentTagNEW, String.Empty, String.Empty, String.Empty, Nothing)
 		
 		End Sub 
 		
 		Public Sub New (ByVal iSymbol As enSymbolsAwesome, ByRef cParentTagNEW As INavajoTag, ByVal sClassNEW As String) 
-			Me.New (iSymbol, Navajo.Core.Enums.enFStyle.NonSpecified, cParentTagNEW, sClassNEW, String.Empty, String.Empty, Nothing)
+			Me.New (iSymbol, Navajo.Core.Enums.enFStyle.Italic, cParentTagNEW, sClassNEW, String.Empty, String.Empty, Nothing)
 		
 		End Sub 
 		
 		Public Sub New (ByVal iSymbol As enSymbolsAwesome, ByRef cParentTagNEW As INavajoTag, 
 				ByVal sClassNEW As String, ByVal sIDNEW As String) 
-			Me.New (iSymbol, Navajo.Core.Enums.enFStyle.NonSpecified, cParentTagNEW, sClassNEW, sIDNEW, String.Empty, Nothing)
+			Me.New (iSymbol, Navajo.Core.Enums.enFStyle.Italic, cParentTagNEW, sClassNEW, sIDNEW, String.Empty, Nothing)
 		
 		End Sub 
 		
 		Public Sub New (ByVal iSymbol As enSymbolsAwesome, 
 				ByRef cParentTagNEW As INavajoTag, 
 				ByVal sClassNEW As String, ByVal sIDNEW As String, ByVal sStyleNEW As String) 
-			Me.New (iSymbol, Navajo.Core.Enums.enFStyle.NonSpecified, cParentTagNEW, sClassNEW, sIDNEW, sStyleNEW, Nothing)
+			Me.New (iSymbol, Navajo.Core.Enums.enFStyle.Italic, cParentTagNEW, sClassNEW, sIDNEW, sStyleNEW, Nothing)
 		
 		End Sub 
 		
 		Public Sub New(ByVal iSymbol As enSymbolsAwesome, ByRef cParentTagNEW As INavajoTag, ByVal cAttributesNEW() As clNavajoTagAttribute) 
-			Me.New (iSymbol, Navajo.Core.Enums.enFStyle.NonSpecified, cParentTagNEW, String.Empty, String.Empty, String.Empty, cAttributesNEW)
+			Me.New (iSymbol, Navajo.Core.Enums.enFStyle.Italic, cParentTagNEW, String.Empty, String.Empty, String.Empty, cAttributesNEW)
 		
 		End Sub 
 
 		Public Sub New(ByVal iSymbol As enSymbolsAwesome, 
 				ByRef cParentTagNEW As INavajoTag, ByVal sClassNEW As String, 
 				ByVal cAttributesNEW() As clNavajoTagAttribute) 
-			Me.New (iSymbol, Navajo.Core.Enums.enFStyle.NonSpecified, cParentTagNEW, sClassNEW, String.Empty, String.Empty, cAttributesNEW)
+			Me.New (iSymbol, Navajo.Core.Enums.enFStyle.Italic, cParentTagNEW, sClassNEW, String.Empty, String.Empty, cAttributesNEW)
 		
 		End Sub 
 
@@ -137,7 +147,7 @@ Namespace Gentelella.Base
 			ByRef cParentTagNEW As INavajoTag, 
 			ByVal sClassNEW As String, ByVal sIDNEW As String, 
 			ByVal cAttributesNEW() As clNavajoTagAttribute) 
-			Me.New (iSymbol, Navajo.Core.Enums.enFStyle.NonSpecified, cParentTagNEW, sClassNEW, 
+			Me.New (iSymbol, Navajo.Core.Enums.enFStyle.Italic, cParentTagNEW, sClassNEW, 
 				sIDNEW, String.Empty, cAttributesNEW)
 		
 		End Sub 
@@ -146,7 +156,7 @@ Namespace Gentelella.Base
 			ByRef cParentTagNEW As INavajoTag, 
 			ByVal sClassNEW As String, ByVal sIDNEW As String, ByVal sStyleNEW As String, 
 			ByVal cAttributesNEW() As clNavajoTagAttribute) 
-			Me.New (iSymbol, Navajo.Core.Enums.enFStyle.NonSpecified, cParentTagNEW, sClassNEW, sIDNEW, sStyleNEW, cAttributesNEW)
+			Me.New (iSymbol, Navajo.Core.Enums.enFStyle.Italic, cParentTagNEW, sClassNEW, sIDNEW, sStyleNEW, cAttributesNEW)
 		
 		End Sub 
 	

@@ -549,7 +549,7 @@ Namespace Gentelella.Core
                             ' separate from the banner id.
                             Dim sIDProgress As String = String.Format(PRINT_ENGINE_PROGRESS_MASK, cSelection.MachineryGuid.ToString)
 
-                            cReturnValue = New tagBsDivAlert(enBsAlertOptions.Info, String.Empty, sID)
+                            cReturnValue = New tagBsDivAlert(enBsAlertOptions.alert_info, String.Empty, sID)
                             oBody = New tagGnFAwesome(enSymbolsAwesome.fa_spinner, "fa-spin")
 
                             If cSelection.CurrentOperation = enPrintReportOperations.Print Then
@@ -575,7 +575,7 @@ Namespace Gentelella.Core
 
                         Case enPrintReportState.Aborting
 
-                            cReturnValue = New tagBsDivAlert(enBsAlertOptions.Warning, String.Empty, sID)
+                            cReturnValue = New tagBsDivAlert(enBsAlertOptions.alert_warning, String.Empty, sID)
                             oBody = New tagGnFAwesome(enSymbolsAwesome.fa_spinner, "fa-spin")
 
                             If cSelection.CurrentOperation = enPrintReportOperations.Print Then
@@ -586,7 +586,7 @@ Namespace Gentelella.Core
 
                         Case enPrintReportState.Ended
 
-                            cReturnValue = New tagBsDivAlert(enBsAlertOptions.Success, String.Empty, sID)
+                            cReturnValue = New tagBsDivAlert(enBsAlertOptions.alert_success, String.Empty, sID)
                             oBody = New tagGnFAwesome(enSymbolsAwesome.fa_check_circle)
 
                             If cSelection.CurrentOperation = enPrintReportOperations.Print Then
@@ -597,7 +597,7 @@ Namespace Gentelella.Core
 
                         Case enPrintReportState.Aborted
 
-                            cReturnValue = New tagBsDivAlert(enBsAlertOptions.Danger, String.Empty, sID)
+                            cReturnValue = New tagBsDivAlert(enBsAlertOptions.alert_danger, String.Empty, sID)
                             oBody = New tagGnFAwesome(enSymbolsAwesome.fa_exclamation_circle)
 
                             If cSelection.CurrentOperation = enPrintReportOperations.Print Then
@@ -608,7 +608,7 @@ Namespace Gentelella.Core
 
                         Case enPrintReportState.EndedWithErrors
 
-                            cReturnValue = New tagBsDivAlert(enBsAlertOptions.Danger, String.Empty, sID)
+                            cReturnValue = New tagBsDivAlert(enBsAlertOptions.alert_danger, String.Empty, sID)
                             oBody = New tagGnFAwesome(enSymbolsAwesome.fa_exclamation_circle)
 
                             If cSelection.CurrentOperation = enPrintReportOperations.Print Then
@@ -623,8 +623,8 @@ Namespace Gentelella.Core
                             ' meaning it is queued. Otherwise cReturnValue stays Nothing and no
                             ' banner is shown.
                             If cSelection.IsReadOnly Then
-                                cReturnValue = New tagBsDivAlert(enBsAlertOptions.Info, String.Empty, sID)
-                                oBody = New tagBsFGlyphicon(enBsGlyphicon.Time)
+                                cReturnValue = New tagBsDivAlert(enBsAlertOptions.alert_info, String.Empty, sID)
+                                oBody = New tagBsFGlyphicon(enBsGlyphicon.glyphicon_time)
 
                                 If cSelection.CurrentOperation = enPrintReportOperations.Print Then
                                     sMessage = BaseApp.GetStringFormat("La macchina '{0}' è stata inserita in coda, a breve inizierà la stampa unione dei documenti...", cSelection.FullName)
@@ -640,7 +640,7 @@ Namespace Gentelella.Core
                             oHeader.Tags.Add(oBody)
                         End If
                         ' The leading space separates the icon from the message text.
-                        oHeader.Tags.Append(" " & sMessage, enStringContent.Hexadecimal)
+                        oHeader.Tags.Append(" " & sMessage, enStringContent.Dirty)
                         cReturnValue.Tags.Add(oHeader)
                         If oContent IsNot Nothing Then
                             cReturnValue.Tags.Append(oContent.ToString)
@@ -682,7 +682,7 @@ Namespace Gentelella.Core
 
                             Dim sIDProgress As String = String.Format(PRINT_ENGINE_PROGRESS_MASK, cSelection.JobGuid.ToString)
 
-                            cReturnValue = New tagBsDivAlert(enBsAlertOptions.Info, String.Empty, sID)
+                            cReturnValue = New tagBsDivAlert(enBsAlertOptions.alert_info, String.Empty, sID)
                             oBody = New tagGnFAwesome(enSymbolsAwesome.fa_spinner, "fa-spin")
 
                             If cSelection.CurrentOperation = enPrintReportOperations.Print Then
@@ -705,7 +705,7 @@ Namespace Gentelella.Core
 
                         Case enPrintReportState.Aborting
 
-                            cReturnValue = New tagBsDivAlert(enBsAlertOptions.Warning, String.Empty, sID)
+                            cReturnValue = New tagBsDivAlert(enBsAlertOptions.alert_warning, String.Empty, sID)
                             oBody = New tagGnFAwesome(enSymbolsAwesome.fa_spinner, "fa-spin")
 
                             If cSelection.CurrentOperation = enPrintReportOperations.Print Then
@@ -716,7 +716,7 @@ Namespace Gentelella.Core
 
                         Case enPrintReportState.Ended
 
-                            cReturnValue = New tagBsDivAlert(enBsAlertOptions.Success, String.Empty, sID)
+                            cReturnValue = New tagBsDivAlert(enBsAlertOptions.alert_success, String.Empty, sID)
                             oBody = New tagGnFAwesome(enSymbolsAwesome.fa_check_circle)
 
                             If cSelection.CurrentOperation = enPrintReportOperations.Print Then
@@ -727,7 +727,7 @@ Namespace Gentelella.Core
 
                         Case enPrintReportState.Aborted
 
-                            cReturnValue = New tagBsDivAlert(enBsAlertOptions.Danger, String.Empty, sID)
+                            cReturnValue = New tagBsDivAlert(enBsAlertOptions.alert_danger, String.Empty, sID)
                             oBody = New tagGnFAwesome(enSymbolsAwesome.fa_exclamation_circle)
 
                             If cSelection.CurrentOperation = enPrintReportOperations.Print Then
@@ -738,7 +738,7 @@ Namespace Gentelella.Core
 
                         Case enPrintReportState.EndedWithErrors
 
-                            cReturnValue = New tagBsDivAlert(enBsAlertOptions.Danger, String.Empty, sID)
+                            cReturnValue = New tagBsDivAlert(enBsAlertOptions.alert_danger, String.Empty, sID)
                             oBody = New tagGnFAwesome(enSymbolsAwesome.fa_exclamation_circle)
 
                             If cSelection.CurrentOperation = enPrintReportOperations.Print Then
@@ -750,8 +750,8 @@ Namespace Gentelella.Core
                         Case Else
 
                             If cSelection.IsReadOnly Then
-                                cReturnValue = New tagBsDivAlert(enBsAlertOptions.Info, String.Empty, sID)
-                                oBody = New tagBsFGlyphicon(enBsGlyphicon.Time)
+                                cReturnValue = New tagBsDivAlert(enBsAlertOptions.alert_info, String.Empty, sID)
+                                oBody = New tagBsFGlyphicon(enBsGlyphicon.glyphicon_time)
 
                                 If cSelection.CurrentOperation = enPrintReportOperations.Print Then
                                     sMessage = BaseApp.GetStringFormat("Il lavoro '{0}' è stato inserito in coda, a breve inizierà la stampa unione dei documenti...", cSelection.FullName)
@@ -766,7 +766,7 @@ Namespace Gentelella.Core
                         If oBody IsNot Nothing Then
                             oHeader.Tags.Add(oBody)
                         End If
-                        oHeader.Tags.Append(" " & sMessage, enStringContent.Hexadecimal)
+                        oHeader.Tags.Append(" " & sMessage, enStringContent.Dirty)
                         cReturnValue.Tags.Add(oHeader)
                         If oContent IsNot Nothing Then
                             cReturnValue.Tags.Append(oContent.ToString)
@@ -823,10 +823,10 @@ Namespace Gentelella.Core
                                 Dim oPre As New tagP()
                                 Dim oHead As New tagH(4)
                                 Dim oIcon As New tagGnFAwesome(enSymbolsAwesome.fa_exclamation_circle)
-                                Dim oMessage As New tagBsDivAlert(enBsAlertOptions.Danger)
+                                Dim oMessage As New tagBsDivAlert(enBsAlertOptions.alert_danger)
                                 oPre.Tags.Append(sLogMessage)
                                 oHead.Tags.Add(oIcon)
-                                oHead.Tags.Append(" " & BaseApp.GetStringFormat("Si è verificato un errore durante l'apertura del documento '{0}'", cDocument.FullName), enStringContent.Hexadecimal)
+                                oHead.Tags.Append(" " & BaseApp.GetStringFormat("Si è verificato un errore durante l'apertura del documento '{0}'", cDocument.FullName), enStringContent.Dirty)
                                 oMessage.Tags.AddRange(New Object() {oHead, oPre}, False)
                                 If oReturnValue Is Nothing Then
                                     oReturnValue = New Dictionary(Of String, tagBsDivAlert)() From {
@@ -847,7 +847,7 @@ Namespace Gentelella.Core
                                         Dim oPre As New tagP()
                                         Dim oHead As New tagH(4)
                                         Dim oIcon As New tagGnFAwesome(enSymbolsAwesome.fa_exclamation_circle)
-                                        Dim oMessage As New tagBsDivAlert(enBsAlertOptions.Danger)
+                                        Dim oMessage As New tagBsDivAlert(enBsAlertOptions.alert_danger)
                                         Dim sMsgHead As String = " "
                                         oPre.Tags.Append(sLogMessage)
                                         oHead.Tags.Add(oIcon)
@@ -861,7 +861,7 @@ Namespace Gentelella.Core
                                         Else
                                             sMsgHead &= BaseApp.GetStringFormat("Si è verificato un errore durante l'operazione sul report '{0}' del documento '{1}'", cReport.ReportTitle, cDocument.FullName)
                                         End If
-                                        oHead.Tags.Append(sMsgHead, enStringContent.Hexadecimal)
+                                        oHead.Tags.Append(sMsgHead, enStringContent.Dirty)
                                         oMessage.Tags.AddRange(New Object() {oHead, oPre}, False)
                                         If oReturnValue Is Nothing Then
                                             oReturnValue = New Dictionary(Of String, tagBsDivAlert)() From {
@@ -890,7 +890,7 @@ Namespace Gentelella.Core
                     Dim oPre As New tagP()
                     Dim oHead As New tagH(4)
                     Dim oIcon As New tagGnFAwesome(enSymbolsAwesome.fa_exclamation_circle)
-                    Dim oMessage As New tagBsDivAlert(enBsAlertOptions.Danger)
+                    Dim oMessage As New tagBsDivAlert(enBsAlertOptions.alert_danger)
 
                     oPre.Tags.Append(BaseApp.GetString("Si è verificato un errore in fase di caricamento dei dati del Fascicolo Tecnico oppure la macchina selezionata non contiene alcun documento supportato per la stampa."))
                     oHead.Tags.Add(oIcon)
@@ -945,10 +945,10 @@ Namespace Gentelella.Core
                                     Dim oPre As New tagP()
                                     Dim oHead As New tagH(4)
                                     Dim oIcon As New tagGnFAwesome(enSymbolsAwesome.fa_exclamation_circle)
-                                    Dim oMessage As New tagBsDivAlert(enBsAlertOptions.Danger)
+                                    Dim oMessage As New tagBsDivAlert(enBsAlertOptions.alert_danger)
                                     oPre.Tags.Append(sLogMessage)
                                     oHead.Tags.Add(oIcon)
-                                    oHead.Tags.Append(" " & BaseApp.GetStringFormat("Si è verificato un errore durante l'apertura del documento '{0}' per la macchina '{1}'", cDocument.FullName, cDocument.Parent.FullName), enStringContent.Hexadecimal)
+                                    oHead.Tags.Append(" " & BaseApp.GetStringFormat("Si è verificato un errore durante l'apertura del documento '{0}' per la macchina '{1}'", cDocument.FullName, cDocument.Parent.FullName), enStringContent.Dirty)
                                     oMessage.Tags.AddRange(New Object() {oHead, oPre}, False)
                                     If oReturnValue Is Nothing Then
                                         oReturnValue = New Dictionary(Of String, tagBsDivAlert)() From {
@@ -969,7 +969,7 @@ Namespace Gentelella.Core
                                             Dim oPre As New tagP()
                                             Dim oHead As New tagH(4)
                                             Dim oIcon As New tagGnFAwesome(enSymbolsAwesome.fa_exclamation_circle)
-                                            Dim oMessage As New tagBsDivAlert(enBsAlertOptions.Danger)
+                                            Dim oMessage As New tagBsDivAlert(enBsAlertOptions.alert_danger)
                                             Dim sMsgHead As String = " "
                                             oPre.Tags.Append(sLogMessage)
                                             oHead.Tags.Add(oIcon)
@@ -980,7 +980,7 @@ Namespace Gentelella.Core
                                             Else
                                                 sMsgHead &= BaseApp.GetStringFormat("Si è verificato un errore durante l'operazione sul report '{0}' del documento '{1}' per la macchina '{2}'", cReport.ReportTitle, cDocument.FullName, cDocument.Parent.FullName)
                                             End If
-                                            oHead.Tags.Append(sMsgHead, enStringContent.Hexadecimal)
+                                            oHead.Tags.Append(sMsgHead, enStringContent.Dirty)
                                             oMessage.Tags.AddRange(New Object() {oHead, oPre}, False)
                                             If oReturnValue Is Nothing Then
                                                 oReturnValue = New Dictionary(Of String, tagBsDivAlert)() From {
@@ -1006,7 +1006,7 @@ Namespace Gentelella.Core
                         Dim oPre As New tagP()
                         Dim oHead As New tagH(4)
                         Dim oIcon As New tagGnFAwesome(enSymbolsAwesome.fa_exclamation_circle)
-                        Dim oMessage As New tagBsDivAlert(enBsAlertOptions.Danger)
+                        Dim oMessage As New tagBsDivAlert(enBsAlertOptions.alert_danger)
 
                         ' This message is shown when no machine in the job has any document to
                         ' print.
@@ -1058,7 +1058,7 @@ Namespace Gentelella.Core
                     Using oTh As New tagTh(oRow, String.Empty, String.Empty, "width: 80%;")
                         ' The group title from the type table becomes the column header for that
                         ' table.
-                        oTh.Tags.Append(sTipoDS, enStringContent.Hexadecimal)
+                        oTh.Tags.Append(sTipoDS, enStringContent.Dirty)
                     End Using
                     Using oTh As New tagTh(oRow)
                         oTh.Tags.Append(BaseApp.GetString("Azioni"))
@@ -1118,7 +1118,7 @@ Namespace Gentelella.Core
                 Dim iTotReports As Integer = cDocument.Parent.ReportCount
 
                 ' ICONA
-                Dim sIconUri As String = Parent.Resources.WriteIconIndex(absIconManager.Current.GetIconIndexFromLibraryForRow(rowFT), enIconSize.Is32)
+                Dim sIconUri As String = Parent.Resources.WriteIconIndex(absIconManager.Current.GetIconIndexFromLibraryForRow(rowFT), enIconSize.Size32x32)
 
                 Using cTrDocument As New tagTr(cParent)
                     ' The value passed to the icon, name, order and action cells counts the
@@ -1133,7 +1133,7 @@ Namespace Gentelella.Core
                         End If
                     End Using
                     Using oThName As New tagTh(1, iMaxColSpan, cTrDocument, String.Empty, String.Empty, "width: 20%;")
-                        oThName.Tags.Append(rowFT.FullName, enStringContent.Hexadecimal)
+                        oThName.Tags.Append(rowFT.FullName, enStringContent.Dirty)
                     End Using
                     Using oTdOrder As New tagTd(1, iMaxColSpan, cTrDocument)
                         ' A dash replaces the order when the machine has no selected reports or
@@ -1147,7 +1147,7 @@ Namespace Gentelella.Core
                     Using oTdDes As New tagTd(cTrDocument, String.Empty, String.Empty, "width: 80%;")
                         Dim sDesDoc As String = If(rowFT.IsDSNull, String.Empty, rowFT.DS.Trim())
                         If Not String.IsNullOrEmpty(sDesDoc) Then
-                            oTdDes.Tags.Append(sDesDoc, enStringContent.Hexadecimal)
+                            oTdDes.Tags.Append(sDesDoc, enStringContent.Dirty)
                         End If
                         ' The add or change button appears only when a report manager exists and
                         ' the document allows at least one report.
@@ -1216,7 +1216,7 @@ Namespace Gentelella.Core
                 Dim iTotReports As Integer = cDocument.Parent.ReportCount
 
                 ' ICONA
-                Dim sIconUri As String = Parent.Resources.WriteIconIndex(absIconManager.Current.GetIconIndexFromLibraryForRow(rowFT), enIconSize.Is32)
+                Dim sIconUri As String = Parent.Resources.WriteIconIndex(absIconManager.Current.GetIconIndexFromLibraryForRow(rowFT), enIconSize.Size32x32)
                 Dim sTdTotalWidth As String = String.Empty
                 Using cTr As New tagTr(cParent)
                     Using oThIcon As New tagTh(cTr)
@@ -1227,11 +1227,11 @@ Namespace Gentelella.Core
                     End Using
                     Using oThName As New tagTh(cTr, String.Empty, String.Empty, "width: 20%;")
                         ' n.b. Non ho margini a sinistra, quindi uso un default di 20%
-                        oThName.Tags.Append(rowFT.FullName, enStringContent.Hexadecimal)
+                        oThName.Tags.Append(rowFT.FullName, enStringContent.Dirty)
                         If Not String.IsNullOrEmpty(sTipoDS) Then
                             oThName.Tags.AppendLine()
                             Using oEm As New tagF(enFStyle.Italic, oThName, String.Empty, String.Empty, "font-style: italic")
-                                oEm.Tags.Append(sTipoDS, enStringContent.Hexadecimal)
+                                oEm.Tags.Append(sTipoDS, enStringContent.Dirty)
                             End Using
                         End If
                     End Using
@@ -1244,7 +1244,7 @@ Namespace Gentelella.Core
                         ' covers that machine's document rows. With no documents it falls back to
                         ' 1.
                         Using oTdMachinery As New tagTd(1, If(iTotDocuments > 0, iTotDocuments, 1), cTr, String.Empty, String.Empty, "width: 35%;")
-                            oTdMachinery.Tags.Append(rowFT.MacchinaRow.FullName, enStringContent.Hexadecimal)
+                            oTdMachinery.Tags.Append(rowFT.MacchinaRow.FullName, enStringContent.Dirty)
                         End Using
                         ' The widths add up to the header's 100%: 20% name plus 35% machinery plus
                         ' 45% notes, or 20% plus 80% when there is no machinery cell.
@@ -1274,7 +1274,7 @@ Namespace Gentelella.Core
                             End If
                         End If
                         If Not String.IsNullOrEmpty(sDesDoc) Then
-                            oTdNotes.Tags.Append(sDesDoc, enStringContent.Hexadecimal)
+                            oTdNotes.Tags.Append(sDesDoc, enStringContent.Dirty)
                         End If
                         If (cDocument.ReportManager IsNot Nothing) AndAlso (cDocument.Reports.CountLimit > 0) Then
                             ' A line break goes before the reports if there is a description or if
@@ -1329,11 +1329,11 @@ Namespace Gentelella.Core
 
                         For Each cReport As clPrintReport In cDocument.Reports
                             Dim guidReport As Guid = cReport.ReportGuid
-                            Using oGroup As New tagBsDivButtonGroup(enBsDivButtonGroupClass.Normal, enBsButtonSizes.XSmall, cParent, String.Empty, String.Format(PRINT_ENGINE_GUID_SELECTED_ROW_GUID_REPORT, guidRow.ToString, guidReport.ToString), "margin-bottom: 5px;")
-                                Using oButton As New tagBsDropDownButton(enButtonType.Button, enBsButtonOptions.Info, enBsButtonSizes.XSmall, oGroup)
+                            Using oGroup As New tagBsDivButtonGroup(enBsDivButtonGroupClass.btn_group, enBsButtonSizes.xs_extrasmall, cParent, String.Empty, String.Format(PRINT_ENGINE_GUID_SELECTED_ROW_GUID_REPORT, guidRow.ToString, guidReport.ToString), "margin-bottom: 5px;")
+                                Using oButton As New tagBsDropDownButton(enButtonType.button, enBsButtonOptions.btn_info, enBsButtonSizes.xs_extrasmall, oGroup)
                                     Using cIcon As New tagGnFAwesome(enSymbolsAwesome.fa_file_text_o, oButton)
                                     End Using
-                                    oButton.Tags.Append(cReport.ReportTitle, enStringContent.Hexadecimal)
+                                    oButton.Tags.Append(cReport.ReportTitle, enStringContent.Dirty)
                                 End Using
                                 Using oMenu As New tagUl(oGroup, "dropdown-menu")
                                     ' cDocument.Parent is the owning machine. This is the same
@@ -1357,18 +1357,18 @@ Namespace Gentelella.Core
                         Next
 
                         Dim sClick As String = tagButton.OnClickNavigateNavajo(Parent.CreateDelegateURL(Of clPrintMachinery)(AddressOf Me.report_Add, BaseApp.GetString("Aggiungi report"), New clDictionaryResolver() From {{"gGUID", guidRow.ToString}}, cDocument.Parent))
-                        Using oButton As New tagBsButton(enButtonType.Button, enBsButtonOptions.Normal, enBsButtonSizes.XSmall, cParent, New clNavajoTagAttribute() {New clNavajoTagAttribute("onclick", sClick)})
+                        Using oButton As New tagBsButton(enButtonType.button, enBsButtonOptions.btn_default, enBsButtonSizes.xs_extrasmall, cParent, New clNavajoTagAttribute() {New clNavajoTagAttribute("onclick", sClick)})
                             Using cIcon As New tagGnFAwesome(enSymbolsAwesome.fa_plus_circle, oButton)
                             End Using
-                            oButton.Tags.Append(BaseApp.GetString("Aggiungi report"), enStringContent.Hexadecimal)
+                            oButton.Tags.Append(BaseApp.GetString("Aggiungi report"), enStringContent.Dirty)
                         End Using
 
                     Else
                         Dim sClick As String = tagButton.OnClickNavigateNavajo(Parent.CreateDelegateURL(Of clPrintMachinery)(AddressOf Me.report_Add, BaseApp.GetString("Aggiungi report"), New clDictionaryResolver() From {{"gGUID", guidRow.ToString}}, cDocument.Parent))
-                        Using oButton As New tagBsButton(enButtonType.Button, enBsButtonOptions.Danger, enBsButtonSizes.XSmall, cParent, New clNavajoTagAttribute() {New clNavajoTagAttribute("onclick", sClick)})
+                        Using oButton As New tagBsButton(enButtonType.button, enBsButtonOptions.btn_danger, enBsButtonSizes.xs_extrasmall, cParent, New clNavajoTagAttribute() {New clNavajoTagAttribute("onclick", sClick)})
                             Using cIcon As New tagGnFAwesome(enSymbolsAwesome.fa_plus_circle, oButton)
                             End Using
-                            oButton.Tags.Append(BaseApp.GetString("Nessun report selezionato! Fai click qui per aggiungere un report"), enStringContent.Hexadecimal)
+                            oButton.Tags.Append(BaseApp.GetString("Nessun report selezionato! Fai click qui per aggiungere un report"), enStringContent.Dirty)
                         End Using
                     End If
 
@@ -1394,14 +1394,14 @@ Namespace Gentelella.Core
 
                 ' The group id combines the row and report GUIDs, so it is unique per document and
                 ' report pair.
-                Using oGroup As New tagBsDivButtonGroup(enBsDivButtonGroupClass.Normal, enBsButtonSizes.XSmall, cParent, String.Empty, String.Format(PRINT_ENGINE_GUID_SELECTED_ROW_GUID_REPORT,
+                Using oGroup As New tagBsDivButtonGroup(enBsDivButtonGroupClass.btn_group, enBsButtonSizes.xs_extrasmall, cParent, String.Empty, String.Format(PRINT_ENGINE_GUID_SELECTED_ROW_GUID_REPORT,
                                                                                                                                                    guidSelectedRow.ToString,
                                                                                                                                                    guidSelectedReport.ToString), "margin-bottom: 5px;")
 
-                    Using oButton As New tagBsDropDownButton(enButtonType.Button, enBsButtonOptions.Info, enBsButtonSizes.XSmall, oGroup)
+                    Using oButton As New tagBsDropDownButton(enButtonType.button, enBsButtonOptions.btn_info, enBsButtonSizes.xs_extrasmall, oGroup)
                         Using cIcon As New tagGnFAwesome(enSymbolsAwesome.fa_file_text_o, oButton)
                         End Using
-                        oButton.Tags.Append(cReport.ReportTitle, enStringContent.Hexadecimal)
+                        oButton.Tags.Append(cReport.ReportTitle, enStringContent.Dirty)
                     End Using
 
                     Using oMenu As New tagUl(oGroup, "dropdown-menu")
@@ -1461,7 +1461,7 @@ Namespace Gentelella.Core
 
                 If cDocument.Reports.Count > 0 Then
                     Dim enGlyphIcon As enSymbolsAwesome = If(cDocument.Reports.Count < cDocument.Reports.CountLimit, enSymbolsAwesome.fa_plus_circle, enSymbolsAwesome.fa_retweet)
-                    Using oButton As New tagBsButton(enButtonType.Button, enBsButtonOptions.Normal, enBsButtonSizes.XSmall, cParent, New clNavajoTagAttribute() {New clNavajoTagAttribute("onclick", sClick)})
+                    Using oButton As New tagBsButton(enButtonType.button, enBsButtonOptions.btn_default, enBsButtonSizes.xs_extrasmall, cParent, New clNavajoTagAttribute() {New clNavajoTagAttribute("onclick", sClick)})
                         Using cIcon As New tagGnFAwesome(enGlyphIcon, oButton)
                         End Using
                         oButton.Tags.Append(sLabelAdd)
@@ -1469,11 +1469,11 @@ Namespace Gentelella.Core
                 Else
                     ' With no reports the button is always the Danger prompt, whatever the label
                     ' above says. The click target is the same.
-                    Using oButton As New tagBsButton(enButtonType.Button, enBsButtonOptions.Danger, enBsButtonSizes.XSmall, cParent, New clNavajoTagAttribute() {New clNavajoTagAttribute("onclick", sClick)})
+                    Using oButton As New tagBsButton(enButtonType.button, enBsButtonOptions.btn_danger, enBsButtonSizes.xs_extrasmall, cParent, New clNavajoTagAttribute() {New clNavajoTagAttribute("onclick", sClick)})
                         Using cIcon As New tagGnFAwesome(enSymbolsAwesome.fa_plus_circle, oButton)
                         End Using
                         ' The empty-selection prompt replaces the label computed above.
-                        oButton.Tags.Append(BaseApp.GetString("Nessun report selezionato! Fai click qui per aggiungere un report"), enStringContent.Hexadecimal)
+                        oButton.Tags.Append(BaseApp.GetString("Nessun report selezionato! Fai click qui per aggiungere un report"), enStringContent.Dirty)
                     End Using
                 End If
 
@@ -1495,7 +1495,7 @@ Namespace Gentelella.Core
                 Dim guidRow As Guid = rowFT.GUID
 
                 Dim cUriOpen As System.Uri = Parent.CreateDelegateURL(Of clPrintMachinery)(AddressOf Me.report_Open, BaseApp.GetString("Apri"), New clDictionaryResolver() From {{"gGUID", guidRow.ToString}}, cDocument.Parent)
-                Using oButton As New tagBsButton(enButtonType.Button, enBsButtonOptions.Info, enBsButtonSizes.XSmall, cParent, New clNavajoTagAttribute() {New clNavajoTagAttribute("onclick", tagButton.OnClickNavigateNavajo(cUriOpen))})
+                Using oButton As New tagBsButton(enButtonType.button, enBsButtonOptions.btn_info, enBsButtonSizes.xs_extrasmall, cParent, New clNavajoTagAttribute() {New clNavajoTagAttribute("onclick", tagButton.OnClickNavigateNavajo(cUriOpen))})
                     Using cIcon As New tagGnFAwesome(enSymbolsAwesome.fa_folder_open, oButton)
                     End Using
                     oButton.Tags.Append(BaseApp.GetString("Apri"))
@@ -1517,8 +1517,8 @@ Namespace Gentelella.Core
                 End If
 
                 Dim cUriProperty As System.Uri = Parent.CreateDelegateURL(Of Object)(AddressOf Jallavik.Macchine.Core.Bridge.WinManager_OpenPro, BaseApp.GetString("Proprietà"), sParamsDictionary)
-                Using oButton As New tagBsButton(enButtonType.Button, enBsButtonOptions.Info, enBsButtonSizes.XSmall, cParent, New clNavajoTagAttribute() {New clNavajoTagAttribute("onclick", tagButton.OnClickNavigateNavajo(cUriProperty))})
-                    Using oGlyphIcon As New tagBsFGlyphicon(enBsGlyphicon.Cog, oButton)
+                Using oButton As New tagBsButton(enButtonType.button, enBsButtonOptions.btn_info, enBsButtonSizes.xs_extrasmall, cParent, New clNavajoTagAttribute() {New clNavajoTagAttribute("onclick", tagButton.OnClickNavigateNavajo(cUriProperty))})
+                    Using oGlyphIcon As New tagBsFGlyphicon(enBsGlyphicon.glyphicon_cog, oButton)
                     End Using
                     oButton.Tags.Append(BaseApp.GetString("Proprietà"))
                 End Using
@@ -1532,7 +1532,7 @@ Namespace Gentelella.Core
         Protected Overridable Sub proGenerateButtonsMainActions(ByRef cParent As INavajoTag, ByRef cPrintReportQueueOwner As ISupportPrintReportQueue, iTotReports As Integer, sID As String)
             ' Without a format, the labels read "Esporta tutto" and "Esporta e salva tutto", and
             ' export uses an empty AdditionalOperation.
-            Me.proGenerateButtonsMainActions(cParent, cPrintReportQueueOwner, iTotReports, sID, ExportFormatType.None)
+            Me.proGenerateButtonsMainActions(cParent, cPrintReportQueueOwner, iTotReports, sID, ExportFormatType.NoFormat)
         End Sub
 
         ''' <summary>
@@ -1553,7 +1553,7 @@ Namespace Gentelella.Core
                     ' STAMPA UNIONE
                     If Me.CanPrint Then
                         sUriStampaUnione = tagButton.OnClickNavigateNavajo(Parent.CreateDelegateURL(Of ISupportPrintReportQueue)(AddressOf Me.report_Print, BaseApp.GetString("Stampa unione"), Nothing, cPrintReportQueueOwner))
-                        Using cButton As New tagBsButton(enButtonType.Button, enBsButtonOptions.Info, , cParent, New clNavajoTagAttribute() {New clNavajoTagAttribute("onclick", sUriStampaUnione)})
+                        Using cButton As New tagBsButton(enButtonType.button, enBsButtonOptions.btn_info, enBsButtonSizes.NOT_SET, cParent, New clNavajoTagAttribute() {New clNavajoTagAttribute("onclick", sUriStampaUnione)})
                             Using cIcon As New tagGnFAwesome(enSymbolsAwesome.fa_print, cButton)
                             End Using
                             cButton.Tags.Append(BaseApp.GetString("Stampa unione"))
@@ -1565,16 +1565,16 @@ Namespace Gentelella.Core
 
                         Dim sLabel, sUri As String
 
-                        Using oGroup As New tagBsDivButtonGroup(enBsDivButtonGroupClass.Normal, , cParent, String.Empty, sID, "margin-bottom: 5px;")
+                        Using oGroup As New tagBsDivButtonGroup(enBsDivButtonGroupClass.btn_group, enBsButtonSizes.NOT_SET, cParent, String.Empty, sID, "margin-bottom: 5px;")
 
                             sLabel = String.Empty
                             sUri = String.Empty
 
                             ' PDF exports send Merge as AdditionalOperation, giving one merged
-                            ' file. Other formats and ExportFormatType.None fall back to an empty
+                            ' file. Other formats and ExportFormatType.NoFormat fall back to an empty
                             ' AdditionalOperation at the next check.
-                            If (cPrintReportQueueOwner IsNot Nothing) AndAlso (iExportFileFormat <> ExportFormatType.None) Then
-                                If iExportFileFormat = ExportFormatType.PDF Then
+                            If (cPrintReportQueueOwner IsNot Nothing) AndAlso (iExportFileFormat <> ExportFormatType.NoFormat) Then
+                                If iExportFileFormat = ExportFormatType.PortableDocFormat Then
                                     sLabel = BaseApp.GetString("Esporta tutto (PDF unico)")
                                     sUri = tagButton.OnClickNavigateNavajo(Parent.CreateDelegateURL(Of ISupportPrintReportQueue)(AddressOf Me.report_Export, sLabel, New clDictionaryResolver() From
                                                                                                     {{"AdditionalOperation", enPrintReportOperations.Merge.ToString}}, cPrintReportQueueOwner))
@@ -1590,8 +1590,8 @@ Namespace Gentelella.Core
                                 sUri = tagButton.OnClickNavigateNavajo(Parent.CreateDelegateURL(Of ISupportPrintReportQueue)(AddressOf Me.report_Export, sLabel, New clDictionaryResolver() From
                                                                                                 {{"AdditionalOperation", String.Empty}}, cPrintReportQueueOwner))
                             End If
-                            Using oButton As New tagBsButton(enButtonType.Button, enBsButtonOptions.Info, , cParent, New clNavajoTagAttribute() {New clNavajoTagAttribute("onclick", sUri)})
-                                Using cIcon As New tagGnFAwesome(enSymbolsAwesome.fa_floppy_o, oButton)
+                            Using oButton As New tagBsButton(enButtonType.button, enBsButtonOptions.btn_info, enBsButtonSizes.NOT_SET, cParent, New clNavajoTagAttribute() {New clNavajoTagAttribute("onclick", sUri)})
+                                Using cIcon As New tagGnFAwesome(enSymbolsAwesome.fa_save, oButton)
                                 End Using
                                 oButton.Tags.Append(sLabel)
                             End Using
@@ -1609,13 +1609,13 @@ Namespace Gentelella.Core
 
                         ' The suffix keeps this group's id distinct from the export group built
                         ' with sID. For example, sID "x" gives "x_save".
-                        Using oGroup As New tagBsDivButtonGroup(enBsDivButtonGroupClass.Normal, , cParent, String.Empty, String.Format("{0}_save", sID), "margin-bottom: 5px;")
+                        Using oGroup As New tagBsDivButtonGroup(enBsDivButtonGroupClass.btn_group, enBsButtonSizes.NOT_SET, cParent, String.Empty, String.Format("{0}_save", sID), "margin-bottom: 5px;")
 
                             sLabel = String.Empty
 
                             ' The format appears in the label only when a queue owner and a format
                             ' are both given.
-                            If (cPrintReportQueueOwner IsNot Nothing) AndAlso (iExportFileFormat <> ExportFormatType.None) Then
+                            If (cPrintReportQueueOwner IsNot Nothing) AndAlso (iExportFileFormat <> ExportFormatType.NoFormat) Then
                                 sLabel = BaseApp.GetString(String.Format("Esporta e salva tutto ({0})", iExportFileFormat.ToString))
                             Else
                                 sLabel = BaseApp.GetString("Esporta e salva tutto")
@@ -1625,7 +1625,7 @@ Namespace Gentelella.Core
                             ' by AdditionalOperation SaveToDB.
                             Dim sUri As String = tagButton.OnClickNavigateNavajo(Parent.CreateDelegateURL(Of ISupportPrintReportQueue)(AddressOf Me.report_Export, sLabel, New clDictionaryResolver() From
                                                                                                 {{"AdditionalOperation", enPrintReportOperations.SaveToDB.ToString}}, cPrintReportQueueOwner))
-                            Using oButton As New tagBsButton(enButtonType.Button, enBsButtonOptions.Info, , cParent, New clNavajoTagAttribute() {New clNavajoTagAttribute("onclick", sUri)})
+                            Using oButton As New tagBsButton(enButtonType.button, enBsButtonOptions.btn_info, enBsButtonSizes.NOT_SET, cParent, New clNavajoTagAttribute() {New clNavajoTagAttribute("onclick", sUri)})
                                 Using cIcon As New tagGnFAwesome(enSymbolsAwesome.fa_database, oButton)
                                 End Using
                                 oButton.Tags.Append(sLabel)
@@ -1639,7 +1639,7 @@ Namespace Gentelella.Core
 
                     ' DESELEZIONA TUTTO
                     sUriClear = tagButton.OnClickNavigateNavajo(Parent.CreateDelegateURL(Of ISupportPrintReportQueue)(AddressOf Me.report_Clear, BaseApp.GetString("Rimuovi selezione"), Nothing, cPrintReportQueueOwner))
-                    Using oButton As New tagBsButton(enButtonType.Button, enBsButtonOptions.Danger, , cParent, "pull-right", New clNavajoTagAttribute() {New clNavajoTagAttribute("onclick", sUriClear)})
+                    Using oButton As New tagBsButton(enButtonType.button, enBsButtonOptions.btn_danger, enBsButtonSizes.NOT_SET, cParent, "pull-right", New clNavajoTagAttribute() {New clNavajoTagAttribute("onclick", sUriClear)})
                         Using cIcon As New tagGnFAwesome(enSymbolsAwesome.fa_trash, oButton)
                         End Using
                         oButton.Tags.Append(BaseApp.GetString("Rimuovi selezione"))
@@ -1653,7 +1653,7 @@ Namespace Gentelella.Core
 
                 ' SELEZIONE PREDEFINITA
                 sUriDefault = tagButton.OnClickNavigateNavajo(Parent.CreateDelegateURL(Of ISupportPrintReportQueue)(AddressOf Me.report_Default, BaseApp.GetString("Selezione predefinita"), Nothing, cPrintReportQueueOwner))
-                Using oButton As New tagBsButton(enButtonType.Button, enBsButtonOptions.Normal, , cParent, "pull-right", New clNavajoTagAttribute() {New clNavajoTagAttribute("onclick", sUriDefault)})
+                Using oButton As New tagBsButton(enButtonType.button, enBsButtonOptions.btn_default, enBsButtonSizes.NOT_SET, cParent, "pull-right", New clNavajoTagAttribute() {New clNavajoTagAttribute("onclick", sUriDefault)})
                     Using cIcon As New tagGnFAwesome(enSymbolsAwesome.fa_plus_circle, oButton)
                     End Using
                     oButton.Tags.Append(BaseApp.GetString("Selezione predefinita"))
@@ -1678,7 +1678,7 @@ Namespace Gentelella.Core
         Protected Overridable Sub proGenerateButtonsMainActionsExportDropDown(ByRef cParent As tagBsDivButtonGroup, ByRef cPrintReportQueueOwner As ISupportPrintReportQueue)
             ' The empty drop-down toggle sits in the same group as the main button, so the format
             ' menu opens next to it.
-            Using oButton As New tagBsDropDownButton(enButtonType.Button, enBsButtonOptions.Info, , cParent)
+            Using oButton As New tagBsDropDownButton(enButtonType.button, enBsButtonOptions.btn_info, enBsButtonSizes.NOT_SET, cParent)
             End Using
             Using oMenu As New tagUl(cParent, "dropdown-menu")
 
@@ -1687,7 +1687,7 @@ Namespace Gentelella.Core
 
                 ' The loop steps through every integer value from MSWord to MSExcel. Only formats
                 ' for which Me(iCurrentFormat) is True get a menu entry.
-                For iCurrentFormat As ExportFormatType = ExportFormatType.MSWord To ExportFormatType.MSExcel
+                For iCurrentFormat As ExportFormatType = ExportFormatType.WordForWindows To ExportFormatType.Excel
 
                     If Me(iCurrentFormat) Then
 
@@ -1738,7 +1738,7 @@ Namespace Gentelella.Core
 
                     Using oTdDocument As New tagTd(cRow, String.Empty, String.Empty, "width: 20%")
                         If Not String.IsNullOrEmpty(cDocument.FullName) Then
-                            oTdDocument.Tags.Append(cDocument.FullName, enStringContent.Hexadecimal)
+                            oTdDocument.Tags.Append(cDocument.FullName, enStringContent.Dirty)
                         End If
                     End Using
 
@@ -1747,7 +1747,7 @@ Namespace Gentelella.Core
                         sWidthRow = "width: 30%"
                         Using oTdMachinery As New tagTd(cRow, String.Empty, String.Empty, sWidthRow)
                             If Not String.IsNullOrEmpty(cMachinery.FullName) Then
-                                oTdMachinery.Tags.Append(cMachinery.FullName, enStringContent.Hexadecimal)
+                                oTdMachinery.Tags.Append(cMachinery.FullName, enStringContent.Dirty)
                             End If
                         End Using
 
@@ -1756,7 +1756,7 @@ Namespace Gentelella.Core
                     End If
 
                     Using oTdReport As New tagTd(cRow, String.Empty, String.Empty, sWidthRow)
-                        oTdReport.Tags.Append(cReport.ReportTitle, enStringContent.Hexadecimal)
+                        oTdReport.Tags.Append(cReport.ReportTitle, enStringContent.Dirty)
                         ' CurrentOperation is tested as flags. Export, Merge or SaveToDB take
                         ' precedence and show the export file name. The printer name appears only
                         ' when the value is exactly Print, not Print combined with other flags.
@@ -1764,10 +1764,10 @@ Namespace Gentelella.Core
                            cMachinery.CurrentOperation.HasFlag(enPrintReportOperations.Merge) OrElse
                            cMachinery.CurrentOperation.HasFlag(enPrintReportOperations.SaveToDB) Then
                             oTdReport.Tags.AppendLine()
-                            oTdReport.Tags.Append(cReport.ExportDefaultFileName, enStringContent.Hexadecimal)
+                            oTdReport.Tags.Append(cReport.ExportDefaultFileName, enStringContent.Dirty)
                         ElseIf cMachinery.CurrentOperation = enPrintReportOperations.Print Then
                             oTdReport.Tags.AppendLine()
-                            oTdReport.Tags.Append(cMachinery.PrintSettings.PrinterName, enStringContent.Hexadecimal)
+                            oTdReport.Tags.Append(cMachinery.PrintSettings.PrinterName, enStringContent.Dirty)
                         End If
                     End Using
 
@@ -1775,7 +1775,7 @@ Namespace Gentelella.Core
                         ' This relies on the numeric order of enPrintReportState: every state
                         ' below Running shows the clock icon.
                         If cReport.CurrentState < enPrintReportState.Running Then
-                            Using oGlyphicon As New tagBsFGlyphicon(enBsGlyphicon.Time, oTdState)
+                            Using oGlyphicon As New tagBsFGlyphicon(enBsGlyphicon.glyphicon_time, oTdState)
                             End Using
                         ElseIf (cReport.CurrentState = enPrintReportState.Aborting) Or (cReport.CurrentState = enPrintReportState.Running) Then
                             Using oIcon As New tagGnFAwesome(enSymbolsAwesome.fa_spinner, oTdState, "fa-spin")
@@ -1832,7 +1832,7 @@ Namespace Gentelella.Core
                     Dim oPre As New tagP()
                     Dim oHead As New tagH(4)
                     Dim oIcon As New tagGnFAwesome(enSymbolsAwesome.fa_exclamation_circle)
-                    Dim oMessage As New tagBsDivAlert(enBsAlertOptions.Warning)
+                    Dim oMessage As New tagBsDivAlert(enBsAlertOptions.alert_warning)
 
                     oPre.Tags.Append(Me.proGetStringMessageButtonsMainAction(iTotReports))
                     oHead.Tags.Add(oIcon)
@@ -1854,7 +1854,7 @@ Namespace Gentelella.Core
                     Dim oPre As New tagP()
                     Dim oHead As New tagH(4)
                     Dim oIcon As New tagGnFAwesome(enSymbolsAwesome.fa_exclamation_circle)
-                    Dim oMessage As New tagBsDivAlert(enBsAlertOptions.Warning)
+                    Dim oMessage As New tagBsDivAlert(enBsAlertOptions.alert_warning)
 
                     oPre.Tags.Append(BaseApp.GetStringFormat("Il numero di report che hai selezionato ({0}) è superiore al limite impostato nel Registro di Sistema di Windows ({1}). Con alcune configurazioni, l'operazione potrebbe richiedere molto tempo oppure interrompersi anticipatamente. In caso di problemi, si consiglia di selezionare un numero inferiore di report.", iTotReports, BaseApp.Current.EventMan.CRPrintJobLimit))
                     oHead.Tags.Add(oIcon)
@@ -1950,7 +1950,7 @@ Namespace Gentelella.Core
                             {enPrintReportState.Aborting, BaseApp.GetString("Annullamento in corso")},
                             {enPrintReportState.Ended, BaseApp.GetString("Esportazione completata con successo")},
                             {enPrintReportState.EndedWithErrors, BaseApp.GetString("Esportazione completata con errori")},
-                            {enPrintReportState.Queued, BaseApp.GetString("In coda per l'esportazione")},
+                            {enPrintReportState.InQueue, BaseApp.GetString("In coda per l'esportazione")},
                             {enPrintReportState.None, String.Empty},
                             {enPrintReportState.Running, BaseApp.GetString("Esportazione in corso")}
                         }
@@ -1967,7 +1967,7 @@ Namespace Gentelella.Core
                             {enPrintReportState.Aborting, BaseApp.GetString("Annullamento in corso")},
                             {enPrintReportState.Ended, BaseApp.GetString("Stampa completata con successo")},
                             {enPrintReportState.EndedWithErrors, BaseApp.GetString("Stampa completata con errori")},
-                            {enPrintReportState.Queued, BaseApp.GetString("In coda per la stampa")},
+                            {enPrintReportState.InQueue, BaseApp.GetString("In coda per la stampa")},
                             {enPrintReportState.None, String.Empty},
                             {enPrintReportState.Running, BaseApp.GetString("Stampa in corso")}
                         }
@@ -1984,7 +1984,7 @@ Namespace Gentelella.Core
                             {enPrintReportState.Aborting, BaseApp.GetString("Annullamento in corso")},
                             {enPrintReportState.Ended, BaseApp.GetString("Unione completata con successo")},
                             {enPrintReportState.EndedWithErrors, BaseApp.GetString("Unione completata con errori")},
-                            {enPrintReportState.Queued, BaseApp.GetString("In coda per l'unione")},
+                            {enPrintReportState.InQueue, BaseApp.GetString("In coda per l'unione")},
                             {enPrintReportState.None, String.Empty},
                             {enPrintReportState.Running, BaseApp.GetString("Unione in corso")}
                         }
@@ -2001,7 +2001,7 @@ Namespace Gentelella.Core
                             {enPrintReportState.Aborting, BaseApp.GetString("Annullamento in corso")},
                             {enPrintReportState.Ended, BaseApp.GetString("Operazione completata con successo")},
                             {enPrintReportState.EndedWithErrors, BaseApp.GetString("Operazione completata con errori")},
-                            {enPrintReportState.Queued, BaseApp.GetString("In coda")},
+                            {enPrintReportState.InQueue, BaseApp.GetString("In coda")},
                             {enPrintReportState.None, String.Empty},
                             {enPrintReportState.Running, BaseApp.GetString("Operazione in corso")}
                         }
@@ -2017,7 +2017,7 @@ Namespace Gentelella.Core
 #Region "Factory"
 
         Public Sub New(ByRef cParentNEW As clNavajoFakeWebServer)
-            MyBase.New(cParentNEW)
+            MyBase.New(cParentNEW, Nothing)
         End Sub
 
         Public Sub New(ByRef cParentNEW As clNavajoFakeWebServer,

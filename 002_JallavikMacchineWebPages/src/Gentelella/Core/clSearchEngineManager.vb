@@ -187,6 +187,24 @@ Public Class clSearchEngineManager
 
     End Sub
 
+    ''' <summary>
+    ''' Writes the results of one page as a list, one GenerateSearchPageResultItem for each row; the
+    ''' pages are those of GenerateSearchPageResultsCardDeck (21 rows, page 0 or less is the last).
+    ''' </summary>
+    Public Overrides Sub GenerateSearchPageResults(ByRef cParentTag As INavajoTag, ByRef cEngine As absSearchEngine, iPage As Integer, sFilter As String)
+        Dim tabResults As DataTable = cEngine.ResultsTable(sFilter)
+
+        If tabResults Is Nothing OrElse tabResults.Rows.Count <= 0 Then Exit Sub
+
+        Dim iPageInUse As Integer = If(iPage <= 0, CInt(Math.Ceiling(tabResults.Rows.Count / 21)), iPage)
+        Dim iStartIndex As Integer = 21 * (iPageInUse - 1)
+        Dim iEndIndex As Integer = Math.Min(iStartIndex + 21, tabResults.Rows.Count) - 1
+
+        For iRowIndex As Integer = iStartIndex To iEndIndex
+            GenerateSearchPageResultItem(cParentTag, cEngine, tabResults.Rows(iRowIndex))
+        Next iRowIndex
+    End Sub
+
     Public Overrides Sub GenerateSearchPageResultItem(ByRef cParentTag As INavajoTag, ByRef cEngine As absSearchEngine, ByRef rowResult As DataRow)
         Using cTagBsPanel As New tagDiv(cParentTag, "well profile_view")
 
@@ -358,7 +376,7 @@ Public Class clSearchEngineManager
                     ' States up to and including Cancelling count as still running, and Ended
                     ' counts as finished. Every other state counts as cancelled, whether by the
                     ' user or by an error.
-                    Case Is <= enSearchEngineRunningState.Cancelling
+                    Case Is <= enSearchEngineRunningState.Aborting
 
                         Using New tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fa_spinner, tagBsCount, "fa-spin")
                         End Using
@@ -420,7 +438,7 @@ Public Class clSearchEngineManager
                             ' Ended is finished, and everything else is cancelled.
                             Select Case cSearchEngine.RunningState
 
-                                Case Is <= enSearchEngineRunningState.Cancelling
+                                Case Is <= enSearchEngineRunningState.Aborting
                                     If lisSearchesRunning Is Nothing Then
                                         lisSearchesRunning = New List(Of absSearchEngine) From {cSearchEngine}
                                     Else
@@ -512,7 +530,7 @@ Public Class clSearchEngineManager
                 ' Unlike the panels, this banner gives Cancelling its own case. Case Else covers
                 ' every state not listed, including those before Cancelling.
                 Select Case cEngine.RunningState
-                    Case enSearchEngineRunningState.Cancelling
+                    Case enSearchEngineRunningState.Aborting
                         tagBsAlert = New tagBsDivAlert(3, String.Empty, sSearchName)
                         tagBsAwesome = New tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fa_spinner, "fa-spin")
                         sTextContent = BaseApp.GetString("La ricerca sta per essere annullata...")
@@ -520,11 +538,11 @@ Public Class clSearchEngineManager
                         tagBsAlert = New tagBsDivAlert(1, String.Empty, sSearchName)
                         tagBsAwesome = New tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fa_check_circle)
                         sTextContent = BaseApp.GetString("Ricerca completata con successo.")
-                    Case enSearchEngineRunningState.CancelledByUser
+                    Case enSearchEngineRunningState.Aborted
                         tagBsAlert = New tagBsDivAlert(4, String.Empty, sSearchName)
                         tagBsAwesome = New tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fa_exclamation_circle)
                         sTextContent = BaseApp.GetString("La ricerca è stata annullata dall'utente.")
-                    Case enSearchEngineRunningState.CancelledByException
+                    Case enSearchEngineRunningState.EndedWithExceptions
                         tagBsAlert = New tagBsDivAlert(4, String.Empty, sSearchName)
                         tagBsAwesome = New tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fa_exclamation_circle)
                         sTextContent = BaseApp.GetString("La ricerca è stata annullata a causa di un'eccezione imprevista.")
@@ -607,12 +625,12 @@ Public Class clSearchEngineManager
 
                                 ' This table separates Cancelling from the states before it,
                                 ' unlike the grouping in GenerateSearchPanelGroups.
-                                Case Is < enSearchEngineRunningState.Cancelling
+                                Case Is < enSearchEngineRunningState.Aborting
                                     Using New tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fa_spinner, cColTitle, "fa-spin")
                                     End Using
                                     cColTitle.Tags.Append(BaseApp.GetString("In corso"), 0)
 
-                                Case enSearchEngineRunningState.Cancelling
+                                Case enSearchEngineRunningState.Aborting
                                     Using New tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fa_spinner, cColTitle, "fa-spin")
                                     End Using
                                     cColTitle.Tags.Append(BaseApp.GetString("Annullamento in corso"), 0)
@@ -622,7 +640,7 @@ Public Class clSearchEngineManager
                                     End Using
                                     cColTitle.Tags.Append(BaseApp.GetString("Terminata"), 0)
 
-                                Case enSearchEngineRunningState.CancelledByUser
+                                Case enSearchEngineRunningState.Aborted
                                     Using New tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fa_exclamation_circle, cColTitle)
                                     End Using
                                     cColTitle.Tags.Append(BaseApp.GetString("Annullata dall'utente"), 0)
@@ -760,7 +778,7 @@ Public Class clSearchEngineManager
         ' get "delete".
         Select Case cEngine.RunningState
 
-            Case Is <= enSearchEngineRunningState.Cancelling
+            Case Is <= enSearchEngineRunningState.Aborting
                 colAttributes.Add(New clNavajoTagAttribute("data-paraaction", "stop"))
                 sTextButton = BaseApp.GetString("Interrompi")
                 iIdIconButton = enSymbolsAwesome.fa_times_circle

@@ -257,17 +257,17 @@ Namespace Home.Admin
                 If Not BaseApp.Current.PublicBeta AndAlso BaseApp.Current.TasteSpicy IsNot Nothing Then
                     Dim oSpicy As ISpicyGUI = BaseApp.Current.TasteSpicy
                     If Not oSpicy.IsDemo Then
-                        Dim drLicense As DataRow = oSpicy.GetLicenseValue(Of DataRow)(enNdujaValueType.Subscription, Nothing)
+                        Dim drLicense As DataRow = oSpicy.GetLicenseValue(Of DataRow)(enNdujaValueType.LicenseRow, Nothing)
                         If drLicense IsNot Nothing Then
                             aEvents = New ArrayList From {
-                                New Gentelella.Core.clCalendarEvent(BaseApp.GetString(Nothing, "Data di inizio abbonamento", String.Empty), oSpicy.GetLicenseValue(Of Date)(enNdujaValueType.SubscriptionStart, Date.MinValue, drLicense), "#337AB7"),
-                                New Gentelella.Core.clCalendarEvent(BaseApp.GetString(Nothing, "Data di fine abbonamento", String.Empty), oSpicy.GetLicenseValue(Of Date)(enNdujaValueType.SubscriptionEnd, Date.MinValue, drLicense), "#D9534F")
+                                New Gentelella.Core.clCalendarEvent(BaseApp.GetString(Nothing, "Data di inizio abbonamento", String.Empty), oSpicy.GetLicenseValue(Of Date)(enNdujaValueType.LicenseStartedAt, Date.MinValue, drLicense), "#337AB7"),
+                                New Gentelella.Core.clCalendarEvent(BaseApp.GetString(Nothing, "Data di fine abbonamento", String.Empty), oSpicy.GetLicenseValue(Of Date)(enNdujaValueType.LicenseExpiredAt, Date.MinValue, drLicense), "#D9534F")
                             }
                         End If
                     Else
                         aEvents = New ArrayList From {
-                            New Gentelella.Core.clCalendarEvent(BaseApp.GetString(Nothing, "Data inizio periodo di prova", String.Empty), oSpicy.GetLicenseValue(Of Date)(enNdujaValueType.TrialStart, Date.MinValue), "#337AB7"),
-                            New Gentelella.Core.clCalendarEvent(BaseApp.GetString(Nothing, "Data termine periodo di prova", String.Empty), oSpicy.GetLicenseValue(Of Date)(enNdujaValueType.TrialEnd, Date.MinValue), "#D9534F")
+                            New Gentelella.Core.clCalendarEvent(BaseApp.GetString(Nothing, "Data inizio periodo di prova", String.Empty), oSpicy.GetLicenseValue(Of Date)(enNdujaValueType.DemoStartDate, Date.MinValue), "#337AB7"),
+                            New Gentelella.Core.clCalendarEvent(BaseApp.GetString(Nothing, "Data termine periodo di prova", String.Empty), oSpicy.GetLicenseValue(Of Date)(enNdujaValueType.DemoEndDate, Date.MinValue), "#D9534F")
                         }
                     End If
                 End If
@@ -365,9 +365,9 @@ Namespace Home.Admin
                 Dim CU As clUtente = clUtente.CurrentUser
                 ' Users below Manager get a danger alert in the "admin" slot, but Init still
                 ' returns True and the page goes on rendering.
-                If CU.Ruolo < clUtente.enRuolo.Manager Then
+                If CU.Ruolo < enRuoliUtente.Manager Then
 
-                    Dim bsAlert = New Bootstrap.Components.tagBsDivAlert(Bootstrap.Core.Enums.enBsAlertOptions.Danger)
+                    Dim bsAlert = New Bootstrap.Components.tagBsDivAlert(Bootstrap.Core.Enums.enBsAlertOptions.alert_danger)
 
                     Dim P = New tagP
 
@@ -377,7 +377,7 @@ Namespace Home.Admin
 
                     ' P and p refer to the same variable, because Visual Basic names are not case
                     ' sensitive.
-                    bsAlert.Tags.AddRange({bsH, p})
+                    bsAlert.Tags.AddRange({bsH, p}, False)
                     With p
                         .Tags.Append(String.Format("L'utente '{0}' non dispone di adeguate autorizzazioni per accedere a questa pagina.", CU.Campi("CI")))
 

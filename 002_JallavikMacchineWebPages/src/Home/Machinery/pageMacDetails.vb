@@ -56,7 +56,7 @@ Namespace Home.Machinery
               ' loaded there are kept.
               oDOC.LoadParameters().ClearBeforeFill = False
               oDOC.LoadParameters("FascicoloTecnico").ClearBeforeFill = False
-              oDOC.KeyType = Enums.enKeyType.Guid
+              oDOC.KeyType = Enums.enKeyType.Item
               cDO.Fill(DataSource, oDOC)
             End Using
             Dim cDOVR As IDataObject(Of DataSet) = Factory.Create(Of DataSet)("docFTVR")
@@ -67,7 +67,7 @@ Namespace Home.Machinery
               oDOC.LoadParameters("docFTVRScheda").ClearBeforeFill = True
               oDOC.LoadParameters("docFTVRSchedaAR").ClearBeforeFill = True
               oDOC.LoadParameters("docFTVRSchedaARCampo").ClearBeforeFill = True
-              oDOC.KeyType = Enums.enKeyType.Guid
+              oDOC.KeyType = Enums.enKeyType.Item
               cDOVR.Fill(DataSource, oDOC)
             End Using
 

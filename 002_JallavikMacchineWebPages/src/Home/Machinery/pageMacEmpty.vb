@@ -20,7 +20,7 @@ Namespace Home.Machinery
 #Region " Page states"
 
         Private boIsInit As Boolean
-        Public Overridable Property isInit() As Boolean Implements ISyncObjectState.isInit
+        Public Overridable Property isInit() As Boolean Implements IDataCRUDOperations.isInit
             Get
                 Return boIsInit
             End Get
@@ -29,7 +29,7 @@ Namespace Home.Machinery
             End Set
         End Property
 
-        Public Overridable ReadOnly Property isNew() As Boolean Implements ISyncObjectState.isNew
+        Public Overridable ReadOnly Property isNew() As Boolean Implements IDataCRUDOperations.isNew
             Get
                 ' A page whose GUID parameter was absent or failed to parse counts as new.
                 Return Me.Guid = Guid.Empty
@@ -37,7 +37,7 @@ Namespace Home.Machinery
         End Property
 
         Private boIsSync As Boolean
-        Public Overridable Property isSync() As Boolean Implements ICloneableState.isSync
+        Public Overridable Property isSync() As Boolean Implements IDataCRUDOperations.isSync
             Get
                 Return boIsSync
             End Get
@@ -47,7 +47,7 @@ Namespace Home.Machinery
         End Property
 
         Private boIsModi As Boolean
-        Public Overridable Property isModi() As Boolean Implements ICloneableState.isModi
+        Public Overridable Property isModi() As Boolean Implements IDataCRUDOperations.isModi
             Get
                 Return boIsModi
             End Get
@@ -57,7 +57,7 @@ Namespace Home.Machinery
         End Property
 
         Private boIsDel As Boolean
-        Public Overridable Property isDel() As Boolean Implements ISyncObjectState.isDel
+        Public Overridable Property isDel() As Boolean Implements IDataCRUDOperations.isDel
             Get
                 Return boIsDel
             End Get
@@ -74,7 +74,7 @@ Namespace Home.Machinery
         ''' Init succeeds only when base Init and Sync both succeed. When Sync fails, a danger alert
         ''' is published under "ie" and isInit is left as it was, so a first load returns False.
         ''' </summary>
-        Public Overrides Function Init() As Boolean
+        Public Overrides Function Init() As Boolean Implements IDataCRUDOperations.Init
             If MyBase.Init() Then
                 If Not Sync() Then
                     Dim sTitle As String = Framework.App.BaseApp.GetString("Impossibile caricare la macchina")
@@ -82,10 +82,10 @@ Namespace Home.Machinery
                     Dim tagMessage As New Navajo.Base.tagP
                     Dim tagTitle As New Navajo.Base.tagH(4)
                     Dim tagIcon As New Gentelella.Base.tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fa_exclamation_circle)
-                    Dim tagAlert As New Web.Core.Bootstrap.Components.tagBsDivAlert(Web.Core.Bootstrap.Core.Enums.enBsAlertOptions.Danger)
-                    tagMessage.Tags.Append(sMessage, Navajo.Core.Enums.enStringContent.Text)
+                    Dim tagAlert As New Web.Core.Bootstrap.Components.tagBsDivAlert(Web.Core.Bootstrap.Core.Enums.enBsAlertOptions.alert_danger)
+                    tagMessage.Tags.Append(sMessage, Navajo.Core.Enums.enStringContent.Dirty)
                     tagTitle.Tags.Add(tagIcon)
-                    tagTitle.Tags.Append(" " & sTitle, Navajo.Core.Enums.enStringContent.Text)
+                    tagTitle.Tags.Append(" " & sTitle, Navajo.Core.Enums.enStringContent.Dirty)
                     tagAlert.Tags.AddRange(New Object() {tagTitle, tagMessage}, False)
                     Me("ie") = tagAlert
                 Else
@@ -109,7 +109,7 @@ Namespace Home.Machinery
         ''' Current is cleared first so that a failed load never leaves a row from an earlier
         ''' machine behind.
         ''' </summary>
-        Public Overridable Function Sync() As Boolean Implements ISyncObjectSearch.Sync
+        Public Overridable Function Sync() As Boolean Implements IDataCRUDOperations.Sync
 
             Dim boReturn As Boolean = False
             Me.Current = Nothing
@@ -121,7 +121,7 @@ Namespace Home.Machinery
                 ' not only those linked to this machine.
                 Using CMD = New Jallavik.DataObjects.Library.DataObjectCommand("FillNorme", Nothing, "Norma", "Statistiche")
                     CMD.LoadParameters(String.Empty).ClearBeforeFill = True
-                    CMD.KeyType = Jallavik.DataObjects.Library.Enums.enKeyType.None
+                    CMD.KeyType = Jallavik.DataObjects.Library.Enums.enKeyType.Unknown
                     FACT_NORME.Fill(Me.DataSource, CMD)
                 End Using
 
@@ -131,7 +131,7 @@ Namespace Home.Machinery
                     CMD.LoadParameters(String.Empty).ClearBeforeFill = True
                     CMD.LoadParameters("relMacchinaNorma").ClearBeforeFill = True
                     CMD.LoadParameters("FascicoloTecnico").ClearBeforeFill = True
-                    CMD.KeyType = Jallavik.DataObjects.Library.Enums.enKeyType.GUID
+                    CMD.KeyType = Jallavik.DataObjects.Library.Enums.enKeyType.Item
                     FACT_MACCHINE.Fill(Me.DataSource, CMD)
                 End Using
 
@@ -156,7 +156,7 @@ Namespace Home.Machinery
         ''' Writes pending changes in Macchina, relMacchinaNorma and Statistiche back to the
         ''' database. Any exception is logged and reported as False, not rethrown.
         ''' </summary>
-        Public Overridable Function UpdateItem() As Boolean Implements ISyncObjectSearch.UpdateItem
+        Public Overridable Function UpdateItem() As Boolean Implements IDataCRUDOperations.UpdateItem
             Dim boReturn As Boolean = False
             Try
                 Dim FACT_MACCHINE = Me.Factory.Create(Of DataSet)("Macchina")
@@ -330,13 +330,13 @@ Namespace Home.Machinery
 
 #Region " Data Object Factory "
 
-        Private cFactory As DataObjects.Library.DataObjectFactory = Nothing
-        Protected Overridable ReadOnly Property Factory As DataObjects.Library.DataObjectFactory Implements IDataCRUDOperations.Factory
+        Private cFactory As Global.Jallavik.DataObjects.Library.DataObjectFactory = Nothing
+        Protected Overridable ReadOnly Property Factory As Global.Jallavik.DataObjects.Library.DataObjectFactory
             Get
                 ' The factory is created on first use and reused for every fill and update on this
                 ' page.
                 If Me.cFactory Is Nothing Then
-                    Me.cFactory = New DataObjects.Library.DataObjectFactory("cemfu.sqlclient", My.Application.Info.DirectoryPath)
+                    Me.cFactory = New Global.Jallavik.DataObjects.Library.DataObjectFactory("cemfu.sqlclient", My.Application.Info.DirectoryPath)
                 End If
                 Return Me.cFactory
             End Get

@@ -87,7 +87,7 @@ Namespace Home.Machinery
                     Using CMD = New Jallavik.DataObjects.Library.DataObjectCommand("FillFT", Me.Current.GUID, "FascicoloTecnico", "docFTLM", "Statistiche")
                         CMD.LoadParameters(String.Empty).ClearBeforeFill = False
                         CMD.LoadParameters("FascicoloTecnico").ClearBeforeFill = False
-                        CMD.KeyType = Jallavik.DataObjects.Library.Enums.enKeyType.GUID_WithDocFTL
+                        CMD.KeyType = Jallavik.DataObjects.Library.Enums.enKeyType.Parent
                         FACT_FT.Fill(Me.DataSource, CMD)
                     End Using
                     ' A non-zero row count converts to True. The first docFTLM row becomes the
@@ -110,12 +110,12 @@ Namespace Home.Machinery
         ''' Report formula parameters are set only when the localisation dataset contains the
         ''' formula table. Otherwise the report parameters are left untouched.
         ''' </summary>
-        Private Sub ReportManager_ePreparingDataForReport(sender As Object, e As UI.Reports.Events.PrepareDataForReportCancelEventArgs)
+        Private Sub ReportManager_ePreparingDataForReport(sender As Object, e As Framework.UI.Reports.Events.PrepareDataForReportCancelEventArgs)
             Dim dsLang = Framework.App.BaseApp(Of Macchine.App.CEMApp).Current.LocalReportDataSource
             Dim dtLang = If(dsLang.Tables.Contains(LANG_FORMULA), dsLang.Tables(LANG_FORMULA), Nothing)
             If dtLang IsNot Nothing Then
-                Me.ReportManager.ReportParameter(UI.Reports.Enums.enDefaultReportParameters.LocalReportFormula.ToString()) = dtLang
-                Me.ReportManager.ReportParameter(UI.Reports.Enums.enDefaultReportParameters.LocalReportFormulaFilter.ToString()) = "{@ReportLocale}"
+                Me.ReportManager.ReportParameter(Framework.UI.Reports.Enums.enDefaultReportParameters.LocalReportFormula.ToString()) = dtLang
+                Me.ReportManager.ReportParameter(Framework.UI.Reports.Enums.enDefaultReportParameters.LocalReportFormulaFilter.ToString()) = "{@ReportLocale}"
             End If
         End Sub
 

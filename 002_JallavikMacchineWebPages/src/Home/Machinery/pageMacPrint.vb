@@ -141,7 +141,7 @@ Namespace Home.Machinery
                         Using CMD = New Jallavik.DataObjects.Library.DataObjectCommand("FillFT", Me.Current.GUID, "FascicoloTecnico", "Statistiche")
                             CMD.LoadParameters(String.Empty).ClearBeforeFill = False
                             CMD.LoadParameters("FascicoloTecnico").ClearBeforeFill = False
-                            CMD.KeyType = Jallavik.DataObjects.Library.Enums.enKeyType.GUID_WithDocFTL
+                            CMD.KeyType = Jallavik.DataObjects.Library.Enums.enKeyType.Parent
                             FACT_FT.Fill(Me.DataSource, CMD)
                         End Using
                         ' The start time is captured once, so the selection and every document

@@ -7,8 +7,8 @@ Imports Jallavik.Framework.Users
 
 Namespace Home.Machinery
 
-  <UI.Navajo.Attributes.NAVPageAttribute("/home/mac/rules.html", "Home Macchina | Norme applicate", "it")>
-  <UI.Navajo.Attributes.NAVPageAttribute("/home/mac/rules.html", "Home Machinery | Applicable Rules", "en")>
+  <Framework.UI.Navajo.Attributes.NAVPageAttribute("/home/mac/rules.html", "Home Macchina | Norme applicate", "it")>
+  <Framework.UI.Navajo.Attributes.NAVPageAttribute("/home/mac/rules.html", "Home Machinery | Applicable Rules", "en")>
   Partial Public Class pageMacRules
 
     Inherits pageMacEmpty
@@ -74,10 +74,10 @@ Namespace Home.Machinery
     ''' Supplies the standards report with the localized table from the shared report data source,
     ''' read at report time rather than at Init.
     ''' </summary>
-    Private Sub ReportManager_ePreparingDataForReport(sender As Object, e As UI.Reports.Events.PrepareDataForReportCancelEventArgs)
+    Private Sub ReportManager_ePreparingDataForReport(sender As Object, e As Framework.UI.Reports.Events.PrepareDataForReportCancelEventArgs)
 
       '''Risalgo raggruppandomi al datasource e vedo se ho il datagrupo delle norme
-      Dim oDataSet As DataSet = Macchine.App.CEMApp.Current.LocalReportDataSource
+      Dim oDataSet As DataSet = Framework.App.BaseApp(Of Macchine.App.CEMApp).Current.LocalReportDataSource
 
       ''' ...solo se č esistente ...
       Dim oRulesTable As DataTable = If((oDataSet.Tables.Contains(LANG_FORMULA)), oDataSet.Tables(LANG_FORMULA), Nothing)
@@ -86,9 +86,9 @@ Namespace Home.Machinery
       If oRulesTable IsNot Nothing Then
 
         '''setto locale adeguato per la creazione del report
-        ReportManager.ReportParameter(UI.Reports.Enums.enDefaultReportParameters.ReportDataSource.ToString) = oRulesTable
+        ReportManager.ReportParameter(Framework.UI.Reports.Enums.enDefaultReportParameters.ReportDataSource.ToString) = oRulesTable
         ' ReportLocale is given this literal text, not the cLocale value chosen in Init.
-        ReportManager.ReportParameter(UI.Reports.Enums.enDefaultReportParameters.ReportLocale.ToString) = "{@ReportLocale}"
+        ReportManager.ReportParameter(Framework.UI.Reports.Enums.enDefaultReportParameters.ReportLocale.ToString) = "{@ReportLocale}"
 
       End If
 
@@ -98,7 +98,7 @@ Namespace Home.Machinery
     ''' Runs when the edit button is clicked. The modal dialog works on this page's DataSource for
     ''' the current machine GUID.
     ''' </summary>
-    Private Sub rules_Edit(sender As UI.Navajo.clNavajoFakeWebServer, e As UI.Navajo.Core.Events.NavigatingDelegateCancelEventArgs(Of Object))
+    Private Sub rules_Edit(sender As Framework.UI.Navajo.clNavajoFakeWebServer, e As Framework.UI.Navajo.Core.Events.NavigatingDelegateCancelEventArgs(Of Object))
 
       ' UpdateItem and the page reload run only on OK, so a cancelled dialog leaves the table and
       ' the page as they were.
@@ -126,7 +126,7 @@ Namespace Home.Machinery
     ''' Flat view: one table with name, area and description columns. With no standards it shows an
     ''' empty-state panel instead.
     ''' </summary>
-    Protected Overridable Sub proGenerateRulesPanelList(ByRef cParent As UI.Navajo.Core.Interfaces.INavajoTag)
+    Protected Overridable Sub proGenerateRulesPanelList(ByRef cParent As Framework.UI.Navajo.Core.Interfaces.INavajoTag)
 
       Try
 
@@ -140,7 +140,7 @@ Namespace Home.Machinery
           ' Built before the branch because both the header edit button and the empty-state button
           ' use the same handler.
           Dim cOnClick As String =
-            UI.Navajo.Base.tagButton.OnClickNavigateNavajo(Me.Parent.CreateDelegateURL(Of Object)(AddressOf rules_Edit _
+            Framework.UI.Navajo.Base.tagButton.OnClickNavigateNavajo(Me.Parent.CreateDelegateURL(Of Object)(AddressOf rules_Edit _
             , BaseApp.GetString("Modifica selezione")))
 
           '''Proseguo solo se ho delle norme
@@ -150,14 +150,14 @@ Namespace Home.Machinery
             If clUtente.CurrentUser.Ruolo <> 0 Then
 
               '''Modifica
-              Using tButton As New Web.Core.Bootstrap.Base.tagBsButton(UI.Navajo.Core.Enums.enButtonType.Generic _
-                , Web.Core.Bootstrap.Core.Enums.enBsButtonOptions.DefaultStyle _
-                , Web.Core.Bootstrap.Core.Enums.enBsButtonSizes.NoSize _
+              Using tButton As New Web.Core.Bootstrap.Base.tagBsButton(Framework.UI.Navajo.Core.Enums.enButtonType.button _
+                , Web.Core.Bootstrap.Core.Enums.enBsButtonOptions.btn_default _
+                , Web.Core.Bootstrap.Core.Enums.enBsButtonSizes.NOT_SET _
                 , tDivXPanel.XContent _
-                , New UI.Navajo.Core.clNavajoTagAttribute("onclick", cOnClick))
+                , New Framework.UI.Navajo.Core.clNavajoTagAttribute("onclick", cOnClick))
 
                 ' The icon is created before the label text, so it appears to the left of it.
-                Using tFa As New Web.Pages.Gentelella.Base.tagGnFAwesome(Web.Pages.Gentelella.Core.Enums.enSymbolsAwesome.fa_pencil_square_o, tButton)
+                Using tFa As New Web.Pages.Gentelella.Base.tagGnFAwesome(Web.Pages.Gentelella.Core.Enums.enSymbolsAwesome.fa_pencil_square, tButton)
                 End Using
                 tButton.Tags.Append(BaseApp.GetString("Modifica selezione"))
               End Using 'tButton
@@ -165,35 +165,35 @@ Namespace Home.Machinery
             End If 'clUtente.CurrentUser.Ruolo
 
             '''<div class="table-responsive">
-            Using tTable As New UI.Navajo.Base.Tables.tagTable(tDivXPanel.XContent, "table table-hover")
+            Using tTable As New Framework.UI.Navajo.Base.Tables.tagTable(tDivXPanel.XContent, "table table-hover")
 
               '''<thead>
               '''</thead>
-              Using tTElement As New UI.Navajo.Base.Tables.tagTElement(UI.Navajo.Core.Enums.enTElement.THead, tTable)
-                Using tTr As New UI.Navajo.Base.Tables.tagTr(tTElement)
+              Using tTElement As New Framework.UI.Navajo.Base.Tables.tagTElement(Framework.UI.Navajo.Core.Enums.enTElement.THead, tTable)
+                Using tTr As New Framework.UI.Navajo.Base.Tables.tagTr(tTElement)
 
                   '''icona
-                  Using tTh As New UI.Navajo.Base.Tables.tagTh(tTr)
+                  Using tTh As New Framework.UI.Navajo.Base.Tables.tagTh(tTr)
                   End Using 'tTh
 
                   '''Etichetta
-                  Using tTh As New UI.Navajo.Base.Tables.tagTh(tTr)
+                  Using tTh As New Framework.UI.Navajo.Base.Tables.tagTh(tTr)
                     ' Header labels are localized through GetString and appended without encoding.
                     tTh.Tags.Append(BaseApp.GetString("Nome"))
                   End Using 'tTh
 
                   '''Area
-                  Using tTh As New UI.Navajo.Base.Tables.tagTh(tTr)
+                  Using tTh As New Framework.UI.Navajo.Base.Tables.tagTh(tTr)
                     tTh.Tags.Append(BaseApp.GetString("Ambito"))
                   End Using 'tTh
 
                   '''Descrizione
-                  Using tTh As New UI.Navajo.Base.Tables.tagTh(tTr)
+                  Using tTh As New Framework.UI.Navajo.Base.Tables.tagTh(tTr)
                     tTh.Tags.Append(BaseApp.GetString("Descrizione"))
                   End Using 'tTh
 
                   '''Azione
-                  Using tTh As New UI.Navajo.Base.Tables.tagTh(tTr)
+                  Using tTh As New Framework.UI.Navajo.Base.Tables.tagTh(tTr)
                   End Using 'tTh
 
                 End Using 'tTr
@@ -201,7 +201,7 @@ Namespace Home.Machinery
 
               '''<tbody>
               '''</tbdody>
-              Using tTElement As New UI.Navajo.Base.Tables.tagTElement(UI.Navajo.Core.Enums.enTElement.TBody, tTable)
+              Using tTElement As New Framework.UI.Navajo.Base.Tables.tagTElement(Framework.UI.Navajo.Core.Enums.enTElement.TBody, tTable)
 
                 '''Scorre la liste dei requisiti selezionati
                 For Each tNormaRel As Datasets.cemfuDataSet.relMacchinaNormaRow In aNormeApplicate
@@ -213,53 +213,53 @@ Namespace Home.Machinery
                   If tNorma IsNot Nothing Then
 
                     Dim cIconPath As String =
-                          Parent.Resources.WriteIconIndex(UI.Icons.absIconManager.Current.GetIconIndexFromLibraryForRow(tNorma))
+                          Parent.Resources.WriteIconIndex(Framework.UI.Icons.absIconManager.Current.GetIconIndexFromLibraryForRow(tNorma))
 
                     '''<tr>
-                    Using tTr As New UI.Navajo.Base.Tables.tagTr(tTElement)
+                    Using tTr As New Framework.UI.Navajo.Base.Tables.tagTr(tTElement)
 
                       '''Icona
-                      Using tTh As New UI.Navajo.Base.Tables.tagTh(tTr, String.Empty, String.Empty)
+                      Using tTh As New Framework.UI.Navajo.Base.Tables.tagTh(tTr, String.Empty, String.Empty)
                         ' With no icon path, the cell stays empty but is still written, so the
                         ' columns stay aligned.
                         If Not String.IsNullOrEmpty(cIconPath) Then
-                          Using New UI.Navajo.Base.tagImg(cIconPath, String.Empty, tTh)
+                          Using New Framework.UI.Navajo.Base.tagImg(cIconPath, String.Empty, tTh)
                           End Using
                         End If 'Not String.IsNullOrEmpty(cIconPath)
                       End Using 'tTh
 
                       '''Etichetta
-                      Using tTh As New UI.Navajo.Base.Tables.tagTh(tTr)
+                      Using tTh As New Framework.UI.Navajo.Base.Tables.tagTh(tTr)
                         ' Null columns are checked first because a typed DataSet accessor throws
                         ' on DBNull. Data values are HTML-encoded, unlike the localized header
                         ' labels.
-                        If Not tNorma.IsCINull Then tTh.Tags.Append(tNorma.CI, UI.Navajo.Core.Enums.enStringContent.htmlEncoded)
+                        If Not tNorma.IsCINull Then tTh.Tags.Append(tNorma.CI, Framework.UI.Navajo.Core.Enums.enStringContent.Dirty)
                       End Using 'tTh
 
                       '''Area
-                      Using tTd As New UI.Navajo.Base.Tables.tagTd(tTr)
+                      Using tTd As New Framework.UI.Navajo.Base.Tables.tagTd(tTr)
                         ' A null area leaves the cell empty and the row is still shown.
-                        If Not tNorma.IsAreaNull Then tTd.Tags.Append(tNorma.Area, UI.Navajo.Core.Enums.enStringContent.htmlEncoded)
+                        If Not tNorma.IsAreaNull Then tTd.Tags.Append(tNorma.Area, Framework.UI.Navajo.Core.Enums.enStringContent.Dirty)
                       End Using 'tTd
 
                       '''Descrizione
-                      Using tTd As New UI.Navajo.Base.Tables.tagTd(tTr)
-                        If Not tNorma.IsDSNull Then tTd.Tags.Append(tNorma.DS, UI.Navajo.Core.Enums.enStringContent.htmlEncoded)
+                      Using tTd As New Framework.UI.Navajo.Base.Tables.tagTd(tTr)
+                        If Not tNorma.IsDSNull Then tTd.Tags.Append(tNorma.DS, Framework.UI.Navajo.Core.Enums.enStringContent.Dirty)
                       End Using 'tTd
 
                       '''<td class="last">
-                      Using tTd As New UI.Navajo.Base.Tables.tagTd(tTr)
+                      Using tTd As New Framework.UI.Navajo.Base.Tables.tagTd(tTr)
 
                         '''button class="btn btn-default btn-sm"
                         Using tButton =
-                          New Web.Core.Bootstrap.Base.tagBsButton(UI.Navajo.Core.Enums.enButtonType.Generic _
-                            , Web.Core.Bootstrap.Core.Enums.enBsButtonOptions.DefaultStyle _
-                            , Web.Core.Bootstrap.Core.Enums.enBsButtonSizes.sm _
+                          New Web.Core.Bootstrap.Base.tagBsButton(Framework.UI.Navajo.Core.Enums.enButtonType.button _
+                            , Web.Core.Bootstrap.Core.Enums.enBsButtonOptions.btn_default _
+                            , Web.Core.Bootstrap.Core.Enums.enBsButtonSizes.sm_small _
                             , tTd _
-                            , New UI.Navajo.Core.clNavajoTagAttribute("onclick", UI.Navajo.Base.tagButton.OnClickNavigateNavajo(
+                            , New Framework.UI.Navajo.Core.clNavajoTagAttribute("onclick", Framework.UI.Navajo.Base.tagButton.OnClickNavigateNavajo(
                                   Me.Parent.CreateDelegateURL(Of Object)(AddressOf Macchine.Core.Bridge.WinManager_OpenDoc _
                                                                          , BaseApp.GetString("Apri") _
-                                                                         , New UI.Navajo.Uri.clDictionaryResolver From {{"sObject", "Norma"}, {"gGUID", tNorma.GUID.ToString}})
+                                                                         , New Framework.UI.Navajo.Uri.clDictionaryResolver From {{"sObject", "Norma"}, {"gGUID", tNorma.GUID.ToString}})
                               )))
 
                           ' Creating the icon with the button as parent places it, and it comes
@@ -285,29 +285,29 @@ Namespace Home.Machinery
           Else
 
             '''Mostro il messaggio
-            Using tJumbotron As New UI.Navajo.Base.tagDiv(tDivXPanel.XContent, "jumbotron")
+            Using tJumbotron As New Framework.UI.Navajo.Base.tagDiv(tDivXPanel.XContent, "jumbotron")
               ' Shown when the machine has no applied standards, or when the lookup returned
               ' Nothing.
-              Using tH1 As New UI.Navajo.Base.tagH(1, tJumbotron)
+              Using tH1 As New Framework.UI.Navajo.Base.tagH(1, tJumbotron)
                 tH1.Tags.Append(BaseApp.GetString("Nessuna norma selezionata"))
               End Using
 
               ' Role 0 gets an explanation instead of the edit button, so the empty panel is never
               ' left without text.
               If clUtente.CurrentUser.Ruolo <> 0 Then
-                Using tP As New UI.Navajo.Base.tagP(tJumbotron)
+                Using tP As New Framework.UI.Navajo.Base.tagP(tJumbotron)
                   tP.Tags.Append(BaseApp.GetString("Fai click sul pulsante seguente per selezionare una o più norme applicate."))
                   ' A line break separates the hint from the button that follows.
                   tP.Tags.AppendRow()
                   '''button class="btn btn-default btn-lg"
 
-                  Using tButton = New Web.Core.Bootstrap.Base.tagBsButton(UI.Navajo.Core.Enums.enButtonType.Generic _
-                      , Web.Core.Bootstrap.Core.Enums.enBsButtonOptions.DefaultStyle _
-                      , Web.Core.Bootstrap.Core.Enums.enBsButtonSizes.lg _
+                  Using tButton = New Web.Core.Bootstrap.Base.tagBsButton(Framework.UI.Navajo.Core.Enums.enButtonType.button _
+                      , Web.Core.Bootstrap.Core.Enums.enBsButtonOptions.btn_default _
+                      , Web.Core.Bootstrap.Core.Enums.enBsButtonSizes.lg_large _
                       , tJumbotron _
-                      , New UI.Navajo.Core.clNavajoTagAttribute("onclick", cOnClick))
+                      , New Framework.UI.Navajo.Core.clNavajoTagAttribute("onclick", cOnClick))
 
-                    Using tFa As New Web.Pages.Gentelella.Base.tagGnFAwesome(Web.Pages.Gentelella.Core.Enums.enSymbolsAwesome.fa_pencil_square_o, tButton)
+                    Using tFa As New Web.Pages.Gentelella.Base.tagGnFAwesome(Web.Pages.Gentelella.Core.Enums.enSymbolsAwesome.fa_pencil_square, tButton)
                     End Using
                     tButton.Tags.Append(BaseApp.GetString("Modifica selezione"))
 
@@ -315,7 +315,7 @@ Namespace Home.Machinery
 
                 End Using 'tP
               Else
-                Using tP As New UI.Navajo.Base.tagP(tJumbotron)
+                Using tP As New Framework.UI.Navajo.Base.tagP(tJumbotron)
                   tP.Tags.Append(BaseApp.GetString("Il tuo utente non dispone di adeguati privilegi per modificare la selezione di norme."))
                 End Using 'tP
               End If 'clUtente.CurrentUser.Ruolo
@@ -338,7 +338,7 @@ Namespace Home.Machinery
     ''' Grouped view: one table per area, sorted by area. With no standards it shows the same
     ''' empty-state panel as the flat view.
     ''' </summary>
-    Protected Overridable Sub proGenerateRulesPanelGrouped(ByRef cParent As UI.Navajo.Core.Interfaces.INavajoTag)
+    Protected Overridable Sub proGenerateRulesPanelGrouped(ByRef cParent As Framework.UI.Navajo.Core.Interfaces.INavajoTag)
 
       Try
 
@@ -352,7 +352,7 @@ Namespace Home.Machinery
           ' Built before the branch because both the header edit button and the empty-state button
           ' use the same handler.
           Dim cOnClick As String =
-            UI.Navajo.Base.tagButton.OnClickNavigateNavajo(Me.Parent.CreateDelegateURL(Of Object)(AddressOf rules_Edit _
+            Framework.UI.Navajo.Base.tagButton.OnClickNavigateNavajo(Me.Parent.CreateDelegateURL(Of Object)(AddressOf rules_Edit _
             , BaseApp.GetString("Modifica selezione")))
 
           '''Proseguo solo se ho delle norme
@@ -362,14 +362,14 @@ Namespace Home.Machinery
             If clUtente.CurrentUser.Ruolo <> 0 Then
 
               '''Modifica
-              Using tButton As New Web.Core.Bootstrap.Base.tagBsButton(UI.Navajo.Core.Enums.enButtonType.Generic _
-                , Web.Core.Bootstrap.Core.Enums.enBsButtonOptions.DefaultStyle _
-                , Web.Core.Bootstrap.Core.Enums.enBsButtonSizes.NoSize _
+              Using tButton As New Web.Core.Bootstrap.Base.tagBsButton(Framework.UI.Navajo.Core.Enums.enButtonType.button _
+                , Web.Core.Bootstrap.Core.Enums.enBsButtonOptions.btn_default _
+                , Web.Core.Bootstrap.Core.Enums.enBsButtonSizes.NOT_SET _
                 , tDivXPanel.XContent _
-                , New UI.Navajo.Core.clNavajoTagAttribute("onclick", cOnClick))
+                , New Framework.UI.Navajo.Core.clNavajoTagAttribute("onclick", cOnClick))
 
                 ' The icon is created before the label text, so it appears to the left of it.
-                Using tFa As New Web.Pages.Gentelella.Base.tagGnFAwesome(Web.Pages.Gentelella.Core.Enums.enSymbolsAwesome.fa_pencil_square_o, tButton)
+                Using tFa As New Web.Pages.Gentelella.Base.tagGnFAwesome(Web.Pages.Gentelella.Core.Enums.enSymbolsAwesome.fa_pencil_square, tButton)
                 End Using
                 tButton.Tags.Append(BaseApp.GetString("Modifica selezione"))
               End Using 'tButton
@@ -386,8 +386,8 @@ Namespace Home.Machinery
             Dim cActualGroup As String = String.Empty
             ' The table and its body span several loop passes, so they cannot sit in Using blocks.
             ' They must be disposed by hand when the area changes and again after the loop.
-            Dim tTable As UI.Navajo.Base.Tables.tagTable = Nothing
-            Dim tTElement As UI.Navajo.Base.Tables.tagTElement = Nothing
+            Dim tTable As Framework.UI.Navajo.Base.Tables.tagTable = Nothing
+            Dim tTElement As Framework.UI.Navajo.Base.Tables.tagTElement = Nothing
             ' The query runs here, when the loop starts. Rows are sorted by area so each area
             ' forms one contiguous run, and the loop opens one table per run.
             For Each tNormaRel As Datasets.cemfuDataSet.NormaRow In tRules
@@ -413,39 +413,39 @@ Namespace Home.Machinery
                 End If
 
                 '''<table class="table">
-                tTable = New UI.Navajo.Base.Tables.tagTable(tDivXPanel.XContent, "table table-hover")
+                tTable = New Framework.UI.Navajo.Base.Tables.tagTable(tDivXPanel.XContent, "table table-hover")
 
                 '''<thead>
                 '''</thead>
-                Using tTElementHead As New UI.Navajo.Base.Tables.tagTElement(UI.Navajo.Core.Enums.enTElement.THead, tTable)
+                Using tTElementHead As New Framework.UI.Navajo.Base.Tables.tagTElement(Framework.UI.Navajo.Core.Enums.enTElement.THead, tTable)
                   ' The header row is rebuilt for every area, so each group's table stands alone.
-                  Using tTr As New UI.Navajo.Base.Tables.tagTr(tTElementHead)
+                  Using tTr As New Framework.UI.Navajo.Base.Tables.tagTr(tTElementHead)
 
                     '''icona
-                    Using tTh As New UI.Navajo.Base.Tables.tagTh(tTr)
+                    Using tTh As New Framework.UI.Navajo.Base.Tables.tagTh(tTr)
                     End Using 'tTh
 
                     '''Etichetta
-                    Using tTh As New UI.Navajo.Base.Tables.tagTh(tTr, String.Empty, String.Empty, "width: 30%")
+                    Using tTh As New Framework.UI.Navajo.Base.Tables.tagTh(tTr, String.Empty, String.Empty, "width: 30%")
                     End Using 'tTh
 
                     '''Descrizione
-                    Using tTh As New UI.Navajo.Base.Tables.tagTh(tTr, String.Empty, String.Empty, "width: 70%")
+                    Using tTh As New Framework.UI.Navajo.Base.Tables.tagTh(tTr, String.Empty, String.Empty, "width: 70%")
                       ' The area name goes in the description header, so each grouped table is
                       ' labelled by its area. The label column header stays empty.
-                      tTh.Tags.Append(cNewGroup, UI.Navajo.Core.Enums.enStringContent.htmlEncoded)
+                      tTh.Tags.Append(cNewGroup, Framework.UI.Navajo.Core.Enums.enStringContent.Dirty)
                     End Using 'tTh
 
                     '''Azione
-                    Using tTh As New UI.Navajo.Base.Tables.tagTh(tTr)
-                      tTh.Tags.Append(BaseApp.GetString("Azioni"), UI.Navajo.Core.Enums.enStringContent.htmlEncoded)
+                    Using tTh As New Framework.UI.Navajo.Base.Tables.tagTh(tTr)
+                      tTh.Tags.Append(BaseApp.GetString("Azioni"), Framework.UI.Navajo.Core.Enums.enStringContent.Dirty)
                     End Using 'tTh
 
                   End Using 'tTr
                 End Using 'tTElement
 
                 '''Apre il nuovo gruppo
-                tTElement = New UI.Navajo.Base.Tables.tagTElement(UI.Navajo.Core.Enums.enTElement.TBody, tTable)
+                tTElement = New Framework.UI.Navajo.Base.Tables.tagTElement(Framework.UI.Navajo.Core.Enums.enTElement.TBody, tTable)
 
                 '''Aggiorna il gruppo attuale
                 cActualGroup = cNewGroup
@@ -455,46 +455,46 @@ Namespace Home.Machinery
               If tTElement IsNot Nothing Then
 
                 Dim cIconPath As String =
-                      Parent.Resources.WriteIconIndex(UI.Icons.absIconManager.Current.GetIconIndexFromLibraryForRow(tNormaRel))
+                      Parent.Resources.WriteIconIndex(Framework.UI.Icons.absIconManager.Current.GetIconIndexFromLibraryForRow(tNormaRel))
 
                 '''<tr>
-                Using tTr As New UI.Navajo.Base.Tables.tagTr(tTElement)
+                Using tTr As New Framework.UI.Navajo.Base.Tables.tagTr(tTElement)
 
                   '''Icona
-                  Using tTh As New UI.Navajo.Base.Tables.tagTh(tTr)
+                  Using tTh As New Framework.UI.Navajo.Base.Tables.tagTh(tTr)
                     ' With no icon path, the cell stays empty but is still written, so the columns
                     ' stay aligned.
                     If Not String.IsNullOrEmpty(cIconPath) Then
-                      Using New UI.Navajo.Base.tagImg(cIconPath, String.Empty, tTh)
+                      Using New Framework.UI.Navajo.Base.tagImg(cIconPath, String.Empty, tTh)
                       End Using
                     End If 'Not String.IsNullOrEmpty(cIconPath)
                   End Using 'tTh
 
                   '''Etichetta
-                  Using tTh As New UI.Navajo.Base.Tables.tagTh(tTr, String.Empty, String.Empty, "width: 30%")
+                  Using tTh As New Framework.UI.Navajo.Base.Tables.tagTh(tTr, String.Empty, String.Empty, "width: 30%")
                     ' Null columns are checked first because a typed DataSet accessor throws on
                     ' DBNull. Data values are HTML-encoded.
-                    If Not tNormaRel.IsCINull Then tTh.Tags.Append(tNormaRel.CI, UI.Navajo.Core.Enums.enStringContent.htmlEncoded)
+                    If Not tNormaRel.IsCINull Then tTh.Tags.Append(tNormaRel.CI, Framework.UI.Navajo.Core.Enums.enStringContent.Dirty)
                   End Using 'tTh
 
                   '''Descrizione
-                  Using tTd As New UI.Navajo.Base.Tables.tagTd(tTr, String.Empty, String.Empty, "width: 70%")
-                    If Not tNormaRel.IsDSNull Then tTd.Tags.Append(tNormaRel.DS, UI.Navajo.Core.Enums.enStringContent.htmlEncoded)
+                  Using tTd As New Framework.UI.Navajo.Base.Tables.tagTd(tTr, String.Empty, String.Empty, "width: 70%")
+                    If Not tNormaRel.IsDSNull Then tTd.Tags.Append(tNormaRel.DS, Framework.UI.Navajo.Core.Enums.enStringContent.Dirty)
                   End Using 'tTd
 
                   '''<td class="last">
-                  Using tTd As New UI.Navajo.Base.Tables.tagTd(tTr)
+                  Using tTd As New Framework.UI.Navajo.Base.Tables.tagTd(tTr)
 
                     '''button class="btn btn-default btn-sm"
                     Using tButton =
-                      New Web.Core.Bootstrap.Base.tagBsButton(UI.Navajo.Core.Enums.enButtonType.Generic _
-                        , Web.Core.Bootstrap.Core.Enums.enBsButtonOptions.DefaultStyle _
-                        , Web.Core.Bootstrap.Core.Enums.enBsButtonSizes.sm _
+                      New Web.Core.Bootstrap.Base.tagBsButton(Framework.UI.Navajo.Core.Enums.enButtonType.button _
+                        , Web.Core.Bootstrap.Core.Enums.enBsButtonOptions.btn_default _
+                        , Web.Core.Bootstrap.Core.Enums.enBsButtonSizes.sm_small _
                         , tTd _
-                        , New UI.Navajo.Core.clNavajoTagAttribute("onclick", UI.Navajo.Base.tagButton.OnClickNavigateNavajo(
+                        , New Framework.UI.Navajo.Core.clNavajoTagAttribute("onclick", Framework.UI.Navajo.Base.tagButton.OnClickNavigateNavajo(
                               Me.Parent.CreateDelegateURL(Of Object)(AddressOf Macchine.Core.Bridge.WinManager_OpenDoc _
                                                                      , BaseApp.GetString("Apri") _
-                                                                     , New UI.Navajo.Uri.clDictionaryResolver From {{"sObject", "Norma"}, {"gGUID", tNormaRel.GUID.ToString}})
+                                                                     , New Framework.UI.Navajo.Uri.clDictionaryResolver From {{"sObject", "Norma"}, {"gGUID", tNormaRel.GUID.ToString}})
                           )))
 
                       ' Creating the icon with the button as parent places it, and it comes before
@@ -528,29 +528,29 @@ Namespace Home.Machinery
           Else
 
             '''Mostro il messaggio
-            Using tJumbotron As New UI.Navajo.Base.tagDiv(tDivXPanel.XContent, "jumbotron")
+            Using tJumbotron As New Framework.UI.Navajo.Base.tagDiv(tDivXPanel.XContent, "jumbotron")
               ' Shown when the machine has no applied standards, or when the lookup returned
               ' Nothing.
-              Using tH1 As New UI.Navajo.Base.tagH(1, tJumbotron)
+              Using tH1 As New Framework.UI.Navajo.Base.tagH(1, tJumbotron)
                 tH1.Tags.Append(BaseApp.GetString("Nessuna norma selezionata"))
               End Using
 
               ' Role 0 gets an explanation instead of the edit button, so the empty panel is never
               ' left without text.
               If clUtente.CurrentUser.Ruolo <> 0 Then
-                Using tP As New UI.Navajo.Base.tagP(tJumbotron)
+                Using tP As New Framework.UI.Navajo.Base.tagP(tJumbotron)
                   tP.Tags.Append(BaseApp.GetString("Fai click sul pulsante seguente per selezionare una o più norme applicate."))
                   ' A line break separates the hint from the button that follows.
                   tP.Tags.AppendRow()
                   '''button class="btn btn-default btn-lg"
 
-                  Using tButton = New Web.Core.Bootstrap.Base.tagBsButton(UI.Navajo.Core.Enums.enButtonType.Generic _
-                      , Web.Core.Bootstrap.Core.Enums.enBsButtonOptions.DefaultStyle _
-                      , Web.Core.Bootstrap.Core.Enums.enBsButtonSizes.lg _
+                  Using tButton = New Web.Core.Bootstrap.Base.tagBsButton(Framework.UI.Navajo.Core.Enums.enButtonType.button _
+                      , Web.Core.Bootstrap.Core.Enums.enBsButtonOptions.btn_default _
+                      , Web.Core.Bootstrap.Core.Enums.enBsButtonSizes.lg_large _
                       , tJumbotron _
-                      , New UI.Navajo.Core.clNavajoTagAttribute("onclick", cOnClick))
+                      , New Framework.UI.Navajo.Core.clNavajoTagAttribute("onclick", cOnClick))
 
-                    Using tFa As New Web.Pages.Gentelella.Base.tagGnFAwesome(Web.Pages.Gentelella.Core.Enums.enSymbolsAwesome.fa_pencil_square_o, tButton)
+                    Using tFa As New Web.Pages.Gentelella.Base.tagGnFAwesome(Web.Pages.Gentelella.Core.Enums.enSymbolsAwesome.fa_pencil_square, tButton)
                     End Using
                     tButton.Tags.Append(BaseApp.GetString("Modifica selezione"))
 
@@ -558,7 +558,7 @@ Namespace Home.Machinery
 
                 End Using 'tP
               Else
-                Using tP As New UI.Navajo.Base.tagP(tJumbotron)
+                Using tP As New Framework.UI.Navajo.Base.tagP(tJumbotron)
                   tP.Tags.Append(BaseApp.GetString("Il tuo utente non dispone di adeguati privilegi per modificare la selezione di norme."))
                 End Using 'tP
               End If 'clUtente.CurrentUser.Ruolo

@@ -51,7 +51,7 @@ Namespace Home.Manager
                 ' the base count.
                 Select Case clUtente.CurrentUser.Ruolo
 
-                    Case enRuoliUtente.SIS
+                    Case enRuoliUtente.Sistema
                         ' ==============================================================================================
                         ' Sistemista: aggiungo al filtro la lista delle aziende abilitate
                         ' ==============================================================================================
@@ -79,7 +79,7 @@ Namespace Home.Manager
                                 )
                         End If
 
-                    Case enRuoliUtente.USR
+                    Case enRuoliUtente.Utente
                         ' ==============================================================================================
                         ' Utente: aggiungo al filtro la lista dei progetti abilitati
                         ' ==============================================================================================
@@ -190,7 +190,7 @@ Namespace Home.Manager
 
                 Select Case clUtente.CurrentUser.Ruolo
 
-                    Case enRuoliUtente.SIS
+                    Case enRuoliUtente.Sistema
                         ' ==============================================================================================
                         ' Sistemista: aggiungo al filtro la lista delle aziende abilitate
                         ' ==============================================================================================
@@ -211,7 +211,7 @@ Namespace Home.Manager
                                 )
                         End If
 
-                    Case enRuoliUtente.USR
+                    Case enRuoliUtente.Utente
                         ' ==============================================================================================
                         ' Utente: aggiungo al filtro la lista dei progetti abilitati
                         ' ==============================================================================================
@@ -458,13 +458,13 @@ Namespace Home.Manager
                                 Dim sColumnStyle As String = Me.ColumnStyle(cCol.ColumnName)
 
                                 Using cTgTh As New tagTh(cTgTr, String.Empty, String.Empty, sColumnStyle)
-                                    cTgTh.Tags.Append(sColumnDescription, enStringContent.Html)
+                                    cTgTh.Tags.Append(sColumnDescription, enStringContent.Clean)
                                 End Using
                             End If
                         Next
 
                         Using cTgTh As New tagTh(cTgTr)
-                            cTgTh.Tags.Append(BaseApp.GetString("Azioni"), enStringContent.Html)
+                            cTgTh.Tags.Append(BaseApp.GetString("Azioni"), enStringContent.Clean)
                         End Using
                     End Using
                 End Using
@@ -472,7 +472,7 @@ Namespace Home.Manager
                 Using cTgTBody As New tagTElement(enTElement.tbody, cTgTable)
 
                     For Each cRow As DataRow In LoadedItems.Rows
-                        Dim sIconURL As String = Me.Parent.Resources.WriteIconIndex(absIconManager.Current.GetIconIndexFromLibraryForRow(cRow), enIconSize.Size32)
+                        Dim sIconURL As String = Me.Parent.Resources.WriteIconIndex(absIconManager.Current.GetIconIndexFromLibraryForRow(cRow), enIconSize.Size32x32)
                         Dim iFilled As Integer = 0
 
                         Using cTgTr As New tagTr(cTgTBody)
@@ -508,9 +508,9 @@ Namespace Home.Manager
                                             ' An empty or whitespace-only value falls back to
                                             ' Titolo, so the row still has a label.
                                             If (cRow.IsNull(cCol) = False) AndAlso (String.IsNullOrEmpty(cRow(cCol).ToString().Trim) = False) Then
-                                                cTgTh.Tags.Append(cRow(cCol).ToString(), enStringContent.Text)
+                                                cTgTh.Tags.Append(cRow(cCol).ToString(), enStringContent.Dirty)
                                             ElseIf (cRow.IsNull("Titolo") = False) Then
-                                                cTgTh.Tags.Append(cRow("Titolo").ToString, enStringContent.Text)
+                                                cTgTh.Tags.Append(cRow("Titolo").ToString, enStringContent.Dirty)
                                             End If
 
                                             ' The type name goes on a new line in italics, and
@@ -519,7 +519,7 @@ Namespace Home.Manager
                                                 cTgTh.Tags.AppendLine()
 
                                                 Using cTgF As New tagF(enFStyle.italic, cTgTh, String.Empty, String.Empty, "font-style: italic")
-                                                    cTgF.Tags.Append(sName, enStringContent.Text)
+                                                    cTgF.Tags.Append(sName, enStringContent.Dirty)
                                                 End Using
                                             End If
 
@@ -534,7 +534,7 @@ Namespace Home.Manager
 
                                                 If String.IsNullOrEmpty(sMachineFullName) = False Then
 
-                                                    cTgTd.Tags.Append(sMachineFullName, enStringContent.Html)
+                                                    cTgTd.Tags.Append(sMachineFullName, enStringContent.Clean)
                                                 End If
 
                                             Else
@@ -544,9 +544,9 @@ Namespace Home.Manager
                                                     ' Dates go through the theme formatter so they match
                                                     ' the rest of the application.
                                                     If TypeOf oValue Is Date Then
-                                                        cTgTd.Tags.Append(BaseApp.Current.ThemeMan.ApplyApplicationDateFormat(CDate(oValue), ApplicationUIElement.DataRecord), enStringContent.Html)
+                                                        cTgTd.Tags.Append(BaseApp.Current.ThemeMan.ApplyApplicationDateFormat(CDate(oValue), ApplicationUIElement.DataRecord), enStringContent.Clean)
                                                     Else
-                                                        cTgTd.Tags.Append(cRow(cCol).ToString, enStringContent.Text)
+                                                        cTgTd.Tags.Append(cRow(cCol).ToString, enStringContent.Dirty)
                                                     End If
                                                 End If
                                             End If
@@ -562,17 +562,17 @@ Namespace Home.Manager
                             Using cTgTd As New tagTd(cTgTr)
                                 ' Each button's delegate captures the row of its own pass through
                                 ' the loop and opens that item.
-                                Using cBtn As New tagBsButton(enButtonType.NavajoButton,
-                                                              enBsButtonOptions.isOutline,
-                                                              enBsButtonSizes.Small,
+                                Using cBtn As New tagBsButton(enButtonType.button,
+                                                              enBsButtonOptions.btn_outline,
+                                                              enBsButtonSizes.sm_small,
                                                               cTgTd,
                                                               New clNavajoTagAttribute("onclick", tagButton.OnClickNavigateNavajo(Me.Parent.CreateDelegateURL(Of Object)(Sub(sender, e) proOpenItem(cRow), BaseApp.GetString("Apre l'elemento"))))
                                 )
-                                    Using New tagGnFAwesome(enSymbolsAwesome.folder_open_solid, cBtn)
+                                    Using New tagGnFAwesome(enSymbolsAwesome.fa_folder_open, cBtn)
 
                                     End Using
 
-                                    cBtn.Tags.Append(BaseApp.GetString("Apri"), enStringContent.Html)
+                                    cBtn.Tags.Append(BaseApp.GetString("Apri"), enStringContent.Clean)
                                 End Using
                             End Using
                         End Using
@@ -615,7 +615,7 @@ Namespace Home.Manager
                 If (oValoriAuth IsNot Nothing) AndAlso (oValoriAuth.Count > 0) Then
 
                     For Each oCouple As KeyValuePair(Of Guid, enValoreAutorizzazione) In oValoriAuth
-                        If (oCouple.Value = enValoreAutorizzazione.A__) Then
+                        If (oCouple.Value = enValoreAutorizzazione.LetturaScrittura) Then
 
                             If (sbReturn Is Nothing) Then
                                 sbReturn = New StringBuilder(String.Format("'{0}'", oCouple.Key.ToString))
@@ -641,17 +641,17 @@ Namespace Home.Manager
         Protected Overridable Sub proGenerateDropDownFilter(ByRef cParentTag As INavajoTag)
             If (Me.dicFilterUrls IsNot Nothing) Then
 
-                Using cTgBsDivButtonGroup As New tagBsDivButtonGroup(enBsDivButtonGroupClass.Default, enBsButtonSizes.Default, cParentTag)
+                Using cTgBsDivButtonGroup As New tagBsDivButtonGroup(enBsDivButtonGroupClass.btn_group, enBsButtonSizes.NOT_SET, cParentTag)
 
-                    Using cTgBsDropDownButton As New tagBsDropDownButton(enButtonType.NavajoButton,
-                                                                    enBsButtonOptions.isOutline,
-                                                                    enBsButtonSizes.Default,
+                    Using cTgBsDropDownButton As New tagBsDropDownButton(enButtonType.button,
+                                                                    enBsButtonOptions.btn_outline,
+                                                                    enBsButtonSizes.NOT_SET,
                                                                     cTgBsDivButtonGroup
                                                                )
-                        Using New tagGnFAwesome(enSymbolsAwesome.filter_solid, cTgBsDropDownButton)
+                        Using New tagGnFAwesome(enSymbolsAwesome.fa_filter, cTgBsDropDownButton)
                         End Using
 
-                        cTgBsDropDownButton.Tags.Append(BaseApp.GetString("Filtro"), enStringContent.Html)
+                        cTgBsDropDownButton.Tags.Append(BaseApp.GetString("Filtro"), enStringContent.Clean)
 
                     End Using
 
@@ -662,15 +662,15 @@ Namespace Home.Manager
                             Dim bIsSeparator As Boolean = item.Key.StartsWith("separator") AndAlso (item.Value Is Nothing)
 
                             If (bIsSeparator) Then
-                                cTgUl.Tags.Append("<li role=""separator"" class=""divider""></li>", enStringContent.Html)
+                                cTgUl.Tags.Append("<li role=""separator"" class=""divider""></li>", enStringContent.Clean)
                             ElseIf (item.Value IsNot Nothing) Then
 
                                 Using cTgLi As New tagLi(cTgUl)
                                     If (item.Value.Item2 Is Nothing) Then
-                                        cTgLi.Tags.Append(item.Value.Item1, enStringContent.Html)
+                                        cTgLi.Tags.Append(item.Value.Item1, enStringContent.Clean)
                                     Else
                                         Using cTgA As New tagA(item.Value.Item2, cTgLi)
-                                            cTgA.Tags.Append(item.Value.Item1, enStringContent.Html)
+                                            cTgA.Tags.Append(item.Value.Item1, enStringContent.Clean)
                                         End Using
                                     End If
 

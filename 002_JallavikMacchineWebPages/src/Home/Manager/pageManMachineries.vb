@@ -196,14 +196,14 @@ Namespace Home.Manager
                             If Not String.IsNullOrEmpty(sDescription) Then
                                 Dim style As String = ColumnStyle(dcColumn.ColumnName)
                                 Using th As New Tables.tagTh(tr, String.Empty, String.Empty, style)
-                                    th.Tags.Append(sDescription, enStringContent.Raw)
+                                    th.Tags.Append(sDescription, enStringContent.Clean)
                                 End Using
                             End If
                         Next
 
                         ' Colonna azioni:
                         Using th As New tagTh(tr)
-                            th.Tags.Append(BaseApp.GetString("Azioni"), enStringContent.Raw)
+                            th.Tags.Append(BaseApp.GetString("Azioni"), enStringContent.Clean)
                         End Using
 
                     End Using
@@ -215,7 +215,7 @@ Namespace Home.Manager
                     For Each row As DataRow In LoadedItems.Rows
                         ' The icon cell is written even when there is no image, which keeps the
                         ' columns aligned.
-                        Dim ImgString As String = Me.Parent.Resources.WriteIconIndex(absIconManager.Current.GetIconIndexFromLibraryForRow(row), enIconSize.Size32)
+                        Dim ImgString As String = Me.Parent.Resources.WriteIconIndex(absIconManager.Current.GetIconIndexFromLibraryForRow(row), enIconSize.Size32x32)
                         ' i counts only the visible columns of this row.
                         Dim i As Integer = 0
                         Using tr As New Tables.tagTr(_TBody)
@@ -235,7 +235,7 @@ Namespace Home.Manager
                                         Using td As New Tables.tagTh(tr, String.Empty, String.Empty, style)
                                             Dim sMacchina As String = proMakeMachineryFullName(row)
                                             If Not String.IsNullOrEmpty(sMacchina) Then
-                                                td.Tags.Append(sMacchina, enStringContent.HtmlEncoded)
+                                                td.Tags.Append(sMacchina, enStringContent.Dirty)
                                             End If
                                         End Using
                                     Else
@@ -246,9 +246,9 @@ Namespace Home.Manager
                                                 ' and are appended raw. Every other value is
                                                 ' HTML-encoded.
                                                 If TypeOf (obj) Is DateTime Then
-                                                    td.Tags.Append(BaseApp.Current.ThemeMan.ApplyApplicationDateFormat(CDate(obj), ApplicationUIElement.TableCell), enStringContent.Raw)
+                                                    td.Tags.Append(BaseApp.Current.ThemeMan.ApplyApplicationDateFormat(CDate(obj), ApplicationUIElement.TableCell), enStringContent.Clean)
                                                 Else
-                                                    td.Tags.Append(row(dcColumn).ToString, enStringContent.HtmlEncoded)
+                                                    td.Tags.Append(row(dcColumn).ToString, enStringContent.Dirty)
                                                 End If
                                             End If
                                         End Using
@@ -261,12 +261,12 @@ Namespace Home.Manager
                             Using td As New Tables.tagTd(tr)
                                 ' Each button gets its own delegate URL. The lambda captures the
                                 ' row of its own iteration, so proOpenItem opens that machine.
-                                Using btnOpen As New tagBsButton(enButtonType.Button, enBsButtonOptions.BtnSuccess, enBsButtonSizes.Full, td,
+                                Using btnOpen As New tagBsButton(enButtonType.button, enBsButtonOptions.btn_success, enBsButtonSizes.NOT_SET, td,
                                                     New clNavajoTagAttribute("onclick", tagButton.OnClickNavigateNavajo(Me.Parent.CreateDelegateURL(Of Object)(New NavigatingDelegateEventHandler(Of Object)(Sub(sender As clNavajoFakeWebServer, e As NavigatingDelegateCancelEventArgs(Of Object)) proOpenItem(row)), BaseApp.GetString("Apre l'elemento"))))
                                                     )
-                                    Using New tagGnFAwesome(enSymbolsAwesome.FolderOpen, btnOpen)
+                                    Using New tagGnFAwesome(enSymbolsAwesome.fa_folder_open, btnOpen)
                                     End Using
-                                    btnOpen.Tags.Append(BaseApp.GetString("Apri"), enStringContent.Raw)
+                                    btnOpen.Tags.Append(BaseApp.GetString("Apri"), enStringContent.Clean)
                                 End Using
                             End Using
 

@@ -41,7 +41,7 @@ Namespace Home.Manager
               sTemp = String.Format("SELECT COUNT (Progetto.GUID) FROM Progetto WHERE (Stato = 'CRE' OR Stato = 'INU') AND GUID IN ({0}) ", sbList.ToString())
             End If
 
-          Case enRuoliUtente.AmministratoreAzienda
+          Case enRuoliUtente.ResponsabileAzienda
             Dim sbList As System.Text.StringBuilder = proMakeList(11274)
             If (sbList IsNot Nothing) Then
               ' The granted GUIDs are matched against the owning company, so every CRE or INU
@@ -79,7 +79,7 @@ Namespace Home.Manager
               sWhere = String.Format(" (Progetto.Stato = 'CRE' OR Progetto.Stato = 'INU') AND Progetto.GUID IN ({0}) ", sbList.ToString())
             End If
 
-          Case enRuoliUtente.AmministratoreAzienda
+          Case enRuoliUtente.ResponsabileAzienda
             Dim sbList As System.Text.StringBuilder = proMakeList(11274)
             If (sbList IsNot Nothing) Then
               ' Here too the match is on GUIDP_Azienda, so the granted GUIDs list whole companies'
@@ -207,7 +207,7 @@ Namespace Home.Manager
         With New Tables.tagTElement(enTElement.tbody, cParentTag)
           For Each cDRow As DataRow In LoadedItems.Rows
             '-- Generate row gui --
-            Dim sImageIndex As String = Me.Parent.Resources.WriteIconIndex(Framework.UI.Icons.absIconManager.Current.GetIconIndexFromLibraryForRow(cDRow), Framework.UI.Icons.enIconSize.s32X32)
+            Dim sImageIndex As String = Me.Parent.Resources.WriteIconIndex(Framework.UI.Icons.absIconManager.Current.GetIconIndexFromLibraryForRow(cDRow), Framework.UI.Icons.enIconSize.Size32x32)
             Dim iColumnCounter As Integer = 0
             With New Tables.tagTr(cParentTag)
               With New Tables.tagTh(cParentTag)
@@ -227,7 +227,7 @@ Namespace Home.Manager
                   If (iColumnCounter = 0) Then
                     With New Tables.tagTh(cParentTag, String.Empty, String.Empty, sStyle)
                       If Not (cDRow.IsNull(cDCol)) Then
-                        .Tags.Append(cDRow(cDCol).ToString(), enStringContent.PlainText)
+                        .Tags.Append(cDRow(cDCol).ToString(), enStringContent.Dirty)
                       End If
                     End With
 
@@ -240,7 +240,7 @@ Namespace Home.Manager
                         If (TypeOf (oVal) Is Date) Then
                           .Tags.Append(BaseApp.Current.ThemeMan.ApplyApplicationDateFormat(oVal, Framework.UI.EasyRender.ApplicationUIElement.Grid))
                         Else
-                          .Tags.Append(cDRow(cDCol).ToString(), enStringContent.PlainText)
+                          .Tags.Append(cDRow(cDCol).ToString(), enStringContent.Dirty)
                         End If
                       End If
                     End With
@@ -252,8 +252,8 @@ Namespace Home.Manager
 
 
               With New Tables.tagTd(cParentTag)
-                With New Macchine.Web.Core.Bootstrap.Base.tagBsButton(enButtonType.Button, Macchine.Web.Core.Bootstrap.Core.Enums.enBsButtonOptions.Action, Macchine.Web.Core.Bootstrap.Core.Enums.enBsButtonSizes.xSmall, cParentTag, Me.Parent.CreateDelegateURL(Sub(sender As clNavajoFakeWebServer, e As NavigatingDelegateCancelEventArgs(Of Object)) Me.proOpenItem(cDRow), BaseApp.GetString("Apre l'elemento")))
-                  With New Gentelella.Base.tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.file_text_o, cParentTag)
+                With New Macchine.Web.Core.Bootstrap.Base.tagBsButton(enButtonType.button, Macchine.Web.Core.Bootstrap.Core.Enums.enBsButtonOptions.btn_primary, Macchine.Web.Core.Bootstrap.Core.Enums.enBsButtonSizes.xs_extrasmall, cParentTag, Me.Parent.CreateDelegateURL(Sub(sender As clNavajoFakeWebServer, e As NavigatingDelegateCancelEventArgs(Of Object)) Me.proOpenItem(cDRow), BaseApp.GetString("Apre l'elemento")))
+                  With New Gentelella.Base.tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fa_file_text_o, cParentTag)
                   End With
                   .Tags.Append(BaseApp.GetString("Apri"))
                 End With
@@ -274,11 +274,11 @@ Namespace Home.Manager
       Dim sbRes As System.Text.StringBuilder = Nothing
       Dim clAutorizzazione As clAutorizzazioneUtente = clUtente.CurrentUser.GetAuthorization(iAutID)
       Dim dAut As Dictionary(Of Guid, enValoreAutorizzazione)
-      If (clAutorizzazione IsNot Nothing AndAlso clAutorizzazione.Valore <> enValoreAutorizzazione.NessunPermesso) Then
+      If (clAutorizzazione IsNot Nothing AndAlso clAutorizzazione.Valore <> enValoreAutorizzazione.Nessuno) Then
         dAut = clAutorizzazione.GetGUIDDictionary()
         If (dAut IsNot Nothing AndAlso dAut.Count > 0) Then
           For Each cValue In dAut
-            If (cValue.Value = enValoreAutorizzazione.TuttiIPermessi) Then
+            If (cValue.Value = enValoreAutorizzazione.LetturaScrittura) Then
               If (sbRes Is Nothing) Then
                 sbRes = New System.Text.StringBuilder(String.Format("'{0}'", cValue.Key.ToString()))
               Else

@@ -93,11 +93,11 @@ Namespace Home.Print
         ' Example key: print.engine.<guid>.selected.job. Print pages with the same Guid share one
         ' selected job.
         Dim sKey As String = String.Format("print.engine.{0}.selected.job", Me.Guid.ToString())
-        Return BaseApp.Current.GetPage(Of pageHome).Library(sKey)
+        Return Me.Parent.Library(sKey)
       End Get
       Protected Set(value As clPrintJob)
         Dim sKey As String = String.Format("print.engine.{0}.selected.job", Me.Guid.ToString())
-        BaseApp.Current.GetPage(Of pageHome).Library(sKey) = value
+        Me.Parent.Library(sKey) = value
       End Set
     End Property
 

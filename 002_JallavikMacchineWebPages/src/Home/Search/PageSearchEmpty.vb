@@ -61,11 +61,11 @@ Namespace Home.Search
                     Using ctrlPrompt As New tagP(modalDialogConfirm.Body, String.Empty, "confirmActionModalPrompt")
                         ' Placeholder text only. The script below replaces it each time the dialog
                         ' opens.
-                        ctrlPrompt.Tags.Append(String.Concat(BaseApp.GetString("Sei sicuro di voler interrompere la ricerca"), " '<null>'?"), enStringContent.Text_Plain)
+                        ctrlPrompt.Tags.Append(String.Concat(BaseApp.GetString("Sei sicuro di voler interrompere la ricerca"), " '<null>'?"), enStringContent.Dirty)
                     End Using
                     ' 
-                    modalDialogConfirm.Body.Tags.Append("<form>", enStringContent.Text_HTML)
-                    modalDialogConfirm.Body.Tags.Append("</form>", enStringContent.Text_HTML)
+                    modalDialogConfirm.Body.Tags.Append("<form>", enStringContent.Clean)
+                    modalDialogConfirm.Body.Tags.Append("</form>", enStringContent.Clean)
                     ' 
                     ' Pulsanti
                     ' 

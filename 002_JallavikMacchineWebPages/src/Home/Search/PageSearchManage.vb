@@ -106,11 +106,11 @@ Namespace Home.Search
                                 If srchMgr.StopSearchTask(RequestName) Then
                                     ' A successful stop shows a green check alert. A failed stop
                                     ' shows an error alert with an exclamation icon.
-                                    divAlert = New tagBsDivAlert(enBsAlertOptions.success)
+                                    divAlert = New tagBsDivAlert(enBsAlertOptions.alert_success)
                                     fntAwesome = New tagGnFAwesome(enSymbolsAwesome.fa_check_circle)
                                     strWrapContent = BaseApp.GetString("La ricerca è stata annullata dall'utente.")
                                 Else
-                                    divAlert = New tagBsDivAlert(enBsAlertOptions.error)
+                                    divAlert = New tagBsDivAlert(enBsAlertOptions.alert_danger)
                                     fntAwesome = New tagGnFAwesome(enSymbolsAwesome.fa_exclamation_circle)
                                     strWrapContent = BaseApp.GetString("Impossibile interrompere la ricerca specificata.")
                                 End If
@@ -143,12 +143,12 @@ Namespace Home.Search
                                 'Si procede all'annullamento della ricerca
                                 If srchMgr.DeleteSearchTask(RequestName) Then
                                     ' Same alert layout as "stop", with the deletion messages.
-                                    divAlert = New tagBsDivAlert(enBsAlertOptions.success)
+                                    divAlert = New tagBsDivAlert(enBsAlertOptions.alert_success)
                                     fntAwesome = New tagGnFAwesome(enSymbolsAwesome.fa_check_circle)
 
                                     strWrapContent = BaseApp.GetString("La ricerca è stata eliminata dall'utente.")
                                 Else
-                                    divAlert = New tagBsDivAlert(enBsAlertOptions.error)
+                                    divAlert = New tagBsDivAlert(enBsAlertOptions.alert_danger)
                                     fntAwesome = New tagGnFAwesome(enSymbolsAwesome.fa_exclamation_circle)
                                     strWrapContent = BaseApp.GetString("Impossibile rimuovere la ricerca specificata.")
                                 End If

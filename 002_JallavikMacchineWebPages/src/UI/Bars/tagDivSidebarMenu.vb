@@ -30,6 +30,7 @@ Namespace UI.Bars
 		Inherits tagDiv
 		Private lisMenuLinkArguments As List (Of String)
 		Private cEngine As clNavajoFakeWebServer
+		Private tableMenuLayout As DataTable
 
 		Public Overridable Property MenuLinkArguments() As List(Of String)
 			Get
@@ -199,7 +200,7 @@ Namespace UI.Bars
 					
 					' An enabled row without Tag still gets an anchor, just without a URL. A
 					' disabled row gets its text directly in the list item.
-					Dim uLinkTo As Uri = If (String.IsNullOrEmpty (sLink), Nothing, Me.Engine.CreateDomainURL (Me.proFormatMenuLink( sLink), sTTip))
+					Dim uLinkTo As System.Uri = If (String.IsNullOrEmpty (sLink), Nothing, Me.Engine.CreateDomainURL (Me.proFormatMenuLink( sLink), sTTip))
 					
 					If (Not uLinkTo Is Nothing) Then 
 						cA = New tagA (uLinkTo, cLI)

@@ -208,7 +208,7 @@ Partial Public Class tagNavTopNavigation
         Dim tagMenuToggle As New tagA(tagContainer, String.Empty, "menu_toggle")
 
         ' Icona del toggle
-        Dim tagMenuIcon As New tagGnFAwesome(enSymbolsAwesome.fa_bars, tagMenuToggle)
+        Dim tagMenuIcon As New tagGnFAwesome(enSymbolsAwesome.fa_navicon, tagMenuToggle)
 
         ' Aggiunge il container ai tags
         Me.Tags.Add(tagContainer)
@@ -368,7 +368,7 @@ Partial Public Class tagNavTopNavigation
         Dim tagA = New tagA("user-profile dropdown-toggle", New clNavajoTagAttribute("aria-expanded", "false"),
                             New clNavajoTagAttribute("data-toggle", "dropdown"), New clNavajoTagAttribute("href", "javascript:;"))
 
-        Dim tagSymbol As New tagGnFAwesome(enSymbolsAwesome.fa_angle_down, enFStyle.Descriptive)
+        Dim tagSymbol As New tagGnFAwesome(enSymbolsAwesome.fa_angle_down, enFStyle.Small)
 
         Dim tagAvatar As New DynamicValueProviderEventHandler(AddressOf user_avatar_Provider)
 
@@ -569,12 +569,12 @@ Partial Public Class tagNavTopNavigation
 
                             Dim tagA As New tagA(cEngine.CreateRedirectURL(sLink))
 
-                            Dim tagIcon As New tagBsFGlyphicon(enBsGlyphicon.link, "pull-right")
+                            Dim tagIcon As New tagBsFGlyphicon(enBsGlyphicon.glyphicon_link, "pull-right")
 
                             tagA.Tags.Add(tagIcon)
                             ' The text is encoded before it is written, while the link goes
                             ' through CreateRedirectURL.
-                            tagA.Tags.Append(sToken, enStringContent.Encode)
+                            tagA.Tags.Append(sToken, enStringContent.Dirty)
 
                             tagLi.Tags.Add(tagA)
 
@@ -626,9 +626,9 @@ Partial Public Class tagNavTopNavigation
 
         Get
 
-            ' The getter always reports InnerTML whatever was set, and the setter ignores its
+            ' The getter always reports Dynamic whatever was set, and the setter ignores its
             ' value, so the bar is always rendered in Inner mode.
-            Return enTagRenderMode.InnerTML
+            Return enTagRenderMode.Dynamic
 
         End Get
         Set(ByVal Value As enTagRenderMode)
@@ -636,7 +636,7 @@ Partial Public Class tagNavTopNavigation
             ' Override dell'implementazione interna
 
             ' Forza la navigazione in modalità Inner
-            MyBase.RenderMode = enTagRenderMode.InnerTML
+            MyBase.RenderMode = enTagRenderMode.Dynamic
 
         End Set
 
@@ -835,7 +835,7 @@ Partial Public Class tagNavTopNavigation
 
                 Dim tagDetailsDiv As New tagDiv("text-center")
 
-                Dim tagDetails As New tagF(enFStyle.Descriptive)
+                Dim tagDetails As New tagF(enFStyle.Small)
 
                 Dim tagRefreshIcon As New tagGnFAwesome(enSymbolsAwesome.fa_refresh)
 
@@ -859,7 +859,7 @@ Partial Public Class tagNavTopNavigation
 
                 Dim tagDetails As New tagA(uUri)
 
-                Dim tagDetailsInfo As New tagF(enFStyle.Descriptive)
+                Dim tagDetailsInfo As New tagF(enFStyle.Small)
 
                 Dim tagRefreshIcon As New tagGnFAwesome(enSymbolsAwesome.fa_chevron_circle_right)
 
@@ -894,7 +894,7 @@ Partial Public Class tagNavTopNavigation
 
                 cCollection = New clNavajoTagCollection
 
-                cCollection.AddRange(cTags.ToArray())
+                cCollection.AddRange(cTags.ToArray(), False)
 
                 ' Aggiorna la referenza
                 e.Value = cCollection
@@ -953,13 +953,13 @@ Partial Public Class tagNavTopNavigation
             Dim tagLogout As New tagA(cEngine.CreateBridgeURLForPublicMethodInSharedProperty("Jallavik.Framework.Users.clUtente", NameOf(clUtente.CurrentUser), NameOf(clUtente.Logout),
                                                                                              BaseApp.GetString("Cambia utente")))
 
-            Dim tagIcon As New tagBsFGlyphicon(enBsGlyphicon.edit, "pull-right")
+            Dim tagIcon As New tagBsFGlyphicon(enBsGlyphicon.glyphicon_edit, "pull-right")
 
-            Dim tagHomeIcon As New tagBsFGlyphicon(enBsGlyphicon.wrench, "pull-right")
+            Dim tagHomeIcon As New tagBsFGlyphicon(enBsGlyphicon.glyphicon_wrench, "pull-right")
 
-            Dim tagHelpIcon As New tagBsFGlyphicon(enBsGlyphicon.question_sign, "pull-right")
+            Dim tagHelpIcon As New tagBsFGlyphicon(enBsGlyphicon.glyphicon_question_sign, "pull-right")
 
-            Dim tagExitIcon As New tagBsFGlyphicon(enBsGlyphicon.off, "pull-right")
+            Dim tagExitIcon As New tagBsFGlyphicon(enBsGlyphicon.glyphicon_off, "pull-right")
 
             tagInfo.Tags.Add(tagIcon)
             tagInfo.Tags.Append(BaseApp.GetString("Proprietà dell'utente"))
@@ -1014,7 +1014,7 @@ Partial Public Class tagNavTopNavigation
 
                 cCollection = New clNavajoTagCollection
 
-                cCollection.AddRange(cTags.ToArray())
+                cCollection.AddRange(cTags.ToArray(), False)
 
                 ' Aggiorna la referenza
                 e.Value = cCollection

@@ -83,7 +83,7 @@ Namespace UI.Base
 					End If
 
 					If Not String.IsNullOrEmpty(sIconImage) Then
-						Dim tagF As New tagF(enFStyle.Icon, sIconImage)
+						Dim tagF As New tagF(enFStyle.Italic, sIconImage)
 
 						If tagA IsNot Nothing Then
 							tagA.Tags.Add(tagF)
@@ -96,7 +96,7 @@ Namespace UI.Base
 						If tagA IsNot Nothing Then
 							' The spaces separate the text from the icon and the badge, for
 							' example "Print" becomes " Print ".
-							tagA.Tags.Append(String.Format(" {0} ", sText), enStringContent.None)
+							tagA.Tags.Append(String.Format(" {0} ", sText), enStringContent.Clean)
 
 							' The extra tag, such as a badge, is only added when the entry has
 							' text.
@@ -104,7 +104,7 @@ Namespace UI.Base
 								tagA.Tags.Add(tagAdditional)
 							End If
 						Else
-							Me.Tags.Append(String.Format(" {0} ", sText), enStringContent.None)
+							Me.Tags.Append(String.Format(" {0} ", sText), enStringContent.Clean)
 
 							If tagAdditional IsNot Nothing Then
 								Me.Tags.Add(tagAdditional)
@@ -116,7 +116,7 @@ Namespace UI.Base
 					' A non-empty AppendLayout marks an entry with children, shown by a down
 					' chevron after the text.
 					If Not String.IsNullOrEmpty(sAppendLayout) Then
-						Dim tagFAwesome As New tagGnFAwesome(enSymbolsAwesome.fa_chevron_down, enFStyle.None)
+						Dim tagFAwesome As New tagGnFAwesome(enSymbolsAwesome.fa_chevron_down, enFStyle.Italic)
 
 						If tagA IsNot Nothing Then
 							tagA.Tags.Add(tagFAwesome)
@@ -264,14 +264,14 @@ Namespace UI.Base
 				Dim urlManageSearch As System.Uri = SidebarMenu.Engine.CreateDomainURL("/home/search/manage.html", BaseApp.GetString("Gestione delle ricerche in corso o effettuate"))
 				Dim tagAMain As New tagA(Me)
 				Dim tagFASearch As New tagGnFAwesome(enSymbolsAwesome.fa_search, tagAMain)
-				tagAMain.Tags.Append(String.Format(" {0} ", BaseApp.GetString("Ricerche")), enStringContent.None)
+				tagAMain.Tags.Append(String.Format(" {0} ", BaseApp.GetString("Ricerche")), enStringContent.Clean)
 				tagAMain.Tags.Add(TagMainBadge)
-				Dim tagFAChevron As New tagGnFAwesome(enSymbolsAwesome.fa_chevron_down, enFStyle.None, tagAMain)
+				Dim tagFAChevron As New tagGnFAwesome(enSymbolsAwesome.fa_chevron_down, enFStyle.Italic, tagAMain)
 				Dim tagUlMain As New tagUl(Me, "nav child_menu")
 				Dim tagLiBase As New tagLi(tagUlMain)
 				Dim tagABase As New tagA(urlManageSearch, tagLiBase)
 
-				tagABase.Tags.Append(BaseApp.GetString("Gestione ricerche"), enStringContent.None)
+				tagABase.Tags.Append(BaseApp.GetString("Gestione ricerche"), enStringContent.Clean)
 
 				Dim objSearchesArray As Object = SidebarMenu.Engine.Library("search.array")
 				If objSearchesArray IsNot Nothing AndAlso TypeOf (objSearchesArray) Is ArrayList Then
@@ -300,7 +300,7 @@ Namespace UI.Base
 
 							' Searched text is escaped here, while layout text elsewhere in this
 							' file is appended as is.
-							tagASearch.Tags.Append(srcSearch.SearchedText, enStringContent.Escape)
+							tagASearch.Tags.Append(srcSearch.SearchedText, enStringContent.Dirty)
 							tagASearch.Tags.Add(tagBadge)
 
 							iReturnValue += 1

@@ -82,7 +82,7 @@ Namespace UI.Controls
 			Using oP As New tagP(Me)
 				' Only the user's "CI" value is appended Encoded, so any markup characters in it
 				' are escaped. The surrounding text comes from BaseApp.GetStringFormat.
-				oP.Tags.Append(BaseApp.GetStringFormat("Ciao {0}! Per poter lavorare col software occorre inserire almeno un'azienda, un progetto e una macchina.", clUtente.CurrentUser.Campi("CI")), enStringContent.Encoded)
+				oP.Tags.Append(BaseApp.GetStringFormat("Ciao {0}! Per poter lavorare col software occorre inserire almeno un'azienda, un progetto e una macchina.", clUtente.CurrentUser.Campi("CI")), enStringContent.Dirty)
 				oP.Tags.AppendLine()
 				oP.Tags.Append(BaseApp.GetString("Fai click sul pulsante seguente per iniziare con la tua prima azienda."))
 
@@ -92,9 +92,9 @@ Namespace UI.Controls
 									{"sObject", "Azienda"}
 								})
 
-				Using oButton As New tagBsButton(enButtonType.Submit, enBsButtonOptions.JustifyCenter, enBsButtonSizes.Large, Me,
+				Using oButton As New tagBsButton(enButtonType.submit, enBsButtonOptions.btn_primary, enBsButtonSizes.lg_large, Me,
 			                        New clNavajoTagAttribute("onclick", tagButton.OnClickNavigateNavajo(oUriOpenPro)))
-					Using oIcon As New Gentelella.Base.tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fasPlus, oButton)
+					Using oIcon As New Gentelella.Base.tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fa_plus, oButton)
 					End Using
 					oButton.Tags.Append(BaseApp.GetString("Aggiungi nuova azienda"))
 				End Using
@@ -123,9 +123,9 @@ Namespace UI.Controls
 									{"sObject", "Progetto"}
 								})
 
-				Using oButton As New tagBsButton(enButtonType.Submit, enBsButtonOptions.JustifyCenter, enBsButtonSizes.Large, Me,
+				Using oButton As New tagBsButton(enButtonType.submit, enBsButtonOptions.btn_primary, enBsButtonSizes.lg_large, Me,
 			                        New clNavajoTagAttribute("onclick", tagButton.OnClickNavigateNavajo(oUriOpenPro)))
-					Using oIcon As New Gentelella.Base.tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fasPlus, oButton)
+					Using oIcon As New Gentelella.Base.tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fa_plus, oButton)
 					End Using
 					oButton.Tags.Append(BaseApp.GetString("Aggiungi nuovo progetto"))
 				End Using
@@ -154,9 +154,9 @@ Namespace UI.Controls
 									{"sObject", "Macchina"}
 								})
 
-				Using oButton As New tagBsButton(enButtonType.Submit, enBsButtonOptions.JustifyCenter, enBsButtonSizes.Large, Me,
+				Using oButton As New tagBsButton(enButtonType.submit, enBsButtonOptions.btn_primary, enBsButtonSizes.lg_large, Me,
 			                        New clNavajoTagAttribute("onclick", tagButton.OnClickNavigateNavajo(oUriOpenPro)))
-					Using oIcon As New Gentelella.Base.tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fasPlus, oButton)
+					Using oIcon As New Gentelella.Base.tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fa_plus, oButton)
 					End Using
 					oButton.Tags.Append(BaseApp.GetString("Aggiungi nuova macchina"))
 				End Using
@@ -256,13 +256,13 @@ Namespace UI.Controls
 
 					If Me.tagHHeader Is Nothing Then
 						Me.tagHHeader = New tagH(2)
-						Me.tagHHeader.Tags.Append(Me.sHeader, enStringContent.Encoded)
+						Me.tagHHeader.Tags.Append(Me.sHeader, enStringContent.Dirty)
 						Me.ProfileInfo.Tags.Add(Me.tagHHeader)
 					Else
 						' The heading holds a single text child, which is replaced with the new
 						' encoded header.
 						Me.tagHHeader.Tags.RemoveAt(0)
-						Me.tagHHeader.Tags.Append(Me.sHeader, enStringContent.Encoded)
+						Me.tagHHeader.Tags.Append(Me.sHeader, enStringContent.Dirty)
 					End If
 
 				Else
@@ -283,11 +283,11 @@ Namespace UI.Controls
 
 					If Me.tagSpanSmall Is Nothing Then
 						Me.tagSpanSmall = New tagSpan
-						Me.tagSpanSmall.Tags.Append(Me.sSmall, enStringContent.Encoded)
+						Me.tagSpanSmall.Tags.Append(Me.sSmall, enStringContent.Dirty)
 						Me.ProfileInfo.Tags.Add(Me.tagSpanSmall)
 					Else
 						Me.tagSpanSmall.Tags.RemoveAt(0)
-						Me.tagSpanSmall.Tags.Append(Me.sSmall, enStringContent.Encoded)
+						Me.tagSpanSmall.Tags.Append(Me.sSmall, enStringContent.Dirty)
 					End If
 
 				Else
@@ -307,7 +307,7 @@ Namespace UI.Controls
 				If Not String.IsNullOrEmpty(Me.sImageSrc) Then
 
 					If Me.tagImgIcon Is Nothing Then
-						Me.tagImgIcon = New tagBsImg(enBsImgShapes.Circle, Me.sImageSrc, "User Icon", "profile_img")
+						Me.tagImgIcon = New tagBsImg(enBsImgShapes.img_circle, Me.sImageSrc, "User Icon", "profile_img")
 						Me.ProfilePic.Tags.Add(Me.tagImgIcon)
 					Else
 						' The attributes are rebuilt rather than edited, and only src and alt are
@@ -363,7 +363,7 @@ Namespace UI.Controls
 
 			If Not String.IsNullOrEmpty(Me.ImageSrc) Then
 				Me.tagDivProfilePic = New tagDiv("profile_pic")
-				Me.tagImgIcon = New tagBsImg(enBsImgShapes.Circle, Me.ImageSrc, "User Icon", "profile_img")
+				Me.tagImgIcon = New tagBsImg(enBsImgShapes.img_circle, Me.ImageSrc, "User Icon", "profile_img")
 				Me.tagDivProfilePic.Tags.Add(Me.tagImgIcon)
 				Me.Tags.Add(Me.tagDivProfilePic)
 			End If
@@ -378,13 +378,13 @@ Namespace UI.Controls
 
 				If Not String.IsNullOrEmpty(Me.Header) Then
 					Me.tagHHeader = New tagH(2)
-					Me.tagHHeader.Tags.Append(Me.sHeader, enStringContent.Encoded)
+					Me.tagHHeader.Tags.Append(Me.sHeader, enStringContent.Dirty)
 					Me.tagDivProfileInfo.Tags.Add(Me.tagHHeader)
 				End If
 
 				If Not String.IsNullOrEmpty(Me.Small) Then
 					Me.tagSpanSmall = New tagSpan
-					Me.tagSpanSmall.Tags.Append(Me.sSmall, enStringContent.Encoded)
+					Me.tagSpanSmall.Tags.Append(Me.sSmall, enStringContent.Dirty)
 					Me.tagDivProfileInfo.Tags.Add(Me.tagSpanSmall)
 				End If
 

@@ -248,7 +248,7 @@ Public Overridable Property CanExport() As Boolean
  ''' <value></value>
  ''' <returns></returns>
  ''' <remarks></remarks>
-Public Overridable Property IsAllowedExportFormat(ByVal iFormatType As ExportFormatType) As Boolean
+Default Public Overridable Property IsAllowedExportFormat(ByVal iFormatType As ExportFormatType) As Boolean
   Get
    Dim boResult As Boolean = Me.CanExport Or Me.CanSaveOnDatabase
    If (boResult _
@@ -683,7 +683,7 @@ Public Overridable Function StartExportJob(ByVal cMachinery As clPrintMachinery,
    End If
    '
    '
-   intResult = cEng.RebuildPrintReportQueueOperationState(iCurrentOperation, enPrintReportState.Ready)
+   intResult = cEng.RebuildPrintReportQueueOperationState(iCurrentOperation, enPrintReportState.InQueue)
    '
   Catch ex As Exception
 
@@ -713,7 +713,7 @@ Public Overridable Function StartExportJob(ByVal cMachinery As clPrintMachinery,
      Dim cJob As clPrintJob = cEng.CurrentJob
      If (cJob.Machineries.Contains(cMachinery)) Then
       cJob.Machineries.Remove(cMachinery)
-      intResult = cEng.RebuildPrintReportQueueOperationState(cMachinery, iCurrentOperation, enPrintReportState.Ready)
+      intResult = cEng.RebuildPrintReportQueueOperationState(cMachinery, iCurrentOperation, enPrintReportState.InQueue)
      End If
     End If
     '
@@ -733,7 +733,7 @@ Public Overridable Function StartExportJob(ByVal cMachinery As clPrintMachinery,
      '
     End If
     '
-    intResult = cEng.RebuildPrintReportQueueOperationState(cMachinery, iCurrentOperation, enPrintReportState.Ready)
+    intResult = cEng.RebuildPrintReportQueueOperationState(cMachinery, iCurrentOperation, enPrintReportState.InQueue)
     '
    End If
    '
@@ -878,7 +878,7 @@ Protected Overridable Function proGetCurrentPrintPageParametersAndType() As Tupl
   '
   Try
    '
-   Dim uriURL As Uri = Me.Parent.Chronology.CurrentURL
+   Dim uriURL As System.Uri = Me.Parent.Chronology.CurrentURL
    If (uriURL IsNot Nothing _
     AndAlso
     Not (String.IsNullOrEmpty(uriURL.Query))

@@ -87,7 +87,7 @@ Namespace UI.Managers
                 Dim cCurr As CEMApp = BaseApp(Of CEMApp).Current
 
                 Dim cEngine As absSearchEngine
-                If cCurr.SearchScope = CEMApp.enSearchScope.ModuliConsumer Then
+                If cCurr.SearchScope = CEMApp.enSearchScope.CurrentDocument Then
                     cEngine = New clDataSetSearchEngine(cCurr.SearchConsumer.ConsumerDataSource, sName)
                 Else
                     cEngine = New clSQLSearchEngine(BaseApp.Current.ConnectionMan.MyConnection("clSQLSearchEngine").ConnectionString, sName)
@@ -98,7 +98,7 @@ Namespace UI.Managers
                 cEngine.SearchedText = If(String.IsNullOrEmpty(sSearchQuery), cCurr.SearchQuery, sSearchQuery)
                 ' Table criteria apply only in Tabelle scope. With no tables, GetSearchScopeDS
                 ' reports the whole database.
-                If cCurr.SearchScope = CEMApp.enSearchScope.Tabelle AndAlso cCurr.SearchTableList IsNot Nothing AndAlso cCurr.SearchTableList.Count > 0 Then
+                If cCurr.SearchScope = CEMApp.enSearchScope.TableSelection AndAlso cCurr.SearchTableList IsNot Nothing AndAlso cCurr.SearchTableList.Count > 0 Then
                     For Each sTable As String In cCurr.SearchTableList
                         cEngine.CriteriaTables.Add(sTable)
                     Next
@@ -312,7 +312,7 @@ Namespace UI.Managers
         Protected Overridable Function proGetCurrentResultPageParameters() As Tuple(Of String, Integer, String)
             Dim cResult As Tuple(Of String, Integer, String) = Nothing
             Try
-                Dim uri As Uri = Parent.Chronology.CurrentURL
+                Dim uri As System.Uri = Parent.Chronology.CurrentURL
                 If uri IsNot Nothing AndAlso Not String.IsNullOrEmpty(uri.Query) AndAlso uri.LocalPath = "/home/search/results.html" Then
                     Dim dicQuery As Dictionary(Of String, String) = Parent.GetURLQueryParameters(uri.Query)
                     If dicQuery IsNot Nothing Then
@@ -446,7 +446,7 @@ Namespace UI.Managers
                 If rowVRScheda Is Nothing Then
                     Dim cDTOData As IDataObject(Of DataSet) = dtFactory.Create(Of DataSet)("docFTVRScheda")
                     Using cParams As New DataObjectCommand("GetScheda", gGUIDScheda, {"docFTVRScheda", "Statistiche"})
-                        cParams.KeyType = enKeyType.Guid
+                        cParams.KeyType = enKeyType.Item
                         ' ClearBeforeFill is off so the fill adds to dsData instead of emptying
                         ' the table first.
                         cParams.LoadParameters("docFTVRScheda").ClearBeforeFill = False
@@ -478,7 +478,7 @@ Namespace UI.Managers
                 If rowSchedaAR Is Nothing Then
                     Dim cDTOData As IDataObject(Of DataSet) = dtFactory.Create(Of DataSet)("docFTVRSchedaAR")
                     Using cParams As New DataObjectCommand("GetAR", gGUIDAR, {"docFTVRSchedaAR", "Statistiche"})
-                        cParams.KeyType = enKeyType.Guid
+                        cParams.KeyType = enKeyType.Item
                         cParams.LoadParameters("docFTVRSchedaAR").ClearBeforeFill = False
                         cDTOData.Fill(dsData, cParams)
                     End Using
@@ -515,7 +515,7 @@ Namespace UI.Managers
                 Catch ex As Exception
                     ' Ha un'eccezzione, lo blocco e chiedo di fermare il task!
                     e.Cancel = True
-                    cEngine.RunningState = enSearchEngineRunningState.StoppedError
+                    cEngine.RunningState = enSearchEngineRunningState.EndedWithExceptions
                 Finally
                     RemoveHandler cEngine.AppendingResult, AddressOf Me.SearchEngine_AppendingResult
                     RemoveHandler cEngine.AppendingResultCount, AddressOf Me.SearchEngine_AppendingResultCount
@@ -528,11 +528,11 @@ Namespace UI.Managers
                     ' management page.
                     If params IsNot Nothing AndAlso params.Item1 = cEngine.Name Then
                         ' E' la stessa che sto visualizzando, valuto se deve essere ricaricata in base allo stato!
-                        If cEngine.RunningState = enSearchEngineRunningState.StoppedOK Then
+                        If cEngine.RunningState = enSearchEngineRunningState.Ended Then
                             Parent.ReloadCurrentPage()
                         End If
                     Else
-                        Dim uri As Uri = Parent.Chronology.CurrentURL
+                        Dim uri As System.Uri = Parent.Chronology.CurrentURL
                         If uri IsNot Nothing AndAlso uri.LocalPath = "/home/search/manage.html" Then
                             ' Se mi trovo nella pagina di data-bound, aggiorna i nodi!
                             Parent.ReloadCurrentPage()
@@ -554,7 +554,7 @@ Namespace UI.Managers
                 Try
                     ' Intercetta la modifica dell'indicatore di progresso
                     ' e lo forza nella pagina di ricerca avanzata
-                    Dim uri As Uri = Parent.Chronology.CurrentURL
+                    Dim uri As System.Uri = Parent.Chronology.CurrentURL
 
                     Dim cEngine As absSearchEngine = CType(sender, absSearchEngine)
 
@@ -668,7 +668,7 @@ Namespace UI.Managers
                                     cTask.ReportProgress(7, cCode.ToString())
                                 End If
                             Else
-                                Dim uri As Uri = Parent.Chronology.CurrentURL
+                                Dim uri As System.Uri = Parent.Chronology.CurrentURL
                                 If uri IsNot Nothing AndAlso uri.LocalPath = "/home/search/manage.html" Then
                                     If iCount = 1 Then
                                         cTask.ReportProgress(1, BaseApp.GetString("Un elemento trovato"))
@@ -716,13 +716,13 @@ Namespace UI.Managers
                 Catch ex As Exception
                     ' Nessuna gestione dell'errore
                 Finally
-                    ' During Finalizing only the append handlers are dropped, so the indicator can
+                    ' During Aborting only the append handlers are dropped, so the indicator can
                     ' still update. The ElseIf relies on every stopped state sorting at or after
-                    ' StoppedOK in the enum.
-                    If cEngine.RunningState = enSearchEngineRunningState.Finalizing Then
+                    ' Ended in the enum.
+                    If cEngine.RunningState = enSearchEngineRunningState.Aborting Then
                         RemoveHandler cEngine.AppendingResult, AddressOf Me.SearchEngine_AppendingResult
                         RemoveHandler cEngine.AppendingResultCount, AddressOf Me.SearchEngine_AppendingResultCount
-                    ElseIf cEngine.RunningState >= enSearchEngineRunningState.StoppedOK Then
+                    ElseIf cEngine.RunningState >= enSearchEngineRunningState.Ended Then
                         RemoveHandler cEngine.AppendingResult, AddressOf Me.SearchEngine_AppendingResult
                         RemoveHandler cEngine.AppendingResultCount, AddressOf Me.SearchEngine_AppendingResultCount
                         RemoveHandler cEngine.ChangingIndicate, AddressOf Me.SearchEngine_ChangingIndicate

@@ -67,9 +67,9 @@ Namespace UI.Panels
                                                                  String.Empty))
                             Using aTab As New tagBsATab(liTab, sSession)
                                 If sSession = sThisMachine Then
-                                    aTab.Tags.Append(BaseApp.GetStringFormat("Questo computer ('{0}')", sSession), enStringContent.Text)
+                                    aTab.Tags.Append(BaseApp.GetStringFormat("Questo computer ('{0}')", sSession), enStringContent.Dirty)
                                 Else
-                                    aTab.Tags.Append(sSession, enStringContent.Text)
+                                    aTab.Tags.Append(sSession, enStringContent.Dirty)
                                 End If
                             End Using
                         End Using
@@ -137,7 +137,7 @@ Namespace UI.Panels
                                 Using thNum As New Tables.tagTh(trH)
                                     thNum.Tags.Append("#")
                                 End Using
-                                Using thSection As New Tables.tagTh(trH, , , "width: 100%")
+                                Using thSection As New Tables.tagTh(trH, String.Empty, String.Empty, "width: 100%")
                                     thSection.Tags.Append(BaseApp.GetString("Finestra"))
                                 End Using
                                 Using New Tables.tagTh(trH)
@@ -162,23 +162,23 @@ Namespace UI.Panels
                                         thNum.Tags.Append(x.ToString)
                                     End Using
 
-                                    Using tdName As New Tables.tagTd(trB, , , "width: 100%")
+                                    Using tdName As New Tables.tagTd(trB, String.Empty, String.Empty, "width: 100%")
                                         ' A null Text leaves the name cell empty, but the row is
                                         ' still listed and can still be opened.
                                         If Not dr.IsNull("Text") Then
-                                            tdName.Tags.Append(dr("Text").ToString, enStringContent.Text)
+                                            tdName.Tags.Append(dr("Text").ToString, enStringContent.Dirty)
                                         End If
                                     End Using
 
                                     Using tdButtons As New Tables.tagTd(trB)
                                         ' The per-row button passes both sName and gGUID, so the
                                         ' handler restores only this window.
-                                        Using buttonRestore As New tagBsButton(enButtonType.Genericbutton,
-                                                                                enBsButtonOptions.Obutton_simple_widebar,
-                                                                                enBsButtonSizes._btn_xs,
+                                        Using buttonRestore As New tagBsButton(enButtonType.button,
+                                                                                enBsButtonOptions.btn_default,
+                                                                                enBsButtonSizes.xs_extrasmall,
                                                                                 tdButtons,
                                                                                 New clNavajoTagAttribute("onclick", tagButton.OnClickNavigateNavajo(cEngine.CreateDelegateURL(Of Object)(AddressOf WinManager_RestorePreviousUserSessionOrContent, BaseApp.GetString("Ricarica contenuto sessione di lavoro precedente"), New clDictionaryResolver From {{"sName", sSessionName}, {"gGUID", rowGuid.ToString}}))))
-                                            Using New tagGnFAwesome(enSymbolsAwesome.folder_open, buttonRestore)
+                                            Using New tagGnFAwesome(enSymbolsAwesome.fa_folder_open, buttonRestore)
 
                                             End Using
 
@@ -193,20 +193,20 @@ Namespace UI.Panels
 
                     ' The whole-session button passes only sName. The missing gGUID is what sends
                     ' the handler down the full-restore path.
-                    Using buttonRestore As New tagBsButton(enButtonType.Genericbutton,
-                                                           enBsButtonOptions.Obutton_simple_widebar,
-                                                           enBsButtonSizes._btn_lg,
+                    Using buttonRestore As New tagBsButton(enButtonType.button,
+                                                           enBsButtonOptions.btn_default,
+                                                           enBsButtonSizes.lg_large,
                                                            tagDivTabPane,
                                                            String.Empty, String.Empty, "width:100%; white-space: normal;",
                                                            New clNavajoTagAttribute("onclick", tagButton.OnClickNavigateNavajo(cEngine.CreateDelegateURL(Of Object)(AddressOf WinManager_RestorePreviousUserSessionOrContent, BaseApp.GetString("Ricarica sessione di lavoro precedente"), New clDictionaryResolver From {{"sName", sSessionName}}))))
-                        Using New tagGnFAwesome(enSymbolsAwesome.desktop, buttonRestore)
+                        Using New tagGnFAwesome(enSymbolsAwesome.fa_desktop, buttonRestore)
                         End Using
 
                         buttonRestore.Tags.Append(BaseApp.GetStringFormat("Ricarica sessione di lavoro precedente '{0}'", sSessionName))
                     End Using
                 Else
                     Using paragraph As New tagP(tagDivTabPane)
-                        Using New tagGnFAwesome(enSymbolsAwesome.exclamation_circle, paragraph)
+                        Using New tagGnFAwesome(enSymbolsAwesome.fa_exclamation_circle, paragraph)
                         End Using
                         paragraph.Tags.Append(BaseApp.GetStringFormat("La sessione di lavoro del computer '{0}' salvata {1} non contiene finestre.",
                                                                 sSessionName,

@@ -60,7 +60,7 @@ Namespace UI.Panels
         ''' <summary>
         ''' A row is always added, even when the label or value is empty. In a thead both cells are
         ''' th; elsewhere the value goes in a td. Only the value is appended as
-        ''' enStringContent.Text.
+        ''' enStringContent.Dirty.
         ''' </summary>
         Protected Overridable Sub proAppendTableRow(ByRef table As tagTElement, sField As String, sValue As String)
             Using tr As New tagTr(table)
@@ -73,13 +73,13 @@ Namespace UI.Panels
                 If table.Element = enTElement.thead Then
                     Using th As New tagTh(tr)
                         If Not String.IsNullOrEmpty(sValue) Then
-                            th.Tags.Append(sValue, enStringContent.Text)
+                            th.Tags.Append(sValue, enStringContent.Dirty)
                         End If
                     End Using
                 Else
                     Using td As New tagTd(tr)
                         If Not String.IsNullOrEmpty(sValue) Then
-                            td.Tags.Append(sValue, enStringContent.Text)
+                            td.Tags.Append(sValue, enStringContent.Dirty)
                         End If
                     End Using
                 End If

@@ -44,7 +44,7 @@ Public Class panDivMacTool
                                 Using rTagTH As New tagTh(rTagTr)
                                     ' The header cell stays empty when the technical file has no
                                     ' title.
-                                    If Not String.IsNullOrEmpty(sTitleTech) Then rTagTH.Tags.Append(sTitleTech, enStringContent.Text)
+                                    If Not String.IsNullOrEmpty(sTitleTech) Then rTagTH.Tags.Append(sTitleTech, enStringContent.Dirty)
                                 End Using
                                 Using rTagTD As New tagTd(rTagTr)
                                     Me.proAppendToolFieldList(rTagTD, rowVR)
@@ -59,13 +59,13 @@ Public Class panDivMacTool
 
                     Using rTagTr As New tagTr(tagRow)
                         Using rTagTH As New tagTh(rTagTr)
-                            rTagTH.Tags.Append(Me.proGetStringByRow("locLabMetodoIbridoCI", "ISO/TR 14121-2"), enStringContent.Text)
+                            rTagTH.Tags.Append(Me.proGetStringByRow("locLabMetodoIbridoCI", "ISO/TR 14121-2"), enStringContent.Dirty)
                         End Using
                         Using rTagTD As New tagTd(rTagTr)
                             ' The image is added only when the description is non-empty. If
                             ' WriteImage returns an empty URL, only the text is shown.
                             If Not String.IsNullOrEmpty(sOutput) Then
-                                rTagTD.Tags.Append(sOutput, enStringContent.Html)
+                                rTagTD.Tags.Append(sOutput, enStringContent.Clean)
                                 Dim sURL = Me.cEngine.Resources.WriteImage(CType(Jallavik.Framework.App.BaseApp.GetResource("ibridotable"), System.Drawing.Image), ".png")
                                 If Not String.IsNullOrEmpty(sURL) Then
                                     rTagTD.Tags.AppendLine()
@@ -104,7 +104,7 @@ Public Class panDivMacTool
                 Using tRepeater As New tagOl(cTag)
                     For Each curRow In rowsCampi
                         Using rTagTd As New tagLi(tRepeater)
-                            rTagTd.Tags.Append(curRow.Titolo, enStringContent.Text)
+                            rTagTd.Tags.Append(curRow.Titolo, enStringContent.Dirty)
                         End Using
                     Next
                 End Using

@@ -30,7 +30,7 @@ Public Class wdgTileDocumentsCount
                     ' excluding the listed Tipo codes. The same filter appears in all three
                     ' queries.
                     If sList IsNot Nothing Then sQuery = String.Format("SELECT COUNT (FascicoloTecnico.GUID) FROM FascicoloTecnico INNER JOIN Macchina ON FascicoloTecnico.GUIDP_Macchina = Macchina.GUID WHERE (FascicoloTecnico.Stato = 'CRE' OR FascicoloTecnico.Stato = 'INU') AND (FascicoloTecnico.Tipo NOT IN ('FT1', 'FT2', 'S10', 'S20', 'S30', 'S40', 'S50', 'S60', 'N01', 'N02', 'SC1', 'SC2', 'USR')) AND (FascicoloTecnico.GUIDP_Macchina IS NOT NULL) AND (Macchina.GUIDP_Progetto IN ({0})) ", sList.ToString)
-                Case enRuoliUtente.Verificatore
+                Case enRuoliUtente.ResponsabileAzienda
                     Dim sList = Me.proMakeList(11274)
                     If sList IsNot Nothing Then sQuery = String.Format("SELECT COUNT (FascicoloTecnico.GUID) FROM FascicoloTecnico INNER JOIN Macchina ON FascicoloTecnico.GUIDP_Macchina = Macchina.GUID INNER JOIN Progetto ON Macchina.GUIDP_Progetto = Progetto.GUID WHERE (FascicoloTecnico.Stato = 'CRE' OR FascicoloTecnico.Stato = 'INU') AND (FascicoloTecnico.Tipo NOT IN ('FT1', 'FT2', 'S10', 'S20', 'S30', 'S40', 'S50', 'S60', 'N01', 'N02', 'SC1', 'SC2', 'USR')) AND (FascicoloTecnico.GUIDP_Macchina IS NOT NULL) AND (Progetto.GUIDP_Azienda IN ({0})) ", sList.ToString)
                 Case Else
@@ -80,7 +80,7 @@ Public Class wdgTileDocumentsCount
             Dim cScopes = cAut.GetGUIDDictionary
             If cScopes IsNot Nothing AndAlso cScopes.Count > 0 Then
                 For Each itm In cScopes
-                    If itm.Value = enValoreAutorizzazione.Permesso Then
+                    If itm.Value = enValoreAutorizzazione.LetturaScrittura Then
                         If sb Is Nothing Then
                             sb = New StringBuilder(String.Format("'{0}'", itm.Key.ToString))
                         Else

@@ -24,7 +24,7 @@ Namespace UI.Widgets
 
                 Select Case Users.clUtente.CurrentUser.Ruolo
 
-                    Case Users.enRuoliUtente.Commerciale
+                    Case Users.enRuoliUtente.ResponsabileAzienda
 
                         ' The company list comes from authorization 11274. Machines are matched to
                         ' companies through the join on their project, because Macchina is
@@ -117,7 +117,7 @@ Namespace UI.Widgets
 
                         For Each kvpAutor As KeyValuePair(Of System.Guid, Users.enValoreAutorizzazione) In dctAutores
 
-                            If kvpAutor.Value = Users.enValoreAutorizzazione.Autorizzato Then
+                            If kvpAutor.Value = Users.enValoreAutorizzazione.LetturaScrittura Then
                                 ' The first GUID starts the builder with no separator, and each
                                 ' later one is prefixed with ", ".
                                 If strResult Is Nothing Then

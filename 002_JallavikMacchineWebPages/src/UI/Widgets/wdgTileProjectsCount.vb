@@ -23,7 +23,7 @@ Namespace UI.Widgets
 
                 Select Case Users.clUtente.CurrentUser.Ruolo
 
-                    Case Users.enRuoliUtente.Commerciale
+                    Case Users.enRuoliUtente.ResponsabileAzienda
 
                         ' The GUIDs of authorization 11274 are matched against
                         ' Progetto.GUIDP_Azienda, counting projects of the listed companies.
@@ -111,7 +111,7 @@ Namespace UI.Widgets
 
                         For Each kvpAutor As KeyValuePair(Of System.Guid, Users.enValoreAutorizzazione) In dctAutores
 
-                            If kvpAutor.Value = Users.enValoreAutorizzazione.Autorizzato Then
+                            If kvpAutor.Value = Users.enValoreAutorizzazione.LetturaScrittura Then
                                 ' A Nothing builder marks the first match, which avoids a leading
                                 ' separator.
                                 If strResult Is Nothing Then

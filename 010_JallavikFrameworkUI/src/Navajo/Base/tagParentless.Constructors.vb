@@ -13,6 +13,11 @@ Namespace Navajo.Base
         Public Sub New(ByVal href As System.Uri, ByVal sClassNEW As String)
             Me.New(href, Nothing, sClassNEW, String.Empty, String.Empty, Nothing)
         End Sub
+
+        ''' <summary>A link without a parent, with its attributes (002's sidebar footer: tooltips).</summary>
+        Public Sub New(ByVal href As System.Uri, ByVal cAttributesNEW() As clNavajoTagAttribute)
+            Me.New(href, Nothing, String.Empty, String.Empty, String.Empty, cAttributesNEW)
+        End Sub
     End Class
 
     Partial Public Class tagDiv

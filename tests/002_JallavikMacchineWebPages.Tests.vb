@@ -1,0 +1,87 @@
+Imports Jallavik.Framework.App
+Imports Jallavik.Framework.UI.Navajo
+Imports Jallavik.Framework.UI.Navajo.Core.Events
+Imports Xunit
+
+Namespace Jallavik.Tests
+
+    ''' <summary>
+    ''' 002: the machinery program's browser form (005's frmNavajoBrowser) asks its page server for a
+    ''' page and shows the HTML that the server hands to its Navigating event.
+    ''' </summary>
+    Public Class MacchineWebPagesTests
+
+        ''' <summary>The official sites that the sites page reads from the locale data set.</summary>
+        Private Shared Sub FillLocaleTables(ds As DataSet)
+            If ds.Tables.Contains("HomeSites") Then ds.Tables.Remove("HomeSites")
+            Dim tSites As DataTable = ds.Tables.Add("HomeSites")
+            tSites.Columns.Add("Text", GetType(String))
+            tSites.Columns.Add("Tag", GetType(String))
+            tSites.Columns.Add("ToolTipText", GetType(String))
+            tSites.Rows.Add("Direttiva macchine", "https://machinery.example/2006-42", "Testo <consolidato> & guida")
+            tSites.Rows.Add("Senza indirizzo", DBNull.Value, DBNull.Value)
+        End Sub
+
+        ''' <summary>
+        ''' The machinery program's application, started in a domain of its own (the other parts'
+        ''' tests start another application in this one), rendering a page the way its browser form does.
+        ''' </summary>
+        Public Class MacPageRenderer
+            Inherits MarshalByRefObject
+
+            ''' <summary>What the browser form does on its (STA) window thread: the page server with the pages, the HTML from its Navigating event.</summary>
+            Public Function Navigate(sPage As String) As String
+                Dim app As BaseApp = BaseApp.Current(GetType(Jallavik.Macchine.App.CEMApp))
+                app.Start(New String() {})
+                FillLocaleTables(app.LocaleDataSet)
+                Dim sHtml As String = Nothing
+                Dim exError As Exception = Nothing
+                Dim t As New Threading.Thread(
+                    Sub()
+                        Try
+                            Dim server As New clNavajoFakeWebServer()
+                            server.AddPageTypes(GetType(Jallavik.Macchine.Web.Pages.Home.pageHomeSites).Assembly)
+                            AddHandler server.Navigating, Sub(sender As Object, e As NavigatingCancelEventArgs) sHtml = e.Value
+                            server.Navigate(New System.Uri("http://" & server.Domain & sPage))
+                        Catch ex As Exception
+                            exError = ex
+                        End Try
+                    End Sub)
+                t.SetApartmentState(Threading.ApartmentState.STA)
+                t.Start()
+                t.Join()
+                If exError IsNot Nothing Then Throw New Exception("Navigation failed: " & exError.ToString())
+                Return sHtml
+            End Function
+        End Class
+
+        Private Shared Function Navigate(sPage As String) As String
+            Dim sDll As String = GetType(MacPageRenderer).Assembly.Location
+            Dim setup As New AppDomainSetup With {.ApplicationBase = IO.Path.GetDirectoryName(sDll), .ConfigurationFile = sDll & ".config"}
+            Dim domain As AppDomain = AppDomain.CreateDomain("mac-pages", Nothing, setup)
+            Try
+                Dim r = CType(domain.CreateInstanceAndUnwrap(GetType(MacPageRenderer).Assembly.FullName, GetType(MacPageRenderer).FullName), MacPageRenderer)
+                Return r.Navigate(sPage)
+            Finally
+                AppDomain.Unload(domain)
+            End Try
+        End Function
+
+        <Fact>
+        Public Sub SitesPage_ShowsEachSiteOfTheLocaleTable()
+            Dim sHtml As String = Navigate("/home/sites.html")
+
+            Assert.NotNull(sHtml)
+            Assert.Contains("<html", sHtml)
+            ' A site with an address links to it; its description is written as text, not markup.
+            Assert.Contains("href=""https://machinery.example/2006-42""", sHtml)
+            Assert.Contains("Direttiva macchine", sHtml)
+            Assert.Contains("Testo &lt;consolidato&gt; &amp; guida", sHtml)
+            Assert.DoesNotContain("<consolidato>", sHtml)
+            ' A site without an address has its panel and no link.
+            Assert.Contains("Senza indirizzo", sHtml)
+        End Sub
+
+    End Class
+
+End Namespace
