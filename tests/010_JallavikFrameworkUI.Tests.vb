@@ -46,10 +46,10 @@ Namespace Jallavik.Tests
     End Class
 
     ''' <summary>
-    ''' A program's document window for the entity Etichetta, registered by its attribute: a frmDoc, which reads its
+    ''' A program's document window for the entity ProvaEtichetta (a name no program uses), registered by its attribute: a frmDoc, which reads its
     ''' object in OnSync (a new one in OnNewItem), as the programs' document windows do.
     ''' </summary>
-    <CALVIVANWindow("Etichetta.doc", False)>
+    <CALVIVANWindow("ProvaEtichetta.doc", False)>
     Public Class frmDocEtichettaTest
         Inherits Jallavik.Framework.UI.FormManager.Forms.frmDoc
 
@@ -103,9 +103,9 @@ Namespace Jallavik.Tests
                 Dim opened As New List(Of Object)
                 AddHandler fm.eOpenedForm, Sub(sender, e) opened.Add(sender)
                 Dim gEtichetta As Guid = Guid.NewGuid()
-                Dim iShownBefore As Integer = fm.MainDisplaySession.CurrentContent.Select("State = 'CRE' AND Key = 'etichetta.doc'").Length
+                Dim iShownBefore As Integer = fm.MainDisplaySession.CurrentContent.Select("State = 'CRE' AND Key = 'provaetichetta.doc'").Length
 
-                Dim res As Tuple(Of Boolean, Form) = fm.OpenDOC(New OpenDocFormEventArgs("Etichetta", gEtichetta))
+                Dim res As Tuple(Of Boolean, Form) = fm.OpenDOC(New OpenDocFormEventArgs("ProvaEtichetta", gEtichetta))
 
                 Assert.True(res.Item1)
                 Dim doc As frmDocEtichettaTest = Assert.IsType(Of frmDocEtichettaTest)(res.Item2)
@@ -115,10 +115,10 @@ Namespace Jallavik.Tests
                 Assert.True(doc.isSync)
                 Assert.False(doc.isNew)
                 Assert.Equal(New Object() {doc}, opened.ToArray())
-                Assert.Equal(iShownBefore + 1, fm.MainDisplaySession.CurrentContent.Select("State = 'CRE' AND Key = 'etichetta.doc'").Length)
+                Assert.Equal(iShownBefore + 1, fm.MainDisplaySession.CurrentContent.Select("State = 'CRE' AND Key = 'provaetichetta.doc'").Length)
 
                 ' The same object again (any case of the name) activates that window with the new arguments.
-                Dim again As New OpenDocFormEventArgs("etichetta", gEtichetta)
+                Dim again As New OpenDocFormEventArgs("provaetichetta", gEtichetta)
                 Dim res2 As Tuple(Of Boolean, Form) = fm.OpenDOC(again)
                 Assert.True(res2.Item1)
                 Assert.Same(doc, res2.Item2)
@@ -126,7 +126,7 @@ Namespace Jallavik.Tests
                 Assert.Single(doc.Loaded)
 
                 ' Another object gets a window of its own.
-                Dim res3 As Tuple(Of Boolean, Form) = fm.OpenDOC(New OpenDocFormEventArgs("Etichetta", Guid.NewGuid()))
+                Dim res3 As Tuple(Of Boolean, Form) = fm.OpenDOC(New OpenDocFormEventArgs("ProvaEtichetta", Guid.NewGuid()))
                 Assert.True(res3.Item1)
                 Assert.NotSame(doc, res3.Item2)
                 Assert.Equal(2, fm.Parent.Contents.Count)
@@ -153,7 +153,7 @@ Namespace Jallavik.Tests
             Using host As New Form With {.Width = 800, .Height = 600}
                 Dim fm As FM = InitManager(host)
 
-                Dim res As Tuple(Of Boolean, Form) = fm.OpenDOC(New OpenDocFormEventArgs("Etichetta", Guid.Empty))
+                Dim res As Tuple(Of Boolean, Form) = fm.OpenDOC(New OpenDocFormEventArgs("ProvaEtichetta", Guid.Empty))
 
                 Assert.True(res.Item1)
                 Dim doc As frmDocEtichettaTest = Assert.IsType(Of frmDocEtichettaTest)(res.Item2)
@@ -172,7 +172,7 @@ Namespace Jallavik.Tests
                 AddHandler fm.eOpenedForm, Sub(sender, e) opened.Add(sender)
                 frmDocEtichettaTest.SyncResult = False
                 Try
-                    Dim res As Tuple(Of Boolean, Form) = fm.OpenDOC(New OpenDocFormEventArgs("Etichetta", Guid.NewGuid()))
+                    Dim res As Tuple(Of Boolean, Form) = fm.OpenDOC(New OpenDocFormEventArgs("ProvaEtichetta", Guid.NewGuid()))
 
                     Assert.False(res.Item1)
                     Assert.Null(res.Item2)

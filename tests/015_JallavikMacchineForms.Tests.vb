@@ -18,6 +18,8 @@ Namespace Jallavik.Tests
         <Fact>
         Public Sub TheTechnicalFileRefusesASaveWithoutItsRequiredFields()
             BaseApp.Current(GetType(FrameworkTestApp)).Start(New String() {})
+            ' The program's proInit sets its icon manager before any window opens.
+            Global.Jallavik.Framework.UI.Icons.absIconManager.Current = New Global.Jallavik.Macchine.Icons.clIconManager
 
             ' The localised message of an empty field, as the program's locale data set holds it.
             Dim tMessages As DataTable = BaseApp.Current.LocaleDataSet.Tables("FieldErrorMessage")
@@ -27,6 +29,15 @@ Namespace Jallavik.Tests
                 tMessages.Columns.Add("DS", GetType(String))
                 tMessages.PrimaryKey = New DataColumn() {tMessages.Columns("ID")}
             End If
+            ' The lists the window binds its combos to, which the program's locale data set holds beside the messages.
+            For Each sList In {"StatoFascicoloTecnico", "TipoFascicoloTecnico", "StatoMacchina"}
+                If Not BaseApp.Current.LocaleDataSet.Tables.Contains(sList) Then
+                    Dim tList As DataTable = BaseApp.Current.LocaleDataSet.Tables.Add(sList)
+                    tList.Columns.Add("CI", GetType(String))
+                    tList.Columns.Add("DS", GetType(String))
+                    tList.Columns.Add("IconIndex", GetType(Integer))
+                End If
+            Next
             For Each sField In {"TIPO", "STATO"}
                 Dim sKey = String.Format("FASCICOLOTECNICO.{0}.{1}", sField, CStr(enFieldErrorType.Empty))
                 If tMessages.Rows.Find(sKey) Is Nothing Then tMessages.Rows.Add(sKey, sField & " required")

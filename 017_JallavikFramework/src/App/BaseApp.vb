@@ -1771,6 +1771,8 @@ Public MustInherit Class BaseApp
     ''' <param name="args">Pre-analyzed arguments passed to inherithed app</param>
     ''' <remarks></remarks>
     Public Overridable Function Start(ByVal args As String()) As Boolean Implements IApp.Start
+        ' The started program is past design time: its windows take their run-time path.
+        DesignMode = False
         If args IsNot Nothing AndAlso args.Length > 0 Then
             Dim sCurrentArg As String = String.Empty
             ' The dictionary is rebuilt on every call that has arguments. A call with no arguments
