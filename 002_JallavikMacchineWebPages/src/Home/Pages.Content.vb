@@ -246,6 +246,15 @@ End Namespace
 
 Namespace Home.Manager
 
+    Partial Public Class pageManMachineries
+        '''<summary>The current page of the machines and the page counter.</summary>
+        Private Sub pageManMachineries_GeneratingContent(sender As Object, e As CancelEventArgs(Of tagDiv))
+            If e.Cancel OrElse e.Value Is Nothing Then Exit Sub
+            GenerateTableList(e.Value)
+            GenerateManPageCounter(e.Value)
+        End Sub
+    End Class
+
     Partial Public Class pageManProjects
         ''' <summary>The current page of the projects and the page counter.</summary>
         Private Sub pageManProjects_GeneratingContent(sender As Object, e As CancelEventArgs(Of tagDiv))

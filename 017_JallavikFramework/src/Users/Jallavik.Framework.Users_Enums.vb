@@ -42,6 +42,9 @@ Namespace Jallavik.Framework.Users
         NoAccess = Nega
         NoConDelega = Nega
         Limitata = FX
+        ' Other names 002's machinery list uses: no authorization, and the value its siblings read as LetturaScrittura
+        Assente = NonApplicato
+        TuttePrivateECondivise = Consenti
         AvvisoConEccezioni = FX
         Admin = Tutto
         AllowAll = Tutto
@@ -220,6 +223,16 @@ Namespace Jallavik.Framework.Users
         Allegato_Pubblica_per_Stampa = 12335
         Localizzazione_Esportazione_Modifica_Bing = 12384
         Localizzazione_Esportazione_Modifica_Tutte = 12385
+    End Enum
+
+    ''' <summary>
+    ''' Numbers (IDs in the authorization library of clUtente) of the authorizations whose GUID lists 002's machinery list
+    ''' filters by. Both numbers are assigned here: they are the ones 002's sibling pages and tiles read for the same lists
+    ''' (11274 the companies, matched to Progetto.GUIDP_Azienda; 11174 the projects, matched to Macchina.GUIDP_Progetto).
+    ''' </summary>
+    Public Enum enAutorizzazione As Integer
+        ClientiCaricareModuloMacchine = 11274
+        ConsulentiModificareMacchinaDiRiferimento = 11174
     End Enum
 
 End Namespace

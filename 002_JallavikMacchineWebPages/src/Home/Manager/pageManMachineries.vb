@@ -115,8 +115,8 @@ Namespace Home.Manager
                     ' translated captions come from the language active at that moment. NameOf
                     ' keeps the keys in step with the constant names.
                     dicColumnDescription = New Dictionary(Of String, String) From {
-                        {NameOf(clMacchina.CostantiCampiDB.Tabella.CI), BaseApp.GetString("Macchina")},
-                        {NameOf(clMacchina.CostantiCampiDB.CampiExtra.ProgettoCI), BaseApp.GetString("Progetto")}
+                        {NameOf(Jallavik.Macchine.Datasets.cemfuDataSet.MacchinaRow.CI), BaseApp.GetString("Macchina")},
+                        {NameOf(Jallavik.Macchine.Datasets.cemfuDataSet.ReportHeaderViewerRow.ProgettoCI), BaseApp.GetString("Progetto")}
                     }
                 End If
                 ' TryGetValue leaves Nothing when the key is missing, so the value is reset to an
@@ -143,8 +143,8 @@ Namespace Home.Manager
                     ' Only the machine and project columns get fixed widths. The rest use the base
                     ' style.
                     dicColumnStyle = New Dictionary(Of String, String) From {
-                        {NameOf(clMacchina.CostantiCampiDB.Tabella.CI), "width: 30%"},
-                        {NameOf(clMacchina.CostantiCampiDB.CampiExtra.ProgettoCI), "width: 20%"}
+                        {NameOf(Jallavik.Macchine.Datasets.cemfuDataSet.MacchinaRow.CI), "width: 30%"},
+                        {NameOf(Jallavik.Macchine.Datasets.cemfuDataSet.ReportHeaderViewerRow.ProgettoCI), "width: 20%"}
                     }
                 End If
                 If Not dicColumnStyle.TryGetValue(sColumnName, ColumnStyle) Then
