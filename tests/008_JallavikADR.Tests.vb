@@ -82,9 +82,9 @@ Namespace Jallavik.Tests
                             Assert.Equal(names(i), rd.GetName(i), StringComparer.OrdinalIgnoreCase)
                         Next
                     End Using
-                    ' The start's check of the data: no ONU rows ship with the program.
+                    ' The start's check of the data: the ONU rows the program ships.
                     cmd.CommandText = "SELECT COUNT(ID) FROM ONU"
-                    Assert.Equal(0L, CLng(cmd.ExecuteScalar()))
+                    Assert.Equal(5L, CLng(cmd.ExecuteScalar()))
                 End Using
             End Using
 
@@ -92,7 +92,9 @@ Namespace Jallavik.Tests
             Dim cnn = AdrEntitiesTests.MainConnection("adr-start-main", sMain)
             Using adr As Jallavik.ADR.Entities.Main.adrman = cnn.DbContextFactory.Create()
                 For Each p In GetType(Jallavik.ADR.Entities.Main.adrman).GetProperties().Where(Function(x) x.PropertyType.IsGenericType AndAlso x.PropertyType.GetGenericTypeDefinition() Is GetType(System.Data.Entity.DbSet(Of )))
-                    Assert.Empty(Enumerable.Cast(Of Object)(DirectCast(adr.Set(p.PropertyType.GetGenericArguments()(0)), IEnumerable)).ToList())
+                    Dim lisRows = Enumerable.Cast(Of Object)(DirectCast(adr.Set(p.PropertyType.GetGenericArguments()(0)), IEnumerable)).ToList()
+                    ' Empty but for the version row that the connection test counts
+                    Assert.Equal(If(p.Name = "fraVersione", 1, 0), lisRows.Count)
                 Next
             End Using
             System.Data.SQLite.SQLiteConnection.ClearAllPools()

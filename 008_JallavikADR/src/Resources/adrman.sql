@@ -1,7 +1,7 @@
 -- The main database of ADR (Resources/adrman.sqlite): the tables of the entity model adrman
--- (JallavikADREntities), their columns, types and keys as the model maps them on SQLite. The tables are empty.
--- ADR's start creates the file from this script when it is missing; ManEntityMigrator lays the same file down
--- as the empty template of a new SQLite main database.
+-- (JallavikADREntities), their columns, types and keys as the model maps them on SQLite. The tables are empty but
+-- for fraVersione's version row (at the end). ADR's start creates the file from this script when it is missing;
+-- ManEntityMigrator lays the same file down as the template of a new SQLite main database.
 CREATE TABLE IF NOT EXISTS [Azienda] (
     [GUID] uniqueidentifier NOT NULL,
     [Stato] nvarchar,
@@ -700,3 +700,8 @@ CREATE TABLE IF NOT EXISTS [relTrasportoRigaDocEsenzione] (
     [GUIDP_DocEsenzione] uniqueidentifier NOT NULL,
     PRIMARY KEY ([GUIDP_TrasportoRiga], [GUIDP_DocEsenzione])
 );
+-- The version of the database (the first one, 2019.10, that the model's migrations record), for the product whose
+-- code the connection test reads: clConnectionManager counts the fraVersione rows whose Prodotto begins with the
+-- first three letters of ADRApp.ProductInternalCode (MANFUL), and takes a main database without them for none.
+INSERT INTO [fraVersione] ([ID], [Primario], [Secondario], [Revisione], [Prodotto], [CI], [DS], [dtCreazione])
+VALUES (1, 2019, 10, 0, 'MANFUL', 'Versione 2019.10', 'Prima versione', '2019-10-10 00:00:00');
