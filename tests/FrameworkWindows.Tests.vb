@@ -1,0 +1,131 @@
+Imports Jallavik.Framework.App
+Imports Jallavik.Framework.Data
+Imports Jallavik.Framework.Data.Sql
+Imports Jallavik.Framework.UI.Data.Sql
+Imports Xunit
+
+Namespace Jallavik.Tests
+
+    ''' <summary>
+    ''' 017 and 010: the framework's windows open readable, laid out by their .resx: opened by the code that the programs
+    ''' use, every control shown holds its text and lies inside its parent and the window.
+    ''' </summary>
+    Public Class FrameworkWindowsTests
+
+        ''' <summary>
+        ''' Runs check on the first open window of type TForm while a modal loop runs (a timer fires inside it), then
+        ''' closes that window with its button named closeWith. Returns the failure the check raised, if any.
+        ''' </summary>
+        Private Shared Function WhileOpen(Of TForm As Form)(check As Action(Of TForm), closeWith As String) As Func(Of Exception)
+            Dim failure As Exception = Nothing
+            Dim seen As Boolean = False
+            Dim tm As New Timer With {.Interval = 300}
+            AddHandler tm.Tick, Sub()
+                                    Dim frm As TForm = Application.OpenForms.OfType(Of TForm)().FirstOrDefault(Function(f) f.Visible)
+                                    If frm Is Nothing Then Return
+                                    tm.Stop()
+                                    seen = True
+                                    Try
+                                        check(frm)
+                                    Catch ex As Exception
+                                        failure = ex
+                                    End Try
+                                    DirectCast(frm.Controls.Find(closeWith, True)(0), Button).PerformClick()
+                                End Sub
+            tm.Start()
+            Return Function()
+                       tm.Stop()
+                       tm.Dispose()
+                       Return If(seen, failure, New Exception(GetType(TForm).Name & " did not open"))
+                   End Function
+        End Function
+
+        ''' <summary>Every control shown has a size, lies inside its parent's client area, and its text fits it.</summary>
+        Private Shared Sub AssertReadable(frm As Form)
+            For Each ctl As Control In AllControls(frm)
+                If Not ShownIn(ctl, frm) Then Continue For
+                Dim r As Rectangle = ctl.Bounds
+                Dim p As Size = ctl.Parent.ClientSize
+                Assert.True(r.Width > 0 AndAlso r.Height > 0, ctl.Name & " has no size")
+                Assert.True(r.Left >= 0 AndAlso r.Top >= 0 AndAlso r.Right <= p.Width AndAlso r.Bottom <= p.Height,
+                            String.Format("{0} {1} lies outside {2} {3}", ctl.Name, r, ctl.Parent.Name, p))
+                If (TypeOf ctl Is Label OrElse TypeOf ctl Is ButtonBase) AndAlso Not String.IsNullOrEmpty(ctl.Text) Then
+                    Dim need As Size = TextRenderer.MeasureText(ctl.Text, ctl.Font, New Size(ctl.ClientSize.Width, Integer.MaxValue), TextFormatFlags.WordBreak)
+                    Assert.True(need.Height <= ctl.ClientSize.Height + 4, String.Format("{0}: its text '{1}' needs {2}, has {3}", ctl.Name, ctl.Text, need, ctl.ClientSize))
+                End If
+            Next
+        End Sub
+
+        Private Shared Iterator Function AllControls(c As Control) As IEnumerable(Of Control)
+            For Each x As Control In c.Controls
+                Yield x
+                For Each y As Control In AllControls(x)
+                    Yield y
+                Next
+            Next
+        End Function
+
+        Private Shared Function ShownIn(ctl As Control, frm As Form) As Boolean
+            Dim x As Control = ctl
+            Do While x IsNot frm
+                If Not x.Visible Then Return False
+                x = x.Parent
+            Loop
+            Return True
+        End Function
+
+        Private Shared Function StartedApp() As BaseApp
+            Dim app As BaseApp = BaseApp.Current(GetType(FrameworkTestApp))
+            app.Start(New String() {})
+            Return app
+        End Function
+
+        <Fact>
+        Public Sub MessageWindowShowsTheWholePromptAndItsButton()
+            Dim app As BaseApp = StartedApp()
+            Dim sPrompt As String = "Impossibile aprire l'archivio delle macchine: il file indicato non esiste oppure non è leggibile. Controllare il percorso e riprovare."
+            Dim shown As String = Nothing
+            Dim done As Func(Of Exception) = WhileOpen(Of frmMsgBox)(
+                Sub(frm)
+                    shown = frm.Controls.Find("labPrompt", True)(0).Text
+                    Assert.False(String.IsNullOrEmpty(frm.Controls.Find("labTitle", True)(0).Text))
+                    Dim buOk As Control = frm.Controls.Find("buButton0", True)(0)
+                    Assert.Equal(BaseApp.GetString("OK"), buOk.Text)
+                    Assert.True(buOk.Visible)
+                    AssertReadable(frm)
+                End Sub, "buButton0")
+
+            app.EventMan.Generate(sPrompt, New Exception("Prova"))
+            app.EventMan.Display()
+
+            Dim failure As Exception = done()
+            If failure IsNot Nothing Then Throw failure
+            Assert.Contains(sPrompt, shown)
+        End Sub
+
+        <Fact>
+        Public Sub ConnectionWindowShowsItsFieldsAndButtons()
+            Dim app As BaseApp = StartedApp()
+            Dim cm As clConnectionManager = app.ConnectionMan("FwWindowsConnect")
+            cm.DatabaseType = enDBMSTypes.SQLClient
+            cm.MyConnection.ConnectionString = "Data Source=127.0.0.1,1;Initial Catalog=prova;User ID=utente;Password=segreta"
+            Dim done As Func(Of Exception) = WhileOpen(Of frmConnect)(
+                Sub(frm)
+                    For Each sName As String In {"labServer", "labUtente", "labPassword", "buOk", "buCancel", "buAva"}
+                        Assert.False(String.IsNullOrEmpty(frm.Controls.Find(sName, True)(0).Text), sName & " has no text")
+                    Next
+                    Assert.Equal("127.0.0.1,1", frm.Controls.Find("txtServer", True)(0).Text)
+                    Assert.Equal("utente", frm.Controls.Find("txtUtente", True)(0).Text)
+                    AssertReadable(frm)
+                End Sub, "buCancel")
+
+            Dim res As DialogResult = cm.LoadFromWindow(frmConnect.GetDelegateFactory(), True)
+
+            Dim failure As Exception = done()
+            If failure IsNot Nothing Then Throw failure
+            Assert.Equal(DialogResult.Cancel, res)
+        End Sub
+
+    End Class
+
+End Namespace
