@@ -21,12 +21,14 @@ Public Interface ISupportEditCopyCutCurrent
 End Interface
 
 ''' <summary>
-''' IDs of ADR's messages that the windows raise through BaseApp.Current.EventMan.Generate. The texts stand
-''' in the program's message table (the locale data set), which the first commit does not hold.
+''' IDs of ADR's messages that the windows raise through BaseApp.Current.EventMan.Generate, whose texts stand
+''' in the program's message table (the EventType rows of the locale data set). The consultant's window uses
+''' them for its addresses: the numbers that its sibling windows (frmProDipendente, Trasporto) pass as literals
+''' for the same job, 11042 to confirm the removal of an address and 11040 when the address command fails.
 ''' </summary>
 Public Enum enADRMessages As Integer
-    Main_DataAccess_LogicError = 2601
-    Main_DataAccess_DelRelConsulenteIndirizzo_Request = 2602
+    Main_DataAccess_LogicError = 11040
+    Main_DataAccess_DelRelConsulenteIndirizzo_Request = 11042
 End Enum
 
 ''' <summary>
