@@ -328,7 +328,7 @@ Namespace Global.Jallavik.Macchine.App
                                                                 ' or the user said no, loading is cancelled.
                                                                 If args.Value.Ruolo < clUtente.CurrentUser.Ruolo Then
                                                                     If MdiChildren.Length > 0 Then
-                                                                        If BaseApp.Current.EventMan.Generate(9621) Then
+                                                                        If BaseApp.Current.EventMan.Generate(139) Then
                                                                             If BaseApp.Current.EventMan.Display() = enMsgBoxResult.Yes Then
                                                                                 ' MdiChildren returns an array, so closing forms
                                                                                 ' inside the loop does not disturb the iteration.
