@@ -92,7 +92,7 @@ Namespace Jallavik.Framework.Users
         Config_1 = 4
         Config_2 = 5
         Configuratore = 6
-        Amministratore = 7
+        Amministratore = 10
         Sistema = 255
         Operatore = Utente
         ' Other names 005 uses for the same roles

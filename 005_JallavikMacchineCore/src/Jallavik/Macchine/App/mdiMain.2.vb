@@ -38,6 +38,7 @@ Namespace Global.Jallavik.Macchine.App
             ' detached just above, so the check item stays inert even if it is re-enabled
             ' elsewhere.
             If (Framework.App.BaseApp.Current.AutoUpdateServiceBlocked OrElse
+                Framework.App.BaseApp.Current.TasteSpicy Is Nothing OrElse
                 Framework.App.BaseApp.Current.TasteSpicy.AutoUpdater Is Nothing) Then
                 lstrBlockReason = Framework.App.BaseApp.Current.AutoUpdateServiceBlockedReason
 
