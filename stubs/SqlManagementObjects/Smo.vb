@@ -189,7 +189,8 @@ Namespace Microsoft.SqlServer.Management.Smo
             Return "[" & Database.Replace("]", "]]") & "]"
         End Function
 
-        ''' <summary>Runs the statement, passing each server message on as progress or information; the last one completes.</summary>
+        ''' <summary>Runs the statement, passing each server message on as progress or information; the last one
+        ''' (the "successfully processed" message, 3014) completes.</summary>
         Protected Sub Execute(ByVal srv As Server, ByVal sql As String)
             Dim cn As SqlConnection = srv.ConnectionContext.Open()
             Dim lastError As SqlError = Nothing
@@ -197,7 +198,9 @@ Namespace Microsoft.SqlServer.Management.Smo
                                                             For Each er As SqlError In e.Errors
                                                                 lastError = er
                                                                 Dim m As Match = rxPercent.Match(er.Message)
-                                                                If m.Success Then
+                                                                If er.Number = 3014 Then
+                                                                    Continue For
+                                                                ElseIf m.Success Then
                                                                     RaiseEvent PercentComplete(Me, New PercentCompleteEventArgs(er, Integer.Parse(m.Groups(1).Value)))
                                                                 Else
                                                                     RaiseEvent Information(Me, New Common.ServerMessageEventArgs(er))

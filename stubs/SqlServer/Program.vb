@@ -10,6 +10,8 @@ Imports System.Threading
 
 Module Program
     Public ReadOnly ServerName As String = "SQLSTANDIN"
+    ''' <summary>The default backup folder: the database file's folder.</summary>
+    Public BackupFolder As String
     ''' <summary>--verbose: prints each statement as SQLite runs it.</summary>
     Public Verbose As Boolean
 
@@ -31,6 +33,7 @@ Module Program
             Return 2
         End If
         db = IO.Path.GetFullPath(db)
+        BackupFolder = IO.Path.GetDirectoryName(db)
         SqlFunctions.Register()
         If Not String.IsNullOrEmpty(schema) Then CreateSchema(db, schema)
 

@@ -6,7 +6,7 @@ Imports System.Globalization
 Imports System.Text.RegularExpressions
 Imports System.Threading
 
-Friend Class SqlEngine
+Partial Friend Class SqlEngine
     Implements IDisposable
 
     Private Shared lastTransactionId As Long
@@ -177,6 +177,12 @@ Friend Class SqlEngine
         ElseIf first.Is("USE", "PRINT") OrElse (first.Is("ALTER") AndAlso second IsNot Nothing AndAlso second.Is("DATABASE")) OrElse IgnoredAlterTable(toks) Then
             ' Options, messages and constraints that SQLite's dynamic columns have no use for.
             Pending(inProc, 0, 0, 0)
+        ElseIf first.Is("BACKUP") Then
+            Backup(toks, params, inProc)
+        ElseIf first.Is("RESTORE") Then
+            Restore(toks, params, inProc)
+        ElseIf first.Is("EXEC", "EXECUTE") AndAlso ExtendedProcedure(toks, params, inProc) Then
+            ' master.sys.xp_fixeddrives / xp_dirtree: the server's folders, for the choice of a backup file.
         ElseIf first.Is("DECLARE", "EXEC", "EXECUTE", "WHILE", "RAISERROR", "MERGE", "RETURN", "ELSE", "END") Then
             Throw New NotSupportedException(String.Format("The SQL Server stand-in does not run '{0}' statements.", first.Text.ToUpperInvariant()))
         ElseIf first.Is("SELECT") AndAlso second IsNot Nothing AndAlso second.Kind = TokKind.Param AndAlso toks.Count > 2 AndAlso toks(2).Text = "=" Then
@@ -289,26 +295,7 @@ Friend Class SqlEngine
         If Program.Verbose Then Console.WriteLine("sql: {0}", sql)
         Using cmd = Command(sql, toks, params), rdr = cmd.ExecuteReader()
             If rdr.FieldCount > 0 Then
-                Dim rows As New List(Of Object())
-                While Not fmtOnly AndAlso rdr.Read()
-                    Dim values(rdr.FieldCount - 1) As Object
-                    For c = 0 To rdr.FieldCount - 1
-                        values(c) = If(rdr.IsDBNull(c), DBNull.Value, rdr.GetValue(c))
-                    Next
-                    rows.Add(values)
-                End While
-                Dim cols = Columns(rdr, rows)
-                For Each r In rows
-                    For c = 0 To cols.Count - 1
-                        r(c) = Coerce(r(c), cols(c).Kind)
-                    Next
-                Next
-                Flush(True)
-                tw.ColMetadata(cols)
-                For Each r In rows
-                    tw.Row(cols, r)
-                Next
-                Pending(inProc, If(noCount, 0US, TdsWriter.DONE_COUNT), &HC1, rows.Count)
+                SendRows(rdr, inProc)
             Else
                 rdr.Close()
                 Dim cmdCode As UShort = 0
@@ -320,6 +307,34 @@ Friend Class SqlEngine
             End If
         End Using
         If tranCount > 0 AndAlso cn.AutoCommit Then tranCount = 0
+    End Sub
+
+    ''' <summary>Sends the reader's rows as a result set.</summary>
+    Private Sub SendRows(rdr As SQLiteDataReader, inProc As Boolean)
+        Dim rows As New List(Of Object())
+        While Not fmtOnly AndAlso rdr.Read()
+            Dim values(rdr.FieldCount - 1) As Object
+            For c = 0 To rdr.FieldCount - 1
+                values(c) = If(rdr.IsDBNull(c), DBNull.Value, rdr.GetValue(c))
+            Next
+            rows.Add(values)
+        End While
+        Dim cols = Columns(rdr, rows)
+        For Each r In rows
+            For c = 0 To cols.Count - 1
+                r(c) = Coerce(r(c), cols(c).Kind)
+            Next
+        Next
+        SendRows(cols, rows, inProc)
+    End Sub
+
+    Private Sub SendRows(cols As List(Of ColInfo), rows As List(Of Object()), inProc As Boolean)
+        Flush(True)
+        tw.ColMetadata(cols)
+        For Each r In rows
+            tw.Row(cols, r)
+        Next
+        Pending(inProc, If(noCount, 0US, TdsWriter.DONE_COUNT), &HC1, rows.Count)
     End Sub
 
     ' ---------------------------------------------------------------- result columns

@@ -9,7 +9,7 @@ Friend Module SqlFunctions
     Public Sub Register()
         For Each t In {GetType(FnNewId), GetType(FnGetDate), GetType(FnGetUtcDate), GetType(FnSysDateTime), GetType(FnLen), GetType(FnDataLength),
                        GetType(FnCharIndex2), GetType(FnCharIndex3), GetType(FnYear), GetType(FnMonth), GetType(FnDay),
-                       GetType(FnDateAdd), GetType(FnDateDiff), GetType(FnDatePart)}
+                       GetType(FnDateAdd), GetType(FnDateDiff), GetType(FnDatePart), GetType(FnServerProperty)}
             SQLiteFunction.RegisterFunction(t)
         Next
     End Sub
@@ -214,6 +214,21 @@ Friend Class FnDatePart
             Case "second" : Return CLng(v.Second)
             Case "millisecond" : Return CLng(v.Millisecond)
             Case Else : Return CLng(v.Day)
+        End Select
+    End Function
+End Class
+
+''' <summary>SERVERPROPERTY: the values that the backup and restore paths read; NULL for the rest
+''' (InstanceName is NULL for a default instance, as on SQL Server; the stand-in keeps no error log file).</summary>
+<SQLiteFunction(Name:="SERVERPROPERTY", Arguments:=1, FuncType:=FunctionType.Scalar)>
+Friend Class FnServerProperty
+    Inherits SQLiteFunction
+    Public Overrides Function Invoke(args As Object()) As Object
+        Select Case Convert.ToString(args(0)).ToLowerInvariant()
+            Case "instancedefaultbackuppath" : Return Program.BackupFolder
+            Case "productversion" : Return "11.0.0.0"
+            Case "edition" : Return "SQL Server stand-in on SQLite"
+            Case Else : Return DBNull.Value
         End Select
     End Function
 End Class

@@ -391,6 +391,7 @@ Friend Class TdsSession
             Return
         End If
         Console.WriteLine("login: user '{0}', database '{1}'", user, database)
+        engine.UserName = user
         tw.EnvChange(1, database, "master")
         tw.EnvChangeBytes(7, TdsWriter.Collation, New Byte() {})
         tw.EnvChange(2, "us_english", "")

@@ -99,11 +99,13 @@ Namespace Jallavik.Framework.Core.ConsoleSupport
 
 						' GetMethods returns only public methods. Passing True to
 						' GetCustomAttributes also picks up attributes declared on overridden base
-						' methods.
+						' methods. The attributes are read from the method as its declaring type
+						' sees it: Mono returns an inherited, not overridden method's attributes
+						' twice when it is reflected through a derived type.
 						Dim methodsRetrived() As Reflection.MethodInfo = Me.GetType.GetMethods()
 						For Each itemMethod As Reflection.MethodInfo In methodsRetrived
 							Dim attributesRetrived As Core.ConsoleSupport.Attributes.ConsoleCommandAttribute() = _
-								CType(itemMethod.GetCustomAttributes(GetType(Core.ConsoleSupport.Attributes.ConsoleCommandAttribute), True), Core.ConsoleSupport.Attributes.ConsoleCommandAttribute())
+								CType(Reflection.MethodBase.GetMethodFromHandle(itemMethod.MethodHandle).GetCustomAttributes(GetType(Core.ConsoleSupport.Attributes.ConsoleCommandAttribute), True), Core.ConsoleSupport.Attributes.ConsoleCommandAttribute())
 							If attributesRetrived IsNot Nothing AndAlso attributesRetrived.Length > 0 Then
 								For Each itemAttribute As Core.ConsoleSupport.Attributes.ConsoleCommandAttribute In attributesRetrived
 									' Rows.Find follows the table's CaseSensitive setting, which
@@ -453,8 +455,9 @@ Namespace Jallavik.Framework.Core.ConsoleSupport
 					Try
 						Dim methodsRetrived() As Reflection.MethodInfo = Me.GetType.GetMethods()
 						For Each itemMethod As Reflection.MethodInfo In methodsRetrived
+							' Read as in SupportedCommandsTable, so that each entry stands once.
 							Dim attributesRetrived As ConsoleCommandDescriptionAttribute() = _
-								CType(itemMethod.GetCustomAttributes(GetType(ConsoleCommandDescriptionAttribute), True), ConsoleCommandDescriptionAttribute())
+								CType(Reflection.MethodBase.GetMethodFromHandle(itemMethod.MethodHandle).GetCustomAttributes(GetType(ConsoleCommandDescriptionAttribute), True), ConsoleCommandDescriptionAttribute())
 							If attributesRetrived IsNot Nothing AndAlso attributesRetrived.Length > 0 Then
 								' At a width of 80, a description line wraps after 63 counted
 								' characters. Text between paired "§" signs is the title, and it
