@@ -25,18 +25,23 @@ Namespace Jallavik.Framework.UI.Tabs
         Public Property SelectedTextColor As Color = SystemColors.ControlText
         Public Property SelectedFont As Font
 
+        Private fntNormal As Font
+        Private clrNormal As Color
+
+        ''' <summary>
+        ''' Paints in the font and colour of the tab's state. They are set only when the state changes: setting the
+        ''' font lays the strip out and paints it again, so setting it on every paint would paint without end.
+        ''' </summary>
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
-            Dim fnt As Font = Me.Font
-            Dim clr As Color = Me.ForeColor
-            If boIsSelected Then
-                If SelectedFont IsNot Nothing Then Me.Font = SelectedFont
-                Me.ForeColor = SelectedTextColor
-            ElseIf Me.Selected Then
-                Me.ForeColor = HotTextColor
+            If fntNormal Is Nothing Then
+                fntNormal = Me.Font
+                clrNormal = Me.ForeColor
             End If
+            Dim fnt As Font = If(boIsSelected AndAlso SelectedFont IsNot Nothing, SelectedFont, fntNormal)
+            Dim clr As Color = If(boIsSelected, SelectedTextColor, If(Me.Selected, HotTextColor, clrNormal))
+            If Not fnt.Equals(Me.Font) Then Me.Font = fnt
+            If clr <> Me.ForeColor Then Me.ForeColor = clr
             MyBase.OnPaint(e)
-            Me.Font = fnt
-            Me.ForeColor = clr
         End Sub
     End Class
 
