@@ -1005,7 +1005,7 @@ Namespace BrightIdeasSoftware
 
         ''' <summary>An image drawn over the rows.</summary>
         <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-        Public Property OverlayImage As ImageOverlay
+        Public Property OverlayImage As New ImageOverlay()
         ''' <summary>Draws the rows in views other than Details (the list must be OwnerDraw).</summary>
         <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
         Public Property ItemRenderer As AbstractRenderer
