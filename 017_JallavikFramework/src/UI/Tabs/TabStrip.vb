@@ -9,6 +9,11 @@ Namespace Jallavik.Framework.UI.Tabs
         Inherits ToolStripButton
 
         Private boIsSelected As Boolean
+        Private clrHotText As Color = SystemColors.ControlText
+        Private clrSelectedText As Color = SystemColors.ControlText
+        Private fntSelected As Font
+        Private fntNormal As Font
+        Private clrNormal As Color
 
         Public Property IsSelected As Boolean
             Get
@@ -17,26 +22,59 @@ Namespace Jallavik.Framework.UI.Tabs
             Set(value As Boolean)
                 boIsSelected = value
                 Me.Checked = value
-                Me.Invalidate()
+                priShowState()
             End Set
         End Property
 
-        Public Property HotTextColor As Color = SystemColors.ControlText
-        Public Property SelectedTextColor As Color = SystemColors.ControlText
-        Public Property SelectedFont As Font
+        Public Property HotTextColor As Color
+            Get
+                Return clrHotText
+            End Get
+            Set(value As Color)
+                clrHotText = value
+                priShowState()
+            End Set
+        End Property
 
-        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
-            Dim fnt As Font = Me.Font
-            Dim clr As Color = Me.ForeColor
-            If boIsSelected Then
-                If SelectedFont IsNot Nothing Then Me.Font = SelectedFont
-                Me.ForeColor = SelectedTextColor
-            ElseIf Me.Selected Then
-                Me.ForeColor = HotTextColor
+        Public Property SelectedTextColor As Color
+            Get
+                Return clrSelectedText
+            End Get
+            Set(value As Color)
+                clrSelectedText = value
+                priShowState()
+            End Set
+        End Property
+
+        Public Property SelectedFont As Font
+            Get
+                Return fntSelected
+            End Get
+            Set(value As Font)
+                fntSelected = value
+                priShowState()
+            End Set
+        End Property
+
+        Protected Overrides Sub OnMouseEnter(ByVal e As EventArgs)
+            MyBase.OnMouseEnter(e)
+            priShowState()
+        End Sub
+
+        Protected Overrides Sub OnMouseLeave(ByVal e As EventArgs)
+            MyBase.OnMouseLeave(e)
+            priShowState()
+        End Sub
+
+        ' The font and colour of the tab's state are set when the state changes, not while the tab paints: set
+        ' there, each of them repaints the tab, and the painting never ends.
+        Private Sub priShowState()
+            If fntNormal Is Nothing Then
+                fntNormal = Me.Font
+                clrNormal = Me.ForeColor
             End If
-            MyBase.OnPaint(e)
-            Me.Font = fnt
-            Me.ForeColor = clr
+            Me.Font = If(boIsSelected AndAlso fntSelected IsNot Nothing, fntSelected, fntNormal)
+            Me.ForeColor = If(boIsSelected, clrSelectedText, If(Me.Selected, clrHotText, clrNormal))
         End Sub
     End Class
 
