@@ -86,6 +86,7 @@ Namespace Jallavik.Framework.UI.Wizard
             buNext.Text = App.BaseApp.GetString("Avanti") & " >"
             buCancel.Text = App.BaseApp.GetString("Annulla")
             buHelp.Visible = False
+            buHelp.Name = "buHelp" : buBack.Name = "buBack" : buNext.Name = "buNext" : buCancel.Name = "buCancel"
             For Each b As Button In New Button() {buHelp, buBack, buNext, buCancel}
                 b.Width = 80
                 b.Top = 8
