@@ -245,9 +245,10 @@ Partial Public Class ADRApp
                                 Else
                                     Me.GlobalLogger.Settings.Field("SaverDestination") = "FILE"
                                     Me.GlobalLogger.Settings.Field("SaverMode") = clGlobalLoggerSaver.enMode.File
-                                    ' The file name is stored upper-cased, because s was converted
-                                    ' above, and double quotes are removed.
-                                    Me.GlobalLogger.Settings.Field("SaverFileName") = If(s.Contains(Chr(34)), s.Replace(Chr(34), String.Empty), s)
+                                    ' The file name keeps the case it was given in (s is upper-cased,
+                                    ' and a file system that tells case apart would name another
+                                    ' folder), and double quotes are removed.
+                                    Me.GlobalLogger.Settings.Field("SaverFileName") = If(args(i).Contains(Chr(34)), args(i).Replace(Chr(34), String.Empty), args(i))
                                     boDestinationFound = True
                                 End If
                             End If

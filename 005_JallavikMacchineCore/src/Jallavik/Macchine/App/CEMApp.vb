@@ -362,10 +362,11 @@ Namespace Global.Jallavik.Macchine.App
 								Else
 									Me.GlobalLogger.Settings.Field("SaverDestination") = "FILE"
 									Me.GlobalLogger.Settings.Field("SaverMode") = CByte(1)
-									' Arguments are upper-cased, so the file name is upper-case
-									' too, and any quotes are dropped. DB or a file name ends
-									' parsing, and numbers after it are ignored.
-									Me.GlobalLogger.Settings.Field("SaverFileName") = If(sKey.Contains(""""), sKey.Replace("""", String.Empty), sKey)
+									' The file name keeps the case it was given in (sKey is
+									' upper-cased, and a file system that tells case apart would
+									' name another folder), and any quotes are dropped. DB or a
+									' file name ends parsing, and numbers after it are ignored.
+									Me.GlobalLogger.Settings.Field("SaverFileName") = If(args(i).Contains(""""), args(i).Replace("""", String.Empty), args(i))
 									boGlobaLoggerOutputFound = True
 								End If
 							End If
