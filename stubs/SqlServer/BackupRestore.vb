@@ -87,6 +87,7 @@ Partial Friend Class SqlEngine
     ''' <summary>Opens a backup file; Nothing when there is none (or, with create, a new one).</summary>
     Private Shared Function OpenDevice(file As String, create As Boolean) As SQLiteConnection
         If Not IO.File.Exists(file) AndAlso Not create Then Throw New IOException(String.Format("Cannot open backup device '{0}'. Operating system error 2(The system cannot find the file specified.).", file))
+        If Not Directory.Exists(Path.GetDirectoryName(file)) Then Throw New IOException(String.Format("Cannot open backup device '{0}'. Operating system error 3(The system cannot find the path specified.).", file))
         Dim dev As New SQLiteConnection(String.Format("Data Source={0};Version=3;Pooling=False;FailIfMissing={1}", file, Not create))
         Try
             dev.Open()
