@@ -50,6 +50,10 @@ Namespace Jallavik.Tests
                 Assert.Contains("adrman.sqlite", app.ConnectionMan(ADRApp.MAIN_DB_KEY).MyConnection.ConnectionString)
                 ' The edition row of the data database names the caption
                 Assert.EndsWith("ADR 2023", app.ADRCaption)
+                ' The main database's log keeps the start's events (131: connected)
+                Using adr As Global.Jallavik.ADR.Entities.Main.adrman = app.ConnectionMan(ADRApp.MAIN_DB_KEY).DbContextFactory.Create()
+                    Assert.Contains(adr.fraEventLog.ToList(), Function(r) r.IDRif = 131)
+                End Using
 
                 ' The ONU grid's search, by number and by part of the name, as its button runs it
                 Using frm As New Form, grd As New ucGrdONU With {.Dock = DockStyle.Fill}

@@ -635,8 +635,10 @@ CREATE TABLE IF NOT EXISTS [relItemFraBLOB] (
     [DS] nvarchar,
     PRIMARY KEY ([GUIDP_Item], [GUIDP_fraBLOB], [Ordine])
 );
+-- The event log numbers its rows itself, as the program's insert (clEvent) leaves ID out: an INTEGER key is SQLite's
+-- own row number.
 CREATE TABLE IF NOT EXISTS [fraEventLog] (
-    [ID] int NOT NULL,
+    [ID] INTEGER NOT NULL,
     [dtStamp] datetime,
     [IDRif] int NOT NULL,
     [DS] nvarchar,
