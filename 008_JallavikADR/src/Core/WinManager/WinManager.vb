@@ -882,6 +882,24 @@ Public Class WinManager
 
 		End Function
 
+		''' <summary>
+		''' ADR's document windows make no new item themselves: a new document (no object GUID) is made by the
+		''' property window or wizard of the same name ("DocEsenzione.pro", "docScheda.Wizard.ONU.pro"), whose
+		''' parameters, once it is confirmed, name what it saved; the document window then opens on that.
+		''' </summary>
+		Public Overrides Function OpenDOC(Of T As System.Windows.Forms.Form)(args As Framework.UI.FormManager.Events.OpenDocFormEventArgs) As Tuple(Of Boolean, T)
+			If args.ObjectGUID = Guid.Empty AndAlso Not TypeOf args Is Framework.UI.FormManager.Events.OpenProFormEventArgs _
+				AndAlso Me.FormTypes.ContainsKey(String.Concat(args.Object, ".pro").ToLowerInvariant) Then
+				Dim argsPro As New Framework.UI.FormManager.Events.OpenProFormEventArgs(args)
+				Dim res As Tuple(Of Boolean, System.Windows.Forms.Form) = Me.OpenPRO(Of System.Windows.Forms.Form)(argsPro)
+				If Not res.Item1 OrElse argsPro.FormResult <> System.Windows.Forms.DialogResult.OK Then Return New Tuple(Of Boolean, T)(False, Nothing)
+				Dim argsNew As Framework.UI.FormManager.Events.OpenDocFormEventArgs = CType(res.Item2, Framework.UI.FormManager.Interfaces.IFormManagerSupport(Of Framework.UI.FormManager.Events.OpenProFormEventArgs)).Parameters
+				If argsNew.ObjectGUID = Guid.Empty Then Return New Tuple(Of Boolean, T)(False, Nothing)
+				args = New Framework.UI.FormManager.Events.OpenDocFormEventArgs(argsNew.Object, argsNew.ObjectParent, argsNew.ObjectGUID, argsNew.Parameters)
+			End If
+			Return MyBase.OpenDOC(Of T)(args)
+		End Function
+
 #End Region ' Methods
 
 #Region " Constructors "
