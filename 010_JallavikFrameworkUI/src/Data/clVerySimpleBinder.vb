@@ -107,6 +107,11 @@ Namespace Data
         ' Records which field was parsed and the parsed value. The BindingComplete that follows
         ' reads this record to raise the change events.
         Me.LastParse = New Tuple(Of String, Object)(CType(sender, Binding).BindingMemberInfo.BindingField, e.Value)
+        ' Mono's Binding raises no BindingComplete once it has written the value to the source: the change of
+        ' the focused control is reported after the write, as the BindingComplete below does (a second call
+        ' finds LastParse cleared and does nothing).
+        Dim ctrl As Windows.Forms.Control = CType(sender, Binding).Control
+        If ctrl IsNot Nothing AndAlso ctrl.Focused AndAlso ctrl.IsHandleCreated Then ctrl.BeginInvoke(New Action(Sub() OnChangedFieldValue()))
       End If
       If Not cEvents Is Nothing AndAlso Not Events.Item("eControlParseValue") Is Nothing Then
         RaiseEvent eControlParseValue(sender, e)
@@ -519,7 +524,8 @@ Namespace Data
       ElseIf TypeOf ctrlRef Is ucGrid Then
         bnd = New Binding("MyValue", bsSource, sFieldName, True, DataSourceUpdateMode.OnPropertyChanged, Nothing)
       ElseIf TypeOf ctrlRef Is Windows.Forms.DateTimePicker Then
-        bnd = New Binding("Value", bsSource, sFieldName, True, DataSourceUpdateMode.OnPropertyChanged, Nothing)
+        ' A null date leaves the picker on the date it shows (Mono's binding throws where .NET's keeps it).
+        bnd = New Binding("Value", bsSource, sFieldName, True, DataSourceUpdateMode.OnPropertyChanged, CType(ctrlRef, Windows.Forms.DateTimePicker).Value)
       ElseIf TypeOf ctrlRef Is ucBaseDataListView Then
         Dim ctrlList As ucBaseDataListView = CType(ctrlRef, ucBaseDataListView)
         ' Written back only on validation, and no null value is given.

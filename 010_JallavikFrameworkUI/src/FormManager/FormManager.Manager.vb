@@ -461,15 +461,9 @@ Namespace FormManager
                 Return False
             End If
 
-            ' The document reads its data before it shows: a new item when no object is given.
-            If TypeOf content Is Global.Jallavik.Framework.Data.IDataCRUDOperations Then
-                Dim crud As Global.Jallavik.Framework.Data.IDataCRUDOperations = CType(content, Global.Jallavik.Framework.Data.IDataCRUDOperations)
-                Dim boSync As Boolean = crud.Init()
-                If boSync Then boSync = If(crud.isNew, crud.NewItem(), crud.Sync())
-                If Not boSync Then
-                    content.Dispose()
-                    Return False
-                End If
+            If Not Me.proLoadItem(content) Then
+                content.Dispose()
+                Return False
             End If
 
             AddHandler content.FormClosed, Sub(sender As Object, e As FormClosedEventArgs) Me.OnClosedForm(content, args)
@@ -478,6 +472,20 @@ Namespace FormManager
 
             Me.OnOpenedForm(content, args)
             Me.MainDisplaySession.AddContent(sKey, content, CType(args, OpenFormEventArgs))
+            Return True
+        End Function
+
+        ''' <summary>
+        ''' A document or property window reads its data before it shows: a new item when no object is
+        ''' given. False when it could not.
+        ''' </summary>
+        Protected Overridable Function proLoadItem(ByVal frm As Form) As Boolean
+            If TypeOf frm Is Global.Jallavik.Framework.Data.IDataCRUDOperations Then
+                Dim crud As Global.Jallavik.Framework.Data.IDataCRUDOperations = CType(frm, Global.Jallavik.Framework.Data.IDataCRUDOperations)
+                Dim boSync As Boolean = crud.Init()
+                If boSync Then boSync = If(crud.isNew, crud.NewItem(), crud.Sync())
+                Return boSync
+            End If
             Return True
         End Function
 
@@ -537,7 +545,7 @@ Namespace FormManager
                     CType(pro, IFormManagerSupport(Of OpenProFormEventArgs)).Parameters = args
                 End If
 
-                If Me.CheckAuthorization(pro) Then
+                If Me.CheckAuthorization(pro) AndAlso Me.proLoadItem(pro) Then
                     Dim owner As Form = If(Me.Parent Is Nothing, Nothing, Me.Parent.FindForm())
                     Me.OnOpenedForm(pro, args)
                     args.FormResult = If(owner Is Nothing OrElse Not owner.Visible, pro.ShowDialog(), pro.ShowDialog(owner))

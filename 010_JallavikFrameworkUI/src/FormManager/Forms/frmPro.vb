@@ -70,10 +70,11 @@ Public MustInherit Class frmPro
 
         Dim ok As Boolean = True
         e.Managed = True
-        ' buOk also carries DialogResult.OK from the designer. If the save fails, isModi stays
-        ' True and FormClosing asks about the unsaved changes again.
+        ' OK closes the window only after a successful save; if the save fails, the error is shown and
+        ' the window stays open.
         If sender Is buOk Then
             ok = UpdateItem()
+            If ok Then Me.DialogResult = System.Windows.Forms.DialogResult.OK
         ElseIf sender Is buCancel Then
             ok = RollBack()
             ' DialogResult is set only after RollBack succeeds, so the form does not close while
@@ -116,6 +117,8 @@ Public MustInherit Class frmPro
     Private Sub InitializeCommands()
         Try
             AddHandler Me.ExecuteUICommand, AddressOf frmPro_ExecuteUICommand
+            ' Mono closes a dialog before its button's Click runs: OK closes the window once the save succeeded.
+            buOk.DialogResult = System.Windows.Forms.DialogResult.None
             AddHandler buOk.Click, AddressOf cmd_Click
             AddHandler buCancel.Click, AddressOf cmd_Click
             AddHandler buHelp.Click, AddressOf cmd_Click
