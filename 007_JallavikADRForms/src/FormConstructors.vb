@@ -1,7 +1,8 @@
 ' The constructors that the first commit lacks for these windows: like the ADR windows that have one
 ' (frmDocEtichetta, frmDocMateria, frmDocRSS, frmONUSearch), each builds its designer controls and then, outside the
 ' designer, its own controls (proInitControls: grids, trees, header panels, tool bars), which their Sync and
-' handlers use. Without them the compiler's constructor would build only the designer controls.
+' handlers use; a window with commands of its own then hooks them and fills its tool bars (InitializeCommands, which
+' nothing else calls). Without them the compiler's constructor would build only the designer controls.
 Imports Jallavik.Framework.App
 
 Namespace Documents
@@ -9,7 +10,10 @@ Namespace Documents
     Partial Class frmDocEsenzione
         Public Sub New()
             InitializeComponent()
-            If Not BaseApp.DesignMode Then proInitControls()
+            If Not BaseApp.DesignMode Then
+                proInitControls()
+                InitializeCommands()
+            End If
         End Sub
     End Class
 
@@ -23,21 +27,30 @@ Namespace Documents
     Partial Class frmDocManager
         Public Sub New()
             InitializeComponent()
-            If Not BaseApp.DesignMode Then proInitControls()
+            If Not BaseApp.DesignMode Then
+                proInitControls()
+                InitializeCommands()
+            End If
         End Sub
     End Class
 
     Partial Class frmDocProcedura
         Public Sub New()
             InitializeComponent()
-            If Not BaseApp.DesignMode Then proInitControls()
+            If Not BaseApp.DesignMode Then
+                proInitControls()
+                InitializeCommands()
+            End If
         End Sub
     End Class
 
     Partial Class frmDocRelazioneIncidente
         Public Sub New()
             InitializeComponent()
-            If Not BaseApp.DesignMode Then proInitControls()
+            If Not BaseApp.DesignMode Then
+                proInitControls()
+                InitializeCommands()
+            End If
         End Sub
     End Class
 
@@ -58,7 +71,10 @@ Namespace Documents
     Partial Class frmDocTrasporto
         Public Sub New()
             InitializeComponent()
-            If Not BaseApp.DesignMode Then proInitControls()
+            If Not BaseApp.DesignMode Then
+                proInitControls()
+                InitializeCommands()
+            End If
         End Sub
     End Class
 
@@ -69,70 +85,100 @@ Namespace Properties
     Partial Class frmProConsulente
         Public Sub New()
             InitializeComponent()
-            If Not BaseApp.DesignMode Then proInitControls()
+            If Not BaseApp.DesignMode Then
+                proInitControls()
+                InitializeCommands()
+            End If
         End Sub
     End Class
 
     Partial Class frmProContenitore
         Public Sub New()
             InitializeComponent()
-            If Not BaseApp.DesignMode Then proInitControls()
+            If Not BaseApp.DesignMode Then
+                proInitControls()
+                InitializeCommands()
+            End If
         End Sub
     End Class
 
     Partial Class frmProControlloInterno
         Public Sub New()
             InitializeComponent()
-            If Not BaseApp.DesignMode Then proInitControls()
+            If Not BaseApp.DesignMode Then
+                proInitControls()
+                InitializeCommands()
+            End If
         End Sub
     End Class
 
     Partial Class frmProDipendente
         Public Sub New()
             InitializeComponent()
-            If Not BaseApp.DesignMode Then proInitControls()
+            If Not BaseApp.DesignMode Then
+                proInitControls()
+                InitializeCommands()
+            End If
         End Sub
     End Class
 
     Partial Class frmProDipendenteFormazione
         Public Sub New()
             InitializeComponent()
-            If Not BaseApp.DesignMode Then proInitControls()
+            If Not BaseApp.DesignMode Then
+                proInitControls()
+                InitializeCommands()
+            End If
         End Sub
     End Class
 
     Partial Class frmProDoc
         Public Sub New()
             InitializeComponent()
-            If Not BaseApp.DesignMode Then proInitControls()
+            If Not BaseApp.DesignMode Then
+                proInitControls()
+                InitializeCommands()
+            End If
         End Sub
     End Class
 
     Partial Class frmProEventoParticolare
         Public Sub New()
             InitializeComponent()
-            If Not BaseApp.DesignMode Then proInitControls()
+            If Not BaseApp.DesignMode Then
+                proInitControls()
+                InitializeCommands()
+            End If
         End Sub
     End Class
 
     Partial Class frmProMisuraSicurezza
         Public Sub New()
             InitializeComponent()
-            If Not BaseApp.DesignMode Then proInitControls()
+            If Not BaseApp.DesignMode Then
+                proInitControls()
+                InitializeCommands()
+            End If
         End Sub
     End Class
 
     Partial Class frmProTrasporto
         Public Sub New()
             InitializeComponent()
-            If Not BaseApp.DesignMode Then proInitControls()
+            If Not BaseApp.DesignMode Then
+                proInitControls()
+                InitializeCommands()
+            End If
         End Sub
     End Class
 
     Partial Class frmProVeicolo
         Public Sub New()
             InitializeComponent()
-            If Not BaseApp.DesignMode Then proInitControls()
+            If Not BaseApp.DesignMode Then
+                proInitControls()
+                InitializeCommands()
+            End If
         End Sub
     End Class
 

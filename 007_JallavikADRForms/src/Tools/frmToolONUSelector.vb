@@ -22,6 +22,7 @@ Public Class frmToolONUSelector
     Inherits DockContent
     Implements ISupportContextMenuClickAndOpening
     Implements IFormManagerToolSupport(Of OpenToolsFormEventArgs)
+    Implements IFormManagerSupport(Of OpenToolsFormEventArgs)
 
     Private dsDataSource As adrdataDataSet = Nothing
     Private rowSelectedONU As adrdataDataSet.ONURow = Nothing
@@ -259,7 +260,7 @@ Public Class frmToolONUSelector
 
 #Region " IFormManagerToolSupport "
 
-    Public Overridable Property Parameters As OpenToolsFormEventArgs Implements IFormManagerToolSupport(Of OpenToolsFormEventArgs).Parameters
+    Public Overridable Property Parameters As OpenToolsFormEventArgs Implements IFormManagerToolSupport(Of OpenToolsFormEventArgs).Parameters, IFormManagerSupport(Of OpenToolsFormEventArgs).Parameters
         Get
             Return cParameters
         End Get
@@ -311,7 +312,7 @@ Public Class frmToolONUSelector
         Return row
     End Function
 
-    Public Overridable Function ActivateWithParameters(args As OpenToolsFormEventArgs) As Boolean
+    Public Overridable Function ActivateWithParameters(args As OpenToolsFormEventArgs) As Boolean Implements IFormManagerSupport(Of OpenToolsFormEventArgs).ActivateWithParameters
 
         Dim bln As Boolean = False
 

@@ -767,6 +767,8 @@ Partial Public Class ADRApp
 
                 If (boConnected) Then
                     Me.proConnectGetADRDetails(cnnData)
+                    ' The data set's TableAdapters (ONU rows of the selectors, labels, reports) read the same database.
+                    Global.Jallavik.ADR.Datasets.My.MySettings.Default("adrdataConnectionString") = cnnData.MyConnection.ConnectionString
                     If (boRes) Then
                         cnnData.SaveToRegistry()
                     End If

@@ -269,7 +269,7 @@ Partial Class mdiMain
 
         Finally
             If String.IsNullOrEmpty(toolTipText) Then toolTipText = BaseApp.GetString("Nessuna finestra con modifiche in sospeso da salvare")
-            buSaveAll.ToolTipText = toolTipText
+            tbrSaveAll.ToolTipText = toolTipText
         End Try
     End Sub
 

@@ -293,7 +293,7 @@ Partial Public Class mdiMain
 
                                                         bHasUnsavedStuffs = UnsavedCRUDEventsConsumers.Count > 0
                                                         mnuFileSaveAll.Enabled = bHasUnsavedStuffs
-                                                        buSaveAll.Enabled = bHasUnsavedStuffs
+                                                        tbrSaveAll.Enabled = bHasUnsavedStuffs
                                                         ' The tool tip is rebuilt only when the list
                                                         ' actually changes. The Enabled flags are set on
                                                         ' every event.
@@ -328,7 +328,7 @@ Partial Public Class mdiMain
 
             bHasUnsavedStuffs = UnsavedCRUDEventsConsumers.Count > 0
             mnuFileSaveAll.Enabled = bHasUnsavedStuffs
-            buSaveAll.Enabled = bHasUnsavedStuffs
+            tbrSaveAll.Enabled = bHasUnsavedStuffs
             If bIsChange Then
                 priRefreshSaveAllToolTip()
             End If

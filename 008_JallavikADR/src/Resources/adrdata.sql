@@ -295,6 +295,25 @@ INSERT INTO [adrQTAEsenti] ([ID], [CI], [DS], [Description]) VALUES
 (1, 'E0', 'Trasporto in quantità esenti non ammesso', 'Not permitted as excepted quantity'),
 (2, 'E1', 'Per imballaggio interno 30 g o 30 ml, per imballaggio esterno 1000 g o 1000 ml', '30 g or 30 ml per inner packaging, 1000 g or 1000 ml per outer packaging'),
 (3, 'E2', 'Per imballaggio interno 30 g o 30 ml, per imballaggio esterno 500 g o 500 ml', '30 g or 30 ml per inner packaging, 500 g or 500 ml per outer packaging');
+-- The mixed loading of the entries' danger labels (ADR 7.5.2.1), label of the material added - label of one already
+-- loaded: these labels go together (Divieto 0), as the exemption calculation checks when it adds a row
+INSERT INTO [adrCompatibilita] ([ID], [CI], [Divieto]) VALUES
+(1, '2.1-2.1', 0),
+(2, '2.1-2.3', 0),
+(3, '2.1-3', 0),
+(4, '2.1-8', 0),
+(5, '2.3-2.1', 0),
+(6, '2.3-2.3', 0),
+(7, '2.3-3', 0),
+(8, '2.3-8', 0),
+(9, '3-2.1', 0),
+(10, '3-2.3', 0),
+(11, '3-3', 0),
+(12, '3-8', 0),
+(13, '8-2.1', 0),
+(14, '8-2.3', 0),
+(15, '8-3', 0),
+(16, '8-8', 0);
 -- The edition of the list, which proConnectGetADRDetails reads: ADR the caption, CI the program's own internal code
 INSERT INTO [adrVersione] ([ID], [dtCreazione], [CI], [DS], [Description], [ADR]) VALUES
 (1, '2023-01-01 00:00:00', '001CC', 'Estratto della tabella A dell''ADR 2023', 'Extract of Table A of ADR 2023', 'ADR 2023');

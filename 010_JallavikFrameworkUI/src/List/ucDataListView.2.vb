@@ -214,7 +214,7 @@ Namespace List
             ' key used by the custom event accessors. After the last handler is removed,
             ' Delegate.Remove stores Nothing, and this check again sees no subscriber.
             If Not Me.Events.Item("CheckStateGetting") Is Nothing Then
-                Dim eCancel As New DataListViewCheckStateCancelEventArgs(Of TEntityBase, TContext)(objEntity, Me.Context, Me.ConnectionKey)
+                Dim eCancel As New DataListViewCheckStateCancelEventArgs(Of TEntityBase, TContext)(objEntity, Me.Context, Me.ConnectionKey, CheckState.Unchecked)
                 RaiseEvent CheckStateGetting(Me, eCancel)
                 Return eCancel.CheckValue
             End If
@@ -425,7 +425,9 @@ Namespace List
         Public Overloads Function ObjectToEntityBase(ByVal iPosition As Integer) As TEntityBase
             ObjectToEntityBase = Nothing
             'Verifies the object instance...
-            If iPosition >= 0 AndAlso iPosition < Me.Items.Count Then Return Me.ObjectToEntityBase(Me.Items.Item(iPosition))
+            ' The item goes through a local: passed ByRef straight from Items, it would be written back into the list.
+            Dim rowItem As ListViewItem = If(iPosition >= 0 AndAlso iPosition < Me.Items.Count, Me.Items.Item(iPosition), Nothing)
+            If rowItem IsNot Nothing Then Return Me.ObjectToEntityBase(rowItem)
         End Function
         Public Overloads Function ObjectToEntityBase(ByRef objOriginal As Object) As TEntityBase
             ObjectToEntityBase = Nothing
