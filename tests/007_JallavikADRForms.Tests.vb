@@ -102,14 +102,16 @@ Namespace Jallavik.Tests
             Dim gDoc = Guid.NewGuid(), gItem = Guid.NewGuid()
 
             Using adr As adrman = cnn.DbContextFactory.Create()
-                adr.Doc.Add(New Doc With {.GUID = gDoc, .Stato = "ABI", .Tipo = "DOC", .CI = "D-001", .DS = "Prova", .dtDoc = Date.Today})
+                ' Complete as the windows require it (a company, a consultant where they ask for one)
+                adr.Doc.Add(New Doc With {.GUID = gDoc, .Stato = "ABI", .Tipo = "DOC", .CI = "D-001", .DS = "Prova", .dtDoc = Date.Today,
+                                          .GUIDP_Azienda = Guid.NewGuid(), .GUIDP_Consulente = Guid.NewGuid()})
                 Select Case sObject
                     Case "docScheda" : adr.DocScheda.Add(New DocScheda With {.GUID = gItem, .GUIDP_Doc = gDoc, .Localizzazione = "it"})
                     Case "DocEsenzione" : adr.DocEsenzione.Add(New DocEsenzione With {.GUID = gItem, .GUIDP_Doc = gDoc, .Localizzazione = "it"})
-                    Case "DocProcedura" : adr.DocProcedura.Add(New DocProcedura With {.GUID = gItem, .GUIDP_Doc = gDoc, .Localizzazione = "it"})
+                    Case "DocProcedura" : adr.DocProcedura.Add(New DocProcedura With {.GUID = gItem, .GUIDP_Doc = gDoc, .Localizzazione = "it", .Titolo = "Carico"})
                     Case "DocRicerca" : adr.DocRicerca.Add(New DocRicerca With {.GUID = gItem, .GUIDP_Doc = gDoc, .Localizzazione = "it"})
                     Case "DocRelazioneIncidente" : adr.DocRelazioneIncidente.Add(New DocRelazioneIncidente With {.GUID = gItem, .GUIDP_Doc = gDoc, .Localizzazione = "it"})
-                    Case "Trasporto" : adr.Trasporto.Add(New Trasporto With {.GUID = gItem, .Stato = "ABI", .CI = "T-001", .dtInizio = Date.Today, .dtFine = Date.Today.AddDays(1)})
+                    Case "Trasporto" : adr.Trasporto.Add(New Trasporto With {.GUID = gItem, .Stato = "ABI", .CI = "T-001", .Tipo = "TRA", .GUIDP_Azienda = Guid.NewGuid(), .dtInizio = Date.Today, .dtFine = Date.Today.AddDays(1)})
                 End Select
                 adr.SaveChanges()
             End Using

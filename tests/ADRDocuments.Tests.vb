@@ -1,0 +1,175 @@
+Imports System.Reflection
+Imports Jallavik.ADR.App
+Imports Jallavik.ADR.Core.UI.Grid
+Imports Jallavik.ADR.Entities.Main
+Imports Jallavik.Framework.App
+Imports Jallavik.Framework.Data
+Imports Jallavik.Framework.UI.FormManager.Interfaces
+Imports Jallavik.Framework.UI.Menu
+Imports Xunit
+
+Namespace Jallavik.Tests
+
+    ''' <summary>
+    ''' ADR's documents from its main window, behind the licence check: the program's own start steps before and
+    ''' after the check (Program.CreateDatabaseFromScript, Start, proInit, proConnect, Login, the main window), never
+    ''' the check itself.
+    ''' </summary>
+    Public Class ADRDocumentsTests
+
+        ''' <summary>The open window of type T: a dialog, or a window docked in the main window.</summary>
+        Private Shared Function FindForm(Of T As Form)(main As Form) As T
+            Dim frm = Application.OpenForms.OfType(Of T)().FirstOrDefault()
+            If frm IsNot Nothing Then Return frm
+            Dim stack As New Stack(Of Control)({main})
+            While stack.Count > 0
+                Dim c = stack.Pop()
+                If TypeOf c Is T Then Return CType(c, T)
+                For Each child As Control In c.Controls
+                    stack.Push(child)
+                Next
+            End While
+            Return Nothing
+        End Function
+
+        ''' <summary>The first item of that name on the tool bars and menus of a window.</summary>
+        Private Shared Function FindItem(frm As Control, sName As String) As ToolStripItem
+            Dim stack As New Stack(Of Control)({frm})
+            While stack.Count > 0
+                Dim c = stack.Pop()
+                If TypeOf c Is ToolStrip Then
+                    Dim items As New Stack(Of ToolStripItem)(CType(c, ToolStrip).Items.Cast(Of ToolStripItem)())
+                    While items.Count > 0
+                        Dim it = items.Pop()
+                        If it.Name = sName Then Return it
+                        If TypeOf it Is ToolStripDropDownItem Then
+                            For Each sub1 As ToolStripItem In CType(it, ToolStripDropDownItem).DropDownItems
+                                items.Push(sub1)
+                            Next
+                        End If
+                    End While
+                End If
+                For Each child As Control In c.Controls
+                    stack.Push(child)
+                Next
+            End While
+            Return Nothing
+        End Function
+
+        <Fact>
+        Public Sub NewCalculationFromTheMainWindowComputesThePointsOfItsRows()
+            ' ADR's own application is the running one while the test lasts; the other tests' one stands aside
+            Dim fCurrent = GetType(BaseApp).GetField("cCurrent", BindingFlags.Static Or BindingFlags.NonPublic)
+            Dim oOther = fCurrent.GetValue(Nothing)
+            fCurrent.SetValue(Nothing, Nothing)
+            ' So is the window manager that the main window takes (with its handlers), for the other tests' windows
+            Dim fManager = GetType(Global.Jallavik.Framework.UI.FormManager.FormManager).GetField("cCurrent", BindingFlags.Static Or BindingFlags.NonPublic)
+            Dim oOtherManager = fManager.GetValue(Nothing)
+            Dim main As mdiMain = Nothing
+            ' The properties dialog of the new calculation: its company, then OK, as the user does
+            Dim tmrDialog As New Timer With {.Interval = 500}
+            Dim gAzienda As Guid = Guid.NewGuid()
+            AddHandler tmrDialog.Tick,
+                Sub()
+                    Dim pro = Application.OpenForms.OfType(Of Global.Jallavik.ADR.Forms.Properties.frmProDoc)().FirstOrDefault()
+                    If pro Is Nothing OrElse Not pro.Visible Then Return
+                    tmrDialog.Stop()
+                    Assert.Equal("ESE", CType(pro, Object).Current.Tipo)
+                    CType(pro, Object).Current.GUIDP_Azienda = gAzienda
+                    CType(pro, ISupportContextMenuClick).OnExecuteUICommand(pro.Controls.Find("buOk", True)(0), "buOk", Nothing)
+                End Sub
+            Try
+                Dim app = CType(BaseApp.Current(GetType(ADRApp)), ADRApp)
+                Assert.True(app.Start(New String() {}))
+                app.ShowSplashScreen = False
+
+                ' The databases made from the shipped scripts, on SQLite as the README's registry value asks
+                Dim sFolder = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Resources")
+                System.Data.SQLite.SQLiteConnection.ClearAllPools()
+                IO.File.Delete(IO.Path.Combine(sFolder, "adrdata.sqlite"))
+                IO.File.Delete(IO.Path.Combine(sFolder, "adrman.sqlite"))
+                Program.CreateDatabaseFromScript(ADRApp.DATA_DB_KEY)
+                Program.CreateDatabaseFromScript(ADRApp.MAIN_DB_KEY)
+                For Each sKey In {ADRApp.DATA_DB_KEY, ADRApp.MAIN_DB_KEY}
+                    app.ConnectionMan(sKey).DatabaseType = enDBMSTypes.SQLite
+                    Assert.True(app.ConnectionMan(sKey).SaveToRegistry())
+                Next
+                Dim fnStep = Function(sName As String) CBool(GetType(ADRApp).GetMethod(sName, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(app, Nothing))
+                Assert.True(fnStep("proInit"))
+                Assert.True(fnStep("proConnect"))
+                Assert.True(fnStep("Login"))
+
+                ' The company the calculation belongs to
+                Using adr As adrman = app.ConnectionMan(ADRApp.MAIN_DB_KEY).DbContextFactory.Create()
+                    adr.Azienda.Add(New Azienda With {.GUID = gAzienda, .NomeImpresa = "Trasporti Prova"})
+                    adr.SaveChanges()
+                End Using
+
+                ' The main window, as WindowsFormApplicationLoop makes it
+                main = New mdiMain
+                Global.Jallavik.Framework.UI.clThreadSafeCalls.MainForm = main
+                app.EventMan.OwnerForm = main
+                main.Show()
+                Application.DoEvents()
+
+                ' File > New calculation: its properties (type ESE, a code of its own) are saved, then the document opens
+                tmrDialog.Start()
+                FindItem(main, "mnuFileNewCalcolo").PerformClick()
+                Application.DoEvents()
+                Dim doc = FindForm(Of Global.Jallavik.ADR.Forms.Documents.frmDocEsenzione)(main)
+                Assert.NotNull(doc)
+                Assert.StartsWith("ESE/", doc.Controls.Find("txtCI", True)(0).Text)
+
+                ' Two rows of its own, from the ONU selector that the rows' Add button opens: UN 1830 (transport
+                ' category 2, 3 points a kg) 100 kg, UN 1202 (category 3, 1 point a litre) 400 l
+                FindItem(doc, "tbrRowAdd").PerformClick()
+                Dim tool = FindForm(Of Global.Jallavik.ADR.Forms.Tools.frmToolONUSelector)(main)
+                Assert.NotNull(tool)
+                Dim grdONU = CType(tool.Controls.Find("grdONU", True)(0), ucGrdONU)
+                For Each row In {Tuple.Create("1830", "Solido", "100"), Tuple.Create("1202", "Liquido", "400")}
+                    grdONU.CI = row.Item1
+                    grdONU.WhereADD = String.Empty
+                    Assert.True(grdONU.Filter())
+                    Dim grdList = CType(grdONU.Controls.Find("grdList", True)(0), DataGridView)
+                    grdList.CurrentCell = grdList.Rows(0).Cells.Cast(Of DataGridViewCell)().First(Function(c) c.Visible)
+                    Dim cboStato = CType(tool.Controls.Find("StatoFisico", True)(0), ComboBox)
+                    cboStato.SelectedIndex = cboStato.FindStringExact(row.Item2)
+                    tool.Controls.Find("QTA", True)(0).Text = row.Item3
+                    Dim tbrAdd = FindItem(tool, "tbrAddONU")
+                    Assert.True(tbrAdd.Enabled, "UN " & row.Item1 & " selected")
+                    tbrAdd.PerformClick()
+                    Application.DoEvents()
+                Next
+
+                ' The points of each row (quantity times the coefficient of its category) and the result
+                Dim rows = CType(doc, Object).Current.Doc.DocEsenzione
+                Dim r1830 = CType(rows, IEnumerable(Of DocEsenzione)).Single(Function(d) d.ONU = "1830")
+                Dim r1202 = CType(rows, IEnumerable(Of DocEsenzione)).Single(Function(d) d.ONU = "1202")
+                Assert.Equal(100D, r1830.QTA.Value)
+                Assert.Equal(300D, r1830.QTACalc.Value)
+                Assert.Equal("kg", r1830.UMCI)
+                Assert.Equal(400D, r1202.QTA.Value)
+                Assert.Equal(400D, r1202.QTACalc.Value)
+                ' Two categories: the points add up, 700 of at most 1000
+                Assert.Equal("700", doc.Controls.Find("txtQTATot", True)(0).Text)
+                Assert.Equal("In esenzione parziale per quantità limitate", doc.Controls.Find("labEsenzione", True)(0).Text)
+
+                ' Saved by the window's own Save, the rows are stored with their points
+                Assert.True(CType(doc, IDataCRUDOperations).UpdateItem())
+                Using adr As adrman = app.ConnectionMan(ADRApp.MAIN_DB_KEY).DbContextFactory.Create()
+                    Dim gDoc As Guid = CType(doc, Object).Current.Doc.GUID
+                    Assert.Equal(700D, adr.DocEsenzione.Where(Function(d) d.GUIDP_Doc = gDoc AndAlso d.Selezionato Is Nothing).Single().QTACalc.Value)
+                    Assert.Equal(2, adr.DocEsenzione.Count(Function(d) d.GUIDP_Doc = gDoc AndAlso d.Selezionato IsNot Nothing))
+                End Using
+            Finally
+                tmrDialog.Dispose()
+                If main IsNot Nothing Then main.Dispose()
+                fCurrent.SetValue(Nothing, oOther)
+                fManager.SetValue(Nothing, oOtherManager)
+                System.Data.SQLite.SQLiteConnection.ClearAllPools()
+            End Try
+        End Sub
+
+    End Class
+
+End Namespace
