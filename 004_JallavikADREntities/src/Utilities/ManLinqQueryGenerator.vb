@@ -56,10 +56,26 @@ Namespace Utilities
 			Dim gDipendente As Guid? = If(dicParameters IsNot Nothing AndAlso dicParameters.TryGetValue("GuidDipendente", oValue) AndAlso TypeOf oValue Is Guid, CType(oValue, Guid), CType(Nothing, Guid?))
 			Dim sTipo As String = If(asName.Length > 1, asName(1), If(dicParameters IsNot Nothing AndAlso dicParameters.TryGetValue("Tag", oValue), TryCast(oValue, String), Nothing))
 
+			' Documents (Doc and its parts: a calculation's rows, a sheet's languages) are listed once each, as their
+			' Doc under the object name of their type (TipoDoc's Parents: "DocEsenzione", "docScheda.CALVIVAN"), which
+			' opens their window and properties; those in the bin (state DEL) only under "Doc.DEL".
+			Dim boDocuments As Boolean = tEntity Is GetType(Doc) OrElse GetType(Main.Interfaces.IDocumentEntity).IsAssignableFrom(tEntity)
+			Dim boBin As Boolean = boDocuments AndAlso sTipo = "DEL"
+			If boBin Then sTipo = Nothing
+			Dim lisDocs As New List(Of Doc)
 			Dim lisRows As New List(Of Object)
 			For Each cEntity As EntityBase In CType(Parent.Set(tEntity), System.Collections.IEnumerable).Cast(Of EntityBase)().ToList()
 				If proMatches(cEntity, gAzienda, gDipendente, sTipo) Then
-					lisRows.Add(New With {.Item = cEntity, .Entity = tEntity.Name, .GUID = cEntity.GUID, .DS = cEntity.DSComplete, .Stato = cEntity.GetStatus()})
+					If boDocuments Then
+						Dim cDoc As Doc = If(TypeOf cEntity Is Doc, DirectCast(cEntity, Doc), DirectCast(cEntity, Main.Interfaces.IDocumentEntity).Doc)
+						If cDoc Is Nothing OrElse lisDocs.Contains(cDoc) OrElse (cDoc.Stato = "DEL") <> boBin Then Continue For
+						lisDocs.Add(cDoc)
+						Dim rowsTipo As DataRow() = If(String.IsNullOrEmpty(cDoc.Tipo) OrElse Not Framework.App.BaseApp.Current.LocaleDataSet.Tables.Contains("TipoDoc"), New DataRow() {},
+							Framework.App.BaseApp.Current.LocaleDataSet.Tables("TipoDoc").Select(String.Format("CI = '{0}'", cDoc.Tipo.Replace("'", "''"))))
+						lisRows.Add(New With {.Item = cDoc, .Entity = If(rowsTipo.Length > 0, rowsTipo(0)("Parents").ToString, tEntity.Name), .GUID = cDoc.GUID, .DS = cDoc.DSComplete, .Stato = cDoc.GetStatus()})
+					Else
+						lisRows.Add(New With {.Item = cEntity, .Entity = tEntity.Name, .GUID = cEntity.GUID, .DS = cEntity.DSComplete, .Stato = cEntity.GetStatus()})
+					End If
 				End If
 			Next
 

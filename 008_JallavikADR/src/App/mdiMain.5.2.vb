@@ -50,6 +50,7 @@ Partial Public Class mdiMain
             Case Core.UI.enFilterMode.TremcardsMateria : OpenManager("docScheda.ONU")
             Case Core.UI.enFilterMode.Classificazioni : OpenManager("DocRicerca")
             Case Core.UI.enFilterMode.CalcoliEsenzione : OpenManager("DocEsenzione")
+            Case Core.UI.enFilterMode.Cestino : OpenManager("Doc.DEL")
             Case Else : OpenManager("Doc")
         End Select
     End Sub
