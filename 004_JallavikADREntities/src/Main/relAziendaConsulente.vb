@@ -14,11 +14,13 @@ Namespace Main
 		Private _GUIDP_Consulente As Guid
 		Private _Consulente As Consulente
 
+		' The key is the company and the consultant (Find(company, consultant)): a consultant works for several companies.
+		<Key()>
+		<Column(Order:=0)>
 		Public Property GUIDP_Azienda As Guid
 
 		''' <summary>
-		''' GUIDP_Entita holds the consultant id under the interface's generic name. It is the only
-		''' column marked as key.
+		''' GUIDP_Entita holds the consultant id under the interface's generic name.
 		''' </summary>
 		<Key()>
 		<Column(Order:=1)>

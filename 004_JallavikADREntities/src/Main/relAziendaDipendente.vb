@@ -14,11 +14,13 @@ Namespace Main
 		Private _GUIDP_Dipendente As Guid
 		Private _Dipendente As Dipendente
 
+		' The key is the company and the employee (Find(company, employee)).
+		<Key()>
+		<Column(Order:=0)>
 		Public Property GUIDP_Azienda As Guid
 
 		''' <summary>
-		''' GUIDP_Entita holds the employee id under the interface's generic name. It is the only
-		''' column marked as key.
+		''' GUIDP_Entita holds the employee id under the interface's generic name.
 		''' </summary>
 		<Key()>
 		<Column(Order:=1)>

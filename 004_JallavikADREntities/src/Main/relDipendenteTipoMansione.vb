@@ -7,12 +7,13 @@ Public Class relDipendenteTipoMansione
     Implements IRelTipoMansioneEntita(Of Dipendente)
 
     ''' <summary>
-    ''' This is the only key column, so each employee holds at most one task-type row here.
+    ''' The key is the employee and the task type (Find(employee, task type)): an employee has several tasks.
     ''' </summary>
     <System.ComponentModel.DataAnnotations.Key(), System.ComponentModel.DataAnnotations.Schema.Column(Order:=0)> _
     Public Property GUIDP_Entita As System.Guid Implements IRelTipoMansioneEntita(Of Dipendente).GUIDP_Entita
 
 
+	<System.ComponentModel.DataAnnotations.Key(), System.ComponentModel.DataAnnotations.Schema.Column(Order:=1)> _
 	Public Property GUIDP_TipoMansione As System.Guid
 
 	Public Overridable Property TipoMansione As TipoMansione

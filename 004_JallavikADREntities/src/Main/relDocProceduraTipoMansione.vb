@@ -7,12 +7,12 @@ Public Class relDocProceduraTipoMansione
     Implements IRelTipoMansioneEntita(Of DocProcedura)
 
     ''' <summary>
-    ''' This is the only key column, so each procedure document holds at most one task-type row
-    ''' here.
+    ''' The key is the procedure and the task type (Find(procedure, task type)): a procedure names several tasks.
     ''' </summary>
     <System.ComponentModel.DataAnnotations.Key(), System.ComponentModel.DataAnnotations.Schema.Column(Order:=0)> _
 	Public Property GUIDP_Entita As System.Guid Implements IRelTipoMansioneEntita(Of DocProcedura).GUIDP_Entita
 
+	<System.ComponentModel.DataAnnotations.Key(), System.ComponentModel.DataAnnotations.Schema.Column(Order:=1)> _
 	Public Property GUIDP_TipoMansione As System.Guid
 
 	Public Overridable Property TipoMansione As TipoMansione

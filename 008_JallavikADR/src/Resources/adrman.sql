@@ -165,7 +165,7 @@ CREATE TABLE IF NOT EXISTS [relAziendaConsulente] (
     [dtFine] datetime,
     [flagInterno] bit NOT NULL,
     [Entita_GUID] uniqueidentifier,
-    PRIMARY KEY ([GUIDP_Entita])
+    PRIMARY KEY ([GUIDP_Azienda], [GUIDP_Entita])
 );
 CREATE TABLE IF NOT EXISTS [relConsulenteIndirizzo] (
     [GUIDP_Entita] uniqueidentifier NOT NULL,
@@ -231,13 +231,13 @@ CREATE TABLE IF NOT EXISTS [relAziendaDipendente] (
     [dtFine] datetime,
     [FormazioneBase] nvarchar(255),
     [Entita_GUID] uniqueidentifier,
-    PRIMARY KEY ([GUIDP_Entita])
+    PRIMARY KEY ([GUIDP_Azienda], [GUIDP_Entita])
 );
 CREATE TABLE IF NOT EXISTS [relDipendenteTipoMansione] (
     [GUIDP_Entita] uniqueidentifier NOT NULL,
     [GUIDP_TipoMansione] uniqueidentifier NOT NULL,
     [Entita_GUID] uniqueidentifier,
-    PRIMARY KEY ([GUIDP_Entita])
+    PRIMARY KEY ([GUIDP_Entita], [GUIDP_TipoMansione])
 );
 CREATE TABLE IF NOT EXISTS [TipoMansione] (
     [GUID] uniqueidentifier NOT NULL,
@@ -251,7 +251,7 @@ CREATE TABLE IF NOT EXISTS [relDocProceduraTipoMansione] (
     [GUIDP_Entita] uniqueidentifier NOT NULL,
     [GUIDP_TipoMansione] uniqueidentifier NOT NULL,
     [Entita_GUID] uniqueidentifier,
-    PRIMARY KEY ([GUIDP_Entita])
+    PRIMARY KEY ([GUIDP_Entita], [GUIDP_TipoMansione])
 );
 CREATE TABLE IF NOT EXISTS [DocProcedura] (
     [GUID] uniqueidentifier NOT NULL,

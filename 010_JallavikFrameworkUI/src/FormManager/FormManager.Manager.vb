@@ -419,7 +419,8 @@ Namespace FormManager
         ''' </summary>
         ''' <returns>Whether the window is open, and the window.</returns>
         Public Overridable Function OpenDOC(Of T As Form)(ByVal args As OpenDocFormEventArgs) As Tuple(Of Boolean, T)
-            Dim sKey As String = String.Concat(args.Object.ToLowerInvariant, ".doc")
+            ' The new-item list names a window with its kind ("DocEsenzione.doc"), the program's calls without it.
+            Dim sKey As String = If(args.Object.EndsWith(".doc", StringComparison.OrdinalIgnoreCase), args.Object, String.Concat(args.Object, ".doc")).ToLowerInvariant
             Dim boDone As Boolean = False
             Dim frm As Form = Nothing
 
@@ -539,7 +540,7 @@ Namespace FormManager
             Dim pro As Form = Nothing
 
             Try
-                pro = Me.CreateForm(String.Concat(args.Object, ".pro"))
+                pro = Me.CreateForm(If(args.Object.EndsWith(".pro", StringComparison.OrdinalIgnoreCase), args.Object, String.Concat(args.Object, ".pro")))
 
                 If TypeOf pro Is IFormManagerSupport(Of OpenProFormEventArgs) Then
                     CType(pro, IFormManagerSupport(Of OpenProFormEventArgs)).Parameters = args

@@ -888,9 +888,10 @@ Public Class WinManager
 		''' parameters, once it is confirmed, name what it saved; the document window then opens on that.
 		''' </summary>
 		Public Overrides Function OpenDOC(Of T As System.Windows.Forms.Form)(args As Framework.UI.FormManager.Events.OpenDocFormEventArgs) As Tuple(Of Boolean, T)
+			Dim sObject As String = If(args.Object.EndsWith(".doc", StringComparison.OrdinalIgnoreCase), args.Object.Remove(args.Object.Length - 4), args.Object)
 			If args.ObjectGUID = Guid.Empty AndAlso Not TypeOf args Is Framework.UI.FormManager.Events.OpenProFormEventArgs _
-				AndAlso Me.FormTypes.ContainsKey(String.Concat(args.Object, ".pro").ToLowerInvariant) Then
-				Dim argsPro As New Framework.UI.FormManager.Events.OpenProFormEventArgs(args)
+				AndAlso Me.FormTypes.ContainsKey(String.Concat(sObject, ".pro").ToLowerInvariant) Then
+				Dim argsPro As New Framework.UI.FormManager.Events.OpenProFormEventArgs(sObject, args.Parameters)
 				Dim res As Tuple(Of Boolean, System.Windows.Forms.Form) = Me.OpenPRO(Of System.Windows.Forms.Form)(argsPro)
 				If Not res.Item1 OrElse argsPro.FormResult <> System.Windows.Forms.DialogResult.OK Then Return New Tuple(Of Boolean, T)(False, Nothing)
 				Dim argsNew As Framework.UI.FormManager.Events.OpenDocFormEventArgs = CType(res.Item2, Framework.UI.FormManager.Interfaces.IFormManagerSupport(Of Framework.UI.FormManager.Events.OpenProFormEventArgs)).Parameters
@@ -898,6 +899,25 @@ Public Class WinManager
 				args = New Framework.UI.FormManager.Events.OpenDocFormEventArgs(argsNew.Object, argsNew.ObjectParent, argsNew.ObjectGUID, argsNew.Parameters)
 			End If
 			Return MyBase.OpenDOC(Of T)(args)
+		End Function
+
+		''' <summary>
+		''' The new-item list may name several property windows, separated by ";" ("Azienda.pro;Consulente.pro",
+		''' the company and its consultant of a new archive): each opens in turn on what the one before saved
+		''' (ParentGUID), as long as they are confirmed.
+		''' </summary>
+		Public Overrides Function OpenPRO(Of T As System.Windows.Forms.Form)(args As Framework.UI.FormManager.Events.OpenProFormEventArgs) As Tuple(Of Boolean, T)
+			If Not args.Object.Contains(";") Then Return MyBase.OpenPRO(Of T)(args)
+			Dim res As Tuple(Of Boolean, T) = Nothing
+			Dim dicParameters As Dictionary(Of String, Object) = If(args.Parameters, New Dictionary(Of String, Object))
+			For Each sObject As String In args.Object.Split(";"c)
+				Dim argsOne As New Framework.UI.FormManager.Events.OpenProFormEventArgs(sObject, New Dictionary(Of String, Object)(dicParameters))
+				res = MyBase.OpenPRO(Of T)(argsOne)
+				args.FormResult = argsOne.FormResult
+				If Not res.Item1 OrElse argsOne.FormResult <> System.Windows.Forms.DialogResult.OK Then Exit For
+				dicParameters(Framework.UI.FormManager.Enums.enDefaultParameters.ParentGUID.ToString) = CType(res.Item2, Framework.UI.FormManager.Interfaces.IFormManagerSupport(Of Framework.UI.FormManager.Events.OpenProFormEventArgs)).Parameters.ObjectGUID
+			Next
+			Return res
 		End Function
 
 #End Region ' Methods
