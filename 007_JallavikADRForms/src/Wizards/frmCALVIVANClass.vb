@@ -104,12 +104,9 @@ Public Class frmCALVIVANClass
                 AddHandler Me.eBeforeUpdate, New System.EventHandler(Of System.ComponentModel.CancelEventArgs)(AddressOf Me.frmCALVIVANClass_eBeforeUpdate_DocScheda)
                 booHandled = Me.UpdateItem()
 
-                If Not booHandled Then
-                    ' The button's DialogResult is OK, so the form already has OK as its result
-                    ' when Click runs. Resetting it to None keeps the wizard open after a failed
-                    ' save, so the user can correct the data and see the errors.
-                    Me.DialogResult = Windows.Forms.DialogResult.None
-                End If
+                ' Saved, the wizard closes; after a failed save it stays open, so the user can
+                ' correct the data and see the errors.
+                Me.DialogResult = If(booHandled, Windows.Forms.DialogResult.OK, Windows.Forms.DialogResult.None)
                 ' A new delegate with the same target and method compares equal, so
                 ' Delegate.Remove in the custom event removes the instance added above.
                 RemoveHandler Me.eBeforeUpdate, New System.EventHandler(Of System.ComponentModel.CancelEventArgs)(AddressOf Me.frmCALVIVANClass_eBeforeUpdate_DocScheda)
@@ -117,9 +114,7 @@ Public Class frmCALVIVANClass
                 AddHandler Me.eBeforeUpdate, New System.EventHandler(Of System.ComponentModel.CancelEventArgs)(AddressOf Me.frmCALVIVANClass_eBeforeUpdate_DocRicerca)
                 booHandled = Me.UpdateItem()
 
-                If Not booHandled Then
-                    Me.DialogResult = Windows.Forms.DialogResult.None
-                End If
+                Me.DialogResult = If(booHandled, Windows.Forms.DialogResult.OK, Windows.Forms.DialogResult.None)
                 RemoveHandler Me.eBeforeUpdate, New System.EventHandler(Of System.ComponentModel.CancelEventArgs)(AddressOf Me.frmCALVIVANClass_eBeforeUpdate_DocRicerca)
             ElseIf sender Is Me.buCancel Then
                 booHandled = RollBack()
@@ -179,6 +174,9 @@ Public Class frmCALVIVANClass
         Try
             'Connect form UC event handler to it's own event
             AddHandler Me.ExecuteUICommand, AddressOf Me.frmCALVIVANClass_ExecuteUICommand
+            ' Mono closes a dialog before its button's Click runs: the wizard closes once the document is saved.
+            Me.buNewDocRifiuto.DialogResult = DialogResult.None
+            Me.buNewDocRicerca.DialogResult = DialogResult.None
 
             'Connect all command handlers for each command
             AddHandler Me.buNewDocRifiuto.Click, AddressOf Me.cmd_Click

@@ -121,11 +121,8 @@ Partial Public Class frmONUSearch
 
             If sender Is buNewDocMateria Then
                 bSuccess = UpdateItem()
-                If (Not bSuccess) Then
-                    ' buNewDocMateria has DialogResult OK set in the designer. Resetting it to
-                    ' None on failure keeps the form open.
-                    DialogResult = DialogResult.None
-                End If
+                ' Saved, the wizard closes; on failure it stays open.
+                DialogResult = If(bSuccess, DialogResult.OK, DialogResult.None)
             ElseIf sender Is buCancel Then
                 bSuccess = Me.RollBack
                 If bSuccess Then DialogResult = DialogResult.Cancel
@@ -166,6 +163,8 @@ Partial Public Class frmONUSearch
         Try
 
             AddHandler Me.ExecuteUICommand, AddressOf frmONUSearch_ExecuteUICommand
+            ' Mono closes a dialog before its button's Click runs: the wizard closes once the sheet is saved.
+            Me.buNewDocMateria.DialogResult = DialogResult.None
             AddHandler Me.buNewDocMateria.Click, AddressOf Me.cmd_Click
             AddHandler Me.buCancel.Click, AddressOf Me.cmd_Click
             AddHandler Me.buHelp.Click, AddressOf Me.cmd_Click
