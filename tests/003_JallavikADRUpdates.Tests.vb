@@ -13,7 +13,7 @@ Namespace Jallavik.Tests
 
         Private Shared Function Query(file As String, sql As String, ParamArray args() As Object) As List(Of String)
             Dim values As New List(Of String)
-            Using cn As New SQLiteConnection("Data Source=" & file)
+            Using cn As New SQLiteConnection("Data Source=" & file & ";binaryguid=False")
                 cn.Open()
                 Using cmd = cn.CreateCommand()
                     cmd.CommandText = sql

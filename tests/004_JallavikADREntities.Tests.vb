@@ -73,7 +73,8 @@ Namespace Jallavik.Tests
             clConnectionManager.DbContextFactoryDefaultType = GetType(adrmanDbContextFactory)
             Dim cnn As clConnectionManager = app.ConnectionMan(key)
             cnn.DatabaseType = enDBMSTypes.SQLite
-            cnn.MyConnection.ConnectionString = "Data Source=" & file
+            ' GUIDs as text, as ADR's own main connection keeps them: EF keeps the commands it made for the process
+            cnn.MyConnection.ConnectionString = "Data Source=" & file & ";binaryguid=False"
             Return cnn
         End Function
 

@@ -93,8 +93,12 @@ Namespace Jallavik.Tests
             Using adr As Jallavik.ADR.Entities.Main.adrman = cnn.DbContextFactory.Create()
                 For Each p In GetType(Jallavik.ADR.Entities.Main.adrman).GetProperties().Where(Function(x) x.PropertyType.IsGenericType AndAlso x.PropertyType.GetGenericTypeDefinition() Is GetType(System.Data.Entity.DbSet(Of )))
                     Dim lisRows = Enumerable.Cast(Of Object)(DirectCast(adr.Set(p.PropertyType.GetGenericArguments()(0)), IEnumerable)).ToList()
-                    ' Empty but for the version row that the connection test counts
-                    Assert.Equal(If(p.Name = "fraVersione", 1, 0), lisRows.Count)
+                    ' Empty but for the version row that the connection test counts and the seeded look-up rows (Tipo...)
+                    If p.Name.StartsWith("Tipo") Then
+                        Assert.NotEmpty(lisRows)
+                    Else
+                        Assert.Equal(If(p.Name = "fraVersione", 1, 0), lisRows.Count)
+                    End If
                 Next
             End Using
             System.Data.SQLite.SQLiteConnection.ClearAllPools()

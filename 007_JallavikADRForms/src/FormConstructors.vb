@@ -38,8 +38,9 @@ Namespace Documents
         Public Sub New()
             InitializeComponent()
             If Not BaseApp.DesignMode Then
-                proInitControls()
+                ' Its tool bar, made by InitializeCommands, is placed by proInitControls.
                 InitializeCommands()
+                proInitControls()
             End If
         End Sub
     End Class
@@ -48,8 +49,9 @@ Namespace Documents
         Public Sub New()
             InitializeComponent()
             If Not BaseApp.DesignMode Then
-                proInitControls()
+                ' Its tool bar, made by InitializeCommands, is placed by proInitControls.
                 InitializeCommands()
+                proInitControls()
             End If
         End Sub
     End Class
