@@ -9,6 +9,10 @@ Namespace Jallavik.Framework.UI.Tabs
         Inherits ToolStripButton
 
         Private boIsSelected As Boolean
+        Private clrSelected As Color = SystemColors.ControlText
+        Private fntSelected As Font
+        Private fntNormal As Font
+        Private clrNormal As Color
 
         Public Property IsSelected As Boolean
             Get
@@ -17,26 +21,55 @@ Namespace Jallavik.Framework.UI.Tabs
             Set(value As Boolean)
                 boIsSelected = value
                 Me.Checked = value
-                Me.Invalidate()
+                Me.ApplyLook()
             End Set
         End Property
 
         Public Property HotTextColor As Color = SystemColors.ControlText
-        Public Property SelectedTextColor As Color = SystemColors.ControlText
-        Public Property SelectedFont As Font
 
-        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
-            Dim fnt As Font = Me.Font
-            Dim clr As Color = Me.ForeColor
-            If boIsSelected Then
-                If SelectedFont IsNot Nothing Then Me.Font = SelectedFont
-                Me.ForeColor = SelectedTextColor
-            ElseIf Me.Selected Then
-                Me.ForeColor = HotTextColor
+        Public Property SelectedTextColor As Color
+            Get
+                Return clrSelected
+            End Get
+            Set(value As Color)
+                clrSelected = value
+                Me.ApplyLook()
+            End Set
+        End Property
+
+        Public Property SelectedFont As Font
+            Get
+                Return fntSelected
+            End Get
+            Set(value As Font)
+                fntSelected = value
+                Me.ApplyLook()
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' Gives the tab the font and colour of its state when the state changes, not while it paints: a font set
+        ''' in OnPaint lays the strip out again, which paints it again, without end.
+        ''' </summary>
+        Private Sub ApplyLook()
+            If fntNormal Is Nothing Then
+                fntNormal = Me.Font
+                clrNormal = Me.ForeColor
             End If
-            MyBase.OnPaint(e)
-            Me.Font = fnt
-            Me.ForeColor = clr
+            Dim fnt As Font = If(boIsSelected AndAlso fntSelected IsNot Nothing, fntSelected, fntNormal)
+            If Not fnt.Equals(Me.Font) Then Me.Font = fnt
+            Dim clr As Color = If(boIsSelected, clrSelected, clrNormal)
+            If clr <> Me.ForeColor Then Me.ForeColor = clr
+        End Sub
+
+        Protected Overrides Sub OnMouseEnter(ByVal e As EventArgs)
+            MyBase.OnMouseEnter(e)
+            If Not boIsSelected Then Me.ForeColor = HotTextColor
+        End Sub
+
+        Protected Overrides Sub OnMouseLeave(ByVal e As EventArgs)
+            MyBase.OnMouseLeave(e)
+            Me.ApplyLook()
         End Sub
     End Class
 
