@@ -74,6 +74,10 @@ Partial Public Class mdiMain
 
 		mnuSearchAll.Font = barMenu.Font
 
+		' Mono lays a tool strip text box out at its text box's preferred width, which is 0 while it is empty: the
+		' search box keeps the width of the window's layout
+		txtSearch.TextBox.MinimumSize = New Drawing.Size(CType(New System.ComponentModel.ComponentResourceManager(GetType(mdiMain)).GetObject("txtSearch.Size"), Drawing.Size).Width, 0)
+
 		AddHandler Me.FormClosing, AddressOf mdiMain_FormClosing
 
 		' Inizializzazione delle variabili checkonline
