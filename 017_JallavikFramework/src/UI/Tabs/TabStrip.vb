@@ -17,6 +17,7 @@ Namespace Jallavik.Framework.UI.Tabs
             Set(value As Boolean)
                 boIsSelected = value
                 Me.Checked = value
+                priApplyLook()
                 Me.Invalidate()
             End Set
         End Property
@@ -25,18 +26,26 @@ Namespace Jallavik.Framework.UI.Tabs
         Public Property SelectedTextColor As Color = SystemColors.ControlText
         Public Property SelectedFont As Font
 
-        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
-            Dim fnt As Font = Me.Font
-            Dim clr As Color = Me.ForeColor
+        ' The selected tab's font and text colour, and the hot colour under the mouse, are set when the
+        ' state changes: a font or colour set while painting asks for another paint, without end.
+        Private Sub priApplyLook()
             If boIsSelected Then
                 If SelectedFont IsNot Nothing Then Me.Font = SelectedFont
                 Me.ForeColor = SelectedTextColor
-            ElseIf Me.Selected Then
-                Me.ForeColor = HotTextColor
+            Else
+                Me.ResetFont()
+                If Me.Selected Then Me.ForeColor = HotTextColor Else Me.ResetForeColor()
             End If
-            MyBase.OnPaint(e)
-            Me.Font = fnt
-            Me.ForeColor = clr
+        End Sub
+
+        Protected Overrides Sub OnMouseEnter(ByVal e As System.EventArgs)
+            MyBase.OnMouseEnter(e)
+            priApplyLook()
+        End Sub
+
+        Protected Overrides Sub OnMouseLeave(ByVal e As System.EventArgs)
+            MyBase.OnMouseLeave(e)
+            priApplyLook()
         End Sub
     End Class
 
