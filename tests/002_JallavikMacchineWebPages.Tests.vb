@@ -63,7 +63,8 @@ Namespace Jallavik.Tests
                 Dim r = CType(domain.CreateInstanceAndUnwrap(GetType(MacPageRenderer).Assembly.FullName, GetType(MacPageRenderer).FullName), MacPageRenderer)
                 Return r.Navigate(sPage)
             Finally
-                AppDomain.Unload(domain)
+                ' The domain stays until the process ends: unloading it under Mono finalizes the controls made in it,
+                ' which has crashed the test runner (WebBrowser's finalizer)
             End Try
         End Function
 

@@ -75,7 +75,8 @@ Namespace Jallavik.Tests
                 sCaption = sRet(1)
                 Return sRet(0)
             Finally
-                AppDomain.Unload(domain)
+                ' The domain stays until the process ends: unloading it under Mono finalizes the controls made in it,
+                ' which has crashed the test runner (WebBrowser's finalizer)
             End Try
         End Function
 

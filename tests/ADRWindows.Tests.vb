@@ -50,27 +50,25 @@ Namespace Jallavik.Tests
             End Function
         End Class
 
-        ''' <summary>A database made from a schema that ADR ships (its Resources), with the rows given.</summary>
-        Private Shared Function NewDatabase(sKey As String, ParamArray rows As String()) As String
+        ''' <summary>A database made from a script that ADR ships (its Resources).</summary>
+        Private Shared Function NewDatabase(sKey As String) As String
             Dim file = IO.Path.Combine(TestSupport.NewTempFolder("adrwindows"), sKey & ".sqlite")
             Dim sScript = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Resources", sKey & ".sql")
             Using cn As New System.Data.SQLite.SQLiteConnection("Data Source=" & file)
                 cn.Open()
-                For Each sSql In {IO.File.ReadAllText(sScript)}.Concat(rows)
-                    Using cmd As New System.Data.SQLite.SQLiteCommand(sSql, cn)
-                        cmd.ExecuteNonQuery()
-                    End Using
-                Next
+                Using cmd As New System.Data.SQLite.SQLiteCommand(IO.File.ReadAllText(sScript), cn)
+                    cmd.ExecuteNonQuery()
+                End Using
             End Using
             Return file
         End Function
 
         <Fact>
         Public Sub TheMainWindowIsBuiltBehindTheCheckWithItsFileMenu()
-            ' proConnect goes on with a data database holding ONU rows and a main database that answers its test query
-            ' (a version row of the product, whose internal code is MANFUL)
-            Dim sData = NewDatabase(ADRApp.DATA_DB_KEY, "INSERT INTO ONU (ID, ONU, ONUDS, Classe) VALUES (1, '1203', 'BENZINA', '3')")
-            Dim sMain = NewDatabase(ADRApp.MAIN_DB_KEY, "INSERT INTO fraVersione (ID, Primario, Secondario, Revisione, Prodotto) VALUES (1, 1, 0, 0, 'MANFUL')")
+            ' proConnect goes on with the shipped scripts: ONU rows in the data database, the version row of the product
+            ' (internal code MANFUL) that the main database's test query counts
+            Dim sData = NewDatabase(ADRApp.DATA_DB_KEY)
+            Dim sMain = NewDatabase(ADRApp.MAIN_DB_KEY)
             Dim setup As New AppDomainSetup With {.ApplicationBase = AppDomain.CurrentDomain.BaseDirectory,
                                                   .ConfigurationFile = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile}
             Dim domain = AppDomain.CreateDomain("ADR", Nothing, setup)
