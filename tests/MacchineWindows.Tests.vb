@@ -55,8 +55,14 @@ Namespace Jallavik.Tests
                 Dim tim As New Timer With {.Interval = 1000}
                 AddHandler tim.Tick,
                     Sub()
-                        ' A message of the program (an error it reports) is noted with its texts and closed.
+                        ' The question that a new database brings (11690, the company's data: not now) is answered No; any
+                        ' other message of the program (an error it reports) is noted with its texts and closed.
                         For Each dlg As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso f.Visible).ToList()
+                            Dim buNo = dlg.Controls.Find("buButton1", True).OfType(Of Button)().FirstOrDefault()
+                            If dlg.Text.StartsWith("11690 ") AndAlso buNo IsNot Nothing AndAlso buNo.Text = "&No" Then
+                                buNo.PerformClick()
+                                Continue For
+                            End If
                             lisSeen.Add("failed: dialog " & dlg.Text & ": " & String.Join(" / ", Texts(dlg)))
                             dlg.Close()
                         Next
