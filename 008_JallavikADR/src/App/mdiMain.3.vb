@@ -41,6 +41,8 @@ Partial Public Class mdiMain
 		mnuHelpFolderUpdate = mnuFolderUpdate
 		mnuHelpDelUpdate = mnuDelUpdate
 		mnuHelpDisableUpdate = mnuDisableUpdate
+		' The tool bar's save-all button, under the name the save-all code reads.
+		buSaveAll = tbrSaveAll
 
 		' In the designer, setup stops after InitializeComponent, so no application services are
 		' touched.

@@ -69,7 +69,7 @@ Partial Public Class mdiMain
 
     Private Sub priRefreshUpdateMenu()
 
-        If BaseApp.Current.AutoUpdateServiceBlocked Or BaseApp.Current.TasteSpicy.AutoUpdater Is Nothing Then
+        If BaseApp.Current.AutoUpdateServiceBlocked OrElse BaseApp.Current.TasteSpicy Is Nothing OrElse BaseApp.Current.TasteSpicy.AutoUpdater Is Nothing Then
 
             Dim strReason As String = BaseApp.Current.AutoUpdateServiceBlockedReason
 
