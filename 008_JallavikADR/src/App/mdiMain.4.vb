@@ -401,7 +401,11 @@ Partial Public Class mdiMain
 
     End Function
     Public Sub GoHome()
-        OpenNavajoBrowser("http://dashboard.example/home/dashboard.html")
+        ' Where the web browser can't show the dashboard (older than IE 10), the home window opens instead.
+        If Not OpenNavajoBrowser("http://dashboard.example/home/dashboard.html") Then
+            boSyncHome = True
+            BaseApp.ForcedShowForm(frmMiaHome)
+        End If
     End Sub
     Public Function AddNewItem() As Boolean
         Return AddNewItem(String.Empty, String.Empty, Nothing)
