@@ -9,6 +9,8 @@ Namespace Jallavik.Framework.UI.Tabs
         Inherits ToolStripButton
 
         Private boIsSelected As Boolean
+        Private boHot As Boolean
+        Private fntSelected As Font
 
         Public Property IsSelected As Boolean
             Get
@@ -17,26 +19,42 @@ Namespace Jallavik.Framework.UI.Tabs
             Set(value As Boolean)
                 boIsSelected = value
                 Me.Checked = value
-                Me.Invalidate()
+                Me.priApplyLook()
             End Set
         End Property
 
         Public Property HotTextColor As Color = SystemColors.ControlText
         Public Property SelectedTextColor As Color = SystemColors.ControlText
-        Public Property SelectedFont As Font
 
-        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
-            Dim fnt As Font = Me.Font
-            Dim clr As Color = Me.ForeColor
-            If boIsSelected Then
-                If SelectedFont IsNot Nothing Then Me.Font = SelectedFont
-                Me.ForeColor = SelectedTextColor
-            ElseIf Me.Selected Then
-                Me.ForeColor = HotTextColor
-            End If
-            MyBase.OnPaint(e)
-            Me.Font = fnt
-            Me.ForeColor = clr
+        Public Property SelectedFont As Font
+            Get
+                Return fntSelected
+            End Get
+            Set(value As Font)
+                fntSelected = value
+                Me.priApplyLook()
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The selected tab takes SelectedFont and SelectedTextColor, the one under the mouse HotTextColor. They are
+        ''' set when the state changes, not while painting: a new font lays the strip out, which paints it again.
+        ''' </summary>
+        Private Sub priApplyLook()
+            Me.Font = If(boIsSelected, fntSelected, Nothing)
+            Me.ForeColor = If(boIsSelected, SelectedTextColor, If(boHot, HotTextColor, Color.Empty))
+        End Sub
+
+        Protected Overrides Sub OnMouseEnter(ByVal e As EventArgs)
+            boHot = True
+            Me.priApplyLook()
+            MyBase.OnMouseEnter(e)
+        End Sub
+
+        Protected Overrides Sub OnMouseLeave(ByVal e As EventArgs)
+            boHot = False
+            Me.priApplyLook()
+            MyBase.OnMouseLeave(e)
         End Sub
     End Class
 
