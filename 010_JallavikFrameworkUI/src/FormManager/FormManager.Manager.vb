@@ -371,6 +371,9 @@ Namespace FormManager
                                 ' The window asks for an elevated authorization (another user's).
                                 Dim enAut As enAutorizzazioneElevata = usi.GeneraMostraErrore
                                 boSuccess = enAut <> enAutorizzazioneElevata.NonApplicato AndAlso enAut <> enAutorizzazioneElevata.Nega
+                            Else
+                                ' The authorization matches: the window enables its controls for it.
+                                usi.AbilitaControlli()
                             End If
                         End If
                     Else

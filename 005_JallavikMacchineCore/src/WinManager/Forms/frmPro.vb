@@ -1848,6 +1848,10 @@ Namespace WinManager.Forms
                 ' form modified nor revalidate the field, even if it is enabled afterwards.
                 Dim boEnabled As Boolean = ctrl.Enabled
 
+                ' The bindings that write on each change are made with formatting enabled, which raises
+                ' BindingComplete for each write; Mono's Binding constructors drop that argument.
+                If bnd.DataSourceUpdateMode = DataSourceUpdateMode.OnPropertyChanged Then bnd.FormattingEnabled = True
+
                 'Aggiunta Eventi sempre
                 AddHandler bnd.BindingComplete, AddressOf Me.OnControlBindingComplete
                 AddHandler bnd.Format, AddressOf Me.OnControlFormatValue

@@ -275,28 +275,28 @@ Partial Public Class mdiMain
         ' the form closes with OK, so a cancelled or unopened form leaves the views untouched.
         Dim reqFrm As New OpenProFormConsumerEventArgs("Macchina")
         If (FormManager.Current.Open(reqFrm) AndAlso reqFrm.FormResult = DialogResult.OK) Then _
-            FormManager.Current.OnReload(CType(e, OpenDocFormEventArgs))
+            FormManager.Current.OnReload(reqFrm)
     End Sub
 
     Private Sub mnuNewProgetto_Click(sender As Object, e As EventArgs) _
         Handles mnuNewProgetto.Click
         Dim reqFrm As New OpenProFormConsumerEventArgs("Progetto")
         If (FormManager.Current.Open(reqFrm) AndAlso reqFrm.FormResult = DialogResult.OK) Then _
-            FormManager.Current.OnReload(CType(e, OpenDocFormEventArgs))
+            FormManager.Current.OnReload(reqFrm)
     End Sub
 
     Private Sub mnuNewAzienda_Click(sender As Object, e As EventArgs) _
         Handles mnuNewAzienda.Click
         Dim reqFrm As New OpenProFormConsumerEventArgs("Azienda")
         If (FormManager.Current.Open(reqFrm) AndAlso reqFrm.FormResult = DialogResult.OK) Then _
-            FormManager.Current.OnReload(CType(e, OpenDocFormEventArgs))
+            FormManager.Current.OnReload(reqFrm)
     End Sub
 
     Private Sub mnuNewNorma_Click(sender As Object, e As EventArgs) _
         Handles mnuNewNorma.Click
         Dim reqFrm As New OpenProFormConsumerEventArgs("Norma")
         If (FormManager.Current.Open(reqFrm) AndAlso reqFrm.FormResult = DialogResult.OK) Then _
-            FormManager.Current.OnReload(CType(e, OpenDocFormEventArgs))
+            FormManager.Current.OnReload(reqFrm)
     End Sub
 
     Private Sub mnuNewCheckList_Click(sender As Object, e As EventArgs) _
@@ -306,7 +306,7 @@ Partial Public Class mdiMain
         Dim reqFrm As New OpenProFormConsumerEventArgs("Norma")
         reqFrm.Parameters.Add("TIPO", "CKL")
         If (FormManager.Current.Open(reqFrm) AndAlso reqFrm.FormResult = DialogResult.OK) Then _
-            FormManager.Current.OnReload(CType(e, OpenDocFormEventArgs))
+            FormManager.Current.OnReload(reqFrm)
     End Sub
 
 
