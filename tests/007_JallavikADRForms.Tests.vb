@@ -55,6 +55,8 @@ Namespace Jallavik.Tests
             ' The icon manager ADRApp's proInit installs before any window opens
             Jallavik.Framework.UI.Icons.absIconManager.Current = New Global.Jallavik.ADR.Icons.clIconManager
             ' The locale tables ADRApp reads at its start (its LocalDataSet), beside the test application's own
+            ' (a MenuLayout table that an earlier test's menu manager made, with column types of its own, gives way to ADR's)
+            If BaseApp.Current.LocaleDataSet.Tables.Contains("MenuLayout") Then BaseApp.Current.LocaleDataSet.Tables.Remove("MenuLayout")
             BaseApp.Current.LocaleDataSet.Merge(BaseApp.GetResource(Of DataSet)(GetType(Global.Jallavik.ADR.App.ADRApp).Assembly, "LocalDataSet"))
             ' The HTML helper ADRApp registers at its start, which the summary panels of the windows draw with
             Jallavik.Framework.UI.HtmlRenderer.BaseHtmlRenderingHelper.SetCurrent(GetType(Jallavik.ADR.Core.UI.HtmlRenderer.ADRHtmlRenderingHelper))
