@@ -104,14 +104,17 @@ Namespace Jallavik.Tests
             Dim gDoc = Guid.NewGuid(), gItem = Guid.NewGuid()
 
             Using adr As adrman = cnn.DbContextFactory.Create()
-                adr.Doc.Add(New Doc With {.GUID = gDoc, .Stato = "ABI", .Tipo = "DOC", .CI = "D-001", .DS = "Prova", .dtDoc = Date.Today})
+                ' With what the windows require of a document: its company and consultant (a procedure's title, a transport's type)
+                Dim gAzienda = Guid.NewGuid()
+                adr.Doc.Add(New Doc With {.GUID = gDoc, .Stato = "ABI", .Tipo = "DOC", .CI = "D-001", .DS = "Prova", .dtDoc = Date.Today,
+                                          .GUIDP_Azienda = gAzienda, .GUIDP_Consulente = Guid.NewGuid()})
                 Select Case sObject
                     Case "docScheda" : adr.DocScheda.Add(New DocScheda With {.GUID = gItem, .GUIDP_Doc = gDoc, .Localizzazione = "it"})
                     Case "DocEsenzione" : adr.DocEsenzione.Add(New DocEsenzione With {.GUID = gItem, .GUIDP_Doc = gDoc, .Localizzazione = "it"})
-                    Case "DocProcedura" : adr.DocProcedura.Add(New DocProcedura With {.GUID = gItem, .GUIDP_Doc = gDoc, .Localizzazione = "it"})
+                    Case "DocProcedura" : adr.DocProcedura.Add(New DocProcedura With {.GUID = gItem, .GUIDP_Doc = gDoc, .Localizzazione = "it", .Titolo = "Prova"})
                     Case "DocRicerca" : adr.DocRicerca.Add(New DocRicerca With {.GUID = gItem, .GUIDP_Doc = gDoc, .Localizzazione = "it"})
                     Case "DocRelazioneIncidente" : adr.DocRelazioneIncidente.Add(New DocRelazioneIncidente With {.GUID = gItem, .GUIDP_Doc = gDoc, .Localizzazione = "it"})
-                    Case "Trasporto" : adr.Trasporto.Add(New Trasporto With {.GUID = gItem, .Stato = "ABI", .CI = "T-001", .dtInizio = Date.Today, .dtFine = Date.Today.AddDays(1)})
+                    Case "Trasporto" : adr.Trasporto.Add(New Trasporto With {.GUID = gItem, .Stato = "ABI", .CI = "T-001", .Tipo = "TRA", .GUIDP_Azienda = gAzienda, .dtInizio = Date.Today, .dtFine = Date.Today.AddDays(1)})
                 End Select
                 adr.SaveChanges()
             End Using
