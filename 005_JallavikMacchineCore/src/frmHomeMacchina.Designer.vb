@@ -20,7 +20,7 @@ Partial Class frmHomeMacchina
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmHomeMacchina))
-        Me.webHome = New System.Windows.Forms.WebBrowser()
+        Me.webHome = New WebBrowserStandIn.WebBrowser()
         Me.barFile = New System.Windows.Forms.MenuStrip()
         Me.mnuFile = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuFileExport = New System.Windows.Forms.ToolStripMenuItem()
@@ -127,7 +127,7 @@ Partial Class frmHomeMacchina
         Me.PerformLayout
 
 End Sub
-    Friend WithEvents webHome As System.Windows.Forms.WebBrowser
+    Friend WithEvents webHome As WebBrowserStandIn.WebBrowser
     Protected WithEvents barFile As System.Windows.Forms.MenuStrip
     Protected WithEvents mnuFile As System.Windows.Forms.ToolStripMenuItem
     Protected WithEvents mnuFileExport As System.Windows.Forms.ToolStripMenuItem

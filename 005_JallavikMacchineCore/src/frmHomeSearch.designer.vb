@@ -34,7 +34,7 @@ Partial Class frmHomeSearch
         Me.mnuFilePrintPreview = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuStrumenti = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuStrumentiHomeSettings = New System.Windows.Forms.ToolStripMenuItem()
-        Me.webHome = New System.Windows.Forms.WebBrowser()
+        Me.webHome = New WebBrowserStandIn.WebBrowser()
         Me.timRefresh = New System.Windows.Forms.Timer(Me.components)
         Me.hlpProv = New System.Windows.Forms.HelpProvider()
         Me.barMain.SuspendLayout()
@@ -192,7 +192,7 @@ Partial Class frmHomeSearch
     Protected WithEvents mnuFilePrintPreview As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuStrumenti As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuStrumentiHomeSettings As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents webHome As System.Windows.Forms.WebBrowser
+    Friend WithEvents webHome As WebBrowserStandIn.WebBrowser
     Friend WithEvents timRefresh As System.Windows.Forms.Timer
     Public WithEvents hlpProv As System.Windows.Forms.HelpProvider
 

@@ -23,7 +23,7 @@ Partial Class frmNavajoBrowser
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmNavajoBrowser))
-        Me.webView = New System.Windows.Forms.WebBrowser
+        Me.webView = New WebBrowserStandIn.WebBrowser
         Me.barMain = New System.Windows.Forms.ToolStrip
         Me.tbrPrevious = New System.Windows.Forms.ToolStripButton
         Me.tbrNext = New System.Windows.Forms.ToolStripButton
@@ -321,7 +321,7 @@ Partial Class frmNavajoBrowser
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents webView As System.Windows.Forms.WebBrowser
+    Friend WithEvents webView As WebBrowserStandIn.WebBrowser
     Protected WithEvents barMain As System.Windows.Forms.ToolStrip
     Protected WithEvents sepMain001 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents tbrProxySettings As System.Windows.Forms.ToolStripButton

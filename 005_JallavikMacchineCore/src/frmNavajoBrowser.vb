@@ -288,7 +288,7 @@ Public Class frmNavajoBrowser : Inherits Jallavik.Framework.UI.DockingSuite.Dock
             clThreadSafeCalls.Invoke(New RefreshingNodeEventHandler(Of RefreshingNodeCancelEventArgs)(AddressOf server_RefreshingNode), sender, e)
           Else
             If Not Me.webView.Document Is Nothing Then
-              Dim w As HtmlElement = Me.webView.Document.GetElementById(e.id)
+              Dim w As WebBrowserStandIn.HtmlElement = Me.webView.Document.GetElementById(e.id)
               If Not w Is Nothing Then
                 If String.IsNullOrEmpty(e.OuterHTML) Then
                   w.InnerHtml = e.InnerHTML
@@ -303,7 +303,7 @@ Public Class frmNavajoBrowser : Inherits Jallavik.Framework.UI.DockingSuite.Dock
           ' completes.
           Me.PendingEvents = DirectCast(Sub()
                                           If Not Me.webView.Document Is Nothing Then
-                                            Dim w As HtmlElement = Me.webView.Document.GetElementById(e.id)
+                                            Dim w As WebBrowserStandIn.HtmlElement = Me.webView.Document.GetElementById(e.id)
                                             If Not w Is Nothing Then
                                               If String.IsNullOrEmpty(e.OuterHTML) Then
                                                 w.InnerHtml = e.InnerHTML

@@ -62,7 +62,7 @@ Partial Class mdiMain
                     ' not open, the fallback uses the resource string keyed by the same tag, or
                     ' Link.News when there is no tag.
                     Dim tag = If(e.Value Is Nothing, String.Empty, e.Value.ToString())
-                    Dim url = If(String.IsNullOrEmpty(tag), "http://news.example/home/tools/news.html", $"http://news.example/home/tools/news.html?urltag={tag}")
+                    Dim url = If(String.IsNullOrEmpty(tag), "http://navajo.fws/home/tools/news.html", $"http://navajo.fws/home/tools/news.html?urltag={tag}")
                     Dim curr = OpenNavajoBrowser(url)
                     If Not curr Then
                         Dim link = If(String.IsNullOrEmpty(tag), BaseApp.GetString("Link.News"), BaseApp.GetString(tag))

@@ -401,7 +401,7 @@ Partial Public Class mdiMain
 
     End Function
     Public Sub GoHome()
-        OpenNavajoBrowser("http://dashboard.example/home/dashboard.html")
+        OpenNavajoBrowser("http://navajo.fws/home/dashboard.html")
     End Sub
     Public Function AddNewItem() As Boolean
         Return AddNewItem(String.Empty, String.Empty, Nothing)

@@ -24,7 +24,7 @@ Partial Class frmNavajoBrowser
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmNavajoBrowser))
-        Me.webView = New System.Windows.Forms.WebBrowser
+        Me.webView = New WebBrowserStandIn.WebBrowser
         Me.barMain = New System.Windows.Forms.ToolStrip
         Me.barFile = New System.Windows.Forms.MenuStrip
         Me.barStatus = New System.Windows.Forms.StatusStrip
@@ -101,7 +101,7 @@ Partial Class frmNavajoBrowser
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents webView As System.Windows.Forms.WebBrowser
+    Friend WithEvents webView As WebBrowserStandIn.WebBrowser
     Protected WithEvents barMain As System.Windows.Forms.ToolStrip
     Protected WithEvents barFile As System.Windows.Forms.MenuStrip
     Friend WithEvents barStatus As System.Windows.Forms.StatusStrip

@@ -1,7 +1,9 @@
 ' Stand-in for the HTML Renderer library (the HtmlPanel and HtmlToolTip controls under
-' Jallavik.Framework.UI.HtmlRenderer): a small working replacement written for this project. It
-' shows the text of the HTML (tags left out, entities decoded) and raises no link, image or
-' stylesheet requests, as it loads none; the controls' events and arguments are those its callers use.
+' Jallavik.Framework.UI.HtmlRenderer): a small working replacement written for this project. HtmlPanel
+' lays out the text and links of the HTML through the WebBrowser stand-in's page view (stubs/WebBrowser);
+' a click on a link raises LinkClicked, and a link no handler takes opens in the system's browser, as the
+' library does. It raises no image or stylesheet requests, as it loads none; HtmlToolTip shows the text
+' of the HTML. The controls' events and arguments are those its callers use.
 Imports System.ComponentModel
 Imports System.Text.RegularExpressions
 
@@ -85,10 +87,10 @@ End Namespace
 Namespace HtmlRenderer.WinForms
 
     ''' <summary>
-    ''' Shows the text of an HTML document.
+    ''' Shows an HTML document: its text and links.
     ''' </summary>
     Public Class HtmlPanel
-        Inherits Panel
+        Inherits WebBrowserStandIn.HtmlView
 
         Public Event LinkClicked As EventHandler(Of Core.Entities.HtmlLinkClickedEventArgs)
         Public Event ImageLoad As EventHandler(Of Core.Entities.HtmlImageLoadEventArgs)
@@ -96,8 +98,7 @@ Namespace HtmlRenderer.WinForms
 
         Public Sub New()
             MyBase.New()
-            Me.AutoScroll = True
-            Me.DoubleBuffered = True
+            Me.BackColor = SystemColors.Control
         End Sub
 
         ''' <summary>
@@ -116,7 +117,7 @@ Namespace HtmlRenderer.WinForms
             End Get
             Set(ByVal value As String)
                 MyBase.Text = value
-                Me.Invalidate()
+                Me.Html = value
             End Set
         End Property
 
@@ -147,11 +148,18 @@ Namespace HtmlRenderer.WinForms
             Return System.Net.WebUtility.HtmlDecode(s).Trim()
         End Function
 
-        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
-            MyBase.OnPaint(e)
-            Dim rc As Rectangle = Me.ClientRectangle
-            rc.Inflate(-Me.Padding.Left, -Me.Padding.Top)
-            TextRenderer.DrawText(e.Graphics, Me.PlainText, Me.Font, rc, Me.ForeColor, TextFormatFlags.WordBreak Or TextFormatFlags.Left Or TextFormatFlags.Top)
+        ''' <summary>A link no handler took opens in the system's browser.</summary>
+        Protected Overrides Sub OnLinkClick(ByVal link As WebBrowserStandIn.HtmlView.LinkTarget)
+            If String.IsNullOrEmpty(link.Href) Then Return
+            Dim e As New Core.Entities.HtmlLinkClickedEventArgs(link.Href)
+            Me.OnLinkClicked(e)
+            If Not e.Handled AndAlso Not link.Href.StartsWith("#") Then
+                Try
+                    Process.Start(link.Href)
+                Catch ex As Exception
+                    Trace.WriteLine(ex.Message)
+                End Try
+            End If
         End Sub
 
         Protected Overridable Sub OnLinkClicked(ByVal e As Core.Entities.HtmlLinkClickedEventArgs)

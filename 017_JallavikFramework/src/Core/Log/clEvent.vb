@@ -2060,7 +2060,7 @@ Namespace Jallavik.Framework.Core.Log
                 ' The WebBrowser control is an ActiveX control and can only be created on an STA
                 ' thread.
                 If Threading.Thread.CurrentThread.GetApartmentState() = Threading.ApartmentState.STA Then
-                    Using objWb As New WebBrowser
+                    Using objWb As New WebBrowserStandIn.WebBrowser
                         NETProductName = objWb.ProductName
                         NETProductVersion = objWb.ProductVersion
                         IEVersion = objWb.Version

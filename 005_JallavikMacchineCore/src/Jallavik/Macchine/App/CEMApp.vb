@@ -1088,7 +1088,7 @@ Namespace Global.Jallavik.Macchine.App
 			Try
 				Me.GlobalLogger.WatchStart(Me.ProductInternalCode, "Procedure proAsyncInit started.")
 				Using frmTemp As New System.Windows.Forms.Form
-					Dim wbTemp As New System.Windows.Forms.WebBrowser
+					Dim wbTemp As New WebBrowserStandIn.WebBrowser
 					frmTemp.Controls.Add(wbTemp)
 					wbTemp.CreateControl()
 					Me.EventMan.NETProductName = wbTemp.ProductName
