@@ -275,7 +275,7 @@ Namespace Jallavik.Tests
             Assert.False(server.Navigate(uFail))
 
             ' A shared method named by type and method, its argument taken by name.
-            Dim sHelp As String = server.CreateBridgeURLForSharedMethod(GetType(BridgeTargetTest).FullName, "ShowHelp", "Help", New clDictionaryResolver() From {{"sTopic", "intro page"}})
+            Dim sHelp As System.Uri = server.CreateBridgeURLForSharedMethod(GetType(BridgeTargetTest).FullName, "ShowHelp", "Help", New clDictionaryResolver() From {{"sTopic", "intro page"}})
             Assert.True(server.Navigate(sHelp))
             Assert.Equal("intro page", BridgeTargetTest.LastTopic)
 

@@ -43,6 +43,8 @@ Namespace WebBrowserStandIn
             Public Indent As Integer
             Public Ordered As Boolean
             Public Counter As Integer
+            Public Title As String
+            Public Start As Integer
         End Class
 
         ''' <summary>A word placed on the page.</summary>
@@ -129,7 +131,7 @@ Namespace WebBrowserStandIn
         ''' <summary>The words, breaks and links of a page, in order.</summary>
         Private Shared Function Parse(ByVal sSource As String) As List(Of Item)
             Dim lst As New List(Of Item)
-            Dim s As String = Regex.Replace(sSource, "<!--.*?-->|<(script|style|head|title|template)\b[^>]*>.*?</\1\s*>", " ", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+            Dim s As String = Regex.Replace(sSource, "<!--.*?-->|<![^>]*>|<(script|style|head|title|template)\b[^>]*>.*?</\1\s*>", " ", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
             Dim stack As New List(Of Frame) From {New Frame With {.Name = String.Empty}}
             Dim iPos As Integer = 0
             Dim mTag As Match = TagPattern.Match(s)
@@ -143,7 +145,10 @@ Namespace WebBrowserStandIn
                 If mTag.Groups(1).Value = "/" Then
                     Dim i As Integer = stack.FindLastIndex(Function(f) f.Name = sName)
                     If i > 0 Then
+                        Dim f As Frame = stack(i)
                         stack.RemoveRange(i, stack.Count - i)
+                        ' A link with no text of its own (an icon) shows its title.
+                        If f.Link IsNot Nothing AndAlso f.Link IsNot stack(stack.Count - 1).Link AndAlso Not String.IsNullOrEmpty(f.Title) AndAlso Not lst.Skip(f.Start).Any(Function(x) x.Kind = "W"c) Then AddText(lst, f, f.Title)
                         If Not top.Hidden Then
                             If sName = "td" OrElse sName = "th" Then
                                 lst.Add(New Item With {.Kind = "G"c, .Indent = top.Indent})
@@ -166,6 +171,8 @@ Namespace WebBrowserStandIn
                     dicAttr.TryGetValue("onclick", sOnClick)
                     If (sName = "a" OrElse sName = "button") AndAlso (Not String.IsNullOrEmpty(sHref) OrElse Not String.IsNullOrEmpty(sOnClick)) Then
                         f.Link = New LinkTarget With {.Href = sHref, .OnClick = sOnClick}
+                        dicAttr.TryGetValue("title", f.Title)
+                        f.Start = lst.Count
                     End If
                     If Not f.Hidden Then
                         If sName = "ul" OrElse sName = "ol" Then

@@ -16,18 +16,21 @@ Imports Jallavik.Macchine.Web.Pages.UI.Widgets
 Namespace Home
 
     Partial Public Class pageHomeDashboard
-        ''' <summary>The dashboard: one row of tiles (recent items, projects, machineries, documents), each counted by its own query.</summary>
+        ''' <summary>
+        ''' The dashboard: one row of tiles (recent items, projects, machineries, documents), each counted by its own
+        ''' query; the projects, machineries and documents tiles link to the manager page that lists what they count.
+        ''' </summary>
         Private Sub pageHomeDashboard_GeneratingContent(sender As Object, e As CancelEventArgs(Of tagDiv))
             If e.Cancel OrElse e.Value Is Nothing Then Exit Sub
             Using cContainer As New tagBsDivContainer(enBsDivContainerClass.container_fluid, e.Value)
                 Using cRow As New tagBsDivRow(cContainer, "tile_count")
                     Using New wdgTileRecentsCount(cRow)
                     End Using
-                    Using New wdgTileProjectsCount(cRow)
+                    Using New wdgTileProjectsCount(cRow, Nothing, Me.Parent.CreateDomainURL("/home/man/projects.html"))
                     End Using
-                    Using New wdgTileMachineriesCount(cRow)
+                    Using New wdgTileMachineriesCount(cRow, Nothing, Me.Parent.CreateDomainURL("/home/man/machineries.html"))
                     End Using
-                    Using New wdgTileDocumentsCount(cRow)
+                    Using New wdgTileDocumentsCount(cRow, Nothing, Me.Parent.CreateDomainURL("/home/man/documents.html"))
                     End Using
                 End Using
             End Using

@@ -175,19 +175,19 @@ Namespace Navajo
 
         ''' <summary>A link that calls the shared method sMethodName of sTypeName, its arguments taken by name from the parameters.</summary>
         Public Overridable Function CreateBridgeURLForSharedMethod(ByVal sTypeName As String, ByVal sMethodName As String, ByVal sDescription As String,
-                                                                   Optional ByVal dicParameters As clDictionaryResolver = Nothing) As String
-            Return Me.proCreateURL(BRIDGE_DOMAIN, String.Concat(SHARED_METHOD_PATH, sTypeName, "/", sMethodName), sDescription, dicParameters)
+                                                                   Optional ByVal dicParameters As clDictionaryResolver = Nothing) As System.Uri
+            Return New System.Uri(Me.proCreateURL(BRIDGE_DOMAIN, String.Concat(SHARED_METHOD_PATH, sTypeName, "/", sMethodName), sDescription, dicParameters))
         End Function
 
         ''' <summary>A link that calls the method sMethodName of the object in the shared property sPropertyName of sTypeName.</summary>
         Public Overridable Function CreateBridgeURLForPublicMethodInSharedProperty(ByVal sTypeName As String, ByVal sPropertyName As String, ByVal sMethodName As String,
-                                                                                   ByVal sDescription As String, Optional ByVal dicParameters As clDictionaryResolver = Nothing) As String
-            Return Me.proCreateURL(BRIDGE_DOMAIN, String.Concat(SHARED_PROPERTY_PATH, sTypeName, "/", sPropertyName, "/", sMethodName), sDescription, dicParameters)
+                                                                                   ByVal sDescription As String, Optional ByVal dicParameters As clDictionaryResolver = Nothing) As System.Uri
+            Return New System.Uri(Me.proCreateURL(BRIDGE_DOMAIN, String.Concat(SHARED_PROPERTY_PATH, sTypeName, "/", sPropertyName, "/", sMethodName), sDescription, dicParameters))
         End Function
 
         ''' <summary>A link to an address outside the program, which the browser window opens outside.</summary>
-        Public Overridable Function CreateRedirectURL(ByVal sLink As String) As String
-            Return Me.proCreateURL(BRIDGE_DOMAIN, REDIRECT_PATH, String.Empty, New clDictionaryResolver() From {{"url", sLink}})
+        Public Overridable Function CreateRedirectURL(ByVal sLink As String) As System.Uri
+            Return New System.Uri(Me.proCreateURL(BRIDGE_DOMAIN, REDIRECT_PATH, String.Empty, New clDictionaryResolver() From {{"url", sLink}}))
         End Function
 #End Region
 

@@ -20,8 +20,8 @@ Imports Jallavik.Framework.UI.Icons
 
 Namespace Home.Manager
 
-    <NAVPage("/home/man/documents.html", "Home | Documenti", "it")>
-    <NAVPage("/home/man/documents.html", "Home | Documents", "en")>
+    <NAVPage("/home/man/documents.html", "Home | Documenti", "it", "navajo.fws", True)>
+    <NAVPage("/home/man/documents.html", "Home | Documents", "en", "navajo.fws", True)>
     Partial Public Class pageManDocuments
         Inherits pageManEmpty
 

@@ -20,8 +20,8 @@ Imports System.Text
 
 Namespace Home.Manager
 
-    <NAVPage("/home/man/machineries.html", "Home | Macchine", "it")>
-    <NAVPage("/home/man/machineries.html", "Home | Machineries", "en")>
+    <NAVPage("/home/man/machineries.html", "Home | Macchine", "it", "navajo.fws", True)>
+    <NAVPage("/home/man/machineries.html", "Home | Machineries", "en", "navajo.fws", True)>
     Partial Public Class pageManMachineries
         Inherits pageManEmpty
 

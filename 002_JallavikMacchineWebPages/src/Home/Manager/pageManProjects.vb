@@ -17,8 +17,8 @@ Imports Jallavik.Macchine.Datasets
 
 Namespace Home.Manager
 
-  <NAVPage("/home/man/projects.html", "Home | Progetti", "it")>
-  <NAVPage("/home/man/projects.html", "Home | Projects", "en")>
+  <NAVPage("/home/man/projects.html", "Home | Progetti", "it", "navajo.fws", True)>
+  <NAVPage("/home/man/projects.html", "Home | Projects", "en", "navajo.fws", True)>
   Public Class pageManProjects
     Inherits pageManEmpty
 

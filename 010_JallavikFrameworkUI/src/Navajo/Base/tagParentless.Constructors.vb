@@ -28,6 +28,11 @@ Namespace Navajo.Base
         Public Sub New(ByVal sClassNEW As String, ByVal sIDNEW As String, ByVal sStyleNEW As String)
             MyBase.New(Nothing, sClassNEW, sIDNEW, sStyleNEW, Nothing)
         End Sub
+
+        ''' <summary>A div without a parent, with its class and id (002's tiles: the count that their task refreshes).</summary>
+        Public Sub New(ByVal sClassNEW As String, ByVal sIDNEW As String)
+            MyBase.New(Nothing, sClassNEW, sIDNEW, String.Empty, Nothing)
+        End Sub
     End Class
 
     Partial Public Class tagSpan

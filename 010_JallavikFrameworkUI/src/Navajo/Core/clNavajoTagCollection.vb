@@ -193,7 +193,7 @@ Namespace Navajo.Core
             Return Count - 1
         End Function
 
-        Function Append(ByVal value As Object, Optional ByVal iStringContent As enStringContent = enStringContent.Dirty) As Integer Implements INavajoTagCollection.Append
+        Function Append(ByVal value As Object, Optional ByVal iStringContent As enStringContent = enStringContent.Clean) As Integer Implements INavajoTagCollection.Append
             Dim sString As String
             ' Dirty values are encoded before newlines become <br>, so the inserted tags stay
             ' markup. For example, "a<b", CRLF, "c" is stored as "a&lt;b<br>c". Only the full

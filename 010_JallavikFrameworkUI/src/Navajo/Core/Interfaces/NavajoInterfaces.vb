@@ -40,7 +40,7 @@ Namespace Navajo.Core.Interfaces
         Event eTagRemoved As EventHandler(Of EventArgs(Of INavajoTag))
         Event eTextAppended As EventHandler(Of EventArgs(Of String))
 
-        Function Append(ByVal value As Object, Optional ByVal iStringContent As enStringContent = enStringContent.Dirty) As Integer
+        Function Append(ByVal value As Object, Optional ByVal iStringContent As enStringContent = enStringContent.Clean) As Integer
         Function AppendLine() As Integer
         Function AppendRow() As Integer
         Sub AddRange(ByVal collection As IEnumerable(Of Object), ByVal boTriggerEvents As Boolean)
