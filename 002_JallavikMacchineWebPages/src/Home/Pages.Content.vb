@@ -167,7 +167,8 @@ Namespace Home.Manager
         Private Sub pageManDocuments_GeneratingContent(sender As Object, e As CancelEventArgs(Of tagDiv))
             If e.Cancel OrElse e.Value Is Nothing Then Exit Sub
             proGenerateDropDownFilter(e.Value)
-            GenerateTableList(e.Value)
+            ' The rows are read only when the count found some (Init): an empty list has no table.
+            If Me.LoadedItems IsNot Nothing Then GenerateTableList(e.Value)
             GenerateManPageCounter(e.Value)
         End Sub
     End Class
@@ -176,14 +177,16 @@ Namespace Home.Manager
         ''' <summary>The legacy risk assessments with non-conformities (filter LGC_AS_NC).</summary>
         Private Sub pageManVRLegacyNC_GeneratingContent(sender As Object, e As CancelEventArgs(Of tagDiv))
             If e.Cancel OrElse e.Value Is Nothing Then Exit Sub
-            GenerateTableList(e.Value)
+            ' The rows are read only when the count found some (Init): an empty list has no table.
+            If Me.LoadedItems IsNot Nothing Then GenerateTableList(e.Value)
             GenerateManPageCounter(e.Value)
         End Sub
 
         ''' <summary>The legacy risk assessments of filter LGC_AS_CD.</summary>
         Private Sub pageManVRLegacyCD_GeneratingContent(sender As Object, e As CancelEventArgs(Of tagDiv))
             If e.Cancel OrElse e.Value Is Nothing Then Exit Sub
-            GenerateTableList(e.Value)
+            ' The rows are read only when the count found some (Init): an empty list has no table.
+            If Me.LoadedItems IsNot Nothing Then GenerateTableList(e.Value)
             GenerateManPageCounter(e.Value)
         End Sub
     End Class
@@ -253,7 +256,8 @@ Namespace Home.Manager
         '''<summary>The current page of the machines and the page counter.</summary>
         Private Sub pageManMachineries_GeneratingContent(sender As Object, e As CancelEventArgs(Of tagDiv))
             If e.Cancel OrElse e.Value Is Nothing Then Exit Sub
-            GenerateTableList(e.Value)
+            ' The rows are read only when the count found some (Init): an empty list has no table.
+            If Me.LoadedItems IsNot Nothing Then GenerateTableList(e.Value)
             GenerateManPageCounter(e.Value)
         End Sub
     End Class
@@ -262,7 +266,8 @@ Namespace Home.Manager
         ''' <summary>The current page of the projects and the page counter.</summary>
         Private Sub pageManProjects_GeneratingContent(sender As Object, e As CancelEventArgs(Of tagDiv))
             If e.Cancel OrElse e.Value Is Nothing Then Exit Sub
-            GenerateTableList(e.Value)
+            ' The rows are read only when the count found some (Init): an empty list has no table.
+            If Me.LoadedItems IsNot Nothing Then GenerateTableList(e.Value)
             GenerateManPageCounter(e.Value)
         End Sub
     End Class

@@ -178,44 +178,45 @@ Namespace Home.Manager
 
       MyBase.GenerateTableList(cParentTag)
 
-      With New Tables.tagTable(cParentTag, "table table-hover")
-        With New Tables.tagTElement(enTElement.thead, cParentTag)
-          With New Tables.tagTr(cParentTag)
+      ' Each element goes into the one it stands in (table, head or body, row, cell).
+      Using tbl As New Tables.tagTable(cParentTag, "table table-hover")
+        Using tHead As New Tables.tagTElement(enTElement.thead, tbl)
+          Using trHead As New Tables.tagTr(tHead)
             ' This empty header sits over the icon cell that starts each body row, so header and
             ' body must keep the same column order.
-            With New Tables.tagTh(cParentTag)
+            Using New Tables.tagTh(trHead)
               '-- NOP --
-            End With
+            End Using
 
             For Each cDCol As DataColumn In LoadedItems.Columns
               Dim sDesc As String = Me.ColumnDescription(cDCol.ColumnName)
               ' This is the same caption test as in the body loop, which keeps header cells and
               ' row cells aligned.
               If Not (String.IsNullOrEmpty(sDesc)) Then
-                With New Tables.tagTh(cParentTag, String.Empty, String.Empty, Me.ColumnStyle(cDCol.ColumnName))
-                  .Tags.Append(sDesc)
-                End With
+                Using th As New Tables.tagTh(trHead, String.Empty, String.Empty, Me.ColumnStyle(cDCol.ColumnName))
+                  th.Tags.Append(sDesc)
+                End Using
               End If
             Next
 
-            With New Tables.tagTh(cParentTag)
-              .Tags.Append(BaseApp.GetString("Azioni"))
-            End With
-          End With
-        End With
+            Using th As New Tables.tagTh(trHead)
+              th.Tags.Append(BaseApp.GetString("Azioni"))
+            End Using
+          End Using
+        End Using
 
-        With New Tables.tagTElement(enTElement.tbody, cParentTag)
+        Using tBody As New Tables.tagTElement(enTElement.tbody, tbl)
           For Each cDRow As DataRow In LoadedItems.Rows
             '-- Generate row gui --
             Dim sImageIndex As String = Me.Parent.Resources.WriteIconIndex(Framework.UI.Icons.absIconManager.Current.GetIconIndexFromLibraryForRow(cDRow), Framework.UI.Icons.enIconSize.Size32x32)
             Dim iColumnCounter As Integer = 0
-            With New Tables.tagTr(cParentTag)
-              With New Tables.tagTh(cParentTag)
+            Using tr As New Tables.tagTr(tBody)
+              Using thIcon As New Tables.tagTh(tr)
                 If Not (String.IsNullOrEmpty(sImageIndex)) Then
-                  With New tagImg(sImageIndex, String.Empty, cParentTag)
-                  End With
+                  Using New tagImg(sImageIndex, String.Empty, thIcon)
+                  End Using
                 End If
-              End With
+              End Using
 
               For Each cDCol As DataColumn In LoadedItems.Columns
                 Dim sDesc As String = Me.ColumnDescription(cDCol.ColumnName)
@@ -225,25 +226,25 @@ Namespace Home.Manager
                   ' The first rendered column becomes the row header cell. iColumnCounter counts
                   ' only rendered columns, so skipped columns do not shift it.
                   If (iColumnCounter = 0) Then
-                    With New Tables.tagTh(cParentTag, String.Empty, String.Empty, sStyle)
+                    Using th As New Tables.tagTh(tr, String.Empty, String.Empty, sStyle)
                       If Not (cDRow.IsNull(cDCol)) Then
-                        .Tags.Append(cDRow(cDCol).ToString(), enStringContent.Dirty)
+                        th.Tags.Append(cDRow(cDCol).ToString(), enStringContent.Dirty)
                       End If
-                    End With
+                    End Using
 
                   Else
-                    With New Tables.tagTd(cParentTag, String.Empty, String.Empty, sStyle)
+                    Using td As New Tables.tagTd(tr, String.Empty, String.Empty, sStyle)
                       If Not (cDRow.IsNull(cDCol)) Then
                         oVal = cDRow(cDCol)
                         ' Dates go through the theme's grid format, and every other value is
                         ' written as plain text.
                         If (TypeOf (oVal) Is Date) Then
-                          .Tags.Append(BaseApp.Current.ThemeMan.ApplyApplicationDateFormat(oVal, Framework.UI.EasyRender.ApplicationUIElement.Grid))
+                          td.Tags.Append(BaseApp.Current.ThemeMan.ApplyApplicationDateFormat(oVal, Framework.UI.EasyRender.ApplicationUIElement.Grid))
                         Else
-                          .Tags.Append(cDRow(cDCol).ToString(), enStringContent.Dirty)
+                          td.Tags.Append(cDRow(cDCol).ToString(), enStringContent.Dirty)
                         End If
                       End If
-                    End With
+                    End Using
                   End If
 
                   iColumnCounter += 1
@@ -251,17 +252,17 @@ Namespace Home.Manager
               Next
 
 
-              With New Tables.tagTd(cParentTag)
-                With New Macchine.Web.Core.Bootstrap.Base.tagBsButton(enButtonType.button, Macchine.Web.Core.Bootstrap.Core.Enums.enBsButtonOptions.btn_primary, Macchine.Web.Core.Bootstrap.Core.Enums.enBsButtonSizes.xs_extrasmall, cParentTag, Me.Parent.CreateDelegateURL(Sub(sender As clNavajoFakeWebServer, e As NavigatingDelegateCancelEventArgs(Of Object)) Me.proOpenItem(cDRow), BaseApp.GetString("Apre l'elemento")))
-                  With New Gentelella.Base.tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fa_file_text_o, cParentTag)
-                  End With
-                  .Tags.Append(BaseApp.GetString("Apri"))
-                End With
-              End With
-            End With
+              Using td As New Tables.tagTd(tr)
+                Using btn As New Macchine.Web.Core.Bootstrap.Base.tagBsButton(enButtonType.button, Macchine.Web.Core.Bootstrap.Core.Enums.enBsButtonOptions.btn_primary, Macchine.Web.Core.Bootstrap.Core.Enums.enBsButtonSizes.xs_extrasmall, td, Me.Parent.CreateDelegateURL(Sub(sender As clNavajoFakeWebServer, e As NavigatingDelegateCancelEventArgs(Of Object)) Me.proOpenItem(cDRow), BaseApp.GetString("Apre l'elemento")))
+                  Using New Gentelella.Base.tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fa_file_text_o, btn)
+                  End Using
+                  btn.Tags.Append(BaseApp.GetString("Apri"))
+                End Using
+              End Using
+            End Using
           Next cDRow
-        End With
-      End With
+        End Using
+      End Using
     End Sub
 
     ''' <summary>
