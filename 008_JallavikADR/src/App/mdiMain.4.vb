@@ -402,7 +402,7 @@ Partial Public Class mdiMain
     End Function
     Public Sub GoHome()
         ' Where the web browser can't show the dashboard (older than IE 10), the home window opens instead.
-        If Not OpenNavajoBrowser("http://dashboard.example/home/dashboard.html") Then
+        If Not OpenNavajoBrowser("http://navajo.fws/home/dashboard.html") Then
             boSyncHome = True
             BaseApp.ForcedShowForm(frmMiaHome)
         End If
