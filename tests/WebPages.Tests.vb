@@ -193,7 +193,13 @@ Namespace Jallavik.Tests
                 If IO.Path.GetFileName(sFile) = sOtherPages OrElse sFile.EndsWith(".sqlite") Then Continue For
                 Dim sTarget As String = IO.Path.Combine(sFolder, sFile.Substring(AppDomain.CurrentDomain.BaseDirectory.Length).TrimStart("/"c))
                 IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(sTarget))
-                IO.File.Copy(sFile, sTarget)
+                If IO.Path.GetFileName(sFile) = "SQLite.Interop.dll" Then
+                    ' The native SQLite that the other tests' domains have loaded: a link to the same file, which the
+                    ' process loads once (a second copy of it crashes the process).
+                    Process.Start(New ProcessStartInfo("ln", String.Format("-s ""{0}"" ""{1}""", sFile, sTarget)) With {.UseShellExecute = False}).WaitForExit()
+                Else
+                    IO.File.Copy(sFile, sTarget)
+                End If
             Next
             Dim sDll As String = IO.Path.Combine(sFolder, IO.Path.GetFileName(GetType(HomeProbe).Assembly.Location))
             Dim setup As New AppDomainSetup With {.ApplicationBase = sFolder, .ConfigurationFile = sDll & ".config"}
