@@ -41,6 +41,8 @@ Partial Public Class mdiMain
 		mnuHelpFolderUpdate = mnuFolderUpdate
 		mnuHelpDelUpdate = mnuDelUpdate
 		mnuHelpDisableUpdate = mnuDisableUpdate
+		' The tool bar's save-all button, under the name the save-all code reads.
+		buSaveAll = tbrSaveAll
 
 		' In the designer, setup stops after InitializeComponent, so no application services are
 		' touched.
@@ -73,6 +75,10 @@ Partial Public Class mdiMain
 		mnuSearchOptions.Width = 42
 
 		mnuSearchAll.Font = barMenu.Font
+
+		' Mono lays a tool strip text box out at its text box's preferred width, which is 0 while it is empty: the
+		' search box keeps the width of the window's layout
+		txtSearch.TextBox.MinimumSize = New Drawing.Size(CType(New System.ComponentModel.ComponentResourceManager(GetType(mdiMain)).GetObject("txtSearch.Size"), Drawing.Size).Width, 0)
 
 		AddHandler Me.FormClosing, AddressOf mdiMain_FormClosing
 
