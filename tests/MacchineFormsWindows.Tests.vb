@@ -39,7 +39,9 @@ Namespace Jallavik.Tests
                 tList.Columns.Add("IconIndex", GetType(Integer))
             End If
 
-            Dim fm As New FormManager(IO.Path.GetDirectoryName(GetType(frmProAzienda).Assembly.Location))
+            ' The machinery program's forms only: the tests' folder also holds ADR's, which name their company window alike
+            Dim fm As New FormManager(String.Empty)
+            fm.AddFormType(GetType(frmProAzienda).Assembly)
             Using frm As Form = fm.CreateForm("Azienda.pro")
                 Assert.IsType(Of frmProAzienda)(frm)
                 Assert.Equal("Proprietà dell'azienda", frm.Text)
