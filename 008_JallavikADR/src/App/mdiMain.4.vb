@@ -293,7 +293,7 @@ Partial Public Class mdiMain
 
                                                         bHasUnsavedStuffs = UnsavedCRUDEventsConsumers.Count > 0
                                                         mnuFileSaveAll.Enabled = bHasUnsavedStuffs
-                                                        buSaveAll.Enabled = bHasUnsavedStuffs
+                                                        tbrSaveAll.Enabled = bHasUnsavedStuffs
                                                         ' The tool tip is rebuilt only when the list
                                                         ' actually changes. The Enabled flags are set on
                                                         ' every event.
@@ -328,7 +328,7 @@ Partial Public Class mdiMain
 
             bHasUnsavedStuffs = UnsavedCRUDEventsConsumers.Count > 0
             mnuFileSaveAll.Enabled = bHasUnsavedStuffs
-            buSaveAll.Enabled = bHasUnsavedStuffs
+            tbrSaveAll.Enabled = bHasUnsavedStuffs
             If bIsChange Then
                 priRefreshSaveAllToolTip()
             End If
@@ -401,7 +401,11 @@ Partial Public Class mdiMain
 
     End Function
     Public Sub GoHome()
-        OpenNavajoBrowser("http://dashboard.example/home/dashboard.html")
+        ' Where the web browser can't show the dashboard (older than IE 10), the home window opens instead.
+        If Not OpenNavajoBrowser("http://navajo.fws/home/dashboard.html") Then
+            boSyncHome = True
+            BaseApp.ForcedShowForm(frmMiaHome)
+        End If
     End Sub
     Public Function AddNewItem() As Boolean
         Return AddNewItem(String.Empty, String.Empty, Nothing)
