@@ -767,6 +767,8 @@ Partial Public Class ADRApp
 
                 If (boConnected) Then
                     Me.proConnectGetADRDetails(cnnData)
+                    ' The data TableAdapters (JallavikADRDatasets) open the data database the program connected to.
+                    Global.Jallavik.ADR.Datasets.My.MySettings.Default("adrdataConnectionString") = cnnData.MyConnection.ConnectionString
                     If (boRes) Then
                         cnnData.SaveToRegistry()
                     End If

@@ -52,7 +52,7 @@ Namespace App
     ''' Opens the waste classification wizard (CALVIVAN search), a window of ADR's forms reached by name.
     ''' </summary>
     Public Sub NewRifiuto()
-        Global.Jallavik.Framework.UI.FormManager.FormManager.Current.OpenDOC(New Global.Jallavik.Framework.UI.FormManager.Events.OpenDocFormEventArgs("docScheda.Wizard.CALVIVAN"))
+        Global.Jallavik.Framework.UI.FormManager.FormManager.Current.OpenPRO(New Global.Jallavik.Framework.UI.FormManager.Events.OpenProFormEventArgs("docScheda.Wizard.CALVIVAN"))
         boSyncHome = True
     End Sub
 
@@ -60,7 +60,7 @@ Namespace App
     ''' Opens the materia wizard (ONU search), a window of ADR's forms reached by name.
     ''' </summary>
     Public Sub NewMateria()
-        Global.Jallavik.Framework.UI.FormManager.FormManager.Current.OpenDOC(New Global.Jallavik.Framework.UI.FormManager.Events.OpenDocFormEventArgs("docScheda.Wizard.ONU"))
+        Global.Jallavik.Framework.UI.FormManager.FormManager.Current.OpenPRO(New Global.Jallavik.Framework.UI.FormManager.Events.OpenProFormEventArgs("docScheda.Wizard.ONU"))
         boSyncHome = True
     End Sub
 

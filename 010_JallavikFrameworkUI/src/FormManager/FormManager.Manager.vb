@@ -537,7 +537,10 @@ Namespace FormManager
                     CType(pro, IFormManagerSupport(Of OpenProFormEventArgs)).Parameters = args
                 End If
 
-                If Me.CheckAuthorization(pro) Then
+                ' The window reads its data before it shows, as a document does: a new item when no
+                ' object is given.
+                Dim crud As Global.Jallavik.Framework.Data.IDataCRUDOperations = TryCast(pro, Global.Jallavik.Framework.Data.IDataCRUDOperations)
+                If Me.CheckAuthorization(pro) AndAlso (crud Is Nothing OrElse (crud.Init() AndAlso If(crud.isNew, crud.NewItem(), crud.Sync()))) Then
                     Dim owner As Form = If(Me.Parent Is Nothing, Nothing, Me.Parent.FindForm())
                     Me.OnOpenedForm(pro, args)
                     args.FormResult = If(owner Is Nothing OrElse Not owner.Visible, pro.ShowDialog(), pro.ShowDialog(owner))
