@@ -52,7 +52,7 @@ Namespace App
     ''' Opens the waste classification wizard (CALVIVAN search), a window of ADR's forms reached by name.
     ''' </summary>
     Public Sub NewRifiuto()
-        Global.Jallavik.Framework.UI.FormManager.FormManager.Current.OpenPRO(New Global.Jallavik.Framework.UI.FormManager.Events.OpenProFormEventArgs("docScheda.Wizard.CALVIVAN"))
+        OpenScheda(NewDocument("docScheda.Wizard.CALVIVAN"))
         boSyncHome = True
     End Sub
 
@@ -60,7 +60,7 @@ Namespace App
     ''' Opens the materia wizard (ONU search), a window of ADR's forms reached by name.
     ''' </summary>
     Public Sub NewMateria()
-        Global.Jallavik.Framework.UI.FormManager.FormManager.Current.OpenPRO(New Global.Jallavik.Framework.UI.FormManager.Events.OpenProFormEventArgs("docScheda.Wizard.ONU"))
+        OpenScheda(NewDocument("docScheda.Wizard.ONU"))
         boSyncHome = True
     End Sub
 
@@ -70,12 +70,28 @@ Namespace App
     End Sub
 
     ''' <summary>
-    ''' Opens a new exemption calculation, without a document GUID, unlike OpenCalcolo.
+    ''' A new exemption calculation: the document's property window makes it (code, date, company), then the
+    ''' calculation opens on it, as OpenCalcolo opens a saved one.
     ''' </summary>
     Public Sub NewCalcolo()
-        Global.Jallavik.Framework.UI.FormManager.FormManager.Current.OpenDOC(New Global.Jallavik.Framework.UI.FormManager.Events.OpenDocFormEventArgs("DocEsenzione"))
+        OpenCalcolo(NewDocument("DocEsenzione"))
         boSyncHome = True
     End Sub
+
+    ''' <summary>
+    ''' Makes a new document of a kind ("DocEsenzione") in its property window; the window hands back the GUID
+    ''' of the document it saved. Guid.Empty when the window was cancelled or could not open (the program's
+    ''' message then says why).
+    ''' </summary>
+    Public Function NewDocument(ByVal sObject As String) As Guid
+        Dim cArgs As New Global.Jallavik.Framework.UI.FormManager.Events.OpenProFormEventArgs(sObject)
+        Dim cPro = Global.Jallavik.Framework.UI.FormManager.FormManager.Current.OpenPRO(cArgs)
+        If Not cPro.Item1 Then BaseApp.Current.EventMan.Display()
+        If cPro.Item1 AndAlso cArgs.FormResult = DialogResult.OK AndAlso TypeOf cPro.Item2 Is Global.Jallavik.Framework.UI.FormManager.Interfaces.IFormManagerSupport(Of Global.Jallavik.Framework.UI.FormManager.Events.OpenProFormEventArgs) Then
+            Return CType(cPro.Item2, Global.Jallavik.Framework.UI.FormManager.Interfaces.IFormManagerSupport(Of Global.Jallavik.Framework.UI.FormManager.Events.OpenProFormEventArgs)).Parameters.ObjectGUID
+        End If
+        Return Guid.Empty
+    End Function
 
 #End Region
 

@@ -24,10 +24,10 @@ Namespace App
         End Sub
 
         ''' <summary>
-        ''' A new classification (ADR's classification window, reached by name).
+        ''' A new classification: made in its document's property window, then open in ADR's classification window.
         ''' </summary>
         Private Sub mnuFileNewClass_Click(sender As Object, e As EventArgs) Handles mnuFileNewClass.Click
-            Global.Jallavik.Framework.UI.FormManager.FormManager.Current.OpenDOC(New Global.Jallavik.Framework.UI.FormManager.Events.OpenDocFormEventArgs("DocRicerca"))
+            OpenRicerca(NewDocument("DocRicerca"))
         End Sub
 
         Private Sub mnuFileReportONU_Click(sender As Object, e As EventArgs) Handles mnuFileReportONU.Click, tbrReportONU.Click, mnuFileNewONU.Click
