@@ -38,7 +38,7 @@ Namespace Core
                     lstAziende.DataSource = (From az In adr.Azienda
                                              Where If(az.Stato Is Nothing, String.Empty, az.Stato) <> "DEL"
                                              Order By az.NomeImpresa
-                                             Select New KeyValuePair(Of Guid, String)(az.GUID, az.NomeImpresa)).ToList()
+                                             Select az.GUID, az.NomeImpresa).AsEnumerable().Select(Function(az) New KeyValuePair(Of Guid, String)(az.GUID, az.NomeImpresa)).ToList()
                 End Using
             Catch ex As Exception
                 BaseApp.Current.GlobalLogger.Append(ex)

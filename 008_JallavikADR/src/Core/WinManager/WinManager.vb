@@ -213,7 +213,7 @@ Public Class WinManager
 
 
 				' If the dialog was cancelled with Nothing connections, this falls to the Else
-				' branch. That branch reports iMigrationType + 4 with the type still Unknown.
+				' branch, which reports the export or import cancelled.
 				If cnnSourceConnection IsNot Nothing _
 					AndAlso cnnDestinationConnection IsNot Nothing Then
 
@@ -459,8 +459,8 @@ Public Class WinManager
 					Migrate = False
 
 					' Reached when no connection pair is available, for example when the dialog
-					' was dismissed. iMigrationType is still Unknown here.
-					Framework.App.BaseApp.Current.EventMan.Generate(iMigrationType + 4, New String() {})
+					' was dismissed: the export or import that was asked for reports itself cancelled.
+					Framework.App.BaseApp.Current.EventMan.Generate(EntityMigrator.GetMigrationType(cnnSourceConnection, cnnDestinationConnection) + 4, New String() {})
 
 				End If
 
