@@ -190,7 +190,7 @@ Partial Class mdiMain
                 Case "mnuHelpPDF"
                     ' The PDF is looked up under Resources\Help in the startup folder. Its file
                     ' name comes from a localized string.
-                    BaseApp.OpenURL(Application.StartupPath & "\Resources\Help\" & BaseApp.GetString("Help.pdf"))
+                    If Not BaseApp.OpenURL(Application.StartupPath & "\Resources\Help\" & BaseApp.GetString("Help.pdf")) Then BaseApp.Current.EventMan.Display()
 
                 Case "mnuHelpCheckUpdate"
                     OnExecuteHelpCommand = HelpCheckUpdate()
@@ -204,11 +204,11 @@ Partial Class mdiMain
                 Case "mnuHelpDisableUpdate"
                     OnExecuteHelpCommand = HelpDisableUpdate()
                 Case "mnuHelpOnline"
-                    BaseApp.OpenURL(BaseApp.GetString("Link.1"))
+                    If Not BaseApp.OpenURL(BaseApp.GetString("Link.1")) Then BaseApp.Current.EventMan.Display()
 
                 Case "mnuHelpSegnalazioni"
 
-                    BaseApp.OpenURL(BaseApp.GetString("http://www.vendor.example/it/support"))
+                    If Not BaseApp.OpenURL(BaseApp.GetString("http://www.vendor.example/it/support")) Then BaseApp.Current.EventMan.Display()
 
                 Case "mnuHelpAbout"
                     ' Indicate is called before the modal About dialog. The "Indicate.RTF" log

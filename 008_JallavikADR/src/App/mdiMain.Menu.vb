@@ -211,7 +211,7 @@ Namespace App
         End Sub
 
         Private Sub mnuHelpOnlineLink_Click(sender As Object, e As EventArgs) Handles mnuHelpOnline1.Click, mnuHelpOnline2.Click
-            BaseApp.OpenURL(BaseApp.GetString(If(sender Is mnuHelpOnline1, "Link.2", "Link.3")))
+            If Not BaseApp.OpenURL(BaseApp.GetString(If(sender Is mnuHelpOnline1, "Link.2", "Link.3"))) Then BaseApp.Current.EventMan.Display()
         End Sub
 
         ''' <summary>
