@@ -1,0 +1,180 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+Imports Jallavik.Framework.App
+Imports Jallavik.Framework.Users
+Imports Jallavik.Macchine.App
+
+Namespace Jallavik.Tests
+
+    ''' <summary>
+    ''' The machinery program's main window (005 mdiMain), started behind the licence check: the program's own start
+    ''' steps before and after the check (as ../shared/try does), never the check itself, on the SQL Server stand-in.
+    ''' </summary>
+    Public Class MacchineMainWindowTests
+
+        ''' <summary>
+        ''' File > New > Company opens the company's property window; a name typed there and OK save the company,
+        ''' which the archive panel then lists and the database holds.
+        ''' </summary>
+        <Fact>
+        Public Sub NewCompanyFromTheMainWindowIsSavedAndListedInTheArchive()
+            Dim root As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+            While Not IO.File.Exists(IO.Path.Combine(root.FullName, "stubs", "SqlServer", "bin", "Debug", "SqlServerStandIn.exe"))
+                root = root.Parent
+            End While
+            Dim folder As String = NewTempFolder("tMainWindow")
+            Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+            l.Start()
+            Dim port As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+            l.Stop()
+            Dim args As String = String.Format("""{0}"" --port {1} --db ""{2}"" --schema ""{3}""",
+                                               IO.Path.Combine(root.FullName, "stubs", "SqlServer", "bin", "Debug", "SqlServerStandIn.exe"), port,
+                                               IO.Path.Combine(folder, "cem.sqlite"), IO.Path.Combine(root.FullName, "005_JallavikMacchineCore", "src", "Resources", "cemfu.sql"))
+            Dim cs As String = String.Format("Data Source=127.0.0.1,{0};Initial Catalog=cemfu;User ID=cem;Password=cem", port)
+
+            ' The program runs in an application domain of its own: its statics (BaseApp.Current, the current user,
+            ' the window manager) are not the other tests'.
+            Dim domain As AppDomain = AppDomain.CreateDomain("CEM", Nothing, AppDomain.CurrentDomain.SetupInformation)
+            Using server As Process = Process.Start(New ProcessStartInfo("mono", args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .CreateNoWindow = True})
+                Try
+                    Do : Loop Until server.StandardOutput.ReadLine().Contains("listening")
+                    Dim run As MainWindowRun = CType(domain.CreateInstanceAndUnwrap(GetType(MainWindowRun).Assembly.FullName, GetType(MainWindowRun).FullName), MainWindowRun)
+                    Dim archive As String() = run.NewCompany(cs, "Officine Rossi")
+
+                    Assert.Contains("Officine Rossi", archive)
+                    Using cn As New SqlClient.SqlConnection(cs)
+                        cn.Open()
+                        Using cmd As New SqlClient.SqlCommand("SELECT COUNT(*) FROM Azienda WHERE RagioneSociale = @n", cn)
+                            cmd.Parameters.AddWithValue("@n", "Officine Rossi")
+                            Assert.Equal(1, CInt(cmd.ExecuteScalar()))
+                        End Using
+                    End Using
+                Finally
+                    If Not server.HasExited Then server.Kill()
+                    AppDomain.Unload(domain)
+                End Try
+            End Using
+        End Sub
+
+    End Class
+
+    ''' <summary>
+    ''' Runs the machinery program in its own application domain, from the start steps of CEMApp that come before
+    ''' and after the licence check (proActivation is left out), and works its main window as a user would.
+    ''' </summary>
+    Public Class MainWindowRun
+        Inherits MarshalByRefObject
+
+        ''' <summary>
+        ''' Starts the program on the database of the connection string, clicks File > New > Company, types the name
+        ''' in the property window and confirms it; returns the texts of the archive's nodes that follow.
+        ''' </summary>
+        Public Function NewCompany(ByVal sConnection As String, ByVal sName As String) As String()
+            Dim app As CEMApp = CType(BaseApp.Current(GetType(CEMApp)), CEMApp)
+            Dim tApp As Type = GetType(CEMApp)
+            Dim Call_ = Function(sMethod As String) CBool(tApp.GetMethod(sMethod, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public, Nothing, Type.EmptyTypes, Nothing).Invoke(app, Nothing))
+            Dim lisNodes As New List(Of String)
+
+            app.Start(New String() {})
+            app.ShowSplashScreen = False
+            ' What StartWindowsFormApplication sets before its steps.
+            app.EventMan.UseFrameworkUsers = True
+            clAutorizzazioneUtente.GruppoOperazioniMassimo = 2
+            app.PublicName = "CEM4"
+            Global.Jallavik.Framework.UI.HtmlRenderer.BaseHtmlRenderingHelper.SetCurrent(GetType(Global.Jallavik.Macchine.Core.UI.HtmlRenderer.CEMHtmlRenderingHelper))
+            Assert.True(Call_("proInit"))
+            ' The connection as the program's connection window saves it, which proConnect reads back.
+            app.ConnectionMan.DatabaseType = CType(900, Global.Jallavik.Framework.Data.enDBMSTypes)
+            app.ConnectionMan.MyConnection.ConnectionString = sConnection
+            app.ConnectionMan.SaveToRegistry()
+            ' The data sets' table adapters read it through their settings provider.
+            Dim spConnection As New Configuration.SettingsPropertyValue(New Configuration.SettingsProperty("DatabaseConnectionString") With {.PropertyType = GetType(String), .SerializeAs = Configuration.SettingsSerializeAs.String}) With {.PropertyValue = sConnection}
+            Dim colSettings As New Configuration.SettingsPropertyValueCollection()
+            colSettings.Add(spConnection)
+            Call New Global.Jallavik.Macchine.Datasets.clRegistrySettingsProvider().SetPropertyValues(New Configuration.SettingsContext(), colSettings)
+            Assert.True(Call_("proConnect"))
+            Assert.True(Call_("proInitGlobalConfig"))
+            app.GenerateStats()
+            Assert.True(app.RunUpdates())
+            Assert.True(app.Login())
+
+            ' The steps run from a timer, outside its tick (Mono does not fire a timer again while its tick runs),
+            ' so that they also run inside the property window's own loop.
+            Dim iStep As Integer = 0, dtEnd As Date = Now.AddSeconds(120)
+            Dim tim As New System.Windows.Forms.Timer With {.Interval = 1000}
+            Dim inv As New Control()
+            inv.CreateControl()
+            AddHandler tim.Tick,
+                Sub()
+                    inv.BeginInvoke(CType(
+                        Sub()
+                            Dim frmMain As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is mdiMain)
+                            Dim frmPro As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is Global.Jallavik.Macchine.Forms.frmProAzienda)
+                            If frmMain Is Nothing OrElse Not frmMain.Visible Then Return
+                            If Now > dtEnd Then iStep = 9
+                            Select Case iStep
+                                Case 0
+                                    iStep = 1
+                                    ToolStripItemNamed(frmMain, "mnuNewAzienda").PerformClick()
+                                Case 1
+                                    If frmPro Is Nothing OrElse Not frmPro.Visible Then Return
+                                    iStep = 2
+                                    Dim txt As Control = frmPro.Controls.Find("txtRagioneSociale", True).First()
+                                    txt.Focus()
+                                    txt.Text = sName
+                                    CType(frmPro.Controls.Find("buOk", True).First(), Button).PerformClick()
+                                Case 2
+                                    If frmPro IsNot Nothing Then Return
+                                    iStep = 9
+                                    For Each c As Control In frmMain.Controls.Find("tvStruttura", True)
+                                        If c.FindForm().Text = "Archivio" Then lisNodes.AddRange(NodeTexts(c))
+                                    Next
+                                Case 9
+                                    tim.Stop()
+                                    If frmPro IsNot Nothing Then frmPro.Close()
+                                    frmMain.Close()
+                            End Select
+                        End Sub, MethodInvoker))
+                End Sub
+            tim.Start()
+            app.WindowsFormApplicationLoop()
+            tim.Dispose()
+            Return lisNodes.ToArray()
+        End Function
+
+        ''' <summary>The item of that name on the window's bars and their menus (at any depth of its controls).</summary>
+        Private Shared Function ToolStripItemNamed(ByVal ctl As Control, ByVal sName As String) As ToolStripItem
+            For Each c As Control In ctl.Controls
+                Dim itm As ToolStripItem = If(TypeOf c Is ToolStrip, ItemNamed(CType(c, ToolStrip).Items, sName), ToolStripItemNamed(c, sName))
+                If itm IsNot Nothing Then Return itm
+            Next
+            Return Nothing
+        End Function
+
+        Private Shared Function ItemNamed(ByVal items As ToolStripItemCollection, ByVal sName As String) As ToolStripItem
+            For Each itm As ToolStripItem In items
+                If itm.Name = sName Then Return itm
+                Dim itmIn As ToolStripItem = If(TypeOf itm Is ToolStripDropDownItem, ItemNamed(CType(itm, ToolStripDropDownItem).DropDownItems, sName), Nothing)
+                If itmIn IsNot Nothing Then Return itmIn
+            Next
+            Return Nothing
+        End Function
+
+        ''' <summary>The texts of a TreeViewAdv's nodes (their model nodes), all levels.</summary>
+        Private Shared Function NodeTexts(ByVal tree As Control) As IEnumerable(Of String)
+            Dim lis As New List(Of String)
+            Dim walk As Action(Of Object) = Nothing
+            walk = Sub(n As Object)
+                       For Each ch As Object In CType(n.GetType().GetProperty("Children").GetValue(n), IEnumerable)
+                           lis.Add(CStr(ch.GetType().GetProperty("Tag").GetValue(ch).ToString()))
+                           walk(ch)
+                       Next
+                   End Sub
+            walk(tree.GetType().GetProperty("Root").GetValue(tree))
+            Return lis
+        End Function
+
+    End Class
+
+End Namespace
