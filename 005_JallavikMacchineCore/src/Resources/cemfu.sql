@@ -1,6 +1,7 @@
 -- The machinery program's database (SQL Server), in its plainest working form: one table for each table of
 -- 019's cemfuDataSet, with the columns its TableAdapters and 018's data objects use. The program's lists
--- (the *View tables of the data set) stand here as plain tables too; the two logs (fraEventLog, fraImportExportLog)
+-- (the *View tables of the data set) stand here as plain tables too, but for ProgettoAziendaView, the projects with
+-- their company that the machine's property window lists, which is a view; the two logs (fraEventLog, fraImportExportLog)
 -- number their rows themselves (IDENTITY), since the program's inserts leave ID out. The SQL Server stand-in (stubs/SqlServer)
 -- runs this script when its database file holds no table yet:
 --   mono stubs/SqlServer/bin/Debug/SqlServerStandIn.exe --port 14330 --db cem.sqlite --schema <this file>
@@ -32,7 +33,7 @@ CREATE TABLE [dbo].[docFTDC] ([GUID] UNIQUEIDENTIFIER NOT NULL, [GUID_Norma] UNI
 CREATE TABLE [dbo].[docFTDF] ([GUID] UNIQUEIDENTIFIER NOT NULL, [GUID_Norma] UNIQUEIDENTIFIER NULL, [dtDoc] DATETIME NULL, [dtFine] DATETIME NULL, [Firma] NVARCHAR(MAX) NULL, [Mansione] NVARCHAR(MAX) NULL, [Matricola] NVARCHAR(MAX) NULL, [Uso] NVARCHAR(MAX) NULL, [DenoCommerciale] NVARCHAR(MAX) NULL, [Luogo] NVARCHAR(MAX) NULL, [NormeTDS] NVARCHAR(MAX) NULL, [NormeNDS] NVARCHAR(MAX) NULL, [Macchine] NVARCHAR(MAX) NULL, [Componenti] INT NULL, [UteNome] NVARCHAR(MAX) NULL, [UteIndirizzo] NVARCHAR(MAX) NULL, [UteCitta] NVARCHAR(MAX) NULL, [UteCAP] NVARCHAR(MAX) NULL, [UteProvincia] NVARCHAR(MAX) NULL, [UteNazione] NVARCHAR(MAX) NULL, [flMandatario] BIT NULL, [Rintracciabilita] NVARCHAR(MAX) NULL, [RESS] NVARCHAR(MAX) NULL, [flConforme] BIT NULL, [Legislazione] NVARCHAR(MAX) NULL, [Trasmissione] NVARCHAR(MAX) NULL, PRIMARY KEY ([GUID]));
 CREATE TABLE [dbo].[docFTMC] ([GUID] UNIQUEIDENTIFIER NOT NULL, [GUID_Norma] UNIQUEIDENTIFIER NULL, [dtDoc] DATETIME NULL, [dtFine] DATETIME NULL, [Firma] NVARCHAR(MAX) NULL, [Mansione] NVARCHAR(MAX) NULL, [Matricola] NVARCHAR(MAX) NULL, [Uso] NVARCHAR(MAX) NULL, [DenoCommerciale] NVARCHAR(MAX) NULL, [Macchine] NVARCHAR(MAX) NULL, [Componenti] INT NULL, PRIMARY KEY ([GUID]));
 CREATE TABLE [dbo].[relMacchinaNorma] ([GUIDP_Macchina] UNIQUEIDENTIFIER NOT NULL, [GUID_Norma] UNIQUEIDENTIFIER NOT NULL, PRIMARY KEY ([GUIDP_Macchina], [GUID_Norma]));
-CREATE TABLE [dbo].[ProgettoAziendaView] ([GUID] UNIQUEIDENTIFIER NULL);
+CREATE VIEW [dbo].[ProgettoAziendaView] AS SELECT [dbo].[Progetto].[GUID], [dbo].[Progetto].[GUIDP_Azienda], [dbo].[Progetto].[CI], [dbo].[Progetto].[DS], [dbo].[Progetto].[Stato], [dbo].[Progetto].[flLinea], [dbo].[Azienda].[RagioneSociale] FROM [dbo].[Progetto] LEFT OUTER JOIN [dbo].[Azienda] ON [dbo].[Progetto].[GUIDP_Azienda] = [dbo].[Azienda].[GUID];
 CREATE TABLE [dbo].[MacchinaProgettoView] ([GUID] UNIQUEIDENTIFIER NULL, [GUIDP_Progetto] UNIQUEIDENTIFIER NULL);
 CREATE TABLE [dbo].[docFTMCDato] ([GUID] UNIQUEIDENTIFIER NOT NULL, [GUIDP_docFTMC] UNIQUEIDENTIFIER NULL, [ID] INT NULL, [Dato] NVARCHAR(MAX) NULL, [Valore] NVARCHAR(MAX) NULL, PRIMARY KEY ([GUID]));
 CREATE TABLE [dbo].[UtenteAutorizzazione] ([GUID] UNIQUEIDENTIFIER NOT NULL, [GUIDP_Utente] UNIQUEIDENTIFIER NULL, [Autorizzazione] NVARCHAR(MAX) NULL, [ID] INT NULL, PRIMARY KEY ([GUID]));

@@ -880,12 +880,12 @@ Namespace List
 
         ''' <summary>
         ''' Turns a key value into its binding source position. For example, the third row's key
-        ''' gives 2, a missing key gives -1 and Nothing gives -1. An exception leaves e.Value
-        ''' unchanged.
+        ''' gives 2, a missing key gives -1 and Nothing or a row's null (DBNull) gives -1. An exception leaves
+        ''' e.Value unchanged.
         ''' </summary>
         Public Overrides Sub OnFormatPrimaryKey(sender As Object, e As ConvertEventArgs)
             Try
-                If Not e.Value Is Nothing Then
+                If Not e.Value Is Nothing AndAlso Not IsDBNull(e.Value) Then
                     e.Value = BindingSourceInstance.Find(PrimaryKeyName, e.Value)
                 Else
                     e.Value = -1
