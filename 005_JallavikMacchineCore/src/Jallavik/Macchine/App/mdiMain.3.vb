@@ -195,6 +195,15 @@ Partial Public Class mdiMain
         FormManager.Current.Open(reqFrm)
     End Sub
 
+    ''' <summary>
+    ''' Puts the archive, norms and file sharing panels back as the default layout has them, as a change of user
+    ''' does.
+    ''' </summary>
+    Private Sub mnuWindowDefaultLayout_Click(sender As Object, e As EventArgs) Handles mnuWindowDefaultLayout.Click
+        FormManager.Current.OnResetDockPanel()
+        FormManager.Current.Init(cDockPanel)
+    End Sub
+
     Private Sub mnuHelp_DropDownOpening(sender As Object, e As EventArgs) Handles mnuHelp.DropDownOpening
 
         ' The update entries are rebuilt each time the Help menu opens, so they reflect the
