@@ -16,18 +16,21 @@ Imports Jallavik.Macchine.Web.Pages.UI.Widgets
 Namespace Home
 
     Partial Public Class pageHomeDashboard
-        ''' <summary>The dashboard: one row of tiles (recent items, projects, machineries, documents), each counted by its own query.</summary>
+        ''' <summary>
+        ''' The dashboard: one row of tiles (recent items, projects, machineries, documents), each counted by its own
+        ''' query; the projects, machineries and documents tiles link to the manager page that lists what they count.
+        ''' </summary>
         Private Sub pageHomeDashboard_GeneratingContent(sender As Object, e As CancelEventArgs(Of tagDiv))
             If e.Cancel OrElse e.Value Is Nothing Then Exit Sub
             Using cContainer As New tagBsDivContainer(enBsDivContainerClass.container_fluid, e.Value)
                 Using cRow As New tagBsDivRow(cContainer, "tile_count")
                     Using New wdgTileRecentsCount(cRow)
                     End Using
-                    Using New wdgTileProjectsCount(cRow)
+                    Using New wdgTileProjectsCount(cRow, Nothing, Me.Parent.CreateDomainURL("/home/man/projects.html"))
                     End Using
-                    Using New wdgTileMachineriesCount(cRow)
+                    Using New wdgTileMachineriesCount(cRow, Nothing, Me.Parent.CreateDomainURL("/home/man/machineries.html"))
                     End Using
-                    Using New wdgTileDocumentsCount(cRow)
+                    Using New wdgTileDocumentsCount(cRow, Nothing, Me.Parent.CreateDomainURL("/home/man/documents.html"))
                     End Using
                 End Using
             End Using
@@ -164,7 +167,8 @@ Namespace Home.Manager
         Private Sub pageManDocuments_GeneratingContent(sender As Object, e As CancelEventArgs(Of tagDiv))
             If e.Cancel OrElse e.Value Is Nothing Then Exit Sub
             proGenerateDropDownFilter(e.Value)
-            GenerateTableList(e.Value)
+            ' The rows are read only when the count found some (Init): an empty list has no table.
+            If Me.LoadedItems IsNot Nothing Then GenerateTableList(e.Value)
             GenerateManPageCounter(e.Value)
         End Sub
     End Class
@@ -173,14 +177,16 @@ Namespace Home.Manager
         ''' <summary>The legacy risk assessments with non-conformities (filter LGC_AS_NC).</summary>
         Private Sub pageManVRLegacyNC_GeneratingContent(sender As Object, e As CancelEventArgs(Of tagDiv))
             If e.Cancel OrElse e.Value Is Nothing Then Exit Sub
-            GenerateTableList(e.Value)
+            ' The rows are read only when the count found some (Init): an empty list has no table.
+            If Me.LoadedItems IsNot Nothing Then GenerateTableList(e.Value)
             GenerateManPageCounter(e.Value)
         End Sub
 
         ''' <summary>The legacy risk assessments of filter LGC_AS_CD.</summary>
         Private Sub pageManVRLegacyCD_GeneratingContent(sender As Object, e As CancelEventArgs(Of tagDiv))
             If e.Cancel OrElse e.Value Is Nothing Then Exit Sub
-            GenerateTableList(e.Value)
+            ' The rows are read only when the count found some (Init): an empty list has no table.
+            If Me.LoadedItems IsNot Nothing Then GenerateTableList(e.Value)
             GenerateManPageCounter(e.Value)
         End Sub
     End Class
@@ -250,7 +256,8 @@ Namespace Home.Manager
         '''<summary>The current page of the machines and the page counter.</summary>
         Private Sub pageManMachineries_GeneratingContent(sender As Object, e As CancelEventArgs(Of tagDiv))
             If e.Cancel OrElse e.Value Is Nothing Then Exit Sub
-            GenerateTableList(e.Value)
+            ' The rows are read only when the count found some (Init): an empty list has no table.
+            If Me.LoadedItems IsNot Nothing Then GenerateTableList(e.Value)
             GenerateManPageCounter(e.Value)
         End Sub
     End Class
@@ -259,7 +266,8 @@ Namespace Home.Manager
         ''' <summary>The current page of the projects and the page counter.</summary>
         Private Sub pageManProjects_GeneratingContent(sender As Object, e As CancelEventArgs(Of tagDiv))
             If e.Cancel OrElse e.Value Is Nothing Then Exit Sub
-            GenerateTableList(e.Value)
+            ' The rows are read only when the count found some (Init): an empty list has no table.
+            If Me.LoadedItems IsNot Nothing Then GenerateTableList(e.Value)
             GenerateManPageCounter(e.Value)
         End Sub
     End Class

@@ -422,7 +422,8 @@ Namespace FormManager
         ''' </summary>
         ''' <returns>Whether the window is open, and the window.</returns>
         Public Overridable Function OpenDOC(Of T As Form)(ByVal args As OpenDocFormEventArgs) As Tuple(Of Boolean, T)
-            Dim sKey As String = String.Concat(args.Object.ToLowerInvariant, ".doc")
+            ' The new-item list names a window with its kind ("DocEsenzione.doc"), the program's calls without it.
+            Dim sKey As String = If(args.Object.EndsWith(".doc", StringComparison.OrdinalIgnoreCase), args.Object, String.Concat(args.Object, ".doc")).ToLowerInvariant
             Dim boDone As Boolean = False
             Dim frm As Form = Nothing
 
@@ -464,15 +465,9 @@ Namespace FormManager
                 Return False
             End If
 
-            ' The document reads its data before it shows: a new item when no object is given.
-            If TypeOf content Is Global.Jallavik.Framework.Data.IDataCRUDOperations Then
-                Dim crud As Global.Jallavik.Framework.Data.IDataCRUDOperations = CType(content, Global.Jallavik.Framework.Data.IDataCRUDOperations)
-                Dim boSync As Boolean = crud.Init()
-                If boSync Then boSync = If(crud.isNew, crud.NewItem(), crud.Sync())
-                If Not boSync Then
-                    content.Dispose()
-                    Return False
-                End If
+            If Not Me.proLoadItem(content) Then
+                content.Dispose()
+                Return False
             End If
 
             AddHandler content.FormClosed, Sub(sender As Object, e As FormClosedEventArgs) Me.OnClosedForm(content, args)
@@ -481,6 +476,20 @@ Namespace FormManager
 
             Me.OnOpenedForm(content, args)
             Me.MainDisplaySession.AddContent(sKey, content, CType(args, OpenFormEventArgs))
+            Return True
+        End Function
+
+        ''' <summary>
+        ''' A document or property window reads its data before it shows: a new item when no object is
+        ''' given. False when it could not.
+        ''' </summary>
+        Protected Overridable Function proLoadItem(ByVal frm As Form) As Boolean
+            If TypeOf frm Is Global.Jallavik.Framework.Data.IDataCRUDOperations Then
+                Dim crud As Global.Jallavik.Framework.Data.IDataCRUDOperations = CType(frm, Global.Jallavik.Framework.Data.IDataCRUDOperations)
+                Dim boSync As Boolean = crud.Init()
+                If boSync Then boSync = If(crud.isNew, crud.NewItem(), crud.Sync())
+                Return boSync
+            End If
             Return True
         End Function
 
@@ -534,13 +543,13 @@ Namespace FormManager
             Dim pro As Form = Nothing
 
             Try
-                pro = Me.CreateForm(String.Concat(args.Object, ".pro"))
+                pro = Me.CreateForm(If(args.Object.EndsWith(".pro", StringComparison.OrdinalIgnoreCase), args.Object, String.Concat(args.Object, ".pro")))
 
                 If TypeOf pro Is IFormManagerSupport(Of OpenProFormEventArgs) Then
                     CType(pro, IFormManagerSupport(Of OpenProFormEventArgs)).Parameters = args
                 End If
 
-                If Me.CheckAuthorization(pro) Then
+                If Me.CheckAuthorization(pro) AndAlso Me.proLoadItem(pro) Then
                     Dim owner As Form = If(Me.Parent Is Nothing, Nothing, Me.Parent.FindForm())
                     Me.OnOpenedForm(pro, args)
                     args.FormResult = If(owner Is Nothing OrElse Not owner.Visible, pro.ShowDialog(), pro.ShowDialog(owner))

@@ -9,8 +9,6 @@ Namespace Jallavik.Framework.UI.Tabs
         Inherits ToolStripButton
 
         Private boIsSelected As Boolean
-        Private boHot As Boolean
-        Private fntSelected As Font
 
         Public Property IsSelected As Boolean
             Get
@@ -19,42 +17,31 @@ Namespace Jallavik.Framework.UI.Tabs
             Set(value As Boolean)
                 boIsSelected = value
                 Me.Checked = value
-                Me.priApplyLook()
+                Me.Invalidate()
             End Set
         End Property
 
         Public Property HotTextColor As Color = SystemColors.ControlText
         Public Property SelectedTextColor As Color = SystemColors.ControlText
-
         Public Property SelectedFont As Font
-            Get
-                Return fntSelected
-            End Get
-            Set(value As Font)
-                fntSelected = value
-                Me.priApplyLook()
-            End Set
-        End Property
+
+        Private fntNormal As Font
+        Private clrNormal As Color
 
         ''' <summary>
-        ''' The selected tab takes SelectedFont and SelectedTextColor, the one under the mouse HotTextColor. They are
-        ''' set when the state changes, not while painting: a new font lays the strip out, which paints it again.
+        ''' Paints in the font and colour of the tab's state. They are set only when the state changes: setting the
+        ''' font lays the strip out and paints it again, so setting it on every paint would paint without end.
         ''' </summary>
-        Private Sub priApplyLook()
-            Me.Font = If(boIsSelected, fntSelected, Nothing)
-            Me.ForeColor = If(boIsSelected, SelectedTextColor, If(boHot, HotTextColor, Color.Empty))
-        End Sub
-
-        Protected Overrides Sub OnMouseEnter(ByVal e As EventArgs)
-            boHot = True
-            Me.priApplyLook()
-            MyBase.OnMouseEnter(e)
-        End Sub
-
-        Protected Overrides Sub OnMouseLeave(ByVal e As EventArgs)
-            boHot = False
-            Me.priApplyLook()
-            MyBase.OnMouseLeave(e)
+        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            If fntNormal Is Nothing Then
+                fntNormal = Me.Font
+                clrNormal = Me.ForeColor
+            End If
+            Dim fnt As Font = If(boIsSelected AndAlso SelectedFont IsNot Nothing, SelectedFont, fntNormal)
+            Dim clr As Color = If(boIsSelected, SelectedTextColor, If(Me.Selected, HotTextColor, clrNormal))
+            If Not fnt.Equals(Me.Font) Then Me.Font = fnt
+            If clr <> Me.ForeColor Then Me.ForeColor = clr
+            MyBase.OnPaint(e)
         End Sub
     End Class
 

@@ -362,10 +362,11 @@ Namespace Global.Jallavik.Macchine.App
 								Else
 									Me.GlobalLogger.Settings.Field("SaverDestination") = "FILE"
 									Me.GlobalLogger.Settings.Field("SaverMode") = CByte(1)
-									' Arguments are upper-cased, so the file name is upper-case
-									' too, and any quotes are dropped. DB or a file name ends
-									' parsing, and numbers after it are ignored.
-									Me.GlobalLogger.Settings.Field("SaverFileName") = If(sKey.Contains(""""), sKey.Replace("""", String.Empty), sKey)
+									' The file name keeps the case it was given in (sKey is
+									' upper-cased, and a file system that tells case apart would
+									' name another folder), and any quotes are dropped. DB or a
+									' file name ends parsing, and numbers after it are ignored.
+									Me.GlobalLogger.Settings.Field("SaverFileName") = If(args(i).Contains(""""), args(i).Replace("""", String.Empty), args(i))
 									boGlobaLoggerOutputFound = True
 								End If
 							End If
@@ -1087,7 +1088,7 @@ Namespace Global.Jallavik.Macchine.App
 			Try
 				Me.GlobalLogger.WatchStart(Me.ProductInternalCode, "Procedure proAsyncInit started.")
 				Using frmTemp As New System.Windows.Forms.Form
-					Dim wbTemp As New System.Windows.Forms.WebBrowser
+					Dim wbTemp As New WebBrowserStandIn.WebBrowser
 					frmTemp.Controls.Add(wbTemp)
 					wbTemp.CreateControl()
 					Me.EventMan.NETProductName = wbTemp.ProductName
