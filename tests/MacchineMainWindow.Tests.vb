@@ -97,8 +97,6 @@ Namespace Jallavik.Tests
             Assert.True(Call_("proInitGlobalConfig"))
             app.GenerateStats()
             Assert.True(app.RunUpdates())
-            Assert.True(app.Login())
-
             ' The steps run from a timer, outside its tick (Mono does not fire a timer again while its tick runs),
             ' so that they also run inside the property window's own loop.
             Dim iStep As Integer = 0, dtEnd As Date = Now.AddSeconds(120)
@@ -111,11 +109,22 @@ Namespace Jallavik.Tests
                         Sub()
                             Dim frmMain As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is mdiMain)
                             Dim frmPro As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is Global.Jallavik.Macchine.Forms.frmProAzienda)
+                            ' A new database asks for the company's data at the login (11690): not now.
+                            For Each dlg As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso f.Visible AndAlso f.Text.StartsWith("11690 ")).ToList()
+                                CType(dlg.Controls.Find("buButton1", True).First(), Button).PerformClick()
+                            Next
                             If frmMain Is Nothing OrElse Not frmMain.Visible Then Return
                             If Now > dtEnd Then iStep = 9
                             Select Case iStep
                                 Case 0
                                     iStep = 1
+                                    ' The machinery program's folder holds its own forms only; the tests' folder also holds ADR's,
+                                    ' whose company window has the same key and comes first.
+                                    Dim fm As Global.Jallavik.Framework.UI.FormManager.FormManager = Global.Jallavik.Macchine.Core.WinManager.WinManager.Current
+                                    For Each sKey As String In fm.FormTypes.Where(Function(kv) kv.Value.Assembly.GetName().Name.StartsWith("JallavikADR")).Select(Function(kv) kv.Key).ToList()
+                                        fm.FormTypes.Remove(sKey)
+                                    Next
+                                    fm.AddFormType(GetType(Global.Jallavik.Macchine.Forms.frmProAzienda).Assembly)
                                     ToolStripItemNamed(frmMain, "mnuNewAzienda").PerformClick()
                                 Case 1
                                     If frmPro Is Nothing OrElse Not frmPro.Visible Then Return
@@ -138,6 +147,7 @@ Namespace Jallavik.Tests
                         End Sub, MethodInvoker))
                 End Sub
             tim.Start()
+            Assert.True(app.Login())
             app.WindowsFormApplicationLoop()
             tim.Dispose()
             Return lisNodes.ToArray()
