@@ -66,6 +66,9 @@ Partial Public Class mdiMain
         buSearch.TextImageRelation = TextImageRelation.ImageBeforeText
         buSearch.AutoSize = True
 
+        ' Mono measures a text box on a tool strip 0 pixels wide: the layout's width is its least.
+        txtSearch.TextBox.MinimumSize = CType(New System.ComponentModel.ComponentResourceManager(GetType(mdiMain)).GetObject("txtSearch.Size"), System.Drawing.Size)
+
         ' txtSearch must already be on barMenu. The button is inserted just before it.
         barMenu.Items.Insert(barMenu.Items.IndexOf(txtSearch), buSearch)
 
