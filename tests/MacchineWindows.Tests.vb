@@ -86,15 +86,29 @@ Namespace Jallavik.Tests
                         For Each c As Control In main.Controls
                             lisSeen.Add(String.Format("control {0} {1} {2}", c.Name, c.Dock, c.Bounds))
                         Next
+                        lisSeen.Add("splash open: " & Application.OpenForms.OfType(Of Jallavik.Framework.UI.SplashScreen.SplashScreen)().Any().ToString())
+                        lisSeen.Add("search width " & CType(main.Controls("barMenu"), ToolStrip).Items("txtSearch").Width.ToString())
+                        ' The panes docked left: their caption and tabs, and whether a control of the dock panel in
+                        ' front of them and shown covers them (more than the dock panel's own one-pixel marker).
+                        Dim dp = CType(main.Controls("cDockPanel"), WeifenLuo.WinFormsUI.Docking.DockPanel)
+                        Dim dwLeft As Control = dp.DockWindows(WeifenLuo.WinFormsUI.Docking.DockState.DockLeft)
+                        Dim bCovered As Boolean = dp.Controls.Cast(Of Control)().Take(dp.Controls.GetChildIndex(dwLeft)).
+                            Any(Function(c) c.Visible AndAlso Drawing.Rectangle.Intersect(c.Bounds, dwLeft.Bounds).Width > 1)
+                        For Each pane In dp.Panes.Where(Function(p) p.DockState = WeifenLuo.WinFormsUI.Docking.DockState.DockLeft)
+                            lisSeen.Add(String.Format("left pane caption {0} tabs {1} [{2}] shows {3} covered {4}",
+                                pane.Controls.OfType(Of WeifenLuo.WinFormsUI.Docking.DockPaneCaptionBase)().First().Height,
+                                pane.Controls.OfType(Of WeifenLuo.WinFormsUI.Docking.DockPaneStripBase)().First().Height,
+                                String.Join("|", Enumerable.Range(0, pane.DisplayingContents.Count).Select(Function(i) CType(pane.DisplayingContents(i), Form).Text)),
+                                CType(pane.ActiveContent, Form).Text, bCovered))
+                        Next
                         main.Close()
                     End Sub
                 tim.Start()
 
                 Try
-                    ' What StartWindowsFormApplication does, less the licence check (proActivation); the splash screen
-                    ' is left out, as the program itself does when it opens its window again.
+                    ' What StartWindowsFormApplication does, less the licence check (proActivation), with the splash
+                    ' screen that the program's start shows.
                     Dim cem = CType(app, Jallavik.Macchine.App.CEMApp)
-                    cem.ShowSplashScreen = False
                     app.EventMan.UseFrameworkUsers = True
                     Jallavik.Framework.Users.clAutorizzazioneUtente.GruppoOperazioniMassimo = 2
                     cem.PublicName = "CEM4"
@@ -176,6 +190,12 @@ Namespace Jallavik.Tests
                                "buNew=Nuovo", "mnuNewAzienda=Azienda", "buManage=Gestione", "buHome=Home", "buSaveAll=Salva tutto"}
                 Assert.Contains(sItem, seen)
             Next
+            ' The splash screen is gone, the search box can be seen, and the archive and norms panels are docked
+            ' left as tabs of one pane under its caption, in front of anything else of the dock panel.
+            Assert.Contains("splash open: False", seen)
+            Assert.True(CInt(seen.First(Function(s) s.StartsWith("search width ")).Substring(13)) >= 100, seen.First(Function(s) s.StartsWith("search width ")))
+            Dim sLeft As String = seen.Single(Function(s) s.StartsWith("left pane "))
+            Assert.True(Text.RegularExpressions.Regex.IsMatch(sLeft, "^left pane caption [1-9]\d* tabs [1-9]\d* \[Archivio\|Normativa\] shows Archivio covered False$"), sLeft)
             ' No menu item or button of the menu and tool bars is left without a text.
             Dim untitled = seen.Where(Function(s) (s.StartsWith("mnu") OrElse s.StartsWith("bu")) AndAlso s.EndsWith("=")).ToArray()
             Assert.True(untitled.Length = 0, String.Join(", ", untitled))
