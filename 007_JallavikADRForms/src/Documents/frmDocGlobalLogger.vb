@@ -509,6 +509,8 @@ Public Class frmDocGlobalLogger
 
         txtLog.Tag = Me
         txtLogSession.Tag = Me
+        ' The current session's page shows the events logged from now on
+        InitializeLoggerDumper()
       End If
 
       MyBase.proInitControls()

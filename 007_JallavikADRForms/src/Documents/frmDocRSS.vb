@@ -286,6 +286,9 @@ Namespace Documents
 
                     CType(Me.Parameters, OpenFormEventArgs).Description =
                         BaseApp.GetStringFormat("Notizie online {0}", chan.Title)
+                    ' A feed that can't be read (its error is logged) leaves the channel's link empty: the sync
+                    ' fails, and the notification center says so.
+                    If String.IsNullOrEmpty(chan.Link) Then Return False
 
                     Me.uHeaderPage.CaptionText = chan.Title
 
@@ -295,8 +298,6 @@ Namespace Documents
                     ' This assumes the label already has one link. The link spans the whole text
                     ' and keeps the URL in LinkData, which linkSito_LinkClicked reads.
                     Me.linkSito.Links.Item(0).Start = 0
-                    ' A Nothing chan.Link throws here, so the sync ends in the Catch and returns
-                    ' False.
                     Me.linkSito.Links.Item(0).Length = chan.Link.Length
                     Me.linkSito.Links.Item(0).LinkData = chan.Link
 

@@ -59,11 +59,11 @@ Partial Public Class mdiMain
         Global.Jallavik.Framework.UI.FormManager.FormManager.Current.OpenDOC(New Global.Jallavik.Framework.UI.FormManager.Events.OpenDocFormEventArgs("Etichetta", Global.Jallavik.Framework.Core.StringExtensions.CreateGuid("Etichetta")))
     End Sub
 
-    Public Sub OpenRSS(ByVal sURL As String)
+    Public Function OpenRSS(ByVal sURL As String) As Boolean
         ' The URL is set before the window is shown and the channel is refreshed after. Every call
         ' therefore reloads, even when the window was already open.
-        Global.Jallavik.Framework.UI.FormManager.FormManager.Current.OpenDOC(New Global.Jallavik.Framework.UI.FormManager.Events.OpenDocFormEventArgs("RSS", Global.Jallavik.Framework.Core.StringExtensions.CreateGuid("RSS"), New Dictionary(Of String, Object) From {{"URL", sURL}}))
-    End Sub
+        Return Global.Jallavik.Framework.UI.FormManager.FormManager.Current.OpenDOC(New Global.Jallavik.Framework.UI.FormManager.Events.OpenDocFormEventArgs("RSS", Global.Jallavik.Framework.Core.StringExtensions.CreateGuid("RSS"), New Dictionary(Of String, Object) From {{"URL", sURL}})).Item1
+    End Function
 
     Public Sub OpenRubrica()
         OpenManager("Azienda")

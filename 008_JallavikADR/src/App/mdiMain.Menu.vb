@@ -120,7 +120,8 @@ Namespace App
         ''' The news feeds: each item holds its feed's address in Tag.
         ''' </summary>
         Private Sub mnuViewRSS_Click(sender As Object, e As EventArgs) Handles mnuViewRSS01.Click, mnuViewRSS02.Click, mnuViewRSS03.Click, mnuNews01.Click, mnuNews02.Click, mnuNews03.Click
-            OpenRSS(CStr(CType(sender, ToolStripItem).Tag))
+            ' A feed that can't be read leaves no window: the program's message says why
+            If Not OpenRSS(CStr(CType(sender, ToolStripItem).Tag)) Then BaseApp.Current.EventMan.Display()
         End Sub
 
         Private Sub mnuViewThemeDefault_Click(sender As Object, e As EventArgs) Handles mnuViewThemeDefault.Click
@@ -171,11 +172,15 @@ Namespace App
 
 #Region " Window "
 
+        ''' <summary>
+        ''' Closes the document in front: an MDI child, else the one the document pane shows (the dock panel's
+        ''' ActiveDocument follows the focus, which under Mono still names the document shown before).
+        ''' </summary>
         Private Sub mnuWinClose_Click(sender As Object, e As EventArgs) Handles mnuWinClose.Click
             If ActiveMdiChild IsNot Nothing Then
                 ActiveMdiChild.Close()
-            ElseIf cDockPanel IsNot Nothing AndAlso TypeOf cDockPanel.ActiveDocument Is Form Then
-                CType(cDockPanel.ActiveDocument, Form).Close()
+            ElseIf cDockPanel IsNot Nothing AndAlso cDockPanel.ActiveDocumentPane IsNot Nothing AndAlso TypeOf cDockPanel.ActiveDocumentPane.ActiveContent Is Form Then
+                CType(cDockPanel.ActiveDocumentPane.ActiveContent, Form).Close()
             End If
         End Sub
 
@@ -183,16 +188,37 @@ Namespace App
             CloseDocuments()
         End Sub
 
+        ''' <summary>
+        ''' Tiles the MDI children and the documents of the dock panel: each document in a pane of its own, the
+        ''' panes side by side (Right) or one under the other (Bottom), sharing the room evenly.
+        ''' </summary>
+        Private Sub TileDocuments(ByVal layout As MdiLayout, ByVal alignment As WeifenLuo.WinFormsUI.Docking.DockAlignment)
+            LayoutMdi(layout)
+            If cDockPanel Is Nothing Then Return
+            Dim cDocuments = cDockPanel.DocumentsToArray().OfType(Of WeifenLuo.WinFormsUI.Docking.DockContent)().ToArray()
+            For i As Integer = 1 To cDocuments.Length - 1
+                cDocuments(i).Show(cDocuments(i - 1).Pane, alignment, (cDocuments.Length - i) / (cDocuments.Length - i + 1))
+            Next
+        End Sub
+
         Private Sub mnuWinVer_Click(sender As Object, e As EventArgs) Handles mnuWinVer.Click
-            LayoutMdi(MdiLayout.TileVertical)
+            TileDocuments(MdiLayout.TileVertical, WeifenLuo.WinFormsUI.Docking.DockAlignment.Right)
         End Sub
 
         Private Sub mnuWinOri_Click(sender As Object, e As EventArgs) Handles mnuWinOri.Click
-            LayoutMdi(MdiLayout.TileHorizontal)
+            TileDocuments(MdiLayout.TileHorizontal, WeifenLuo.WinFormsUI.Docking.DockAlignment.Bottom)
         End Sub
 
+        ''' <summary>
+        ''' Cascades the MDI children and stacks the documents of the dock panel again in one pane, one behind the other.
+        ''' </summary>
         Private Sub mnuWinCascade_Click(sender As Object, e As EventArgs) Handles mnuWinCascade.Click
             LayoutMdi(MdiLayout.Cascade)
+            If cDockPanel Is Nothing Then Return
+            Dim cDocuments = cDockPanel.DocumentsToArray().OfType(Of WeifenLuo.WinFormsUI.Docking.DockContent)().ToArray()
+            For i As Integer = 1 To cDocuments.Length - 1
+                cDocuments(i).Show(cDocuments(0).Pane, Nothing)
+            Next
         End Sub
 
         Private Sub mnuWinIcons_Click(sender As Object, e As EventArgs) Handles mnuWinIcons.Click

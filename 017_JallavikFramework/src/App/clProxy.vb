@@ -98,7 +98,8 @@ Namespace Jallavik.Framework.App
             Dim boResult As Boolean = False
             Try
                 Me.UseDefaultWindowsProxy = My.Settings.UseDefaultWindowsProxy
-                Me.ProxyAddress = My.Settings.ProxyAddress
+                ' An address never saved reads back (under Mono) as an empty relative Uri: that is no address
+                Me.ProxyAddress = If(My.Settings.ProxyAddress IsNot Nothing AndAlso My.Settings.ProxyAddress.IsAbsoluteUri, My.Settings.ProxyAddress, Nothing)
                 Me.ProxyNeedCredentials = My.Settings.ProxyNeedCredentials
                 Me.ProxyUseDefaultCredentials = My.Settings.ProxyUseDefaultCredentials
                 ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''

@@ -82,7 +82,7 @@ Public Class ucGrdImportExportLog
             ' Sessions with no stamp sort as Date.MinValue, so they come first.
             boRet = Sync(
                 cContext,
-                Context.fraImportExportLog.OrderBy(Function(sessione) If(sessione.dtStamp = Nothing, Date.MinValue, sessione.dtStamp))
+                cContext.fraImportExportLog.OrderBy(Function(sessione) If(sessione.dtStamp = Nothing, Date.MinValue, sessione.dtStamp))
             )
         Catch ex As Exception
             BaseApp.Current.GlobalLogger.Append(ex)
