@@ -1,6 +1,6 @@
 -- The data database of ADR (Resources/adrdata.sqlite): the tables that the adrdata TableAdapters of
 -- JallavikADRDatasets read and write, with their columns; the ONU table's columns stand in the order of the
--- ONU grid (enONUColIndex). The first commit holds no ONU data: the rows at the end are a handful of entries of
+-- ONU grid (enONUColIndex). The first commit holds no ONU or CALVIVAN data: the rows at the end are a handful of entries of
 -- the public ADR list (Table A of ADR 2023, chapter 3.2), with the rows of the look-up tables that they name.
 -- ADR's start creates the file from this script when it is missing.
 CREATE TABLE IF NOT EXISTS [adrCERONU] (
@@ -295,6 +295,30 @@ INSERT INTO [adrQTAEsenti] ([ID], [CI], [DS], [Description]) VALUES
 (1, 'E0', 'Trasporto in quantità esenti non ammesso', 'Not permitted as excepted quantity'),
 (2, 'E1', 'Per imballaggio interno 30 g o 30 ml, per imballaggio esterno 1000 g o 1000 ml', '30 g or 30 ml per inner packaging, 1000 g or 1000 ml per outer packaging'),
 (3, 'E2', 'Per imballaggio interno 30 g o 30 ml, per imballaggio esterno 500 g o 500 ml', '30 g or 30 ml per inner packaging, 500 g or 500 ml per outer packaging');
+-- The hazard properties of waste (HP1 to HP15) that the waste classification lists, and a handful of entries of the
+-- public European list of waste (CALVIVAN codes: chapter, sub-chapter, six-digit code) that it searches
+INSERT INTO [adrPericolo] ([ID], [CI], [DS], [Description]) VALUES
+(1, 'HP1', 'Esplosivo', 'Explosive'),
+(2, 'HP2', 'Comburente', 'Oxidising'),
+(3, 'HP3', 'Infiammabile', 'Flammable'),
+(4, 'HP4', 'Irritante', 'Irritant'),
+(5, 'HP5', 'Tossicità specifica per organi bersaglio', 'Specific target organ toxicity'),
+(6, 'HP6', 'Tossicità acuta', 'Acute toxicity'),
+(7, 'HP7', 'Cancerogeno', 'Carcinogenic'),
+(8, 'HP8', 'Corrosivo', 'Corrosive'),
+(9, 'HP9', 'Infettivo', 'Infectious'),
+(10, 'HP10', 'Tossico per la riproduzione', 'Toxic for reproduction'),
+(11, 'HP11', 'Mutageno', 'Mutagenic'),
+(12, 'HP12', 'Liberazione di gas a tossicità acuta', 'Release of an acute toxic gas'),
+(13, 'HP13', 'Sensibilizzante', 'Sensitising'),
+(14, 'HP14', 'Ecotossico', 'Ecotoxic'),
+(15, 'HP15', 'Rifiuto che può manifestare in seguito una delle caratteristiche di pericolo', 'Waste capable of exhibiting a hazardous property later');
+INSERT INTO [CALVIVAN] ([ID], [CALVIVAN], [Classe], [SottoClasse], [Rifiuto], [StatoFisico], [ClassEN], [SubClass], [Waste]) VALUES
+(1, '060101', '06', '0601', 'acido solforico ed acido solforoso', 'Liquido', '06', '0601', 'sulphuric acid and sulphurous acid'),
+(2, '130205', '13', '1302', 'scarti di olio minerale per motori, ingranaggi e lubrificazione, non clorurati', 'Liquido', '13', '1302', 'mineral-based non-chlorinated engine, gear and lubricating oils'),
+(3, '130702', '13', '1307', 'benzina', 'Liquido', '13', '1307', 'petrol'),
+(4, '150110', '15', '1501', 'imballaggi contenenti residui di sostanze pericolose o contaminati da tali sostanze', 'Solido', '15', '1501', 'packaging containing residues of or contaminated by hazardous substances'),
+(5, '160601', '16', '1606', 'batterie al piombo', 'Solido', '16', '1606', 'lead batteries');
 -- The mixed loading of the entries' danger labels (ADR 7.5.2.1), label of the material added - label of one already
 -- loaded: these labels go together (Divieto 0), as the exemption calculation checks when it adds a row
 INSERT INTO [adrCompatibilita] ([ID], [CI], [Divieto]) VALUES

@@ -1,8 +1,8 @@
 ' Missing type of the first commit, written from its caller (ADR's classification wizard frmCALVIVANClass, which
 ' reaches it by its full name Jallavik.ADR.Core.UI.ucClassBase): the classification panel of the wizard's first page.
 ' It classifies on the grids of the advanced panel (ucClassAva: waste code, then substance) and reports each step
-' reached: eAggiornaRiepilogo after a waste code (the physical state comes next) and after a substance (the
-' classification is complete). eRequestAva asks the wizard for the advanced panel.
+' reached: eAggiornaRiepilogo after a waste code, a physical state or a hazard property (what is chosen so far) and
+' after a substance (the classification is complete). eRequestAva asks the wizard for the advanced panel.
 Imports Jallavik.ADR.Core.UI.Enums
 
 Namespace Core.UI
@@ -15,7 +15,14 @@ Namespace Core.UI
 
         Protected Overrides Sub OnCALVIVANSelectionDetails(ByVal dicValues As Dictionary(Of enCALVIVANColIndex, Object))
             MyBase.OnCALVIVANSelectionDetails(dicValues)
-            RaiseEvent eAggiornaRiepilogo(enStepType.P2BisognaScegliereStatoFisico)
+            ' The step reached: the physical state, then the main hazard property, come after the waste code
+            If String.IsNullOrEmpty(StatoFisico) Then
+                RaiseEvent eAggiornaRiepilogo(enStepType.P2BisognaScegliereStatoFisico)
+            ElseIf String.IsNullOrEmpty(CaraPericolo) Then
+                RaiseEvent eAggiornaRiepilogo(enStepType.StatoFisico)
+            Else
+                RaiseEvent eAggiornaRiepilogo(enStepType.CaraPericolo)
+            End If
         End Sub
 
         Protected Overrides Sub OnONUSelectionDetails(ByVal dicValues As Dictionary(Of enONUColIndex, Object))

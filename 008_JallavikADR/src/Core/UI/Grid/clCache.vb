@@ -49,7 +49,9 @@ Namespace Core.UI.Grid
         Private Shared Function priCell(ByVal page As DataPage, ByVal rowIndex As Integer, ByVal columnIndex As Integer) As Object
             Dim iRow As Integer = rowIndex - page.LowestIndex
             If page.Table Is Nothing OrElse iRow >= page.Table.Rows.Count Then Return Nothing
-            Return page.Table.Rows(iRow)(columnIndex)
+            ' An empty cell comes back as Nothing, as the grids read it (CellValueNeeded, the selection details)
+            Dim oValue As Object = page.Table.Rows(iRow)(columnIndex)
+            Return If(Convert.IsDBNull(oValue), Nothing, oValue)
         End Function
 
     End Class
