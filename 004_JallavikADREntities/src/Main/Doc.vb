@@ -40,13 +40,13 @@ Namespace Main
         Public Property dtDoc As Date?
 
         ''' <summary>
-        ''' The three-character limit fits the type codes that GetIconIndex and DeleteErrorCode
-        ''' switch on.
+        ''' The limit fits the type codes that GetIconIndex and DeleteErrorCode switch on, the longest
+        ''' of which is CALVIVAN (a waste sheet), and the code GetDefaultCI makes of it (CALVIVAN/2026-0001).
         ''' </summary>
         <Required>
-        <StringLength(3)>
+        <StringLength(8)>
         Public Property Tipo As String
-        <StringLength(15)>
+        <StringLength(20)>
         Public Property CI As String
 
         <StringLength(4)>
