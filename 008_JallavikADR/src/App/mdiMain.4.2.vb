@@ -52,7 +52,10 @@ Namespace App
     ''' Opens the waste classification wizard (CALVIVAN search), a window of ADR's forms reached by name.
     ''' </summary>
     Public Sub NewRifiuto()
-        OpenScheda(NewDocument("docScheda.Wizard.CALVIVAN"))
+        ' The wizard hands back what it saved: a waste sheet, or a classification (Doc.CLA of its Doc), each opened
+        ' in its own window
+        Dim cSaved = NewDocumentArgs("docScheda.Wizard.CALVIVAN")
+        If cSaved IsNot Nothing Then Global.Jallavik.Framework.UI.FormManager.FormManager.Current.OpenDOC(New Global.Jallavik.Framework.UI.FormManager.Events.OpenDocFormEventArgs(cSaved.Object, cSaved.ObjectParent, cSaved.ObjectGUID, cSaved.Parameters))
         boSyncHome = True
     End Sub
 
@@ -84,13 +87,23 @@ Namespace App
     ''' message then says why).
     ''' </summary>
     Public Function NewDocument(ByVal sObject As String) As Guid
+        Dim cSaved = NewDocumentArgs(sObject)
+        Return If(cSaved Is Nothing, Guid.Empty, cSaved.ObjectGUID)
+    End Function
+
+    ''' <summary>
+    ''' What the property window or wizard of NewDocument names as saved (its kind, parent and GUID); Nothing
+    ''' when it was cancelled or could not open.
+    ''' </summary>
+    Public Function NewDocumentArgs(ByVal sObject As String) As Global.Jallavik.Framework.UI.FormManager.Events.OpenProFormEventArgs
         Dim cArgs As New Global.Jallavik.Framework.UI.FormManager.Events.OpenProFormEventArgs(sObject)
         Dim cPro = Global.Jallavik.Framework.UI.FormManager.FormManager.Current.OpenPRO(cArgs)
         If Not cPro.Item1 Then BaseApp.Current.EventMan.Display()
         If cPro.Item1 AndAlso cArgs.FormResult = DialogResult.OK AndAlso TypeOf cPro.Item2 Is Global.Jallavik.Framework.UI.FormManager.Interfaces.IFormManagerSupport(Of Global.Jallavik.Framework.UI.FormManager.Events.OpenProFormEventArgs) Then
-            Return CType(cPro.Item2, Global.Jallavik.Framework.UI.FormManager.Interfaces.IFormManagerSupport(Of Global.Jallavik.Framework.UI.FormManager.Events.OpenProFormEventArgs)).Parameters.ObjectGUID
+            Dim cSaved = CType(cPro.Item2, Global.Jallavik.Framework.UI.FormManager.Interfaces.IFormManagerSupport(Of Global.Jallavik.Framework.UI.FormManager.Events.OpenProFormEventArgs)).Parameters
+            If cSaved.ObjectGUID <> Guid.Empty Then Return cSaved
         End If
-        Return Guid.Empty
+        Return Nothing
     End Function
 
 #End Region
