@@ -594,7 +594,11 @@ Namespace FormManager
                             AddHandler content.FormClosed, Sub(sender As Object, e As FormClosedEventArgs) Me.OnClosedForm(content, args)
                             Dim iState As Integer = CInt(args.OptionalDockState)
                             If iState <= CInt(WeifenLuo.WinFormsUI.Docking.DockState.Float) OrElse iState >= CInt(WeifenLuo.WinFormsUI.Docking.DockState.Hidden) Then
-                                content.Show(Me.Parent, WeifenLuo.WinFormsUI.Docking.DockState.Float)
+                                ' Floating at the size of its own layout, in the middle of the dock panel (a float
+                                ' window is otherwise 300 x 300, which cut the tool's list and bar)
+                                Dim rcPanel As Rectangle = Me.Parent.RectangleToScreen(Me.Parent.ClientRectangle)
+                                content.Show(Me.Parent, New Rectangle(rcPanel.X + Math.Max(0, (rcPanel.Width - content.Width) \ 2),
+                                                                      rcPanel.Y + Math.Max(0, (rcPanel.Height - content.Height) \ 2), content.Width, content.Height))
                             Else
                                 content.Show(Me.Parent, CType(iState, WeifenLuo.WinFormsUI.Docking.DockState))
                             End If

@@ -1180,6 +1180,8 @@ Namespace Menu
 				vi = New ToolStripTextBox(sName)
 				If intWidth > 0 Then
 					vi.Width = intWidth
+					' Mono lays a tool strip text box out at its text box's preferred width, 0 while it is empty
+					vi.TextBox.MinimumSize = New System.Drawing.Size(intWidth, 0)
 				End If
 			End If
 
