@@ -29,7 +29,7 @@ Imports System.Drawing.Drawing2D
 Imports Jallavik.Macchine.Core.Export.RTF
 
 Partial Public Class frmDocVRVR1
-    Inherits Jallavik.Macchine.Core.WinManager.Forms.frmDoc
+    Inherits frmDocVR
     Implements Jallavik.Framework.UI.Menu.ISupportsEditExtended
     Implements Jallavik.Macchine.Core.WinManager.Interfaces.IWinManagerReferenceWindow
     Implements Jallavik.Macchine.Core.WinManager.Interfaces.IWinManagerReferenceSelection(Of Jallavik.Macchine.Datasets.cemfuDataSet.docFTVRSchedaARRow)
@@ -37,7 +37,6 @@ Partial Public Class frmDocVRVR1
     ' frmToolWindowNodoDocVREditor interface
 
     ' locali all'istanza
-    Private iErrorCodeIncrement As Integer = 0
 
 
     ' gestione struttura
@@ -158,7 +157,7 @@ Partial Public Class frmDocVRVR1
     End Sub
 #End Region
 #Region " Generic Form Event Hook "
-    Private Sub FSProfile_CredentialsRequired(ByVal sender As Object, ByVal e As CredentialsRequiredEventArgs)
+    Protected Overrides Sub FSProfile_CredentialsRequired(ByVal sender As Object, ByVal e As CredentialsRequiredEventArgs)
         Dim frmCreds As New Jallavik.Framework.UI.frmGenericCredentials
         frmCreds.UserName = e.UserName
         frmCreds.UserNameReadOnly = e.UserNameReadOnly

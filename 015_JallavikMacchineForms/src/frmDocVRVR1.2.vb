@@ -28,7 +28,7 @@ Imports System.Windows.Forms
 #End Region
 
 Partial Public Class frmDocVRVR1
-   Inherits Jallavik.Macchine.Core.WinManager.Forms.frmDoc
+   Inherits frmDocVR
    Implements Jallavik.Framework.UI.Menu.ISupportsEditExtended
    Implements IWinManagerReferenceSelection(Of cemfuDataSet.docFTVRSchedaARRow)
    Implements IWinManagerReferenceWindow

@@ -22,7 +22,7 @@ Imports Jallavik.Macchine.Core.WinManager.Forms
 Imports Jallavik.Macchine.Core.WinManager.Interfaces
 
 Partial Public Class frmDocVRVR1
-    Inherits frmDoc
+    Inherits frmDocVR
     Implements ISupportsEditExtended
     Implements IWinManagerReferenceWindow
     Implements IWinManagerReferenceSelection(Of cemfuDataSet.docFTVRSchedaARRow)

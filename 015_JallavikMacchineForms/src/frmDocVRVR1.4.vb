@@ -18,7 +18,7 @@ Imports System.ComponentModel
 Imports Jallavik.Macchine.Forms.UI.Utilities
 
 Partial Public Class frmDocVRVR1
-    Inherits Jallavik.Macchine.Core.WinManager.Forms.frmDoc
+    Inherits frmDocVR
     Implements ISupportsEditExtended
     Implements IWinManagerReferenceWindow
     Implements IWinManagerReferenceSelection(Of docFTVRSchedaARRow)
@@ -351,26 +351,6 @@ Partial Public Class frmDocVRVR1
             If barScheda IsNot Nothing Then barScheda.ReadOnly = (Not value)
         End Set
     End Property
-    ''' <summary>Riga DataRow attivamente selezionata in grdList</summary>
-    <Browsable(False), Localizable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Property SelectedVR1 As cemfuDataSet.docFTVRRow
-        Get
-            Return rowSelectedVR1
-        End Get
-        Protected Set(ByVal value As cemfuDataSet.docFTVRRow)
-            rowSelectedVR1 = value
-        End Set
-    End Property
-    ''' <summary>Riga DataRow attivamente selezionata in grdList</summary>
-    <Browsable(False), Localizable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Property SelectedVR2 As cemfuDataSet.docFTVRRow
-        Get
-            Return rowSelectedVR2
-        End Get
-        Protected Set(ByVal value As cemfuDataSet.docFTVRRow)
-            rowSelectedVR2 = value
-        End Set
-    End Property
     ''' <summary>Documento da cui si è partiti per creare questa VR</summary>
     <Browsable(False), Localizable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property SelectedDocument As cemfuDataSet.FascicoloTecnicoRow
@@ -490,7 +470,7 @@ Partial Public Class frmDocVRVR1
 #Region " Variabili varie"
     ''' <summary>File Sharing Profile associato al contenitore</summary>
     <Browsable(False), Localizable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Property FSProfile As clFileSharingProfile
+    Public Overrides Property FSProfile As clFileSharingProfile
         Get
             Return cFSProfile
         End Get

@@ -23,7 +23,7 @@ Imports Jallavik.Macchine.Core.WinManager.Forms
 Imports Docker = Jallavik.Framework.UI.DockingSuite.Docking
 
 Partial Public Class frmDocVRVR1
-    Inherits frmDoc
+    Inherits frmDocVR
     Implements IWinManagerReferenceWindow
     Implements ISupportsEditExtended
     Implements IWinManagerReferenceSelection(Of docFTVRSchedaARRow)
@@ -35,7 +35,7 @@ Partial Public Class frmDocVRVR1
 #Region " Proprietà "
 
     <Browsable(False), Localizable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public ReadOnly Property PictureMaxSizeByte As Integer
+    Public Overrides ReadOnly Property PictureMaxSizeByte As Integer
         Get
             Try
                 ' The lookup runs only while the field is negative. The user setting wins over the
@@ -251,7 +251,7 @@ Partial Public Class frmDocVRVR1
         End Get
     End Property
 
-    Protected ReadOnly Property Blob As clBLOBMan
+    Protected Overrides ReadOnly Property Blob As clBLOBMan
         Get
             If (cBlob Is Nothing) Then
                 cBlob = New clBLOBMan()
@@ -261,7 +261,7 @@ Partial Public Class frmDocVRVR1
         End Get
     End Property
 
-    Protected ReadOnly Property ImagesCountForGuid(gGUIDField As Guid) As Integer
+    Protected Overrides ReadOnly Property ImagesCountForGuid(gGUIDField As Guid) As Integer
         Get
             Const COST_DEFAULT_VALUE As Integer = 0
             Dim intReturnValue As Integer = COST_DEFAULT_VALUE
@@ -288,7 +288,7 @@ Partial Public Class frmDocVRVR1
 
 #Region " Riporto BackGround "
 
-    Protected ReadOnly Property BackGroundARDataObject As IDataObject(Of DataSet)
+    Protected Overrides ReadOnly Property BackGroundARDataObject As IDataObject(Of DataSet)
         Get
             If (doBackGroundARDataObject Is Nothing) Then
                 ' Created once per window and reused for every background fill.
@@ -299,7 +299,7 @@ Partial Public Class frmDocVRVR1
         End Get
     End Property
 
-    Protected ReadOnly Property BackGroundARFillCommand As DataObjectCommand
+    Protected Overrides ReadOnly Property BackGroundARFillCommand As DataObjectCommand
         Get
             If (cmdBackGroundARFillCommand Is Nothing) Then
                 cmdBackGroundARFillCommand = New DataObjectCommand(

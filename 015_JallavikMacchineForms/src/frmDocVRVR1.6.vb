@@ -15,7 +15,7 @@ Imports Jallavik.Macchine.Forms.UI.Grids
 Imports Jallavik.Macchine.Reports
 
 Partial Public Class frmDocVRVR1
-    Inherits Core.WinManager.Forms.frmDoc
+    Inherits frmDocVR
     Implements ISupportsEditExtended
     Implements IWinManagerReferenceWindow
     Implements IWinManagerReferenceSelection(Of cemfuDataSet.docFTVRSchedaARRow)

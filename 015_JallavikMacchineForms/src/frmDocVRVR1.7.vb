@@ -25,7 +25,7 @@ Imports Aga.Controls.Tree
 Imports Jallavik.Macchine.Core.UI.Selection.Events
 
 Partial Public Class frmDocVRVR1
-    Inherits frmDoc
+    Inherits frmDocVR
     Implements ISupportsEditExtended,
         IWinManagerReferenceWindow,
         IWinManagerReferenceSelection(Of cemfuDataSet.docFTVRSchedaARRow)

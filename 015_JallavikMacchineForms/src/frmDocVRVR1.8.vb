@@ -33,7 +33,7 @@ Imports WinForms = System.Windows.Forms
 ''' Contiene il DOC del VR1.
 ''' </summary>
 Partial Public Class frmDocVRVR1
-    Inherits frmDoc
+    Inherits frmDocVR
     Implements Jallavik.Framework.UI.Menu.ISupportsEditExtended,
                IWinManagerReferenceWindow,
                IWinManagerReferenceSelection(Of cemfuDataSet.docFTVRSchedaARRow)
@@ -291,12 +291,23 @@ Partial Public Class frmDocVRVR1
 
     End Function
 
+#End Region
+
+End Class
+
+''' <summary>
+''' The card helpers that both risk-assessment windows use (see frmDocVR.vb).
+''' </summary>
+Partial Public Class frmDocVR
+
+#Region " Private Methods "
+
     ''' <summary>
     ''' Loads AR cards and fields for all given schede in one fill keyed by parent, then
     ''' collects them through the relations. Returns Nothing if none are found or an exception
     ''' is logged.
     ''' </summary>
-    Private Function priLoadRequisitoSchedeAR(rowSchede() As cemfuDataSet.docFTVRSchedaRow) As cemfuDataSet.docFTVRSchedaARRow()
+    Protected Function priLoadRequisitoSchedeAR(rowSchede() As cemfuDataSet.docFTVRSchedaRow) As cemfuDataSet.docFTVRSchedaARRow()
 
         Dim aResult As cemfuDataSet.docFTVRSchedaARRow() = Nothing
 
@@ -364,7 +375,7 @@ Partial Public Class frmDocVRVR1
     ''' return it is the chosen path, or empty if the dialog was cancelled. The result is
     ''' Nothing when the dialog is cancelled, loading is blocked, or the file is too large.
     ''' </summary>
-    Private Function priChoosePictureFromFile(ByRef sFileName As String) As Image
+    Protected Function priChoosePictureFromFile(ByRef sFileName As String) As Image
 
         Dim imaResult As Image = Nothing
 
@@ -425,7 +436,7 @@ Partial Public Class frmDocVRVR1
     ''' <summary>
     ''' Always returns True once the rows have been added. Exceptions are not caught here.
     ''' </summary>
-    Private Function priSavePictureToDB(rowARCampo As cemfuDataSet.docFTVRSchedaARCampoRow, sFileName As String, imaReportPreview As Image, imaSource As Image) As Boolean
+    Protected Function priSavePictureToDB(rowARCampo As cemfuDataSet.docFTVRSchedaARCampoRow, sFileName As String, imaReportPreview As Image, imaSource As Image) As Boolean
 
         Dim boResult As Boolean = False
 
@@ -526,7 +537,7 @@ Partial Public Class frmDocVRVR1
     ''' Returns whether the upload was queued, not whether it finished. The relRTFAllegato row
     ''' is added only in the completion callback, if it succeeds.
     ''' </summary>
-    Private Function priUploadPictureToFileSharing(rowARCampo As cemfuDataSet.docFTVRSchedaARCampoRow, sFileName As String, imaReportPreview As Image) As Boolean
+    Protected Function priUploadPictureToFileSharing(rowARCampo As cemfuDataSet.docFTVRSchedaARCampoRow, sFileName As String, imaReportPreview As Image) As Boolean
 
         Dim boResult As Boolean = False
 
@@ -614,7 +625,7 @@ Partial Public Class frmDocVRVR1
     ''' Builds a text such as "Figura 3: Pippo" from the localized "Figura" label, the order and
     ''' the file name. On exception it returns empty, and callers then leave DS unset.
     ''' </summary>
-    Private Function priGetDefaultPictureDS(sFileName As String, iOrdineRel As Integer) As String
+    Protected Function priGetDefaultPictureDS(sFileName As String, iOrdineRel As Integer) As String
 
         ' Legge la descrizione breve di default dal nome del file
         Dim pResult As String = String.Empty
@@ -636,7 +647,7 @@ Partial Public Class frmDocVRVR1
     ''' The signature comes from VR1, then VR2, then the current user's Firma field, then the
     ''' user's ToString. It is empty when there is no current user.
     ''' </summary>
-    Private Function priGetDefaultFirma() As String
+    Protected Function priGetDefaultFirma() As String
 
         Dim sResult As String = String.Empty
 
@@ -667,7 +678,7 @@ Partial Public Class frmDocVRVR1
     ''' Falls back from VR1 to VR2 to the current user's Mansione field. There is no fallback to
     ''' the user's name.
     ''' </summary>
-    Private Function priGetDefaultMansione() As String
+    Protected Function priGetDefaultMansione() As String
 
         Dim sResult As String = String.Empty
 
@@ -699,11 +710,11 @@ Partial Public Class frmDocVRVR1
     ''' </summary>
     ''' <param name="sFileName">Nome del file da analizzare</param>
     ''' <returns>XML in formato stringa</returns>
-    Private Function priGetFileInfoXML(sFileName As String) As String
+    Protected Function priGetFileInfoXML(sFileName As String) As String
         Return priGetFileInfoXML(sFileName, Nothing)
     End Function
 
-    Private Function priGetFileInfoXML(sFileName As String, e As TaskCompletedEventArgs) As String
+    Protected Function priGetFileInfoXML(sFileName As String, e As TaskCompletedEventArgs) As String
 
         Dim strResult As String = String.Empty
 
@@ -732,6 +743,10 @@ Partial Public Class frmDocVRVR1
     End Function
 
 #End Region
+End Class
+
+Partial Public Class frmDocVRVR1
+
 
 #Region " Event Handlers "
 

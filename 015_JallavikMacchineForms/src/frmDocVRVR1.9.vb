@@ -25,7 +25,7 @@ Imports System.ComponentModel
 Imports Jallavik.Framework.UI.RTF
 
 Partial Public Class frmDocVRVR1
-    Inherits Core.WinManager.Forms.frmDoc
+    Inherits frmDocVR
     Implements ISupportsEditExtended
     Implements IWinManagerReferenceWindow
     Implements IWinManagerReferenceSelection(Of cemfuDataSet.docFTVRSchedaARRow)

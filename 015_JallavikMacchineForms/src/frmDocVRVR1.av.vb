@@ -13,7 +13,7 @@ Imports Jallavik.Macchine.Datasets
 Imports Jallavik.Macchine.Forms.UI.Controls
 Imports Jallavik.Macchine.Forms.UI.Grids
 Partial Public Class frmDocVRVR1
-    Inherits frmDoc
+    Inherits frmDocVR
 
 #Region "Viste di dettaglio"
 

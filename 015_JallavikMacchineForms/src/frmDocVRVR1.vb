@@ -28,7 +28,7 @@ Imports Jallavik.Macchine.Forms.UI.Trees
 <Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 <CALVIVANWindow("docFTVR.VR1.doc", False)>
 Partial Public Class frmDocVRVR1
-    Inherits frmDoc
+    Inherits frmDocVR
     Implements ISupportsEditExtended
     Implements IWinManagerReferenceWindow
     Implements IWinManagerReferenceSelection(Of cemfuDataSet.docFTVRSchedaARRow)
@@ -102,10 +102,7 @@ Partial Public Class frmDocVRVR1
     Private panSchedeNonApplicabili As ToolStripStatusLabel
     Private panSchedeSelezionate As ToolStripStatusLabel
     Private panFSInfo As ToolStripStatusLabel
-    Private diaOpen As OpenFileDialog
 
-    Private rowSelectedVR1 As docFTVRRow
-    Private rowSelectedVR2 As docFTVRRow
     Private rowSelectedDocument As FascicoloTecnicoRow
     Private rowSelectedRequisito As RequisitoRow
     Private rowSelectedCard As docFTVRSchedaRow

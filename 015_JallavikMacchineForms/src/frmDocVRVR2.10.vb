@@ -25,7 +25,7 @@ Imports System.ComponentModel
 Imports System.IO
 
 Partial Public Class frmDocVRVR2
-    Inherits Jallavik.Macchine.Core.WinManager.Forms.frmDoc
+    Inherits frmDocVR
     Implements Jallavik.Framework.UI.Menu.ISupportsEditExtended
     Implements Jallavik.Macchine.Core.WinManager.Interfaces.IWinManagerReferenceWindow, Jallavik.Macchine.Core.WinManager.Interfaces.IWinManagerReferenceSelection(Of docFTVRSchedaARRow)
 
@@ -48,7 +48,7 @@ Partial Public Class frmDocVRVR2
         End If
     End Sub
 
-    Private Sub FSProfile_CredentialsRequired(ByVal sender As Object, ByVal e As Jallavik.Framework.UI.CredentialsRequiredEventArgs)
+    Protected Overrides Sub FSProfile_CredentialsRequired(ByVal sender As Object, ByVal e As Jallavik.Framework.UI.CredentialsRequiredEventArgs)
 
         Dim frmMyCredentialsform As New Jallavik.Framework.UI.frmGenericCredentials()
         frmMyCredentialsform.UserName = e.UserName

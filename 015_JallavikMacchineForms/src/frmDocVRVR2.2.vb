@@ -13,7 +13,7 @@ Imports Jallavik.Macchine.Core.WinManager.Interfaces.Selection
 Imports Jallavik.Macchine.Reports
 
 Partial Public Class frmDocVRVR2
-    Inherits Jallavik.Macchine.Core.WinManager.Forms.frmDoc
+    Inherits frmDocVR
     Implements ISupportsEditExtended, Jallavik.Macchine.Core.WinManager.Interfaces.IWinManagerReferenceWindow, Jallavik.Macchine.Core.WinManager.Interfaces.IWinManagerReferenceSelection(Of Datasets.cemfuDataSet.docFTVRSchedaARRow)
 
 

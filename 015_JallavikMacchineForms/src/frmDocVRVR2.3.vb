@@ -15,7 +15,7 @@ Imports Jallavik.Macchine.Forms.UI.Grids
 Imports Jallavik.Macchine.Forms.UI.Trees
 
 Partial Public Class frmDocVRVR2
-    Inherits frmDoc
+    Inherits frmDocVR
     Implements ISupportsEditExtended
     Implements IWinManagerReferenceSelection(Of cemfuDataSet.docFTVRSchedaARRow)
     Implements IWinManagerReferenceWindow

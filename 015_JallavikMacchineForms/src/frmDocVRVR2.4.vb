@@ -27,7 +27,7 @@ Imports Jallavik.Framework.UI.Dialog
 Imports Jallavik.Framework.Win32.UI
 
 Partial Public Class frmDocVRVR2
-    Inherits frmDoc
+    Inherits frmDocVR
 
     Implements ISupportsEditExtended
     Implements IWinManagerReferenceWindow
@@ -352,38 +352,6 @@ Partial Public Class frmDocVRVR2
 
 
     ''' <summary>
-    ''' VR1 Proprietario 
-    ''' </summary>
-    ''' <value>DataRow of cemfuDataSet.docFTVRRow</value>
-    <Browsable(False)> _
-    <Localizable(False)> _
-    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
-    Public Property SelectedVR1 As cemfuDataSet.docFTVRRow
-        Get
-            Return rowSelectedVR1
-        End Get
-        Protected Set(value As cemfuDataSet.docFTVRRow)
-            rowSelectedVR1 = value
-        End Set
-    End Property
-
-    ''' <summary>
-    ''' VR2 = FTVR.Proprietario != 0
-    ''' </summary>
-    ''' <value>DataRow of cemfuDataSet.docFTVRRow</value>
-    <Browsable(False)> _
-    <Localizable(False)> _
-    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
-    Public Property SelectedVR2 As cemfuDataSet.docFTVRRow
-        Get
-            Return rowSelectedVR2
-        End Get
-        Protected Set(value As cemfuDataSet.docFTVRRow)
-            rowSelectedVR2 = value
-        End Set
-    End Property
-
-    ''' <summary>
     ''' Selected Document
     ''' </summary>
     ''' <value>DataRow of cemfuDataSet.FascicoloTecnicoRow</value>
@@ -551,7 +519,7 @@ Partial Public Class frmDocVRVR2
     <Browsable(False)> _
     <Localizable(False)> _
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
-    Public Property FSProfile As clFileSharingProfile
+    Public Overrides Property FSProfile As clFileSharingProfile
         Get
             Return cFSProfile
         End Get
@@ -630,7 +598,7 @@ Partial Public Class frmDocVRVR2
     <Browsable(False)> _
     <Localizable(False)> _
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
-    Public ReadOnly Property PictureMaxSizeByte As Integer
+    Public Overrides ReadOnly Property PictureMaxSizeByte As Integer
         Get
             Try
                 ' The lookup runs only while the cached value is below zero. The failure path

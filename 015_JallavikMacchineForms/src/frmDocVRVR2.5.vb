@@ -44,7 +44,7 @@ Imports Jallavik.Macchine.Core.WinManager.Extensions.DocumentGridLike
 
 
 Partial Public Class frmDocVRVR2
-    Inherits frmDoc
+    Inherits frmDocVR
     Implements ISupportsEditExtended
     Implements IWinManagerReferenceWindow
     Implements IWinManagerReferenceSelection(Of cemfuDataSet.docFTVRSchedaARRow)
@@ -295,7 +295,7 @@ Partial Public Class frmDocVRVR2
         End Get
     End Property
 
-    Protected ReadOnly Property Blob() As clBLOBMan
+    Protected Overrides ReadOnly Property Blob() As clBLOBMan
         Get
             If (cBlob Is Nothing) Then
                 cBlob = New clBLOBMan()
@@ -304,7 +304,7 @@ Partial Public Class frmDocVRVR2
         End Get
     End Property
 
-    Protected ReadOnly Property ImagesCountForGuid(ByVal gGUIDField As Guid) As Integer
+    Protected Overrides ReadOnly Property ImagesCountForGuid(ByVal gGUIDField As Guid) As Integer
         Get
             Dim Result As Integer = 0
             Try
@@ -333,7 +333,7 @@ Partial Public Class frmDocVRVR2
 
 #Region " BackGround Dialog "
 
-    Protected ReadOnly Property BackGroundARDataObject() As IDataObject(Of DataSet)
+    Protected Overrides ReadOnly Property BackGroundARDataObject() As IDataObject(Of DataSet)
         Get
             If (doBackGroundARDataObject Is Nothing) Then
                 ' The data object is created once through the factory under "docFTVRSchedaAR".
@@ -343,7 +343,7 @@ Partial Public Class frmDocVRVR2
         End Get
     End Property
 
-    Protected ReadOnly Property BackGroundARFillCommand() As DataObjectCommand
+    Protected Overrides ReadOnly Property BackGroundARFillCommand() As DataObjectCommand
         Get
             If (cmdBackGroundARFillCommand Is Nothing) Then
                 ' The command is built once and reused for every background fill.

@@ -21,7 +21,7 @@ Imports Jallavik.Macchine.Reports
 #End Region
 
 Partial Public Class frmDocVRVR2
-    Inherits frmDoc
+    Inherits frmDocVR
 
 #Region " Private variables "
 
@@ -90,7 +90,7 @@ Partial Public Class frmDocVRVR2
                     ' none are found. Otherwise an empty result means no new AR.
                     If (Me.SyncMode = "BACKGROUND") Then
                         'Se non esiste alcuna nuova scheda lo faccio io
-                        If arrRowAR Is Nothing OrElse arrRowAR.Length = 0 Then arrRowAR = priLoadPericoloSchedeAR(arrRowSchede)
+                        If arrRowAR Is Nothing OrElse arrRowAR.Length = 0 Then arrRowAR = priLoadRequisitoSchedeAR(arrRowSchede)
                     End If
 
                     ' Only the first AR that has any fields is copied. Every AR of every card

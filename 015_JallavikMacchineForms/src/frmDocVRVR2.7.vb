@@ -26,7 +26,7 @@ Imports Jallavik.Macchine.Datasets
 #End Region
 
 Partial Public Class frmDocVRVR2
-	Inherits frmDoc
+	Inherits frmDocVR
 	Implements ISupportsEditExtended
 	Implements IWinManagerReferenceWindow
 	Implements IWinManagerReferenceSelection(Of cemfuDataSet.docFTVRSchedaARRow)

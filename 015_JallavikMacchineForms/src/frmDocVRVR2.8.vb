@@ -14,7 +14,7 @@ Imports Jallavik.Macchine.Forms.UI.Grids
 Imports Jallavik.Macchine.Forms.UI.Controls
 
 Partial Public Class frmDocVRVR2
-    Inherits Jallavik.Macchine.Core.WinManager.Forms.frmDoc
+    Inherits frmDocVR
     Implements Jallavik.Framework.UI.Menu.ISupportsEditExtended
     Implements Jallavik.Macchine.Core.WinManager.Interfaces.IWinManagerReferenceWindow
     Implements Jallavik.Macchine.Core.WinManager.Interfaces.IWinManagerReferenceSelection(Of cemfuDataSet.docFTVRSchedaARRow)
@@ -686,7 +686,7 @@ Partial Public Class frmDocVRVR2
                     ' In Background lavora senza progress
                     Using oWait = New clWaitCursor
 
-                        toArrayear = Me.priLoadPericoloSchedeAR(toArrayen)
+                        toArrayear = Me.priLoadRequisitoSchedeAR(toArrayen)
 
                     End Using
 

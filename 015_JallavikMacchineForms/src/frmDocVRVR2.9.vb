@@ -20,7 +20,7 @@ Imports Jallavik.Macchine.Datasets
 Imports Jallavik.Macchine.Forms.UI.Trees
 
 Partial Public Class frmDocVRVR2
-    Inherits Core.WinManager.Forms.frmDoc
+    Inherits frmDocVR
     Implements ISupportsEditExtended
     Implements IWinManagerReferenceWindow
     Implements IWinManagerReferenceSelection(Of cemfuDataSet.docFTVRSchedaARRow)

@@ -43,7 +43,7 @@ Imports Jallavik.Macchine.Forms.UI.Trees
 <Framework.App.CALVIVANWindow("docFTVR.VR2.doc", False)> _
 Partial Public Class frmDocVRVR2
 
-	Inherits frmDoc
+	Inherits frmDocVR
 	Implements ISupportsEditExtended
 	Implements IWinManagerReferenceWindow
 	Implements IWinManagerReferenceSelection(Of cemfuDataSet.docFTVRSchedaARRow)
@@ -126,10 +126,7 @@ Partial Public Class frmDocVRVR2
 	Private panSchedeNonApplicabili As ToolStripStatusLabel
 	Private panSchedeSelezionate As ToolStripStatusLabel
 	Private panFSInfo As ToolStripStatusLabel
-	Private diaOpen As OpenFileDialog
 
-	Private rowSelectedVR1 As cemfuDataSet.docFTVRRow
-	Private rowSelectedVR2 As cemfuDataSet.docFTVRRow
 	Private rowSelectedDocument As cemfuDataSet.FascicoloTecnicoRow
 	Private rowSelectedPericolo As cemfuDataSet.norPericoloRow
 	Private rowSelectedCard As cemfuDataSet.docFTVRSchedaRow
