@@ -514,6 +514,12 @@ Public Class frmNavajoBrowser : Inherits Jallavik.Framework.UI.DockingSuite.Dock
     Dim f As New Jallavik.Framework.App.frmProxySettings
     f.ShowDialog(Me)
   End Sub
+  ''' <summary>
+  ''' Home goes back to the address that the browser was opened on (URL), keeping the history.
+  ''' </summary>
+  Private Sub buHome_Click(ByVal sender As Object, ByVal e As EventArgs) Handles buHome.Click, mnuViewHome.Click
+    If Not Me.cServer Is Nothing AndAlso Not Me.URL Is Nothing Then Me.cServer.Navigate(Me.URL)
+  End Sub
   Private Sub tbrPrevious_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tbrPrevious.Click, mnuViewPrevious.Click
     If Not cServer Is Nothing Then Me.cServer.Chronology.NavigateBack()
   End Sub

@@ -251,7 +251,7 @@ Namespace UI.Bars
 		''' <summary>
 		''' With no link arguments, masks that contain "{0}" are left unformatted.
 		''' </summary>
-		Public Sub New (ByVal sLayoutNameNEW As String, ByRef cEngineNEW As clNavajoFakeWebServer, ByRef cParentTagNEW As INavajoTag)
+		Public Sub New (ByVal sLayoutNameNEW As String, ByRef cEngineNEW As clNavajoFakeWebServer, <NAVParent> ByRef cParentTagNEW As INavajoTag)
 			Me.New(sLayoutNameNEW, cEngineNEW, cParentTagNEW, Nothing)
 		End Sub 
 

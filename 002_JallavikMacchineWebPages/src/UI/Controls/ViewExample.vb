@@ -397,7 +397,7 @@ Namespace UI.Controls
 		''' Fields are assigned directly instead of through the setters. This way the change checks
 		''' and incremental tree updates don't run, and proInit builds the whole markup once.
 		''' </summary>
-		Public Sub New(ByRef cUserNEW As clUtente, ByRef cEngineNEW As clNavajoFakeWebServer, sGreetingsNEW As String, ByRef cParentTagNEW As INavajoTag)
+		Public Sub New(ByRef cUserNEW As clUtente, ByRef cEngineNEW As clNavajoFakeWebServer, sGreetingsNEW As String, <NAVParent> ByRef cParentTagNEW As INavajoTag)
 			MyBase.New(cParentTagNEW, "profile clearfix")
 
 			Me.cUser = cUserNEW

@@ -26,7 +26,7 @@ Namespace Jallavik.Framework.UI.Wizard
             Me.Dock = DockStyle.Fill
         End Sub
 
-        ''' <summary>The last page: Next reads "Finish" and closes the form with OK.</summary>
+        ''' <summary>A page that ends the wizard (as its last page does): Next reads "Finish" and closes the form with OK.</summary>
         <DefaultValue(False)>
         Public Property IsFinishPage As Boolean
 
@@ -171,14 +171,18 @@ Namespace Jallavik.Framework.UI.Wizard
             Dim idx As Integer = colPages.IndexOf(target)
             buBack.Enabled = idx > 0
             buNext.Enabled = True
-            buNext.Text = If(target.IsFinishPage, App.BaseApp.GetString("Fine"), App.BaseApp.GetString("Avanti") & " >")
+            buNext.Text = If(priIsFinish(target), App.BaseApp.GetString("Fine"), App.BaseApp.GetString("Avanti") & " >")
             If fromNext Then target.OnShowFromNext(Me) Else target.OnShowFromBack(Me)
         End Sub
+
+        Private Function priIsFinish(ByVal pag As WizardPage) As Boolean
+            Return pag.IsFinishPage OrElse colPages.IndexOf(pag) = colPages.Count - 1
+        End Function
 
         ''' <summary>Goes to the next page (CloseFromNext may choose another); on the last page closes the form with OK.</summary>
         Public Sub [Next]()
             If pagCurrent Is Nothing Then Return
-            If pagCurrent.IsFinishPage Then
+            If priIsFinish(pagCurrent) Then
                 Dim frm As Form = Me.FindForm()
                 If frm IsNot Nothing Then
                     frm.DialogResult = DialogResult.OK
