@@ -52,7 +52,7 @@ Namespace Jallavik.Tests
                     End Using
                 Finally
                     If Not server.HasExited Then server.Kill()
-                    AppDomain.Unload(domain)
+                    ' The domain is left loaded: unloading it with the program's threads stopped Mono's test runner.
                 End Try
             End Using
         End Sub
@@ -132,6 +132,9 @@ Namespace Jallavik.Tests
                                     Dim txt As Control = frmPro.Controls.Find("txtRagioneSociale", True).First()
                                     txt.Focus()
                                     txt.Text = sName
+                                    ' The company's state is required too (11060 otherwise).
+                                    Dim comStato As ComboBox = CType(frmPro.Controls.Find("comStato", True).First(), ComboBox)
+                                    comStato.SelectedIndex = Enumerable.Range(0, comStato.Items.Count).First(Function(i) comStato.GetItemText(comStato.Items(i)) = "Attiva")
                                     CType(frmPro.Controls.Find("buOk", True).First(), Button).PerformClick()
                                 Case 2
                                     If frmPro IsNot Nothing Then Return

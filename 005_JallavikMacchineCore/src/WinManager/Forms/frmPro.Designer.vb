@@ -40,7 +40,6 @@ Partial Class frmPro
         '
         'buOk
         '
-        Me.buOk.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.buOk.Dock = System.Windows.Forms.DockStyle.Fill
         Me.buOk.Enabled = False
         Me.buOk.Location = New System.Drawing.Point(6, 6)

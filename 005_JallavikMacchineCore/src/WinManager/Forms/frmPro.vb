@@ -295,8 +295,8 @@ Namespace WinManager.Forms
             End Using
 
             If result = True Then
-                ' buOk carries DialogResult.OK, which closes the form after the click. Setting
-                ' None on failure keeps the form open so the user can correct the data.
+                ' OK closes the form once the item is saved (buOk carries no DialogResult: Mono
+                ' closes on it before the click runs). None on failure keeps the form open so the user can correct the data.
                 Me.DialogResult = DialogResult.OK
             Else
                 BaseApp.Current.EventMan.Display()
