@@ -33,6 +33,8 @@ Namespace Jallavik.Tests
             Public Function Navigate(sPage As String) As String
                 Dim app As BaseApp = BaseApp.Current(GetType(Jallavik.Macchine.App.CEMApp))
                 app.Start(New String() {})
+                ' The program's own locale data (as its start reads it: the side bar's MenuLayout rows), with the test's sites.
+                app.LocaleDataSet = BaseApp.GetResource(Of DataSet)(GetType(Jallavik.Macchine.App.CEMApp).Assembly, "LocalDataSet")
                 FillLocaleTables(app.LocaleDataSet)
                 Dim sHtml As String = Nothing
                 Dim exError As Exception = Nothing
