@@ -179,13 +179,13 @@ Partial Class mdiMain
         Try
             Select Case e.Name
                 Case "mnuHelpContents"
-                    Help.ShowHelp(Me, BaseApp.HelpFile, HelpNavigator.TableOfContents)
+                    If HelpFileFound() Then Help.ShowHelp(Me, BaseApp.HelpFile, HelpNavigator.TableOfContents)
 
                 Case "mnuHelpIndex"
-                    Help.ShowHelp(Me, BaseApp.HelpFile, HelpNavigator.Index)
+                    If HelpFileFound() Then Help.ShowHelp(Me, BaseApp.HelpFile, HelpNavigator.Index)
 
                 Case "mnuHelpSearch"
-                    Help.ShowHelp(Me, BaseApp.HelpFile, HelpNavigator.Find)
+                    If HelpFileFound() Then Help.ShowHelp(Me, BaseApp.HelpFile, HelpNavigator.Find)
 
                 Case "mnuHelpPDF"
                     ' The PDF is looked up under Resources\Help in the startup folder. Its file

@@ -253,8 +253,21 @@ Namespace App
                 sTopic = CStr(CType(sender, ToolStripItem).Tag)
             End If
             If Not sTopic.EndsWith(".htm") Then sTopic &= ".htm"
-            Help.ShowHelp(Me, BaseApp.HelpFile, HelpNavigator.Topic, sTopic)
+            If HelpFileFound() Then Help.ShowHelp(Me, BaseApp.HelpFile, HelpNavigator.Topic, sTopic)
         End Sub
+
+        ''' <summary>
+        ''' Whether the help file is there. Where it is not, the program's message names it, as it does a file it can't
+        ''' open (Help.ShowHelp says nothing of a missing file where no help viewer does it, as under Mono).
+        ''' </summary>
+        Private Function HelpFileFound() As Boolean
+            If IO.File.Exists(BaseApp.HelpFile) Then Return True
+            Dim ex As Exception = New IO.FileNotFoundException(Nothing, BaseApp.HelpFile)
+            BaseApp.Current.GlobalLogger.Append(ex)
+            BaseApp.Current.EventMan.Generate(ex)
+            BaseApp.Current.EventMan.Display()
+            Return False
+        End Function
 
         Private Sub mnuCheckUpdate_Click(sender As Object, e As EventArgs) Handles mnuCheckUpdate.Click
             HelpCheckUpdate()
