@@ -53,6 +53,7 @@ Namespace Jallavik.Tests
 
                 Dim lisSeen As New List(Of String)
                 Dim tim As New Timer With {.Interval = 1000}
+                Dim bSeen As Boolean = False
                 AddHandler tim.Tick,
                     Sub()
                         ' The question that a new database brings (11690, the company's data: not now) is answered No; any
@@ -67,8 +68,9 @@ Namespace Jallavik.Tests
                             dlg.Close()
                         Next
                         Dim main As Form = Application.OpenForms.OfType(Of Jallavik.Macchine.App.mdiMain)().FirstOrDefault()
-                        If main Is Nothing OrElse Not main.Visible Then Return
-                        tim.Stop()
+                        ' The timer goes on while the main window is looked at, so that a message it raises is closed.
+                        If bSeen OrElse main Is Nothing OrElse Not main.Visible Then Return
+                        bSeen = True
                         lisSeen.Add(String.Format("size {0}x{1}", main.ClientSize.Width, main.ClientSize.Height))
                         For Each ts As ToolStrip In main.Controls.OfType(Of ToolStrip)()
                             Dim lisItems As New Stack(Of ToolStripItem)(ts.Items.Cast(Of ToolStripItem)())
@@ -101,6 +103,18 @@ Namespace Jallavik.Tests
                                 String.Join("|", Enumerable.Range(0, pane.DisplayingContents.Count).Select(Function(i) CType(pane.DisplayingContents(i), Form).Text)),
                                 CType(pane.ActiveContent, Form).Text, bCovered))
                         Next
+                        ' The system authorizations window (user properties > Autorizzazioni di sistema) loads its list: its
+                        ' Load is run directly, so that what it throws comes here rather than to the program's message.
+                        Try
+                            Using frmAut As New Jallavik.Macchine.Core.Users.frmAutSistema()
+                                GetType(Form).GetMethod("OnLoad", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frmAut, {EventArgs.Empty})
+                                Dim lv = frmAut.Controls.Find("grdAut", True).OfType(Of ListView)().FirstOrDefault()
+                                lisSeen.Add("authorizations " & If(lv Is Nothing, "none", String.Join("|", lv.Columns.Cast(Of ColumnHeader)().Select(Function(h) h.Text))))
+                            End Using
+                        Catch ex As Exception
+                            lisSeen.Add("failed: system authorizations window: " & If(ex.InnerException, ex).Message)
+                        End Try
+                        tim.Stop()
                         main.Close()
                     End Sub
                 tim.Start()
@@ -196,6 +210,7 @@ Namespace Jallavik.Tests
             Assert.True(CInt(seen.First(Function(s) s.StartsWith("search width ")).Substring(13)) >= 100, seen.First(Function(s) s.StartsWith("search width ")))
             Dim sLeft As String = seen.Single(Function(s) s.StartsWith("left pane "))
             Assert.True(Text.RegularExpressions.Regex.IsMatch(sLeft, "^left pane caption [1-9]\d* tabs [1-9]\d* \[Archivio\|Normativa\] shows Archivio covered False$"), sLeft)
+            Assert.Contains("authorizations Oggetto|Numero|Autorizzazione|Valore", seen)
             ' No menu item or button of the menu and tool bars is left without a text.
             Dim untitled = seen.Where(Function(s) (s.StartsWith("mnu") OrElse s.StartsWith("bu")) AndAlso s.EndsWith("=")).ToArray()
             Assert.True(untitled.Length = 0, String.Join(", ", untitled))
