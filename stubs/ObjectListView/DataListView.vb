@@ -176,7 +176,9 @@ Namespace BrightIdeasSoftware
                 Me.SelectedItems.Clear()
                 item.Selected = True
                 item.Focused = True
-                item.EnsureVisible()
+                ' Scrolled into view once shown: Mono's scroll of a list not yet on screen waits for an expose that
+                ' never comes (a list bound while its window loads hung the program).
+                If Me.Visible AndAlso Me.IsHandleCreated Then item.EnsureVisible()
             Finally
                 _syncing = False
             End Try

@@ -1,6 +1,8 @@
 ' Missing type of the first commit, written from its callers (the event manager here closes it;
-' the programs' start shows it and reports their steps): the start-up splash window, run on its own
-' thread so it keeps painting while the program loads.
+' the programs' start shows it and reports their steps): the start-up splash window, on the program's
+' own thread, painted at each step it reports (a window loop of its own on a second thread shared Mono's
+' X connection with the main one, which then waited without end for a scroll's expose that the other
+' loop had taken: the program hung at random while its main window loaded).
 Imports System.Threading
 
 Namespace Jallavik.Framework.UI.SplashScreen
@@ -9,8 +11,6 @@ Namespace Jallavik.Framework.UI.SplashScreen
         Inherits Form
 
         Private Shared frmSplash As SplashScreen
-        Private Shared thSplash As Thread
-        Private Shared ReadOnly evShown As New ManualResetEvent(False)
 
         Private ReadOnly labStatus As New Label()
 
@@ -29,46 +29,35 @@ Namespace Jallavik.Framework.UI.SplashScreen
             Me.Controls.Add(labStatus)
         End Sub
 
-        Protected Overrides Sub OnShown(ByVal e As System.EventArgs)
-            MyBase.OnShown(e)
-            evShown.Set()
-        End Sub
-
         ''' <summary>Shows the splash window with the picture, until CloseForm.</summary>
         Public Shared Sub ShowSplashScreen(ByVal image As Image)
             If frmSplash IsNot Nothing Then Return
-            evShown.Reset()
-            thSplash = New Thread(Sub()
-                                      frmSplash = New SplashScreen(image)
-                                      Application.Run(frmSplash)
-                                  End Sub) With {.IsBackground = True, .Name = "SplashScreen"}
-            thSplash.SetApartmentState(ApartmentState.STA)
-            thSplash.Start()
-            evShown.WaitOne(5000)
+            frmSplash = New SplashScreen(image)
+            frmSplash.Show()
+            frmSplash.Refresh()
         End Sub
 
         ''' <summary>Writes the step being done on the splash window.</summary>
         Public Shared Sub SetStatus(ByVal sText As String)
             Dim frm As SplashScreen = frmSplash
-            If frm Is Nothing OrElse frm.IsDisposed OrElse Not frm.IsHandleCreated Then Return
-            frm.BeginInvoke(New Action(Sub() frm.labStatus.Text = sText))
+            If frm Is Nothing OrElse frm.IsDisposed Then Return
+            frm.labStatus.Text = sText
+            frm.Refresh()
         End Sub
 
         ''' <summary>Closes the splash window; with boFade it fades out first.</summary>
         Public Shared Sub CloseForm(Optional ByVal boFade As Boolean = False)
             Dim frm As SplashScreen = frmSplash
             frmSplash = Nothing
-            If frm Is Nothing OrElse frm.IsDisposed OrElse Not frm.IsHandleCreated Then Return
-            frm.BeginInvoke(New Action(Sub()
-                                           If boFade Then
-                                               For o As Double = 1.0 To 0.0 Step -0.1
-                                                   frm.Opacity = o
-                                                   frm.Refresh()
-                                                   Thread.Sleep(20)
-                                               Next
-                                           End If
-                                           frm.Close()
-                                       End Sub))
+            If frm Is Nothing OrElse frm.IsDisposed Then Return
+            If boFade Then
+                For o As Double = 1.0 To 0.0 Step -0.1
+                    frm.Opacity = o
+                    frm.Refresh()
+                    Thread.Sleep(20)
+                Next
+            End If
+            frm.Close()
         End Sub
 
     End Class
