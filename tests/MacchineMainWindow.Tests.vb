@@ -97,10 +97,9 @@ Namespace Jallavik.Tests
             Assert.True(Call_("proInitGlobalConfig"))
             app.GenerateStats()
             Assert.True(app.RunUpdates())
-            Assert.True(app.Login())
 
             ' The steps run from a timer, outside its tick (Mono does not fire a timer again while its tick runs),
-            ' so that they also run inside the property window's own loop.
+            ' so that they also run inside the login's and the property window's own loops.
             Dim iStep As Integer = 0, dtEnd As Date = Now.AddSeconds(120)
             Dim tim As New System.Windows.Forms.Timer With {.Interval = 1000}
             Dim inv As New Control()
@@ -111,11 +110,21 @@ Namespace Jallavik.Tests
                         Sub()
                             Dim frmMain As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is mdiMain)
                             Dim frmPro As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is Global.Jallavik.Macchine.Forms.frmProAzienda)
+                            ' Before the main window, the login asks to complete the own company's data (11690): No.
+                            Dim frmAsk As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "frmMsgBox")
+                            If frmMain Is Nothing AndAlso frmAsk IsNot Nothing Then CType(frmAsk.Controls.Find("buButton1", True).First(), Button).PerformClick()
                             If frmMain Is Nothing OrElse Not frmMain.Visible Then Return
                             If Now > dtEnd Then iStep = 9
                             Select Case iStep
                                 Case 0
                                     iStep = 1
+                                    ' The program reads the windows of the forms assemblies in its folder, which here also holds
+                                    ' ADR's (first read, so theirs took the names both name alike): the machinery program's own.
+                                    Dim fm As Global.Jallavik.Framework.UI.FormManager.FormManager = Global.Jallavik.Framework.UI.FormManager.FormManager.Current
+                                    For Each sKey As String In fm.FormTypes.Where(Function(k) k.Value.Assembly.GetName().Name = "JallavikADRForms").Select(Function(k) k.Key).ToList()
+                                        fm.FormTypes.Remove(sKey)
+                                    Next
+                                    fm.AddFormType(GetType(Global.Jallavik.Macchine.Forms.frmProAzienda).Assembly)
                                     ToolStripItemNamed(frmMain, "mnuNewAzienda").PerformClick()
                                 Case 1
                                     If frmPro Is Nothing OrElse Not frmPro.Visible Then Return
@@ -123,8 +132,14 @@ Namespace Jallavik.Tests
                                     Dim txt As Control = frmPro.Controls.Find("txtRagioneSociale", True).First()
                                     txt.Focus()
                                     txt.Text = sName
+                                    ' The company's state, which the window requires (its list starts with none chosen).
+                                    Dim com As ComboBox = frmPro.Controls.Find("comStato", True).OfType(Of ComboBox)().First()
+                                    com.Focus()
+                                    com.SelectedIndex = 0
                                     CType(frmPro.Controls.Find("buOk", True).First(), Button).PerformClick()
                                 Case 2
+                                    ' Asked whether to save the changes on closing: Yes.
+                                    If frmAsk IsNot Nothing Then CType(frmAsk.Controls.Find("buButton0", True).First(), Button).PerformClick()
                                     If frmPro IsNot Nothing Then Return
                                     iStep = 9
                                     For Each c As Control In frmMain.Controls.Find("tvStruttura", True)
@@ -138,6 +153,7 @@ Namespace Jallavik.Tests
                         End Sub, MethodInvoker))
                 End Sub
             tim.Start()
+            Assert.True(app.Login())
             app.WindowsFormApplicationLoop()
             tim.Dispose()
             Return lisNodes.ToArray()
