@@ -98,7 +98,7 @@ Namespace Jallavik.Tests
             app.GenerateStats()
             Assert.True(app.RunUpdates())
             ' The steps run from a timer, outside its tick (Mono does not fire a timer again while its tick runs),
-            ' so that they also run inside the property window's own loop.
+            ' so that they also run inside the login's and the property window's own loops.
             Dim iStep As Integer = 0, dtEnd As Date = Now.AddSeconds(120)
             Dim tim As New System.Windows.Forms.Timer With {.Interval = 1000}
             Dim inv As New Control()
