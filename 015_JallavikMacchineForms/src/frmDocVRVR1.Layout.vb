@@ -46,7 +46,7 @@ Partial Public Class frmDocVRVR1
             tbrPictures.TextImageRelation = TextImageRelation.ImageAboveText
             tbrPictures.Name = "tbrPictures"
             tbrPictures.Text = BaseApp.GetString("Immagini")
-            barMain.Items.Insert(1, tbrPictures)
+            barMain.Items.Insert(Math.Min(1, barMain.Items.Count), tbrPictures)
 
             ' | Counters of the cards (status bar), shown by the Schede... properties when not zero
             panSchede = priNewStatusLabel("panSchede", Nothing, BaseApp.GetString("Schede") & ":", 2, True)
