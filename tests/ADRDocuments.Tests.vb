@@ -1,3 +1,4 @@
+Imports System.Data.Entity
 Imports System.Reflection
 Imports Jallavik.ADR.App
 Imports Jallavik.ADR.Core.UI.Grid
@@ -56,6 +57,49 @@ Namespace Jallavik.Tests
             Return Nothing
         End Function
 
+        ''' <summary>
+        ''' The program's start steps less the licence check, on databases made from the shipped scripts (SQLite, as the
+        ''' README's registry value asks), with a company of its own; then the main window, as WindowsFormApplicationLoop
+        ''' makes it.
+        ''' </summary>
+        Private Shared Function StartBehindTheCheck(gAzienda As Guid) As mdiMain
+            Dim app = CType(BaseApp.Current(GetType(ADRApp)), ADRApp)
+            Assert.True(app.Start(New String() {}))
+            app.ShowSplashScreen = False
+
+            ' The databases made from the shipped scripts, on SQLite as the README's registry value asks
+            Dim sFolder = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Resources")
+            System.Data.SQLite.SQLiteConnection.ClearAllPools()
+            IO.File.Delete(IO.Path.Combine(sFolder, "adrdata.sqlite"))
+            IO.File.Delete(IO.Path.Combine(sFolder, "adrman.sqlite"))
+            Program.CreateDatabaseFromScript(ADRApp.DATA_DB_KEY)
+            Program.CreateDatabaseFromScript(ADRApp.MAIN_DB_KEY)
+            For Each sKey In {ADRApp.DATA_DB_KEY, ADRApp.MAIN_DB_KEY}
+                app.ConnectionMan(sKey).DatabaseType = enDBMSTypes.SQLite
+                Assert.True(app.ConnectionMan(sKey).SaveToRegistry())
+            Next
+            ' As StartWindowsFormApplication sets them before the check: the users of ADR's own events, the renderer of its pages
+            app.EventMan.UseFrameworkUsers = False
+            Global.Jallavik.Framework.UI.HtmlRenderer.BaseHtmlRenderingHelper.SetCurrent(GetType(Global.Jallavik.ADR.Core.UI.HtmlRenderer.ADRHtmlRenderingHelper))
+            Dim fnStep = Function(sName As String) CBool(GetType(ADRApp).GetMethod(sName, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(app, Nothing))
+            Assert.True(fnStep("proInit"))
+            Assert.True(fnStep("proConnect"))
+            Assert.True(fnStep("Login"))
+
+            ' The company the documents belong to
+            Using adr As adrman = app.ConnectionMan(ADRApp.MAIN_DB_KEY).DbContextFactory.Create()
+                adr.Azienda.Add(New Azienda With {.GUID = gAzienda, .NomeImpresa = "Trasporti Prova"})
+                adr.SaveChanges()
+            End Using
+
+            Dim main As New mdiMain
+            Global.Jallavik.Framework.UI.clThreadSafeCalls.MainForm = main
+            app.EventMan.OwnerForm = main
+            main.Show()
+            Application.DoEvents()
+            Return main
+        End Function
+
         <Fact>
         Public Sub NewCalculationFromTheMainWindowComputesThePointsOfItsRows()
             ' ADR's own application is the running one while the test lasts; the other tests' one stands aside
@@ -79,38 +123,8 @@ Namespace Jallavik.Tests
                     CType(pro, ISupportContextMenuClick).OnExecuteUICommand(pro.Controls.Find("buOk", True)(0), "buOk", Nothing)
                 End Sub
             Try
+                main = StartBehindTheCheck(gAzienda)
                 Dim app = CType(BaseApp.Current(GetType(ADRApp)), ADRApp)
-                Assert.True(app.Start(New String() {}))
-                app.ShowSplashScreen = False
-
-                ' The databases made from the shipped scripts, on SQLite as the README's registry value asks
-                Dim sFolder = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Resources")
-                System.Data.SQLite.SQLiteConnection.ClearAllPools()
-                IO.File.Delete(IO.Path.Combine(sFolder, "adrdata.sqlite"))
-                IO.File.Delete(IO.Path.Combine(sFolder, "adrman.sqlite"))
-                Program.CreateDatabaseFromScript(ADRApp.DATA_DB_KEY)
-                Program.CreateDatabaseFromScript(ADRApp.MAIN_DB_KEY)
-                For Each sKey In {ADRApp.DATA_DB_KEY, ADRApp.MAIN_DB_KEY}
-                    app.ConnectionMan(sKey).DatabaseType = enDBMSTypes.SQLite
-                    Assert.True(app.ConnectionMan(sKey).SaveToRegistry())
-                Next
-                Dim fnStep = Function(sName As String) CBool(GetType(ADRApp).GetMethod(sName, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(app, Nothing))
-                Assert.True(fnStep("proInit"))
-                Assert.True(fnStep("proConnect"))
-                Assert.True(fnStep("Login"))
-
-                ' The company the calculation belongs to
-                Using adr As adrman = app.ConnectionMan(ADRApp.MAIN_DB_KEY).DbContextFactory.Create()
-                    adr.Azienda.Add(New Azienda With {.GUID = gAzienda, .NomeImpresa = "Trasporti Prova"})
-                    adr.SaveChanges()
-                End Using
-
-                ' The main window, as WindowsFormApplicationLoop makes it
-                main = New mdiMain
-                Global.Jallavik.Framework.UI.clThreadSafeCalls.MainForm = main
-                app.EventMan.OwnerForm = main
-                main.Show()
-                Application.DoEvents()
 
                 ' File > New calculation: its properties (type ESE, a code of its own) are saved, then the document opens
                 tmrDialog.Start()
@@ -163,6 +177,92 @@ Namespace Jallavik.Tests
                 End Using
             Finally
                 tmrDialog.Dispose()
+                If main IsNot Nothing Then main.Dispose()
+                fCurrent.SetValue(Nothing, oOther)
+                fManager.SetValue(Nothing, oOtherManager)
+                System.Data.SQLite.SQLiteConnection.ClearAllPools()
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub NewWasteFromTheMainWindowClassifiesTheWasteAndMakesItsSheet()
+            Dim fCurrent = GetType(BaseApp).GetField("cCurrent", BindingFlags.Static Or BindingFlags.NonPublic)
+            Dim oOther = fCurrent.GetValue(Nothing)
+            fCurrent.SetValue(Nothing, Nothing)
+            Dim fManager = GetType(Global.Jallavik.Framework.UI.FormManager.FormManager).GetField("cCurrent", BindingFlags.Static Or BindingFlags.NonPublic)
+            Dim oOtherManager = fManager.GetValue(Nothing)
+            Dim main As mdiMain = Nothing
+            Dim gAzienda As Guid = Guid.NewGuid()
+            ' What the wizard showed at each step, read once it is closed
+            Dim lstSteps As New List(Of String)
+            ' The classification wizard, as the user works it: the waste code, its physical state and main hazard,
+            ' then the substance; the sheet can be made only once all of them are chosen
+            Dim tmrDialog As New Timer With {.Interval = 500}
+            AddHandler tmrDialog.Tick,
+                Sub()
+                    Dim wiz = Application.OpenForms.OfType(Of Global.Jallavik.ADR.Forms.Wizards.frmCALVIVANClass)().FirstOrDefault()
+                    If wiz Is Nothing OrElse Not wiz.Visible Then Return
+                    tmrDialog.Stop()
+                    Try
+                        Dim uClass = wiz.Controls.Find("uClass", True)(0)
+                        Dim buNewDocRifiuto = wiz.Controls.Find("buNewDocRifiuto", True)(0)
+                        Dim grdCALVIVAN = CType(uClass.Controls.Find("grdCALVIVAN", True)(0), ucGrdCALVIVAN)
+                        grdCALVIVAN.CI = "060101"
+                        grdCALVIVAN.WhereADD = String.Empty
+                        lstSteps.Add("CALVIVAN " & grdCALVIVAN.Filter() & " " & grdCALVIVAN.RowCount)
+                        Dim comStato = CType(uClass.Controls.Find("comStatoFisicoCALVIVAN", True)(0), ComboBox)
+                        comStato.SelectedIndex = comStato.FindStringExact("Liquido")
+                        Dim comCara = CType(uClass.Controls.Find("comCara", True)(0), ComboBox)
+                        comCara.SelectedIndex = comCara.FindString("HP8")
+                        lstSteps.Add("before the substance " & buNewDocRifiuto.Enabled)
+                        ' UN 1830 has no special provisions: an empty cell of the list
+                        Dim grdONU = CType(uClass.Controls.Find("grdONU", True)(0), ucGrdONU)
+                        grdONU.CI = "1830"
+                        grdONU.WhereADD = String.Empty
+                        lstSteps.Add("ONU " & grdONU.Filter())
+                        lstSteps.Add("with the substance " & buNewDocRifiuto.Enabled)
+                        CType(wiz, Object).Current.GUIDP_Azienda = gAzienda
+                    Finally
+                        CType(wiz, ISupportContextMenuClick).OnExecuteUICommand(wiz.Controls.Find("buNewDocRifiuto", True)(0), "buNewDocRifiuto", Nothing)
+                        If wiz.Visible Then wiz.Close()
+                    End Try
+                End Sub
+            ' A message the program shows on the way is read and closed, so that a failing step fails the test
+            Dim tmrMessage As New Timer With {.Interval = 500}
+            AddHandler tmrMessage.Tick,
+                Sub()
+                    For Each msg In Application.OpenForms.OfType(Of frmMsgBox)().Where(Function(f) f.Visible).ToList()
+                        lstSteps.Add("message " & String.Join(" ", msg.Controls.Find("labPrompt", True).Select(Function(c) c.Text)))
+                        msg.Close()
+                    Next
+                End Sub
+            Try
+                main = StartBehindTheCheck(gAzienda)
+                Dim app = CType(BaseApp.Current(GetType(ADRApp)), ADRApp)
+
+                ' Tool bar > New waste: the wizard classifies it and saves its sheet, which then opens
+                tmrDialog.Start()
+                tmrMessage.Start()
+                FindItem(main, "tbrNewRifiuto").PerformClick()
+                Application.DoEvents()
+                Assert.Equal("CALVIVAN True 1|before the substance False|ONU True|with the substance True", String.Join("|", lstSteps))
+                Dim doc = FindForm(Of Global.Jallavik.ADR.Forms.Documents.frmDocScheda)(main)
+                Assert.NotNull(doc)
+
+                ' The sheet is stored under its type, with a code made of it, and what the wizard chose
+                Using adr As adrman = app.ConnectionMan(ADRApp.MAIN_DB_KEY).DbContextFactory.Create()
+                    Dim scheda = adr.DocScheda.Include(Function(d) d.Doc).Single()
+                    Assert.Equal("CALVIVAN", scheda.Doc.Tipo)
+                    Assert.StartsWith("CALVIVAN/", scheda.Doc.CI)
+                    Assert.Equal(gAzienda, scheda.Doc.GUIDP_Azienda)
+                    Assert.Equal("060101", scheda.CALVIVAN)
+                    Assert.Equal("1830", scheda.ONU)
+                    Assert.Equal("Liquido", scheda.StatoFisico)
+                    Assert.Equal("HP8", scheda.CaraPericolo)
+                End Using
+            Finally
+                tmrDialog.Dispose()
+                tmrMessage.Dispose()
                 If main IsNot Nothing Then main.Dispose()
                 fCurrent.SetValue(Nothing, oOther)
                 fManager.SetValue(Nothing, oOtherManager)
