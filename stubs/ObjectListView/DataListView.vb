@@ -124,7 +124,8 @@ Namespace BrightIdeasSoftware
                 props = _cm.GetItemProperties()
             ElseIf _dataSource IsNot Nothing Then
                 Try
-                    props = ListBindingHelper.GetListItemProperties(_dataSource, _dataMember, Nothing)
+                    ' The list of the member, then its item properties (Mono's overload that takes the member is not implemented)
+                    props = ListBindingHelper.GetListItemProperties(ListBindingHelper.GetList(_dataSource, _dataMember))
                 Catch ex As ArgumentException
                 End Try
             End If
