@@ -195,6 +195,7 @@ Namespace Jallavik.Tests
             Dim gAzienda As Guid = Guid.NewGuid()
             ' What the wizard showed at each step, read once it is closed
             Dim lstSteps As New List(Of String)
+            Dim sStatoFisico As String = Nothing
             ' The classification wizard, as the user works it: the waste code, its physical state and main hazard,
             ' then the substance; the sheet can be made only once all of them are chosen
             Dim tmrDialog As New Timer With {.Interval = 500}
@@ -211,7 +212,9 @@ Namespace Jallavik.Tests
                         grdCALVIVAN.WhereADD = String.Empty
                         lstSteps.Add("CALVIVAN " & grdCALVIVAN.Filter() & " " & grdCALVIVAN.RowCount)
                         Dim comStato = CType(uClass.Controls.Find("comStatoFisicoCALVIVAN", True)(0), ComboBox)
-                        comStato.SelectedIndex = comStato.FindStringExact("Liquido")
+                        ' The second physical state (liquid), in the program's language
+                        comStato.SelectedIndex = 1
+                        sStatoFisico = comStato.Text
                         Dim comCara = CType(uClass.Controls.Find("comCara", True)(0), ComboBox)
                         comCara.SelectedIndex = comCara.FindString("HP8")
                         lstSteps.Add("before the substance " & buNewDocRifiuto.Enabled)
@@ -257,12 +260,86 @@ Namespace Jallavik.Tests
                     Assert.Equal(gAzienda, scheda.Doc.GUIDP_Azienda)
                     Assert.Equal("060101", scheda.CALVIVAN)
                     Assert.Equal("1830", scheda.ONU)
-                    Assert.Equal("Liquido", scheda.StatoFisico)
+                    Assert.NotEmpty(sStatoFisico)
+                    Assert.Equal(sStatoFisico, scheda.StatoFisico)
                     Assert.Equal("HP8", scheda.CaraPericolo)
                 End Using
             Finally
                 tmrDialog.Dispose()
                 tmrMessage.Dispose()
+                If main IsNot Nothing Then main.Dispose()
+                fCurrent.SetValue(Nothing, oOther)
+                fManager.SetValue(Nothing, oOtherManager)
+                System.Data.SQLite.SQLiteConnection.ClearAllPools()
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub NewAnnualReportOpensOnItsPages()
+            Dim fCurrent = GetType(BaseApp).GetField("cCurrent", BindingFlags.Static Or BindingFlags.NonPublic)
+            Dim oOther = fCurrent.GetValue(Nothing)
+            fCurrent.SetValue(Nothing, Nothing)
+            Dim fManager = GetType(Global.Jallavik.Framework.UI.FormManager.FormManager).GetField("cCurrent", BindingFlags.Static Or BindingFlags.NonPublic)
+            Dim oOtherManager = fManager.GetValue(Nothing)
+            Dim main As mdiMain = Nothing
+            Dim gAzienda As Guid = Guid.NewGuid()
+            Dim gConsulente As Guid = Guid.NewGuid()
+            ' The properties of the new report: its company, its adviser and its date, then OK, as the user does
+            Dim tmrDialog As New Timer With {.Interval = 500}
+            AddHandler tmrDialog.Tick,
+                Sub()
+                    Dim pro = Application.OpenForms.OfType(Of Global.Jallavik.ADR.Forms.Properties.frmProDoc)().FirstOrDefault()
+                    If pro Is Nothing OrElse Not pro.Visible Then Return
+                    tmrDialog.Stop()
+                    CType(pro, Object).Current.GUIDP_Azienda = gAzienda
+                    CType(pro, Object).Current.GUIDP_Consulente = gConsulente
+                    CType(pro, Object).Current.dtDoc = Date.Today
+                    CType(pro, ISupportContextMenuClick).OnExecuteUICommand(pro.Controls.Find("buOk", True)(0), "buOk", Nothing)
+                    If pro.Visible Then pro.Close()
+                End Sub
+            Try
+                main = StartBehindTheCheck(gAzienda)
+                Dim app = CType(BaseApp.Current(GetType(ADRApp)), ADRApp)
+                Using adr As adrman = app.ConnectionMan(ADRApp.MAIN_DB_KEY).DbContextFactory.Create()
+                    adr.Consulente.Add(New Consulente With {.GUID = gConsulente, .Cognome = "Verdi", .Nome = "Anna"})
+                    adr.SaveChanges()
+                End Using
+
+                ' A new annual report, as the archive's New item opens it: its properties, then its window
+                tmrDialog.Start()
+                Global.Jallavik.Framework.UI.FormManager.FormManager.Current.OpenDOC(New Global.Jallavik.Framework.UI.FormManager.Events.OpenDocFormEventArgs("DocRelazione.RAA"))
+                Application.DoEvents()
+                Dim doc = FindForm(Of Global.Jallavik.ADR.Forms.Documents.frmDocRelazione)(main)
+                Assert.NotNull(doc)
+
+                ' Its tree lists the report's pages; the first, boxes A and B, shows the company and the adviser
+                Dim stack As New Stack(Of Control)({doc})
+                Dim tv As Aga.Controls.Tree.TreeViewAdv = Nothing
+                While stack.Count > 0 AndAlso tv Is Nothing
+                    Dim c = stack.Pop()
+                    tv = TryCast(c, Aga.Controls.Tree.TreeViewAdv)
+                    For Each child As Control In c.Controls
+                        stack.Push(child)
+                    Next
+                End While
+                Dim lstPages As New List(Of Aga.Controls.Tree.TreeNodeAdv)
+                Dim nodes As New Queue(Of Aga.Controls.Tree.TreeNodeAdv)({tv.Root})
+                While nodes.Count > 0
+                    Dim n = nodes.Dequeue()
+                    n.Expand()
+                    If TypeOf n.Tag Is Global.Jallavik.ADR.Core.UI.Tree.Nodes.NodeFolder Then lstPages.Add(n)
+                    For Each child In n.Children
+                        nodes.Enqueue(child)
+                    Next
+                End While
+                Dim nRiquadri = lstPages.First(Function(n) CType(n.Tag, Global.Jallavik.ADR.Core.UI.Tree.BaseNode).GroupName = "DocRelazioneRiquadri")
+                Assert.Contains(lstPages, Function(n) CType(n.Tag, Global.Jallavik.ADR.Core.UI.Tree.BaseNode).GroupName = "DocRelazioneVeicolo")
+                tv.SelectedNode = nRiquadri
+                Application.DoEvents()
+                Assert.Equal("Trasporti Prova", doc.Controls.Find("txtA_NomeImpresa", True)(0).Text)
+                Assert.Equal("Verdi Anna", doc.Controls.Find("txtB_Nominativo", True)(0).Text)
+            Finally
+                tmrDialog.Dispose()
                 If main IsNot Nothing Then main.Dispose()
                 fCurrent.SetValue(Nothing, oOther)
                 fManager.SetValue(Nothing, oOtherManager)
