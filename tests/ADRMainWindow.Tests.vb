@@ -105,6 +105,17 @@ Namespace Jallavik.Tests
                 app.GlobalLogger.AppendLine("ADRMainWindowTests", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Warning, "Evento di prova")
                 Application.DoEvents()
                 Assert.Contains("Evento di prova", doc.Controls.Find("txtLog", True)(0).Text)
+
+                ' View > Home: the browser window with its own bars from the local data (back and forward; the report
+                ' items turned off on a page with no report)
+                FindItem(main.MainMenuStrip.Items, "mnuViewHome").PerformClick()
+                Application.DoEvents()
+                Dim web = FindForm(Of Global.Jallavik.ADR.Core.frmNavajoBrowser)(main)
+                Assert.NotNull(web)
+                Dim barWeb = CType(web.Controls.Find("barMain", True)(0), ToolStrip)
+                Assert.NotNull(FindItem(barWeb.Items, "mnuViewPrevious"))
+                Assert.NotNull(FindItem(barWeb.Items, "mnuViewNext"))
+                Assert.False(FindItem(CType(web.Controls.Find("barFile", True)(0), ToolStrip).Items, "mnuFileExport").Enabled)
             Finally
                 tmrDialog.Dispose()
                 If main IsNot Nothing Then main.Dispose()
