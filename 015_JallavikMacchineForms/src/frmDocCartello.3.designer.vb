@@ -8,6 +8,11 @@ Partial Class frmDocCartello
 
         ' Chiamata richiesta da Progettazione Windows Form.
         InitializeComponent()
+        ' Mono lays a tool strip text box out at its text box's preferred width, which is 0 while it is empty:
+        ' the code and title boxes keep the widths of the window's layout
+        For Each txt As ToolStripTextBox In New ToolStripTextBox() {Me.txtCodice, Me.txtTitolo}
+            txt.TextBox.MinimumSize = New Drawing.Size(CType(New System.ComponentModel.ComponentResourceManager(GetType(frmDocCartello)).GetObject(txt.Name & ".Size"), Drawing.Size).Width, 0)
+        Next
 
         ' Aggiungere inizializzazioni dopo la chiamata InitializeComponent()
         Me.Controls.SetChildIndex(panMain, 0)

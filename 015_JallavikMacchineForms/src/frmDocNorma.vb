@@ -1468,6 +1468,11 @@ Partial Public Class frmDocNorma
 
         ' La chiamata è richiesta da Progettazione.
         InitializeComponent()
+        ' Mono lays a tool strip text box out at its text box's preferred width, which is 0 while it is empty:
+        ' the code and title boxes keep the widths of the window's layout
+        For Each txt As ToolStripTextBox In New ToolStripTextBox() {Me.txtCodice, Me.txtTitolo}
+            txt.TextBox.MinimumSize = New Drawing.Size(CType(New System.ComponentModel.ComponentResourceManager(GetType(frmDocNorma)).GetObject(txt.Name & ".Size"), Drawing.Size).Width, 0)
+        Next
 
         ' Aggiungere le eventuali istruzioni di inizializzazione dopo la chiamata a InitializeComponent().
         Me.Controls.SetChildIndex(Me.panMain, 0)

@@ -1954,6 +1954,11 @@ Partial Public Class frmDocPericolo : Inherits Jallavik.Macchine.Core.WinManager
 
         ' Inizializzazione designer
         Me.InitializeComponent()
+        ' Mono lays a tool strip text box out at its text box's preferred width, which is 0 while it is empty:
+        ' the code and title boxes keep the widths of the window's layout
+        For Each txt As ToolStripTextBox In New ToolStripTextBox() {Me.txtCodice, Me.txtTitolo}
+            txt.TextBox.MinimumSize = New Drawing.Size(CType(New System.ComponentModel.ComponentResourceManager(GetType(frmDocPericolo)).GetObject(txt.Name & ".Size"), Drawing.Size).Width, 0)
+        Next
 
         ' Docking lays out controls from the highest index down. panMain at 0 is therefore
         ' placed last and fills the space the bars leave.

@@ -63,6 +63,9 @@ Public Class frmToolAggiungi
 
     Public Sub New()
         Me.InitializeComponent()
+        ' Mono lays a tool strip text box out at its text box's preferred width, which is 0 while it is empty:
+        ' the quantity box keeps the width of the window's layout
+        Me.txtQta.TextBox.MinimumSize = New Drawing.Size(CType(New System.ComponentModel.ComponentResourceManager(GetType(frmToolAggiungi)).GetObject("txtQta.Size"), Drawing.Size).Width, 0)
 
         'imposto i tag dei menù del tipo di numerazione
         Me.mnuNumeri123.Tag = enTipoNumerazione.NumeriInteri
