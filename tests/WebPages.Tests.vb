@@ -61,11 +61,11 @@ Namespace Jallavik.Tests
 
             ''' <summary>
             ''' The program's loop with a timer working the home: closes any dialog but the question of a new machinery
-            ''' database (answered No) as a failure, waits for the dashboard, runs putData, clicks the link and notes the
-            ''' page that comes up.
+            ''' database (answered No) as a failure, waits for the dashboard, runs putData, clicks the first link and notes
+            ''' the page that comes up, then clicks the next link on that page, and so on.
             ''' </summary>
-            Private Sub RunLoop(app As BaseApp, sSteps As String(), sHrefEnd As String, putData As Action)
-                Dim iPhase As Integer = 0
+            Private Sub RunLoop(app As BaseApp, sSteps As String(), sHrefEnds As String(), putData As Action)
+                Dim iPhase As Integer = 0, iLink As Integer = 0
                 Dim tim As New Timer With {.Interval = 1000}
                 Dim iTicks As Integer = 0
                 AddHandler tim.Tick,
@@ -88,12 +88,19 @@ Namespace Jallavik.Tests
                             putData()
                             web.GetType().GetEvent("DocumentCompleted").AddEventHandler(web, New WebBrowserDocumentCompletedEventHandler(Sub(s, e) iPhase = 2))
                             iPhase = 1
-                            If Not ClickLink(web, sHrefEnd) Then lisSeen.Add("failed: no link to " & sHrefEnd)
+                            If Not ClickLink(web, sHrefEnds(0)) Then lisSeen.Add("failed: no link to " & sHrefEnds(0))
                         ElseIf iPhase = 2 OrElse iTicks > 60 Then
-                            ' The page that the link names came up (or the time ran out): what it shows, then the window closes.
+                            ' The page that the link names came up (or the time ran out): what it shows, then the next link
+                            ' or, after the last, the window closes.
                             lisSeen.Add(sTitle & vbTab & web.GetType().GetProperty("Url").GetValue(web, Nothing).ToString() & vbTab & Shown(web))
-                            tim.Stop()
-                            main.Close()
+                            iLink += 1
+                            If iPhase = 2 AndAlso iLink < sHrefEnds.Length Then
+                                iPhase = 1
+                                If Not ClickLink(web, sHrefEnds(iLink)) Then lisSeen.Add("failed: no link to " & sHrefEnds(iLink))
+                            Else
+                                tim.Stop()
+                                main.Close()
+                            End If
                         End If
                     End Sub
                 tim.Start()
@@ -128,7 +135,7 @@ Namespace Jallavik.Tests
                 Next
                 app.EventMan.UseFrameworkUsers = False
                 Jallavik.Framework.UI.HtmlRenderer.BaseHtmlRenderingHelper.SetCurrent(GetType(Jallavik.ADR.Core.UI.HtmlRenderer.ADRHtmlRenderingHelper))
-                RunLoop(app, {"proInit", "proConnect", "Login", "WindowsFormApplicationLoop"}, "/home/dashboard.html",
+                RunLoop(app, {"proInit", "proConnect", "Login", "WindowsFormApplicationLoop"}, {"/home/dashboard.html"},
                         Sub()
                             Using cn As New System.Data.SQLite.SQLiteConnection("Data Source=" & sMain)
                                 cn.Open()
@@ -143,7 +150,8 @@ Namespace Jallavik.Tests
                 Return lisSeen.ToArray()
             End Function
 
-            ''' <summary>The machinery program: a company, project and machine made while the home is open, then the machines' tile.</summary>
+            ''' <summary>The machinery program: a company, project and machine made while the home is open, then the machines'
+            ''' link and, on that page, its side bar's link to the sites.</summary>
             Public Function OpenMacchine(sConnection As String) As String()
                 Dim app As BaseApp = BaseApp.Current(GetType(Jallavik.Macchine.App.CEMApp))
                 app.Start(New String() {})
@@ -163,7 +171,7 @@ Namespace Jallavik.Tests
                 cem.PublicName = "CEM4"
                 Jallavik.Framework.UI.HtmlRenderer.BaseHtmlRenderingHelper.SetCurrent(GetType(Jallavik.Macchine.Core.UI.HtmlRenderer.CEMHtmlRenderingHelper))
                 RunLoop(app, {"proInit", "proConnect", "proInitGlobalConfig", "GenerateStats", "RunUpdates", "Login", "WindowsFormApplicationLoop"},
-                        "/home/man/machineries.html",
+                        {"/home/man/machineries.html", "/home/sites.html"},
                         Sub()
                             Using cn As New System.Data.SqlClient.SqlConnection(sConnection)
                                 cn.Open()
@@ -226,11 +234,12 @@ Namespace Jallavik.Tests
         End Sub
 
         ''' <summary>
-        ''' The machinery home opens on the dashboard; its machines' tile leads to the list of the machines (the
-        ''' manager page at that address), which shows the machine made meanwhile.
+        ''' The machinery home opens on the dashboard; its side bar's machines link (the tile's address) leads to the
+        ''' list of the machines (the manager page at that address), which shows the machine made meanwhile; the
+        ''' side bar of that page leads to the sites page, which lists the official sites of the local data set.
         ''' </summary>
         <Fact>
-        Public Sub MachineryHomeTileShowsTheMachinesList()
+        Public Sub MachineryHomeLinksShowTheMachinesListAndTheSites()
             Dim root As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
             While Not IO.File.Exists(IO.Path.Combine(root.FullName, "stubs", "SqlServer", "bin", "Debug", "SqlServerStandIn.exe"))
                 root = root.Parent
@@ -252,10 +261,14 @@ Namespace Jallavik.Tests
                     If Not server.HasExited Then server.Kill()
                 End Try
             End Using
-            Dim page = PageOf(seen)
+            Dim sites = PageOf(seen)
+            Dim page = seen(seen.Length - 2).Split(vbTab(0))
             Assert.StartsWith("Home | Mac", page(0))
             Assert.Contains("Pressa idraulica P-40", page(2))
             Assert.Contains("PRJ-2026-01", page(2))
+            Assert.Contains("Generale", page(2))
+            Assert.StartsWith("Home | Sit", sites(0))
+            Assert.Contains("Regolamento (UE) 2023/1230 https://eur-lex.europa.eu/eli/reg/2023/1230/oj", sites(2))
         End Sub
 
     End Class
