@@ -53,6 +53,7 @@ Namespace Jallavik.Tests
 
                 Dim lisSeen As New List(Of String)
                 Dim tim As New Timer With {.Interval = 1000}
+                Dim bSeen As Boolean = False
                 AddHandler tim.Tick,
                     Sub()
                         ' The question that a new database brings (11690, the company's data: not now) is answered No; any
@@ -67,8 +68,9 @@ Namespace Jallavik.Tests
                             dlg.Close()
                         Next
                         Dim main As Form = Application.OpenForms.OfType(Of Jallavik.Macchine.App.mdiMain)().FirstOrDefault()
-                        If main Is Nothing OrElse Not main.Visible Then Return
-                        tim.Stop()
+                        ' The timer goes on while the main window is looked at, so that a message it raises is closed.
+                        If bSeen OrElse main Is Nothing OrElse Not main.Visible Then Return
+                        bSeen = True
                         lisSeen.Add(String.Format("size {0}x{1}", main.ClientSize.Width, main.ClientSize.Height))
                         For Each ts As ToolStrip In main.Controls.OfType(Of ToolStrip)()
                             Dim lisItems As New Stack(Of ToolStripItem)(ts.Items.Cast(Of ToolStripItem)())
@@ -86,15 +88,41 @@ Namespace Jallavik.Tests
                         For Each c As Control In main.Controls
                             lisSeen.Add(String.Format("control {0} {1} {2}", c.Name, c.Dock, c.Bounds))
                         Next
+                        lisSeen.Add("splash open: " & Application.OpenForms.OfType(Of Jallavik.Framework.UI.SplashScreen.SplashScreen)().Any().ToString())
+                        lisSeen.Add("search width " & CType(main.Controls("barMenu"), ToolStrip).Items("txtSearch").Width.ToString())
+                        ' The panes docked left: their caption and tabs, and whether a control of the dock panel in
+                        ' front of them and shown covers them (more than the dock panel's own one-pixel marker).
+                        Dim dp = CType(main.Controls("cDockPanel"), WeifenLuo.WinFormsUI.Docking.DockPanel)
+                        Dim dwLeft As Control = dp.DockWindows(WeifenLuo.WinFormsUI.Docking.DockState.DockLeft)
+                        Dim bCovered As Boolean = dp.Controls.Cast(Of Control)().Take(dp.Controls.GetChildIndex(dwLeft)).
+                            Any(Function(c) c.Visible AndAlso Drawing.Rectangle.Intersect(c.Bounds, dwLeft.Bounds).Width > 1)
+                        For Each pane In dp.Panes.Where(Function(p) p.DockState = WeifenLuo.WinFormsUI.Docking.DockState.DockLeft)
+                            lisSeen.Add(String.Format("left pane caption {0} tabs {1} [{2}] shows {3} covered {4}",
+                                pane.Controls.OfType(Of WeifenLuo.WinFormsUI.Docking.DockPaneCaptionBase)().First().Height,
+                                pane.Controls.OfType(Of WeifenLuo.WinFormsUI.Docking.DockPaneStripBase)().First().Height,
+                                String.Join("|", Enumerable.Range(0, pane.DisplayingContents.Count).Select(Function(i) CType(pane.DisplayingContents(i), Form).Text)),
+                                CType(pane.ActiveContent, Form).Text, bCovered))
+                        Next
+                        ' The system authorizations window (user properties > Autorizzazioni di sistema) loads its list: its
+                        ' Load is run directly, so that what it throws comes here rather than to the program's message.
+                        Try
+                            Using frmAut As New Jallavik.Macchine.Core.Users.frmAutSistema()
+                                GetType(Form).GetMethod("OnLoad", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frmAut, {EventArgs.Empty})
+                                Dim lv = frmAut.Controls.Find("grdAut", True).OfType(Of ListView)().FirstOrDefault()
+                                lisSeen.Add("authorizations " & If(lv Is Nothing, "none", String.Join("|", lv.Columns.Cast(Of ColumnHeader)().Select(Function(h) h.Text))))
+                            End Using
+                        Catch ex As Exception
+                            lisSeen.Add("failed: system authorizations window: " & If(ex.InnerException, ex).Message)
+                        End Try
+                        tim.Stop()
                         main.Close()
                     End Sub
                 tim.Start()
 
                 Try
-                    ' What StartWindowsFormApplication does, less the licence check (proActivation); the splash screen
-                    ' is left out, as the program itself does when it opens its window again.
+                    ' What StartWindowsFormApplication does, less the licence check (proActivation), with the splash
+                    ' screen that the program's start shows.
                     Dim cem = CType(app, Jallavik.Macchine.App.CEMApp)
-                    cem.ShowSplashScreen = False
                     app.EventMan.UseFrameworkUsers = True
                     Jallavik.Framework.Users.clAutorizzazioneUtente.GruppoOperazioniMassimo = 2
                     cem.PublicName = "CEM4"
@@ -176,6 +204,13 @@ Namespace Jallavik.Tests
                                "buNew=Nuovo", "mnuNewAzienda=Azienda", "buManage=Gestione", "buHome=Home", "buSaveAll=Salva tutto"}
                 Assert.Contains(sItem, seen)
             Next
+            ' The splash screen is gone, the search box can be seen, and the archive and norms panels are docked
+            ' left as tabs of one pane under its caption, in front of anything else of the dock panel.
+            Assert.Contains("splash open: False", seen)
+            Assert.True(CInt(seen.First(Function(s) s.StartsWith("search width ")).Substring(13)) >= 100, seen.First(Function(s) s.StartsWith("search width ")))
+            Dim sLeft As String = seen.Single(Function(s) s.StartsWith("left pane "))
+            Assert.True(Text.RegularExpressions.Regex.IsMatch(sLeft, "^left pane caption [1-9]\d* tabs [1-9]\d* \[Archivio\|Normativa\] shows Archivio covered False$"), sLeft)
+            Assert.Contains("authorizations Oggetto|Numero|Autorizzazione|Valore", seen)
             ' No menu item or button of the menu and tool bars is left without a text.
             Dim untitled = seen.Where(Function(s) (s.StartsWith("mnu") OrElse s.StartsWith("bu")) AndAlso s.EndsWith("=")).ToArray()
             Assert.True(untitled.Length = 0, String.Join(", ", untitled))

@@ -124,7 +124,8 @@ Namespace BrightIdeasSoftware
                 props = _cm.GetItemProperties()
             ElseIf _dataSource IsNot Nothing Then
                 Try
-                    props = ListBindingHelper.GetListItemProperties(_dataSource, _dataMember, Nothing)
+                    ' The list of the member, then its item properties (Mono's overload that takes the member is not implemented)
+                    props = ListBindingHelper.GetListItemProperties(ListBindingHelper.GetList(_dataSource, _dataMember))
                 Catch ex As ArgumentException
                 End Try
             End If
@@ -176,7 +177,9 @@ Namespace BrightIdeasSoftware
                 Me.SelectedItems.Clear()
                 item.Selected = True
                 item.Focused = True
-                item.EnsureVisible()
+                ' Scrolled into view once shown: Mono's scroll of a list not yet on screen waits for an expose that
+                ' never comes (a list bound while its window loads hung the program).
+                If Me.Visible AndAlso Me.IsHandleCreated Then item.EnsureVisible()
             Finally
                 _syncing = False
             End Try
