@@ -2318,7 +2318,9 @@ Namespace Reports
                     Dim cReport As Interfaces.IReportWithExtendedFunctions = DirectCast(e.Value, Interfaces.IReportWithExtendedFunctions)
                     Dim sLocalizationReport As String = String.Empty
                     Dim dtbLocalizationTable As DataTable = Nothing
-                    If cReport.SupportedFunctions.HasFlag(enReportExtendedFunctionType.Parameters) AndAlso _
+                    ' A report that runs its own query also takes the parameters: its query reads them (the data context)
+                    If (cReport.SupportedFunctions.HasFlag(enReportExtendedFunctionType.Parameters) OrElse
+                        cReport.SupportedFunctions.HasFlag(enReportExtendedFunctionType.QueryGenerator)) AndAlso _
                        dicReportParameter IsNot Nothing AndAlso _
                        dicReportParameter.Count > 0 Then
                         ' Parameters are applied to the report by name. Keys starting with

@@ -16,13 +16,9 @@ Namespace Reports.Enums
         Localisation
         FormulaTable
         FormulaFilter
-        DataContext
-        PARAMID_CACHEDATA
         PARAMID_LOCALREPORTDATASOURCE
         Formula
         Title
-        CurrentParent
-        adrmanDoc
         Context
         X
         LocalReportDataSource
@@ -49,7 +45,6 @@ Namespace Reports.Enums
         ReportResourceBaseName
         LocaleTable
         LocaleXPATHSourceColumn
-        DataSource
         EDRP_FORMULA
         EDRP_LOCALE
         LocaleTables
@@ -57,13 +52,20 @@ Namespace Reports.Enums
         CampoCultureInfo
         FormulaFields
         FormatFields
-        ParameterMainEntity
-        ReportDbContext
-        MainEntityForQuery
-        ReportParam1
-        MainEntityAccessor
-        ADRManager
-        MasterEntity
+        ' The data context (adrman) that a document hands to its report: the documents and the reports that read it
+        ' name it each in its own way, and all these names are that one parameter
+        PARAMID_CACHEDATA = Context
+        DataContext = Context
+        CurrentParent = Context
+        adrmanDoc = Context
+        DataSource = Context
+        ParameterMainEntity = Context
+        ReportDbContext = Context
+        MainEntityForQuery = Context
+        ReportParam1 = Context
+        MainEntityAccessor = Context
+        ADRManager = Context
+        MasterEntity = Context
     End Enum
 
     ''' <summary>
