@@ -27,7 +27,16 @@ Namespace Jallavik.Framework.App
 
         ' While a form is tracked, further calls neither start a second window nor change its
         ' texts.
-        If frmWaitForm Is Nothing Then
+        If frmWaitForm Is Nothing AndAlso Type.GetType("Mono.Runtime") IsNot Nothing Then
+          ' Mono's windows share one X display among threads: a window that a thread of its own runs takes the
+          ' events the main thread waits for, and both hang. There the window shows on the caller's thread.
+          frmWaitForm = New frmLoadingWaitWin()
+          If Not String.IsNullOrEmpty(sTitle) Then frmWaitForm.labJunk.Text = sTitle
+          If Not String.IsNullOrEmpty(sMessage) Then frmWaitForm.labInfo.Text = sMessage
+          If imaIcon64 IsNot Nothing Then frmWaitForm.picIco.Image = imaIcon64
+          frmWaitForm.Show()
+          frmWaitForm.Refresh()
+        ElseIf frmWaitForm Is Nothing Then
           Dim info As New Tuple(Of String, String, Image)(sTitle, sMessage, imaIcon64)
           thrWait = New Threading.Thread(New Threading.ParameterizedThreadStart(AddressOf ShowForm))
           thrWait.Name = "WaitWin"
