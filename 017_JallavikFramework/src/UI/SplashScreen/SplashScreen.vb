@@ -37,14 +37,6 @@ Namespace Jallavik.Framework.UI.SplashScreen
         ''' <summary>Shows the splash window with the picture, until CloseForm.</summary>
         Public Shared Sub ShowSplashScreen(ByVal image As Image)
             If frmSplash IsNot Nothing Then Return
-            If Type.GetType("Mono.Runtime") IsNot Nothing Then
-                ' Mono's windows share one X display among threads: a window that a thread of its own runs takes
-                ' the events the main thread waits for, and both hang. There the splash shows on the caller's thread.
-                frmSplash = New SplashScreen(image)
-                frmSplash.Show()
-                frmSplash.Refresh()
-                Return
-            End If
             evShown.Reset()
             thSplash = New Thread(Sub()
                                       frmSplash = New SplashScreen(image)
