@@ -135,3 +135,8 @@ INSERT INTO [dbo].[fraVersione] ([ID], [Prodotto]) VALUES (58, 'CEMR02');
 INSERT INTO [dbo].[fraVersione] ([ID], [Prodotto]) VALUES (59, 'CEMR02');
 INSERT INTO [dbo].[fraVersione] ([ID], [Prodotto]) VALUES (60, 'CEMR02');
 INSERT INTO [dbo].[fraVersione] ([ID], [Prodotto]) VALUES (61, 'CEMR02');
+
+-- The risk assessment schema that a new machine must name (frmProMacchina lists the docFTVR rows whose technical file
+-- is of a type 'SC%', docFTVRTableAdapter.FillBySCX), under the GUID that doFascicoloTecnico falls back to.
+INSERT INTO [dbo].[FascicoloTecnico] ([GUID], [CI], [Localizzazione], [NodoSX], [NodoDX], [Revisione], [Stato], [Tipo], [Titolo]) VALUES ('e0bfb465-461a-43ef-ba58-8bd838cdc10e', 'SC2', 'IT', 1, 2, '00', 'CRE', 'SC2', 'Valutazione dei rischi');
+INSERT INTO [dbo].[docFTVR] ([GUID]) VALUES ('e0bfb465-461a-43ef-ba58-8bd838cdc10e');
