@@ -136,11 +136,10 @@ INSERT INTO [dbo].[fraVersione] ([ID], [Prodotto]) VALUES (59, 'CEMR02');
 INSERT INTO [dbo].[fraVersione] ([ID], [Prodotto]) VALUES (60, 'CEMR02');
 INSERT INTO [dbo].[fraVersione] ([ID], [Prodotto]) VALUES (61, 'CEMR02');
 
--- The machinery directives that the program knows by GUID (CEMApp's GlobalGUID): a new company takes 98/37/CE
--- (doSocieta) and the login offers to move it to 2006/42/CE (event 11691); the risk assessment schema that a new
+-- The machinery directive in force that the program knows by GUID (CEMApp's GlobalGUID; the company data window
+-- offers it, frmProSocieta, and a new machine takes the company's); the risk assessment schema that a new
 -- machine must name (frmProMacchina lists the docFTVR rows whose technical file is a finished 'SC1'/'SC2' of the
 -- machine's directive, docFTVRTableAdapter.FillBySCX), under the GUID that doFascicoloTecnico falls back to.
-INSERT INTO [dbo].[Norma] ([GUID], [Tipo], [CI], [DS], [SYS], [Localizzazione]) VALUES ('d2b152f0-f6e7-44db-ac36-d1d35eb460cc', 'DIR', '98/37/CE', 'Direttiva macchine 98/37/CE', 1, 'IT');
 INSERT INTO [dbo].[Norma] ([GUID], [Tipo], [CI], [DS], [SYS], [Localizzazione]) VALUES ('e4dec147-5484-4515-8c5a-f87bd4d7ea0d', 'DIR', '2006/42/CE', 'Direttiva macchine 2006/42/CE', 1, 'IT');
 INSERT INTO [dbo].[FascicoloTecnico] ([GUID], [CI], [Localizzazione], [NodoSX], [NodoDX], [Revisione], [Stato], [Tipo], [Titolo]) VALUES ('e0bfb465-461a-43ef-ba58-8bd838cdc10e', 'SC2', 'IT', 1, 2, '00', 'TER', 'SC2', 'Valutazione dei rischi');
 INSERT INTO [dbo].[docFTVR] ([GUID], [GUID_Norma]) VALUES ('e0bfb465-461a-43ef-ba58-8bd838cdc10e', 'e4dec147-5484-4515-8c5a-f87bd4d7ea0d');
