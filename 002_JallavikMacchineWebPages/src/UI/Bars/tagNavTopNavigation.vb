@@ -1112,7 +1112,7 @@ Partial Public Class tagNavTopNavigation
     ''' <param name="cUserNEW"></param>
     ''' <param name="cParentTagNEW"></param>
     ''' <remarks></remarks>
-    Public Sub New(sLayoutName As String, ByRef cEngineNEW As clNavajoFakeWebServer, ByRef cUserNEW As clUtente, <NAVParent> ByRef cParentTagNEW As INavajoTag)
+    Public Sub New(sLayoutName As String, ByRef cEngineNEW As clNavajoFakeWebServer, ByRef cUserNEW As clUtente, ByRef cParentTagNEW As INavajoTag)
 
         MyBase.New(cParentTagNEW)
 
