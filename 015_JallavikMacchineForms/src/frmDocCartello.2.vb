@@ -343,6 +343,8 @@ Partial Public Class frmDocCartello
         End Get
         Protected Set(ByVal Value As clNodoCartello)
             Me.nSelectedNode = Value
+            ' The node's row (found by GUID) is the selected sign: a node with no row yet selects none
+            Me.SelectedCartello = If(Value Is Nothing, Nothing, DirectCast(Me.ConsumerDataSource, cemfuDataSet).norCartello.FindByGUID(Value.GUID))
         End Set
     End Property
 

@@ -827,11 +827,9 @@ Partial Public Class frmDocCartello
         If rRow.IsSeparatoreNull OrElse rRow.Separatore <> nNodo.Separator Then rRow.Separatore = nNodo.Separator
         If rRow.IsGruppoTematicoNull OrElse rRow.GruppoTematico <> nNodo.GruppoTematico Then rRow.GruppoTematico = nNodo.GruppoTematico
 
-        If String.IsNullOrEmpty(nNodo.Stato) Then
-            If Not rRow.IsStatoNull Then rRow.SetStatoNull()
-        ElseIf rRow.IsStatoNull OrElse rRow.Stato <> nNodo.Stato Then
-            rRow.Stato = nNodo.Stato
-        End If
+        ' A node with no state is shown as CRE and stored so: the loading filter (Stato <> 'SHA') skips Null states
+        Dim sStato As String = If(String.IsNullOrEmpty(nNodo.Stato), "CRE", nNodo.Stato)
+        If rRow.IsStatoNull OrElse rRow.Stato <> sStato Then rRow.Stato = sStato
 
         For Each nFiglio As clNodoCartello In nNodo.Nodes
             Me.priSetDS(rKeyMaster, nFiglio, iSX, iDX)

@@ -1107,11 +1107,9 @@ Partial Public Class frmDocPericolo : Inherits Jallavik.Macchine.Core.WinManager
         If rowPer.IsSeparatoreNull OrElse rowPer.Separatore <> nNodo.Separator Then rowPer.Separatore = nNodo.Separator
         If rowPer.IsGruppoTematicoNull OrElse rowPer.GruppoTematico <> nNodo.GruppoTematico Then rowPer.GruppoTematico = nNodo.GruppoTematico
 
-        If String.IsNullOrEmpty(nNodo.Stato) Then
-            If Not rowPer.IsStatoNull Then rowPer.SetStatoNull()
-        ElseIf rowPer.IsStatoNull OrElse rowPer.Stato <> nNodo.Stato Then
-            rowPer.Stato = nNodo.Stato
-        End If
+        ' A node with no state is shown as CRE and stored so: the loading filter (Stato <> 'SHA') skips Null states
+        Dim sStato As String = If(String.IsNullOrEmpty(nNodo.Stato), "CRE", nNodo.Stato)
+        If rowPer.IsStatoNull OrElse rowPer.Stato <> sStato Then rowPer.Stato = sStato
 
         For Each nFiglio As clNodoPericolo In nNodo.Nodes
             priSetDS(oDS, nFiglio, iNodo, iUltimoDX)
