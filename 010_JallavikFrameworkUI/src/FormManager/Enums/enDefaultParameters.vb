@@ -15,7 +15,6 @@ Namespace FormManager.Enums
         Description
         EDP
         Entity
-        FORMTITLE
         GUIDP
         GUIDParent
         GridTitle
@@ -26,9 +25,7 @@ Namespace FormManager.Enums
         ListTitle
         MC
         MT
-        ManTitle
         ManutFilterDesc
-        ManutTitolo
         Node
         NodeTree
         ObjectGUID
@@ -54,8 +51,11 @@ Namespace FormManager.Enums
         WinDocTitle
         guid
         subtitle
-        ' Other name 015 uses
+        ' Other names the callers use: 015's; the window caption under 005's names
         EDP_OBJECTGUID = ObjectGUID
+        FORMTITLE = WinDocTitle
+        ManTitle = WinDocTitle
+        ManutTitolo = WinDocTitle
     End Enum
 
 End Namespace
