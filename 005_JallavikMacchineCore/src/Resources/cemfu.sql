@@ -139,7 +139,9 @@ INSERT INTO [dbo].[fraVersione] ([ID], [Prodotto]) VALUES (61, 'CEMR02');
 -- The machinery directive in force that the program knows by GUID (CEMApp's GlobalGUID; the company data window
 -- offers it, frmProSocieta, and a new machine takes the company's); the risk assessment schema that a new
 -- machine must name (frmProMacchina lists the docFTVR rows whose technical file is a finished 'SC1'/'SC2' of the
--- machine's directive, docFTVRTableAdapter.FillBySCX), under the GUID that doFascicoloTecnico falls back to.
+-- machine's directive, docFTVRTableAdapter.FillBySCX), under the GUID that doFascicoloTecnico falls back to. The
+-- directive has its statistics row, as every saved record has (the norms panel lists norms joined to it).
 INSERT INTO [dbo].[Norma] ([GUID], [Tipo], [CI], [DS], [SYS], [Localizzazione]) VALUES ('e4dec147-5484-4515-8c5a-f87bd4d7ea0d', 'DIR', '2006/42/CE', 'Direttiva macchine 2006/42/CE', 1, 'IT');
+INSERT INTO [dbo].[Statistiche] ([GUID], [Tabella], [ContatoreModifiche], [ContatoreImportazioni], [ContatoreEsportazioni]) VALUES ('e4dec147-5484-4515-8c5a-f87bd4d7ea0d', 'Norma', 0, 0, 0);
 INSERT INTO [dbo].[FascicoloTecnico] ([GUID], [CI], [Localizzazione], [NodoSX], [NodoDX], [Revisione], [Stato], [Tipo], [Titolo]) VALUES ('e0bfb465-461a-43ef-ba58-8bd838cdc10e', 'SC2', 'IT', 1, 2, '00', 'TER', 'SC2', 'Valutazione dei rischi');
 INSERT INTO [dbo].[docFTVR] ([GUID], [GUID_Norma]) VALUES ('e0bfb465-461a-43ef-ba58-8bd838cdc10e', 'e4dec147-5484-4515-8c5a-f87bd4d7ea0d');
