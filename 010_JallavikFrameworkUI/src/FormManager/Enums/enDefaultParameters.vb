@@ -8,7 +8,6 @@ Namespace FormManager.Enums
     ''' </summary>
     Public Enum enDefaultParameters
         Azienda
-        ContainerDescription
         Context
         DatasetCollection
         Defaults
@@ -24,7 +23,6 @@ Namespace FormManager.Enums
         Instance
         ListTitle
         MC
-        MT
         ManutFilterDesc
         Node
         NodeTree
@@ -56,6 +54,8 @@ Namespace FormManager.Enums
         FORMTITLE = WinDocTitle
         ManTitle = WinDocTitle
         ManutTitolo = WinDocTitle
+        MT = WinDocTitle
+        ContainerDescription = WinDocTitle
     End Enum
 
 End Namespace
