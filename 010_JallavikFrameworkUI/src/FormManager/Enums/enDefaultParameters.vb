@@ -8,14 +8,12 @@ Namespace FormManager.Enums
     ''' </summary>
     Public Enum enDefaultParameters
         Azienda
-        ContainerDescription
         Context
         DatasetCollection
         Defaults
         Description
         EDP
         Entity
-        FORMTITLE
         GUIDP
         GUIDParent
         GridTitle
@@ -25,10 +23,7 @@ Namespace FormManager.Enums
         Instance
         ListTitle
         MC
-        MT
-        ManTitle
         ManutFilterDesc
-        ManutTitolo
         Node
         NodeTree
         ObjectGUID
@@ -54,8 +49,13 @@ Namespace FormManager.Enums
         WinDocTitle
         guid
         subtitle
-        ' Other name 015 uses
+        ' Other names the callers use: 015's; the window caption under 005's names
         EDP_OBJECTGUID = ObjectGUID
+        FORMTITLE = WinDocTitle
+        ManTitle = WinDocTitle
+        ManutTitolo = WinDocTitle
+        MT = WinDocTitle
+        ContainerDescription = WinDocTitle
     End Enum
 
 End Namespace
