@@ -62,6 +62,9 @@ Namespace Jallavik.Framework.App
 
         If frmWaitForm IsNot Nothing AndAlso frmWaitForm.IsDisposed = False Then
           BaseApp.Current.ThreadSafeCalls.InvokeSafeMethod2(True, frmWaitForm, frmWaitForm, "Close", Nothing)
+          ' Under Mono the window runs on the caller's thread, and Mono closes no window that a modal dialog has
+          ' disabled (the print preview's Load closes this one): there it is let go of here.
+          If thrWait Is Nothing AndAlso Not frmWaitForm.IsDisposed Then frmWaitForm.Dispose()
           boUnProcessedCloseForm = False
         Else
           boUnProcessedCloseForm = True
