@@ -531,15 +531,18 @@ Friend Module SqlTranslator
     End Function
 
     ''' <summary>SQLite (as packaged) has no RIGHT JOIN: A RIGHT JOIN B ON c becomes B LEFT JOIN (A) ON c,
-    ''' also where T-SQL nests joins as "A RIGHT JOIN B INNER JOIN C ON x ON y".</summary>
+    ''' also where T-SQL nests joins as "A RIGHT JOIN B INNER JOIN C ON x ON y"; a nested join without RIGHT
+    ''' ("A LEFT JOIN B LEFT JOIN C ON x ON y", which SQLite does not parse) is put in brackets the same way.</summary>
     Private Function FixRightJoins(source As List(Of Tok)) As List(Of Tok)
         Dim toks As New List(Of Tok)(source)
-        If Not toks.Any(Function(x) x.Is("RIGHT")) Then Return toks
+        If Not toks.Any(Function(x) x.Is("RIGHT", "JOIN")) Then Return toks
         For k = toks.Count - 1 To 0 Step -1
             If Not toks(k).Is("FROM") Then Continue For
             Dim e = k + 1
             Dim depth = 0
             Dim hasRight = False
+            Dim nested = False
+            Dim opened = 0
             While e < toks.Count
                 Dim t = toks(e)
                 If IsOp(t, "(") Then depth += 1
@@ -549,9 +552,14 @@ Friend Module SqlTranslator
                 End If
                 If depth = 0 AndAlso (IsOp(t, ";") OrElse t.Is("WHERE", "GROUP", "ORDER", "HAVING", "UNION", "EXCEPT", "INTERSECT", "LIMIT", "OPTION")) Then Exit While
                 If depth = 0 AndAlso t.Is("RIGHT") AndAlso e + 1 < toks.Count AndAlso toks(e + 1).Is("JOIN", "OUTER") Then hasRight = True
+                If depth = 0 AndAlso t.Is("JOIN") AndAlso Not toks(e - 1).Is("CROSS") Then
+                    If opened > 0 Then nested = True
+                    opened += 1
+                End If
+                If depth = 0 AndAlso t.Is("ON") AndAlso opened > 0 Then opened -= 1
                 e += 1
             End While
-            If Not hasRight Then Continue For
+            If Not hasRight AndAlso Not nested Then Continue For
             Dim clause = toks.GetRange(k + 1, e - k - 1)
             Dim p = 0
             Dim node = ParseJoin(clause, p, False)
