@@ -17,6 +17,10 @@ Namespace Jallavik.Framework.UI.Bars
 
             Dim iPreferredSize As Size
 
+            ' An item that does not size itself keeps the size it was given (Mono's tool strip asks
+            ' every item, .NET's only those that AutoSize).
+            If Not Me.AutoSize Then Return Me.Size
+
             If Me.IsOnOverflow = True _
                 Or Me.Owner.Orientation = Orientation.Vertical Then
 
