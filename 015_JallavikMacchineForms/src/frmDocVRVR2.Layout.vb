@@ -78,6 +78,7 @@ Partial Public Class frmDocVRVR2
             barStruttura.Name = "barStruttura"
             barStruttura.CommandVisible(enGenericTreeStructureEditCommandTypes.Tool) = True
             barStruttura.CommandVisible(enGenericTreeStructureEditCommandTypes.Edit) = True
+            barStruttura.AddMenuLayout = "VR2.DOC.TREE.ADD"
 
             ' | Hazard and card bars
             barTitolo = New barGenericTreeNavigationToolStrip()
