@@ -15,7 +15,8 @@ Namespace Jallavik.Tests
 
         ''' <summary>
         ''' File > New > Company opens the company's property window; a name typed there and OK save the company,
-        ''' which the archive panel then lists and the database holds.
+        ''' which the archive panel then lists and the database holds; Tools > Own company lists the directive that the
+        ''' login moved the new database's company to.
         ''' </summary>
         <Fact>
         Public Sub NewCompanyFromTheMainWindowIsSavedAndListedInTheArchive()
@@ -43,6 +44,10 @@ Namespace Jallavik.Tests
                     Dim archive As String() = run.NewCompany(cs, "Officine Rossi")
 
                     Assert.Contains("Officine Rossi", archive)
+                    ' A new database's company takes 98/37/CE and the login moves it to the directive in force, which
+                    ' Tools > Own company then lists (2006/42/CE in Italian, 2006/42/EC otherwise).
+                    Assert.Contains(run.LoginDirective(), {"e4dec147-5484-4515-8c5a-f87bd4d7ea0d", "68e00512-d3bb-457c-8f78-44461c2a1fd9"})
+                    Assert.Contains(run.OwnCompanyDirectives(), Function(s) s.Contains("2006/42/"))
                     Using cn As New SqlClient.SqlConnection(cs)
                         cn.Open()
                         Using cmd As New SqlClient.SqlCommand("SELECT COUNT(*) FROM Azienda WHERE RagioneSociale = @n", cn)
@@ -75,6 +80,7 @@ Namespace Jallavik.Tests
             Dim tApp As Type = GetType(CEMApp)
             Dim Call_ = Function(sMethod As String) CBool(tApp.GetMethod(sMethod, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public, Nothing, Type.EmptyTypes, Nothing).Invoke(app, Nothing))
             Dim lisNodes As New List(Of String)
+            lisDirectives.Clear()
 
             app.Start(New String() {})
             app.ShowSplashScreen = False
@@ -109,9 +115,10 @@ Namespace Jallavik.Tests
                         Sub()
                             Dim frmMain As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is mdiMain)
                             Dim frmPro As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is Global.Jallavik.Macchine.Forms.frmProAzienda)
-                            ' A new database asks for the company's data at the login (11690): not now.
-                            For Each dlg As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso f.Visible AndAlso f.Text.StartsWith("11690 ")).ToList()
-                                CType(dlg.Controls.Find("buButton1", True).First(), Button).PerformClick()
+                            ' A new database asks at the login for the company's data (11690): not now; and to move the company
+                            ' to the directive in force (11691): yes.
+                            For Each dlg As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso f.Visible AndAlso (f.Text.StartsWith("11690 ") OrElse f.Text.StartsWith("11691 "))).ToList()
+                                CType(dlg.Controls.Find(If(dlg.Text.StartsWith("11691 "), "buButton0", "buButton1"), True).First(), Button).PerformClick()
                             Next
                             If frmMain Is Nothing OrElse Not frmMain.Visible Then Return
                             If Now > dtEnd Then iStep = 9
@@ -138,10 +145,20 @@ Namespace Jallavik.Tests
                                     CType(frmPro.Controls.Find("buOk", True).First(), Button).PerformClick()
                                 Case 2
                                     If frmPro IsNot Nothing Then Return
-                                    iStep = 9
+                                    iStep = 3
                                     For Each c As Control In frmMain.Controls.Find("tvStruttura", True)
                                         If c.FindForm().Text = "Archivio" Then lisNodes.AddRange(NodeTexts(c))
                                     Next
+                                    ToolStripItemNamed(frmMain, "mnuToolProSocieta").PerformClick()
+                                Case 3
+                                    ' Tools > Own company: the directives its list offers.
+                                    Dim frmSoc As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is Global.Jallavik.Macchine.Forms.frmProSocieta)
+                                    If frmSoc Is Nothing OrElse Not frmSoc.Visible Then Return
+                                    iStep = 9
+                                    For Each itm As ListViewItem In CType(frmSoc.Controls.Find("grdDirettiva", True).First(), ListView).Items
+                                        lisDirectives.Add(String.Join(" ", itm.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(si) si.Text)))
+                                    Next
+                                    frmSoc.Close()
                                 Case 9
                                     tim.Stop()
                                     If frmPro IsNot Nothing Then frmPro.Close()
@@ -151,9 +168,23 @@ Namespace Jallavik.Tests
                 End Sub
             tim.Start()
             Assert.True(app.Login())
+            sDirective = app.GlobalGUID("Direttiva").ToString()
             app.WindowsFormApplicationLoop()
             tim.Dispose()
             Return lisNodes.ToArray()
+        End Function
+
+        Private ReadOnly lisDirectives As New List(Of String)
+        Private sDirective As String
+
+        ''' <summary>The rows of the own-company window's directive list, seen after the company was saved.</summary>
+        Public Function OwnCompanyDirectives() As String()
+            Return lisDirectives.ToArray()
+        End Function
+
+        ''' <summary>The directive the login left the program's company on (CEMApp's GlobalGUID "Direttiva").</summary>
+        Public Function LoginDirective() As String
+            Return sDirective
         End Function
 
         ''' <summary>The item of that name on the window's bars and their menus (at any depth of its controls).</summary>

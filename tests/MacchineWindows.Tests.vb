@@ -56,12 +56,18 @@ Namespace Jallavik.Tests
                 Dim bSeen As Boolean = False
                 AddHandler tim.Tick,
                     Sub()
-                        ' The question that a new database brings (11690, the company's data: not now) is answered No; any
-                        ' other message of the program (an error it reports) is noted with its texts and closed.
+                        ' The questions that a new database brings (11690, the company's data: not now; 11691, the directive
+                        ' in force: yes) are answered; any other message of the program (an error it reports) is noted with
+                        ' its texts and closed.
                         For Each dlg As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso f.Visible).ToList()
                             Dim buNo = dlg.Controls.Find("buButton1", True).OfType(Of Button)().FirstOrDefault()
                             If dlg.Text.StartsWith("11690 ") AndAlso buNo IsNot Nothing AndAlso buNo.Text = "&No" Then
                                 buNo.PerformClick()
+                                Continue For
+                            End If
+                            Dim buYes = dlg.Controls.Find("buButton0", True).OfType(Of Button)().FirstOrDefault()
+                            If dlg.Text.StartsWith("11691 ") AndAlso buYes IsNot Nothing Then
+                                buYes.PerformClick()
                                 Continue For
                             End If
                             lisSeen.Add("failed: dialog " & dlg.Text & ": " & String.Join(" / ", Texts(dlg)))

@@ -75,6 +75,9 @@ Namespace Jallavik.Tests
                             Dim buNo = dlg.Controls.Find("buButton1", True).OfType(Of Button)().FirstOrDefault()
                             If dlg.Text.StartsWith("11690 ") AndAlso buNo IsNot Nothing Then
                                 buNo.PerformClick()
+                            ElseIf dlg.Text.StartsWith("11691 ") Then
+                                ' A new database's company moves to the directive in force at the login: yes.
+                                CType(dlg.Controls.Find("buButton0", True).First(), Button).PerformClick()
                             Else
                                 lisSeen.Add("failed: dialog " & dlg.Text & ": " & String.Join(" / ", dlg.Controls.Find("labPrompt", True).Select(Function(c) c.Text)))
                                 dlg.Close()

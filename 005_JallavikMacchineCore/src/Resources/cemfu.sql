@@ -136,6 +136,15 @@ INSERT INTO [dbo].[fraVersione] ([ID], [Prodotto]) VALUES (59, 'CEMR02');
 INSERT INTO [dbo].[fraVersione] ([ID], [Prodotto]) VALUES (60, 'CEMR02');
 INSERT INTO [dbo].[fraVersione] ([ID], [Prodotto]) VALUES (61, 'CEMR02');
 
+-- A new company's directive: the default company takes 98/37/CE (doSocieta.priCreateSocieta), and the login offers
+-- the Administrator to move it to the directive in force (CEMApp.proLoginChangeDirective, event 11691): 2006/42/CE
+-- when the program runs in Italian, 2006/42/EC otherwise, which the company data window then offers, with the risk
+-- assessment schema that a new machine of that directive names.
+INSERT INTO [dbo].[Norma] ([GUID], [Tipo], [CI], [DS], [SYS], [Localizzazione]) VALUES ('d2b152f0-f6e7-44db-ac36-d1d35eb460cc', 'DIR', '98/37/CE', 'Direttiva macchine 98/37/CE', 1, 'IT');
+INSERT INTO [dbo].[Norma] ([GUID], [Tipo], [CI], [DS], [SYS], [Localizzazione]) VALUES ('68e00512-d3bb-457c-8f78-44461c2a1fd9', 'DIR', '2006/42/EC', 'Machinery directive 2006/42/EC', 1, 'EN');
+INSERT INTO [dbo].[FascicoloTecnico] ([GUID], [CI], [Localizzazione], [NodoSX], [NodoDX], [Revisione], [Stato], [Tipo], [Titolo]) VALUES ('d86c011d-1276-4bfa-a021-73d92913f4cf', 'SC2', 'EN', 1, 2, '00', 'TER', 'SC2', 'Risk assessment');
+INSERT INTO [dbo].[docFTVR] ([GUID], [GUID_Norma]) VALUES ('d86c011d-1276-4bfa-a021-73d92913f4cf', '68e00512-d3bb-457c-8f78-44461c2a1fd9');
+
 -- The machinery directive in force that the program knows by GUID (CEMApp's GlobalGUID; the company data window
 -- offers it, frmProSocieta, and a new machine takes the company's); the risk assessment schema that a new
 -- machine must name (frmProMacchina lists the docFTVR rows whose technical file is a finished 'SC1'/'SC2' of the
