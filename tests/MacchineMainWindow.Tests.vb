@@ -16,7 +16,8 @@ Namespace Jallavik.Tests
         ''' <summary>
         ''' File > New > Company opens the company's property window; a name typed there and OK save the company,
         ''' which the archive panel then lists and the database holds; Tools > Own company lists the directive that the
-        ''' login moved the new database's company to.
+        ''' login moved the new database's company to; the search box shows the results page; the home page's bar
+        ''' stands in the main bar.
         ''' </summary>
         <Fact>
         Public Sub NewCompanyFromTheMainWindowIsSavedAndListedInTheArchive()
@@ -48,6 +49,10 @@ Namespace Jallavik.Tests
                     ' Tools > Own company then lists (2006/42/CE in Italian, 2006/42/EC otherwise).
                     Assert.Contains(run.LoginDirective(), {"e4dec147-5484-4515-8c5a-f87bd4d7ea0d", "68e00512-d3bb-457c-8f78-44461c2a1fd9"})
                     Assert.Contains(run.OwnCompanyDirectives(), Function(s) s.Contains("2006/42/"))
+                    ' The search box leads to the results of the search it starts (the manager page hands on to
+                    ' them); the document shown merges its bar into the main bar.
+                    Assert.Contains(CStr(run.SearchAndMerge()(0)), {"Search | Results", "Ricerca | Risultati"})
+                    Assert.True(CBool(run.SearchAndMerge()(1)))
                     Using cn As New SqlClient.SqlConnection(cs)
                         cn.Open()
                         Using cmd As New SqlClient.SqlCommand("SELECT COUNT(*) FROM Azienda WHERE RagioneSociale = @n", cn)
@@ -145,10 +150,21 @@ Namespace Jallavik.Tests
                                     CType(frmPro.Controls.Find("buOk", True).First(), Button).PerformClick()
                                 Case 2
                                     If frmPro IsNot Nothing Then Return
-                                    iStep = 3
                                     For Each c As Control In frmMain.Controls.Find("tvStruttura", True)
                                         If c.FindForm().Text = "Archivio" Then lisNodes.AddRange(NodeTexts(c))
                                     Next
+                                    ' The home page's document bar (Back, Forward) stands in the main bar.
+                                    Dim barMain As ToolStrip = CType(frmMain.Controls.Find("barMain", True).First(Function(c) c.FindForm() Is frmMain), ToolStrip)
+                                    bMerged = ItemNamed(barMain.Items, "tbrPrevious") IsNot Nothing
+                                    ' The search box: the text typed, then its button.
+                                    ToolStripItemNamed(frmMain, "txtSearch").Text = sName
+                                    CType(ToolStripItemNamed(frmMain, "buSearch"), ToolStripSplitButton).PerformButtonClick()
+                                    iStep = 30
+                                Case 30
+                                    For Each web As Control In frmMain.Controls.Find("webView", True)
+                                        sSearchTitle = CStr(web.GetType().GetProperty("DocumentTitle").GetValue(web))
+                                    Next
+                                    iStep = 3
                                     ToolStripItemNamed(frmMain, "mnuToolProSocieta").PerformClick()
                                 Case 3
                                     ' Tools > Own company: the directives its list offers.
@@ -175,7 +191,12 @@ Namespace Jallavik.Tests
         End Function
 
         Private ReadOnly lisDirectives As New List(Of String)
-        Private sDirective As String
+        Private sDirective As String, sSearchTitle As String, bMerged As Boolean
+
+        ''' <summary>The title of the page the search box led to; whether the home page's bar was merged into the main bar.</summary>
+        Public Function SearchAndMerge() As Object()
+            Return {sSearchTitle, bMerged}
+        End Function
 
         ''' <summary>The rows of the own-company window's directive list, seen after the company was saved.</summary>
         Public Function OwnCompanyDirectives() As String()

@@ -3,7 +3,8 @@
 ' project. It lays out the text of an HTML page (headings, bold, paragraphs, lists, table rows, links) and lets a
 ' click on a link navigate: the link raises Navigating, as the real control does, and a page that is not cancelled
 ' is loaded (a file, an http address or about:blank) and raises DocumentTitleChanged and DocumentCompleted
-' afterwards, as the real control does once the page is in. No stylesheet, image or script is loaded; of scripts
+' afterwards, as the real control does once the page is in. No stylesheet, image or script is loaded (Bootstrap's modal
+' dialogs, which its stylesheet hides until a script shows them, stay hidden); of scripts
 ' it runs only calls on window.external (the object the program hands as ObjectForScripting), the one way the
 ' program's pages call back into it. HtmlView is the page view; 010's HTML Renderer stand-in draws through it too.
 Imports System.ComponentModel
@@ -164,6 +165,8 @@ Namespace WebBrowserStandIn
                     dicAttr.TryGetValue("style", sStyle)
                     dicAttr.TryGetValue("class", sClass)
                     If dicAttr.ContainsKey("hidden") OrElse (sStyle IsNot Nothing AndAlso Regex.IsMatch(sStyle, "display\s*:\s*none", RegexOptions.IgnoreCase)) OrElse sName = "select" Then f.Hidden = True
+                    ' A Bootstrap modal dialog (class "modal"), which its stylesheet hides until a script shows it.
+                    If sClass IsNot Nothing AndAlso Array.IndexOf(sClass.Split(" "c), "modal") >= 0 Then f.Hidden = True
                     If sName = "b" OrElse sName = "strong" OrElse sName = "th" Then f.Bold = True
                     If HeadingSizes.ContainsKey(sName) Then f.Bold = True : f.Size = HeadingSizes(sName)
                     Dim sHref As String = Nothing, sOnClick As String = Nothing

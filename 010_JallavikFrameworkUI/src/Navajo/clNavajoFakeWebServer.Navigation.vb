@@ -108,7 +108,10 @@ Namespace Navajo
         Protected Overridable Function proShowPage(ByVal page As INavajoPage) As Boolean
             If page Is Nothing Then Return False
             If page.Parent Is Nothing Then page.Parent = Me
+            Dim uRequested As System.Uri = page.CurrentURL
             If Not page.Init() Then Return False
+            ' A page whose Init moved it to another address (the search manager's start: the results page) hands on to it.
+            If uRequested IsNot Nothing AndAlso page.CurrentURL IsNot Nothing AndAlso page.CurrentURL.ToString() <> uRequested.ToString() Then Return Me.Navigate(page.CurrentURL)
             Dim e As New NavigatingCancelEventArgs(page.Generate())
             RaiseEvent Navigating(page, e)
             If e.Cancel Then Return False

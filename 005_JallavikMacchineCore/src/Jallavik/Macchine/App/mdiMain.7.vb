@@ -558,27 +558,32 @@ Partial Public Class mdiMain
             BaseApp(Of CEMApp).Current.SearchConsumer = Nothing
 
             ' The previous child's items are reverted before merging, so merges from earlier
-            ' children do not pile up on the main bars.
-            ToolStripManager.RevertMerge(barMain)
-            ToolStripManager.RevertMerge(barStatus)
+            ' children do not pile up on the main bars. Mono's RevertMerge throws on a bar that holds no
+            ' merge (.NET returns False): such a bar is left as it is.
+            For Each bar As ToolStrip In {barMain, barStatus}
+                Try : ToolStripManager.RevertMerge(bar) : Catch exNone As ArgumentNullException : End Try
+            Next
 
-            If ActiveMdiChild IsNot Nothing Then
+            ' Under the dock panel a document is a dock content, not an MDI child: the one its pane shows merges the same way.
+            Dim panDocument As DockPane = cDockPanel.ActiveDocumentPane
+            Dim frmActive As Form = If(ActiveMdiChild, If(panDocument Is Nothing, Nothing, TryCast(panDocument.ActiveContent, Form)))
+            If frmActive IsNot Nothing Then
 
-                If TypeOf ActiveMdiChild Is IFactoryConsumer Then
-                    BaseApp(Of CEMApp).Current.SearchConsumer = CType(ActiveMdiChild, IFactoryConsumer)
+                If TypeOf frmActive Is IFactoryConsumer Then
+                    BaseApp(Of CEMApp).Current.SearchConsumer = CType(frmActive, IFactoryConsumer)
                 End If
 
                 ' A child's tool strips are found by the same control names as the main bars. A
                 ' child that uses other names is simply not merged.
-                Dim iMain As Integer = ActiveMdiChild.Controls.IndexOfKey(barMain.Name)
-                Dim iStatus As Integer = ActiveMdiChild.Controls.IndexOfKey(barStatus.Name)
+                Dim iMain As Integer = frmActive.Controls.IndexOfKey(barMain.Name)
+                Dim iStatus As Integer = frmActive.Controls.IndexOfKey(barStatus.Name)
 
                 If iMain >= 0 Then
-                    ToolStripManager.Merge(CType(ActiveMdiChild.Controls(iMain), ToolStrip), barMain)
+                    ToolStripManager.Merge(CType(frmActive.Controls(iMain), ToolStrip), barMain)
                 End If
 
                 If iStatus >= 0 Then
-                    ToolStripManager.Merge(CType(ActiveMdiChild.Controls(iStatus), ToolStrip), barStatus)
+                    ToolStripManager.Merge(CType(frmActive.Controls(iStatus), ToolStrip), barStatus)
                 End If
 
             End If
