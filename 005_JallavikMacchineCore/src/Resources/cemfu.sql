@@ -139,9 +139,11 @@ INSERT INTO [dbo].[fraVersione] ([ID], [Prodotto]) VALUES (61, 'CEMR02');
 -- A new company's directive: the default company takes 98/37/CE (doSocieta.priCreateSocieta), and the login offers
 -- the Administrator to move it to the directive in force (CEMApp.proLoginChangeDirective, event 11691): 2006/42/CE
 -- when the program runs in Italian, 2006/42/EC otherwise, which the company data window then offers, with the risk
--- assessment schema that a new machine of that directive names.
+-- assessment schema that a new machine of that directive names; each directive has its statistics row.
 INSERT INTO [dbo].[Norma] ([GUID], [Tipo], [CI], [DS], [SYS], [Localizzazione]) VALUES ('d2b152f0-f6e7-44db-ac36-d1d35eb460cc', 'DIR', '98/37/CE', 'Direttiva macchine 98/37/CE', 1, 'IT');
+INSERT INTO [dbo].[Statistiche] ([GUID], [Tabella], [ContatoreModifiche], [ContatoreImportazioni], [ContatoreEsportazioni]) VALUES ('d2b152f0-f6e7-44db-ac36-d1d35eb460cc', 'Norma', 0, 0, 0);
 INSERT INTO [dbo].[Norma] ([GUID], [Tipo], [CI], [DS], [SYS], [Localizzazione]) VALUES ('68e00512-d3bb-457c-8f78-44461c2a1fd9', 'DIR', '2006/42/EC', 'Machinery directive 2006/42/EC', 1, 'EN');
+INSERT INTO [dbo].[Statistiche] ([GUID], [Tabella], [ContatoreModifiche], [ContatoreImportazioni], [ContatoreEsportazioni]) VALUES ('68e00512-d3bb-457c-8f78-44461c2a1fd9', 'Norma', 0, 0, 0);
 INSERT INTO [dbo].[FascicoloTecnico] ([GUID], [CI], [Localizzazione], [NodoSX], [NodoDX], [Revisione], [Stato], [Tipo], [Titolo]) VALUES ('d86c011d-1276-4bfa-a021-73d92913f4cf', 'SC2', 'EN', 1, 2, '00', 'TER', 'SC2', 'Risk assessment');
 INSERT INTO [dbo].[docFTVR] ([GUID], [GUID_Norma]) VALUES ('d86c011d-1276-4bfa-a021-73d92913f4cf', '68e00512-d3bb-457c-8f78-44461c2a1fd9');
 
