@@ -1229,14 +1229,14 @@ Public Class comCloneCompanion
                                                 'in questo modo evitiamo la duplicazione del suo'
                                                 Dim sCI As String = String.Format("{0} ({1})", If(rowOriginal.IsNull(column), String.Empty, rowOriginal(column).ToString), CType(cmdClone, DataObjectCommand).Progress.RepeatCurrent)
 
-                                                If sCI.Length > column.MaxLength Then sCI = sCI.Substring(0, column.MaxLength)
+                                                If column.MaxLength > 0 AndAlso sCI.Length > column.MaxLength Then sCI = sCI.Substring(0, column.MaxLength)
                                                 rowNew(column) = sCI
                                                 Continue For
 
                                             ElseIf String.IsNullOrEmpty(cmdClone.NewName) = False Then
                                                 'se è cambiato il nome, lo sostituisci'
                                                 Dim sName As String = cmdClone.NewName
-                                                If sName.Length > column.MaxLength Then sName = sName.Substring(0, column.MaxLength)
+                                                If column.MaxLength > 0 AndAlso sName.Length > column.MaxLength Then sName = sName.Substring(0, column.MaxLength)
                                                 rowNew(column) = sName
                                                 ' NewName is consumed by the first CI or
                                                 ' RagioneSociale column written. Any later copies,
@@ -1575,14 +1575,14 @@ Public Class comCloneCompanion
                                                 'in questo modo evitiamo la duplicazione del suo'
                                                 Dim sCI As String = String.Format("{0} ({1})", If(rowOriginal.IsNull(column), String.Empty, rowOriginal(column).ToString), CType(cmdClone, DataObjectCommand).Progress.RepeatCurrent)
 
-                                                If sCI.Length > column.MaxLength Then sCI = sCI.Substring(0, column.MaxLength)
+                                                If column.MaxLength > 0 AndAlso sCI.Length > column.MaxLength Then sCI = sCI.Substring(0, column.MaxLength)
                                                 rowOriginal(column) = sCI
                                                 Continue For
 
                                             ElseIf String.IsNullOrEmpty(cmdClone.NewName) = False Then
                                                 'se è cambiato il nome, lo sostituisci'
                                                 Dim sName As String = cmdClone.NewName
-                                                If sName.Length > column.MaxLength Then sName = sName.Substring(0, column.MaxLength)
+                                                If column.MaxLength > 0 AndAlso sName.Length > column.MaxLength Then sName = sName.Substring(0, column.MaxLength)
                                                 rowOriginal(column) = sName
                                                 cmdClone.NewName = String.Empty
                                                 Continue For
