@@ -1,0 +1,177 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+Imports Jallavik.Framework.App
+Imports Jallavik.Framework.Users
+Imports Jallavik.Macchine.App
+
+Namespace Jallavik.Tests
+
+    ''' <summary>
+    ''' The machinery program's hazards and signs (Tools > Hazards / Signs, 015's frmDocPericolo and frmDocCartello),
+    ''' started behind the licence check as MacchineMainWindowTests does, on the SQL Server stand-in.
+    ''' </summary>
+    Public Class MacchineArchiveTests
+
+        ''' <summary>A hazard added to a new collection and titled in its window is listed again on reopening.</summary>
+        <Fact>
+        Public Sub AHazardTypedInItsWindowIsListedAgainOnReopening()
+            Assert.Contains(ReopenedTitles("mnuToolManPericoli", "mnuNewPericoloInto", "Schiacciamento"), Function(s) s.EndsWith(" - Schiacciamento"))
+        End Sub
+
+        ''' <summary>A sign added to a new collection and titled in its window is listed again on reopening.</summary>
+        <Fact>
+        Public Sub ASignTypedInItsWindowIsListedAgainOnReopening()
+            Assert.Contains(ReopenedTitles("mnuToolManCartelli", "mnuNewCartelloInto", "Vietato fumare"), Function(s) s.EndsWith(" - Vietato fumare"))
+        End Sub
+
+        ''' <summary>Runs the program on a new database and returns the tree's texts of the window reopened from the menu.</summary>
+        Private Shared Function ReopenedTitles(ByVal sMenu As String, ByVal sNewItem As String, ByVal sTitle As String) As String()
+            Dim root As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+            While Not IO.File.Exists(IO.Path.Combine(root.FullName, "stubs", "SqlServer", "bin", "Debug", "SqlServerStandIn.exe"))
+                root = root.Parent
+            End While
+            Dim folder As String = NewTempFolder("tArchive")
+            Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+            l.Start()
+            Dim port As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+            l.Stop()
+            Dim args As String = String.Format("""{0}"" --port {1} --db ""{2}"" --schema ""{3}""",
+                                               IO.Path.Combine(root.FullName, "stubs", "SqlServer", "bin", "Debug", "SqlServerStandIn.exe"), port,
+                                               IO.Path.Combine(folder, "cem.sqlite"), IO.Path.Combine(root.FullName, "005_JallavikMacchineCore", "src", "Resources", "cemfu.sql"))
+            Dim cs As String = String.Format("Data Source=127.0.0.1,{0};Initial Catalog=cemfu;User ID=cem;Password=cem", port)
+            Dim domain As AppDomain = AppDomain.CreateDomain("CEMArchive", Nothing, AppDomain.CurrentDomain.SetupInformation)
+            Using server As Process = Process.Start(New ProcessStartInfo("mono", args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .CreateNoWindow = True})
+                Try
+                    Do : Loop Until server.StandardOutput.ReadLine().Contains("listening")
+                    Dim run As ArchiveRun = CType(domain.CreateInstanceAndUnwrap(GetType(ArchiveRun).Assembly.FullName, GetType(ArchiveRun).FullName), ArchiveRun)
+                    Return run.TypeSaveReopen(cs, sMenu, sNewItem, sTitle)
+                Finally
+                    If Not server.HasExited Then server.Kill()
+                End Try
+            End Using
+        End Function
+
+    End Class
+
+    ''' <summary>
+    ''' Runs the machinery program in its own application domain from the start steps of CEMApp before and after the
+    ''' licence check (as MainWindowRun does) and works a hazard or sign window opened from the Tools menu.
+    ''' </summary>
+    Public Class ArchiveRun
+        Inherits MarshalByRefObject
+
+        ''' <summary>
+        ''' Opens the window from the menu, adds a collection and an item into it, saves, selects the item, types its
+        ''' title, saves, closes the window and opens it again; returns the texts of its tree then.
+        ''' </summary>
+        Public Function TypeSaveReopen(ByVal sConnection As String, ByVal sMenu As String, ByVal sNewItem As String, ByVal sTitle As String) As String()
+            Dim app As CEMApp = CType(BaseApp.Current(GetType(CEMApp)), CEMApp)
+            Dim Call_ = Function(sMethod As String) CBool(GetType(CEMApp).GetMethod(sMethod, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public, Nothing, Type.EmptyTypes, Nothing).Invoke(app, Nothing))
+            Dim lisTexts As New List(Of String)
+            app.Start(New String() {})
+            app.ShowSplashScreen = False
+            app.EventMan.UseFrameworkUsers = True
+            clAutorizzazioneUtente.GruppoOperazioniMassimo = 2
+            app.PublicName = "CEM4"
+            Global.Jallavik.Framework.UI.HtmlRenderer.BaseHtmlRenderingHelper.SetCurrent(GetType(Global.Jallavik.Macchine.Core.UI.HtmlRenderer.CEMHtmlRenderingHelper))
+            Assert.True(Call_("proInit"))
+            app.ConnectionMan.DatabaseType = CType(900, Global.Jallavik.Framework.Data.enDBMSTypes)
+            app.ConnectionMan.MyConnection.ConnectionString = sConnection
+            app.ConnectionMan.SaveToRegistry()
+            Dim spConnection As New Configuration.SettingsPropertyValue(New Configuration.SettingsProperty("DatabaseConnectionString") With {.PropertyType = GetType(String), .SerializeAs = Configuration.SettingsSerializeAs.String}) With {.PropertyValue = sConnection}
+            Dim colSettings As New Configuration.SettingsPropertyValueCollection()
+            colSettings.Add(spConnection)
+            Call New Global.Jallavik.Macchine.Datasets.clRegistrySettingsProvider().SetPropertyValues(New Configuration.SettingsContext(), colSettings)
+            Assert.True(Call_("proConnect"))
+            Assert.True(Call_("proInitGlobalConfig"))
+            app.GenerateStats()
+            Assert.True(app.RunUpdates())
+            Dim iStep As Integer = 0, dtEnd As Date = Now.AddSeconds(120)
+            Dim tim As New System.Windows.Forms.Timer With {.Interval = 1000}
+            Dim inv As New Control()
+            inv.CreateControl()
+            AddHandler tim.Tick,
+                Sub()
+                    inv.BeginInvoke(CType(
+                        Sub()
+                            Dim frmMain As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is mdiMain)
+                            For Each dlg As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso f.Visible AndAlso (f.Text.StartsWith("11690 ") OrElse f.Text.StartsWith("11691 "))).ToList()
+                                CType(dlg.Controls.Find(If(dlg.Text.StartsWith("11691 "), "buButton0", "buButton1"), True).First(), Button).PerformClick()
+                            Next
+                            If frmMain Is Nothing OrElse Not frmMain.Visible Then Return
+                            ' The window docked in the main window.
+                            Dim frmDoc As Form = Forms(frmMain).FirstOrDefault(Function(f) f.Visible AndAlso (TypeOf f Is Global.Jallavik.Macchine.Forms.frmDocPericolo OrElse TypeOf f Is Global.Jallavik.Macchine.Forms.frmDocCartello))
+                            Dim tv As TreeView = If(frmDoc Is Nothing, Nothing, CType(frmDoc.Controls.Find("tvStruttura", True).First(), TreeView))
+                            If Now > dtEnd Then iStep = 9
+                            Select Case iStep
+                                Case 0, 3
+                                    iStep += 1
+                                    ItemNamed(frmMain, sMenu).PerformClick()
+                                Case 1
+                                    If frmDoc Is Nothing Then Return
+                                    iStep = 2
+                                    ' What New > Collection does once its name is typed in its input box.
+                                    frmDoc.GetType().GetMethod("AggiungiRaccolta", New Type() {GetType(String)}).Invoke(frmDoc, New Object() {"Raccolta1"})
+                                    ItemNamed(frmDoc, sNewItem).PerformClick()
+                                    ItemNamed(frmDoc, "tbrSave").PerformClick()
+                                Case 2
+                                    iStep = 3
+                                    tv.SelectedNode = tv.Nodes(tv.Nodes.Count - 1)
+                                    CType(ItemNamed(frmDoc, "txtTitolo"), ToolStripTextBox).Text = sTitle
+                                    ItemNamed(frmDoc, "tbrSave").PerformClick()
+                                    frmDoc.Close()
+                                Case 4
+                                    If frmDoc Is Nothing Then Return
+                                    iStep = 9
+                                    Dim walk As Action(Of TreeNodeCollection) = Nothing
+                                    walk = Sub(nodes As TreeNodeCollection)
+                                               For Each n As TreeNode In nodes
+                                                   lisTexts.Add(n.Text)
+                                                   walk(n.Nodes)
+                                               Next
+                                           End Sub
+                                    walk(tv.Nodes)
+                                Case 9
+                                    tim.Stop()
+                                    frmMain.Close()
+                            End Select
+                        End Sub, MethodInvoker))
+                End Sub
+            tim.Start()
+            Assert.True(app.Login())
+            app.WindowsFormApplicationLoop()
+            tim.Dispose()
+            Return lisTexts.ToArray()
+        End Function
+
+        Private Shared Function Forms(ByVal ctl As Control) As IEnumerable(Of Form)
+            Dim lis As New List(Of Form)
+            For Each c As Control In ctl.Controls
+                If TypeOf c Is Form Then lis.Add(CType(c, Form))
+                lis.AddRange(Forms(c))
+            Next
+            Return lis
+        End Function
+
+        ''' <summary>The item of that name on the window's bars and their menus (at any depth of its controls).</summary>
+        Private Shared Function ItemNamed(ByVal ctl As Control, ByVal sName As String) As ToolStripItem
+            For Each c As Control In ctl.Controls
+                Dim itm As ToolStripItem = If(TypeOf c Is ToolStrip, ItemNamed(CType(c, ToolStrip).Items, sName), ItemNamed(c, sName))
+                If itm IsNot Nothing Then Return itm
+            Next
+            Return Nothing
+        End Function
+
+        Private Shared Function ItemNamed(ByVal items As ToolStripItemCollection, ByVal sName As String) As ToolStripItem
+            For Each itm As ToolStripItem In items
+                If itm.Name = sName Then Return itm
+                Dim itmIn As ToolStripItem = If(TypeOf itm Is ToolStripDropDownItem, ItemNamed(CType(itm, ToolStripDropDownItem).DropDownItems, sName), Nothing)
+                If itmIn IsNot Nothing Then Return itmIn
+            Next
+            Return Nothing
+        End Function
+
+    End Class
+
+End Namespace
