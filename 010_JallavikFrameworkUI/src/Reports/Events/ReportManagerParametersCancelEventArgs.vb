@@ -350,8 +350,9 @@ Namespace Reports.Events
             dsDataSetSource = Nothing
 
             sRecordSelectionFormulaUser = String.Empty
-            ' Starts as VBCancel, so a handler that never sets ButtonToPress is read as a cancel.
-            iButtonToPress = enMsgBoxResult.VBCancel
+            ' None: the messages that the report's preparation shows (EventMan.Display(ButtonToPress)) ask the user; a
+            ' caller that runs unattended sets the answer.
+            iButtonToPress = enMsgBoxResult.None
             frmFormParent = Nothing
 
             sExportFileName = String.Empty
