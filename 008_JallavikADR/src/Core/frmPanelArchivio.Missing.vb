@@ -1,6 +1,7 @@
 ' Members of the archive panel that frmPanelArchivio.2.vb calls and the first commit does not hold: the documents of
 ' one kind and the transports of a company, which the Documenti and Eventi archives list under a company's folders.
-' Deleted items (state "DEL") are left out, as the panel does for the companies.
+' Deleted items (state "DEL") are left out, as the panel does for the companies. The transports are read untracked:
+' they are change-tracking proxies, which Delete (Edit > Elimina) attaches to a context of its own to mark them deleted.
 Imports Jallavik.ADR.Entities.Main
 Imports Jallavik.Framework.Data.Entities
 
@@ -16,7 +17,7 @@ Namespace Core
         End Function
 
         Protected Overridable Function proGetTrasporti(cContextSync As adrman, gGuidAzienda As Guid) As EntityBase()
-            Return (From tra In cContextSync.Trasporto
+            Return (From tra In cContextSync.Trasporto.AsNoTracking()
                     Where tra.GUIDP_Azienda = gGuidAzienda AndAlso If(tra.Stato Is Nothing, String.Empty, tra.Stato) <> "DEL"
                     Order By tra.CI
                     Select tra).ToArray()
