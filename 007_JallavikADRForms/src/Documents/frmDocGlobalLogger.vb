@@ -444,7 +444,12 @@ Public Class frmDocGlobalLogger
   End Sub
 
   Private Sub ReportManager_ePreparingDataForReport(sender As Object, e As Jallavik.Framework.UI.Reports.Events.PrepareDataForReportCancelEventArgs)
-
+    ' The report's data: the latest 500 events of the program's log, newest first
+    Dim dsLog As New Jallavik.ADR.Datasets.adrfuDataSet
+    For Each ev As fraEventLog In Context.fraEventLog.OrderByDescending(Function(x) x.ID).Take(500)
+      dsLog.fraEventLog.Rows.Add(ev.ID, If(ev.dtStamp, CObj(DBNull.Value)), ev.IDRif, ev.DS, ev.Debug, If(ev.ButtonPressed, CObj(DBNull.Value)), If(ev.Severity, CObj(DBNull.Value)), ev.AppCI, ev.ComputerCI, ev.UserCI)
+    Next
+    ReportManager.Parameters.DataSetSource = dsLog
   End Sub
 
   Private Sub grdSessions_CustomAspectToStringConverting(sender As Object, e As DataListViewValueCancelEventArgs(Of fraImportExportLog, adrman)) Handles grdSessions.CustomAspectToStringConverting
