@@ -113,13 +113,13 @@ Namespace Jallavik.Tests
                                     iStep = 2
                                     ' What New > Collection does once its name is typed in its input box.
                                     frmDoc.GetType().GetMethod("AggiungiRaccolta", New Type() {GetType(String)}).Invoke(frmDoc, New Object() {"Raccolta1"})
-                                    ItemNamed(frmDoc, sNewItem).PerformClick()
-                                    ItemNamed(frmDoc, "tbrSave").PerformClick()
+                                    DocItem(frmDoc, frmMain, sNewItem).PerformClick()
+                                    DocItem(frmDoc, frmMain, "tbrSave").PerformClick()
                                 Case 2
                                     iStep = 3
                                     tv.SelectedNode = tv.Nodes(tv.Nodes.Count - 1)
                                     CType(ItemNamed(frmDoc, "txtTitolo"), ToolStripTextBox).Text = sTitle
-                                    ItemNamed(frmDoc, "tbrSave").PerformClick()
+                                    DocItem(frmDoc, frmMain, "tbrSave").PerformClick()
                                     frmDoc.Close()
                                 Case 4
                                     If frmDoc Is Nothing Then Return
@@ -155,6 +155,11 @@ Namespace Jallavik.Tests
         End Function
 
         ''' <summary>The item of that name on the window's bars and their menus (at any depth of its controls).</summary>
+        ' A docked document's main bar is merged into the main window's (mdiMain.ReMerge): its items are found there.
+        Private Shared Function DocItem(ByVal frmDoc As Form, ByVal frmMain As Form, ByVal sName As String) As ToolStripItem
+            Return If(ItemNamed(frmDoc, sName), ItemNamed(frmMain, sName))
+        End Function
+
         Private Shared Function ItemNamed(ByVal ctl As Control, ByVal sName As String) As ToolStripItem
             For Each c As Control In ctl.Controls
                 Dim itm As ToolStripItem = If(TypeOf c Is ToolStrip, ItemNamed(CType(c, ToolStrip).Items, sName), ItemNamed(c, sName))
