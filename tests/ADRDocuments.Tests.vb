@@ -338,6 +338,21 @@ Namespace Jallavik.Tests
                 Application.DoEvents()
                 Assert.Equal("Trasporti Prova", doc.Controls.Find("txtA_NomeImpresa", True)(0).Text)
                 Assert.Equal("Verdi Anna", doc.Controls.Find("txtB_Nominativo", True)(0).Text)
+
+                ' The vehicles' page lists its rows under the columns of its layout (DocRelazioneVeicolo.DOC)
+                tv.SelectedNode = lstPages.First(Function(n) CType(n.Tag, Global.Jallavik.ADR.Core.UI.Tree.BaseNode).GroupName = "DocRelazioneVeicolo")
+                Application.DoEvents()
+                Dim stackGrid As New Stack(Of Control)({doc})
+                Dim grdPage As ListView = Nothing
+                While stackGrid.Count > 0 AndAlso grdPage Is Nothing
+                    Dim c = stackGrid.Pop()
+                    If TypeOf c Is ucGrdDocRelazionePage(Of Global.Jallavik.ADR.Entities.Main.DocRelazione, DocRelazioneVeicolo) Then grdPage = CType(c, ListView)
+                    For Each child As Control In c.Controls
+                        stackGrid.Push(child)
+                    Next
+                End While
+                Assert.NotNull(grdPage)
+                Assert.Contains("Targa", grdPage.Columns.Cast(Of ColumnHeader)().Select(Function(h) h.Text))
             Finally
                 tmrDialog.Dispose()
                 If main IsNot Nothing Then main.Dispose()
