@@ -204,7 +204,10 @@ Namespace Home.Search
                     srchMgr.GenerateSearchPageNoResultsJumbotron(e.Value)
                 Else
                     srchMgr.GenerateSearchDropDownFilterCounter(e.Value, Me.Engine, Me.Filter)
-                    srchMgr.GenerateSearchPageResults(e.Value, Me.Engine, Me.CurrentPage, Me.Filter)
+                    ' The results go in the container that the running search refreshes, as its cards with their Apri button.
+                    Using cContent As New tagDiv(e.Value, String.Empty, String.Format(clSearchEngineManager.SEARCH_ARRAY_TABS_CONTENT_MASK, Me.Engine.Name))
+                        srchMgr.GenerateSearchPageResultsCardDeck(cContent, Me.Engine, Me.CurrentPage, Me.Filter)
+                    End Using
                     srchMgr.GenerateSearchPageCounter(e.Value, Me.Engine, Me.CurrentPage, Me.Filter)
                 End If
             End Using
