@@ -29,7 +29,7 @@ Public Class panDivMacTool
                     ' instead of the machine's own method.
                     If rowVR Is Nothing Then
                         Me.proAppendTableRow(tagRow, Me.proGetStringByRow("locLabVRRESSNormeCI", "VR RESS/Norme"), Me.proGetStringByRow("{0}LabVRRESSNormeDS"))
-                        Me.proAppendTableRow(tagRow, Me.proGetStringByRow("locLabENISOCI", "EN ISO 12100"), Me.proGetStringByRow("locLabENISODS"))
+                        Me.proAppendTableRow(tagRow, Me.proGetStringByRow("locLabENISOCI", "EN ISO 12100"), Me.proGetStringByRow("locLabENISODS", "Sicurezza del macchinario - Principi generali di progettazione - Valutazione del rischio e riduzione del rischio"))
                     Else
                         Dim sTitleTech = If(rowVR.IsTitoloNull, String.Empty, rowVR.Titolo)
                         ' An "SC1" schema shows its title with the classic-method text. Any other
@@ -37,9 +37,9 @@ Public Class panDivMacTool
                         ' fields.
                         If rowVR.Tipo = "SC1" Then
                             Me.proAppendTableRow(tagRow, sTitleTech, Me.proGetStringByRow("{0}LabMetodoClassicoDS"))
-                            Me.proAppendTableRow(tagRow, Me.proGetStringByRow("locLabENISOCI", "EN ISO 12100"), Me.proGetStringByRow("locLabENISODS"))
+                            Me.proAppendTableRow(tagRow, Me.proGetStringByRow("locLabENISOCI", "EN ISO 12100"), Me.proGetStringByRow("locLabENISODS", "Sicurezza del macchinario - Principi generali di progettazione - Valutazione del rischio e riduzione del rischio"))
                         Else
-                            Me.proAppendTableRow(tagRow, Me.proGetStringByRow("locLabENISOCI", "EN ISO 12100"), Me.proGetStringByRow("locLabENISODS"))
+                            Me.proAppendTableRow(tagRow, Me.proGetStringByRow("locLabENISOCI", "EN ISO 12100"), Me.proGetStringByRow("locLabENISODS", "Sicurezza del macchinario - Principi generali di progettazione - Valutazione del rischio e riduzione del rischio"))
                             Using rTagTr As New tagTr(tagRow)
                                 Using rTagTH As New tagTh(rTagTr)
                                     ' The header cell stays empty when the technical file has no
@@ -55,7 +55,7 @@ Public Class panDivMacTool
                     End If
                     ' The hybrid-method row is always appended, whatever the schema. Newlines
                     ' become "<br>", and the text is appended as Html so the breaks render.
-                    Dim sOutput = absTag.CleanText(Me.proGetStringByRow("locLabMetodoIbridoDS")).Replace(Environment.NewLine, "<br>")
+                    Dim sOutput = absTag.CleanText(Me.proGetStringByRow("locLabMetodoIbridoDS", "Stima del rischio con il metodo ibrido: per ogni pericolo si combinano la gravità del danno e la probabilità che si verifichi (frequenza e durata dell'esposizione, probabilità dell'evento pericoloso, possibilità di evitare o limitare il danno)." & Environment.NewLine & "La tabella dà l'indice di rischio di ogni combinazione.")).Replace(Environment.NewLine, "<br>")
 
                     Using rTagTr As New tagTr(tagRow)
                         Using rTagTH As New tagTh(rTagTr)
