@@ -16,8 +16,8 @@ Namespace Jallavik.Tests
         ''' <summary>
         ''' File > New > Company opens the company's property window; a name typed there and OK save the company,
         ''' which the archive panel then lists and the database holds; Tools > Own company lists the directive that the
-        ''' login moved the new database's company to; the search box shows the results page; the home page's bar
-        ''' stands in the main bar.
+        ''' login moved the new database's company to; the search box shows the results page, which lists the company; the
+        ''' home page's bar stands in the main bar.
         ''' </summary>
         <Fact>
         Public Sub NewCompanyFromTheMainWindowIsSavedAndListedInTheArchive()
@@ -53,6 +53,8 @@ Namespace Jallavik.Tests
                     ' them); the document shown merges its bar into the main bar.
                     Assert.Contains(CStr(run.SearchAndMerge()(0)), {"Search | Results", "Ricerca | Risultati"})
                     Assert.True(CBool(run.SearchAndMerge()(1)))
+                    ' The results list the company found (the search's tables come from the local data set).
+                    Assert.True(CBool(run.SearchAndMerge()(2)))
                     Using cn As New SqlClient.SqlConnection(cs)
                         cn.Open()
                         Using cmd As New SqlClient.SqlCommand("SELECT COUNT(*) FROM Azienda WHERE RagioneSociale = @n", cn)
@@ -163,7 +165,11 @@ Namespace Jallavik.Tests
                                 Case 30
                                     For Each web As Control In frmMain.Controls.Find("webView", True)
                                         sSearchTitle = CStr(web.GetType().GetProperty("DocumentTitle").GetValue(web))
+                                        bFound = CStr(web.GetType().GetProperty("DocumentText").GetValue(web)).Contains(sName)
                                     Next
+                                    ' The search runs in the background: its results come a few seconds later.
+                                    iWaits += 1
+                                    If Not bFound AndAlso iWaits < 15 Then Return
                                     iStep = 3
                                     ToolStripItemNamed(frmMain, "mnuToolProSocieta").PerformClick()
                                 Case 3
@@ -191,11 +197,12 @@ Namespace Jallavik.Tests
         End Function
 
         Private ReadOnly lisDirectives As New List(Of String)
-        Private sDirective As String, sSearchTitle As String, bMerged As Boolean
+        Private sDirective As String, sSearchTitle As String, bMerged As Boolean, bFound As Boolean, iWaits As Integer
 
-        ''' <summary>The title of the page the search box led to; whether the home page's bar was merged into the main bar.</summary>
+        ''' <summary>The title of the page the search box led to; whether the home page's bar was merged into the main bar;
+        ''' whether that page listed the company searched for.</summary>
         Public Function SearchAndMerge() As Object()
-            Return {sSearchTitle, bMerged}
+            Return {sSearchTitle, bMerged, bFound}
         End Function
 
         ''' <summary>The rows of the own-company window's directive list, seen after the company was saved.</summary>
