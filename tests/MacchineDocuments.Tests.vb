@@ -165,9 +165,10 @@ Namespace Jallavik.Tests
                         Sub()
                             Dim frmMain As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is Global.Jallavik.Macchine.App.mdiMain)
                             Dim frmDoc As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is frmDocVRVR2 AndAlso f.Visible)
-                            ' A new database asks for the company's data at the login (11690): not now.
-                            For Each dlg As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso f.Visible AndAlso f.Text.StartsWith("11690 ")).ToList()
-                                CType(dlg.Controls.Find("buButton1", True).First(), Button).PerformClick()
+                            ' A new database asks for the company's data at the login (11690): not now; and to move the
+                            ' company to the directive in force (11691): yes.
+                            For Each dlg As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso f.Visible AndAlso (f.Text.StartsWith("11690 ") OrElse f.Text.StartsWith("11691 "))).ToList()
+                                CType(dlg.Controls.Find(If(dlg.Text.StartsWith("11691 "), "buButton0", "buButton1"), True).First(), Button).PerformClick()
                             Next
                             If frmMain Is Nothing OrElse Not frmMain.Visible Then Return
                             If Now > dtEnd Then iStep = 9
