@@ -2152,6 +2152,9 @@ Namespace WinManager.Forms
             Dim boEnabled As Boolean
             If Not bnd Is Nothing Then
                 boEnabled = ctrl.Enabled
+                ' The bindings that write on each change are made with formatting enabled, which raises
+                ' BindingComplete for each write; Mono's Binding constructors drop that argument.
+                If bnd.DataSourceUpdateMode = DataSourceUpdateMode.OnPropertyChanged Then bnd.FormattingEnabled = True
                 'Add Binding to newly created field
                 'Events
                 AddHandler bnd.BindingComplete, AddressOf OnControlBindingComplete
