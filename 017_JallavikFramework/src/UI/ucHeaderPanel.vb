@@ -45,11 +45,11 @@ Namespace Jallavik.Framework.UI
             End Get
         End Property
 
+        ' Left and Right place the caption's text at the left or right of the band along the top: the callers' header
+        ' panels (docked at the top, as tall as their caption) keep a horizontal title.
         Private ReadOnly Property CaptionRectangle As Rectangle
             Get
                 Select Case CaptionPosition
-                    Case CaptionPositions.Left : Return New Rectangle(0, 0, CaptionHeight, Height)
-                    Case CaptionPositions.Right : Return New Rectangle(Width - CaptionHeight, 0, CaptionHeight, Height)
                     Case CaptionPositions.Bottom : Return New Rectangle(0, Height - CaptionHeight, Width, CaptionHeight)
                     Case Else : Return New Rectangle(0, 0, Width, CaptionHeight)
                 End Select
@@ -61,8 +61,6 @@ Namespace Jallavik.Framework.UI
                 Dim r As Rectangle = MyBase.DisplayRectangle
                 If Not CaptionVisible OrElse CaptionPosition = CaptionPositions._Off Then Return r
                 Select Case CaptionPosition
-                    Case CaptionPositions.Left : r.X += CaptionHeight : r.Width -= CaptionHeight
-                    Case CaptionPositions.Right : r.Width -= CaptionHeight
                     Case CaptionPositions.Bottom : r.Height -= CaptionHeight
                     Case Else : r.Y += CaptionHeight : r.Height -= CaptionHeight
                 End Select
@@ -94,13 +92,7 @@ Namespace Jallavik.Framework.UI
                         x += icon.Width + 4
                     End If
                     e.Graphics.TextRenderingHint = If(TextAntialias, Drawing.Text.TextRenderingHint.AntiAlias, Drawing.Text.TextRenderingHint.SystemDefault)
-                    If CaptionPosition = CaptionPositions.Top OrElse CaptionPosition = CaptionPositions.Bottom Then
-                        TextRenderer.DrawText(e.Graphics, CaptionText, CaptionFont, New Rectangle(x, cr.Top, cr.Right - x, cr.Height), Me.ForeColor, TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis)
-                    Else
-                        Using sf As New StringFormat(StringFormatFlags.DirectionVertical), b As New SolidBrush(Me.ForeColor)
-                            e.Graphics.DrawString(CaptionText, CaptionFont, b, New RectangleF(cr.Left, cr.Top + 4, cr.Width, cr.Height - 8), sf)
-                        End Using
-                    End If
+                    TextRenderer.DrawText(e.Graphics, CaptionText, CaptionFont, New Rectangle(x, cr.Top, cr.Right - x - 4, cr.Height), Me.ForeColor, TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis Or If(CaptionPosition = CaptionPositions.Right, TextFormatFlags.Right, TextFormatFlags.Left))
                 End If
             End If
             Using p As New Pen(BorderColor)
