@@ -24,6 +24,7 @@ Public Class DataObjectCommand
     Private exLastException As Exception
     ' load parameters of each table, by table name (lower case)
     Private dicLoadParameters As Dictionary(Of String, DataAdapterLoadParameters)
+    Private sOwnTable As String
 
 #End Region
 
@@ -214,8 +215,11 @@ Public Class DataObjectCommand
         cReturn.KeyType = If(objNewKeyValue Is Me.KeyValue, Me.KeyType, enKeyType.Unknown)
         cReturn.ChildTables.Clear()
         If Not String.IsNullOrEmpty(sFirstTable) Then cReturn.ChildTables.Add(sFirstTable)
+        cReturn.sOwnTable = sFirstTable
+        ' The table of the data object that makes the copy (a copy's own first table) is left out: the child does
+        ' not save again the parent that is saving it (docFTVRScheda and relVRSchedaPericolo called each other).
         For Each sTable As String In Me.ChildTables
-            If Not cReturn.ChildTables.Contains(sTable) Then cReturn.ChildTables.Add(sTable)
+            If sTable <> Me.sOwnTable AndAlso Not cReturn.ChildTables.Contains(sTable) Then cReturn.ChildTables.Add(sTable)
         Next
         For Each kv As KeyValuePair(Of String, DataAdapterLoadParameters) In Me.dicLoadParameters
             cReturn.dicLoadParameters(kv.Key) = kv.Value
