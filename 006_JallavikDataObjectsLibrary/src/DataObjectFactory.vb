@@ -45,9 +45,8 @@ Public Class DataObjectFactory
     ''' The data object of the table; Nothing when the configuration has none, or when it does not work on
     ''' TDataSet.
     ''' </summary>
-    ''' <param name="boCompanions">Kept for the callers; the data object always gets its companions: the clone saves each
-    ''' copied table with False, and without the statistics companion the copies had no Statistiche rows, which the
-    ''' archive joins to list them</param>
+    ''' <param name="boCompanions">False leaves the data object without companions (the companions use it so to
+    ''' work on the data without running themselves again)</param>
     ''' <param name="boReloadTypes">True reads the assemblies again instead of the types kept in the cache</param>
     Public Function Create(Of TDataSet As DataSet)(sTable As String, Optional boCompanions As Boolean = True, Optional boReloadTypes As Boolean = False) As IDataObject(Of TDataSet)
         Return TryCast(Me.priCreate(sTable, boCompanions, boReloadTypes), IDataObject(Of TDataSet))
@@ -69,10 +68,12 @@ Public Class DataObjectFactory
         For Each att As DataObjectAttribute In tObject.GetCustomAttributes(GetType(DataObjectAttribute), False)
             If String.Equals(att.Table, sTable, StringComparison.OrdinalIgnoreCase) Then obj.Table = att.Table
         Next
-        For Each tCompanion As Type In priCompanionTypes(tObject)
-            Dim companion As IDataObjectCompanion = TryCast(priNewInstance(tCompanion), IDataObjectCompanion)
-            If companion IsNot Nothing Then obj.Companions.Add(companion)
-        Next
+        If boCompanions Then
+            For Each tCompanion As Type In priCompanionTypes(tObject)
+                Dim companion As IDataObjectCompanion = TryCast(priNewInstance(tCompanion), IDataObjectCompanion)
+                If companion IsNot Nothing Then obj.Companions.Add(companion)
+            Next
+        End If
 
         Return obj
     End Function

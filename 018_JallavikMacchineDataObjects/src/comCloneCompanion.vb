@@ -158,7 +158,7 @@ Public Class comCloneCompanion
                                 If cmd.Parent.Canceled = True Then Continue For
 
                                 Try
-                                    Dim objDF As Interfaces.IDataObject(Of DataSet) = dof.Create(Of DataSet)(sName, False, False)
+                                    Dim objDF As Interfaces.IDataObject(Of DataSet) = dof.Create(Of DataSet)(sName, True, False)
                                     Dim sCommandName As String = String.Format("UpdateForClone.{0}", sName)
                                     Dim asParameters() As String = {sName, "Statistiche"}
 
@@ -245,7 +245,7 @@ Public Class comCloneCompanion
                     cmdNew.KeyType = CType(cmd.Parent, DataObjectCommand).KeyType
 
                     Dim gLog As Guid = BaseApp.Current.GlobalLogger.PushProgressBar("Clone", cmdNew.ChildTables.Count, String.Format(Constants.FILLINDEX_MASK, String.Empty))
-                    dof.Create(Of DataSet)(sChildTableName, False, False).Execute(ds, cmdNew)
+                    dof.Create(Of DataSet)(sChildTableName, True, False).Execute(ds, cmdNew)
                     BaseApp.Current.GlobalLogger.PopProgressBar(gLog)
 
                     If cmd.Parent.Canceled = False AndAlso cmdNew.ReturnValue IsNot Nothing AndAlso TypeOf (cmdNew.ReturnValue) Is clIndexDataset AndAlso cmdNew.LastException Is Nothing Then
@@ -265,7 +265,7 @@ Public Class comCloneCompanion
 
                                 Dim sTableName As String = rowFill("TableName").ToString
                                 Dim sKeyValue As String = rowFill("KeyValue").ToString
-                                Dim objDF As Interfaces.IDataObject(Of DataSet) = dof.Create(Of DataSet)(sTableName, False, False)
+                                Dim objDF As Interfaces.IDataObject(Of DataSet) = dof.Create(Of DataSet)(sTableName, True, False)
                                 ' The key length is part of the command name. Example: a
                                 ' 36-character key on Macchina gives "SyncForClone.Macchina(36)".
                                 Dim sCommandName As String = String.Format("SyncForClone.{0}({1})", sTableName, sKeyValue.Length)
