@@ -16400,6 +16400,10 @@ Partial Public Class cemfuDataSet
         Private columnGUID As Global.System.Data.DataColumn
                 Private columnGUID_Norma As Global.System.Data.DataColumn
                 Private columndtDoc As Global.System.Data.DataColumn
+        Private columnLimitiUso As Global.System.Data.DataColumn
+        Private columnLimitiSpazio As Global.System.Data.DataColumn
+        Private columnLimitiTempo As Global.System.Data.DataColumn
+        Private columnAltriLimiti As Global.System.Data.DataColumn
                 <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
         Public Event docFTLMRowChanging As docFTLMRowChangeEventHandler
                 <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
@@ -16519,6 +16523,10 @@ Partial Public Class cemfuDataSet
             Me.columnGUID = MyBase.Columns("GUID")
             Me.columnGUID_Norma = MyBase.Columns("GUID_Norma")
             Me.columndtDoc = MyBase.Columns("dtDoc")
+            Me.columnLimitiUso = MyBase.Columns("LimitiUso")
+            Me.columnLimitiSpazio = MyBase.Columns("LimitiSpazio")
+            Me.columnLimitiTempo = MyBase.Columns("LimitiTempo")
+            Me.columnAltriLimiti = MyBase.Columns("AltriLimiti")
         End Sub
                 <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _
@@ -16529,6 +16537,14 @@ Partial Public Class cemfuDataSet
             MyBase.Columns.Add(Me.columnGUID_Norma)
             Me.columndtDoc = New Global.System.Data.DataColumn("dtDoc", GetType(Date), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columndtDoc)
+            Me.columnLimitiUso = New Global.System.Data.DataColumn("LimitiUso", GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.columnLimitiUso)
+            Me.columnLimitiSpazio = New Global.System.Data.DataColumn("LimitiSpazio", GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.columnLimitiSpazio)
+            Me.columnLimitiTempo = New Global.System.Data.DataColumn("LimitiTempo", GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.columnLimitiTempo)
+            Me.columnAltriLimiti = New Global.System.Data.DataColumn("AltriLimiti", GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.columnAltriLimiti)
             Me.Constraints.Add(New Global.System.Data.UniqueConstraint("Constraint1", New Global.System.Data.DataColumn() {Me.columnGUID}, true))
             Me.columnGUID.AllowDBNull = false
             Me.columnGUID.Unique = true
