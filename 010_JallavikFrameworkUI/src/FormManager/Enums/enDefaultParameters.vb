@@ -49,8 +49,8 @@ Namespace FormManager.Enums
         WinDocTitle
         guid
         subtitle
-        ' Other names the callers use: 015's; the window caption under 005's names
-        EDP_OBJECTGUID = ObjectGUID
+        ' Other names the callers use: 015's (the technical file's node to select, which the archive hands on as SelectNode); the window caption under 005's names
+        EDP_OBJECTGUID = SelectNode
         FORMTITLE = WinDocTitle
         ManTitle = WinDocTitle
         ManutTitolo = WinDocTitle
