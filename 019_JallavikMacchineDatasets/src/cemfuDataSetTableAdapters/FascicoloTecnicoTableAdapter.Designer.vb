@@ -190,7 +190,7 @@ Namespace cemfuDataSetTableAdapters
             Me._commandCollection(2).Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@Separator", Global.System.Data.SqlDbType.VarChar, 1024, Global.System.Data.ParameterDirection.Input, 0, 0, "Separator", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
             Me._commandCollection(3) = New Global.System.Data.SqlClient.SqlCommand()
             Me._commandCollection(3).Connection = Me.Connection
-            Me._commandCollection(3).CommandText = "SELECT GUID, GUIDP_Macchina, GUIDP_Raccolta, CI, DS, Localizzazione, NodoDX, NodoSX, Revisione, Stato, Tipo, Titolo FROM dbo.FascicoloTecnico WHERE (GUIDP_Macchina = @MacchinaGUID)"
+            Me._commandCollection(3).CommandText = "SELECT GUID, GUIDP_Macchina, GUIDP_Raccolta, CI, DS, Localizzazione, NodoDX, NodoSX, Revisione, Stato, Tipo, Titolo FROM dbo.FascicoloTecnico WHERE (GUIDP_Macchina = @MacchinaGUID) ORDER BY NodoSX"
             Me._commandCollection(3).CommandType = Global.System.Data.CommandType.Text
             Me._commandCollection(3).Parameters.Add(New Global.System.Data.SqlClient.SqlParameter("@MacchinaGUID", Global.System.Data.SqlDbType.UniqueIdentifier, 16, Global.System.Data.ParameterDirection.Input, 0, 0, "MacchinaGUID", Global.System.Data.DataRowVersion.Current, false, Nothing, "", "", ""))
             Me._commandCollection(4) = New Global.System.Data.SqlClient.SqlCommand()
