@@ -27,29 +27,7 @@ Namespace Jallavik.Tests
 
         ''' <summary>Runs the program on a new database and returns the tree's texts of the window reopened from the menu.</summary>
         Private Shared Function ReopenedTitles(ByVal sMenu As String, ByVal sNewItem As String, ByVal sTitle As String) As String()
-            Dim root As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-            While Not IO.File.Exists(IO.Path.Combine(root.FullName, "stubs", "SqlServer", "bin", "Debug", "SqlServerStandIn.exe"))
-                root = root.Parent
-            End While
-            Dim folder As String = NewTempFolder("tArchive")
-            Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-            l.Start()
-            Dim port As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-            l.Stop()
-            Dim args As String = String.Format("""{0}"" --port {1} --db ""{2}"" --schema ""{3}""",
-                                               IO.Path.Combine(root.FullName, "stubs", "SqlServer", "bin", "Debug", "SqlServerStandIn.exe"), port,
-                                               IO.Path.Combine(folder, "cem.sqlite"), IO.Path.Combine(root.FullName, "005_JallavikMacchineCore", "src", "Resources", "cemfu.sql"))
-            Dim cs As String = String.Format("Data Source=127.0.0.1,{0};Initial Catalog=cemfu;User ID=cem;Password=cem", port)
-            Dim domain As AppDomain = AppDomain.CreateDomain("CEMArchive", Nothing, AppDomain.CurrentDomain.SetupInformation)
-            Using server As Process = Process.Start(New ProcessStartInfo("mono", args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .CreateNoWindow = True})
-                Try
-                    Do : Loop Until server.StandardOutput.ReadLine().Contains("listening")
-                    Dim run As ArchiveRun = CType(domain.CreateInstanceAndUnwrap(GetType(ArchiveRun).Assembly.FullName, GetType(ArchiveRun).FullName), ArchiveRun)
-                    Return run.TypeSaveReopen(cs, sMenu, sNewItem, sTitle)
-                Finally
-                    If Not server.HasExited Then server.Kill()
-                End Try
-            End Using
+            Return RunBehindTheCheck(Of ArchiveRun, String())("tArchive", False, Function(run, cs, gMacchina) run.TypeSaveReopen(cs, sMenu, sNewItem, sTitle))
         End Function
 
     End Class
@@ -59,34 +37,15 @@ Namespace Jallavik.Tests
     ''' licence check (as MainWindowRun does) and works a hazard or sign window opened from the Tools menu.
     ''' </summary>
     Public Class ArchiveRun
-        Inherits MarshalByRefObject
+        Inherits MachineProgramRun
 
         ''' <summary>
         ''' Opens the window from the menu, adds a collection and an item into it, saves, selects the item, types its
         ''' title, saves, closes the window and opens it again; returns the texts of its tree then.
         ''' </summary>
         Public Function TypeSaveReopen(ByVal sConnection As String, ByVal sMenu As String, ByVal sNewItem As String, ByVal sTitle As String) As String()
-            Dim app As CEMApp = CType(BaseApp.Current(GetType(CEMApp)), CEMApp)
-            Dim Call_ = Function(sMethod As String) CBool(GetType(CEMApp).GetMethod(sMethod, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public, Nothing, Type.EmptyTypes, Nothing).Invoke(app, Nothing))
             Dim lisTexts As New List(Of String)
-            app.Start(New String() {})
-            app.ShowSplashScreen = False
-            app.EventMan.UseFrameworkUsers = True
-            clAutorizzazioneUtente.GruppoOperazioniMassimo = 2
-            app.PublicName = "CEM4"
-            Global.Jallavik.Framework.UI.HtmlRenderer.BaseHtmlRenderingHelper.SetCurrent(GetType(Global.Jallavik.Macchine.Core.UI.HtmlRenderer.CEMHtmlRenderingHelper))
-            Assert.True(Call_("proInit"))
-            app.ConnectionMan.DatabaseType = CType(900, Global.Jallavik.Framework.Data.enDBMSTypes)
-            app.ConnectionMan.MyConnection.ConnectionString = sConnection
-            app.ConnectionMan.SaveToRegistry()
-            Dim spConnection As New Configuration.SettingsPropertyValue(New Configuration.SettingsProperty("DatabaseConnectionString") With {.PropertyType = GetType(String), .SerializeAs = Configuration.SettingsSerializeAs.String}) With {.PropertyValue = sConnection}
-            Dim colSettings As New Configuration.SettingsPropertyValueCollection()
-            colSettings.Add(spConnection)
-            Call New Global.Jallavik.Macchine.Datasets.clRegistrySettingsProvider().SetPropertyValues(New Configuration.SettingsContext(), colSettings)
-            Assert.True(Call_("proConnect"))
-            Assert.True(Call_("proInitGlobalConfig"))
-            app.GenerateStats()
-            Assert.True(app.RunUpdates())
+            Dim app As CEMApp = StartBehindTheCheck(sConnection)
             Dim iStep As Integer = 0, dtEnd As Date = Now.AddSeconds(120)
             Dim tim As New System.Windows.Forms.Timer With {.Interval = 1000}
             Dim inv As New Control()

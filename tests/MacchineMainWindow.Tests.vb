@@ -21,27 +21,10 @@ Namespace Jallavik.Tests
         ''' </summary>
         <Fact>
         Public Sub NewCompanyFromTheMainWindowIsSavedAndListedInTheArchive()
-            Dim root As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-            While Not IO.File.Exists(IO.Path.Combine(root.FullName, "stubs", "SqlServer", "bin", "Debug", "SqlServerStandIn.exe"))
-                root = root.Parent
-            End While
-            Dim folder As String = NewTempFolder("tMainWindow")
-            Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-            l.Start()
-            Dim port As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-            l.Stop()
-            Dim args As String = String.Format("""{0}"" --port {1} --db ""{2}"" --schema ""{3}""",
-                                               IO.Path.Combine(root.FullName, "stubs", "SqlServer", "bin", "Debug", "SqlServerStandIn.exe"), port,
-                                               IO.Path.Combine(folder, "cem.sqlite"), IO.Path.Combine(root.FullName, "005_JallavikMacchineCore", "src", "Resources", "cemfu.sql"))
-            Dim cs As String = String.Format("Data Source=127.0.0.1,{0};Initial Catalog=cemfu;User ID=cem;Password=cem", port)
-
             ' The program runs in an application domain of its own: its statics (BaseApp.Current, the current user,
             ' the window manager) are not the other tests'.
-            Dim domain As AppDomain = AppDomain.CreateDomain("CEM", Nothing, AppDomain.CurrentDomain.SetupInformation)
-            Using server As Process = Process.Start(New ProcessStartInfo("mono", args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .CreateNoWindow = True})
-                Try
-                    Do : Loop Until server.StandardOutput.ReadLine().Contains("listening")
-                    Dim run As MainWindowRun = CType(domain.CreateInstanceAndUnwrap(GetType(MainWindowRun).Assembly.FullName, GetType(MainWindowRun).FullName), MainWindowRun)
+            RunBehindTheCheck(Of MainWindowRun, Boolean)("tMainWindow", False,
+                Function(run, cs, gMacchina)
                     Dim archive As String() = run.NewCompany(cs, "Officine Rossi")
 
                     Assert.Contains("Officine Rossi", archive)
@@ -62,11 +45,8 @@ Namespace Jallavik.Tests
                             Assert.Equal(1, CInt(cmd.ExecuteScalar()))
                         End Using
                     End Using
-                Finally
-                    If Not server.HasExited Then server.Kill()
-                    ' The domain is left loaded: unloading it with the program's threads stopped Mono's test runner.
-                End Try
-            End Using
+                    Return True
+                End Function)
         End Sub
 
     End Class
@@ -76,40 +56,16 @@ Namespace Jallavik.Tests
     ''' and after the licence check (proActivation is left out), and works its main window as a user would.
     ''' </summary>
     Public Class MainWindowRun
-        Inherits MarshalByRefObject
+        Inherits MachineProgramRun
 
         ''' <summary>
         ''' Starts the program on the database of the connection string, clicks File > New > Company, types the name
         ''' in the property window and confirms it; returns the texts of the archive's nodes that follow.
         ''' </summary>
         Public Function NewCompany(ByVal sConnection As String, ByVal sName As String) As String()
-            Dim app As CEMApp = CType(BaseApp.Current(GetType(CEMApp)), CEMApp)
-            Dim tApp As Type = GetType(CEMApp)
-            Dim Call_ = Function(sMethod As String) CBool(tApp.GetMethod(sMethod, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public, Nothing, Type.EmptyTypes, Nothing).Invoke(app, Nothing))
             Dim lisNodes As New List(Of String)
             lisDirectives.Clear()
-
-            app.Start(New String() {})
-            app.ShowSplashScreen = False
-            ' What StartWindowsFormApplication sets before its steps.
-            app.EventMan.UseFrameworkUsers = True
-            clAutorizzazioneUtente.GruppoOperazioniMassimo = 2
-            app.PublicName = "CEM4"
-            Global.Jallavik.Framework.UI.HtmlRenderer.BaseHtmlRenderingHelper.SetCurrent(GetType(Global.Jallavik.Macchine.Core.UI.HtmlRenderer.CEMHtmlRenderingHelper))
-            Assert.True(Call_("proInit"))
-            ' The connection as the program's connection window saves it, which proConnect reads back.
-            app.ConnectionMan.DatabaseType = CType(900, Global.Jallavik.Framework.Data.enDBMSTypes)
-            app.ConnectionMan.MyConnection.ConnectionString = sConnection
-            app.ConnectionMan.SaveToRegistry()
-            ' The data sets' table adapters read it through their settings provider.
-            Dim spConnection As New Configuration.SettingsPropertyValue(New Configuration.SettingsProperty("DatabaseConnectionString") With {.PropertyType = GetType(String), .SerializeAs = Configuration.SettingsSerializeAs.String}) With {.PropertyValue = sConnection}
-            Dim colSettings As New Configuration.SettingsPropertyValueCollection()
-            colSettings.Add(spConnection)
-            Call New Global.Jallavik.Macchine.Datasets.clRegistrySettingsProvider().SetPropertyValues(New Configuration.SettingsContext(), colSettings)
-            Assert.True(Call_("proConnect"))
-            Assert.True(Call_("proInitGlobalConfig"))
-            app.GenerateStats()
-            Assert.True(app.RunUpdates())
+            Dim app As CEMApp = StartBehindTheCheck(sConnection)
             ' The steps run from a timer, outside its tick (Mono does not fire a timer again while its tick runs),
             ' so that they also run inside the login's and the property window's own loops.
             Dim iStep As Integer = 0, dtEnd As Date = Now.AddSeconds(120)

@@ -19,7 +19,7 @@ Namespace Jallavik.Tests
         ''' </summary>
         <Fact>
         Public Sub ACEPlateTypedAndSavedIsThereWhenItIsOpenedAgain()
-            Dim result As String() = RunBehindTheCheck("tMC2Plate", Function(run, cs, gMacchina) run.TypePlateAndReopen(cs, gMacchina, "Pressa idraulica 400 t", "Mario Rossi"))
+            Dim result As String() = RunBehindTheCheck(Of MoreDocumentsRun, String())("tMC2Plate", True, Function(run, cs, gMacchina) run.TypePlateAndReopen(cs, gMacchina, "Pressa idraulica 400 t", "Mario Rossi"))
             Assert.Equal(New String() {"Pressa idraulica 400 t", "Mario Rossi", "MAC-01"}, result)
         End Sub
 
@@ -29,60 +29,12 @@ Namespace Jallavik.Tests
         ''' </summary>
         <Fact>
         Public Sub ANewDocumentWithoutItsCodeIsRefusedAndWithItIsSaved()
-            Dim result As String() = RunBehindTheCheck("tFTRequired", Function(run, cs, gMacchina) run.NewPlateWithoutAndWithCode(cs, gMacchina, "MC2-002"))
+            Dim result As String() = RunBehindTheCheck(Of MoreDocumentsRun, String())("tFTRequired", True, Function(run, cs, gMacchina) run.NewPlateWithoutAndWithCode(cs, gMacchina, "MC2-002"))
             Assert.Equal(2, result.Length)
             Assert.StartsWith("12360 ", result(0))
             Assert.Contains("Indicare il codice del fascicolo tecnico.", result(0))
             Assert.Equal("MC2-002", result(1))
         End Sub
-
-        ''' <summary>
-        ''' Starts the SQL Server stand-in on a new database with a company, its project and a machine on 2006/42/CE,
-        ''' and runs the job in an application domain of its own (the program's statics are not the other tests').
-        ''' </summary>
-        Private Shared Function RunBehindTheCheck(ByVal sFolder As String, ByVal job As Func(Of MoreDocumentsRun, String, Guid, String())) As String()
-            Dim root As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-            While Not IO.File.Exists(IO.Path.Combine(root.FullName, "stubs", "SqlServer", "bin", "Debug", "SqlServerStandIn.exe"))
-                root = root.Parent
-            End While
-            Dim folder As String = NewTempFolder(sFolder)
-            Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-            l.Start()
-            Dim port As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-            l.Stop()
-            Dim args As String = String.Format("""{0}"" --port {1} --db ""{2}"" --schema ""{3}""",
-                                               IO.Path.Combine(root.FullName, "stubs", "SqlServer", "bin", "Debug", "SqlServerStandIn.exe"), port,
-                                               IO.Path.Combine(folder, "cem.sqlite"), IO.Path.Combine(root.FullName, "005_JallavikMacchineCore", "src", "Resources", "cemfu.sql"))
-            Dim cs As String = String.Format("Data Source=127.0.0.1,{0};Initial Catalog=cemfu;User ID=cem;Password=cem", port)
-            Dim gMacchina As Guid = Guid.NewGuid()
-
-            Dim domain As AppDomain = AppDomain.CreateDomain(sFolder, Nothing, AppDomain.CurrentDomain.SetupInformation)
-            Using server As Process = Process.Start(New ProcessStartInfo("mono", args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .CreateNoWindow = True})
-                Try
-                    Do : Loop Until server.StandardOutput.ReadLine().Contains("listening")
-                    Using cn As New SqlClient.SqlConnection(cs)
-                        cn.Open()
-                        Dim gAzienda As Guid = Guid.NewGuid(), gProgetto As Guid = Guid.NewGuid()
-                        For Each sql As String In {"INSERT INTO Azienda (GUID, RagioneSociale, Stato) VALUES (@a, 'Officine Rossi', 'CRE')",
-                                                   "INSERT INTO Progetto (GUID, GUIDP_Azienda, CI, Stato) VALUES (@p, @a, 'PRJ-01', 'CRE')",
-                                                   "INSERT INTO Macchina (GUID, GUIDP_Progetto, CI, Stato, GUIDDirettiva, GUID_SchemaVR) VALUES (@m, @p, 'MAC-01', 'CRE', @d, @s)"}
-                            Using cmd As New SqlClient.SqlCommand(sql, cn)
-                                cmd.Parameters.AddWithValue("@a", gAzienda)
-                                cmd.Parameters.AddWithValue("@p", gProgetto)
-                                cmd.Parameters.AddWithValue("@m", gMacchina)
-                                cmd.Parameters.AddWithValue("@d", New Guid("e4dec147-5484-4515-8c5a-f87bd4d7ea0d"))
-                                cmd.Parameters.AddWithValue("@s", New Guid("e0bfb465-461a-43ef-ba58-8bd838cdc10e"))
-                                cmd.ExecuteNonQuery()
-                            End Using
-                        Next
-                    End Using
-                    Dim run As MoreDocumentsRun = CType(domain.CreateInstanceAndUnwrap(GetType(MoreDocumentsRun).Assembly.FullName, GetType(MoreDocumentsRun).FullName), MoreDocumentsRun)
-                    Return job(run, cs, gMacchina)
-                Finally
-                    If Not server.HasExited Then server.Kill()
-                End Try
-            End Using
-        End Function
     End Class
 
     ''' <summary>
@@ -91,7 +43,7 @@ Namespace Jallavik.Tests
     ''' window from a timer while the program's own loop runs.
     ''' </summary>
     Public Class MoreDocumentsRun
-        Inherits MarshalByRefObject
+        Inherits MachineProgramRun
 
         ''' <summary>
         ''' Opens the machine's MC2 as the archive does, types the plate data (Documento) and the signer
@@ -99,46 +51,18 @@ Namespace Jallavik.Tests
         ''' machine code on its Macchina page.
         ''' </summary>
         Public Function TypePlateAndReopen(ByVal sConnection As String, ByVal gMacchina As Guid, ByVal sDati As String, ByVal sFirma As String) As String()
-            Dim lisResult As New List(Of String)
-            Dim gMC As Guid = Guid.Empty
-            Dim Open_ = Sub() Global.Jallavik.Macchine.Core.WinManager.WinManager.Current.Open(New Global.Jallavik.Framework.UI.FormManager.Events.OpenDocFormEventArgs("DOCFTMC", gMC))
-            Dim iStep As Integer = 0
-            RunProgram(sConnection,
-                Function(ds As cemfuDataSet, frmMain As Form) As Boolean
-                    Dim frmDoc As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "frmDocMC" AndAlso f.Visible)
-                    Select Case iStep
-                        Case 0
-                            iStep = 1
-                            Assert.True(Global.Jallavik.Macchine.App.DataObjectFactoryAssistant.Instance("cemfu.sqlclient").GenerateDefaultFT(ds, gMacchina))
-                            gMC = ds.FascicoloTecnico.First(Function(r) Not r.IsTipoNull AndAlso r.Tipo = "MC2").GUID
-                            Open_()
-                        Case 1, 4
-                            If frmDoc Is Nothing Then Return False
-                            Dim txtDati As Control = frmDoc.Controls.Find("txtFascicoloTecnicoDS", True).First()
-                            Dim txtFirma As Control = frmDoc.Controls.Find("txtFirma", True).First()
-                            If iStep = 4 Then
-                                lisResult.AddRange({txtDati.Text, txtFirma.Text, frmDoc.Controls.Find("txtCI", True).First().Text})
-                                Return True
-                            End If
-                            iStep = 2
-                            txtDati.Focus()
-                            txtDati.Text = sDati
-                            ' The signer is on the Fabbricante page, as a user reaches it.
-                            CType(frmDoc.Controls.Find("T1", True).First(), TabControl).SelectedIndex = 1
-                            txtFirma.Focus()
-                            txtFirma.Text = sFirma
-                            ToolStripItemNamed(frmMain, "tbrSave").PerformClick()
-                        Case 2
-                            iStep = 3
-                            frmDoc.Close()
-                        Case 3
-                            If frmDoc IsNot Nothing Then Return False
-                            iStep = 4
-                            Open_()
-                    End Select
-                    Return False
-                End Function)
-            Return lisResult.ToArray()
+            Return TypeSaveReopen(sConnection, gMacchina, "MC2", "DOCFTMC", "frmDocMC",
+                Sub(frmDoc)
+                    Dim txtDati As Control = frmDoc.Controls.Find("txtFascicoloTecnicoDS", True).First()
+                    Dim txtFirma As Control = frmDoc.Controls.Find("txtFirma", True).First()
+                    txtDati.Focus()
+                    txtDati.Text = sDati
+                    ' The signer is on the Fabbricante page, as a user reaches it.
+                    CType(frmDoc.Controls.Find("T1", True).First(), TabControl).SelectedIndex = 1
+                    txtFirma.Focus()
+                    txtFirma.Text = sFirma
+                End Sub,
+                Function(frmDoc) (From sName In {"txtFascicoloTecnicoDS", "txtFirma", "txtCI"} Select frmDoc.Controls.Find(sName, True).First().Text).ToArray())
         End Function
 
         ''' <summary>
@@ -185,91 +109,6 @@ Namespace Jallavik.Tests
                     Return False
                 End Function)
             Return lisResult.ToArray()
-        End Function
-
-        ''' <summary>
-        ''' The program's start steps before and after the licence check on that database; once the main window is
-        ''' up, jobStep is called every second with the data set the risk assessment schemas were synchronised into,
-        ''' until it returns True or 150 s have passed; then the windows are closed and the loop ends.
-        ''' </summary>
-        Private Sub RunProgram(ByVal sConnection As String, ByVal jobStep As Func(Of cemfuDataSet, Form, Boolean))
-            Dim app As Global.Jallavik.Macchine.App.CEMApp = CType(BaseApp.Current(GetType(Global.Jallavik.Macchine.App.CEMApp)), Global.Jallavik.Macchine.App.CEMApp)
-            Dim tApp As Type = GetType(Global.Jallavik.Macchine.App.CEMApp)
-            Dim Call_ = Function(sMethod As String) CBool(tApp.GetMethod(sMethod, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public, Nothing, Type.EmptyTypes, Nothing).Invoke(app, Nothing))
-
-            app.Start(New String() {})
-            app.ShowSplashScreen = False
-            app.EventMan.UseFrameworkUsers = True
-            Global.Jallavik.Framework.Users.clAutorizzazioneUtente.GruppoOperazioniMassimo = 2
-            app.PublicName = "CEM4"
-            Global.Jallavik.Framework.UI.HtmlRenderer.BaseHtmlRenderingHelper.SetCurrent(GetType(Global.Jallavik.Macchine.Core.UI.HtmlRenderer.CEMHtmlRenderingHelper))
-            Assert.True(Call_("proInit"))
-            app.ConnectionMan.DatabaseType = CType(900, Global.Jallavik.Framework.Data.enDBMSTypes)
-            app.ConnectionMan.MyConnection.ConnectionString = sConnection
-            app.ConnectionMan.SaveToRegistry()
-            Dim spConnection As New Configuration.SettingsPropertyValue(New Configuration.SettingsProperty("DatabaseConnectionString") With {.PropertyType = GetType(String), .SerializeAs = Configuration.SettingsSerializeAs.String}) With {.PropertyValue = sConnection}
-            Dim colSettings As New Configuration.SettingsPropertyValueCollection()
-            colSettings.Add(spConnection)
-            Call New Global.Jallavik.Macchine.Datasets.clRegistrySettingsProvider().SetPropertyValues(New Configuration.SettingsContext(), colSettings)
-            Assert.True(Call_("proConnect"))
-            Assert.True(Call_("proInitGlobalConfig"))
-            app.GenerateStats()
-            Assert.True(app.RunUpdates())
-
-            Dim ds As cemfuDataSet = Nothing
-            Dim boDone As Boolean = False, dtEnd As Date = Now.AddSeconds(150)
-            Dim tim As New Timer With {.Interval = 1000}
-            Dim inv As New Control()
-            inv.CreateControl()
-            AddHandler tim.Tick,
-                Sub()
-                    inv.BeginInvoke(CType(
-                        Sub()
-                            Dim frmMain As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is Global.Jallavik.Macchine.App.mdiMain)
-                            ' A new database asks for the company's data at the login (11690): not now; and to move the
-                            ' company to the directive in force (11691): yes.
-                            For Each dlg As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso f.Visible AndAlso (f.Text.StartsWith("11690 ") OrElse f.Text.StartsWith("11691 "))).ToList()
-                                CType(dlg.Controls.Find(If(dlg.Text.StartsWith("11691 "), "buButton0", "buButton1"), True).First(), Button).PerformClick()
-                            Next
-                            If frmMain Is Nothing OrElse Not frmMain.Visible OrElse boDone Then Return
-                            If ds Is Nothing Then
-                                Dim fm As Global.Jallavik.Framework.UI.FormManager.FormManager = Global.Jallavik.Macchine.Core.WinManager.WinManager.Current
-                                For Each sKey As String In fm.FormTypes.Where(Function(kv) kv.Value.Assembly.GetName().Name.StartsWith("JallavikADR")).Select(Function(kv) kv.Key).ToList()
-                                    fm.FormTypes.Remove(sKey)
-                                Next
-                                fm.AddFormType(GetType(frmDocVRVR2).Assembly)
-                                ds = New cemfuDataSet()
-                                Assert.True(Global.Jallavik.Macchine.App.DataObjectFactoryAssistant.Instance("cemfu.sqlclient").SyncSchemi(ds))
-                            End If
-                            If jobStep(ds, frmMain) OrElse Now > dtEnd Then
-                                boDone = True
-                                tim.Stop()
-                                For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot frmMain).ToList()
-                                    f.Close()
-                                Next
-                                frmMain.Close()
-                            End If
-                        End Sub, MethodInvoker))
-                End Sub
-            tim.Start()
-            Assert.True(app.Login())
-            app.WindowsFormApplicationLoop()
-            tim.Dispose()
-        End Sub
-
-        Private Shared Function AllControls(ByVal ctl As Control) As IEnumerable(Of Control)
-            Return ctl.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
-        End Function
-
-        ''' <summary>The item of that name on the bars of the window (at any depth of its controls), first level.</summary>
-        Private Shared Function ToolStripItemNamed(ByVal ctl As Control, ByVal sName As String) As ToolStripItem
-            For Each c As Control In AllControls(ctl)
-                If TypeOf c Is ToolStrip Then
-                    Dim itm As ToolStripItem = CType(c, ToolStrip).Items.Cast(Of ToolStripItem)().FirstOrDefault(Function(i) i.Name = sName)
-                    If itm IsNot Nothing Then Return itm
-                End If
-            Next
-            Return Nothing
         End Function
     End Class
 

@@ -18,46 +18,10 @@ Namespace Jallavik.Tests
         ''' </summary>
         <Fact>
         Public Sub TheMachineLimitsTypedAndSavedAreThereWhenTheyAreOpenedAgain()
-            Dim root As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-            While Not IO.File.Exists(IO.Path.Combine(root.FullName, "stubs", "SqlServer", "bin", "Debug", "SqlServerStandIn.exe"))
-                root = root.Parent
-            End While
-            Dim folder As String = NewTempFolder("tLMLimits")
-            Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-            l.Start()
-            Dim port As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-            l.Stop()
-            Dim args As String = String.Format("""{0}"" --port {1} --db ""{2}"" --schema ""{3}""",
-                                               IO.Path.Combine(root.FullName, "stubs", "SqlServer", "bin", "Debug", "SqlServerStandIn.exe"), port,
-                                               IO.Path.Combine(folder, "cem.sqlite"), IO.Path.Combine(root.FullName, "005_JallavikMacchineCore", "src", "Resources", "cemfu.sql"))
-            Dim cs As String = String.Format("Data Source=127.0.0.1,{0};Initial Catalog=cemfu;User ID=cem;Password=cem", port)
-            Dim gMacchina As Guid = Guid.NewGuid()
             Dim limits As String() = {"Uso solo in officina", "Area di tre metri per due", "Vita di dieci anni", "Nessun altro limite"}
-
-            Dim domain As AppDomain = AppDomain.CreateDomain("CEMLMLimits", Nothing, AppDomain.CurrentDomain.SetupInformation)
-            Using server As Process = Process.Start(New ProcessStartInfo("mono", args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .CreateNoWindow = True})
-                Try
-                    Do : Loop Until server.StandardOutput.ReadLine().Contains("listening")
-                    Using cn As New SqlClient.SqlConnection(cs)
-                        cn.Open()
-                        Dim gAzienda As Guid = Guid.NewGuid(), gProgetto As Guid = Guid.NewGuid()
-                        For Each sql As String In {"INSERT INTO Azienda (GUID, RagioneSociale, Stato) VALUES (@a, 'Officine Rossi', 'CRE')",
-                                                   "INSERT INTO Progetto (GUID, GUIDP_Azienda, CI, Stato) VALUES (@p, @a, 'PRJ-01', 'CRE')",
-                                                   "INSERT INTO Macchina (GUID, GUIDP_Progetto, CI, Stato, GUIDDirettiva, GUID_SchemaVR) VALUES (@m, @p, 'MAC-01', 'CRE', @d, @s)"}
-                            Using cmd As New SqlClient.SqlCommand(sql, cn)
-                                cmd.Parameters.AddWithValue("@a", gAzienda)
-                                cmd.Parameters.AddWithValue("@p", gProgetto)
-                                cmd.Parameters.AddWithValue("@m", gMacchina)
-                                cmd.Parameters.AddWithValue("@d", New Guid("e4dec147-5484-4515-8c5a-f87bd4d7ea0d"))
-                                cmd.Parameters.AddWithValue("@s", New Guid("e0bfb465-461a-43ef-ba58-8bd838cdc10e"))
-                                cmd.ExecuteNonQuery()
-                            End Using
-                        Next
-                    End Using
-                    Dim run As LimitsRun = CType(domain.CreateInstanceAndUnwrap(GetType(LimitsRun).Assembly.FullName, GetType(LimitsRun).FullName), LimitsRun)
-                    Dim shown As String() = run.TypeLimitsAndReopen(cs, gMacchina, limits)
-
-                    Assert.Equal(limits, shown)
+            RunBehindTheCheck(Of LimitsRun, Boolean)("tLMLimits", True,
+                Function(run, cs, gMacchina)
+                    Assert.Equal(limits, run.TypeLimitsAndReopen(cs, gMacchina, limits))
                     Using cn As New SqlClient.SqlConnection(cs)
                         cn.Open()
                         Using cmd As New SqlClient.SqlCommand("SELECT LimitiUso, LimitiSpazio, LimitiTempo, AltriLimiti FROM docFTLM WHERE GUID IN (SELECT GUID FROM FascicoloTecnico WHERE GUIDP_Macchina = @m)", cn)
@@ -70,134 +34,31 @@ Namespace Jallavik.Tests
                             End Using
                         End Using
                     End Using
-                Finally
-                    If Not server.HasExited Then server.Kill()
-                End Try
-            End Using
+                    Return True
+                End Function)
         End Sub
     End Class
 
-    ''' <summary>
-    ''' Runs the machinery program behind the licence check in its own application domain (as DocumentsRun does) and
-    ''' works its machine limits window there.
-    ''' </summary>
+    ''' <summary>Works the machine limits window of the program run behind the licence check.</summary>
     Public Class LimitsRun
-        Inherits MarshalByRefObject
+        Inherits MachineProgramRun
 
         ''' <summary>
-        ''' Starts the program on the database of the connection string with the steps before and after the licence
-        ''' check, has it build the machine's technical file, opens its LM2 as the archive does, types the four limits,
-        ''' saves, closes and opens it again; returns the four limits shown in the reopened window.
+        ''' Opens the machine's LM2 as the archive does, types the four limits, saves, closes and opens it again;
+        ''' returns the four limits shown in the reopened window.
         ''' </summary>
         Public Function TypeLimitsAndReopen(ByVal sConnection As String, ByVal gMacchina As Guid, ByVal sLimiti As String()) As String()
-            Dim app As Global.Jallavik.Macchine.App.CEMApp = CType(BaseApp.Current(GetType(Global.Jallavik.Macchine.App.CEMApp)), Global.Jallavik.Macchine.App.CEMApp)
-            Dim tApp As Type = GetType(Global.Jallavik.Macchine.App.CEMApp)
-            Dim Call_ = Function(sMethod As String) CBool(tApp.GetMethod(sMethod, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public, Nothing, Type.EmptyTypes, Nothing).Invoke(app, Nothing))
-            Dim sResult As String() = Nothing
-
-            app.Start(New String() {})
-            app.ShowSplashScreen = False
-            app.EventMan.UseFrameworkUsers = True
-            Global.Jallavik.Framework.Users.clAutorizzazioneUtente.GruppoOperazioniMassimo = 2
-            app.PublicName = "CEM4"
-            Global.Jallavik.Framework.UI.HtmlRenderer.BaseHtmlRenderingHelper.SetCurrent(GetType(Global.Jallavik.Macchine.Core.UI.HtmlRenderer.CEMHtmlRenderingHelper))
-            Assert.True(Call_("proInit"))
-            app.ConnectionMan.DatabaseType = CType(900, Global.Jallavik.Framework.Data.enDBMSTypes)
-            app.ConnectionMan.MyConnection.ConnectionString = sConnection
-            app.ConnectionMan.SaveToRegistry()
-            Dim spConnection As New Configuration.SettingsPropertyValue(New Configuration.SettingsProperty("DatabaseConnectionString") With {.PropertyType = GetType(String), .SerializeAs = Configuration.SettingsSerializeAs.String}) With {.PropertyValue = sConnection}
-            Dim colSettings As New Configuration.SettingsPropertyValueCollection()
-            colSettings.Add(spConnection)
-            Call New Global.Jallavik.Macchine.Datasets.clRegistrySettingsProvider().SetPropertyValues(New Configuration.SettingsContext(), colSettings)
-            Assert.True(Call_("proConnect"))
-            Assert.True(Call_("proInitGlobalConfig"))
-            app.GenerateStats()
-            Assert.True(app.RunUpdates())
-
-            Dim gLM As Guid = Guid.Empty
-            Dim Open_ = Sub() Global.Jallavik.Macchine.Core.WinManager.WinManager.Current.Open(New Global.Jallavik.Framework.UI.FormManager.Events.OpenDocFormEventArgs("DOCFTLM", gLM))
             ' The four limits' text boxes (the rich text boxes inside the window's four rtfEditors).
             Dim Boxes_ = Function(frm As Form) AllControls(frm).Where(Function(c) c.GetType().Name = "ExtendedRichTextBox").ToList()
-            Dim iStep As Integer = 0, dtEnd As Date = Now.AddSeconds(150)
-            Dim tim As New Timer With {.Interval = 1000}
-            Dim inv As New Control()
-            inv.CreateControl()
-            AddHandler tim.Tick,
-                Sub()
-                    inv.BeginInvoke(CType(
-                        Sub()
-                            Dim frmMain As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is Global.Jallavik.Macchine.App.mdiMain)
-                            Dim frmDoc As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is frmDocLM AndAlso f.Visible)
-                            ' A new database asks for the company's data at the login (11690): not now; and to move the
-                            ' company to the directive in force (11691): yes.
-                            For Each dlg As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso f.Visible AndAlso (f.Text.StartsWith("11690 ") OrElse f.Text.StartsWith("11691 "))).ToList()
-                                CType(dlg.Controls.Find(If(dlg.Text.StartsWith("11691 "), "buButton0", "buButton1"), True).First(), Button).PerformClick()
-                            Next
-                            If frmMain Is Nothing OrElse Not frmMain.Visible Then Return
-                            If Now > dtEnd Then iStep = 9
-                            Select Case iStep
-                                Case 0
-                                    iStep = 1
-                                    Dim fm As Global.Jallavik.Framework.UI.FormManager.FormManager = Global.Jallavik.Macchine.Core.WinManager.WinManager.Current
-                                    For Each sKey As String In fm.FormTypes.Where(Function(kv) kv.Value.Assembly.GetName().Name.StartsWith("JallavikADR")).Select(Function(kv) kv.Key).ToList()
-                                        fm.FormTypes.Remove(sKey)
-                                    Next
-                                    fm.AddFormType(GetType(frmDocLM).Assembly)
-                                    ' What the machine's property window does once a new machine is saved.
-                                    Dim ds As New cemfuDataSet()
-                                    Dim dfa As Global.Jallavik.Macchine.App.DataObjectFactoryAssistant = Global.Jallavik.Macchine.App.DataObjectFactoryAssistant.Instance("cemfu.sqlclient")
-                                    Assert.True(dfa.SyncSchemi(ds))
-                                    Assert.True(dfa.GenerateDefaultFT(ds, gMacchina))
-                                    gLM = ds.FascicoloTecnico.First(Function(r) Not r.IsTipoNull AndAlso r.Tipo = "LM2").GUID
-                                    Open_()
-                                Case 1, 4
-                                    If frmDoc Is Nothing Then Return
-                                    Dim lisBoxes As List(Of Control) = Boxes_(frmDoc)
-                                    If iStep = 4 Then
-                                        sResult = lisBoxes.Select(Function(c) c.Text.Trim()).ToArray()
-                                        iStep = 9
-                                        Return
-                                    End If
-                                    iStep = 2
-                                    For i As Integer = 0 To lisBoxes.Count - 1
-                                        lisBoxes(i).Focus()
-                                        lisBoxes(i).Text = sLimiti(i)
-                                    Next
-                                    ToolStripItemNamed(frmMain, "tbrSave").PerformClick()
-                                Case 2
-                                    iStep = 3
-                                    frmDoc.Close()
-                                Case 3
-                                    If frmDoc IsNot Nothing Then Return
-                                    iStep = 4
-                                    Open_()
-                                Case 9
-                                    tim.Stop()
-                                    If frmDoc IsNot Nothing Then frmDoc.Close()
-                                    frmMain.Close()
-                            End Select
-                        End Sub, MethodInvoker))
-                End Sub
-            tim.Start()
-            Assert.True(app.Login())
-            app.WindowsFormApplicationLoop()
-            tim.Dispose()
-            Return sResult
-        End Function
-
-        Private Shared Function AllControls(ByVal ctl As Control) As IEnumerable(Of Control)
-            Return ctl.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
-        End Function
-
-        ''' <summary>The item of that name on the bars of the window (at any depth of its controls), first level.</summary>
-        Private Shared Function ToolStripItemNamed(ByVal ctl As Control, ByVal sName As String) As ToolStripItem
-            For Each c As Control In AllControls(ctl)
-                If TypeOf c Is ToolStrip Then
-                    Dim itm As ToolStripItem = CType(c, ToolStrip).Items.Cast(Of ToolStripItem)().FirstOrDefault(Function(i) i.Name = sName)
-                    If itm IsNot Nothing Then Return itm
-                End If
-            Next
-            Return Nothing
+            Return TypeSaveReopen(sConnection, gMacchina, "LM2", "DOCFTLM", GetType(frmDocLM).Name,
+                Sub(frmDoc)
+                    Dim lisBoxes As List(Of Control) = Boxes_(frmDoc)
+                    For i As Integer = 0 To lisBoxes.Count - 1
+                        lisBoxes(i).Focus()
+                        lisBoxes(i).Text = sLimiti(i)
+                    Next
+                End Sub,
+                Function(frmDoc) Boxes_(frmDoc).Select(Function(c) c.Text.Trim()).ToArray())
         End Function
     End Class
 
