@@ -1,0 +1,115 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+Imports Jallavik.Framework.App
+Imports Jallavik.Macchine.Datasets
+Imports Jallavik.Macchine.Forms
+
+Namespace Jallavik.Tests
+
+    ''' <summary>
+    ''' More of the machinery program's technical-file documents, behind the licence check as MacchineDocumentsTests
+    ''' begins: the CE plate (MC2) and the properties window of a new document.
+    ''' </summary>
+    Public Class MachineDocumentsMoreTests
+
+        ''' <summary>
+        ''' A machine's CE plate (MC2, as the archive opens it) with its plate data and signer typed and saved; the
+        ''' window closed and opened again shows them, and its machine page shows the machine it belongs to.
+        ''' </summary>
+        <Fact>
+        Public Sub ACEPlateTypedAndSavedIsThereWhenItIsOpenedAgain()
+            Dim result As String() = RunBehindTheCheck(Of MoreDocumentsRun, String())("tMC2Plate", True, Function(run, cs, gMacchina) run.TypePlateAndReopen(cs, gMacchina, "Pressa idraulica 400 t", "Mario Rossi"))
+            Assert.Equal(New String() {"Pressa idraulica 400 t", "Mario Rossi", "MAC-01"}, result)
+        End Sub
+
+        ''' <summary>
+        ''' A new CE plate added to a machine's technical file (the archive's Aggiungi targa) with its code left empty
+        ''' is refused with the program's message 12360 naming the code; with a code it is saved.
+        ''' </summary>
+        <Fact>
+        Public Sub ANewDocumentWithoutItsCodeIsRefusedAndWithItIsSaved()
+            Dim result As String() = RunBehindTheCheck(Of MoreDocumentsRun, String())("tFTRequired", True, Function(run, cs, gMacchina) run.NewPlateWithoutAndWithCode(cs, gMacchina, "MC2-002"))
+            Assert.Equal(2, result.Length)
+            Assert.StartsWith("12360 ", result(0))
+            Assert.Contains("Indicare il codice del fascicolo tecnico.", result(0))
+            Assert.Equal("MC2-002", result(1))
+        End Sub
+    End Class
+
+    ''' <summary>
+    ''' Runs the machinery program's start steps before and after the licence check (never the check) in its own
+    ''' application domain, has it build the machine's technical file as the machine's window does, and works one
+    ''' window from a timer while the program's own loop runs.
+    ''' </summary>
+    Public Class MoreDocumentsRun
+        Inherits MachineProgramRun
+
+        ''' <summary>
+        ''' Opens the machine's MC2 as the archive does, types the plate data (Documento) and the signer
+        ''' (Fabbricante), saves, closes and opens it again; returns the plate data and signer shown then and the
+        ''' machine code on its Macchina page.
+        ''' </summary>
+        Public Function TypePlateAndReopen(ByVal sConnection As String, ByVal gMacchina As Guid, ByVal sDati As String, ByVal sFirma As String) As String()
+            Return TypeSaveReopen(sConnection, gMacchina, "MC2", "DOCFTMC", "frmDocMC",
+                Sub(frmDoc)
+                    Dim txtDati As Control = frmDoc.Controls.Find("txtFascicoloTecnicoDS", True).First()
+                    Dim txtFirma As Control = frmDoc.Controls.Find("txtFirma", True).First()
+                    txtDati.Focus()
+                    txtDati.Text = sDati
+                    ' The signer is on the Fabbricante page, as a user reaches it.
+                    CType(frmDoc.Controls.Find("T1", True).First(), TabControl).SelectedIndex = 1
+                    txtFirma.Focus()
+                    txtFirma.Text = sFirma
+                End Sub,
+                Function(frmDoc) (From sName In {"txtFascicoloTecnicoDS", "txtFirma", "txtCI"} Select frmDoc.Controls.Find(sName, True).First().Text).ToArray())
+        End Function
+
+        ''' <summary>
+        ''' Opens the properties window of a new MC2 of the machine as the archive's Aggiungi targa does, empties
+        ''' its code and presses OK: returns the message shown (its title and text); then types the code, presses OK
+        ''' and returns the code of the MC2 row saved with it.
+        ''' </summary>
+        Public Function NewPlateWithoutAndWithCode(ByVal sConnection As String, ByVal gMacchina As Guid, ByVal sCI As String) As String()
+            Dim lisResult As New List(Of String)
+            Dim iStep As Integer = 0
+            RunProgram(sConnection,
+                Function(ds As cemfuDataSet, frmMain As Form) As Boolean
+                    Dim frmPro As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is frmProFascicoloTecnico AndAlso f.Visible)
+                    Dim frmMsg As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "frmMsgBox" AndAlso f.Visible)
+                    Select Case iStep
+                        Case 0
+                            iStep = 1
+                            Assert.True(Global.Jallavik.Macchine.App.DataObjectFactoryAssistant.Instance("cemfu.sqlclient").GenerateDefaultFT(ds, gMacchina))
+                            ' A modal window: the timer goes on firing in its loop, and the next steps work it.
+                            Global.Jallavik.Macchine.Core.WinManager.WinManager.Current.Open(New Global.Jallavik.Macchine.Core.WinManager.Events.OpenProFormConsumerEventArgs("FascicoloTecnico",
+                                New Dictionary(Of String, Object) From {{"GUIDP", gMacchina}, {"Tipo", "MC2"}}))
+                        Case 1, 3
+                            If frmPro Is Nothing OrElse frmMsg IsNot Nothing Then Return False
+                            Dim txtCI As Control = frmPro.Controls.Find("txtCI", True).First()
+                            txtCI.Focus()
+                            txtCI.Text = If(iStep = 1, String.Empty, sCI)
+                            iStep += 1
+                            CType(frmPro.Controls.Find("buOk", True).First(), Button).PerformClick()
+                        Case 2
+                            If frmMsg Is Nothing Then Return False
+                            iStep = 3
+                            lisResult.Add(frmMsg.Text & " " & frmMsg.Controls.Find("labPrompt", True).First().Text)
+                            CType(frmMsg.Controls.Find("buButton0", True).First(), Button).PerformClick()
+                        Case 4
+                            If frmPro IsNot Nothing Then Return False
+                            Using cn As New SqlClient.SqlConnection(sConnection), cmd As New SqlClient.SqlCommand("SELECT CI FROM FascicoloTecnico WHERE Tipo = 'MC2' AND GUIDP_Macchina = @m AND CI = @c", cn)
+                                cmd.Parameters.AddWithValue("@m", gMacchina)
+                                cmd.Parameters.AddWithValue("@c", sCI)
+                                cn.Open()
+                                lisResult.Add(CStr(cmd.ExecuteScalar()))
+                            End Using
+                            Return True
+                    End Select
+                    Return False
+                End Function)
+            Return lisResult.ToArray()
+        End Function
+    End Class
+
+End Namespace
