@@ -1622,13 +1622,13 @@ Public Class frmDocFT2
 
             ' The stack holds the chain of open ancestors for the next row. Each row goes
             ' under the nearest stacked node whose NodoDX is larger than its own. This only
-            ' works when the rows arrive in ascending NodoSX order.
+            ' works with the rows in ascending NodoSX order, as they are read here.
             Dim pilaNodi As New Stack(Of clNodoFT)()
 
             Dim ds As cemfuDataSet = DirectCast(Me.ConsumerDataSource, cemfuDataSet)
             Dim nNodo As clNodoFT = Nothing
             Dim boAdd As Boolean = False
-            For Each dr As cemfuDataSet.FascicoloTecnicoRow In ds.FascicoloTecnico.Rows
+            For Each dr As cemfuDataSet.FascicoloTecnicoRow In ds.FascicoloTecnico.Select(String.Empty, " NodoSX ASC, NodoDX ASC ")
                 nNodo = New clNodoFT
                 ' The node Name is the GUID string; ActivateWithParameters finds nodes by this
                 ' key.
