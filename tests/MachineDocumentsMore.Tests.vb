@@ -9,7 +9,7 @@ Namespace Jallavik.Tests
 
     ''' <summary>
     ''' More of the machinery program's technical-file documents, behind the licence check as MacchineDocumentsTests
-    ''' begins: the CE plate (MC2) and the properties window of a new document.
+    ''' begins: the CE plate (MC2), the properties window of a new document and an external document in the technical file window.
     ''' </summary>
     Public Class MachineDocumentsMoreTests
 
@@ -34,6 +34,17 @@ Namespace Jallavik.Tests
             Assert.StartsWith("12360 ", result(0))
             Assert.Contains("Indicare il codice del fascicolo tecnico.", result(0))
             Assert.Equal("MC2-002", result(1))
+        End Sub
+
+        ''' <summary>
+        ''' In the technical file window an external document added after Manuale d'uso (Aggiungi > Documento), given
+        ''' a code and a title and a PDF file attached (Allega > Documento PDF...), saved, is there with its file when
+        ''' the window is opened again; the machine's other documents keep their places (AR1 stays in its section).
+        ''' </summary>
+        <Fact>
+        Public Sub AnExternalDocumentAttachedToTheTechnicalFileIsThereWhenItIsOpenedAgain()
+            Dim result As String() = RunBehindTheCheck("tFTExternal", Function(run, cs, gMacchina) run.AttachExternalDocumentAndReopen(cs, gMacchina, "EXT-01", "Scheda tecnica motore"))
+            Assert.Equal(New String() {"EXT-01 - Scheda tecnica motore", "PDF", "Scheda_tecnica.pdf", "AR1-001/000001"}, result)
         End Sub
 
         ''' <summary>
@@ -135,6 +146,90 @@ Namespace Jallavik.Tests
                             If frmDoc IsNot Nothing Then Return False
                             iStep = 4
                             Open_()
+                    End Select
+                    Return False
+                End Function)
+            Return lisResult.ToArray()
+        End Function
+
+        ''' <summary>
+        ''' Opens the machine's technical file window as the archive does, adds a document after Manuale d'uso, types
+        ''' its code and title, attaches a PDF through the file dialog, saves, closes and opens the window again;
+        ''' returns the text of the document's node then, the type and file name of its attachment as saved, and the
+        ''' first document under the window's risk assessment section.
+        ''' </summary>
+        Public Function AttachExternalDocumentAndReopen(ByVal sConnection As String, ByVal gMacchina As Guid, ByVal sCI As String, ByVal sTitolo As String) As String()
+            Dim lisResult As New List(Of String)
+            Dim sFile As String = IO.Path.Combine(NewTempFolder("tFTExternalFile"), "Scheda_tecnica.pdf")
+            IO.File.WriteAllText(sFile, "%PDF-1.4" & vbLf & "1 0 obj<</Type/Catalog>>endobj" & vbLf & "trailer<</Root 1 0 R>>" & vbLf & "%%EOF" & vbLf)
+            Dim Open_ = Sub() Global.Jallavik.Macchine.Core.WinManager.WinManager.Current.Open(New Global.Jallavik.Framework.UI.FormManager.Events.OpenDocFormEventArgs("FascicoloTecnico", gMacchina))
+            Dim Node_ = Function(tv As TreeView, sText As String) As TreeNode
+                            Dim lisNodes As New List(Of TreeNode)(tv.Nodes.Cast(Of TreeNode)())
+                            For k As Integer = 0 To 200
+                                If k >= lisNodes.Count Then Exit For
+                                If lisNodes(k).Text.StartsWith(sText) Then Return lisNodes(k)
+                                lisNodes.AddRange(lisNodes(k).Nodes.Cast(Of TreeNode)())
+                            Next
+                            Return Nothing
+                        End Function
+            Dim iStep As Integer = 0
+            RunProgram(sConnection,
+                Function(ds As cemfuDataSet, frmMain As Form) As Boolean
+                    Dim frmDoc As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "frmDocFT2" AndAlso f.Visible)
+                    Dim tv As TreeView = If(frmDoc Is Nothing, Nothing, CType(frmDoc.Controls.Find("tvStruttura", True).First(), TreeView))
+                    Select Case iStep
+                        Case 0
+                            iStep = 1
+                            Assert.True(Global.Jallavik.Macchine.App.DataObjectFactoryAssistant.Instance("cemfu.sqlclient").GenerateDefaultFT(ds, gMacchina))
+                            Open_()
+                        Case 1
+                            If frmDoc Is Nothing Then Return False
+                            iStep = 2
+                            tv.SelectedNode = Node_(tv, "Manuale d'uso")
+                            Dim buAdd As ToolStripDropDownItem = CType(ToolStripItemNamed(frmDoc, "buTreeAdd"), ToolStripDropDownItem)
+                            buAdd.ShowDropDown()
+                            buAdd.DropDownItems("mnuAddUSRAfter").PerformClick()
+                        Case 2
+                            iStep = 3
+                            tv.SelectedNode = Node_(tv, "Nuovo documento")
+                            CType(ToolStripItemNamed(frmDoc, "txtCI"), ToolStripTextBox).Text = sCI
+                            CType(ToolStripItemNamed(frmDoc, "txtTitolo"), ToolStripTextBox).Text = sTitolo
+                            Dim buNew As ToolStripDropDownItem = CType(ToolStripItemNamed(frmDoc, "buResourceNew"), ToolStripDropDownItem)
+                            buNew.ShowDropDown()
+                            ' The file dialog is modal: the timer goes on firing in its loop, and the next step works it.
+                            buNew.DropDownItems("mnuAddResourcePDF").PerformClick()
+                        Case 3
+                            Dim dlg As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "DialogForm" AndAlso f.Visible)
+                            If dlg Is Nothing Then Return False
+                            iStep = 4
+                            AllControls(dlg).OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = sFile
+                            AllControls(dlg).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+                        Case 4
+                            If Application.OpenForms.Cast(Of Form)().Any(Function(f) f.GetType().Name = "DialogForm" AndAlso f.Visible) Then Return False
+                            iStep = 5
+                            ToolStripItemNamed(frmMain, "tbrSave").PerformClick()
+                        Case 5
+                            iStep = 6
+                            frmDoc.Close()
+                        Case 6
+                            If frmDoc IsNot Nothing Then Return False
+                            iStep = 7
+                            Open_()
+                        Case 7
+                            If frmDoc Is Nothing Then Return False
+                            Dim nodeDoc As TreeNode = Node_(tv, sCI)
+                            lisResult.Add(If(nodeDoc Is Nothing, Nothing, nodeDoc.Text))
+                            Using cn As New SqlClient.SqlConnection(sConnection), cmd As New SqlClient.SqlCommand("SELECT fraBLOB.Tipo, docFTEsterno.PercorsoRisorsa FROM FascicoloTecnico INNER JOIN docFTEsterno ON docFTEsterno.GUID = FascicoloTecnico.GUID INNER JOIN fraBLOB ON fraBLOB.GUID = docFTEsterno.GUIDF_fraBLOB WHERE FascicoloTecnico.GUIDP_Macchina = @m AND FascicoloTecnico.CI = @c", cn)
+                                cmd.Parameters.AddWithValue("@m", gMacchina)
+                                cmd.Parameters.AddWithValue("@c", sCI)
+                                cn.Open()
+                                Using rdr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+                                    If rdr.Read() Then lisResult.AddRange({rdr.GetString(0), IO.Path.GetFileName(rdr.GetString(1))})
+                                End Using
+                            End Using
+                            Dim nodeSection As TreeNode = Node_(tv, "Valutazioni dei rischi RESS")
+                            lisResult.Add(If(nodeSection Is Nothing OrElse nodeSection.Nodes.Count = 0, Nothing, nodeSection.Nodes(0).Text))
+                            Return True
                     End Select
                     Return False
                 End Function)
