@@ -157,3 +157,11 @@ INSERT INTO [dbo].[Norma] ([GUID], [Tipo], [CI], [DS], [SYS], [Localizzazione]) 
 INSERT INTO [dbo].[Statistiche] ([GUID], [Tabella], [ContatoreModifiche], [ContatoreImportazioni], [ContatoreEsportazioni]) VALUES ('e4dec147-5484-4515-8c5a-f87bd4d7ea0d', 'Norma', 0, 0, 0);
 INSERT INTO [dbo].[FascicoloTecnico] ([GUID], [CI], [Localizzazione], [NodoSX], [NodoDX], [Revisione], [Stato], [Tipo], [Titolo]) VALUES ('e0bfb465-461a-43ef-ba58-8bd838cdc10e', 'SC2', 'IT', 1, 2, '00', 'TER', 'SC2', 'Valutazione dei rischi');
 INSERT INTO [dbo].[docFTVR] ([GUID], [GUID_Norma]) VALUES ('e0bfb465-461a-43ef-ba58-8bd838cdc10e', 'e4dec147-5484-4515-8c5a-f87bd4d7ea0d');
+-- The schema's card model: the 'SC2' card of an applicable hazard with its risk analysis (AR) and the analysis' fields,
+-- which a machine's risk assessment copies into each hazard examined as applicable (frmDocVRVR2.priNewSchedaAR: a
+-- text field, the signs chosen from the sign collections, the requirements of the norms).
+INSERT INTO [dbo].[docFTVRScheda] ([GUID], [GUIDP_DOC], [Tipo], [Applicabile]) VALUES ('5b0e2a61-7c3d-4f4e-9a10-2c6f1d8e0a01', 'e0bfb465-461a-43ef-ba58-8bd838cdc10e', 'SC2', 1);
+INSERT INTO [dbo].[docFTVRSchedaAR] ([GUID], [GUIDP_VRScheda], [CI], [Revisione]) VALUES ('5b0e2a61-7c3d-4f4e-9a10-2c6f1d8e0a02', '5b0e2a61-7c3d-4f4e-9a10-2c6f1d8e0a01', 'AR-001', '01');
+INSERT INTO [dbo].[docFTVRSchedaARCampo] ([GUID], [GUIDP_AR], [Formato], [Ordine], [Stato], [Tipo], [Titolo]) VALUES ('5b0e2a61-7c3d-4f4e-9a10-2c6f1d8e0a03', '5b0e2a61-7c3d-4f4e-9a10-2c6f1d8e0a02', 'RTF', 1, 'RWR', 'EDI', 'Misure di protezione');
+INSERT INTO [dbo].[docFTVRSchedaARCampo] ([GUID], [GUIDP_AR], [Formato], [Ordine], [Stato], [Tipo], [Titolo]) VALUES ('5b0e2a61-7c3d-4f4e-9a10-2c6f1d8e0a04', '5b0e2a61-7c3d-4f4e-9a10-2c6f1d8e0a02', 'RTF', 2, 'RWR', 'CAR', 'Cartelli');
+INSERT INTO [dbo].[docFTVRSchedaARCampo] ([GUID], [GUIDP_AR], [Formato], [Ordine], [Stato], [Tipo], [Titolo]) VALUES ('5b0e2a61-7c3d-4f4e-9a10-2c6f1d8e0a05', '5b0e2a61-7c3d-4f4e-9a10-2c6f1d8e0a02', 'RTF', 3, 'RWR', 'REQ', 'Requisiti');
