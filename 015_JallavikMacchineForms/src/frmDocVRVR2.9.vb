@@ -591,6 +591,9 @@ Partial Public Class frmDocVRVR2
         e.Command.ChildTables.Add("docFTVRScheda")
         e.Command.ChildTables.Add("relVRSchedaPericolo")
         e.Command.ChildTables.Add("relVRSchedaRequisito")
+        ' The hazards come in two steps, the VR2's own tree and then the hazard each card links to; the second adds
+        ' to the first (cleared, the tree lost its ROOT and showed no hazard once one had a card).
+        e.Command.LoadParameters("norPericolo").ClearBeforeFill = False
 
         If SyncMode = "FOREGROUND" Then
             e.Command.ChildTables.Add("docFTVRSchedaAR")
