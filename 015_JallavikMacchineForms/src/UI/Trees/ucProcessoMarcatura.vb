@@ -360,8 +360,8 @@ Partial Public Class ucProcessoMarcatura
             ' than the Case Else state. Only Read and Write are handled explicitly.
             Select Case Me.byAccessType
                 ' Read hides the toolbar and stops forwarding its commands, but the check column
-                ' stays editable.
-                Case enTipoAccesso.Read
+                ' stays editable; so does All, the access a machine's window gives it when editable.
+                Case enTipoAccesso.Read, enTipoAccesso.All
                     ' Disabilito qualsiasi tipo di azione: è un browse.
                     Me.barStruttura.Visible = False
                     ' Cessione della responsabilità di gestioni dei comandi.
