@@ -204,9 +204,10 @@ Namespace Jallavik.Framework.Users
     Public Enum enAutorizzazioni As Integer
         ModificaRuoloUtente = 1
         IMP_Utenti_Get = 2
-        UdATitolaritaCI = 3
-        UdAPersonalizzazione = 4
-        UdACreazioneModificaStampa = 5
+        ' The technical-file documents' numbers (frmDocDF asks by these names what its sibling DF3 asks by number)
+        UdATitolaritaCI = 12354
+        UdAPersonalizzazione = 12374
+        UdACreazioneModificaStampa = 12305
     End Enum
 
     ''' <summary>
