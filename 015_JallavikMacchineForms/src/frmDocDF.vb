@@ -454,6 +454,8 @@ Partial Public Class frmDocDF
             If sender Is Me.buNormeT And Me.GUIDDirettiva <> BaseApp.Current.GlobalGUID("98/37/CE") Then
                 Dim dlgTT As New frmToolRequisiti()
 
+                ' As for the norms below: pending edits are committed, so the choice set on the row is a change to save.
+                bsOggetto.EndEdit()
                 dlgTT.DataSource = CEMDS
                 dlgTT.NormaGUID = Me.GUIDDirettiva
                 dlgTT.flDiscardChanges = True

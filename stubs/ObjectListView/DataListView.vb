@@ -178,8 +178,9 @@ Namespace BrightIdeasSoftware
                 item.Selected = True
                 item.Focused = True
                 ' Scrolled into view once shown: Mono's scroll of a list not yet on screen waits for an expose that
-                ' never comes (a list bound while its window loads hung the program).
-                If Me.Visible AndAlso Me.IsHandleCreated Then item.EnsureVisible()
+                ' never comes (a list bound while its window loads hung the program); and once laid out, for Mono
+                ' scrolls a list bound while its window loads as if it had no height (its first rows hidden).
+                If Me.Visible AndAlso Me.IsHandleCreated Then Me.BeginInvoke(New MethodInvoker(Sub() If Not Me.IsDisposed AndAlso item.ListView Is Me Then item.EnsureVisible()))
             Finally
                 _syncing = False
             End Try

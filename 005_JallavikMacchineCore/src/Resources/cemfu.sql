@@ -157,3 +157,14 @@ INSERT INTO [dbo].[Norma] ([GUID], [Tipo], [CI], [DS], [SYS], [Localizzazione]) 
 INSERT INTO [dbo].[Statistiche] ([GUID], [Tabella], [ContatoreModifiche], [ContatoreImportazioni], [ContatoreEsportazioni]) VALUES ('e4dec147-5484-4515-8c5a-f87bd4d7ea0d', 'Norma', 0, 0, 0);
 INSERT INTO [dbo].[FascicoloTecnico] ([GUID], [CI], [Localizzazione], [NodoSX], [NodoDX], [Revisione], [Stato], [Tipo], [Titolo]) VALUES ('e0bfb465-461a-43ef-ba58-8bd838cdc10e', 'SC2', 'IT', 1, 2, '00', 'TER', 'SC2', 'Valutazione dei rischi');
 INSERT INTO [dbo].[docFTVR] ([GUID], [GUID_Norma]) VALUES ('e0bfb465-461a-43ef-ba58-8bd838cdc10e', 'e4dec147-5484-4515-8c5a-f87bd4d7ea0d');
+
+-- The essential requirements of the directive (Annex I, part 1, by section), which a declaration of incorporation
+-- names as applied (frmDocDF's Scegli..., frmToolRequisiti: the requirements of the document's directive, listed by
+-- layout REQUISITO.TOOL); one card each, in the order of the annex.
+INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [NodoSX], [NodoDX], [Scheda]) VALUES ('02bcf0f1-797f-48b0-9c17-ba111ea1d811', 'e4dec147-5484-4515-8c5a-f87bd4d7ea0d', '1.1', 'Considerazioni generali', 'REQ', 1, 2, 1);
+INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [NodoSX], [NodoDX], [Scheda]) VALUES ('dc8e55b3-ca7f-4eaf-90c3-28ff15abe0ca', 'e4dec147-5484-4515-8c5a-f87bd4d7ea0d', '1.2', 'Sistemi di comando', 'REQ', 3, 4, 2);
+INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [NodoSX], [NodoDX], [Scheda]) VALUES ('3f6419ec-9a5d-48d1-9ed3-f60701d7a683', 'e4dec147-5484-4515-8c5a-f87bd4d7ea0d', '1.3', 'Misure di protezione contro i pericoli meccanici', 'REQ', 5, 6, 3);
+INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [NodoSX], [NodoDX], [Scheda]) VALUES ('4dcd0736-83da-4166-9d7f-b67d9ee8fec5', 'e4dec147-5484-4515-8c5a-f87bd4d7ea0d', '1.4', 'Caratteristiche richieste per i ripari e i dispositivi di protezione', 'REQ', 7, 8, 4);
+INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [NodoSX], [NodoDX], [Scheda]) VALUES ('b9c8b425-862d-40db-84d8-f4affb14dbf8', 'e4dec147-5484-4515-8c5a-f87bd4d7ea0d', '1.5', 'Rischi dovuti ad altri pericoli', 'REQ', 9, 10, 5);
+INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [NodoSX], [NodoDX], [Scheda]) VALUES ('29193eec-4804-4460-89c0-58c3b65ab24c', 'e4dec147-5484-4515-8c5a-f87bd4d7ea0d', '1.6', 'Manutenzione', 'REQ', 11, 12, 6);
+INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [NodoSX], [NodoDX], [Scheda]) VALUES ('484b6d41-b74e-4d2a-893d-72bb11a65745', 'e4dec147-5484-4515-8c5a-f87bd4d7ea0d', '1.7', 'Informazioni', 'REQ', 13, 14, 7);
