@@ -128,6 +128,14 @@ Public Class frmToolConds
         End If
     End Sub
 
+    Private Sub txtCurrent_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtCurrent.TextChanged
+        ' What is typed becomes the current entry of the list (Mono's binding does not write a list's own strings back).
+        If bsList.Position >= 0 AndAlso bsList.Position < lisSource.Count AndAlso lisSource(bsList.Position) <> txtCurrent.Text Then
+            lisSource(bsList.Position) = txtCurrent.Text
+            bsList.ResetCurrentItem()
+        End If
+    End Sub
+
     Private Sub bsList_PositionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles bsList.PositionChanged
         ' With no current entry, nothing can be edited or deleted.
         txtCurrent.ReadOnly = (bsList.Current Is Nothing)

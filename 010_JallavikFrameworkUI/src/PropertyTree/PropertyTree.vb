@@ -102,6 +102,15 @@ Namespace PropertyTree
 
         Public Sub EndInit() Implements ISupportInitialize.EndInit
         End Sub
+
+        ''' <summary>
+        ''' The windows give a pane's ForeColor to its caption; its list and text boxes keep the window text colour, as
+        ''' on .NET, where they do not take their parent's ForeColor (Mono's do: white items on a light pane).
+        ''' </summary>
+        Protected Overrides Sub OnControlAdded(ByVal e As ControlEventArgs)
+            MyBase.OnControlAdded(e)
+            If TypeOf e.Control Is ListBox OrElse TypeOf e.Control Is TextBoxBase OrElse TypeOf e.Control Is ListView Then e.Control.ForeColor = SystemColors.WindowText
+        End Sub
     End Class
 
     ''' <summary>

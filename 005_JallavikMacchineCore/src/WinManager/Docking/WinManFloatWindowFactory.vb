@@ -14,9 +14,11 @@ Namespace WinManager.Docking
 
 
         Public Function CreateFloatWindow(ByVal cDockPanel As DockPanel, ByVal cPane As DockPane) As FloatWindow Implements DockPanelExtender.IFloatWindowFactory.CreateFloatWindow
-            ' Default bounds come from the pane's content. Without a DockContent the bounds are
-            ' Rectangle.Empty.
-            Return CreateFloatWindow(cDockPanel, cPane, Me.proGetBounds(cPane))
+            ' Default bounds come from the pane's content. A pane is floated before its content joins
+            ' it: without bounds the window takes the dock panel's default size, not an empty one.
+            Dim rectBounds As Rectangle = Me.proGetBounds(cPane)
+            If rectBounds.IsEmpty Then Return New DocFloatWindow(cDockPanel, cPane)
+            Return CreateFloatWindow(cDockPanel, cPane, rectBounds)
         End Function
 
         Public Function CreateFloatWindow(ByVal cDockPanel As DockPanel, ByVal cPane As DockPane, ByVal rectBounds As Rectangle) As FloatWindow Implements DockPanelExtender.IFloatWindowFactory.CreateFloatWindow
