@@ -137,8 +137,9 @@ Public Class frmToolConds
     End Sub
 
     Private Sub bsList_PositionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles bsList.PositionChanged
-        ' With no current entry, nothing can be edited or deleted.
-        txtCurrent.ReadOnly = (bsList.Current Is Nothing)
+        ' With no current entry, nothing can be edited or deleted. (Mono moves the position while it sets a new list,
+        ' before Current can be read: the position is checked against the list instead.)
+        txtCurrent.ReadOnly = (bsList.Position < 0 OrElse bsList.Position >= bsList.Count)
         buDel.Enabled = Not txtCurrent.ReadOnly
     End Sub
 
