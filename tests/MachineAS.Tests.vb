@@ -14,9 +14,9 @@ Namespace Jallavik.Tests
 
         ''' <summary>
         ''' Behind the licence check (the program's start steps before and after it, on the SQL Server stand-in), a machine's
-        ''' AS document on a norm with one requirement, as a database holds it, opens from the window manager by its key; the
-        ''' requirement set Applicabile, its type A norms typed, Salva; the window closed and opened again shows the norms,
-        ''' and its tool window opens beside it.
+        ''' AS document on a norm with one requirement, as a database holds it, opens from the window manager by its key and
+        ''' shows the requirement's assessment (its operating condition); the requirement set Applicabile, its type A norms
+        ''' typed, Salva; the window closed and opened again shows the norms, and its tool window opens beside it.
         ''' </summary>
         <Fact>
         Public Sub AnASDocumentTypedAndSavedIsThereWhenItIsOpenedAgain()
@@ -40,17 +40,20 @@ Namespace Jallavik.Tests
                 Try
                     Do : Loop Until server.StandardOutput.ReadLine().Contains("listening")
                     ' A company, its project, a machine on 2006/42/CE, a norm with one requirement and the machine's AS
-                    ' document on that norm (its technical file row and its docFTAS row).
+                    ' document on that norm (its technical file row and its docFTAS row), the requirement's card with one
+                    ' assessment and its operating condition.
                     Using cn As New SqlClient.SqlConnection(cs)
                         cn.Open()
-                        Dim gAzienda As Guid = Guid.NewGuid(), gProgetto As Guid = Guid.NewGuid(), gMacchina As Guid = Guid.NewGuid(), gNorma As Guid = Guid.NewGuid()
+                        Dim gAzienda As Guid = Guid.NewGuid(), gProgetto As Guid = Guid.NewGuid(), gMacchina As Guid = Guid.NewGuid(), gNorma As Guid = Guid.NewGuid(), gRequisito As Guid = Guid.NewGuid(), gScheda As Guid = Guid.NewGuid()
                         For Each sql As String In {"INSERT INTO Azienda (GUID, RagioneSociale, Stato) VALUES (@a, 'Officine Rossi', 'CRE')",
                                                    "INSERT INTO Progetto (GUID, GUIDP_Azienda, CI, Stato) VALUES (@p, @a, 'PRJ-01', 'CRE')",
                                                    "INSERT INTO Macchina (GUID, GUIDP_Progetto, CI, Stato, GUIDDirettiva, GUID_SchemaVR) VALUES (@m, @p, 'MAC-01', 'CRE', @d, @s)",
                                                    "INSERT INTO Norma (GUID, Tipo, CI, DS, SYS) VALUES (@n, 'TEB', 'EN_ISO_13849', 'Sistemi di comando', 0)",
                                                    "INSERT INTO Requisito (GUID, GUIDP_Norma, CI, Titolo, DS, Tipo, NodoSX, NodoDX, Scheda) VALUES (@r, @n, 'R1', 'Requisito uno', 'Primo requisito', 'REQ', 1, 2, 1)",
                                                    "INSERT INTO FascicoloTecnico (GUID, GUIDP_Macchina, CI, Localizzazione, NodoSX, NodoDX, Revisione, Stato, Tipo) VALUES (@f, @m, 'AS2-001/000001', 'IT', 1, 2, '00', 'CRE', 'AS2')",
-                                                   "INSERT INTO docFTAS (GUID, GUID_Norma) VALUES (@f, @n)"}
+                                                   "INSERT INTO docFTAS (GUID, GUID_Norma) VALUES (@f, @n)",
+                                                   "INSERT INTO docFTASScheda (GUID, GUIDP_DOC, GUID_Requisito, Applicabile) VALUES (@c, @f, @r, 1)",
+                                                   "INSERT INTO docFTASSchedaVR (GUID, GUIDP_SchedaAS, CI, Condizioni) VALUES (@v, @c, 'VRQ-001', 'Pressatura')"}
                             Using cmd As New SqlClient.SqlCommand(sql, cn)
                                 cmd.Parameters.AddWithValue("@a", gAzienda)
                                 cmd.Parameters.AddWithValue("@p", gProgetto)
@@ -58,7 +61,9 @@ Namespace Jallavik.Tests
                                 cmd.Parameters.AddWithValue("@d", New Guid("e4dec147-5484-4515-8c5a-f87bd4d7ea0d"))
                                 cmd.Parameters.AddWithValue("@s", New Guid("e0bfb465-461a-43ef-ba58-8bd838cdc10e"))
                                 cmd.Parameters.AddWithValue("@n", gNorma)
-                                cmd.Parameters.AddWithValue("@r", Guid.NewGuid())
+                                cmd.Parameters.AddWithValue("@r", gRequisito)
+                                cmd.Parameters.AddWithValue("@c", gScheda)
+                                cmd.Parameters.AddWithValue("@v", Guid.NewGuid())
                                 cmd.Parameters.AddWithValue("@f", gAS)
                                 cmd.ExecuteNonQuery()
                             End Using
@@ -67,7 +72,7 @@ Namespace Jallavik.Tests
                     Dim run As MachineASRun = CType(domain.CreateInstanceAndUnwrap(GetType(MachineASRun).Assembly.FullName, GetType(MachineASRun).FullName), MachineASRun)
                     Dim result As String() = run.TypeNormsAndReopen(cs, gAS, "EN ISO 12100")
 
-                    Assert.Equal(New String() {"Applicabile", "EN ISO 12100", "tool"}, result)
+                    Assert.Equal(New String() {"Pressatura", "Applicabile", "EN ISO 12100", "tool"}, result)
                     Using cn As New SqlClient.SqlConnection(cs)
                         cn.Open()
                         Using cmd As New SqlClient.SqlCommand("SELECT NormeA FROM docFTASScheda WHERE GUIDP_DOC = @f", cn)
@@ -107,8 +112,9 @@ Namespace Jallavik.Tests
         ''' <summary>
         ''' Starts the program on the database of the connection string behind the licence check (as the main window test
         ''' does), opens the AS document as the window manager opens it by key, sets the first requirement Applicabile, types
-        ''' its type A norms, saves, closes and opens it again; returns the requirement's applicability and norms shown in
-        ''' the reopened window, then "tool" once its tool window (Proprietà) is open and of a usable size.
+        ''' its type A norms, saves, closes and opens it again; returns "Pressatura" when the assessment grid first shows that
+        ''' condition, the requirement's applicability and norms shown in the reopened window, then "tool" once its tool
+        ''' window (Proprietà) is open and of a usable size.
         ''' </summary>
         Public Function TypeNormsAndReopen(ByVal sConnection As String, ByVal gAS As Guid, ByVal sNorme As String) As String()
             Dim app As Global.Jallavik.Macchine.App.CEMApp = CType(BaseApp.Current(GetType(Global.Jallavik.Macchine.App.CEMApp)), Global.Jallavik.Macchine.App.CEMApp)
@@ -164,6 +170,8 @@ Namespace Jallavik.Tests
                                     ' The first requirement is selected as the window opens: its status button, Applicabile.
                                     If frmDoc Is Nothing Then Return
                                     iStep = 2
+                                    Dim grd As DataGridView = AllControls(frmDoc).OfType(Of DataGridView)().First(Function(g) g.Rows.Count > 1)
+                                    If CStr(grd.Rows(1).Cells(0).Value).Contains("Pressatura") Then lisResult.Add("Pressatura")
                                     CType(ItemNamed(frmDoc, "buApp"), ToolStripDropDownItem).DropDownItems("mnuApp001").PerformClick()
                                 Case 2
                                     iStep = 3

@@ -336,6 +336,8 @@ Partial Public Class frmDocAS
         Finally
             grdVR.ResumeLayout()
         End Try
+        ' The window lays out its grid after it has selected its first requirement: the rows show that assessment.
+        priRefreshVRDetails()
     End Sub
 
     ''' <summary>
