@@ -132,7 +132,7 @@ Public Class frmToolConds
         ' What is typed becomes the current entry of the list (Mono's binding does not write a list's own strings back).
         If bsList.Position >= 0 AndAlso bsList.Position < lisSource.Count AndAlso lisSource(bsList.Position) <> txtCurrent.Text Then
             lisSource(bsList.Position) = txtCurrent.Text
-            bsList.ResetCurrentItem()
+            bsList.ResetBindings(False)
         End If
     End Sub
 
