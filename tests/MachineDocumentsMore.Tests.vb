@@ -9,7 +9,7 @@ Namespace Jallavik.Tests
 
     ''' <summary>
     ''' More of the machinery program's technical-file documents, behind the licence check as MacchineDocumentsTests
-    ''' begins: the CE plate (MC2), the properties window of a new document and an external document in the technical file window.
+    ''' begins: the CE plate (MC2), a requirement of the requirement-based risk assessment (VR1), the properties window of a new document and an external document in the technical file window.
     ''' </summary>
     Public Class MachineDocumentsMoreTests
 
@@ -45,6 +45,17 @@ Namespace Jallavik.Tests
         Public Sub AnExternalDocumentAttachedToTheTechnicalFileIsThereWhenItIsOpenedAgain()
             Dim result As String() = RunBehindTheCheck("tFTExternal", Function(run, cs, gMacchina) run.AttachExternalDocumentAndReopen(cs, gMacchina, "EXT-01", "Scheda tecnica motore"))
             Assert.Equal(New String() {"EXT-01 - Scheda tecnica motore", "PDF", "Scheda_tecnica.pdf", "AR1-001/000001"}, result)
+        End Sub
+
+        ''' <summary>
+        ''' A machine's requirement-based risk assessment (VR1, as the archive opens it) on a directive with a
+        ''' requirement: the requirement marked Applicabile from its status button and saved is Applicabile when the
+        ''' window is opened again, and its card is saved.
+        ''' </summary>
+        <Fact>
+        Public Sub ARequirementMarkedApplicableIsApplicableWhenTheRiskAssessmentIsOpenedAgain()
+            Dim result As String() = RunBehindTheCheck("tVR1Requirement", Function(run, cs, gMacchina) run.MarkRequirementApplicableAndReopen(cs, gMacchina))
+            Assert.Equal(New String() {"Applicabile", "1"}, result)
         End Sub
 
         ''' <summary>
@@ -229,6 +240,85 @@ Namespace Jallavik.Tests
                             End Using
                             Dim nodeSection As TreeNode = Node_(tv, "Valutazioni dei rischi RESS")
                             lisResult.Add(If(nodeSection Is Nothing OrElse nodeSection.Nodes.Count = 0, Nothing, nodeSection.Nodes(0).Text))
+                            Return True
+                    End Select
+                    Return False
+                End Function)
+            Return lisResult.ToArray()
+        End Function
+
+        ''' <summary>
+        ''' Gives the directive 2006/42/CE one requirement (1.1.2), opens the machine's VR1 as the archive does,
+        ''' selects the requirement, chooses Applicabile from its status button, saves, closes and opens it again;
+        ''' returns the requirement's status shown then and its card's Applicabile as saved.
+        ''' </summary>
+        Public Function MarkRequirementApplicableAndReopen(ByVal sConnection As String, ByVal gMacchina As Guid) As String()
+            Dim lisResult As New List(Of String)
+            Dim gVR1 As Guid = Guid.Empty
+            Dim gRequisito As Guid = Guid.NewGuid()
+            Dim Open_ = Sub() Global.Jallavik.Macchine.Core.WinManager.WinManager.Current.Open(New Global.Jallavik.Framework.UI.FormManager.Events.OpenDocFormEventArgs("DOCFTVR.VR1", gVR1))
+            ' The requirement's node in the window's tree (the TreeViewAdv inside the control of that name).
+            Dim Select_ = Function(frmDoc As Form) As Boolean
+                              Dim tree As Control = frmDoc.Controls.Find("tvStruttura", True).Last()
+                              Dim lisNodes As New List(Of Object) From {tree.GetType().GetProperty("Root").GetValue(tree)}
+                              For k As Integer = 0 To 20
+                                  If k >= lisNodes.Count Then Exit For
+                                  Dim tag As Object = lisNodes(k).GetType().GetProperty("Tag").GetValue(lisNodes(k))
+                                  If tag IsNot Nothing AndAlso tag.ToString().Contains("1.1.2") Then
+                                      tree.GetType().GetProperty("SelectedNode").SetValue(tree, lisNodes(k))
+                                      Return True
+                                  End If
+                                  lisNodes(k).GetType().GetMethod("Expand", Type.EmptyTypes).Invoke(lisNodes(k), Nothing)
+                                  lisNodes.AddRange(CType(lisNodes(k).GetType().GetProperty("Children").GetValue(lisNodes(k)), IEnumerable).Cast(Of Object)())
+                              Next
+                              Return False
+                          End Function
+            Dim Status_ = Function(frmDoc As Form) As ToolStripDropDownItem
+                              Return CType(CType(frmDoc.Controls.Find("barTitolo", True).First(), ToolStrip).Items("buNodeStatus"), ToolStripDropDownItem)
+                          End Function
+            Dim iStep As Integer = 0
+            RunProgram(sConnection,
+                Function(ds As cemfuDataSet, frmMain As Form) As Boolean
+                    Dim frmDoc As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is frmDocVRVR1 AndAlso f.Visible)
+                    Select Case iStep
+                        Case 0
+                            iStep = 1
+                            Using cn As New SqlClient.SqlConnection(sConnection), cmd As New SqlClient.SqlCommand("INSERT INTO Requisito (GUID, GUIDP_Norma, CI, Titolo, DS, Tipo, NodoSX, NodoDX, Scheda) VALUES (@r, @n, '1.1.2', 'Principi di integrazione della sicurezza', 'La macchina deve essere progettata e costruita in modo da essere adatta alla sua funzione.', 'REQ', 1, 2, 1)", cn)
+                                cmd.Parameters.AddWithValue("@r", gRequisito)
+                                cmd.Parameters.AddWithValue("@n", New Guid("e4dec147-5484-4515-8c5a-f87bd4d7ea0d"))
+                                cn.Open()
+                                cmd.ExecuteNonQuery()
+                            End Using
+                            Assert.True(Global.Jallavik.Macchine.App.DataObjectFactoryAssistant.Instance("cemfu.sqlclient").GenerateDefaultFT(ds, gMacchina))
+                            gVR1 = ds.FascicoloTecnico.First(Function(r) Not r.IsTipoNull AndAlso r.Tipo = "VR1").GUID
+                            Open_()
+                        Case 1
+                            If frmDoc Is Nothing OrElse Not Select_(frmDoc) Then Return False
+                            iStep = 2
+                        Case 2
+                            iStep = 3
+                            Status_(frmDoc).ShowDropDown()
+                            Status_(frmDoc).DropDownItems("mnuApp001").PerformClick()
+                        Case 3
+                            iStep = 4
+                            ToolStripItemNamed(frmMain, "tbrSave").PerformClick()
+                        Case 4
+                            iStep = 5
+                            frmDoc.Close()
+                        Case 5
+                            If frmDoc IsNot Nothing Then Return False
+                            iStep = 6
+                            Open_()
+                        Case 6
+                            If frmDoc Is Nothing OrElse Not Select_(frmDoc) Then Return False
+                            iStep = 7
+                        Case 7
+                            lisResult.Add(Status_(frmDoc).Text)
+                            Using cn As New SqlClient.SqlConnection(sConnection), cmd As New SqlClient.SqlCommand("SELECT docFTVRScheda.Applicabile FROM docFTVRScheda INNER JOIN relVRSchedaRequisito ON relVRSchedaRequisito.GUIDP_VRScheda = docFTVRScheda.GUID WHERE relVRSchedaRequisito.GUID_Requisito = @r", cn)
+                                cmd.Parameters.AddWithValue("@r", gRequisito)
+                                cn.Open()
+                                lisResult.Add(Convert.ToString(cmd.ExecuteScalar()))
+                            End Using
                             Return True
                     End Select
                     Return False
