@@ -14,13 +14,14 @@ Namespace Jallavik.Tests
     Public Class MachineDocumentsMoreTests
 
         ''' <summary>
-        ''' A machine's CE plate (MC2, as the archive opens it) with its plate data and signer typed and saved; the
-        ''' window closed and opened again shows them, and its machine page shows the machine it belongs to.
+        ''' A machine's CE plate (MC2, as the archive opens it) with its plate data, signer and one datum typed and
+        ''' saved; the window closed and opened again shows them, its data list by Dato and Valore, and its machine
+        ''' page the machine it belongs to.
         ''' </summary>
         <Fact>
         Public Sub ACEPlateTypedAndSavedIsThereWhenItIsOpenedAgain()
             Dim result As String() = RunBehindTheCheck("tMC2Plate", Function(run, cs, gMacchina) run.TypePlateAndReopen(cs, gMacchina, "Pressa idraulica 400 t", "Mario Rossi"))
-            Assert.Equal(New String() {"Pressa idraulica 400 t", "Mario Rossi", "MAC-01"}, result)
+            Assert.Equal(New String() {"Pressa idraulica 400 t", "Mario Rossi", "MAC-01", "Dato|Valore", "Pressione massima=400 bar"}, result)
         End Sub
 
         ''' <summary>
@@ -117,8 +118,9 @@ Namespace Jallavik.Tests
 
         ''' <summary>
         ''' Opens the machine's MC2 as the archive does, types the plate data (Documento) and the signer
-        ''' (Fabbricante), saves, closes and opens it again; returns the plate data and signer shown then and the
-        ''' machine code on its Macchina page.
+        ''' (Fabbricante), adds a datum of the plate (Aggiungi), saves, closes and opens it again; returns the plate
+        ''' data and signer shown then, the machine code on its Macchina page, the columns of the data list and the
+        ''' datum as saved.
         ''' </summary>
         Public Function TypePlateAndReopen(ByVal sConnection As String, ByVal gMacchina As Guid, ByVal sDati As String, ByVal sFirma As String) As String()
             Dim lisResult As New List(Of String)
@@ -139,16 +141,35 @@ Namespace Jallavik.Tests
                             Dim txtDati As Control = frmDoc.Controls.Find("txtFascicoloTecnicoDS", True).First()
                             Dim txtFirma As Control = frmDoc.Controls.Find("txtFirma", True).First()
                             If iStep = 4 Then
-                                lisResult.AddRange({txtDati.Text, txtFirma.Text, frmDoc.Controls.Find("txtCI", True).First().Text})
+                                Dim grdDati As ListView = CType(frmDoc.Controls.Find("grdDati", True).First(), ListView)
+                                lisResult.AddRange({txtDati.Text, txtFirma.Text, frmDoc.Controls.Find("txtCI", True).First().Text,
+                                                    String.Join("|", grdDati.Columns.Cast(Of ColumnHeader)().Select(Function(c) c.Text))})
+                                Using cn As New SqlClient.SqlConnection(sConnection), cmd As New SqlClient.SqlCommand("SELECT Dato + '=' + Valore FROM docFTMCDato WHERE GUIDP_docFTMC = @d", cn)
+                                    cmd.Parameters.AddWithValue("@d", gMC)
+                                    cn.Open()
+                                    lisResult.Add(CStr(cmd.ExecuteScalar()))
+                                End Using
                                 Return True
                             End If
-                            iStep = 2
+                            iStep = 10
                             txtDati.Focus()
                             txtDati.Text = sDati
                             ' The signer is on the Fabbricante page, as a user reaches it.
                             CType(frmDoc.Controls.Find("T1", True).First(), TabControl).SelectedIndex = 1
                             txtFirma.Focus()
                             txtFirma.Text = sFirma
+                            ' A datum of the plate, from its own modal window (the timer goes on firing in its loop).
+                            ToolStripItemNamed(frmDoc, "buAddDato").PerformClick()
+                        Case 10
+                            Dim frmDato As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is frmToolMCDato AndAlso f.Visible)
+                            If frmDato Is Nothing Then Return False
+                            iStep = 11
+                            frmDato.Controls.Find("comDato", True).First().Text = "Pressione massima"
+                            frmDato.Controls.Find("txtValore", True).First().Text = "400 bar"
+                            CType(frmDato.Controls.Find("buOk", True).First(), Button).PerformClick()
+                        Case 11
+                            If Application.OpenForms.Cast(Of Form)().Any(Function(f) TypeOf f Is frmToolMCDato AndAlso f.Visible) Then Return False
+                            iStep = 2
                             ToolStripItemNamed(frmMain, "tbrSave").PerformClick()
                         Case 2
                             iStep = 3
