@@ -26,15 +26,17 @@ Namespace Jallavik.Tests
 
         ''' <summary>
         ''' A new CE plate added to a machine's technical file (the archive's Aggiungi targa) with its code left empty
-        ''' is refused with the program's message 12360 naming the code; with a code it is saved.
+        ''' is refused with the program's message 12360 naming the code; with a code it is saved as a row of its own,
+        ''' and the risk assessment schemas that the window lists (loaded before the new row) stay as they were.
         ''' </summary>
         <Fact>
         Public Sub ANewDocumentWithoutItsCodeIsRefusedAndWithItIsSaved()
             Dim result As String() = RunBehindTheCheck("tFTRequired", Function(run, cs, gMacchina) run.NewPlateWithoutAndWithCode(cs, gMacchina, "MC2-002"))
-            Assert.Equal(2, result.Length)
+            Assert.Equal(3, result.Length)
             Assert.StartsWith("12360 ", result(0))
             Assert.Contains("Indicare il codice del fascicolo tecnico.", result(0))
             Assert.Equal("MC2-002", result(1))
+            Assert.Equal("2", result(2))
         End Sub
 
         ''' <summary>
@@ -350,7 +352,7 @@ Namespace Jallavik.Tests
         ''' <summary>
         ''' Opens the properties window of a new MC2 of the machine as the archive's Aggiungi targa does, empties
         ''' its code and presses OK: returns the message shown (its title and text); then types the code, presses OK
-        ''' and returns the code of the MC2 row saved with it.
+        ''' and returns the code of the MC2 row saved with it and how many of the two shipped schemas are still SC2.
         ''' </summary>
         Public Function NewPlateWithoutAndWithCode(ByVal sConnection As String, ByVal gMacchina As Guid, ByVal sCI As String) As String()
             Dim lisResult As New List(Of String)
@@ -384,6 +386,11 @@ Namespace Jallavik.Tests
                                 cmd.Parameters.AddWithValue("@m", gMacchina)
                                 cmd.Parameters.AddWithValue("@c", sCI)
                                 cn.Open()
+                                lisResult.Add(CStr(cmd.ExecuteScalar()))
+                                ' The risk assessment schemas the window lists stay as they were.
+                                cmd.CommandText = "SELECT COUNT(*) FROM FascicoloTecnico WHERE Tipo = 'SC2' AND GUID IN (@s1, @s2)"
+                                cmd.Parameters.AddWithValue("@s1", New Guid("d86c011d-1276-4bfa-a021-73d92913f4cf"))
+                                cmd.Parameters.AddWithValue("@s2", New Guid("e0bfb465-461a-43ef-ba58-8bd838cdc10e"))
                                 lisResult.Add(CStr(cmd.ExecuteScalar()))
                             End Using
                             Return True

@@ -1387,9 +1387,9 @@ Imports System.ComponentModel
             End If
 
             ' The detail row shares the document's GUID, which links the two rows one to one.
-            Me.bsOggettoEsterno.AddNew()
-            Me.SelectedDocumentExternal = _
-            DirectCast(Me.bsOggettoEsterno.Current, DataRowView).Row
+            Dim rowViewEsterno As DataRowView = DirectCast(Me.bsOggettoEsterno.AddNew(), DataRowView)
+            Me.bsOggettoEsterno.Position = Me.bsOggettoEsterno.IndexOf(rowViewEsterno)
+            Me.SelectedDocumentExternal = rowViewEsterno.Row
 
             If (Not Me.SelectedDocumentExternal Is Nothing) Then
                 Dim dt As DataTable = _

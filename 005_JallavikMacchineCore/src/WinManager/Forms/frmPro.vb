@@ -810,8 +810,10 @@ Namespace WinManager.Forms
 
                 If Me.OnBeforeNewItem() Then
 
-                    Me.bsOggetto.AddNew()
-                    Dim rowView As DataRowView = CType(Me.bsOggetto.Current, DataRowView)
+                    ' The new row is the one AddNew returns, made current (Mono's BindingSource leaves
+                    ' Current on the first row loaded before, such as a schema the window lists).
+                    Dim rowView As DataRowView = CType(Me.bsOggetto.AddNew(), DataRowView)
+                    Me.bsOggetto.Position = Me.bsOggetto.IndexOf(rowView)
                     'Massimizzazione della velocità nel generare la chiave
                     rowView("GUID") = Me.GUID
 
