@@ -9,31 +9,34 @@ Namespace Jallavik.Tests
 
     ''' <summary>
     ''' More of the machinery program's technical-file documents, behind the licence check as MacchineDocumentsTests
-    ''' begins: the CE plate (MC2), the properties window of a new document and an external document in the technical file window.
+    ''' begins: the CE plate (MC2), a requirement of the requirement-based risk assessment (VR1), the properties window of a new document and an external document in the technical file window.
     ''' </summary>
     Public Class MachineDocumentsMoreTests
 
         ''' <summary>
-        ''' A machine's CE plate (MC2, as the archive opens it) with its plate data and signer typed and saved; the
-        ''' window closed and opened again shows them, and its machine page shows the machine it belongs to.
+        ''' A machine's CE plate (MC2, as the archive opens it) with its plate data, signer and one datum typed and
+        ''' saved; the window closed and opened again shows them, its data list by Dato and Valore, and its machine
+        ''' page the machine it belongs to.
         ''' </summary>
         <Fact>
         Public Sub ACEPlateTypedAndSavedIsThereWhenItIsOpenedAgain()
             Dim result As String() = RunBehindTheCheck(Of MoreDocumentsRun, String())("tMC2Plate", True, Function(run, cs, gMacchina) run.TypePlateAndReopen(cs, gMacchina, "Pressa idraulica 400 t", "Mario Rossi"))
-            Assert.Equal(New String() {"Pressa idraulica 400 t", "Mario Rossi", "MAC-01"}, result)
+            Assert.Equal(New String() {"Pressa idraulica 400 t", "Mario Rossi", "MAC-01", "Dato|Valore", "Pressione massima=400 bar"}, result)
         End Sub
 
         ''' <summary>
         ''' A new CE plate added to a machine's technical file (the archive's Aggiungi targa) with its code left empty
-        ''' is refused with the program's message 12360 naming the code; with a code it is saved.
+        ''' is refused with the program's message 12360 naming the code; with a code it is saved as a row of its own,
+        ''' and the risk assessment schemas that the window lists (loaded before the new row) stay as they were.
         ''' </summary>
         <Fact>
         Public Sub ANewDocumentWithoutItsCodeIsRefusedAndWithItIsSaved()
             Dim result As String() = RunBehindTheCheck(Of MoreDocumentsRun, String())("tFTRequired", True, Function(run, cs, gMacchina) run.NewPlateWithoutAndWithCode(cs, gMacchina, "MC2-002"))
-            Assert.Equal(2, result.Length)
+            Assert.Equal(3, result.Length)
             Assert.StartsWith("12360 ", result(0))
             Assert.Contains("Indicare il codice del fascicolo tecnico.", result(0))
             Assert.Equal("MC2-002", result(1))
+            Assert.Equal("2", result(2))
         End Sub
 
         ''' <summary>
@@ -45,6 +48,17 @@ Namespace Jallavik.Tests
         Public Sub AnExternalDocumentAttachedToTheTechnicalFileIsThereWhenItIsOpenedAgain()
             Dim result As String() = RunBehindTheCheck(Of MoreDocumentsRun, String())("tFTExternal", True, Function(run, cs, gMacchina) run.AttachExternalDocumentAndReopen(cs, gMacchina, "EXT-01", "Scheda tecnica motore"))
             Assert.Equal(New String() {"EXT-01 - Scheda tecnica motore", "PDF", "Scheda_tecnica.pdf", "AR1-001/000001"}, result)
+        End Sub
+
+        ''' <summary>
+        ''' A machine's requirement-based risk assessment (VR1, as the archive opens it) on a directive with a
+        ''' requirement: the requirement marked Applicabile from its status button and saved is Applicabile when the
+        ''' window is opened again, and its card is saved.
+        ''' </summary>
+        <Fact>
+        Public Sub ARequirementMarkedApplicableIsApplicableWhenTheRiskAssessmentIsOpenedAgain()
+            Dim result As String() = RunBehindTheCheck(Of MoreDocumentsRun, String())("tVR1Requirement", True, Function(run, cs, gMacchina) run.MarkRequirementApplicableAndReopen(cs, gMacchina))
+            Assert.Equal(New String() {"Applicabile", "1"}, result)
         End Sub
     End Class
 
@@ -58,22 +72,70 @@ Namespace Jallavik.Tests
 
         ''' <summary>
         ''' Opens the machine's MC2 as the archive does, types the plate data (Documento) and the signer
-        ''' (Fabbricante), saves, closes and opens it again; returns the plate data and signer shown then and the
-        ''' machine code on its Macchina page.
+        ''' (Fabbricante), adds a datum of the plate (Aggiungi), saves, closes and opens it again; returns the plate
+        ''' data and signer shown then, the machine code on its Macchina page, the columns of the data list and the
+        ''' datum as saved.
         ''' </summary>
         Public Function TypePlateAndReopen(ByVal sConnection As String, ByVal gMacchina As Guid, ByVal sDati As String, ByVal sFirma As String) As String()
-            Return TypeSaveReopen(sConnection, gMacchina, "MC2", "DOCFTMC", "frmDocMC",
-                Sub(frmDoc)
-                    Dim txtDati As Control = frmDoc.Controls.Find("txtFascicoloTecnicoDS", True).First()
-                    Dim txtFirma As Control = frmDoc.Controls.Find("txtFirma", True).First()
-                    txtDati.Focus()
-                    txtDati.Text = sDati
-                    ' The signer is on the Fabbricante page, as a user reaches it.
-                    CType(frmDoc.Controls.Find("T1", True).First(), TabControl).SelectedIndex = 1
-                    txtFirma.Focus()
-                    txtFirma.Text = sFirma
-                End Sub,
-                Function(frmDoc) (From sName In {"txtFascicoloTecnicoDS", "txtFirma", "txtCI"} Select frmDoc.Controls.Find(sName, True).First().Text).ToArray())
+            Dim lisResult As New List(Of String)
+            Dim gMC As Guid = Guid.Empty
+            Dim Open_ = Sub() Global.Jallavik.Macchine.Core.WinManager.WinManager.Current.Open(New Global.Jallavik.Framework.UI.FormManager.Events.OpenDocFormEventArgs("DOCFTMC", gMC))
+            Dim iStep As Integer = 0
+            RunProgram(sConnection,
+                Function(ds As cemfuDataSet, frmMain As Form) As Boolean
+                    Dim frmDoc As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "frmDocMC" AndAlso f.Visible)
+                    Select Case iStep
+                        Case 0
+                            iStep = 1
+                            Assert.True(Global.Jallavik.Macchine.App.DataObjectFactoryAssistant.Instance("cemfu.sqlclient").GenerateDefaultFT(ds, gMacchina))
+                            gMC = ds.FascicoloTecnico.First(Function(r) Not r.IsTipoNull AndAlso r.Tipo = "MC2").GUID
+                            Open_()
+                        Case 1, 4
+                            If frmDoc Is Nothing Then Return False
+                            Dim txtDati As Control = frmDoc.Controls.Find("txtFascicoloTecnicoDS", True).First()
+                            Dim txtFirma As Control = frmDoc.Controls.Find("txtFirma", True).First()
+                            If iStep = 4 Then
+                                Dim grdDati As ListView = CType(frmDoc.Controls.Find("grdDati", True).First(), ListView)
+                                lisResult.AddRange({txtDati.Text, txtFirma.Text, frmDoc.Controls.Find("txtCI", True).First().Text,
+                                                    String.Join("|", grdDati.Columns.Cast(Of ColumnHeader)().Select(Function(c) c.Text))})
+                                Using cn As New SqlClient.SqlConnection(sConnection), cmd As New SqlClient.SqlCommand("SELECT Dato + '=' + Valore FROM docFTMCDato WHERE GUIDP_docFTMC = @d", cn)
+                                    cmd.Parameters.AddWithValue("@d", gMC)
+                                    cn.Open()
+                                    lisResult.Add(CStr(cmd.ExecuteScalar()))
+                                End Using
+                                Return True
+                            End If
+                            iStep = 10
+                            txtDati.Focus()
+                            txtDati.Text = sDati
+                            ' The signer is on the Fabbricante page, as a user reaches it.
+                            CType(frmDoc.Controls.Find("T1", True).First(), TabControl).SelectedIndex = 1
+                            txtFirma.Focus()
+                            txtFirma.Text = sFirma
+                            ' A datum of the plate, from its own modal window (the timer goes on firing in its loop).
+                            ToolStripItemNamed(frmDoc, "buAddDato").PerformClick()
+                        Case 10
+                            Dim frmDato As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is frmToolMCDato AndAlso f.Visible)
+                            If frmDato Is Nothing Then Return False
+                            iStep = 11
+                            frmDato.Controls.Find("comDato", True).First().Text = "Pressione massima"
+                            frmDato.Controls.Find("txtValore", True).First().Text = "400 bar"
+                            CType(frmDato.Controls.Find("buOk", True).First(), Button).PerformClick()
+                        Case 11
+                            If Application.OpenForms.Cast(Of Form)().Any(Function(f) TypeOf f Is frmToolMCDato AndAlso f.Visible) Then Return False
+                            iStep = 2
+                            ToolStripItemNamed(frmMain, "tbrSave").PerformClick()
+                        Case 2
+                            iStep = 3
+                            frmDoc.Close()
+                        Case 3
+                            If frmDoc IsNot Nothing Then Return False
+                            iStep = 4
+                            Open_()
+                    End Select
+                    Return False
+                End Function)
+            Return lisResult.ToArray()
         End Function
 
         ''' <summary>
@@ -161,9 +223,88 @@ Namespace Jallavik.Tests
         End Function
 
         ''' <summary>
+        ''' Gives the directive 2006/42/CE one requirement (1.1.2), opens the machine's VR1 as the archive does,
+        ''' selects the requirement, chooses Applicabile from its status button, saves, closes and opens it again;
+        ''' returns the requirement's status shown then and its card's Applicabile as saved.
+        ''' </summary>
+        Public Function MarkRequirementApplicableAndReopen(ByVal sConnection As String, ByVal gMacchina As Guid) As String()
+            Dim lisResult As New List(Of String)
+            Dim gVR1 As Guid = Guid.Empty
+            Dim gRequisito As Guid = Guid.NewGuid()
+            Dim Open_ = Sub() Global.Jallavik.Macchine.Core.WinManager.WinManager.Current.Open(New Global.Jallavik.Framework.UI.FormManager.Events.OpenDocFormEventArgs("DOCFTVR.VR1", gVR1))
+            ' The requirement's node in the window's tree (the TreeViewAdv inside the control of that name).
+            Dim Select_ = Function(frmDoc As Form) As Boolean
+                              Dim tree As Control = frmDoc.Controls.Find("tvStruttura", True).Last()
+                              Dim lisNodes As New List(Of Object) From {tree.GetType().GetProperty("Root").GetValue(tree)}
+                              For k As Integer = 0 To 20
+                                  If k >= lisNodes.Count Then Exit For
+                                  Dim tag As Object = lisNodes(k).GetType().GetProperty("Tag").GetValue(lisNodes(k))
+                                  If tag IsNot Nothing AndAlso tag.ToString().Contains("1.1.2") Then
+                                      tree.GetType().GetProperty("SelectedNode").SetValue(tree, lisNodes(k))
+                                      Return True
+                                  End If
+                                  lisNodes(k).GetType().GetMethod("Expand", Type.EmptyTypes).Invoke(lisNodes(k), Nothing)
+                                  lisNodes.AddRange(CType(lisNodes(k).GetType().GetProperty("Children").GetValue(lisNodes(k)), IEnumerable).Cast(Of Object)())
+                              Next
+                              Return False
+                          End Function
+            Dim Status_ = Function(frmDoc As Form) As ToolStripDropDownItem
+                              Return CType(CType(frmDoc.Controls.Find("barTitolo", True).First(), ToolStrip).Items("buNodeStatus"), ToolStripDropDownItem)
+                          End Function
+            Dim iStep As Integer = 0
+            RunProgram(sConnection,
+                Function(ds As cemfuDataSet, frmMain As Form) As Boolean
+                    Dim frmDoc As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is frmDocVRVR1 AndAlso f.Visible)
+                    Select Case iStep
+                        Case 0
+                            iStep = 1
+                            Using cn As New SqlClient.SqlConnection(sConnection), cmd As New SqlClient.SqlCommand("INSERT INTO Requisito (GUID, GUIDP_Norma, CI, Titolo, DS, Tipo, NodoSX, NodoDX, Scheda) VALUES (@r, @n, '1.1.2', 'Principi di integrazione della sicurezza', 'La macchina deve essere progettata e costruita in modo da essere adatta alla sua funzione.', 'REQ', 1, 2, 1)", cn)
+                                cmd.Parameters.AddWithValue("@r", gRequisito)
+                                cmd.Parameters.AddWithValue("@n", New Guid("e4dec147-5484-4515-8c5a-f87bd4d7ea0d"))
+                                cn.Open()
+                                cmd.ExecuteNonQuery()
+                            End Using
+                            Assert.True(Global.Jallavik.Macchine.App.DataObjectFactoryAssistant.Instance("cemfu.sqlclient").GenerateDefaultFT(ds, gMacchina))
+                            gVR1 = ds.FascicoloTecnico.First(Function(r) Not r.IsTipoNull AndAlso r.Tipo = "VR1").GUID
+                            Open_()
+                        Case 1
+                            If frmDoc Is Nothing OrElse Not Select_(frmDoc) Then Return False
+                            iStep = 2
+                        Case 2
+                            iStep = 3
+                            Status_(frmDoc).ShowDropDown()
+                            Status_(frmDoc).DropDownItems("mnuApp001").PerformClick()
+                        Case 3
+                            iStep = 4
+                            ToolStripItemNamed(frmMain, "tbrSave").PerformClick()
+                        Case 4
+                            iStep = 5
+                            frmDoc.Close()
+                        Case 5
+                            If frmDoc IsNot Nothing Then Return False
+                            iStep = 6
+                            Open_()
+                        Case 6
+                            If frmDoc Is Nothing OrElse Not Select_(frmDoc) Then Return False
+                            iStep = 7
+                        Case 7
+                            lisResult.Add(Status_(frmDoc).Text)
+                            Using cn As New SqlClient.SqlConnection(sConnection), cmd As New SqlClient.SqlCommand("SELECT docFTVRScheda.Applicabile FROM docFTVRScheda INNER JOIN relVRSchedaRequisito ON relVRSchedaRequisito.GUIDP_VRScheda = docFTVRScheda.GUID WHERE relVRSchedaRequisito.GUID_Requisito = @r", cn)
+                                cmd.Parameters.AddWithValue("@r", gRequisito)
+                                cn.Open()
+                                lisResult.Add(Convert.ToString(cmd.ExecuteScalar()))
+                            End Using
+                            Return True
+                    End Select
+                    Return False
+                End Function)
+            Return lisResult.ToArray()
+        End Function
+
+        ''' <summary>
         ''' Opens the properties window of a new MC2 of the machine as the archive's Aggiungi targa does, empties
         ''' its code and presses OK: returns the message shown (its title and text); then types the code, presses OK
-        ''' and returns the code of the MC2 row saved with it.
+        ''' and returns the code of the MC2 row saved with it and how many of the two shipped schemas are still SC2.
         ''' </summary>
         Public Function NewPlateWithoutAndWithCode(ByVal sConnection As String, ByVal gMacchina As Guid, ByVal sCI As String) As String()
             Dim lisResult As New List(Of String)
@@ -197,6 +338,11 @@ Namespace Jallavik.Tests
                                 cmd.Parameters.AddWithValue("@m", gMacchina)
                                 cmd.Parameters.AddWithValue("@c", sCI)
                                 cn.Open()
+                                lisResult.Add(CStr(cmd.ExecuteScalar()))
+                                ' The risk assessment schemas the window lists stay as they were.
+                                cmd.CommandText = "SELECT COUNT(*) FROM FascicoloTecnico WHERE Tipo = 'SC2' AND GUID IN (@s1, @s2)"
+                                cmd.Parameters.AddWithValue("@s1", New Guid("d86c011d-1276-4bfa-a021-73d92913f4cf"))
+                                cmd.Parameters.AddWithValue("@s2", New Guid("e0bfb465-461a-43ef-ba58-8bd838cdc10e"))
                                 lisResult.Add(CStr(cmd.ExecuteScalar()))
                             End Using
                             Return True
