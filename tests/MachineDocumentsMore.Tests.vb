@@ -51,9 +51,9 @@ Namespace Jallavik.Tests
         End Sub
 
         ''' <summary>
-        ''' A machine's requirement-based risk assessment (VR1, as the archive opens it) on a directive with a
-        ''' requirement: the requirement marked Applicabile from its status button and saved is Applicabile when the
-        ''' window is opened again, and its card is saved.
+        ''' A machine's requirement-based risk assessment (VR1, as the archive opens it) on 2006/42/CE, whose
+        ''' requirements the database ships: a requirement marked Applicabile from its status button and saved is
+        ''' Applicabile when the window is opened again, and its card is saved.
         ''' </summary>
         <Fact>
         Public Sub ARequirementMarkedApplicableIsApplicableWhenTheRiskAssessmentIsOpenedAgain()
@@ -223,14 +223,15 @@ Namespace Jallavik.Tests
         End Function
 
         ''' <summary>
-        ''' Gives the directive 2006/42/CE one requirement (1.1.2), opens the machine's VR1 as the archive does,
-        ''' selects the requirement, chooses Applicabile from its status button, saves, closes and opens it again;
+        ''' Opens the machine's VR1 as the archive does (the directive's shipped requirements), selects requirement 1.3,
+        ''' chooses Applicabile from its status button, saves, closes and opens it again;
         ''' returns the requirement's status shown then and its card's Applicabile as saved.
         ''' </summary>
         Public Function MarkRequirementApplicableAndReopen(ByVal sConnection As String, ByVal gMacchina As Guid) As String()
             Dim lisResult As New List(Of String)
             Dim gVR1 As Guid = Guid.Empty
-            Dim gRequisito As Guid = Guid.NewGuid()
+            ' The directive's essential requirement 1.3 (Misure di protezione contro i pericoli meccanici), as the database ships it.
+            Dim gRequisito As New Guid("3f6419ec-9a5d-48d1-9ed3-f60701d7a683")
             Dim Open_ = Sub() Global.Jallavik.Macchine.Core.WinManager.WinManager.Current.Open(New Global.Jallavik.Framework.UI.FormManager.Events.OpenDocFormEventArgs("DOCFTVR.VR1", gVR1))
             ' The requirement's node in the window's tree (the TreeViewAdv inside the control of that name).
             Dim Select_ = Function(frmDoc As Form) As Boolean
@@ -239,7 +240,7 @@ Namespace Jallavik.Tests
                               For k As Integer = 0 To 20
                                   If k >= lisNodes.Count Then Exit For
                                   Dim tag As Object = lisNodes(k).GetType().GetProperty("Tag").GetValue(lisNodes(k))
-                                  If tag IsNot Nothing AndAlso tag.ToString().Contains("1.1.2") Then
+                                  If tag IsNot Nothing AndAlso tag.ToString().Contains("1.3") Then
                                       tree.GetType().GetProperty("SelectedNode").SetValue(tree, lisNodes(k))
                                       Return True
                                   End If
@@ -258,12 +259,6 @@ Namespace Jallavik.Tests
                     Select Case iStep
                         Case 0
                             iStep = 1
-                            Using cn As New SqlClient.SqlConnection(sConnection), cmd As New SqlClient.SqlCommand("INSERT INTO Requisito (GUID, GUIDP_Norma, CI, Titolo, DS, Tipo, NodoSX, NodoDX, Scheda) VALUES (@r, @n, '1.1.2', 'Principi di integrazione della sicurezza', 'La macchina deve essere progettata e costruita in modo da essere adatta alla sua funzione.', 'REQ', 1, 2, 1)", cn)
-                                cmd.Parameters.AddWithValue("@r", gRequisito)
-                                cmd.Parameters.AddWithValue("@n", New Guid("e4dec147-5484-4515-8c5a-f87bd4d7ea0d"))
-                                cn.Open()
-                                cmd.ExecuteNonQuery()
-                            End Using
                             Assert.True(Global.Jallavik.Macchine.App.DataObjectFactoryAssistant.Instance("cemfu.sqlclient").GenerateDefaultFT(ds, gMacchina))
                             gVR1 = ds.FascicoloTecnico.First(Function(r) Not r.IsTipoNull AndAlso r.Tipo = "VR1").GUID
                             Open_()
