@@ -132,13 +132,14 @@ Public Class frmToolConds
         ' What is typed becomes the current entry of the list (Mono's binding does not write a list's own strings back).
         If bsList.Position >= 0 AndAlso bsList.Position < lisSource.Count AndAlso lisSource(bsList.Position) <> txtCurrent.Text Then
             lisSource(bsList.Position) = txtCurrent.Text
-            bsList.ResetCurrentItem()
+            bsList.ResetBindings(False)
         End If
     End Sub
 
     Private Sub bsList_PositionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles bsList.PositionChanged
-        ' With no current entry, nothing can be edited or deleted.
-        txtCurrent.ReadOnly = (bsList.Current Is Nothing)
+        ' With no current entry, nothing can be edited or deleted. (Mono moves the position while it sets a new list,
+        ' before Current can be read: the position is checked against the list instead.)
+        txtCurrent.ReadOnly = (bsList.Position < 0 OrElse bsList.Position >= bsList.Count)
         buDel.Enabled = Not txtCurrent.ReadOnly
     End Sub
 
