@@ -168,3 +168,21 @@ INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [N
 INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [NodoSX], [NodoDX], [Scheda]) VALUES ('b9c8b425-862d-40db-84d8-f4affb14dbf8', 'e4dec147-5484-4515-8c5a-f87bd4d7ea0d', '1.5', 'Rischi dovuti ad altri pericoli', 'REQ', 9, 10, 5);
 INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [NodoSX], [NodoDX], [Scheda]) VALUES ('29193eec-4804-4460-89c0-58c3b65ab24c', 'e4dec147-5484-4515-8c5a-f87bd4d7ea0d', '1.6', 'Manutenzione', 'REQ', 11, 12, 6);
 INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [NodoSX], [NodoDX], [Scheda]) VALUES ('484b6d41-b74e-4d2a-893d-72bb11a65745', 'e4dec147-5484-4515-8c5a-f87bd4d7ea0d', '1.7', 'Informazioni', 'REQ', 13, 14, 7);
+
+-- The machinery regulation that the program knows by GUID (CEMApp's GlobalGUID 'Regolamento (UE) 2023/1230'), which a new
+-- company moves to in its data window (Direttiva/regolamento: the system's 'DIR' rows, FillByDIRSys), so that its new
+-- machines take it; its risk assessment schema (a new machine must name one of its directive), whose
+-- CE-marking process (TipoSchemaProcessoRegMac2023) gives the technical documentation (FT3) with the EU declaration of
+-- conformity DC4, or with 'Quasi macchina' ticked the declaration of incorporation DF3; and its essential requirements
+-- (Annex III, part 1, by section), which DF3 names as applied.
+INSERT INTO [dbo].[Norma] ([GUID], [Tipo], [CI], [DS], [SYS], [Localizzazione]) VALUES ('77bbe233-8712-4df3-a6c3-51dcc13f7584', 'DIR', 'Regolamento (UE) 2023/1230', 'Regolamento macchine (UE) 2023/1230', 1, 'IT');
+INSERT INTO [dbo].[Statistiche] ([GUID], [Tabella], [ContatoreModifiche], [ContatoreImportazioni], [ContatoreEsportazioni]) VALUES ('77bbe233-8712-4df3-a6c3-51dcc13f7584', 'Norma', 0, 0, 0);
+INSERT INTO [dbo].[FascicoloTecnico] ([GUID], [CI], [Localizzazione], [NodoSX], [NodoDX], [Revisione], [Stato], [Tipo], [Titolo]) VALUES ('3ff63abf-eadc-416a-bc6e-101b64c65b13', 'SC2', 'IT', 1, 2, '00', 'TER', 'SC2', 'Valutazione dei rischi (UE) 2023/1230');
+INSERT INTO [dbo].[docFTVR] ([GUID], [GUID_Norma]) VALUES ('3ff63abf-eadc-416a-bc6e-101b64c65b13', '77bbe233-8712-4df3-a6c3-51dcc13f7584');
+INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [NodoSX], [NodoDX], [Scheda]) VALUES ('d3a011f9-7aff-49d9-8d43-2730cce8fc5f', '77bbe233-8712-4df3-a6c3-51dcc13f7584', '1.1', 'Considerazioni generali', 'REQ', 1, 2, 1);
+INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [NodoSX], [NodoDX], [Scheda]) VALUES ('1cecde3f-4a2a-4554-abcb-143f05ba726a', '77bbe233-8712-4df3-a6c3-51dcc13f7584', '1.2', 'Sistemi di comando', 'REQ', 3, 4, 2);
+INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [NodoSX], [NodoDX], [Scheda]) VALUES ('b1972879-cf1f-4d13-be7b-2983e6788eea', '77bbe233-8712-4df3-a6c3-51dcc13f7584', '1.3', 'Misure di protezione contro i pericoli meccanici', 'REQ', 5, 6, 3);
+INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [NodoSX], [NodoDX], [Scheda]) VALUES ('c242e4ba-24d7-49af-842b-330707ea57e2', '77bbe233-8712-4df3-a6c3-51dcc13f7584', '1.4', 'Caratteristiche richieste per i ripari e i dispositivi di protezione', 'REQ', 7, 8, 4);
+INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [NodoSX], [NodoDX], [Scheda]) VALUES ('54fefb3f-7fc3-4747-8959-cc573e4f8009', '77bbe233-8712-4df3-a6c3-51dcc13f7584', '1.5', 'Rischi dovuti ad altri pericoli', 'REQ', 9, 10, 5);
+INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [NodoSX], [NodoDX], [Scheda]) VALUES ('739bcbb3-5f97-43cf-8c6c-f068822a7634', '77bbe233-8712-4df3-a6c3-51dcc13f7584', '1.6', 'Manutenzione', 'REQ', 11, 12, 6);
+INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [NodoSX], [NodoDX], [Scheda]) VALUES ('b1ae7fa7-1651-4e35-91ea-1eaa98ea8000', '77bbe233-8712-4df3-a6c3-51dcc13f7584', '1.7', 'Informazioni', 'REQ', 13, 14, 7);
