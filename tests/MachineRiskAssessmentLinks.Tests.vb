@@ -38,23 +38,17 @@ Namespace Jallavik.Tests
             Using server As Process = Process.Start(New ProcessStartInfo("mono", args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .CreateNoWindow = True})
                 Try
                     Do : Loop Until server.StandardOutput.ReadLine().Contains("listening")
-                    ' A company, its project, a machine on 2006/42/CE with the shipped schema, and a sign collection
-                    ' "Segnali" with the prohibition sign C1 as the sign window saves them (in the program's language, English
-                    ' here, as the risk assessment's sign lists read them).
+                    ' A company, its project and a machine on 2006/42/CE with the shipped schema.
                     Using cn As New SqlClient.SqlConnection(cs)
                         cn.Open()
                         Dim gAzienda As Guid = Guid.NewGuid(), gProgetto As Guid = Guid.NewGuid()
                         For Each sql As String In {"INSERT INTO Azienda (GUID, RagioneSociale, Stato) VALUES (@a, 'Officine Rossi', 'CRE')",
                                                    "INSERT INTO Progetto (GUID, GUIDP_Azienda, CI, Stato) VALUES (@p, @a, 'PRJ-01', 'CRE')",
-                                                   "INSERT INTO Macchina (GUID, GUIDP_Progetto, CI, Stato, GUIDDirettiva, GUID_SchemaVR) VALUES (@m, @p, 'MAC-01', 'CRE', @d, @s)",
-                                                   "INSERT INTO norCartello (GUID, Tipo, SYS, CI, NodoSX, NodoDX, Titolo, NumerazioneInterna, NumerazioneInternaCopia, flCIPersonalizzato, Separatore, GruppoTematico, Localizzazione, Stato) VALUES (@r, 'CAP', 0, '1', 1, 2, 'Raccolta ''Segnali''', 1, 0, 0, '.', 'Segnali', 'EN', 'CRE')",
-                                                   "INSERT INTO norCartello (GUID, Tipo, SYS, CI, NodoSX, NodoDX, Titolo, NumerazioneInterna, NumerazioneInternaCopia, flCIPersonalizzato, Separatore, GruppoTematico, Localizzazione, Stato) VALUES (@c, 'CA2', 0, 'C1', 3, 4, 'Vietato', 2, 0, 1, '.', 'Segnali', 'EN', 'CRE')"}
+                                                   "INSERT INTO Macchina (GUID, GUIDP_Progetto, CI, Stato, GUIDDirettiva, GUID_SchemaVR) VALUES (@m, @p, 'MAC-01', 'CRE', @d, @s)"}
                             Using cmd As New SqlClient.SqlCommand(sql, cn)
                                 cmd.Parameters.AddWithValue("@a", gAzienda)
                                 cmd.Parameters.AddWithValue("@p", gProgetto)
                                 cmd.Parameters.AddWithValue("@m", gMacchina)
-                                cmd.Parameters.AddWithValue("@c", gCartello)
-                                cmd.Parameters.AddWithValue("@r", Guid.NewGuid())
                                 cmd.Parameters.AddWithValue("@d", New Guid("e4dec147-5484-4515-8c5a-f87bd4d7ea0d"))
                                 cmd.Parameters.AddWithValue("@s", New Guid("e0bfb465-461a-43ef-ba58-8bd838cdc10e"))
                                 cmd.ExecuteNonQuery()
@@ -63,7 +57,7 @@ Namespace Jallavik.Tests
                     End Using
                     Dim run As RiskAssessmentLinksRun = CType(domain.CreateInstanceAndUnwrap(GetType(RiskAssessmentLinksRun).Assembly.FullName, GetType(RiskAssessmentLinksRun).FullName), RiskAssessmentLinksRun)
 
-                    Assert.Equal(New String() {"1", "Cartelli", "Vietato", gCartello.ToString()}, run.ChooseSignAndReopen(cs, gMacchina, "Vietato"))
+                    Assert.Equal(New String() {"1", "Cartelli", "Vietato", gCartello.ToString()}, run.ChooseSignAndReopen(cs, gMacchina, gCartello, "Vietato"))
                 Finally
                     If Not server.HasExited Then server.Kill()
                     ' The domain is left loaded, as in the main window's test.
@@ -80,12 +74,13 @@ Namespace Jallavik.Tests
         Inherits MarshalByRefObject
 
         ''' <summary>
-        ''' Builds the machine's technical file, opens its VR2 as the archive does, adds a hazard, examines it as
-        ''' Applicabile, opens the Cartelli field of its risk analysis in the field's tool window, selects the sign
-        ''' titled sTitolo there, saves, closes and opens the VR2 again. Returns the first hazard's code in the reopened
-        ''' tree, then the title of the field linked to a sign, the linked sign's title and its master's GUID.
+        ''' Adds a sign collection with the sign gCartello titled sTitolo, builds the machine's technical file, opens its
+        ''' VR2 as the archive does, adds a hazard, examines it as Applicabile, opens the Cartelli field of its risk
+        ''' analysis in the field's tool window, selects the sign there, saves, closes and opens the VR2 again. Returns
+        ''' the first hazard's code in the reopened tree, then the title of the field linked to a sign, the linked sign's
+        ''' title and its master's GUID.
         ''' </summary>
-        Public Function ChooseSignAndReopen(ByVal sConnection As String, ByVal gMacchina As Guid, ByVal sTitolo As String) As String()
+        Public Function ChooseSignAndReopen(ByVal sConnection As String, ByVal gMacchina As Guid, ByVal gCartello As Guid, ByVal sTitolo As String) As String()
             Dim app As Global.Jallavik.Macchine.App.CEMApp = CType(BaseApp.Current(GetType(Global.Jallavik.Macchine.App.CEMApp)), Global.Jallavik.Macchine.App.CEMApp)
             Dim tApp As Type = GetType(Global.Jallavik.Macchine.App.CEMApp)
             Dim Call_ = Function(sMethod As String) CBool(tApp.GetMethod(sMethod, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public, Nothing, Type.EmptyTypes, Nothing).Invoke(app, Nothing))
@@ -109,6 +104,21 @@ Namespace Jallavik.Tests
             Assert.True(Call_("proInitGlobalConfig"))
             app.GenerateStats()
             Assert.True(app.RunUpdates())
+            ' A sign collection "Segnali" with the prohibition sign C1 as the sign window saves them, in the program's
+            ' language (the risk assessment's sign lists show the signs of its documents' language).
+            Using cn As New SqlClient.SqlConnection(sConnection)
+                cn.Open()
+                For Each sql As String In {"INSERT INTO norCartello (GUID, Tipo, SYS, CI, NodoSX, NodoDX, Titolo, NumerazioneInterna, NumerazioneInternaCopia, flCIPersonalizzato, Separatore, GruppoTematico, Localizzazione, Stato) VALUES (@r, 'CAP', 0, '1', 1, 2, 'Raccolta ''Segnali''', 1, 0, 0, '.', 'Segnali', @l, 'CRE')",
+                                           "INSERT INTO norCartello (GUID, Tipo, SYS, CI, NodoSX, NodoDX, Titolo, NumerazioneInterna, NumerazioneInternaCopia, flCIPersonalizzato, Separatore, GruppoTematico, Localizzazione, Stato) VALUES (@c, 'CA2', 0, 'C1', 3, 4, @t, 2, 0, 1, '.', 'Segnali', @l, 'CRE')"}
+                    Using cmd As New SqlClient.SqlCommand(sql, cn)
+                        cmd.Parameters.AddWithValue("@r", Guid.NewGuid())
+                        cmd.Parameters.AddWithValue("@c", gCartello)
+                        cmd.Parameters.AddWithValue("@t", sTitolo)
+                        cmd.Parameters.AddWithValue("@l", If(String.IsNullOrEmpty(BaseApp.Localisation), "IT", BaseApp.Localisation.ToUpperInvariant()))
+                        cmd.ExecuteNonQuery()
+                    End Using
+                Next
+            End Using
 
             Dim gVR2 As Guid = Guid.Empty
             Dim Open_ = Sub() Global.Jallavik.Macchine.Core.WinManager.WinManager.Current.Open(New Global.Jallavik.Framework.UI.FormManager.Events.OpenDocFormEventArgs("DOCFTVR.VR2", gVR2))
