@@ -165,20 +165,6 @@ Namespace Jallavik.Tests
                 End Sub,
                 Function(frmDoc) {frmDoc.Controls.Find("txtLuogo", True).First().Text})(0)
         End Function
-
-        ''' <summary>The first hazard of a VR2 window's tree (the first node below its ROOT, however it is shown), or Nothing.</summary>
-        Private Shared Function FirstHazard(ByVal tree As Control) As Object
-            Dim lisNodes As New List(Of Object) From {tree.GetType().GetProperty("Root").GetValue(tree)}
-            For k As Integer = 0 To 20
-                If k >= lisNodes.Count Then Exit For
-                Dim n As Object = lisNodes(k)
-                Dim tag As Object = n.GetType().GetProperty("Tag").GetValue(n)
-                If k > 0 AndAlso tag IsNot Nothing AndAlso tag.ToString() <> "ROOT" Then Return n
-                n.GetType().GetMethod("Expand", Type.EmptyTypes).Invoke(n, Nothing)
-                lisNodes.AddRange(CType(n.GetType().GetProperty("Children").GetValue(n), IEnumerable).Cast(Of Object)())
-            Next
-            Return Nothing
-        End Function
     End Class
 
 End Namespace

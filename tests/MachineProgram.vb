@@ -200,6 +200,19 @@ Namespace Jallavik.Tests
             Return sResult
         End Function
 
+        ''' <summary>The first hazard of a VR2 window's tree (the first node below its ROOT, however it is shown), or Nothing.</summary>
+        Protected Shared Function FirstHazard(ByVal tree As Control) As Object
+            Dim lisNodes As New List(Of Object) From {tree.GetType().GetProperty("Root").GetValue(tree)}
+            For k As Integer = 0 To 20
+                If k >= lisNodes.Count Then Exit For
+                Dim n As Object = lisNodes(k)
+                Dim tag As Object = n.GetType().GetProperty("Tag").GetValue(n)
+                If k > 0 AndAlso tag IsNot Nothing AndAlso tag.ToString() <> "ROOT" Then Return n
+                n.GetType().GetMethod("Expand", Type.EmptyTypes).Invoke(n, Nothing)
+                lisNodes.AddRange(CType(n.GetType().GetProperty("Children").GetValue(n), IEnumerable).Cast(Of Object)())
+            Next
+            Return Nothing
+        End Function
         ''' <summary>The control and every control inside it, at any depth.</summary>
         Protected Shared Function AllControls(ByVal ctl As Control) As IEnumerable(Of Control)
             Return ctl.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
