@@ -374,7 +374,7 @@ Public Class clDCPreviewRTF(Of TDataRow As docFTDCRow)
         Dim aNorme(2) As String
         Dim aOrganismo(6) As String
         ' A null MacchinaLogoGUID prints "NO" for the attached image. Any value prints "SI".
-        Dim flImmagine As Boolean = Not rowHeader.IsMacchinaLogoGUIDNull
+        Dim flImmagine As Boolean = rowHeader IsNot Nothing AndAlso Not rowHeader.IsMacchinaLogoGUIDNull
 
         ' The table must be set before the first proTrans call. Every label in this form is read
         ' from ReportDC4.
