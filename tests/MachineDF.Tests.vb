@@ -69,6 +69,24 @@ Namespace Jallavik.Tests
                 End Try
             End Using
         End Sub
+
+        ''' <summary>
+        ''' The EU declaration of conformity of Regulation (EU) 2023/1230 (DC4), as its window previews it right after the
+        ''' technical file makes it (no machine header row read yet), shows its form instead of the preview's exception.
+        ''' </summary>
+        <Fact>
+        Public Sub AnEUDeclarationOfConformityIsPreviewedBeforeItsMachineHeaderIsRead()
+            Dim domain As AppDomain = AppDomain.CreateDomain("CEMDC4Preview", Nothing, AppDomain.CurrentDomain.SetupInformation)
+            Try
+                Dim run As MachineDFRun = CType(domain.CreateInstanceAndUnwrap(GetType(MachineDFRun).Assembly.FullName, GetType(MachineDFRun).FullName), MachineDFRun)
+                Dim sRtf As String = run.PreviewDC4("Torino")
+                Assert.DoesNotContain("eccezione", sRtf)
+                Assert.Contains("2023/1230", sRtf)
+                Assert.Contains("Torino", sRtf)
+            Finally
+                AppDomain.Unload(domain)
+            End Try
+        End Sub
     End Class
 
     ''' <summary>Works the declaration of incorporation's window in the program, started in an application domain of its own.</summary>
@@ -189,6 +207,30 @@ Namespace Jallavik.Tests
             app.WindowsFormApplicationLoop()
             tim.Dispose()
             Return sResult
+        End Function
+
+        ''' <summary>
+        ''' Starts the program's windows (Start and proInit, before the licence check) and previews a new DC4 of
+        ''' Regulation (EU) 2023/1230 with that place, as frmDocDCDC4 does; returns the RTF.
+        ''' </summary>
+        Public Function PreviewDC4(ByVal sLuogo As String) As String
+            Dim app As Global.Jallavik.Macchine.App.CEMApp = CType(BaseApp.Current(GetType(Global.Jallavik.Macchine.App.CEMApp)), Global.Jallavik.Macchine.App.CEMApp)
+            app.Start(New String() {})
+            Assert.True(CBool(GetType(Global.Jallavik.Macchine.App.CEMApp).GetMethod("proInit", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public, Nothing, Type.EmptyTypes, Nothing).Invoke(app, Nothing)))
+
+            Dim ds As New cemfuDataSet()
+            Dim rowFT As cemfuDataSet.FascicoloTecnicoRow = ds.FascicoloTecnico.NewFascicoloTecnicoRow()
+            rowFT.GUID = Guid.NewGuid()
+            rowFT.CI = "DC4-001/000003"
+            rowFT.Tipo = "DC4"
+            ds.FascicoloTecnico.AddFascicoloTecnicoRow(rowFT)
+            Dim rowDC As cemfuDataSet.docFTDCRow = ds.docFTDC.NewdocFTDCRow()
+            rowDC.GUID = rowFT.GUID
+            rowDC.GUID_Norma = BaseApp.Current.GlobalGUID("Regolamento (UE) 2023/1230")
+            rowDC.Luogo = sLuogo
+            rowDC.dtDoc = Now
+            ds.docFTDC.AdddocFTDCRow(rowDC)
+            Return New Global.Jallavik.Macchine.Core.Export.RTF.clDCPreviewRTF(Of cemfuDataSet.docFTDCRow)() With {.Localizzazione = "IT"}.ToFormattedString(rowDC)
         End Function
     End Class
 
