@@ -110,9 +110,9 @@ Namespace Jallavik.Tests
         ''' <summary>
         ''' The program's start steps before and after the licence check on that database, then its login and loop; once
         ''' the main window is up, jobStep is called every second with the data set the risk assessment schemas were
-        ''' synchronised into (as the machine's window does), until it returns True or 150 s have passed; then the
-        ''' windows are closed and the loop ends. The steps run outside the timer's tick (Mono does not fire a timer
-        ''' again while its tick runs), so that they also run inside modal windows' own loops.
+        ''' synchronised into (as the machine's window does), until it returns True (then the windows are closed and the
+        ''' loop ends) or 150 s have passed (then the loop ends). The steps run outside the timer's tick (Mono does not
+        ''' fire a timer again while its tick runs), so that they also run inside modal windows' own loops.
         ''' </summary>
         Protected Shared Sub RunProgram(ByVal sConnection As String, ByVal jobStep As Func(Of cemfuDataSet, Form, Boolean))
             Dim app As Global.Jallavik.Macchine.App.CEMApp = StartBehindTheCheck(sConnection)
@@ -141,9 +141,12 @@ Namespace Jallavik.Tests
                                 ds = New cemfuDataSet()
                                 Assert.True(Global.Jallavik.Macchine.App.DataObjectFactoryAssistant.Instance("cemfu.sqlclient").SyncSchemi(ds))
                             End If
-                            If jobStep(ds, frmMain) OrElse Now > dtEnd Then
+                            Dim boTimeUp As Boolean = Now > dtEnd
+                            If boTimeUp OrElse jobStep(ds, frmMain) Then
                                 boDone = True
                                 tim.Stop()
+                                ' Out of time: the loop ends without the windows' questions on closing.
+                                If boTimeUp Then Application.ExitThread() : Return
                                 For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot frmMain).ToList()
                                     f.Close()
                                 Next
