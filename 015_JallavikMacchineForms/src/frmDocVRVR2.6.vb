@@ -146,6 +146,16 @@ Partial Public Class frmDocVRVR2
                         If Not relTemp.IsValoreNull Then rowArCampo.Valore = relTemp.Valore Else rowArCampo.SetValoreNull()
                         If Not relTemp.IsNoteNull Then rowArCampo.Note = relTemp.Note Else rowArCampo.SetNoteNull()
                         ds.docFTVRSchedaARCampo.AdddocFTVRSchedaARCampoRow(rowArCampo)
+                        ' The model field's norm links follow the field, as in the VR1 window.
+                        For Each rowRel As cemfuDataSet.relARCampoNormaRow In relTemp.GetrelARCampoNormaRows
+                            If rowRel.NormaRow IsNot Nothing Then
+                                Dim rowNew As cemfuDataSet.relARCampoNormaRow = ds.relARCampoNorma.NewrelARCampoNormaRow
+                                rowNew.GUIDP_ARCampo = guidArCampo
+                                rowNew.GUID_Norma = rowRel.GUID_Norma
+                                If Not rowRel.IsOrdineNull Then rowNew.Ordine = rowRel.Ordine
+                                ds.relARCampoNorma.AddrelARCampoNormaRow(rowNew)
+                            End If
+                        Next
 
                         intOrdine += 1
                     Next

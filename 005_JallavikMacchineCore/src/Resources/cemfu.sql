@@ -196,3 +196,14 @@ INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [N
 INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [NodoSX], [NodoDX], [Scheda]) VALUES ('54fefb3f-7fc3-4747-8959-cc573e4f8009', '77bbe233-8712-4df3-a6c3-51dcc13f7584', '1.5', 'Rischi dovuti ad altri pericoli', 'REQ', 9, 10, 5);
 INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [NodoSX], [NodoDX], [Scheda]) VALUES ('739bcbb3-5f97-43cf-8c6c-f068822a7634', '77bbe233-8712-4df3-a6c3-51dcc13f7584', '1.6', 'Manutenzione', 'REQ', 11, 12, 6);
 INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [NodoSX], [NodoDX], [Scheda]) VALUES ('b1ae7fa7-1651-4e35-91ea-1eaa98ea8000', '77bbe233-8712-4df3-a6c3-51dcc13f7584', '1.7', 'Informazioni', 'REQ', 13, 14, 7);
+
+-- The generic risk assessment schema that a custom-norm assessment names (archive, "Valutazioni dei rischi
+-- personalizzate" > Aggiungi valutazione, frmProFascicoloTecnico: a user norm's schemas are the finished 'SC2' rows
+-- of that norm or, with no norm of their own, of its language; patch 51's "schemi generici"), with the card model of
+-- an applicable hazard whose risk analysis copies its fields (Requisiti lists the chosen norm's requirements).
+INSERT INTO [dbo].[FascicoloTecnico] ([GUID], [CI], [Localizzazione], [NodoSX], [NodoDX], [Revisione], [Stato], [Tipo], [Titolo]) VALUES ('013c6166-4229-47aa-91ef-24be8acf4a3c', 'SC2', 'IT', 1, 2, '00', 'TER', 'SC2', 'Valutazione dei rischi per requisiti');
+INSERT INTO [dbo].[docFTVR] ([GUID]) VALUES ('013c6166-4229-47aa-91ef-24be8acf4a3c');
+INSERT INTO [dbo].[docFTVRScheda] ([GUID], [GUIDP_DOC], [Tipo], [Applicabile]) VALUES ('7f23e55a-57c7-4262-89ec-8cefd1d97122', '013c6166-4229-47aa-91ef-24be8acf4a3c', 'SC2', 1);
+INSERT INTO [dbo].[docFTVRSchedaAR] ([GUID], [GUIDP_VRScheda], [CI], [Revisione]) VALUES ('a18ae51f-d2ba-41f1-b613-b9d3d51be8a9', '7f23e55a-57c7-4262-89ec-8cefd1d97122', 'AR-001', '01');
+INSERT INTO [dbo].[docFTVRSchedaARCampo] ([GUID], [GUIDP_AR], [Formato], [Ordine], [Stato], [Tipo], [Titolo]) VALUES ('1bd28217-32ef-48ba-b0ca-bee40e99fa10', 'a18ae51f-d2ba-41f1-b613-b9d3d51be8a9', 'RTF', 1, 'RWR', 'EDI', 'Misure di protezione');
+INSERT INTO [dbo].[docFTVRSchedaARCampo] ([GUID], [GUIDP_AR], [Formato], [Ordine], [Stato], [Tipo], [Titolo]) VALUES ('c9f77445-ff54-4a39-957c-739292e84e48', 'a18ae51f-d2ba-41f1-b613-b9d3d51be8a9', 'RTF', 2, 'RWR', 'REQ', 'Requisiti');
