@@ -64,6 +64,141 @@ Namespace Jallavik.Tests
                 End Try
             End Using
         End Sub
+        ''' <summary>
+        ''' Behind the licence check, a user norm EN_ISO_13849 with its requirement R2 (as the norm window saves them) is
+        ''' chosen in a new custom-norm risk assessment (archive, "Valutazioni dei rischi personalizzate" > Aggiungi
+        ''' valutazione: the properties window lists for the norm the shipped generic schema of its language); in the
+        ''' assessment a hazard examined as Applicabile gets its risk analysis, whose Requisiti field lists the norm's
+        ''' requirements in its tool window: R2 ticked, saved, closed, opened again: R2 is there.
+        ''' </summary>
+        <Fact>
+        Public Sub ANormsRequirementChosenInACustomNormRiskAssessmentIsThereWhenItIsOpenedAgain()
+            RunBehindTheCheck(Of NormAssessmentRun, Boolean)("tVXNorm", True,
+                Function(run, cs, gMacchina)
+                    Dim gNorma As Guid = Guid.NewGuid()
+                    Using cn As New SqlClient.SqlConnection(cs)
+                        cn.Open()
+                        For Each sql As String In {"INSERT INTO Norma (GUID, Tipo, CI, DS, SYS, Localizzazione) VALUES (@n, 'A', 'EN_ISO_13849', 'Sicurezza dei sistemi di comando', 0, 'IT')",
+                                                   "INSERT INTO Statistiche (GUID, Tabella, ContatoreModifiche, ContatoreImportazioni, ContatoreEsportazioni) VALUES (@n, 'Norma', 0, 0, 0)",
+                                                   "INSERT INTO Requisito (GUID, GUIDP_Norma, CI, Titolo, Tipo, NodoSX, NodoDX, Scheda) VALUES (@r, @n, 'R2', 'Requisito_due', 'REQ', 1, 2, 1)"}
+                            Using cmd As New SqlClient.SqlCommand(sql, cn)
+                                cmd.Parameters.AddWithValue("@n", gNorma)
+                                cmd.Parameters.AddWithValue("@r", Guid.NewGuid())
+                                cmd.ExecuteNonQuery()
+                            End Using
+                        Next
+                    End Using
+                    Assert.Equal(New String() {"Valutazione dei rischi per requisiti", "Requisiti", "R2", "Requisito_due"}, run.ChooseRequirementAndReopen(cs, gMacchina, gNorma))
+                    Return True
+                End Function)
+        End Sub
+    End Class
+
+    ''' <summary>Works a custom-norm risk assessment (VX2) of a machine behind the licence check.</summary>
+    Public Class NormAssessmentRun
+        Inherits MachineProgramRun
+
+        ''' <summary>
+        ''' Builds the machine's technical file, opens the new-assessment window as the archive's "Aggiungi valutazione"
+        ''' of its custom-norm chapter does, chooses the norm and the schema listed for it, OK; opens the assessment as
+        ''' the archive does, adds a hazard, examines it as Applicabile, ticks the norm's requirement in the Requisiti
+        ''' field's tool window, saves, closes and opens it again. Returns the schema listed, then the title of the field
+        ''' linked to a requirement and that requirement's code and title.
+        ''' </summary>
+        Public Function ChooseRequirementAndReopen(ByVal sConnection As String, ByVal gMacchina As Guid, ByVal gNorma As Guid) As String()
+            Dim lisResult As New List(Of String)
+            Dim gVX2 As Guid = Guid.Empty, gCR2 As Guid = Guid.Empty
+            Dim Open_ = Sub() Global.Jallavik.Macchine.Core.WinManager.WinManager.Current.Open(New Global.Jallavik.Framework.UI.FormManager.Events.OpenDocFormEventArgs("DOCFTVR.VR2", gVX2, New Dictionary(Of String, Object) From {{"VR1.GUID", gCR2}}))
+            Dim iStep As Integer = 0
+            RunProgram(sConnection,
+                Function(dsSchemi As cemfuDataSet, frmMain As Form) As Boolean
+                    Dim frmPro As Form = Application.OpenForms.OfType(Of frmProFascicoloTecnico)().FirstOrDefault(Function(f) f.Visible)
+                    Dim frmDoc As frmDocVRVR2 = Application.OpenForms.OfType(Of frmDocVRVR2)().FirstOrDefault(Function(f) f.Visible)
+                    Dim frmTool As Form = Application.OpenForms.Cast(Of Form)().SelectMany(Function(f) {f}.Concat(AllControls(f).OfType(Of Form)())).OfType(Of frmToolARCampoEditing)().FirstOrDefault()
+                    Dim ds As cemfuDataSet = If(frmDoc Is Nothing, Nothing, CType(frmDoc.ConsumerDataSource, cemfuDataSet))
+                    Select Case iStep
+                        Case 0
+                            iStep = 1
+                            Assert.True(Global.Jallavik.Macchine.App.DataObjectFactoryAssistant.Instance("cemfu.sqlclient").GenerateDefaultFT(dsSchemi, gMacchina))
+                            Global.Jallavik.Macchine.Core.WinManager.WinManager.Current.Open(New Global.Jallavik.Macchine.Core.WinManager.Events.OpenProFormConsumerEventArgs("FascicoloTecnico",
+                                New Dictionary(Of String, Object) From {{"GUIDP", gMacchina}, {"Tipo", "VX2"}, {"TipoParent", "FT2;S50;SC"}}))
+                        Case 1
+                            If frmPro Is Nothing Then Return False
+                            iStep = 2
+                            ' The norm chosen, then the schema listed for it; leaving each box hands its choice on.
+                            Dim comNorma As ComboBox = CType(frmPro.Controls.Find("comDocNorma", True).First(), ComboBox)
+                            comNorma.Focus()
+                            comNorma.SelectedValue = gNorma
+                            Dim comSchema As ComboBox = CType(frmPro.Controls.Find("comGUID_SchemaVR", True).First(), ComboBox)
+                            comSchema.Focus()
+                            If comSchema.Items.Count = 0 Then Return True
+                            comSchema.SelectedIndex = 0
+                            lisResult.Add(comSchema.Text)
+                            frmPro.ValidateChildren()
+                            CType(frmPro.Controls.Find("buOk", True).First(), Button).PerformClick()
+                        Case 2
+                            If frmPro IsNot Nothing Then Return False
+                            iStep = 3
+                            Using cn As New SqlClient.SqlConnection(sConnection)
+                                cn.Open()
+                                Using cmd As New SqlClient.SqlCommand("SELECT GUID FROM FascicoloTecnico WHERE GUIDP_Macchina = @m AND Tipo = 'VX2'", cn)
+                                    cmd.Parameters.AddWithValue("@m", gMacchina)
+                                    gVX2 = CType(cmd.ExecuteScalar(), Guid)
+                                End Using
+                            End Using
+                            gCR2 = Global.Jallavik.Macchine.App.DataObjectFactoryAssistant.Instance("cemfu.sqlclient").GetCR2FromVR2(gVX2)
+                            Open_()
+                        Case 3
+                            If frmDoc Is Nothing Then Return False
+                            iStep = 4
+                            Dim buAdd As ToolStripDropDownItem = CType(ToolStripItemNamed(frmDoc, "buTreeAdd"), ToolStripDropDownItem)
+                            buAdd.ShowDropDown()
+                            buAdd.DropDownItems("mnuAddPERAfter").PerformClick()
+                        Case 4
+                            Dim tree As Control = frmDoc.Controls.Find("tvStruttura", True).Last()
+                            Dim nodeFirst As Object = tree.GetType().GetProperty("Root").GetValue(tree)
+                            nodeFirst.GetType().GetMethod("Expand", Type.EmptyTypes).Invoke(nodeFirst, Nothing)
+                            nodeFirst = CType(nodeFirst.GetType().GetProperty("Children").GetValue(nodeFirst), IEnumerable).Cast(Of Object)().FirstOrDefault()
+                            If nodeFirst Is Nothing Then Return False
+                            iStep = 5
+                            tree.GetType().GetProperty("SelectedNode").SetValue(tree, nodeFirst)
+                            ' The hazard's status button: Applicabile (the window's own command for mnuApp001).
+                            Assert.True(CBool(GetType(frmDocVRVR2).GetMethod("OnExecuteAppCommand", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frmDoc, New Object() {frmDoc, New ExecuteUICommandCancelEventArgs("mnuApp001")})))
+                        Case 5
+                            ' The Requisiti field of the risk analysis, double-clicked: its tool window.
+                            Dim rowCampo As cemfuDataSet.docFTVRSchedaARCampoRow = ds.docFTVRSchedaARCampo.FirstOrDefault(Function(r) r.docFTVRSchedaARRow.docFTVRSchedaRow.Tipo <> "SC2" AndAlso r.Tipo = "REQ")
+                            If rowCampo Is Nothing Then Return True
+                            iStep = 6
+                            frmDoc.ShowToolWindowARCampo(rowCampo.GUID)
+                        Case 6
+                            If frmTool Is Nothing Then Return False
+                            Dim ctl As Object = frmTool.GetType().GetProperty("CurrentEditingControl").GetValue(frmTool)
+                            Dim rowReq As cemfuDataSet.RequisitoRow = ds.Requisito.FirstOrDefault(Function(r) r.GUIDP_Norma = gNorma)
+                            If ctl Is Nothing OrElse rowReq Is Nothing Then Return False
+                            iStep = 7
+                            ' The requirement's box ticked in the field's requirement tree (what the tree's box hands on).
+                            Assert.True(CBool(ctl.GetType().GetMethod("OnSelectAndUnSelect", BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {GetType(IList), GetType(Boolean)}, Nothing).Invoke(ctl, New Object() {New List(Of cemfuDataSet.RequisitoRow) From {rowReq}, True})))
+                        Case 7
+                            iStep = 8
+                            ToolStripItemNamed(frmMain, "tbrSave").PerformClick()
+                        Case 8
+                            iStep = 9
+                            frmDoc.Close()
+                        Case 9
+                            If frmDoc IsNot Nothing Then Return False
+                            iStep = 10
+                            Open_()
+                        Case 10
+                            If frmDoc Is Nothing OrElse ds.relARCampoRequisito.Count = 0 Then Return False
+                            For Each rel As cemfuDataSet.relARCampoRequisitoRow In ds.relARCampoRequisito
+                                lisResult.AddRange({rel.docFTVRSchedaARCampoRow.Titolo, rel.RequisitoRow.CI, rel.RequisitoRow.Titolo})
+                            Next
+                            Return True
+                    End Select
+                    Return False
+                End Function)
+            Return lisResult.ToArray()
+        End Function
     End Class
 
     ''' <summary>
