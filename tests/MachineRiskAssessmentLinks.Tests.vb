@@ -28,7 +28,8 @@ Namespace Jallavik.Tests
         ''' chosen in a new custom-norm risk assessment (archive, "Valutazioni dei rischi personalizzate" > Aggiungi
         ''' valutazione: the properties window lists for the norm the shipped generic schema of its language); in the
         ''' assessment a hazard examined as Applicabile gets its risk analysis, whose Requisiti field lists the norm's
-        ''' requirements in its tool window: R2 ticked, saved, closed, opened again: R2 is there.
+        ''' requirements in its tool window: R2 ticked, saved, closed, opened again: R2 is there. The schema chosen stays a
+        ''' schema (making the assessment wrote its type onto the schema's row, so no second one could be made).
         ''' </summary>
         <Fact>
         Public Sub ANormsRequirementChosenInACustomNormRiskAssessmentIsThereWhenItIsOpenedAgain()
@@ -47,7 +48,7 @@ Namespace Jallavik.Tests
                             End Using
                         Next
                     End Using
-                    Assert.Equal(New String() {"Valutazione dei rischi per requisiti", "Requisiti", "R2", "Requisito_due"}, run.ChooseRequirementAndReopen(cs, gMacchina, gNorma))
+                    Assert.Equal(New String() {"Valutazione dei rischi per requisiti", "SC2", "Requisiti", "R2", "Requisito_due"}, run.ChooseRequirementAndReopen(cs, gMacchina, gNorma))
                     Return True
                 End Function)
         End Sub
@@ -61,8 +62,8 @@ Namespace Jallavik.Tests
         ''' Builds the machine's technical file, opens the new-assessment window as the archive's "Aggiungi valutazione"
         ''' of its custom-norm chapter does, chooses the norm and the schema listed for it, OK; opens the assessment as
         ''' the archive does, adds a hazard, examines it as Applicabile, ticks the norm's requirement in the Requisiti
-        ''' field's tool window, saves, closes and opens it again. Returns the schema listed, then the title of the field
-        ''' linked to a requirement and that requirement's code and title.
+        ''' field's tool window, saves, closes and opens it again. Returns the schema listed and its type once the
+        ''' assessment is made, then the title of the field linked to a requirement and that requirement's code and title.
         ''' </summary>
         Public Function ChooseRequirementAndReopen(ByVal sConnection As String, ByVal gMacchina As Guid, ByVal gNorma As Guid) As String()
             Dim lisResult As New List(Of String)
@@ -106,6 +107,14 @@ Namespace Jallavik.Tests
                                 End Using
                             End Using
                             gCR2 = Global.Jallavik.Macchine.App.DataObjectFactoryAssistant.Instance("cemfu.sqlclient").GetCR2FromVR2(gVX2)
+                            Using cn As New SqlClient.SqlConnection(sConnection)
+                                cn.Open()
+                                ' The generic schema chosen stays a schema (SC2) once the assessment is made from it.
+                                Using cmd As New SqlClient.SqlCommand("SELECT Tipo FROM FascicoloTecnico WHERE GUID = @s", cn)
+                                    cmd.Parameters.AddWithValue("@s", New Guid("013c6166-4229-47aa-91ef-24be8acf4a3c"))
+                                    lisResult.Add(CStr(cmd.ExecuteScalar()))
+                                End Using
+                            End Using
                             Open_()
                         Case 3
                             If frmDoc Is Nothing Then Return False

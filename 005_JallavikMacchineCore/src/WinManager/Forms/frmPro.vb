@@ -808,7 +808,12 @@ Namespace WinManager.Forms
                 ' asks the server that no "Statistiche" record already uses it.
                 Me.GUID = Me.proGetNewGuid(True)
 
-                If Me.OnBeforeNewItem() Then
+                ' What eBeforeNewItem sets before the new row exists (the controls it binds again) must not
+                ' be written to the row the window was left on, such as a schema it lists.
+                Me.bsOggetto.SuspendBinding()
+                Dim boBefore As Boolean = Me.OnBeforeNewItem()
+                Me.bsOggetto.ResumeBinding()
+                If boBefore Then
 
                     ' The new row is the one AddNew returns, made current (Mono's BindingSource leaves
                     ' Current on the first row loaded before, such as a schema the window lists).
