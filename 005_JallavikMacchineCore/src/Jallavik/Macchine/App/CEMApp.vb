@@ -861,14 +861,16 @@ Namespace Global.Jallavik.Macchine.App
 						End If
 
 						' An empty result means the directive stays as it is. Otherwise it is
-						' saved to the company row, and a failed save keeps the previous
+						' saved to the company row as the database holds it now (the company
+						' window may have saved it), and a failed save keeps the previous
 						' directive.
 						gTempLoginDirectiveGUID = proLoginChangeDirective(gTempDirectiveGUID)
 						If gTempLoginDirectiveGUID <> Guid.Empty Then
 							Try
-								drSocieta.GUIDDirettiva = gTempLoginDirectiveGUID
-								Me.GlobalGUID("Direttiva") = gTempLoginDirectiveGUID
 								Using da As New cemfuDataSetTableAdapters.SocietaTableAdapter
+									drSocieta = da.GetDataBySocietaGUID(drSocieta.GUID)(0)
+									drSocieta.GUIDDirettiva = gTempLoginDirectiveGUID
+									Me.GlobalGUID("Direttiva") = gTempLoginDirectiveGUID
 									da.Update(drSocieta)
 								End Using
 							Catch ex As Exception
