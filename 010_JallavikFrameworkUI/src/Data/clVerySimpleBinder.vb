@@ -524,8 +524,24 @@ Namespace Data
       ElseIf TypeOf ctrlRef Is ucGrid Then
         bnd = New Binding("MyValue", bsSource, sFieldName, True, DataSourceUpdateMode.OnPropertyChanged, Nothing)
       ElseIf TypeOf ctrlRef Is Windows.Forms.DateTimePicker Then
+        Dim dtp As Windows.Forms.DateTimePicker = CType(ctrlRef, Windows.Forms.DateTimePicker)
+        ' A custom format left empty shows the date on Windows and nothing under Mono: the theme's date format.
+        If dtp.Format = DateTimePickerFormat.Custom AndAlso String.IsNullOrEmpty(dtp.CustomFormat) AndAlso Framework.App.BaseApp.Current.ThemeMan IsNot Nothing Then
+          dtp.CustomFormat = Framework.App.BaseApp.Current.ThemeMan.ApplicationDateFormat(EasyRender.ApplicationUIElement.Control)
+        End If
         ' A null date leaves the picker on the date it shows (Mono's binding throws where .NET's keeps it).
-        bnd = New Binding("Value", bsSource, sFieldName, True, DataSourceUpdateMode.OnPropertyChanged, CType(ctrlRef, Windows.Forms.DateTimePicker).Value)
+        bnd = New Binding("Value", bsSource, sFieldName, True, DataSourceUpdateMode.OnPropertyChanged, dtp.Value)
+        ' A user who leaves the picker on the date it shows for a null date has chosen that date, which raises no
+        ' change: it is written as a changed one is.
+        Dim bndDate As Binding = bnd
+        AddHandler dtp.Validated, Sub(sender As Object, e As EventArgs)
+                                    If bndDate.BindingManagerBase Is Nothing OrElse bndDate.BindingManagerBase.Position < 0 OrElse Not dtp.Enabled Then Return
+                                    Dim pr = priGetPropertyDescriptor(bndDate.BindingManagerBase.Current, TypeDescriptor.GetProperties(bndDate.BindingManagerBase.Current), bndDate.BindingMemberInfo.BindingField)
+                                    If pr.Item1 Is Nothing OrElse pr.Item1.GetValue(pr.Item2) IsNot Nothing Then Return
+                                    bndDate.WriteValue()
+                                    Me.LastParse = New Tuple(Of String, Object)(bndDate.BindingMemberInfo.BindingField, dtp.Value)
+                                    OnChangedFieldValue()
+                                  End Sub
       ElseIf TypeOf ctrlRef Is ucBaseDataListView Then
         Dim ctrlList As ucBaseDataListView = CType(ctrlRef, ucBaseDataListView)
         ' Written back only on validation, and no null value is given.
