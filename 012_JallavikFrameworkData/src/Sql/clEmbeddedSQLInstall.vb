@@ -40,10 +40,9 @@ Public Class clEmbeddedSQLInstall
 	End Property
 
 	''' <summary>
-	''' Evaluated when an instance is created. If the TEMP variable is unset, GetEnvironmentVariable
-	''' returns Nothing and Path.Combine throws ArgumentNullException from the constructor.
+	''' Evaluated when an instance is created: the setup file in the system's temp folder.
 	''' </summary>
-	Private sSqlExpressSetupFileLocation As String = System.IO.Path.Combine(Environment.GetEnvironmentVariable("TEMP"), "sqlexpr.exe")
+	Private sSqlExpressSetupFileLocation As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "sqlexpr.exe")
 	''' -----------------------------------------------------------------------------
 	''' <summary>
 	''' The location of SQLEXPR.EXE 
