@@ -474,9 +474,10 @@ Partial Public Class frmWizardBackupDB
       ' A LocalDB source gets no default backup location here: the default button is disabled and
       ' Next needs an explicit path.
       Dim boNotDesktop As Boolean = Not Me.DataSource.Contains("(LocalDB)")
-      ' The result is ignored; the call only refreshes the grid and the append/overwrite options
-      ' for the current path.
-      Me.priFillSetHeader(Me.SetDevice)
+      ' Refreshes the grid and the append/overwrite options for the current path; with no file
+      ' chosen (the server's default file) the result tells whether that file is new, as
+      ' buDefault_Click does.
+      If Not Me.priFillSetHeader(Me.SetDevice) AndAlso String.IsNullOrEmpty(Me.SetDevice) Then Me.IsNewFile = True
 
       If Not boNotDesktop Then
          Me.buDefault.Enabled = False

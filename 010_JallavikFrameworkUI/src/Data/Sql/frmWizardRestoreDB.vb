@@ -412,7 +412,7 @@ Public Class frmWizardRestoreDB
             If String.IsNullOrEmpty(SetDevice) Then
                 If BaseApp.Current.EventMan.Generate(1530) Then
                     Dim myAnswer As Core.Log.enMsgBoxResult = BaseApp.Current.EventMan.Display()
-                    boRes = myAnswer <> enMsgBoxResult.Yes
+                    boRes = myAnswer = enMsgBoxResult.Yes
                     ' Display Nessun file e' stato selezionato per il ripristino. Vuoi scegliere un file da ripristinare? Sì/No
                 End If
             End If
@@ -541,9 +541,9 @@ Public Class frmWizardRestoreDB
         frm.ReadOnlyFileName = True
         If frm.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Dim sFileName As String = frm.FileName
-            ' A name without the extension gets it, e.g. "dump" becomes "dump.bak". The check is
-            ' case sensitive.
-            If Not sFileName.EndsWith(".bak") Then
+            ' A name without the extension gets it, e.g. "dump" becomes "dump.bak"; the check ignores
+            ' case, as the backup wizard's and the server's file names do.
+            If Not sFileName.ToUpperInvariant.EndsWith(".BAK") Then
                 sFileName &= ".bak"
             End If
             ' When the dialog is cancelled, SetDevice keeps its previous value.
