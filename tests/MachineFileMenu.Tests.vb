@@ -27,6 +27,21 @@ Namespace Jallavik.Tests
                 End Function)
         End Sub
 
+        ''' <summary>
+        ''' Behind the licence check, with the machine's DC3 open as the archive opens it and its place typed, Salva tutto
+        ''' (the main window's buSaveAll) saves it: the place is in the docFTDC row and the window is no longer modified.
+        ''' </summary>
+        <Fact>
+        Public Sub SalvaTuttoSavesAModifiedDocumentWindow()
+            RunBehindTheCheck(Of MachineFileMenuRun, Boolean)("tSaveAll", True,
+                Function(run, cs, gMacchina)
+                    Dim gDoc As Guid = run.TypeDeclarationPlaceAndSaveAll(cs, gMacchina, "Torino")
+
+                    Assert.Equal("Torino", Scalar(cs, "SELECT Luogo FROM docFTDC WHERE GUID = @g", gDoc))
+                    Return True
+                End Function)
+        End Sub
+
         Friend Shared Function Scalar(ByVal cs As String, ByVal sql As String, ByVal g As Object) As Object
             Using cn As New SqlClient.SqlConnection(cs), cmd As New SqlClient.SqlCommand(sql, cn)
                 If g IsNot Nothing Then cmd.Parameters.AddWithValue("@g", g)
@@ -106,6 +121,38 @@ Namespace Jallavik.Tests
                     Return False
                 End Function)
             Return {sRequirements, String.Join(" ", lisShown)}
+        End Function
+        ''' <summary>
+        ''' Builds the machine's technical file, opens its DC3 as the archive does, types the place and clicks Salva tutto
+        ''' on the main window; returns the document's GUID once the window is no longer modified.
+        ''' </summary>
+        Public Function TypeDeclarationPlaceAndSaveAll(ByVal sConnection As String, ByVal gMacchina As Guid, ByVal sLuogo As String) As Guid
+            Dim gDoc As Guid = Guid.Empty
+            Dim iStep As Integer = 0
+            RunProgram(sConnection,
+                Function(ds As cemfuDataSet, frmMain As Form) As Boolean
+                    Dim frmDoc As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "frmDocDC" AndAlso f.Visible)
+                    Select Case iStep
+                        Case 0
+                            iStep = 1
+                            Assert.True(Global.Jallavik.Macchine.App.DataObjectFactoryAssistant.Instance("cemfu.sqlclient").GenerateDefaultFT(ds, gMacchina))
+                            gDoc = ds.FascicoloTecnico.First(Function(r) Not r.IsTipoNull AndAlso r.Tipo = "DC3").GUID
+                            Global.Jallavik.Macchine.Core.WinManager.WinManager.Current.Open(New Global.Jallavik.Framework.UI.FormManager.Events.OpenDocFormEventArgs("DOCFTDC.DC3", gDoc))
+                        Case 1
+                            If frmDoc Is Nothing Then Return False
+                            iStep = 2
+                            Dim txt As Control = frmDoc.Controls.Find("txtLuogo", True).First()
+                            txt.Focus()
+                            txt.Text = sLuogo
+                        Case 2
+                            iStep = 3
+                            ToolStripItemNamed(frmMain, "buSaveAll").PerformClick()
+                        Case 3
+                            Return Not CType(frmDoc, Global.Jallavik.Macchine.Core.WinManager.Forms.frmDoc).isModi
+                    End Select
+                    Return False
+                End Function)
+            Return gDoc
         End Function
     End Class
 

@@ -367,10 +367,11 @@ Namespace Global.Jallavik.Macchine.App
         ''' </summary>
         Private Sub mnuFileSaveAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
             Handles mnuFileSaveAll.Click, buSaveAll.Click
-            ' Only document children with pending changes are saved. Each is saved independently:
+            ' Only document windows with pending changes are saved. Each is saved independently:
             ' an exception is logged and the loop goes on, and a False result shows the queued
-            ' messages for that document.
-            For Each f As Form In Me.MdiChildren
+            ' messages for that document. The documents are the dock panel's, as CloseDocuments
+            ' reads them (docked windows are no MDI children).
+            For Each f As Form In cDockPanel.DocumentsToArray()
                 If (TypeOf (f) Is Core.WinManager.Forms.frmDoc) Then
                     Try
                         Dim docForm As Core.WinManager.Forms.frmDoc = DirectCast(f, Core.WinManager.Forms.frmDoc)
