@@ -85,6 +85,32 @@ Namespace Jallavik.Tests
                 End Sub)
         End Sub
 
+        ''' <summary>
+        ''' The archive's substance sheets (the side bar's Schede materia) are titled by what they list and name each
+        ''' row's kind by its document type, not by the object names the window opens them by.
+        ''' </summary>
+        <Fact>
+        Public Sub ArchiveOfSubstanceSheetsShowsTheTypeNames()
+            Dim gAzienda As Guid = Guid.NewGuid()
+            WithADR(gAzienda,
+                Sub(main, app)
+                    Using adr As adrman = app.ConnectionMan(ADRApp.MAIN_DB_KEY).DbContextFactory.Create()
+                        Dim cDoc As New Doc With {.GUID = Guid.NewGuid(), .Tipo = "ONU", .CI = "ONU/2026-0001", .dtDoc = Date.Today, .GUIDP_Azienda = gAzienda}
+                        adr.Doc.Add(cDoc)
+                        adr.DocScheda.Add(New DocScheda With {.GUID = Guid.NewGuid(), .GUIDP_Doc = cDoc.GUID, .ONU = "1830", .Localizzazione = "IT"})
+                        adr.SaveChanges()
+                    End Using
+
+                    main.ManageDocuments(Global.Jallavik.ADR.Core.UI.enFilterMode.TremcardsMateria, String.Empty)
+                    Application.DoEvents()
+                    Dim man = ADRDocumentsTests.FindForm(Of Global.Jallavik.ADR.Forms.Documents.frmDocManager)(main)
+                    Assert.Equal("Gestione elementi per 'Scheda materia'", man.Text)
+                    Dim grd = CType(man.Controls.Find("grdManager", True)(0), ListView)
+                    Dim iElemento = grd.Columns.Cast(Of ColumnHeader)().Single(Function(c) c.Text = "Elemento").Index
+                    Assert.Equal("Scheda materia", grd.Items(0).SubItems(iElemento).Text)
+                End Sub)
+        End Sub
+
     End Class
 
 End Namespace

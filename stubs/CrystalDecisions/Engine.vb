@@ -24,6 +24,22 @@ Namespace CrystalDecisions.CrystalReports.Engine
         Private ReadOnly cPrintOptions As New PrintOptions()
         Private sFileName As String = String.Empty
 
+        ''' <summary>
+        ''' The summary that a report's layout file holds, which is not read here: its comments give the report's title in
+        ''' each language ("it§Titolo§en§Title"), from the attributes of its class that name a title and a language (the
+        ''' program's report descriptions).
+        ''' </summary>
+        Public Sub New()
+            Dim lisTitles As New List(Of String)
+            For Each attr As Object In Me.GetType().GetCustomAttributes(False)
+                Dim pTitle = attr.GetType().GetProperty("ReportTitle"), pLocale = attr.GetType().GetProperty("ReportLocalisation")
+                If pTitle Is Nothing OrElse pLocale Is Nothing Then Continue For
+                Dim sTitle = CStr(pTitle.GetValue(attr, Nothing)), sLocale = CStr(pLocale.GetValue(attr, Nothing))
+                If Not String.IsNullOrEmpty(sTitle) AndAlso Not String.IsNullOrEmpty(sLocale) Then lisTitles.Add(sLocale & "§" & sTitle)
+            Next
+            cSummaryInfo.ReportComments = String.Join("§", lisTitles)
+        End Sub
+
         ''' <summary>The report's name: the loaded file's name without extension, or the class name.</summary>
         Public Overridable ReadOnly Property Name As String
             Get

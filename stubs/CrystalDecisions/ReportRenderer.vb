@@ -25,7 +25,6 @@ Namespace CrystalDecisions.CrystalReports.Engine
     Friend Class ReportContent
         Public Name As String
         Public Title As String
-        Public Comments As String
         Public SelectionFormula As String
         Public Parameters As New List(Of KeyValuePair(Of String, String))
         Public Formulas As New List(Of KeyValuePair(Of String, String))
@@ -62,7 +61,6 @@ Namespace CrystalDecisions.CrystalReports.Engine
             Dim c As New ReportContent()
             c.Name = rpt.Name
             c.Title = If(String.IsNullOrEmpty(rpt.SummaryInfo.ReportTitle), rpt.Name, rpt.SummaryInfo.ReportTitle)
-            c.Comments = If(rpt.SummaryInfo.ReportComments, String.Empty)
             c.SelectionFormula = If(rpt.RecordSelectionFormula, String.Empty).Trim()
             For Each p As ParameterFieldDefinition In rpt.DataDefinition.ParameterFields
                 c.Parameters.Add(New KeyValuePair(Of String, String)(p.Name, FormatValue(p.CurrentValue)))
@@ -138,7 +136,6 @@ Namespace CrystalDecisions.CrystalReports.Engine
             lines.Add(c.Title)
             lines.Add(New String("="c, Math.Max(3, Math.Min(c.Title.Length, 100))))
             lines.Add("Report: " & c.Name)
-            If Not String.IsNullOrEmpty(c.Comments) Then lines.Add("Comments: " & c.Comments)
             If Not String.IsNullOrEmpty(c.SelectionFormula) Then lines.Add("Selection: " & c.SelectionFormula)
             If c.Parameters.Count > 0 Then
                 lines.Add(String.Empty)
@@ -238,7 +235,6 @@ Namespace CrystalDecisions.CrystalReports.Engine
             sb.AppendLine("<html><head><meta charset=""utf-8"" /><title>" & Html(c.Title) & "</title></head><body>")
             sb.AppendLine("<h1>" & Html(c.Title) & "</h1>")
             sb.AppendLine("<p>Report: " & Html(c.Name) & "</p>")
-            If Not String.IsNullOrEmpty(c.Comments) Then sb.AppendLine("<p>Comments: " & Html(c.Comments) & "</p>")
             If Not String.IsNullOrEmpty(c.SelectionFormula) Then sb.AppendLine("<p>Selection: " & Html(c.SelectionFormula) & "</p>")
             For Each grp In {New KeyValuePair(Of String, List(Of KeyValuePair(Of String, String)))("Parameters", c.Parameters),
                              New KeyValuePair(Of String, List(Of KeyValuePair(Of String, String)))("Formulas", c.Formulas)}

@@ -64,6 +64,11 @@ Namespace Utilities
 			If boBin Then sTipo = Nothing
 			Dim lisDocs As New List(Of Doc)
 			Dim lisRows As New List(Of Object)
+			' The manager's title names what it lists: the documents of a type by the type's name (TipoDoc), all the
+			' documents, the bin, or the entity
+			Dim sListed As String = If(boBin, "Cestino", If(boDocuments AndAlso String.IsNullOrEmpty(sTipo), "Tutti i documenti", tEntity.Name))
+			If boDocuments AndAlso Not String.IsNullOrEmpty(sTipo) Then sListed = If(proTipoDocDS(sTipo), sListed)
+			Description = Framework.App.BaseApp.GetStringFormat("Gestione elementi per '{0}'", Framework.App.BaseApp.GetString(sListed))
 			For Each cEntity As EntityBase In CType(Parent.Set(tEntity), System.Collections.IEnumerable).Cast(Of EntityBase)().ToList()
 				If proMatches(cEntity, gAzienda, gDipendente, sTipo) Then
 					If boDocuments Then
@@ -72,14 +77,21 @@ Namespace Utilities
 						lisDocs.Add(cDoc)
 						Dim rowsTipo As DataRow() = If(String.IsNullOrEmpty(cDoc.Tipo) OrElse Not Framework.App.BaseApp.Current.LocaleDataSet.Tables.Contains("TipoDoc"), New DataRow() {},
 							Framework.App.BaseApp.Current.LocaleDataSet.Tables("TipoDoc").Select(String.Format("CI = '{0}'", cDoc.Tipo.Replace("'", "''"))))
-						lisRows.Add(New With {.Item = cDoc, .Entity = If(rowsTipo.Length > 0, rowsTipo(0)("Parents").ToString, tEntity.Name), .GUID = cDoc.GUID, .DS = cDoc.DSComplete, .Stato = cDoc.GetStatus()})
+						lisRows.Add(New With {.Item = cDoc, .Entity = If(rowsTipo.Length > 0, rowsTipo(0)("Parents").ToString, tEntity.Name), .Elemento = If(rowsTipo.Length > 0, rowsTipo(0)("DS").ToString, tEntity.Name), .GUID = cDoc.GUID, .DS = cDoc.DSComplete, .Stato = cDoc.GetStatus()})
 					Else
-						lisRows.Add(New With {.Item = cEntity, .Entity = tEntity.Name, .GUID = cEntity.GUID, .DS = cEntity.DSComplete, .Stato = cEntity.GetStatus()})
+						lisRows.Add(New With {.Item = cEntity, .Entity = tEntity.Name, .Elemento = tEntity.Name, .GUID = cEntity.GUID, .DS = cEntity.DSComplete, .Stato = cEntity.GetStatus()})
 					End If
 				End If
 			Next
 
 			Return New List(Of System.Collections.IEnumerable) From {lisRows}
+		End Function
+
+		''' <summary>The name of a document type (TipoDoc's DS of its code); Nothing for an unknown code.</summary>
+		Protected Overridable Function proTipoDocDS(sTipo As String) As String
+			If Not Framework.App.BaseApp.Current.LocaleDataSet.Tables.Contains("TipoDoc") Then Return Nothing
+			Dim rows As DataRow() = Framework.App.BaseApp.Current.LocaleDataSet.Tables("TipoDoc").Select(String.Format("CI = '{0}'", sTipo.Replace("'", "''")))
+			Return If(rows.Length > 0, rows(0)("DS").ToString, Nothing)
 		End Function
 
 		''' <summary>

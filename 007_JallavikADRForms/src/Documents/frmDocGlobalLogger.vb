@@ -419,6 +419,8 @@ Public Class frmDocGlobalLogger
     End If
 
     proSetDescription()
+    ' Its sessions are no document with a code: the window's title is the name its notices give it
+    Parameters.Description = BaseApp.GetString("Registro Eventi")
 
     Return bReturn
   End Function

@@ -814,14 +814,14 @@ Public Class frmCALVIVANClass
     Protected Overridable Function proErrUnsaved() As Boolean
         ' An error is generated only when there are unsaved changes.
         If Me.isModi Then
-            Return BaseApp.Current.EventMan.Generate(200, Me.Parameters.Object)
+            Return BaseApp.Current.EventMan.Generate(200, Me.Text)
         Else
             Return False
         End If
     End Function
     Protected Overridable Function proERRValidation(ByVal sErrorMessage As String) As Boolean
         If Not String.IsNullOrEmpty(sErrorMessage) Then
-            Return BaseApp.Current.EventMan.Generate(201, Me.Parameters.Object, sErrorMessage)
+            Return BaseApp.Current.EventMan.Generate(201, Me.Text, sErrorMessage)
         Else
             Return False
         End If

@@ -1416,7 +1416,7 @@ Partial Public Class frmONUSearch
 
     Protected Overridable Function proErrUnsaved() As Boolean
         If Me.isModi Then
-            Return BaseApp.Current.EventMan.Generate(200, Me.Parameters.Object)
+            Return BaseApp.Current.EventMan.Generate(200, Me.Text)
         Else
             Return False
         End If
@@ -1424,7 +1424,7 @@ Partial Public Class frmONUSearch
 
     Protected Overridable Function proERRValidation(ByVal sErrorMessage As String) As Boolean
         If Not String.IsNullOrEmpty(sErrorMessage) Then
-            Return BaseApp.Current.EventMan.Generate(201, Me.Parameters.Object, sErrorMessage)
+            Return BaseApp.Current.EventMan.Generate(201, Me.Text, sErrorMessage)
         Else
             Return False
         End If
