@@ -476,6 +476,17 @@ Public MustInherit Class BaseApp
                     Using sr As StringReader = New StringReader(sXmlDs)
                         CType(obj, DataSet).ReadXml(sr)
                     End Using
+                    ' A culture's data set holds the tables it translates: the others are the neutral data set's.
+                    Dim sXmlNeutral As String = dicResources(asm).GetResourceSet(System.Globalization.CultureInfo.InvariantCulture, True, False).GetString(sName)
+                    If Not String.IsNullOrEmpty(sXmlNeutral) AndAlso sXmlNeutral <> sXmlDs Then
+                        Dim dsNeutral As New DataSet
+                        Using sr As StringReader = New StringReader(sXmlNeutral)
+                            dsNeutral.ReadXml(sr)
+                        End Using
+                        For Each dt As DataTable In dsNeutral.Tables
+                            If Not CType(obj, DataSet).Tables.Contains(dt.TableName) Then CType(obj, DataSet).Merge(dt)
+                        Next
+                    End If
                 End If
             Else
                 obj = GetResource(asm, sName)
