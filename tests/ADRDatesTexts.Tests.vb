@@ -40,9 +40,9 @@ Namespace Jallavik.Tests
         End Function
 
         ''' <summary>
-        ''' A substance sheet shows the date its document holds (an empty custom format showed nothing under Mono); the
-        ''' date the user picks is the one saved, and so is the one a picker shows on a document without a date once the
-        ''' user has been in it and left it on that date.
+        ''' A substance sheet shows the date its document holds (an empty custom format showed nothing under Mono) and
+        ''' saves the date the user picks; one without a date shows none, and saves the day the user picks in the
+        ''' calendar also when it is the one the picker held.
         ''' </summary>
         <Fact>
         Public Sub SubstanceSheetShowsItsDateAndSavesTheDateShown()
@@ -74,12 +74,15 @@ Namespace Jallavik.Tests
                     Assert.True(CType(doc, IDataCRUDOperations).UpdateItem())
                     Assert.Equal(#3/5/2026#, fnSaved("ONU/2026-0001").Value)
 
-                    ' No date: the user goes into the picker and leaves it on the date it shows, which is saved
+                    ' No date: none is shown (the picker holds one all the same); the user opens the calendar and closes it on
+                    ' the day it holds, which raises no change: that date is shown and saved
                     doc = OpenDoc("docScheda.ONU", gUndated)
                     dtp = CType(doc.Controls.Find("txtdtDoc", True)(0), DateTimePicker)
+                    Assert.Equal(String.Empty, dtp.Text.Trim())
                     dtp.Focus()
-                    doc.Controls.Find("txtCI", True)(0).Focus()
+                    GetType(DateTimePicker).GetMethod("OnCloseUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dtp, {EventArgs.Empty})
                     Application.DoEvents()
+                    Assert.Equal(dtp.Value.ToString("dd.MM.yyyy"), dtp.Text)
                     Assert.True(CType(doc, IDataCRUDOperations).UpdateItem())
                     Assert.Equal(dtp.Value.Date, fnSaved("ONU/2026-0002").Value.Date)
                 End Sub)

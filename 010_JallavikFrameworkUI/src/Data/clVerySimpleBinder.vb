@@ -529,19 +529,35 @@ Namespace Data
         If dtp.Format = DateTimePickerFormat.Custom AndAlso String.IsNullOrEmpty(dtp.CustomFormat) AndAlso Framework.App.BaseApp.Current.ThemeMan IsNot Nothing Then
           dtp.CustomFormat = Framework.App.BaseApp.Current.ThemeMan.ApplicationDateFormat(EasyRender.ApplicationUIElement.Control)
         End If
-        ' A null date leaves the picker on the date it shows (Mono's binding throws where .NET's keeps it).
+        Dim sDateFormat As String = dtp.CustomFormat
+        ' A null date leaves the picker on the date it holds (Mono's binding throws where .NET's keeps it), which it does
+        ' not show (a blank custom format, as the program's grids blank a date): the date shown is the date saved.
         bnd = New Binding("Value", bsSource, sFieldName, True, DataSourceUpdateMode.OnPropertyChanged, dtp.Value)
-        ' A user who leaves the picker on the date it shows for a null date has chosen that date, which raises no
-        ' change: it is written as a changed one is.
         Dim bndDate As Binding = bnd
-        AddHandler dtp.Validated, Sub(sender As Object, e As EventArgs)
-                                    If bndDate.BindingManagerBase Is Nothing OrElse bndDate.BindingManagerBase.Position < 0 OrElse Not dtp.Enabled Then Return
-                                    Dim pr = priGetPropertyDescriptor(bndDate.BindingManagerBase.Current, TypeDescriptor.GetProperties(bndDate.BindingManagerBase.Current), bndDate.BindingMemberInfo.BindingField)
-                                    If pr.Item1 Is Nothing OrElse pr.Item1.GetValue(pr.Item2) IsNot Nothing Then Return
-                                    bndDate.WriteValue()
-                                    Me.LastParse = New Tuple(Of String, Object)(bndDate.BindingMemberInfo.BindingField, dtp.Value)
-                                    OnChangedFieldValue()
-                                  End Sub
+        ' Whether the current row holds no date (Mono formats the null value, not the null).
+        Dim fnNoDate = Function() As Boolean
+                         If bndDate.BindingManagerBase Is Nothing OrElse bndDate.BindingManagerBase.Position < 0 Then Return False
+                         Dim pr = priGetPropertyDescriptor(bndDate.BindingManagerBase.Current, TypeDescriptor.GetProperties(bndDate.BindingManagerBase.Current), bndDate.BindingMemberInfo.BindingField)
+                         Return pr.Item1 IsNot Nothing AndAlso pr.Item1.GetValue(pr.Item2) Is Nothing
+                       End Function
+        AddHandler bnd.Format, Sub(sender As Object, e As ConvertEventArgs)
+                                 If dtp.Format = DateTimePickerFormat.Custom Then dtp.CustomFormat = If(fnNoDate(), " ", sDateFormat)
+                               End Sub
+        ' In the picker the user sees the date it holds, to type over it; leaving it blank again when no date was taken.
+        AddHandler dtp.Enter, Sub(sender As Object, e As EventArgs)
+                                If dtp.Format = DateTimePickerFormat.Custom Then dtp.CustomFormat = sDateFormat
+                              End Sub
+        AddHandler dtp.Leave, Sub(sender As Object, e As EventArgs)
+                                If dtp.Format = DateTimePickerFormat.Custom AndAlso fnNoDate() Then dtp.CustomFormat = " "
+                              End Sub
+        ' The date the user picks from the calendar is saved, also the one the picker holds, for which it raises no change.
+        AddHandler dtp.CloseUp, Sub(sender As Object, e As EventArgs)
+                                  If Not fnNoDate() Then Return
+                                  bndDate.WriteValue()
+                                  If dtp.Format = DateTimePickerFormat.Custom Then dtp.CustomFormat = sDateFormat
+                                  Me.LastParse = New Tuple(Of String, Object)(bndDate.BindingMemberInfo.BindingField, dtp.Value)
+                                  OnChangedFieldValue()
+                                End Sub
       ElseIf TypeOf ctrlRef Is ucBaseDataListView Then
         Dim ctrlList As ucBaseDataListView = CType(ctrlRef, ucBaseDataListView)
         ' Written back only on validation, and no null value is given.
