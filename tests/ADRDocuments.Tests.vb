@@ -19,7 +19,7 @@ Namespace Jallavik.Tests
     Public Class ADRDocumentsTests
 
         ''' <summary>The open window of type T: a dialog, or a window docked in the main window.</summary>
-        Private Shared Function FindForm(Of T As Form)(main As Form) As T
+        Friend Shared Function FindForm(Of T As Form)(main As Form) As T
             Dim frm = Application.OpenForms.OfType(Of T)().FirstOrDefault()
             If frm IsNot Nothing Then Return frm
             Dim stack As New Stack(Of Control)({main})
@@ -34,7 +34,7 @@ Namespace Jallavik.Tests
         End Function
 
         ''' <summary>The first item of that name on the tool bars and menus of a window.</summary>
-        Private Shared Function FindItem(frm As Control, sName As String) As ToolStripItem
+        Friend Shared Function FindItem(frm As Control, sName As String) As ToolStripItem
             Dim stack As New Stack(Of Control)({frm})
             While stack.Count > 0
                 Dim c = stack.Pop()
@@ -62,7 +62,7 @@ Namespace Jallavik.Tests
         ''' README's registry value asks), with a company of its own; then the main window, as WindowsFormApplicationLoop
         ''' makes it.
         ''' </summary>
-        Private Shared Function StartBehindTheCheck(gAzienda As Guid) As mdiMain
+        Friend Shared Function StartBehindTheCheck(gAzienda As Guid) As mdiMain
             Dim app = CType(BaseApp.Current(GetType(ADRApp)), ADRApp)
             Assert.True(app.Start(New String() {}))
             app.ShowSplashScreen = False
