@@ -8309,6 +8309,15 @@ Partial Public Class cemfuDataSet
             MyBase.Columns.Add(Me.columnGUID)
             Me.columnGUIDP_Progetto = New Global.System.Data.DataColumn("GUIDP_Progetto", GetType(Global.System.Guid), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnGUIDP_Progetto)
+            ' The view's machine, project and company (cemfu.sql's MacchinaProgettoView), which the export and import windows list
+            ' (layout DOC.PRO.MAC) and carry in the exchange file (flLinea puts a line first).
+            For Each sColumn As String In {"GUIDP_Macchina", "GUIDP_Azienda"}
+                MyBase.Columns.Add(sColumn, GetType(Global.System.Guid))
+            Next
+            For Each sColumn As String In {"CI", "DS", "Stato", "ProgettoCI", "RagioneSociale"}
+                MyBase.Columns.Add(sColumn, GetType(String))
+            Next
+            MyBase.Columns.Add("flLinea", GetType(Boolean))
         End Sub
                 <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "16.0.0.0")>  _

@@ -1,0 +1,149 @@
+Imports System.Windows.Forms
+Imports Xunit
+Imports Jallavik.Macchine.Datasets
+
+Namespace Jallavik.Tests
+
+    ''' <summary>The machinery program's File menu: export and import of machines and norms.</summary>
+    Public Class MachineExportImportTests
+
+        ''' <summary>
+        ''' Behind the licence check, File > Esporta > Macchina lists MAC-01 with its project and company; checked and
+        ''' exported to a file, the file imported with File > Importa > Macchina into a new database brings the machine,
+        ''' its project and company and its technical file.
+        ''' </summary>
+        <Fact>
+        Public Sub AnExportedMachineIsThereWithItsProjectCompanyAndTechnicalFileWhenImportedIntoAnotherDatabase()
+            Dim sFile As String = IO.Path.Combine(NewTempFolder("tMacExp"), "MAC-01.zxml")
+            Dim sListed As String = RunBehindTheCheck(Of MachineExportImportRun, String)("tMacExpDb", True,
+                Function(run, cs, gMacchina) run.ExportMachine(cs, gMacchina, sFile))
+            Assert.Contains("MAC-01", sListed)
+            Assert.Contains("PRJ-01", sListed)
+            Assert.Contains("Officine Rossi", sListed)
+            Assert.True(IO.File.Exists(sFile))
+
+            RunBehindTheCheck(Of MachineExportImportRun, Boolean)("tMacImpDb", False,
+                Function(run, cs, gNone)
+                    run.ImportMachine(cs, sFile)
+                    Using cn As New SqlClient.SqlConnection(cs)
+                        cn.Open()
+                        Using cmd As New SqlClient.SqlCommand("SELECT Azienda.RagioneSociale + '/' + Progetto.CI + '/' + Macchina.CI FROM Macchina JOIN Progetto ON Macchina.GUIDP_Progetto = Progetto.GUID JOIN Azienda ON Progetto.GUIDP_Azienda = Azienda.GUID", cn)
+                            Assert.Equal("Officine Rossi/PRJ-01/MAC-01", cmd.ExecuteScalar())
+                        End Using
+                        Using cmd As New SqlClient.SqlCommand("SELECT COUNT(*) FROM FascicoloTecnico JOIN Macchina ON FascicoloTecnico.GUIDP_Macchina = Macchina.GUID WHERE Macchina.CI = 'MAC-01' AND FascicoloTecnico.Tipo = 'DC3'", cn)
+                            Assert.Equal(1, CInt(cmd.ExecuteScalar()))
+                        End Using
+                    End Using
+                    Return True
+                End Function)
+        End Sub
+    End Class
+
+    ''' <summary>Works the export and import windows in the program, started in an application domain of its own.</summary>
+    Public Class MachineExportImportRun
+        Inherits MachineProgramRun
+
+        Private Const STEP_END As Integer = 9
+
+        ''' <summary>The item of that name in the main window's menus, at any depth.</summary>
+        Private Shared Function MenuItem(ByVal frmMain As Form, ByVal sName As String) As ToolStripItem
+            Dim lisItems As List(Of ToolStripItem) = AllControls(frmMain).OfType(Of MenuStrip)().SelectMany(Function(m) m.Items.Cast(Of ToolStripItem)()).ToList()
+            For k As Integer = 0 To lisItems.Count * 100
+                If lisItems(k).Name = sName Then Return lisItems(k)
+                If TypeOf lisItems(k) Is ToolStripDropDownItem Then lisItems.AddRange(CType(lisItems(k), ToolStripDropDownItem).DropDownItems.Cast(Of ToolStripItem)())
+            Next
+            Return Nothing
+        End Function
+
+        ''' <summary>The visible window of that class name, or Nothing.</summary>
+        Private Shared Function Shown(ByVal sType As String) As Form
+            Return Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = sType AndAlso f.Visible)
+        End Function
+
+        ''' <summary>
+        ''' Closes what an export or import leaves open, one each call: its message box (first button), then its progress
+        ''' window (Chiudi); True when neither is left.
+        ''' </summary>
+        Private Shared Function CloseTheEnd() As Boolean
+            For Each sForm As String In {"frmMsgBox", "frmGenericProgressLog"}
+                Dim frm As Form = Shown(sForm)
+                If frm IsNot Nothing Then
+                    CType(frm.Controls.Find(If(sForm = "frmMsgBox", "buButton0", "buCancel"), True).First(), Button).PerformClick()
+                    Return False
+                End If
+            Next
+            Return True
+        End Function
+
+        ''' <summary>
+        ''' Builds the machine's technical file, then File > Esporta > Macchina: checks the machine listed, names the file
+        ''' and presses Esporta; returns the texts of the row listed.
+        ''' </summary>
+        Public Function ExportMachine(ByVal sConnection As String, ByVal gMacchina As Guid, ByVal sFile As String) As String
+            Dim sListed As String = Nothing
+            Dim iStep As Integer = 0
+            RunProgram(sConnection,
+                Function(ds As cemfuDataSet, frmMain As Form) As Boolean
+                    Dim frmExp As Form = Shown("frmExportMacchina")
+                    Select Case iStep
+                        Case 0
+                            iStep = 1
+                            Assert.True(Global.Jallavik.Macchine.App.DataObjectFactoryAssistant.Instance("cemfu.sqlclient").GenerateDefaultFT(ds, gMacchina))
+                            MenuItem(frmMain, "mnuFileExportMacchina").PerformClick()
+                        Case 1
+                            If frmExp Is Nothing Then Return False
+                            Dim lv As ListView = AllControls(frmExp).OfType(Of ListView)().First(Function(c) c.Name = "grdPreview")
+                            sListed = String.Join(";", lv.Items.Cast(Of ListViewItem)().SelectMany(Function(i) i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text)))
+                            frmExp.Controls.Find("txtFileName", True).First().Text = sFile
+                            lv.Items(0).Checked = True
+                            CType(frmExp.Controls.Find("buOk", True).First(), Button).PerformClick()
+                            iStep = STEP_END
+                        Case Else
+                            ' The end of the job is its message (LastPop).
+                            If iStep = STEP_END AndAlso Shown("frmMsgBox") Is Nothing Then Return False
+                            iStep = STEP_END + 1
+                            Return CloseTheEnd()
+                    End Select
+                    Return False
+                End Function)
+            Return sListed
+        End Function
+
+        ''' <summary>File > Importa > Macchina: opens the file, checks all its machines and presses OK.</summary>
+        Public Sub ImportMachine(ByVal sConnection As String, ByVal sFile As String)
+            Dim iStep As Integer = 0
+            RunProgram(sConnection,
+                Function(ds As cemfuDataSet, frmMain As Form) As Boolean
+                    Dim frmImp As Form = Shown("frmImportMacchina")
+                    Select Case iStep
+                        Case 0
+                            iStep = 1
+                            MenuItem(frmMain, "mnuFileImportMacchina").PerformClick()
+                        Case 1
+                            If frmImp Is Nothing Then Return False
+                            iStep = 2
+                            CType(frmImp.Controls.Find("buBrowse", True).First(), Button).PerformClick()
+                        Case 2
+                            Dim frmDia As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso f IsNot frmImp AndAlso f.Modal)
+                            If frmDia Is Nothing Then Return False
+                            iStep = 3
+                            Dim cb As ComboBox = AllControls(frmDia).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown AndAlso c.Visible)
+                            cb.Text = sFile
+                            AllControls(frmDia).OfType(Of Button)().First(Function(b) b.Visible AndAlso b.Text.Replace("&", "") = "Open" OrElse b.Text.Replace("&", "") = "Apri").PerformClick()
+                        Case 3
+                            If frmImp Is Nothing Then Return False
+                            CType(frmImp.Controls.Find("buAll", True).First(), Button).PerformClick()
+                            CType(frmImp.Controls.Find("buOk", True).First(), Button).PerformClick()
+                            iStep = STEP_END
+                        Case Else
+                            ' The end of the job is its message (LastPop).
+                            If iStep = STEP_END AndAlso Shown("frmMsgBox") Is Nothing Then Return False
+                            iStep = STEP_END + 1
+                            Return CloseTheEnd()
+                    End Select
+                    Return False
+                End Function)
+        End Sub
+    End Class
+
+End Namespace
