@@ -448,7 +448,7 @@ Namespace Export
         ' Runs on both paths, so the return value is the finished RTF whether or not the body was
         ' completed.
         sb.Append(GetFooter)
-        GetDC = sosUnicode(sb.ToString())
+        GetDC = sb.ToString()
       End Try
       Return GetDC
     End Function
@@ -791,7 +791,7 @@ Namespace Export
         sb.AppendLine(priFormatBody("Contattare Jallavik s.r.l. per assistenza.", enStiliCorpo.Corpo10NonGrassetto))
       Finally
         sb.Append(GetFooter())
-        GetCardVR = sosUnicode(sb.ToString())
+        GetCardVR = sb.ToString()
       End Try
     End Function
 
@@ -1219,18 +1219,6 @@ Namespace Export
 
     Function GetFooter() As String
       Return Environment.NewLine & "}"
-    End Function
-
-    ''' <summary>
-    ''' The texts are written into the RTF as they are; a character past ASCII becomes its \uN escape (the header's
-    ''' \uc1 skips the "?" after it), as an RTF reader that takes the document as 7-bit text reads it.
-    ''' </summary>
-    Function sosUnicode(ByVal sOri As String) As String
-      Dim sbOut As New StringBuilder(sOri.Length)
-      For Each c As Char In sOri
-        If AscW(c) > 127 Then sbOut.AppendFormat("\u{0}?", CShort(AscW(c) - If(AscW(c) > 32767, 65536, 0))) Else sbOut.Append(c)
-      Next
-      Return sbOut.ToString()
     End Function
 
     Function sosSLASH(ByVal sOri As String) As String

@@ -156,6 +156,24 @@ Namespace Jallavik.Framework.UI.RTF
             End Set
         End Property
 
+        ''' <summary>
+        ''' The RTF of the box. The program writes its texts into the RTF as they are (a "À" as "À", under the header's
+        ''' code page); Mono's RichTextBox reads the RTF as 7-bit text, so a character past ASCII is handed on as its \uN
+        ''' escape (with the "?" that \uc1 skips), which every RTF reader takes.
+        ''' </summary>
+        Public Shadows Property Rtf As String
+            Get
+                Return MyBase.Rtf
+            End Get
+            Set(value As String)
+                Dim sb As New StringBuilder()
+                For Each c As Char In If(value, String.Empty)
+                    If AscW(c) > 127 Then sb.Append("\u").Append(CShort(AscW(c) - If(AscW(c) > 32767, 65536, 0))).Append("?"c) Else sb.Append(c)
+                Next
+                MyBase.Rtf = sb.ToString()
+            End Set
+        End Property
+
         ''' <summary>Replaces the selection with RTF text.</summary>
         Public Sub InsertRtf(ByVal rtf As String)
             Me.SelectedRtf = rtf

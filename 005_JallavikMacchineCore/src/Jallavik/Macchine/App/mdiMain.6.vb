@@ -470,8 +470,10 @@ Namespace Global.Jallavik.Macchine.App
                 ' so it takes only the space left by the menu, toolbar and status bar.
                 Me.Controls.SetChildIndex(cDockPanel, 0)
                 cDockPanel.Theme = New VS2015BlueTheme()
-                ' A document's bars merge into the main bars while its pane shows it (ReMerge).
+                ' A document's bars merge into the main bars while its pane shows it (ReMerge), also the first one opened
+                ' into an empty document area, whose pane does not exist yet when the document becomes visible.
                 AddHandler cDockPanel.ContentAdded, Sub(sender As Object, e As WeifenLuo.WinFormsUI.Docking.DockContentEventArgs) AddHandler CType(e.Content, Form).VisibleChanged, Sub(s As Object, ev As EventArgs) ReMerge()
+                AddHandler cDockPanel.ActiveDocumentChanged, Sub(sender As Object, e As EventArgs) ReMerge()
 
                 Dim oScrSize As Size = Screen.PrimaryScreen.WorkingArea.Size
                 ' Floating windows open at the size of the primary screen's working area, without
