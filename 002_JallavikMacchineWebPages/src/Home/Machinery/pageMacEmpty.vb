@@ -125,7 +125,7 @@ Namespace Home.Machinery
                     FACT_NORME.Fill(Me.DataSource, CMD)
                 End Using
 
-                Using CMD = New Jallavik.DataObjects.Library.DataObjectCommand("FillMacchina", Me.Guid, "Macchina", "relMacchinaNorma", "FascicoloTecnico", "Statistiche")
+                Using CMD = New Jallavik.DataObjects.Library.DataObjectCommand("FillMacchina", Me.Guid, "Macchina", "relMacchinaNorma", "FascicoloTecnico", "ReportHeaderViewer", "Statistiche")
                     ' The machine tables are cleared before filling, so calling Sync again
                     ' replaces their rows rather than merging into them.
                     CMD.LoadParameters(String.Empty).ClearBeforeFill = True

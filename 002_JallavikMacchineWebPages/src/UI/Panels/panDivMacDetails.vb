@@ -54,7 +54,10 @@ Public Class panDivMacDetails
                         Me.proAppendTableRow(tagRow, Me.proGetStringByRow("{0}MacchinaGUIDDirettiva", "Direttiva"))
                     End If
 
-                    Me.proAppendTableRow(tagRow, Me.proGetStringByRow("{0}MacchinaMarchio", "Fabbricante"), If(Me.Current.IsMarchioNull, String.Empty, Me.Current.Marchio))
+                    ' The maker: the brand typed for the machine (a line's machines), else the company of its project, as
+                    ' the machine's documents name it (their header, which the page loads with the machine).
+                    Dim rowHeader = Me.DataSource.ReportHeaderViewer.FirstOrDefault(Function(r) Not r.IsAziendaRagioneSocialeNull)
+                    Me.proAppendTableRow(tagRow, Me.proGetStringByRow("{0}MacchinaMarchio", "Fabbricante"), If(Not Me.Current.IsMarchioNull AndAlso Me.Current.Marchio.Trim <> String.Empty, Me.Current.Marchio, If(rowHeader Is Nothing, String.Empty, rowHeader.AziendaRagioneSociale)))
                     Me.proAppendTableRow(tagRow, Me.proGetStringByRow("{0}MacchinaUso", "Uso previsto"), If(Me.Current.IsUsoNull, String.Empty, Me.Current.Uso))
                     Me.proAppendTableRow(tagRow, Me.proGetStringByRow("{0}MacchinaDS", "Descrizione"), If(Me.Current.IsDSNull, String.Empty, Me.Current.DS))
                 End Using
