@@ -31,6 +31,9 @@ Namespace Jallavik.Tests
                                  Return r Is Nothing OrElse CBool(r)
                              End Function
                 app.Start(New String() {})
+                ' Its Italian texts are checked: the program in Italian (Localisation "it", as the README says).
+                Dim sLocalisation As String = BaseApp.Localisation
+                BaseApp.Localisation = "it"
                 ' The connection that the program reads from the registry, pointed at the SQL Server stand-in.
                 Dim sKey As String = CStr(GetType(Jallavik.Framework.Data.Sql.clConnectionManager).GetMethod("proGenerateRegistryKeyName",
                                           BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(app.ConnectionMan, Nothing))
@@ -141,6 +144,7 @@ Namespace Jallavik.Tests
                     Next
                 Finally
                     tim.Dispose()
+                    BaseApp.Localisation = sLocalisation
                     SetSettings(sPreviousSettings)
                     If oPrevious Is Nothing Then
                         Using k = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(sKey.Substring("HKEY_CURRENT_USER\".Length), True)
