@@ -112,7 +112,7 @@ Partial Class frmDocRicerca
         Me.panP1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle)
         Me.panP1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
         Me.panP1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle)
-        Me.panP1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 225.0!))
+        Me.panP1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
         Me.panP1.Controls.Add(Me.txtdtDoc, 3, 0)
         Me.panP1.Controls.Add(Me.labdtDoc, 2, 0)
         Me.panP1.Controls.Add(Me.labCI, 0, 0)
