@@ -14,7 +14,7 @@ Namespace Jallavik.Tests
     Public Class ADRDatesTextsTests
 
         ''' <summary>ADR's application and window manager are the running ones while the body runs.</summary>
-        Private Shared Sub WithADR(gAzienda As Guid, body As Action(Of mdiMain, ADRApp))
+        Friend Shared Sub WithADR(gAzienda As Guid, body As Action(Of mdiMain, ADRApp))
             Dim fCurrent = GetType(BaseApp).GetField("cCurrent", BindingFlags.Static Or BindingFlags.NonPublic)
             Dim oOther = fCurrent.GetValue(Nothing)
             fCurrent.SetValue(Nothing, Nothing)
@@ -33,7 +33,7 @@ Namespace Jallavik.Tests
         End Sub
 
         ''' <summary>A document window opened as the archive opens it.</summary>
-        Private Shared Function OpenDoc(sObject As String, gObject As Guid) As Form
+        Friend Shared Function OpenDoc(sObject As String, gObject As Guid) As Form
             Dim frm = Global.Jallavik.Framework.UI.FormManager.FormManager.Current.OpenDOC(New Global.Jallavik.Framework.UI.FormManager.Events.OpenDocFormEventArgs(sObject, gObject)).Item2
             Application.DoEvents()
             Return frm

@@ -174,7 +174,7 @@ Namespace BrightIdeasSoftware
             If item Is Nothing OrElse (item.Selected AndAlso Me.SelectedIndices.Count = 1) Then Return
             _syncing = True
             Try
-                Me.SelectedItems.Clear()
+                DeselectAll()
                 item.Selected = True
                 item.Focused = True
                 ' Scrolled into view once shown: Mono's scroll of a list not yet on screen waits for an expose that

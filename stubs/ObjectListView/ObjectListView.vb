@@ -586,7 +586,7 @@ Namespace BrightIdeasSoftware
                 Return l
             End Get
             Set(ByVal value As IList)
-                Me.SelectedItems.Clear()
+                DeselectAll()
                 If value Is Nothing Then Return
                 For Each o As Object In value
                     Dim item As OLVListItem = ModelToItem(o)
@@ -603,7 +603,7 @@ Namespace BrightIdeasSoftware
             End Get
             Set(ByVal value As OLVListItem)
                 If value IsNot Nothing AndAlso value.Selected AndAlso Me.SelectedIndices.Count = 1 Then Return
-                Me.SelectedItems.Clear()
+                DeselectAll()
                 If value IsNot Nothing Then
                     value.Selected = True
                     value.Focused = True
@@ -622,6 +622,13 @@ Namespace BrightIdeasSoftware
                 Me.SelectedItem = GetItem(value)
             End Set
         End Property
+
+        ''' <summary>Unselects every row, as .NET's SelectedItems.Clear does also before the list has a handle (Mono's then does nothing).</summary>
+        Friend Sub DeselectAll()
+            For Each item As ListViewItem In Me.Items
+                If item.Selected Then item.Selected = False
+            Next
+        End Sub
 
         Public Sub SelectAll()
             For Each item As ListViewItem In Me.Items
