@@ -35,9 +35,9 @@ Namespace Jallavik.Tests
                     ' The search box leads to the results of the search it starts (the manager page hands on to
                     ' them); the document shown merges its bar into the main bar.
                     Assert.Contains(CStr(run.SearchAndMerge()(0)), {"Search | Results", "Ricerca | Risultati"})
-                    Assert.True(CBool(run.SearchAndMerge()(1)))
+                    Assert.True(CBool(run.SearchAndMerge()(1)), "home bar merged")
                     ' The results list the company found (the search's tables come from the local data set).
-                    Assert.True(CBool(run.SearchAndMerge()(2)))
+                    Assert.True(CBool(run.SearchAndMerge()(2)), "company found by the search")
                     Using cn As New SqlClient.SqlConnection(cs)
                         cn.Open()
                         Using cmd As New SqlClient.SqlCommand("SELECT COUNT(*) FROM Azienda WHERE RagioneSociale = @n", cn)
