@@ -33,6 +33,10 @@ Namespace Jallavik.Tests
                         Using cmd As New SqlClient.SqlCommand("SELECT COUNT(*) FROM FascicoloTecnico JOIN Macchina ON FascicoloTecnico.GUIDP_Macchina = Macchina.GUID WHERE Macchina.CI = 'MAC-01' AND FascicoloTecnico.Tipo = 'DC3'", cn)
                             Assert.Equal(1, CInt(cmd.ExecuteScalar()))
                         End Using
+                        ' The archive's company is this database's own company's (Societa), not the source's.
+                        Using cmd As New SqlClient.SqlCommand("SELECT COUNT(*) FROM Azienda JOIN Societa ON Azienda.GUIDP_Societa = Societa.GUID WHERE Azienda.RagioneSociale = 'Officine Rossi'", cn)
+                            Assert.Equal(1, CInt(cmd.ExecuteScalar()))
+                        End Using
                     End Using
                     Return True
                 End Function)

@@ -13,7 +13,7 @@ Imports Jallavik.Framework.Core.Log
 ''' the file: a machine's GUID for FascicoloTecnico) with every row that hangs from it in the file and every row these
 ''' hang from (a machine's project and company, the statistics of each row); with no key, every row of that table with
 ''' the rows it hangs from. A row is written with the columns its database table has; one whose key is already in the
-''' database is left as it is. A simulation writes nothing.
+''' database is left as it is; a user's row whose company (Societa) is not in the database takes the current one. A simulation writes nothing.
 ''' </summary>
 <DataObjectCompanion("Jallavik.Macchine.DataObjects.doNorma")>
 <DataObjectCompanion("Jallavik.Macchine.DataObjects.doMacchina")>
@@ -155,7 +155,16 @@ Public Class comImportCompanion
                 End Using
             End Using
         End If
-        Dim lisColumns As List(Of String) = dicColumns(sTable).Where(Function(c) row.Table.Columns.Contains(c) AndAlso Not row.IsNull(c)).ToList()
+        ' A row of a company of the user's (GUIDP_Societa, not a system one) whose company is not in this database takes
+        ' this database's own, as a new one does (frmProAzienda): the source database's company is not here.
+        Dim oSocieta As Object = Nothing
+        If dicColumns(sTable).Contains("GUIDP_Societa") AndAlso Not (row.Table.Columns.Contains("SYS") AndAlso Not row.IsNull("SYS") AndAlso CBool(row("SYS"))) Then
+            Using cmd As New SqlCommand("SELECT COUNT(*) FROM [dbo].[Societa] WHERE [GUID] = @s", cnt, trn)
+                cmd.Parameters.AddWithValue("@s", If(row.Table.Columns.Contains("GUIDP_Societa"), row("GUIDP_Societa"), DBNull.Value))
+                If CInt(cmd.ExecuteScalar()) = 0 Then oSocieta = BaseApp.Current.GlobalGUID("Societa")
+            End Using
+        End If
+        Dim lisColumns As List(Of String) = dicColumns(sTable).Where(Function(c) (row.Table.Columns.Contains(c) AndAlso Not row.IsNull(c)) OrElse (c = "GUIDP_Societa" AndAlso oSocieta IsNot Nothing)).ToList()
         Dim lisKey As List(Of String) = row.Table.PrimaryKey.Select(Function(c) c.ColumnName).ToList()
 
         If lisKey.Count > 0 Then
@@ -170,7 +179,7 @@ Public Class comImportCompanion
                                                   String.Join(", ", lisColumns.Select(Function(c) "[" & c & "]")),
                                                   String.Join(", ", lisColumns.Select(Function(c, i) "@p" & i))), cnt, trn)
             For i As Integer = 0 To lisColumns.Count - 1
-                cmd.Parameters.AddWithValue("@p" & i, row(lisColumns(i)))
+                cmd.Parameters.AddWithValue("@p" & i, If(lisColumns(i) = "GUIDP_Societa" AndAlso oSocieta IsNot Nothing, oSocieta, row(lisColumns(i))))
             Next
             cmd.ExecuteNonQuery()
         End Using
