@@ -87,6 +87,10 @@ Namespace Navajo
         ' A link made by proCreateURL as a Uri, Nothing when none was made.
         Private Shared Function proToUri(ByVal sURL As String) As System.Uri
             If String.IsNullOrEmpty(sURL) Then Return Nothing
+            ' proCreateURL puts "/" before page names that begin with one ("/home/search/results.html"): the path
+            ' keeps one slash, as the pages read it back (LocalPath = "/home/search/results.html").
+            Dim iPath As Integer = sURL.IndexOf("/"c, sURL.IndexOf("://") + 3)
+            If iPath > 0 Then sURL = sURL.Substring(0, iPath) & "/" & sURL.Substring(iPath).TrimStart("/"c)
             Return New System.Uri(sURL)
         End Function
 

@@ -522,26 +522,37 @@ Namespace UI.Managers
                     RemoveHandler cEngine.ChangingIndicate, AddressOf Me.SearchEngine_ChangingIndicate
                     RemoveHandler cEngine.RunningStateChanged, AddressOf Me.SearchEngine_RunningStateChanged
 
-                    Dim params As Tuple(Of String, Integer, String) = proGetCurrentResultPageParameters()
-                    ' After the search ends, the page is reloaded only when it shows this search's
-                    ' results and the search stopped normally, or when it shows the search
-                    ' management page.
-                    If params IsNot Nothing AndAlso params.Item1 = cEngine.Name Then
-                        ' E' la stessa che sto visualizzando, valuto se deve essere ricaricata in base allo stato!
-                        If cEngine.RunningState = enSearchEngineRunningState.Ended Then
-                            Parent.ReloadCurrentPage()
-                        End If
+                    ' The shown page is read on the thread that shows the pages, once the navigation
+                    ' under way there (the manager page handing on to this search's results page)
+                    ' has put its page in the chronology: a search that ends while its results page
+                    ' is being built still reloads it.
+                    If Global.Jallavik.Framework.UI.clThreadSafeCalls.InvokeRequired Then
+                        Global.Jallavik.Framework.UI.clThreadSafeCalls.Invoke(New Action(Of absSearchEngine)(AddressOf proReloadSearchPage), cEngine)
                     Else
-                        Dim uri As System.Uri = Parent.Chronology.CurrentURL
-                        If uri IsNot Nothing AndAlso uri.LocalPath = "/home/search/manage.html" Then
-                            ' Se mi trovo nella pagina di data-bound, aggiorna i nodi!
-                            Parent.ReloadCurrentPage()
-                        End If
+                        proReloadSearchPage(cEngine)
                     End If
                 End Try
             Else
                 ' Any argument that is not an engine cancels the task without searching.
                 e.Cancel = True
+            End If
+        End Sub
+        Private Sub proReloadSearchPage(cEngine As absSearchEngine)
+            Dim params As Tuple(Of String, Integer, String) = proGetCurrentResultPageParameters()
+            ' After the search ends, the page is reloaded only when it shows this search's
+            ' results and the search stopped normally, or when it shows the search
+            ' management page.
+            If params IsNot Nothing AndAlso params.Item1 = cEngine.Name Then
+                ' E' la stessa che sto visualizzando, valuto se deve essere ricaricata in base allo stato!
+                If cEngine.RunningState = enSearchEngineRunningState.Ended Then
+                    Parent.ReloadCurrentPage()
+                End If
+            Else
+                Dim uri As System.Uri = Parent.Chronology.CurrentURL
+                If uri IsNot Nothing AndAlso uri.LocalPath = "/home/search/manage.html" Then
+                    ' Se mi trovo nella pagina di data-bound, aggiorna i nodi!
+                    Parent.ReloadCurrentPage()
+                End If
             End If
         End Sub
 
