@@ -41,6 +41,43 @@ Namespace Jallavik.Tests
                     Return True
                 End Function)
         End Sub
+
+        ''' <summary>
+        ''' Behind the licence check, a user's norm chosen in File > Esporta > Norma and exported to a file, the file
+        ''' imported with File > Importa > Norma (its norm chosen) into a new database: the norm is there.
+        ''' </summary>
+        <Fact>
+        Public Sub AnExportedNormIsThereWhenImportedIntoAnotherDatabase()
+            Dim sFile As String = IO.Path.Combine(NewTempFolder("tNorExp"), "EN-TEST-1.zxml")
+            RunBehindTheCheck(Of MachineExportImportRun, Boolean)("tNorExpDb", False,
+                Function(run, cs, gNone)
+                    Using cn As New SqlClient.SqlConnection(cs)
+                        cn.Open()
+                        For Each sql As String In {"INSERT INTO Norma (GUID, GUIDP_Societa, Tipo, CI, DS, SYS, Area, Localizzazione) VALUES (@n, (SELECT TOP 1 GUID FROM Societa), 'A', 'EN-TEST-1', 'Prova', 0, 'Sicurezza', 'EN')",
+                                                   "INSERT INTO Statistiche (GUID, ContatoreEsportazioni, ContatoreImportazioni, ContatoreModifiche, Tabella, dtCreazione, dtModifica) VALUES (@n, 0, 0, 0, 'Norma', GETDATE(), GETDATE())"}
+                            Using cmd As New SqlClient.SqlCommand(sql, cn)
+                                cmd.Parameters.AddWithValue("@n", Guid.NewGuid())
+                                cmd.ExecuteNonQuery()
+                            End Using
+                        Next
+                    End Using
+                    run.ExportImportNorm(cs, sFile, False)
+                    Return True
+                End Function)
+            Assert.True(IO.File.Exists(sFile))
+
+            RunBehindTheCheck(Of MachineExportImportRun, Boolean)("tNorImpDb", False,
+                Function(run, cs, gNone)
+                    run.ExportImportNorm(cs, sFile, True)
+                    Using cn As New SqlClient.SqlConnection(cs)
+                        cn.Open()
+                        Using cmd As New SqlClient.SqlCommand("SELECT COUNT(*) FROM Norma WHERE CI = 'EN-TEST-1'", cn)
+                            Assert.Equal(1, CInt(cmd.ExecuteScalar()))
+                        End Using
+                    End Using
+                    Return True
+                End Function)
+        End Sub
     End Class
 
     ''' <summary>Works the export and import windows in the program, started in an application domain of its own.</summary>
@@ -112,6 +149,49 @@ Namespace Jallavik.Tests
                 End Function)
             Return sListed
         End Function
+
+        ''' <summary>
+        ''' File > Esporta > Norma: chooses the listed norm, names the file and presses Esporta; or File > Importa > Norma:
+        ''' opens the file, chooses its norm and presses Importa.
+        ''' </summary>
+        Public Sub ExportImportNorm(ByVal sConnection As String, ByVal sFile As String, ByVal boImport As Boolean)
+            Dim iStep As Integer = 0
+            RunProgram(sConnection,
+                Function(ds As cemfuDataSet, frmMain As Form) As Boolean
+                    Dim frm As Form = Shown(If(boImport, "frmImportNorma", "frmExportNorma"))
+                    Select Case iStep
+                        Case 0
+                            iStep = If(boImport, 1, 3)
+                            MenuItem(frmMain, If(boImport, "mnuFileImportNorma", "mnuFileExportNorma")).PerformClick()
+                        Case 1
+                            If frm Is Nothing Then Return False
+                            iStep = 2
+                            CType(frm.Controls.Find("buBrowse", True).First(), Button).PerformClick()
+                        Case 2
+                            Dim frmDia As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso f IsNot frm AndAlso f.Modal)
+                            If frmDia Is Nothing Then Return False
+                            iStep = 3
+                            AllControls(frmDia).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown AndAlso c.Visible).Text = sFile
+                            AllControls(frmDia).OfType(Of Button)().First(Function(b) b.Visible AndAlso b.Text.Replace("&", "") = "Open" OrElse b.Text.Replace("&", "") = "Apri").PerformClick()
+                        Case 3
+                            If frm Is Nothing OrElse Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Visible AndAlso f IsNot frm AndAlso f.Modal AndAlso f.GetType().Name = "DialogForm") Then Return False
+                            Dim lv As ListView = AllControls(frm).OfType(Of ListView)().First(Function(c) c.Name = "grdPreview")
+                            If lv.Items.Count = 0 Then Return False
+                            If Not boImport Then frm.Controls.Find("txtFileName", True).First().Text = sFile
+                            lv.Items(0).Selected = True
+                            lv.Items(0).Focused = True
+                            ' The click returns once its message is closed.
+                            iStep = STEP_END
+                            CType(frm.Controls.Find("buOk", True).First(), Button).PerformClick()
+                        Case Else
+                            ' The end of the job is its message (LastPop).
+                            If iStep = STEP_END AndAlso Shown("frmMsgBox") Is Nothing Then Return False
+                            iStep = STEP_END + 1
+                            Return CloseTheEnd()
+                    End Select
+                    Return False
+                End Function)
+        End Sub
 
         ''' <summary>File > Importa > Macchina: opens the file, checks all its machines and presses OK.</summary>
         Public Sub ImportMachine(ByVal sConnection As String, ByVal sFile As String)
