@@ -1595,6 +1595,11 @@ Partial Public Class frmProMacchina
 
 #Region "GUI handlers"
 
+    Private Sub frmProMacchina_eChangedFieldValue(ByVal sender As Object, ByVal e As FieldValueCancelEventArgs) Handles Me.eChangedFieldValue
+        ' The directive the user chooses gives the schemas, the CE-marking process and the technical file.
+        If e.Field.ToUpperInvariant = "GUIDDIRETTIVA" AndAlso TypeOf e.Value Is Guid Then Me.SelectedDir = CType(Me.ConsumerDataSource, Datasets.cemfuDataSet).Norma.FindByGUID(CType(e.Value, Guid))
+    End Sub
+
     Private Sub T1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles T1.SelectedIndexChanged
         priViewTabHeader()
     End Sub
