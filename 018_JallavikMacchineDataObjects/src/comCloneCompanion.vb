@@ -159,6 +159,9 @@ Public Class comCloneCompanion
 
                                 Try
                                     Dim objDF As Interfaces.IDataObject(Of DataSet) = dof.Create(Of DataSet)(sName, True, False)
+                                    ' A table with no data object (a view such as docFTASView) has nothing to save: it is
+                                    ' skipped, as the export companion skips it.
+                                    If objDF Is Nothing Then Continue For
                                     Dim sCommandName As String = String.Format("UpdateForClone.{0}", sName)
                                     Dim asParameters() As String = {sName, "Statistiche"}
 
