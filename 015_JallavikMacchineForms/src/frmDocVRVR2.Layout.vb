@@ -101,6 +101,9 @@ Partial Public Class frmDocVRVR2
             AddHandler grdAR.eCellEndEdit, AddressOf grdAR_eCellEndEdit
             AddHandler grdAR.eChangingCellStateReadWrite, AddressOf grdAR_eChangingCellStateReadWrite
             AddHandler grdAR.eChangingCellStateScope, AddressOf grdAR_eChangingCellStateScope
+            ' The fields that hold links (signs, requirements, hazards, estimates, pictures) are drawn and sized by the card's field generator
+            grdAR.CellPaintRenderer = AddressOf RTFGenerator.FieldGenerator.PaintRendererDelegate
+            grdAR.SuggestedHeightProvider = AddressOf RTFGenerator.FieldGenerator.SuggestedHeightProviderDelegate
 
             ' The AR tabs are inserted before these two buttons (priViewARList)
             mnuARAdd = New ToolStripButton()
