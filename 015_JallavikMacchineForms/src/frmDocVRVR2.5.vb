@@ -453,7 +453,8 @@ Partial Public Class frmDocVRVR2
                     ' using the reference node's number plus one.
                     If (nNode.Nodes(nNode.Nodes.Count - 1) Is nNodeRelation) Then
 
-                        iNodoRegola = nNode.NodoDX
+                        ' The bound is read from the row: the tree's reload syncs the root's children, not the root
+                        iNodoRegola = CType(nNode.CurrentRow, cemfuDataSet.norPericoloRow).NodoDX
                         iType = enGenericTreeStructureEditCommandTypes.Nest
                         iNumerazioneInterna = nNodeRelation.NumerazioneInterna + 1
 
