@@ -241,6 +241,8 @@ Partial Public Class frmArchivio
                     ofeArgs = New OpenDocFormEventArgs("DOCFTMC", nNodeFT.GUID)
                 Case "LM2"
                     ofeArgs = New OpenDocFormEventArgs("DOCFTLM", nNodeFT.GUID)
+                Case "AS1", "AS2"
+                    ofeArgs = New OpenDocFormEventArgs("DOCFTAS", nNodeFT.GUID)
                 Case "N01", "N02"
                     If nNodeRootMacchina IsNot Nothing Then ofeArgs = New OpenDocFormEventArgs("HOME2.MACCHINA.1", nNodeRootMacchina.GUID)
             End Select
