@@ -21,13 +21,14 @@ Namespace Jallavik.Tests
 
         ''' <summary>
         ''' Behind the licence check, in a risk assessment made on a user's norm, a hazard whose status is chosen from its
-        ''' status button, saved, closed and opened again shows the status chosen (the window reads a hazard's state 1
-        ''' back as Presente, which its status menu offers).
+        ''' status button and whose risk analysis names the norm's requirement R1 (ticked in the Requisiti field's tool
+        ''' window), saved, closed and opened again, shows the status chosen (the window reads a hazard's state 1 back as
+        ''' Presente, which its status menu offers) and draws R1 in its Requisiti field (the card's field generator).
         ''' </summary>
         <Fact>
-        Public Sub AHazardsStatusChosenInACustomNormAssessmentIsShownAsChosenWhenItIsOpenedAgain()
+        Public Sub AHazardAssessedOnAUsersNormShowsItsStatusAndRequirementWhenItIsOpenedAgain()
             Dim result As String() = RunBehindTheCheck(Of ManualNormsRun, String())("tVXStatus", True, Function(run, cs, gMacchina) run.ChooseHazardStatusAndReopen(cs, gMacchina))
-            Assert.Equal(New String() {"Presente", "Presente"}, result)
+            Assert.Equal(New String() {"Presente", "Presente", "True"}, result)
         End Sub
     End Class
 
@@ -96,19 +97,22 @@ Namespace Jallavik.Tests
 
         ''' <summary>
         ''' Makes a risk assessment on a user's norm as the archive's Aggiungi valutazione does (the norm and its schema
-        ''' chosen, OK), opens it as the archive does, adds a hazard, chooses its second status from the status button,
-        ''' saves, closes and opens it again; returns the status chosen and the status shown for the hazard then.
+        ''' chosen, OK), opens it as the archive does, adds a hazard, chooses its second status from the status button, ticks
+        ''' the norm's requirement in the Requisiti field's tool window, saves, closes and opens it again; returns the status
+        ''' chosen, the status shown for the hazard then, and whether its Requisiti field's cell draws something.
         ''' </summary>
         Public Function ChooseHazardStatusAndReopen(ByVal sConnection As String, ByVal gMacchina As Guid) As String()
             Dim lisResult As New List(Of String)
             Dim gNorma As Guid = Guid.NewGuid(), gVX2 As Guid = Guid.Empty, gCR2 As Guid = Guid.Empty
             Using cn As New SqlClient.SqlConnection(sConnection)
                 cn.Open()
-                ' The norm as the norm window saves it, with its statistics row.
+                ' The norm and its requirement as the norm windows save them, with the norm's statistics row.
                 For Each sql As String In {"INSERT INTO Norma (GUID, Tipo, CI, DS, Area, SYS, Localizzazione) VALUES (@n, 'B', 'EN-ISO-13849-1', 'Sistemi di comando', 'Comandi', 0, 'IT')",
-                                           "INSERT INTO Statistiche (GUID, Tabella, ContatoreModifiche, ContatoreImportazioni, ContatoreEsportazioni) VALUES (@n, 'Norma', 0, 0, 0)"}
+                                           "INSERT INTO Statistiche (GUID, Tabella, ContatoreModifiche, ContatoreImportazioni, ContatoreEsportazioni) VALUES (@n, 'Norma', 0, 0, 0)",
+                                           "INSERT INTO Requisito (GUID, GUIDP_Norma, CI, Titolo, Tipo, NodoSX, NodoDX, Scheda) VALUES (@r, @n, 'R1', 'Arresto di emergenza', 'REQ', 1, 2, 1)"}
                     Using cmd As New SqlClient.SqlCommand(sql, cn)
                         cmd.Parameters.AddWithValue("@n", gNorma)
+                        cmd.Parameters.AddWithValue("@r", Guid.NewGuid())
                         cmd.ExecuteNonQuery()
                     End Using
                 Next
@@ -126,6 +130,7 @@ Namespace Jallavik.Tests
                 Function(dsSchemi As cemfuDataSet, frmMain As Form) As Boolean
                     Dim frmPro As Form = Application.OpenForms.OfType(Of frmProFascicoloTecnico)().FirstOrDefault(Function(f) f.Visible)
                     Dim frmDoc As frmDocVRVR2 = Application.OpenForms.OfType(Of frmDocVRVR2)().FirstOrDefault(Function(f) f.Visible)
+                    Dim ds As cemfuDataSet = If(frmDoc Is Nothing, Nothing, CType(frmDoc.ConsumerDataSource, cemfuDataSet))
                     Select Case iStep
                         Case 0
                             iStep = 1
@@ -168,20 +173,41 @@ Namespace Jallavik.Tests
                             lisResult.Add(Status_(frmDoc).DropDownItems("mnuApp001").Text)
                             Status_(frmDoc).DropDownItems("mnuApp001").PerformClick()
                         Case 6
+                            ' The Requisiti field of the hazard's risk analysis, double-clicked: its tool window.
+                            Dim rowCampo As cemfuDataSet.docFTVRSchedaARCampoRow = ds.docFTVRSchedaARCampo.FirstOrDefault(Function(r) r.docFTVRSchedaARRow.docFTVRSchedaRow.Tipo <> "SC2" AndAlso r.Tipo = "REQ")
+                            If rowCampo Is Nothing Then Return False
                             iStep = 7
-                            ToolStripItemNamed(frmMain, "tbrSave").PerformClick()
+                            frmDoc.ShowToolWindowARCampo(rowCampo.GUID)
                         Case 7
+                            Dim frmTool As Form = Application.OpenForms.Cast(Of Form)().SelectMany(Function(f) {f}.Concat(AllControls(f).OfType(Of Form)())).OfType(Of frmToolARCampoEditing)().FirstOrDefault()
+                            Dim ctl As Object = If(frmTool Is Nothing, Nothing, frmTool.GetType().GetProperty("CurrentEditingControl").GetValue(frmTool))
+                            Dim rowReq As cemfuDataSet.RequisitoRow = ds.Requisito.FirstOrDefault(Function(r) r.GUIDP_Norma = gNorma)
+                            If ctl Is Nothing OrElse rowReq Is Nothing Then Return False
                             iStep = 8
-                            frmDoc.Close()
+                            ' The requirement's box ticked in the field's requirement tree (what the tree's box hands on).
+                            ctl.GetType().GetMethod("OnSelectAndUnSelect", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, {GetType(IList), GetType(Boolean)}, Nothing).Invoke(ctl, New Object() {New List(Of cemfuDataSet.RequisitoRow) From {rowReq}, True})
                         Case 8
-                            If frmDoc IsNot Nothing Then Return False
                             iStep = 9
-                            Open_()
+                            ToolStripItemNamed(frmMain, "tbrSave").PerformClick()
                         Case 9
-                            If frmDoc Is Nothing OrElse Not Hazard_(frmDoc) Then Return False
                             iStep = 10
+                            frmDoc.Close()
                         Case 10
+                            If frmDoc IsNot Nothing Then Return False
+                            iStep = 11
+                            Open_()
+                        Case 11
+                            If frmDoc Is Nothing OrElse Not Hazard_(frmDoc) Then Return False
+                            iStep = 12
+                        Case 12
                             lisResult.Add(Status_(frmDoc).Text)
+                            ' The Requisiti field draws its requirement in the analysis grid (the renderer its cells call).
+                            Dim grdAR As Control = frmDoc.Controls.Find("grdAR", True).First()
+                            Dim rowCampo As cemfuDataSet.docFTVRSchedaARCampoRow = ds.docFTVRSchedaARCampo.First(Function(r) r.docFTVRSchedaARRow.docFTVRSchedaRow.Tipo <> "SC2" AndAlso r.Tipo = "REQ")
+                            Dim renderer As [Delegate] = CType(grdAR.GetType().GetProperty("CellPaintRenderer", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).GetValue(grdAR), [Delegate])
+                            Using bmp As New Drawing.Bitmap(300, 40), g As Drawing.Graphics = Drawing.Graphics.FromImage(bmp)
+                                lisResult.Add((renderer IsNot Nothing AndAlso CBool(renderer.DynamicInvoke(rowCampo, g, New Drawing.Rectangle(0, 0, 300, 40), DataGridViewElementStates.None, CType(grdAR, DataGridView).DefaultCellStyle))).ToString())
+                            End Using
                             Return True
                     End Select
                     Return False
