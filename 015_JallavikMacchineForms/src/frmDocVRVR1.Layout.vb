@@ -93,10 +93,6 @@ Partial Public Class frmDocVRVR1
             grdAR = New grdCampiRtfDataGridView()
             grdAR.Name = "grdAR"
             grdAR.Dock = DockStyle.Fill
-            ' The linked signs, requirements, hazards, estimates and pictures of the fields are drawn by the card's
-            ' field generator, which also gives their heights.
-            grdAR.CellPaintRenderer = Function(r, g, rc, st, cs) RTFGenerator.FieldGenerator.PaintRendererDelegate(r, g, rc, st, cs)
-            grdAR.SuggestedHeightProvider = Function(r, w) RTFGenerator.FieldGenerator.SuggestedHeightProviderDelegate(r, w)
             AddHandler grdAR.eSpecialEditing, AddressOf grdAR_eSpecialEditing
             AddHandler grdAR.eEditingControlShowing, AddressOf grdAR_eEditingControlShowing
             AddHandler grdAR.eCellEndEdit, AddressOf grdAR_eCellEndEdit
