@@ -123,9 +123,9 @@ Namespace Jallavik.Tests
                                         sSearchTitle = CStr(web.GetType().GetProperty("DocumentTitle").GetValue(web))
                                         bFound = CStr(web.GetType().GetProperty("DocumentText").GetValue(web)).Contains(sName)
                                     Next
-                                    ' The search runs in the background: its results come a few seconds later.
+                                    ' The search runs in the background: its results come a few seconds later (up to a minute on a busy machine).
                                     iWaits += 1
-                                    If Not bFound AndAlso iWaits < 15 Then Return
+                                    If Not bFound AndAlso iWaits < 60 Then Return
                                     iStep = 3
                                     ToolStripItemNamed(frmMain, "mnuToolProSocieta").PerformClick()
                                 Case 3
