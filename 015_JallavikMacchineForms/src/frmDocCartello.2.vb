@@ -525,6 +525,10 @@ Partial Public Class frmDocCartello
             End Select
         Next
 
+        ' The new nodes get their rows and the last one is selected, so the code and title typed next are its own
+        Me.priSetDS()
+        If iQta > 0 Then tvStruttura.SelectedNode = nNewNodo
+
         ' This is set even when iQta is zero or less and the loop added nothing. The modified
         ' notification fires only if the flag was not already set.
         Me.IsTreeModi = True
