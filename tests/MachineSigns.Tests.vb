@@ -1,0 +1,74 @@
+Imports System.Windows.Forms
+Imports Xunit
+Imports Jallavik.Macchine.Datasets
+
+Namespace Jallavik.Tests
+
+    ''' <summary>
+    ''' The machinery program's signs (Strumenti > Cartelli, 015's frmDocCartello), worked behind the licence check on the
+    ''' SQL Server stand-in as a user does.
+    ''' </summary>
+    Public Class MachineSignsTests
+
+        ''' <summary>
+        ''' A sign made with Nuovo cartello dopo in a new collection takes the code and title typed next, without first
+        ''' clicking it: after Salva and reopening it is listed as 'S1 - Mio cartello' (it was saved as '2', no title).
+        ''' </summary>
+        <Fact>
+        Public Sub ANewSignKeepsTheCodeAndTitleTypedNext()
+            Dim sTexts As String() = RunBehindTheCheck(Of SignsRun, String())("tSigns", False, Function(run, cs, g) run.NewSignTypedSavedReopened(cs))
+            Assert.Contains("S1 - Mio cartello", sTexts)
+        End Sub
+
+    End Class
+
+    ''' <summary>Runs the program in its own application domain and works its sign window.</summary>
+    Public Class SignsRun
+        Inherits MachineProgramRun
+
+        ''' <summary>
+        ''' Opens Strumenti > Cartelli, adds a collection and a sign after the last node, types its code and title, saves,
+        ''' closes the window and opens it again from the menu; returns the texts of its tree then.
+        ''' </summary>
+        Public Function NewSignTypedSavedReopened(ByVal sConnection As String) As String()
+            Dim sTexts As String() = Nothing
+            Dim iStep As Integer = 0
+            RunProgram(sConnection,
+                Function(ds As cemfuDataSet, frmMain As Form) As Boolean
+                    Dim frmDoc As Form = Application.OpenForms.Cast(Of Form)().Concat(AllControls(frmMain).OfType(Of Form)()).FirstOrDefault(Function(f) TypeOf f Is Global.Jallavik.Macchine.Forms.frmDocCartello AndAlso f.Visible)
+                    Select Case iStep
+                        Case 0, 3
+                            If iStep = 3 AndAlso frmDoc IsNot Nothing Then Return False
+                            iStep += 1
+                            MenuItem(frmMain, "mnuToolManCartelli").PerformClick()
+                        Case 1
+                            If frmDoc Is Nothing Then Return False
+                            iStep = 2
+                            ' What Nuova raccolta does once its name is typed in its input box.
+                            frmDoc.GetType().GetMethod("AggiungiRaccolta", New Type() {GetType(String)}).Invoke(frmDoc, New Object() {"Segnali"})
+                            MenuItem(frmDoc, "mnuNewCartelloAfter").PerformClick()
+                            ToolStripItemNamed(frmDoc, "txtCodice").Text = "S1"
+                            ToolStripItemNamed(frmDoc, "txtTitolo").Text = "Mio cartello"
+                            ToolStripItemNamed(frmMain, "tbrSave").PerformClick()
+                        Case 2
+                            iStep = 3
+                            frmDoc.Close()
+                        Case 4
+                            If frmDoc Is Nothing Then Return False
+                            sTexts = CType(frmDoc.Controls.Find("tvStruttura", True).First(), TreeView).Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).ToArray()
+                            Return True
+                    End Select
+                    Return False
+                End Function)
+            Return sTexts
+        End Function
+
+        ''' <summary>The item of that name on the window's bars or in their menus, at any depth.</summary>
+        Private Shared Function MenuItem(ByVal ctl As Control, ByVal sName As String) As ToolStripItem
+            Dim walk As Func(Of ToolStripItemCollection, IEnumerable(Of ToolStripItem)) = Nothing
+            walk = Function(items) items.Cast(Of ToolStripItem)().SelectMany(Function(i) {i}.Concat(If(TypeOf i Is ToolStripDropDownItem, walk(CType(i, ToolStripDropDownItem).DropDownItems), {})))
+            Return AllControls(ctl).OfType(Of ToolStrip)().SelectMany(Function(ts) walk(ts.Items)).First(Function(i) i.Name = sName)
+        End Function
+    End Class
+
+End Namespace
