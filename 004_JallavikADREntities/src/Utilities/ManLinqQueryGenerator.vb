@@ -67,7 +67,8 @@ Namespace Utilities
 			' The manager's title names what it lists: the documents of a type by the type's name (TipoDoc), all the
 			' documents, the bin, or the entity
 			Dim sListed As String = If(boBin, "Cestino", If(boDocuments AndAlso String.IsNullOrEmpty(sTipo), "Tutti i documenti", tEntity.Name))
-			If boDocuments AndAlso Not String.IsNullOrEmpty(sTipo) Then sListed = If(proTipoDocDS(sTipo), sListed)
+			Dim rowListed As DataRow = If(boDocuments, proTipoDoc(sTipo), Nothing)
+			If rowListed IsNot Nothing Then sListed = rowListed("DS").ToString
 			Description = Framework.App.BaseApp.GetStringFormat("Gestione elementi per '{0}'", Framework.App.BaseApp.GetString(sListed))
 			For Each cEntity As EntityBase In CType(Parent.Set(tEntity), System.Collections.IEnumerable).Cast(Of EntityBase)().ToList()
 				If proMatches(cEntity, gAzienda, gDipendente, sTipo) Then
@@ -75,9 +76,8 @@ Namespace Utilities
 						Dim cDoc As Doc = If(TypeOf cEntity Is Doc, DirectCast(cEntity, Doc), DirectCast(cEntity, Main.Interfaces.IDocumentEntity).Doc)
 						If cDoc Is Nothing OrElse lisDocs.Contains(cDoc) OrElse (cDoc.Stato = "DEL") <> boBin Then Continue For
 						lisDocs.Add(cDoc)
-						Dim rowsTipo As DataRow() = If(String.IsNullOrEmpty(cDoc.Tipo) OrElse Not Framework.App.BaseApp.Current.LocaleDataSet.Tables.Contains("TipoDoc"), New DataRow() {},
-							Framework.App.BaseApp.Current.LocaleDataSet.Tables("TipoDoc").Select(String.Format("CI = '{0}'", cDoc.Tipo.Replace("'", "''"))))
-						lisRows.Add(New With {.Item = cDoc, .Entity = If(rowsTipo.Length > 0, rowsTipo(0)("Parents").ToString, tEntity.Name), .Elemento = If(rowsTipo.Length > 0, rowsTipo(0)("DS").ToString, tEntity.Name), .GUID = cDoc.GUID, .DS = cDoc.DSComplete, .Stato = cDoc.GetStatus()})
+						Dim rowTipo As DataRow = proTipoDoc(cDoc.Tipo)
+						lisRows.Add(New With {.Item = cDoc, .Entity = If(rowTipo IsNot Nothing, rowTipo("Parents").ToString, tEntity.Name), .Elemento = If(rowTipo IsNot Nothing, rowTipo("DS").ToString, tEntity.Name), .GUID = cDoc.GUID, .DS = cDoc.DSComplete, .Stato = cDoc.GetStatus()})
 					Else
 						lisRows.Add(New With {.Item = cEntity, .Entity = tEntity.Name, .Elemento = tEntity.Name, .GUID = cEntity.GUID, .DS = cEntity.DSComplete, .Stato = cEntity.GetStatus()})
 					End If
@@ -87,11 +87,11 @@ Namespace Utilities
 			Return New List(Of System.Collections.IEnumerable) From {lisRows}
 		End Function
 
-		''' <summary>The name of a document type (TipoDoc's DS of its code); Nothing for an unknown code.</summary>
-		Protected Overridable Function proTipoDocDS(sTipo As String) As String
-			If Not Framework.App.BaseApp.Current.LocaleDataSet.Tables.Contains("TipoDoc") Then Return Nothing
+		''' <summary>A document type's row of TipoDoc (its name DS, the object name Parents); Nothing for no or an unknown code.</summary>
+		Protected Overridable Function proTipoDoc(sTipo As String) As DataRow
+			If String.IsNullOrEmpty(sTipo) OrElse Not Framework.App.BaseApp.Current.LocaleDataSet.Tables.Contains("TipoDoc") Then Return Nothing
 			Dim rows As DataRow() = Framework.App.BaseApp.Current.LocaleDataSet.Tables("TipoDoc").Select(String.Format("CI = '{0}'", sTipo.Replace("'", "''")))
-			Return If(rows.Length > 0, rows(0)("DS").ToString, Nothing)
+			Return If(rows.Length > 0, rows(0), Nothing)
 		End Function
 
 		''' <summary>

@@ -537,6 +537,7 @@ Namespace UI.Managers
                 e.Cancel = True
             End If
         End Sub
+
         Private Sub proReloadSearchPage(cEngine As absSearchEngine)
             Dim params As Tuple(Of String, Integer, String) = proGetCurrentResultPageParameters()
             ' After the search ends, the page is reloaded only when it shows this search's
