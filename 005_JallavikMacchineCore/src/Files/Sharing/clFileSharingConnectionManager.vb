@@ -165,7 +165,7 @@ Namespace Files.Sharing
 
                 If (Not String.IsNullOrEmpty(sValue)) Then
 
-                    Dim sXml As String = New clTripleDES("tesmonto", gGUIDUtente).Decrypt(sValue)
+                    Dim sXml As String = New clTripleDES("<ENCRYPTION_PASSPHRASE>", gGUIDUtente).Decrypt(sValue)
 
                     Using sr As New IO.StringReader(sXml)
                         ProfileDataset.Tables("Profiles").ReadXml(sr)
@@ -205,7 +205,7 @@ Namespace Files.Sharing
 
                 If (dtProfiles.Rows.Count > 0) Then
 
-                    Dim cTripleDES As New clTripleDES("tesmonto", gGUIDUtente)
+                    Dim cTripleDES As New clTripleDES("<ENCRYPTION_PASSPHRASE>", gGUIDUtente)
 
                     Using sw As New IO.StringWriter
                         dtProfiles.WriteXml(sw, XmlWriteMode.IgnoreSchema)
