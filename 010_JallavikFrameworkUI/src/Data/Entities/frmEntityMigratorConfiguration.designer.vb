@@ -188,7 +188,7 @@ Namespace Data.Entities
             Me.panSource.Controls.Add(Me.txtSource, 1, 0)
             Me.panSource.Controls.Add(Me.buSourceDB, 2, 0)
             Me.panSource.Controls.Add(Me.buSourceBrowse, 3, 0)
-            Me.panSource.Dock = System.Windows.Forms.DockStyle.Fill
+            Me.panSource.Dock = System.Windows.Forms.DockStyle.Top
             Me.panSource.Location = New System.Drawing.Point(3, 23)
             Me.panSource.Name = "panSource"
             Me.panSource.RowCount = 2
@@ -313,7 +313,7 @@ Namespace Data.Entities
             Me.barSelection.Location = New System.Drawing.Point(3, 23)
             Me.barSelection.Name = "barSelection"
             Me.barSelection.Padding = New System.Windows.Forms.Padding(0, 0, 3, 0)
-            Me.barSelection.Size = New System.Drawing.Size(842, 25)
+            Me.barSelection.Size = New System.Drawing.Size(842, 39)
             Me.barSelection.TabIndex = 0
             Me.barSelection.Text = "ToolStrip1"
             '
@@ -345,7 +345,7 @@ Namespace Data.Entities
             Me.panDestination.Controls.Add(Me.buDestinationBrowse, 3, 0)
             Me.panDestination.Controls.Add(Me.panDestinationOverwriteFile, 0, 1)
             Me.panDestination.Controls.Add(Me.panDestinationOverwriteItem, 0, 2)
-            Me.panDestination.Dock = System.Windows.Forms.DockStyle.Fill
+            Me.panDestination.Dock = System.Windows.Forms.DockStyle.Top
             Me.panDestination.Location = New System.Drawing.Point(3, 23)
             Me.panDestination.Name = "panDestination"
             Me.panDestination.RowCount = 4
