@@ -380,11 +380,18 @@ Namespace Utilities
                     bCopy = Not File.Exists(sTargetFile)
                     If Not bCopy Then bCopy = OverwriteExistingDestinationFile
                     If bCopy Then
-                        sSourceFile = Path.Combine(Path.Combine(My.Application.Info.DirectoryPath, "Resources"), "adrman.sqlite")
+                        ' The empty model is made from the script the program ships (Resources\adrman.sql): the
+                        ' adrman.sqlite beside it is the program's own database, not an empty one.
+                        sSourceFile = Path.Combine(Path.Combine(My.Application.Info.DirectoryPath, "Resources"), "adrman.sql")
                         ' This runs before either context is created, so the destination context
-                        ' opens the fresh file. A missing template throws from File.Copy and
-                        ' nothing is migrated.
-                        File.Copy(sSourceFile, sTargetFile, True)
+                        ' opens the fresh file. A missing script throws and nothing is migrated.
+                        File.Delete(sTargetFile)
+                        Using cnnTarget As New System.Data.SQLite.SQLiteConnection("Data Source=" & sTargetFile)
+                            cnnTarget.Open()
+                            Using cmdScript As New System.Data.SQLite.SQLiteCommand(File.ReadAllText(sSourceFile), cnnTarget)
+                                cmdScript.ExecuteNonQuery()
+                            End Using
+                        End Using
                     End If
                 End If
 

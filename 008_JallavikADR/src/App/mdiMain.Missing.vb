@@ -50,14 +50,17 @@ Namespace App
         End Sub
 
         ''' <summary>
-        ''' The entities of one kind (an entity name of the ADR database, "Azienda") that the archive manager lists,
-        ''' and the manager's title; Nothing when no entity has that name.
+        ''' The entities of one kind (an entity name of the ADR database, "Azienda") as the archive manager lists them
+        ''' (its query generator: rows with the entity as Item, its GUID, DS, Elemento and Stato, the columns of the
+        ''' "Azienda.MAN" layouts), and the manager's title; Nothing when no entity has that name.
         ''' </summary>
         Private Function priGetQuery(sEntity As String, cContext As Entities.Main.adrman, ByRef sDescription As String) As IEnumerable
-            Dim tEntity As Type = GetType(Entities.Main.adrman).Assembly.GetType("Jallavik.ADR.Entities.Main." & sEntity, False, True)
-            If tEntity Is Nothing OrElse cContext Is Nothing Then Return Nothing
-            sDescription = BaseApp.GetStringFormat("Gestione elementi per '{0}'", sEntity)
-            Return cContext.Set(tEntity)
+            If cContext Is Nothing Then Return Nothing
+            Dim cGenerator As New Entities.Utilities.ManLinqQueryGenerator(cContext)
+            Dim lisQueries As List(Of IEnumerable) = cGenerator.GenerateQueries(sEntity)
+            If lisQueries Is Nothing OrElse lisQueries.Count = 0 Then Return Nothing
+            sDescription = cGenerator.Description
+            Return lisQueries(0)
         End Function
 
     End Class
