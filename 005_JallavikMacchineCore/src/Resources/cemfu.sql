@@ -155,6 +155,26 @@ INSERT INTO [dbo].[Norma] ([GUID], [Tipo], [CI], [DS], [SYS], [Localizzazione]) 
 INSERT INTO [dbo].[Statistiche] ([GUID], [Tabella], [ContatoreModifiche], [ContatoreImportazioni], [ContatoreEsportazioni]) VALUES ('68e00512-d3bb-457c-8f78-44461c2a1fd9', 'Norma', 0, 0, 0);
 INSERT INTO [dbo].[FascicoloTecnico] ([GUID], [CI], [Localizzazione], [NodoSX], [NodoDX], [Revisione], [Stato], [Tipo], [Titolo]) VALUES ('d86c011d-1276-4bfa-a021-73d92913f4cf', 'SC2', 'EN', 1, 2, '00', 'TER', 'SC2', 'Risk assessment');
 INSERT INTO [dbo].[docFTVR] ([GUID], [GUID_Norma]) VALUES ('d86c011d-1276-4bfa-a021-73d92913f4cf', '68e00512-d3bb-457c-8f78-44461c2a1fd9');
+-- Its card models, in English: the 'SC1' card of an applicable requirement, which the requirement-based assessment
+-- (VR1) copies into each requirement examined as applicable (frmDocVRVR1.priNewSchedaAR), and the 'SC2' card of an
+-- applicable hazard, which VR2 copies; each with its risk analysis (AR) and the analysis' fields.
+INSERT INTO [dbo].[docFTVRScheda] ([GUID], [GUIDP_DOC], [Tipo], [Applicabile]) VALUES ('0a1d028c-3c9f-4c4b-a915-659e1966bc80', 'd86c011d-1276-4bfa-a021-73d92913f4cf', 'SC1', 1);
+INSERT INTO [dbo].[docFTVRSchedaAR] ([GUID], [GUIDP_VRScheda], [CI], [Revisione]) VALUES ('49965a79-dd7d-4de8-844f-709cc922d148', '0a1d028c-3c9f-4c4b-a915-659e1966bc80', 'AR-001', '01');
+INSERT INTO [dbo].[docFTVRSchedaARCampo] ([GUID], [GUIDP_AR], [Formato], [Ordine], [Stato], [Tipo], [Titolo]) VALUES ('4a583f0e-295e-4fd7-81b5-53bee360ebeb', '49965a79-dd7d-4de8-844f-709cc922d148', 'RTF', 1, 'RWR', 'EDI', 'Protective measures');
+INSERT INTO [dbo].[docFTVRSchedaARCampo] ([GUID], [GUIDP_AR], [Formato], [Ordine], [Stato], [Tipo], [Titolo]) VALUES ('676acf1d-f205-4dbd-b1b8-72f364b98a74', '49965a79-dd7d-4de8-844f-709cc922d148', 'RTF', 2, 'RWR', 'CAR', 'Signs');
+INSERT INTO [dbo].[docFTVRScheda] ([GUID], [GUIDP_DOC], [Tipo], [Applicabile]) VALUES ('f7469961-4145-42d1-b2a2-475f3864647d', 'd86c011d-1276-4bfa-a021-73d92913f4cf', 'SC2', 1);
+INSERT INTO [dbo].[docFTVRSchedaAR] ([GUID], [GUIDP_VRScheda], [CI], [Revisione]) VALUES ('bf05721e-cdd8-4341-bd4b-15819471d6b9', 'f7469961-4145-42d1-b2a2-475f3864647d', 'AR-001', '01');
+INSERT INTO [dbo].[docFTVRSchedaARCampo] ([GUID], [GUIDP_AR], [Formato], [Ordine], [Stato], [Tipo], [Titolo]) VALUES ('69994395-5264-4f6d-b1c9-06a04d2d9059', 'bf05721e-cdd8-4341-bd4b-15819471d6b9', 'RTF', 1, 'RWR', 'EDI', 'Protective measures');
+INSERT INTO [dbo].[docFTVRSchedaARCampo] ([GUID], [GUIDP_AR], [Formato], [Ordine], [Stato], [Tipo], [Titolo]) VALUES ('d57c3a7d-b0cb-47bf-ba7f-8b73f93a1671', 'bf05721e-cdd8-4341-bd4b-15819471d6b9', 'RTF', 2, 'RWR', 'CAR', 'Signs');
+INSERT INTO [dbo].[docFTVRSchedaARCampo] ([GUID], [GUIDP_AR], [Formato], [Ordine], [Stato], [Tipo], [Titolo]) VALUES ('45a25824-40c7-4029-a338-97f42f34fa5b', 'bf05721e-cdd8-4341-bd4b-15819471d6b9', 'RTF', 3, 'RWR', 'REQ', 'Requirements');
+-- Its essential requirements (Annex I, part 1, by section), which the requirement-based assessment (VR1) lists.
+INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [NodoSX], [NodoDX], [Scheda]) VALUES ('9d1b21b6-8104-47a4-8408-c37e569a94e8', '68e00512-d3bb-457c-8f78-44461c2a1fd9', '1.1', 'General remarks', 'REQ', 1, 2, 1);
+INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [NodoSX], [NodoDX], [Scheda]) VALUES ('1cde7e56-f333-493a-9b35-60552f355bae', '68e00512-d3bb-457c-8f78-44461c2a1fd9', '1.2', 'Control systems', 'REQ', 3, 4, 2);
+INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [NodoSX], [NodoDX], [Scheda]) VALUES ('c2171ae3-842b-41a3-b83b-35c69c70b826', '68e00512-d3bb-457c-8f78-44461c2a1fd9', '1.3', 'Protection against mechanical hazards', 'REQ', 5, 6, 3);
+INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [NodoSX], [NodoDX], [Scheda]) VALUES ('f3725fea-188b-4cce-94f8-f6f6003172f0', '68e00512-d3bb-457c-8f78-44461c2a1fd9', '1.4', 'Required characteristics of guards and protective devices', 'REQ', 7, 8, 4);
+INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [NodoSX], [NodoDX], [Scheda]) VALUES ('7922be76-9dd2-4c0c-af28-597516f5ed2d', '68e00512-d3bb-457c-8f78-44461c2a1fd9', '1.5', 'Risks due to other hazards', 'REQ', 9, 10, 5);
+INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [NodoSX], [NodoDX], [Scheda]) VALUES ('9c139713-3a67-4597-9c27-89a6b510410f', '68e00512-d3bb-457c-8f78-44461c2a1fd9', '1.6', 'Maintenance', 'REQ', 11, 12, 6);
+INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [NodoSX], [NodoDX], [Scheda]) VALUES ('402c49db-10df-4390-a4c3-7d0db027b11d', '68e00512-d3bb-457c-8f78-44461c2a1fd9', '1.7', 'Information', 'REQ', 13, 14, 7);
 
 -- The machinery directive in force that the program knows by GUID (CEMApp's GlobalGUID; the company data window
 -- offers it, frmProSocieta, and a new machine takes the company's); the risk assessment schema that a new
@@ -165,9 +185,15 @@ INSERT INTO [dbo].[Norma] ([GUID], [Tipo], [CI], [DS], [SYS], [Localizzazione]) 
 INSERT INTO [dbo].[Statistiche] ([GUID], [Tabella], [ContatoreModifiche], [ContatoreImportazioni], [ContatoreEsportazioni]) VALUES ('e4dec147-5484-4515-8c5a-f87bd4d7ea0d', 'Norma', 0, 0, 0);
 INSERT INTO [dbo].[FascicoloTecnico] ([GUID], [CI], [Localizzazione], [NodoSX], [NodoDX], [Revisione], [Stato], [Tipo], [Titolo]) VALUES ('e0bfb465-461a-43ef-ba58-8bd838cdc10e', 'SC2', 'IT', 1, 2, '00', 'TER', 'SC2', 'Valutazione dei rischi');
 INSERT INTO [dbo].[docFTVR] ([GUID], [GUID_Norma]) VALUES ('e0bfb465-461a-43ef-ba58-8bd838cdc10e', 'e4dec147-5484-4515-8c5a-f87bd4d7ea0d');
--- The schema's card model: the 'SC2' card of an applicable hazard with its risk analysis (AR) and the analysis' fields,
--- which a machine's risk assessment copies into each hazard examined as applicable (frmDocVRVR2.priNewSchedaAR: a
--- text field, the signs chosen from the sign collections, the requirements of the norms).
+-- The schema's card models, each with its risk analysis (AR) and the analysis' fields: the 'SC1' card of an applicable
+-- requirement, which the requirement-based assessment copies into each requirement examined as applicable
+-- (frmDocVRVR1.priNewSchedaAR: a text field, the signs chosen from the sign collections), and the 'SC2' card of an
+-- applicable hazard, which a machine's risk assessment copies into each hazard examined as applicable
+-- (frmDocVRVR2.priNewSchedaAR: a text field, the signs, the requirements of the norms).
+INSERT INTO [dbo].[docFTVRScheda] ([GUID], [GUIDP_DOC], [Tipo], [Applicabile]) VALUES ('621f098a-fd52-4b1f-a30b-dc8f76eedd2f', 'e0bfb465-461a-43ef-ba58-8bd838cdc10e', 'SC1', 1);
+INSERT INTO [dbo].[docFTVRSchedaAR] ([GUID], [GUIDP_VRScheda], [CI], [Revisione]) VALUES ('2b08192d-ae24-40a6-9a8c-8c5caa6eea77', '621f098a-fd52-4b1f-a30b-dc8f76eedd2f', 'AR-001', '01');
+INSERT INTO [dbo].[docFTVRSchedaARCampo] ([GUID], [GUIDP_AR], [Formato], [Ordine], [Stato], [Tipo], [Titolo]) VALUES ('53c09b52-0cf0-443a-9389-2e36364b0eb1', '2b08192d-ae24-40a6-9a8c-8c5caa6eea77', 'RTF', 1, 'RWR', 'EDI', 'Misure di protezione');
+INSERT INTO [dbo].[docFTVRSchedaARCampo] ([GUID], [GUIDP_AR], [Formato], [Ordine], [Stato], [Tipo], [Titolo]) VALUES ('77dadc3d-765e-41d3-b497-5ec4e76cf678', '2b08192d-ae24-40a6-9a8c-8c5caa6eea77', 'RTF', 2, 'RWR', 'CAR', 'Cartelli');
 INSERT INTO [dbo].[docFTVRScheda] ([GUID], [GUIDP_DOC], [Tipo], [Applicabile]) VALUES ('5b0e2a61-7c3d-4f4e-9a10-2c6f1d8e0a01', 'e0bfb465-461a-43ef-ba58-8bd838cdc10e', 'SC2', 1);
 INSERT INTO [dbo].[docFTVRSchedaAR] ([GUID], [GUIDP_VRScheda], [CI], [Revisione]) VALUES ('5b0e2a61-7c3d-4f4e-9a10-2c6f1d8e0a02', '5b0e2a61-7c3d-4f4e-9a10-2c6f1d8e0a01', 'AR-001', '01');
 INSERT INTO [dbo].[docFTVRSchedaARCampo] ([GUID], [GUIDP_AR], [Formato], [Ordine], [Stato], [Tipo], [Titolo]) VALUES ('5b0e2a61-7c3d-4f4e-9a10-2c6f1d8e0a03', '5b0e2a61-7c3d-4f4e-9a10-2c6f1d8e0a02', 'RTF', 1, 'RWR', 'EDI', 'Misure di protezione');
@@ -195,6 +221,16 @@ INSERT INTO [dbo].[Norma] ([GUID], [Tipo], [CI], [DS], [SYS], [Localizzazione]) 
 INSERT INTO [dbo].[Statistiche] ([GUID], [Tabella], [ContatoreModifiche], [ContatoreImportazioni], [ContatoreEsportazioni]) VALUES ('77bbe233-8712-4df3-a6c3-51dcc13f7584', 'Norma', 0, 0, 0);
 INSERT INTO [dbo].[FascicoloTecnico] ([GUID], [CI], [Localizzazione], [NodoSX], [NodoDX], [Revisione], [Stato], [Tipo], [Titolo]) VALUES ('3ff63abf-eadc-416a-bc6e-101b64c65b13', 'SC2', 'IT', 1, 2, '00', 'TER', 'SC2', 'Valutazione dei rischi (UE) 2023/1230');
 INSERT INTO [dbo].[docFTVR] ([GUID], [GUID_Norma]) VALUES ('3ff63abf-eadc-416a-bc6e-101b64c65b13', '77bbe233-8712-4df3-a6c3-51dcc13f7584');
+-- Its card models, as the directive's schema has them ('SC1' for VR1's requirements, 'SC2' for VR2's hazards).
+INSERT INTO [dbo].[docFTVRScheda] ([GUID], [GUIDP_DOC], [Tipo], [Applicabile]) VALUES ('d0832572-943a-4232-b688-744cd5c1264b', '3ff63abf-eadc-416a-bc6e-101b64c65b13', 'SC1', 1);
+INSERT INTO [dbo].[docFTVRSchedaAR] ([GUID], [GUIDP_VRScheda], [CI], [Revisione]) VALUES ('70e26ba6-734e-4d28-bc94-246b1bb62afa', 'd0832572-943a-4232-b688-744cd5c1264b', 'AR-001', '01');
+INSERT INTO [dbo].[docFTVRSchedaARCampo] ([GUID], [GUIDP_AR], [Formato], [Ordine], [Stato], [Tipo], [Titolo]) VALUES ('ebe1617f-9dac-4171-931c-062a6f6a430d', '70e26ba6-734e-4d28-bc94-246b1bb62afa', 'RTF', 1, 'RWR', 'EDI', 'Misure di protezione');
+INSERT INTO [dbo].[docFTVRSchedaARCampo] ([GUID], [GUIDP_AR], [Formato], [Ordine], [Stato], [Tipo], [Titolo]) VALUES ('ad81aaf8-aac6-4e4e-a0cf-52294f462c43', '70e26ba6-734e-4d28-bc94-246b1bb62afa', 'RTF', 2, 'RWR', 'CAR', 'Cartelli');
+INSERT INTO [dbo].[docFTVRScheda] ([GUID], [GUIDP_DOC], [Tipo], [Applicabile]) VALUES ('53e98fbb-65e9-4383-a92f-8b41d9dfa9c7', '3ff63abf-eadc-416a-bc6e-101b64c65b13', 'SC2', 1);
+INSERT INTO [dbo].[docFTVRSchedaAR] ([GUID], [GUIDP_VRScheda], [CI], [Revisione]) VALUES ('447a4fda-2c43-449a-b85a-32b60854b5f5', '53e98fbb-65e9-4383-a92f-8b41d9dfa9c7', 'AR-001', '01');
+INSERT INTO [dbo].[docFTVRSchedaARCampo] ([GUID], [GUIDP_AR], [Formato], [Ordine], [Stato], [Tipo], [Titolo]) VALUES ('906d299b-2e18-45f4-9074-9289ebdf3a76', '447a4fda-2c43-449a-b85a-32b60854b5f5', 'RTF', 1, 'RWR', 'EDI', 'Misure di protezione');
+INSERT INTO [dbo].[docFTVRSchedaARCampo] ([GUID], [GUIDP_AR], [Formato], [Ordine], [Stato], [Tipo], [Titolo]) VALUES ('affd105b-f18a-4a23-9306-a10737eb27b6', '447a4fda-2c43-449a-b85a-32b60854b5f5', 'RTF', 2, 'RWR', 'CAR', 'Cartelli');
+INSERT INTO [dbo].[docFTVRSchedaARCampo] ([GUID], [GUIDP_AR], [Formato], [Ordine], [Stato], [Tipo], [Titolo]) VALUES ('53fc7707-34e0-4256-9187-4b7b9aa22b01', '447a4fda-2c43-449a-b85a-32b60854b5f5', 'RTF', 3, 'RWR', 'REQ', 'Requisiti');
 INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [NodoSX], [NodoDX], [Scheda]) VALUES ('d3a011f9-7aff-49d9-8d43-2730cce8fc5f', '77bbe233-8712-4df3-a6c3-51dcc13f7584', '1.1', 'Considerazioni generali', 'REQ', 1, 2, 1);
 INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [NodoSX], [NodoDX], [Scheda]) VALUES ('1cecde3f-4a2a-4554-abcb-143f05ba726a', '77bbe233-8712-4df3-a6c3-51dcc13f7584', '1.2', 'Sistemi di comando', 'REQ', 3, 4, 2);
 INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [NodoSX], [NodoDX], [Scheda]) VALUES ('b1972879-cf1f-4d13-be7b-2983e6788eea', '77bbe233-8712-4df3-a6c3-51dcc13f7584', '1.3', 'Misure di protezione contro i pericoli meccanici', 'REQ', 5, 6, 3);
@@ -205,11 +241,16 @@ INSERT INTO [dbo].[Requisito] ([GUID], [GUIDP_Norma], [CI], [Titolo], [Tipo], [N
 
 -- The generic risk assessment schema that a custom-norm assessment names (archive, "Valutazioni dei rischi
 -- personalizzate" > Aggiungi valutazione, frmProFascicoloTecnico: a user norm's schemas are the finished 'SC2' rows
--- of that norm or, with no norm of their own, of its language; patch 51's "schemi generici"), with the card model of
--- an applicable hazard whose risk analysis copies its fields (Requisiti lists the chosen norm's requirements).
+-- of that norm or, with no norm of their own, of its language; patch 51's "schemi generici"), with the card models of
+-- an applicable hazard whose risk analysis copies its fields (Requisiti lists the chosen norm's requirements) and of
+-- an applicable requirement (the 'SC1' card, for an assessment by requirements).
 INSERT INTO [dbo].[FascicoloTecnico] ([GUID], [CI], [Localizzazione], [NodoSX], [NodoDX], [Revisione], [Stato], [Tipo], [Titolo]) VALUES ('013c6166-4229-47aa-91ef-24be8acf4a3c', 'SC2', 'IT', 1, 2, '00', 'TER', 'SC2', 'Valutazione dei rischi per requisiti');
 INSERT INTO [dbo].[docFTVR] ([GUID]) VALUES ('013c6166-4229-47aa-91ef-24be8acf4a3c');
 INSERT INTO [dbo].[docFTVRScheda] ([GUID], [GUIDP_DOC], [Tipo], [Applicabile]) VALUES ('7f23e55a-57c7-4262-89ec-8cefd1d97122', '013c6166-4229-47aa-91ef-24be8acf4a3c', 'SC2', 1);
 INSERT INTO [dbo].[docFTVRSchedaAR] ([GUID], [GUIDP_VRScheda], [CI], [Revisione]) VALUES ('a18ae51f-d2ba-41f1-b613-b9d3d51be8a9', '7f23e55a-57c7-4262-89ec-8cefd1d97122', 'AR-001', '01');
 INSERT INTO [dbo].[docFTVRSchedaARCampo] ([GUID], [GUIDP_AR], [Formato], [Ordine], [Stato], [Tipo], [Titolo]) VALUES ('1bd28217-32ef-48ba-b0ca-bee40e99fa10', 'a18ae51f-d2ba-41f1-b613-b9d3d51be8a9', 'RTF', 1, 'RWR', 'EDI', 'Misure di protezione');
 INSERT INTO [dbo].[docFTVRSchedaARCampo] ([GUID], [GUIDP_AR], [Formato], [Ordine], [Stato], [Tipo], [Titolo]) VALUES ('c9f77445-ff54-4a39-957c-739292e84e48', 'a18ae51f-d2ba-41f1-b613-b9d3d51be8a9', 'RTF', 2, 'RWR', 'REQ', 'Requisiti');
+INSERT INTO [dbo].[docFTVRScheda] ([GUID], [GUIDP_DOC], [Tipo], [Applicabile]) VALUES ('ee741cda-4583-42e2-8041-62850095e3d3', '013c6166-4229-47aa-91ef-24be8acf4a3c', 'SC1', 1);
+INSERT INTO [dbo].[docFTVRSchedaAR] ([GUID], [GUIDP_VRScheda], [CI], [Revisione]) VALUES ('f2ca892c-aebe-4b4c-8924-d8e72b07f008', 'ee741cda-4583-42e2-8041-62850095e3d3', 'AR-001', '01');
+INSERT INTO [dbo].[docFTVRSchedaARCampo] ([GUID], [GUIDP_AR], [Formato], [Ordine], [Stato], [Tipo], [Titolo]) VALUES ('7c95215c-f5dc-4460-b582-122edaf56920', 'f2ca892c-aebe-4b4c-8924-d8e72b07f008', 'RTF', 1, 'RWR', 'EDI', 'Misure di protezione');
+INSERT INTO [dbo].[docFTVRSchedaARCampo] ([GUID], [GUIDP_AR], [Formato], [Ordine], [Stato], [Tipo], [Titolo]) VALUES ('1c091b6e-30a8-4c77-80b6-7f13de15b5ce', 'f2ca892c-aebe-4b4c-8924-d8e72b07f008', 'RTF', 2, 'RWR', 'CAR', 'Cartelli');

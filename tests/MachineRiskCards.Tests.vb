@@ -1,0 +1,95 @@
+Imports System.Windows.Forms
+Imports Xunit
+Imports Jallavik.Macchine.Datasets
+Imports Jallavik.Macchine.Forms
+
+Namespace Jallavik.Tests
+
+    ''' <summary>The card models of the shipped risk assessment schemas, which a machine's risk assessments copy.</summary>
+    Public Class MachineRiskCardsTests
+
+        ''' <summary>
+        ''' Behind the licence check, a machine's requirement-based risk assessment (VR1, as the archive opens it) on
+        ''' 2006/42/CE: requirement 1.2 marked Applicabile from its status button, then Aggiungi in its analysis pane,
+        ''' saved: the requirement's card holds its risk analyses, each with the fields of the schema's card model.
+        ''' </summary>
+        <Fact>
+        Public Sub AnApplicableRequirementGetsItsRiskAnalysis()
+            Dim result As String() = RunBehindTheCheck(Of RiskCardsRun, String())("tVR1Analysis", True, Function(run, cs, gMacchina) run.AddAnalysisToRequirement(cs, gMacchina))
+            Assert.Equal(New String() {"Misure di protezione|Cartelli", "Misure di protezione|Cartelli"}, result)
+        End Sub
+    End Class
+
+    ''' <summary>Works a machine's VR1 in the program run behind the licence check.</summary>
+    Public Class RiskCardsRun
+        Inherits MachineProgramRun
+
+        ''' <summary>
+        ''' Builds the machine's technical file, opens its VR1 as the archive does, selects requirement 1.2, chooses
+        ''' Applicabile from its status button, presses Aggiungi in the analysis pane and saves; returns for each risk
+        ''' analysis of the requirement's card, as saved, its fields' titles in order.
+        ''' </summary>
+        Public Function AddAnalysisToRequirement(ByVal sConnection As String, ByVal gMacchina As Guid) As String()
+            Dim lisResult As New List(Of String)
+            ' The directive's essential requirement 1.2 (Sistemi di comando), as the database ships it.
+            Dim gRequisito As New Guid("dc8e55b3-ca7f-4eaf-90c3-28ff15abe0ca")
+            Dim iStep As Integer = 0
+            RunProgram(sConnection,
+                Function(ds As cemfuDataSet, frmMain As Form) As Boolean
+                    Dim frmDoc As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is frmDocVRVR1 AndAlso f.Visible)
+                    Select Case iStep
+                        Case 0
+                            iStep = 1
+                            Assert.True(Global.Jallavik.Macchine.App.DataObjectFactoryAssistant.Instance("cemfu.sqlclient").GenerateDefaultFT(ds, gMacchina))
+                            Dim gVR1 As Guid = ds.FascicoloTecnico.First(Function(r) Not r.IsTipoNull AndAlso r.Tipo = "VR1").GUID
+                            Global.Jallavik.Macchine.Core.WinManager.WinManager.Current.Open(New Global.Jallavik.Framework.UI.FormManager.Events.OpenDocFormEventArgs("DOCFTVR.VR1", gVR1))
+                        Case 1
+                            If frmDoc Is Nothing Then Return False
+                            ' The requirement's node in the window's tree (the TreeViewAdv inside the control of that name).
+                            Dim tree As Control = frmDoc.Controls.Find("tvStruttura", True).Last()
+                            Dim lisNodes As New List(Of Object) From {tree.GetType().GetProperty("Root").GetValue(tree)}
+                            For k As Integer = 0 To 20
+                                If k >= lisNodes.Count Then Return False
+                                Dim tag As Object = lisNodes(k).GetType().GetProperty("Tag").GetValue(lisNodes(k))
+                                If tag IsNot Nothing AndAlso tag.ToString().Contains("1.2") Then
+                                    tree.GetType().GetProperty("SelectedNode").SetValue(tree, lisNodes(k))
+                                    Exit For
+                                End If
+                                lisNodes(k).GetType().GetMethod("Expand", Type.EmptyTypes).Invoke(lisNodes(k), Nothing)
+                                lisNodes.AddRange(CType(lisNodes(k).GetType().GetProperty("Children").GetValue(lisNodes(k)), IEnumerable).Cast(Of Object)())
+                            Next
+                            iStep = 2
+                        Case 2
+                            iStep = 3
+                            Dim buStatus As ToolStripDropDownItem = CType(CType(frmDoc.Controls.Find("barTitolo", True).First(), ToolStrip).Items("buNodeStatus"), ToolStripDropDownItem)
+                            buStatus.ShowDropDown()
+                            buStatus.DropDownItems("mnuApp001").PerformClick()
+                        Case 3
+                            iStep = 4
+                            ToolStripItemNamed(frmDoc, "mnuARAdd").PerformClick()
+                        Case 4
+                            iStep = 5
+                            ToolStripItemNamed(frmMain, "tbrSave").PerformClick()
+                        Case 5
+                            Using cn As New SqlClient.SqlConnection(sConnection), cmd As New SqlClient.SqlCommand("SELECT a.CI, c.Titolo FROM docFTVRSchedaAR a INNER JOIN relVRSchedaRequisito r ON r.GUIDP_VRScheda = a.GUIDP_VRScheda LEFT JOIN docFTVRSchedaARCampo c ON c.GUIDP_AR = a.GUID WHERE r.GUID_Requisito = @r ORDER BY a.CI, c.Ordine", cn)
+                                cmd.Parameters.AddWithValue("@r", gRequisito)
+                                cn.Open()
+                                Using rdr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+                                    Dim sCI As String = Nothing, lisTitoli As New List(Of String)
+                                    While rdr.Read()
+                                        If sCI IsNot Nothing AndAlso sCI <> rdr.GetString(0) Then lisResult.Add(String.Join("|", lisTitoli)) : lisTitoli.Clear()
+                                        sCI = rdr.GetString(0)
+                                        lisTitoli.Add(Convert.ToString(rdr(1)))
+                                    End While
+                                    If sCI IsNot Nothing Then lisResult.Add(String.Join("|", lisTitoli))
+                                End Using
+                            End Using
+                            Return True
+                    End Select
+                    Return False
+                End Function)
+            Return lisResult.ToArray()
+        End Function
+    End Class
+
+End Namespace
