@@ -38,6 +38,8 @@ Partial Public Class frmDocVRVR1
 #Region " Eventi Form "
 
     Private Sub frmDocVRVR1_eUpdate(sender As Object, e As FactoryConsumerOperationEventArgs) Handles Me.eUpdate
+        ' A field's editor still open in grdAR ends its edit, so the text typed in it is saved too.
+        grdAR.EndEdit()
         ' When VR2.GUID is given, the key becomes "objectGuid;vr2Guid" with DoubleGuid, so both
         ' documents are addressed.
         Dim oGuidVR2 As Object = ExtraParameters("VR2.GUID")

@@ -654,6 +654,8 @@ Partial Public Class frmDocVRVR2
     ''' changes.
     ''' </summary>
     Private Sub frmDocVRVR2_eUpdate(sender As Object, e As FactoryConsumerOperationEventArgs) Handles Me.eUpdate
+        ' A field's editor still open in grdAR ends its edit, so the text typed in it is saved too.
+        grdAR.EndEdit()
 
         Dim objVR1GUID As Object = ExtraParameters("VR1.GUID")
 
