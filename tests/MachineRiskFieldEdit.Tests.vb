@@ -11,12 +11,15 @@ Namespace Jallavik.Tests
         ''' <summary>
         ''' Behind the licence check, a machine's VR1 as the archive opens it: requirement 1.2 Applicabile, its analysis's
         ''' field "Misure di protezione" opened in the analysis grid and text typed in it, then Salva with the editor still
-        ''' open: the field's row in the database holds the text.
+        ''' open: the field's row in the database holds the text. Then, with nothing else unsaved, other text typed in the
+        ''' editor and the window closed: the close question comes, and Sì saves that text.
         ''' </summary>
         <Fact>
         Public Sub TextInAnOpenFieldEditorIsSaved()
             Dim result As String = RunBehindTheCheck(Of RiskFieldEditRun, String)("tVR1FieldEdit", True, Function(run, cs, gMacchina) run.TypeInFieldAndSave(cs, gMacchina))
-            Assert.Contains("Riparo fisso", result)
+            Dim saved As String() = result.Split("#"c)
+            Assert.Contains("Riparo fisso", saved(0))
+            Assert.Contains("Riparo mobile", saved(1))
         End Sub
     End Class
 
@@ -26,7 +29,8 @@ Namespace Jallavik.Tests
 
         ''' <summary>
         ''' Builds the machine's technical file, opens its VR1, marks requirement 1.2 Applicabile, opens the editor of its
-        ''' analysis's field "Misure di protezione", types text, presses Salva; returns the field's saved values.
+        ''' analysis's field "Misure di protezione", types text, presses Salva; types other text, closes the
+        ''' window and answers Sì; returns the field's saved values after each, each followed by #.
         ''' </summary>
         Public Function TypeInFieldAndSave(ByVal sConnection As String, ByVal gMacchina As Guid) As String
             Dim sResult As String = Nothing
@@ -34,6 +38,7 @@ Namespace Jallavik.Tests
             RunProgram(sConnection,
                 Function(ds As cemfuDataSet, frmMain As Form) As Boolean
                     Dim frmDoc As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is frmDocVRVR1 AndAlso f.Visible)
+                    Dim frmMsg As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "frmMsgBox" AndAlso f.Visible)
                     Select Case iStep
                         Case 0
                             iStep = 1
@@ -72,7 +77,8 @@ Namespace Jallavik.Tests
                         Case 4
                             iStep = 5
                             ToolStripItemNamed(frmMain, "tbrSave").PerformClick()
-                        Case 5
+                        Case 5, 9
+                            If iStep = 9 AndAlso (frmDoc IsNot Nothing OrElse frmMsg IsNot Nothing) Then Return False
                             Using cn As New SqlClient.SqlConnection(sConnection), cmd As New SqlClient.SqlCommand("SELECT Valore FROM docFTVRSchedaARCampo WHERE Titolo = 'Misure di protezione' AND GUIDP_AR IS NOT NULL", cn)
                                 cn.Open()
                                 Using rdr As SqlClient.SqlDataReader = cmd.ExecuteReader()
@@ -81,7 +87,21 @@ Namespace Jallavik.Tests
                                     End While
                                 End Using
                             End Using
-                            Return True
+                            sResult &= "#"
+                            If iStep = 9 Then Return True
+                            iStep = 6
+                        Case 6
+                            ' Then, with nothing else unsaved, other text typed in the editor and the window closed.
+                            Dim grid As Global.Jallavik.Macchine.Forms.UI.Grids.grdCampiRtfDataGridView = frmDoc.Controls.Find("grdAR", True).OfType(Of Global.Jallavik.Macchine.Forms.UI.Grids.grdCampiRtfDataGridView)().First()
+                            Assert.True(grid.BeginEdit(False))
+                            grid.EditingControl.Text = "Riparo mobile"
+                            iStep = 7
+                            ' The close question is modal: the timer goes on firing in its loop.
+                            frmDoc.BeginInvoke(New MethodInvoker(AddressOf frmDoc.Close))
+                        Case 7
+                            If frmMsg Is Nothing AndAlso frmDoc IsNot Nothing Then Return False
+                            iStep = 9
+                            If frmMsg IsNot Nothing Then CType(frmMsg.Controls.Find("buButton0", True).First(), Button).PerformClick()
                     End Select
                     Return False
                 End Function)

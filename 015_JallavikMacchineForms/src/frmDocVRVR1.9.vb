@@ -37,6 +37,12 @@ Partial Public Class frmDocVRVR1
 
 #Region " Eventi Form "
 
+    Protected Overrides Sub OnFormClosing(e As FormClosingEventArgs)
+        ' A field's editor still open in grdAR ends its edit before the close question, which then knows of its text.
+        grdAR.EndEdit()
+        MyBase.OnFormClosing(e)
+    End Sub
+
     Private Sub frmDocVRVR1_eUpdate(sender As Object, e As FactoryConsumerOperationEventArgs) Handles Me.eUpdate
         ' A field's editor still open in grdAR ends its edit, so the text typed in it is saved too.
         grdAR.EndEdit()

@@ -649,6 +649,12 @@ Partial Public Class frmDocVRVR2
 
     End Sub
 
+    Protected Overrides Sub OnFormClosing(e As FormClosingEventArgs)
+        ' A field's editor still open in grdAR ends its edit before the close question, which then knows of its text.
+        grdAR.EndEdit()
+        MyBase.OnFormClosing(e)
+    End Sub
+
     ''' <summary>
     ''' The update saves the VR2 (with its CR2, keyed "vr2;cr2") and the tables the card editing
     ''' changes.
