@@ -236,18 +236,9 @@ Namespace Jallavik.Tests
             ' The requirement's node in the window's tree (the TreeViewAdv inside the control of that name).
             Dim Select_ = Function(frmDoc As Form) As Boolean
                               Dim tree As Control = frmDoc.Controls.Find("tvStruttura", True).Last()
-                              Dim lisNodes As New List(Of Object) From {tree.GetType().GetProperty("Root").GetValue(tree)}
-                              For k As Integer = 0 To 20
-                                  If k >= lisNodes.Count Then Exit For
-                                  Dim tag As Object = lisNodes(k).GetType().GetProperty("Tag").GetValue(lisNodes(k))
-                                  If tag IsNot Nothing AndAlso tag.ToString().Contains("1.3") Then
-                                      tree.GetType().GetProperty("SelectedNode").SetValue(tree, lisNodes(k))
-                                      Return True
-                                  End If
-                                  lisNodes(k).GetType().GetMethod("Expand", Type.EmptyTypes).Invoke(lisNodes(k), Nothing)
-                                  lisNodes.AddRange(CType(lisNodes(k).GetType().GetProperty("Children").GetValue(lisNodes(k)), IEnumerable).Cast(Of Object)())
-                              Next
-                              Return False
+                              Dim node As Object = FindNode(tree, Function(tag) tag.ToString().Contains("1.3"))
+                              If node IsNot Nothing Then tree.GetType().GetProperty("SelectedNode").SetValue(tree, node)
+                              Return node IsNot Nothing
                           End Function
             Dim Status_ = Function(frmDoc As Form) As ToolStripDropDownItem
                               Return CType(CType(frmDoc.Controls.Find("barTitolo", True).First(), ToolStrip).Items("buNodeStatus"), ToolStripDropDownItem)

@@ -205,12 +205,20 @@ Namespace Jallavik.Tests
 
         ''' <summary>The first hazard of a VR2 window's tree (the first node below its ROOT, however it is shown), or Nothing.</summary>
         Protected Shared Function FirstHazard(ByVal tree As Control) As Object
+            Return FindNode(tree, Function(tag) tag.ToString() <> "ROOT")
+        End Function
+
+        ''' <summary>
+        ''' The first node below the root of a tree (a TreeViewAdv), breadth first among its first 200, whose tag fits;
+        ''' each node passed is expanded, so that its children are there. Nothing when none fits.
+        ''' </summary>
+        Protected Shared Function FindNode(ByVal tree As Control, ByVal match As Func(Of Object, Boolean)) As Object
             Dim lisNodes As New List(Of Object) From {tree.GetType().GetProperty("Root").GetValue(tree)}
-            For k As Integer = 0 To 20
+            For k As Integer = 0 To 200
                 If k >= lisNodes.Count Then Exit For
                 Dim n As Object = lisNodes(k)
                 Dim tag As Object = n.GetType().GetProperty("Tag").GetValue(n)
-                If k > 0 AndAlso tag IsNot Nothing AndAlso tag.ToString() <> "ROOT" Then Return n
+                If k > 0 AndAlso tag IsNot Nothing AndAlso match(tag) Then Return n
                 n.GetType().GetMethod("Expand", Type.EmptyTypes).Invoke(n, Nothing)
                 lisNodes.AddRange(CType(n.GetType().GetProperty("Children").GetValue(n), IEnumerable).Cast(Of Object)())
             Next

@@ -48,17 +48,9 @@ Namespace Jallavik.Tests
                         Case 1
                             If frmDoc Is Nothing Then Return False
                             Dim tree As Control = frmDoc.Controls.Find("tvStruttura", True).Last()
-                            Dim lisNodes As New List(Of Object) From {tree.GetType().GetProperty("Root").GetValue(tree)}
-                            For k As Integer = 0 To 20
-                                If k >= lisNodes.Count Then Return False
-                                Dim tag As Object = lisNodes(k).GetType().GetProperty("Tag").GetValue(lisNodes(k))
-                                If tag IsNot Nothing AndAlso tag.ToString().Contains("1.2") Then
-                                    tree.GetType().GetProperty("SelectedNode").SetValue(tree, lisNodes(k))
-                                    Exit For
-                                End If
-                                lisNodes(k).GetType().GetMethod("Expand", Type.EmptyTypes).Invoke(lisNodes(k), Nothing)
-                                lisNodes.AddRange(CType(lisNodes(k).GetType().GetProperty("Children").GetValue(lisNodes(k)), IEnumerable).Cast(Of Object)())
-                            Next
+                            Dim node As Object = FindNode(tree, Function(tag) tag.ToString().Contains("1.2"))
+                            If node Is Nothing Then Return False
+                            tree.GetType().GetProperty("SelectedNode").SetValue(tree, node)
                             iStep = 2
                         Case 2
                             iStep = 3

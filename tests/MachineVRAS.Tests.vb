@@ -250,18 +250,7 @@ Namespace Jallavik.Tests
                             Dim frmArc As Form = AllControls(frmMain).OfType(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "frmArchivio" AndAlso f.Text = "Archivio")
                             If frmArc Is Nothing Then Return False
                             Dim tree As Control = AllControls(frmArc).First(Function(c) c.GetType().Name = "TreeViewAdv")
-                            Dim lisNodes As New List(Of Object) From {tree.GetType().GetProperty("Root").GetValue(tree)}
-                            Dim nodeAS As Object = Nothing
-                            For k As Integer = 0 To 200
-                                If k >= lisNodes.Count OrElse nodeAS IsNot Nothing Then Exit For
-                                Dim tag As Object = lisNodes(k).GetType().GetProperty("Tag").GetValue(lisNodes(k))
-                                If tag IsNot Nothing AndAlso tag.ToString().StartsWith("AS2-001") Then
-                                    nodeAS = lisNodes(k)
-                                Else
-                                    lisNodes(k).GetType().GetMethod("Expand", Type.EmptyTypes).Invoke(lisNodes(k), Nothing)
-                                    lisNodes.AddRange(CType(lisNodes(k).GetType().GetProperty("Children").GetValue(lisNodes(k)), IEnumerable).Cast(Of Object)())
-                                End If
-                            Next
+                            Dim nodeAS As Object = FindNode(tree, Function(tag) tag.ToString().StartsWith("AS2-001"))
                             If nodeAS Is Nothing Then Return False
                             iStep = 2
                             tree.GetType().GetProperty("SelectedNode").SetValue(tree, nodeAS)
