@@ -436,10 +436,9 @@ namespace Jallavik.Framework.AutoUpdater
                             losPatchTypes.Add(Attributo, objType);
                     }
 
-                    // The compatibility value is taken from every patch type found, whatever its
-                    // product, and the last type scanned wins, not the highest version; scan order
-                    // follows file and type enumeration.
-                    if (!String.IsNullOrEmpty(Attributo.MinimalCompatibleVersion))
+                    // The compatibility value is taken only from patch types of this product, and
+                    // the highest version found is kept.
+                    if (Operators.CompareString(Attributo.Prodotto, this.Prodotto, false) == 0 && !String.IsNullOrEmpty(Attributo.MinimalCompatibleVersion) && IsHigherVersion(Attributo.MinimalCompatibleVersion, this.sLastCheckCompatibility))
                         this.sLastCheckCompatibility = Attributo.MinimalCompatibleVersion;
                 }
             }
@@ -447,6 +446,17 @@ namespace Jallavik.Framework.AutoUpdater
             // This method always returns false, and so does the directory overload; callers cannot
             // tell from the result whether anything was added.
             return boOutput;
+        }
+
+        // Restituisce vero se sCandidate è una versione più alta di sCurrent
+        private static bool IsHigherVersion(string sCandidate, string sCurrent)
+        {
+            if (String.IsNullOrEmpty(sCurrent))
+                return true;
+            Version vCandidate, vCurrent;
+            if (Version.TryParse(sCandidate, out vCandidate) && Version.TryParse(sCurrent, out vCurrent))
+                return vCandidate > vCurrent;
+            return String.CompareOrdinal(sCandidate, sCurrent) > 0;
         }
 
         // Gestisce l'evento di modifica del progresso di una patch per riportarne le modifiche nella patch principale
