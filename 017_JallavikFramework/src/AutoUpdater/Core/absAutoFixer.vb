@@ -197,8 +197,8 @@ Namespace Jallavik.Framework.AutoUpdater.Core
 
         ''' <summary>
         ''' The program folder is scanned only while no patch type is listed and no minimal version
-        ''' is recorded. If a scan finds neither, later calls scan again. Returns the last
-        ''' MinimalCompatibleVersion seen, or an empty string.
+        ''' is recorded. If a scan finds neither, later calls scan again. Returns the highest
+        ''' MinimalCompatibleVersion of this product's patches, or an empty string.
         ''' </summary>
         Public Function CheckCompatibility() As String
 
@@ -283,10 +283,10 @@ Namespace Jallavik.Framework.AutoUpdater.Core
                                 PatchTypes.Add(at, t)
                                 bo = True
                             End If
-                            ' The version is taken from every attribute found, including ones
-                            ' skipped above for product or database. The last one in scan order
-                            ' wins.
-                            If Not String.IsNullOrEmpty(at.MinimalCompatibleVersion) Then
+                            ' The version is taken only from this product's attributes, and the
+                            ' highest one found is kept.
+                            If at.Product = Product AndAlso Not String.IsNullOrEmpty(at.MinimalCompatibleVersion) AndAlso _
+                               IsHigherVersion(at.MinimalCompatibleVersion, sLastCheckCompatibility) Then
                                 sLastCheckCompatibility = at.MinimalCompatibleVersion
                             End If
                         Next
@@ -294,6 +294,14 @@ Namespace Jallavik.Framework.AutoUpdater.Core
                 End If
             Next
             Return bo
+        End Function
+
+        ' Restituisce vero se sCandidate è una versione più alta di sCurrent
+        Private Shared Function IsHigherVersion(ByVal sCandidate As String, ByVal sCurrent As String) As Boolean
+            If String.IsNullOrEmpty(sCurrent) Then Return True
+            Dim vCandidate As Version = Nothing, vCurrent As Version = Nothing
+            If Version.TryParse(sCandidate, vCandidate) AndAlso Version.TryParse(sCurrent, vCurrent) Then Return vCandidate > vCurrent
+            Return String.CompareOrdinal(sCandidate, sCurrent) > 0
         End Function
 
 #End Region
