@@ -59,8 +59,6 @@ Partial Public Class cemfuDataSet
         
         Public Overridable ReadOnly Property ProcedureDisponibili() As System.Tuple(Of String, String)()
             Get
-                Dim bTRUE As Boolean = True
-
                 Dim lstResult As New List(Of System.Tuple(Of String, String))(5)
 
                 Try
@@ -70,11 +68,11 @@ Partial Public Class cemfuDataSet
 
                     If gDir = Guid.Empty OrElse gDir = New Guid("d2b152f0-f6e7-44db-ac36-d1d35eb460cc") Then
 
-                        If bFlagAllegatoIV = bTRUE Then
+                        If bFlagAllegatoIV Then
 
                             lstResult.Add(New System.Tuple(Of String, String)(String.Empty, "La macchina rientra in Allegato IV"))
 
-                            If bFlagNormeArm = bTRUE Then
+                            If bFlagNormeArm Then
 
                                 lstResult.Add(New Tuple(Of String, String)("1.", "Organismo notificato"))
 
@@ -87,7 +85,7 @@ Partial Public Class cemfuDataSet
 
                             lstResult.Add(New System.Tuple(Of String, String)(String.Empty, "La macchina non rientra in Allegato IV"))
 
-                            If bFlagNormeArm = bTRUE Then
+                            If bFlagNormeArm Then
 
                                 lstResult.Add(New Tuple(Of String, String)("1.", "Autocertificazione"))
 
@@ -101,11 +99,11 @@ Partial Public Class cemfuDataSet
 
                     ElseIf gDir = New Guid("e4dec147-5484-4515-8c5a-f87bd4d7ea0d") OrElse gDir = New Guid("68e00512-d3bb-457c-8f78-44461c2a1fd9") Then
 
-                        If bFlagAllegatoIV = bTRUE Then
+                        If bFlagAllegatoIV Then
 
                             lstResult.Add(New Tuple(Of String, String)(String.Empty, "La macchina rientra in Allegato IV"))
 
-                            If bFlagNormeArm = bTRUE Then
+                            If bFlagNormeArm Then
 
                                 lstResult.Add(New Tuple(Of String, String)("1.", "Controllo interno della fabbricazione della macchina di cui all'All. VIII."))
                                 lstResult.Add(New Tuple(Of String, String)("2.", "Esame per la certificazione CE del tipo di cui all'All. IX."))
@@ -122,7 +120,7 @@ Partial Public Class cemfuDataSet
 
                             lstResult.Add(New Tuple(Of String, String)(String.Empty, "La macchina non rientra in Allegato IV"))
 
-                            If bFlagNormeArm = bTRUE Then
+                            If bFlagNormeArm Then
 
                                 lstResult.Add(New Tuple(Of String, String)("1.", "Controllo interno della fabbricazione della macchina di cui all'All. VIII."))
 
@@ -136,7 +134,7 @@ Partial Public Class cemfuDataSet
                     Else
 
 
-                        If bFlagAllegatoIV = bTRUE Then
+                        If bFlagAllegatoIV Then
 
                             Dim gPar As Guid = If(IsGUIDAllegatoIVNull(), Guid.Empty, GUIDAllegatoIV)
 
