@@ -65,16 +65,16 @@ Public Class clRegistrySettingsProvider
         'loops through properties to retrieve from reg
         Dim spcHolder As New SettingsPropertyValueCollection()
 
-        For Each spromisedProperty As SettingsProperty In collection
+        For Each spProperty As SettingsProperty In collection
             'builds new PropertyValue 
-            Dim spvBuilder As New SettingsPropertyValue(spromisedProperty)
+            Dim spvBuilder As New SettingsPropertyValue(spProperty)
             Dim sPropValue As String = String.Empty
             spvBuilder.IsDirty = False
 
             'try read the key from the registry
             'if that returns null, try to use the default if specified, 
             'otherwise return empty string
-            Dim oPropValue As Object = My.Computer.Registry.GetValue(sSubFolderPath, spromisedProperty.Name, spromisedProperty.DefaultValue)
+            Dim oPropValue As Object = My.Computer.Registry.GetValue(sSubFolderPath, spProperty.Name, spProperty.DefaultValue)
             ' Registry.GetValue returns the default only when the value is missing from an
             ' existing key. When the key itself is missing it returns Nothing, and the setting
             ' becomes an empty string.
