@@ -1,4 +1,4 @@
-' Missing members of the first commit, written from their callers in 005 (frmArchivio reads the
+' Members written from their callers in 005 (frmArchivio reads the
 ' machine's left and right nodes of a technical file's relation; the requirements tool reads the
 ' requirement of a conforming row). The views are read whole (SELECT * FROM dbo.FTRelazioniView,
 ' dbo.MacchinaRequisitiConformiView), so these columns come with the view's rows when the view has

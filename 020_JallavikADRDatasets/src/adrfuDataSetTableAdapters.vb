@@ -1,4 +1,4 @@
-' Missing TableAdapters of adrfuDataSet (the old SQL Server database "adrfu"), written from their callers: the ADRFUL
+' TableAdapters of adrfuDataSet (the old SQL Server database "adrfu"), written from their callers: the ADRFUL
 ' patches of 003 (JallavikADRUpdates) fill rows by key, change them and write them back. Each adapter reads and writes
 ' its table through SqlClient on the connection string setting adrfuConnectionString; its INSERT, UPDATE and DELETE
 ' statements are built from the typed table's columns and primary key, with every value passed as a parameter.
