@@ -1,4 +1,4 @@
-' Click handlers of the menu, tool bar and status bar items that mdiMain.3.3.vb's InitializeComponent builds and
+' Click handlers of the menu, tool bar and status bar items that mdiMain.InitializeComponent.vb's InitializeComponent builds and
 ' that no file joined: each item runs the method of this window that its name calls for. Items whose jobs the
 ' window's command routing already holds (mdiMain_ExecuteUICommand: OnExecuteFileCommand, OnExecuteViewCommand,
 ' OnExecuteToolsCommand, OnExecuteHelpCommand) are raised there under the command name that routing knows.
