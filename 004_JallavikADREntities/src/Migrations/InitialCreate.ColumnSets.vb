@@ -6,12 +6,12 @@ Namespace Migrations
     Partial Public NotInheritable Class InitialCreate
         Inherits DbMigration
 
-        Partial Friend NotInheritable Class dn
+        Partial Friend NotInheritable Class ColumnSets
 
             ''' <summary>
             ''' One shared instance is enough because the column functions below keep no state.
             ''' </summary>
-            Public Shared ReadOnly alw As dn = New dn
+            Public Shared ReadOnly Instance As ColumnSets = New ColumnSets
 
             ''' <summary>
             ''' Each property name of the returned anonymous object becomes a column name, so
