@@ -19,15 +19,15 @@ Namespace Main
             Dim MyConnection As DbConnection = Nothing
             ' A DatabaseType of 3 opens SQLite and any value of 900 or above opens SQL Server. Any
             ' other type returns Nothing.
-            Select Case If(cConnectionMan Is Nothing, 900, cConnectionMan.DatabaseType)
-                Case 3 'SQLite
+            Select Case If(cConnectionMan Is Nothing, Jallavik.Framework.Data.enDBMSTypes.SQLClient, cConnectionMan.DatabaseType)
+                Case Jallavik.Framework.Data.enDBMSTypes.SQLite 'SQLite
                     ' System.Data.SQLite stores a Guid as a blob unless the string says BinaryGUID=False, while its
                     ' EF provider passes Guid parameters as text unless the string names BinaryGUID: the key is
                     ' stated so that both agree.
                     Dim bld As New SQLiteConnectionStringBuilder(cConnectionMan.MyConnection.ConnectionString)
                     If Not bld.ContainsKey("BinaryGUID") Then bld.BinaryGUID = True
                     MyConnection = New SQLiteConnection(bld.ConnectionString)
-            Case Is >= 900 'SQlServer
+            Case Is >= Jallavik.Framework.Data.enDBMSTypes.SQLClient 'SQlServer
                     MyConnection = New SqlClient.SqlConnection(cConnectionMan.MyConnection.ConnectionString)
             End Select
 

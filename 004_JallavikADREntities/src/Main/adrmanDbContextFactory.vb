@@ -26,7 +26,7 @@ Public Class adrmanDbContextFactory
         Dim bResult As Boolean = False
 
         'We can only update if we are storing data elsewhere
-        If CInt(cConnectionMan.DatabaseType) >= 900 Then
+        If cConnectionMan.DatabaseType >= Jallavik.Framework.Data.enDBMSTypes.SQLClient Then
             'Reload all Adrman updates
             Database.SetInitializer(Of adrman)(New MigrateDatabaseToLatestVersion(Of adrman, Configuration)())
 

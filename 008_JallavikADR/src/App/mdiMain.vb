@@ -433,7 +433,7 @@ Partial Public Class mdiMain
                 ' other type does nothing and leaves bRet True.
                 If oDBMan.DatabaseType = Jallavik.Framework.Data.enDBMSTypes.SQLite Then
                     bRet = ExportToSQLite()
-                ElseIf oDBMan.DatabaseType >= 900 Then
+                ElseIf oDBMan.DatabaseType >= Jallavik.Framework.Data.enDBMSTypes.SQLClient Then
                     bRet = BackupDBWizard()
                 End If
 
@@ -447,7 +447,7 @@ Partial Public Class mdiMain
 
                 If oDBMan.DatabaseType = Jallavik.Framework.Data.enDBMSTypes.SQLite Then
                     bRet = ImportFromSQLite()
-                ElseIf oDBMan.DatabaseType >= 900 Then
+                ElseIf oDBMan.DatabaseType >= Jallavik.Framework.Data.enDBMSTypes.SQLClient Then
                     bRet = RestoreDBWizard()
                 End If
 
