@@ -287,16 +287,16 @@ Namespace Main
 
 
             ' A_Indirizzo
-            Dim strAzioendaIndirizzo As String
+            Dim strAziendaIndirizzo As String
             For Each aziendaIndirizzo As relAziendaIndirizzo In azienda.relAziendaIndirizzo
-               strAzioendaIndirizzo = aziendaIndirizzo.DSComplete
-               If Not String.IsNullOrEmpty(strAzioendaIndirizzo) Then
+               strAziendaIndirizzo = aziendaIndirizzo.DSComplete
+               If Not String.IsNullOrEmpty(strAziendaIndirizzo) Then
                   If strIndirizzo Is Nothing Then
-                     strIndirizzo = New Text.StringBuilder(strAzioendaIndirizzo)
+                     strIndirizzo = New Text.StringBuilder(strAziendaIndirizzo)
                   Else
                      ' Addresses are joined with "; ": "A" then "B" gives "A; B". Empty addresses
                      ' are skipped.
-                     strIndirizzo.AppendFormat("{0} {1}", ";", strAzioendaIndirizzo)
+                     strIndirizzo.AppendFormat("{0} {1}", ";", strAziendaIndirizzo)
                   End If
                End If
             Next
@@ -331,14 +331,14 @@ Namespace Main
             Me.B_Nominativo = consulente.DSComplete
 
             ' B_Indirizzo
-            Dim strAzioendaIndirizzo As String
+            Dim strAziendaIndirizzo As String
             For Each consulenteIndirizzo As relConsulenteIndirizzo In consulente.relConsulenteIndirizzo
-               strAzioendaIndirizzo = consulenteIndirizzo.DSComplete
-               If Not String.IsNullOrEmpty(strAzioendaIndirizzo) Then
+               strAziendaIndirizzo = consulenteIndirizzo.DSComplete
+               If Not String.IsNullOrEmpty(strAziendaIndirizzo) Then
                   If strIndirizzo Is Nothing Then
-                     strIndirizzo = New Text.StringBuilder(strAzioendaIndirizzo)
+                     strIndirizzo = New Text.StringBuilder(strAziendaIndirizzo)
                   Else
-                     strIndirizzo.AppendFormat("{0} {1}", ";", strAzioendaIndirizzo)
+                     strIndirizzo.AppendFormat("{0} {1}", ";", strAziendaIndirizzo)
                   End If
                End If
             Next

@@ -261,9 +261,9 @@ Public Class frmDocScheda
                     ' Rows with no stored image get their bytes from the ListItem-size label. The
                     ' grid below loads the larger List size separately.
                     If r.IsImmagineNull AndAlso Not r.IsNomeNull Then
-                        Dim iamg As Drawing.Image = BaseApp(Of ADRApp).Current.GetLabel(r.Nome, enLabelSize.ListItem)
-                        If iamg IsNot Nothing Then
-                            r.Immagine = BlobManager.ConvertToByte(iamg)
+                        Dim img As Drawing.Image = BaseApp(Of ADRApp).Current.GetLabel(r.Nome, enLabelSize.ListItem)
+                        If img IsNot Nothing Then
+                            r.Immagine = BlobManager.ConvertToByte(img)
                         End If
                     End If
                 Next
