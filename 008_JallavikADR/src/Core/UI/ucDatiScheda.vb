@@ -453,7 +453,7 @@ Public Partial Class ucDatiScheda
         End If
 
         If Not Me.mnuContextDDT Is Nothing AndAlso Me.mnuContextDDT.Items.Count > 0 Then
-            Dim xec_StripLocation As Point = New Point(Me.buDDTCustom.Location.X, Me.buDDTCustom.Location.Y + Me.buDDTCustom.Height)
+            Dim ptStripLocation As Point = New Point(Me.buDDTCustom.Location.X, Me.buDDTCustom.Location.Y + Me.buDDTCustom.Height)
             ' A null DDT counts as empty, so no item is checked.
             Dim sDDTCurrent As String = If(Not Me.Current.DDT Is Nothing, Me.Current.DDT, String.Empty)
 
@@ -469,7 +469,7 @@ Public Partial Class ucDatiScheda
                 End If
             Next
 
-            Me.mnuContextDDT.Show(Me.buDDTCustom, xec_StripLocation, ToolStripDropDownDirection.BelowRight)
+            Me.mnuContextDDT.Show(Me.buDDTCustom, ptStripLocation, ToolStripDropDownDirection.BelowRight)
         End If
     End Sub
 
