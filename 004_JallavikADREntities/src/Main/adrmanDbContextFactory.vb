@@ -1,89 +1,51 @@
 Imports System.Data.Entity
 Imports Jallavik.Framework.Data.Entities
-Imports Jallavik.Framework.Data.Sql
-
+Imports Jallavik.ADR.Entities.Migrations
 Namespace Main
+''' <summary>
+''' The Main instantiation of the DbContextFactory so that the context can easily be instanciated from anywhere in the program.
+''' The context factory is used to write out tables that go into specified databases.
+''' </summary>
+Public Class adrmanDbContextFactory
+    Inherits DbContextFactory(Of adrman)
 
-	''' <summary>
-	''' Creates adrman contexts and brings the database schema up to date on SQL Server.
-	''' </summary>
-	Public Class adrmanDbContextFactory
-		Inherits DbContextFactory(Of adrman)
 
-#Region " Public Constructors "
-		''' -----------------------------------------------------------------------------
-		''' <summary>
-		''' Costruttore base
-		''' </summary>
-		''' <param name="cParentNew">Entity framework context parent</param>
-		''' <remarks>
-		''' <example>
-		'''   <code lang="Visual Basic" escaped="true">myContext = myObject.CreateNew()</code>
-		''' </example>
-		''' </remarks>
-		''' -----------------------------------------------------------------------------
-		Public Sub New(ByRef cParentNew As clConnectionManager)
-			MyBase.New(cParentNew)
+    Public Sub New(ByRef cParentNew As Jallavik.Framework.Data.Sql.clConnectionManager)
+        MyBase.New(cParentNew)
+    End Sub
 
-			Initialize()
-		End Sub
+    Public Overrides Function Create(ByRef cConnectionMan As Jallavik.Framework.Data.Sql.clConnectionManager) As adrman
+        Return New adrman(cConnectionMan)
+    End Function
 
-#End Region
+    ''' <summary>
+    ''' Migrates only database types numbered 900 or above; lower types return at once with no
+    ''' schema change. Both branches return True, so callers never get False from here.
+    ''' </summary>
+    Public Overrides Function RunUpdates(ByRef cConnectionMan As Jallavik.Framework.Data.Sql.clConnectionManager) As Boolean
+        Dim bResult As Boolean = False
 
-#Region " Overrides "
-		''' -----------------------------------------------------------------------------
-		''' <summary>
-		''' Crea un nuovo DBContext
-		''' </summary>
-		''' <param name="cConnectionMan">Gestore della connessione</param>
-		''' <returns>L'istanza appena creata</returns>
-		''' <remarks>
-		''' <example>
-		''' <code lang="Visual Basic" escaped="true">myDBContext = cDBContextFactory.Create(New clConnectionManager())</code>
-		''' </example>
-		''' </remarks>
-		''' -----------------------------------------------------------------------------
-		Public Overrides Function Create(ByRef cConnectionMan As clConnectionManager) As adrman
-			Return New adrman(cConnectionMan)
-		End Function
+        'We can only update if we are storing data elsewhere
+        If cConnectionMan.DatabaseType >= Jallavik.Framework.Data.enDBMSTypes.SQLClient Then
+            'Reload all Adrman updates
+            Database.SetInitializer(Of adrman)(New MigrateDatabaseToLatestVersion(Of adrman, Configuration)())
 
-		''' -----------------------------------------------------------------------------
-		''' <summary>
-		''' Lancia gli aggiornamenti del database
-		''' </summary>
-		''' <param name="cConnectionMan">Gestione della connessione</param>
-		''' <returns>Valore booleano che indica il risultato</returns>
-		''' <remarks>
-		''' <example>
-		''' <code lang="Visual Basic" escaped="true">Call New cDBContextFactory().RunUpdates(New clConnectionManager())</code>
-		''' </example>
-		''' </remarks>
-		''' -----------------------------------------------------------------------------
-		Public Overrides Function RunUpdates(ByRef cConnectionMan As clConnectionManager) As Boolean
-			Dim bResult As Boolean = False
+            'We launch a new DB Context to use as a funnel to the main database
+            Using cContext As New adrman(cConnectionMan)
+                cContext.Database.Initialize(False)
+            End Using
 
-			' Only database types ordered at or after SQLEXP2008 are migrated; every other type
-			' skips migration and still reports success.
-			If cConnectionMan.DatabaseType >= DatabaseType.SQLEXP2008 Then
-				' The initializer is static per context type, so it is set only for this run.
-				Database.SetInitializer(New MigrateDatabaseToLatestVersion(Of adrman, Migrations.Configuration)())
-				' Initialize(False) does nothing if this context type was already initialized in
-				' this application domain.
-				Call New adrman(cConnectionMan).Database.Initialize(False)
-				' Clearing it keeps contexts created later from running migrations or model
-				' checks.
-				Database.SetInitializer(Of adrman)(Nothing)
+            'Reset DB Context for future requests
+            Database.SetInitializer(Of adrman)(New NullDatabaseInitializer(Of adrman))
 
-				bResult = True
-			Else
-				bResult = True
-			End If
+            ' The initializer is reset only after the one-off Initialize call above, so later
+            ' contexts do not check for migrations again.
+            bResult = True
+        Else
+            bResult = True
+        End If
 
-			Return bResult
-		End Function
-
-#End Region
-
-	End Class
-
+        Return bResult
+    End Function
+End Class
 End Namespace
