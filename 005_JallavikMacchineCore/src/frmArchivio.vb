@@ -35,7 +35,7 @@ Partial Public Class frmArchivio
 #Region " Controlli "
 
     Private components As System.ComponentModel.IContainer
-    ' The archive tree's model, built in frmArchivio.8 and shown by tvStruttura.
+    ' The archive tree's model, built in frmArchivio.Tree and shown by tvStruttura.
     Private model As UI.Tree.Models.BaseTreeModel
     Private buAdd As ToolStripSplitButton
     Private buManage As ToolStripSplitButton

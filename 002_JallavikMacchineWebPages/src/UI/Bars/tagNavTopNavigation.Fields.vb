@@ -1,5 +1,5 @@
 ' The fields of tagNavTopNavigation that its members use and tagNavTopNavigation.vb does not
-' declare (TASK_NAME and disposedValue stand in the other version, tagNavTopNavigation.2.vb).
+' declare (TASK_NAME and disposedValue stand in the other version, tagNavTopNavigation.OtherVersion.vb).
 Imports Jallavik.Framework.UI.Navajo
 
 Namespace UI.Bars

@@ -1,6 +1,6 @@
 ' Moved here from mdiMain.vb: a handler of another version of mdiMain, which nothing hooks; it is
 ' written on an older UserMan (events ShowingLoginForm and UserLoaded, WorkingUser, a cUserMan field),
-' where mdiMain.5's priCheckUserAuthorization now checks. This file stays out of the build (see the .vbproj).
+' where mdiMain.LogAndUsers's priCheckUserAuthorization now checks. This file stays out of the build (see the .vbproj).
 Namespace Global.Jallavik.Macchine.App
 
 
