@@ -204,30 +204,30 @@ Public Class clIconManager
 
 	Private Function priGetARCampoFullKey(ByVal row As DataRow) As String
 		Dim sKey As String = String.Empty
-		Dim s1 As String = If(row.IsNull("Tipo"), "ZZZ", row("Tipo").ToString.ToUpperInvariant)
-		Dim s2 As String = If(row.IsNull("Stato"), "RWR", row("Stato").ToString.ToUpperInvariant)
-		Dim s3 As String = If(row.IsNull("Formato"), String.Empty, row("Formato").ToString.ToUpperInvariant)
+		Dim sTipo As String = If(row.IsNull("Tipo"), "ZZZ", row("Tipo").ToString.ToUpperInvariant)
+		Dim sStato As String = If(row.IsNull("Stato"), "RWR", row("Stato").ToString.ToUpperInvariant)
+		Dim sFormato As String = If(row.IsNull("Formato"), String.Empty, row("Formato").ToString.ToUpperInvariant)
 		Dim sMask As String = "ARF{0}{1}{2}"
 
 		' An Stato starting with "RO" forces SYS for every type. Only EDI and STI show CRE,
 		' and only while the row is not Unchanged.
-		If (s2.StartsWith("RO")) Then
-			s2 = "SYS"
-		ElseIf (s1 = "EDI" Or s1 = "STI") Then
-			s2 = If(row.RowState <> DataRowState.Unchanged, "CRE", "ZZZ")
+		If (sStato.StartsWith("RO")) Then
+			sStato = "SYS"
+		ElseIf (sTipo = "EDI" Or sTipo = "STI") Then
+			sStato = If(row.RowState <> DataRowState.Unchanged, "CRE", "ZZZ")
 		Else
-			s2 = "ZZZ"
+			sStato = "ZZZ"
 		End If
 
-		Select Case s1
-			Case "EDI" : sKey = String.Format(sMask, s1, s3, s2)
-			Case "CAR" : sKey = String.Format(sMask, s1, s3, s2)
-			Case "PER" : sKey = String.Format(sMask, s1, s3, s2)
+		Select Case sTipo
+			Case "EDI" : sKey = String.Format(sMask, sTipo, sFormato, sStato)
+			Case "CAR" : sKey = String.Format(sMask, sTipo, sFormato, sStato)
+			Case "PER" : sKey = String.Format(sMask, sTipo, sFormato, sStato)
 			' STI ignores Formato. For example, EDI with Formato "rtf" on a modified row gives
 			' "ARFEDIRTFCRE".
-			Case "STI" : sKey = String.Format(sMask, s1, "ZZZ", s2)
-			Case "NOR" : sKey = String.Format(sMask, s1, s3, s2)
-			Case "REQ" : sKey = String.Format(sMask, s1, s3, s2)
+			Case "STI" : sKey = String.Format(sMask, sTipo, "ZZZ", sStato)
+			Case "NOR" : sKey = String.Format(sMask, sTipo, sFormato, sStato)
+			Case "REQ" : sKey = String.Format(sMask, sTipo, sFormato, sStato)
 			Case Else : sKey = String.Format(sMask, "EDI", "TXT", "ZZZ")
 		End Select
 
