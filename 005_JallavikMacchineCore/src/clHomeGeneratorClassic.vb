@@ -1407,7 +1407,7 @@ Partial Public Class clHomeGeneratorClassic
             ElseIf cEngine.RunningState = enSearchEngineRunningState.Running Then
                 'Gestisco gli handler
                 RemoveHandler cEngine.AppendingResult, AddressOf cEngine_AppendingResult
-            ElseIf cEngine.RunningState >= 253 Then
+            ElseIf cEngine.RunningState >= enSearchEngineRunningState.Ended Then
                 'Gestisco gli handler
                 RemoveHandler cEngine.AppendingResult, AddressOf cEngine_AppendingResult
                 RemoveHandler cEngine.ChangingIndicate, AddressOf cEngine_ChangingIndicate

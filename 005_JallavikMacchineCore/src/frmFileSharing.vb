@@ -76,10 +76,10 @@ Public Class frmFileSharing
                 buPause.Visible = False
             Else
                 bState = CByte(dtrSelected.Item("State"))
-                ' Play is offered only for State 6 and Pause only for State 4; any other state
+                ' Play is offered only for State Paused and Pause only for State Working; any other state
                 ' hides both.
-                buPlay.Visible = (bState = 6)
-                buPause.Visible = (bState = 4)
+                buPlay.Visible = (bState = MyDownloader.Core.DownloaderState.Paused)
+                buPause.Visible = (bState = MyDownloader.Core.DownloaderState.Working)
             End If
         End If
     End Sub
@@ -94,7 +94,7 @@ Public Class frmFileSharing
     End Sub
     Private Sub buPlayAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buPlayAll.Click
         For Each dtrRow As DataRow In DataSource.Tables.Item("Traffic").Rows
-            If CByte(dtrRow.Item("State")) = 6 Then
+            If CByte(dtrRow.Item("State")) = MyDownloader.Core.DownloaderState.Paused Then
                 ' Start acts on the traffic manager's Selected row, so each row is selected before
                 ' starting it; afterwards Selected is the last row started, not the grid row.
                 clFileSharingConnectionManager.Traffic.Selected = dtrRow

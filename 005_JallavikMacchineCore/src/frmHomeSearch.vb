@@ -81,7 +81,7 @@ Public Class frmHomeSearch
         ' Only a state strictly between 0 and 253 counts as a search still active. Only then is
         ' the user asked, and the engine told to abort if the close goes ahead. If Generate
         ' returns False, no prompt is shown and the close proceeds.
-        If (cEngine.RunningState > 0) AndAlso (cEngine.RunningState < 253) Then
+        If (cEngine.RunningState > enSearchEngineRunningState.None) AndAlso (cEngine.RunningState < enSearchEngineRunningState.Ended) Then
             If BaseApp.Current.EventMan.Generate(207) AndAlso (BaseApp.Current.EventMan.Display() <> enMsgBoxResult.yes) Then
                 e.Cancel = True
             End If

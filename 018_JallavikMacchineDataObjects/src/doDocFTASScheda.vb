@@ -127,11 +127,11 @@ Public Class doDocFTASScheda
                 ' kept on the command, and its message is added to the result text.
                 sSaveResult = sSaveResult & " " & ex.Message
                 command.LastException = ex
-                command.CommandState = CType(666, enDataObjectCommandState)
+                command.CommandState = enDataObjectCommandState.Aborted
             Catch ex As Exception
                 sSaveResult = sSaveResult & " " & ex.Message
                 command.LastException = ex
-                command.CommandState = CType(666, enDataObjectCommandState)
+                command.CommandState = enDataObjectCommandState.Aborted
             Finally
                 ' Setting ReturnValue in Finally means the caller gets the count text on
                 ' success and the error text on failure.

@@ -209,13 +209,13 @@ Public Class doDocFTDC
                          "Originale : " & priGetRowData(custRow, DataRowVersion.Original) & Environment.NewLine & _
                          "Proposta  : " & priGetRowData(custRow, DataRowVersion.Current)
                 command.LastException = oex
-                ' Errors are not rethrown. The caller detects failure through CommandState 666 and
+                ' Errors are not rethrown. The caller detects failure through CommandState Aborted and
                 ' LastException, and AfterUpdate still runs.
-                command.CommandState = 666
+                command.CommandState = enDataObjectCommandState.Aborted
             Catch ex As Exception
                 sRet &= " " & ex.Message
                 command.LastException = ex
-                command.CommandState = 666
+                command.CommandState = enDataObjectCommandState.Aborted
             Finally
                 ' ReturnValue is set on success and on failure.
                 command.ReturnValue = sRet

@@ -147,7 +147,7 @@ Namespace Home.Machinery
           If aNormeApplicate IsNot Nothing AndAlso aNormeApplicate.Length > 0 Then
 
             ' Users with role 0 get no edit button. They still see the list.
-            If clUtente.CurrentUser.Ruolo <> 0 Then
+            If clUtente.CurrentUser.Ruolo <> enRuoliUtente.Ospite Then
 
               '''Modifica
               Using tButton As New Web.Core.Bootstrap.Base.tagBsButton(Framework.UI.Navajo.Core.Enums.enButtonType.button _
@@ -294,7 +294,7 @@ Namespace Home.Machinery
 
               ' Role 0 gets an explanation instead of the edit button, so the empty panel is never
               ' left without text.
-              If clUtente.CurrentUser.Ruolo <> 0 Then
+              If clUtente.CurrentUser.Ruolo <> enRuoliUtente.Ospite Then
                 Using tP As New Framework.UI.Navajo.Base.tagP(tJumbotron)
                   tP.Tags.Append(BaseApp.GetString("Fai click sul pulsante seguente per selezionare una o più norme applicate."))
                   ' A line break separates the hint from the button that follows.
@@ -359,7 +359,7 @@ Namespace Home.Machinery
           If aNormeApplicate IsNot Nothing AndAlso aNormeApplicate.Length > 0 Then
 
             ' Users with role 0 get no edit button. They still see the list.
-            If clUtente.CurrentUser.Ruolo <> 0 Then
+            If clUtente.CurrentUser.Ruolo <> enRuoliUtente.Ospite Then
 
               '''Modifica
               Using tButton As New Web.Core.Bootstrap.Base.tagBsButton(Framework.UI.Navajo.Core.Enums.enButtonType.button _
@@ -537,7 +537,7 @@ Namespace Home.Machinery
 
               ' Role 0 gets an explanation instead of the edit button, so the empty panel is never
               ' left without text.
-              If clUtente.CurrentUser.Ruolo <> 0 Then
+              If clUtente.CurrentUser.Ruolo <> enRuoliUtente.Ospite Then
                 Using tP As New Framework.UI.Navajo.Base.tagP(tJumbotron)
                   tP.Tags.Append(BaseApp.GetString("Fai click sul pulsante seguente per selezionare una o più norme applicate."))
                   ' A line break separates the hint from the button that follows.

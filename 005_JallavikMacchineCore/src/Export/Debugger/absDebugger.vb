@@ -97,13 +97,13 @@ Namespace Export.Debugger
                 ' Result codes passed to EventMan.Generate. Any severity not listed gives 0, which
                 ' FastDebug and FullDebug take as nothing to report.
                 Select Case (bySeverity)
-                    Case CType(4, enGlobalLoggerSeverity), enGlobalLoggerSeverity.Fatal
+                    Case enGlobalLoggerSeverity.DBGFatal, enGlobalLoggerSeverity.Fatal
                         Return 260
-                    Case CType(3, enGlobalLoggerSeverity), enGlobalLoggerSeverity.Error
+                    Case enGlobalLoggerSeverity.DBGCritical, enGlobalLoggerSeverity.Error
                         Return 269
-                    Case CType(2, enGlobalLoggerSeverity), enGlobalLoggerSeverity.Warning
+                    Case enGlobalLoggerSeverity.DBGWarning, enGlobalLoggerSeverity.Warning
                         Return 268
-                    Case CType(7, enGlobalLoggerSeverity)
+                    Case enGlobalLoggerSeverity.Question
                         Return 0
                     Case enGlobalLoggerSeverity.ProgramBug
                         Return 0

@@ -1113,14 +1113,14 @@ Namespace Global.Jallavik.Macchine.App
 				Me.GlobalLogger.WatchStart(Me.ProductInternalCode, "Procedure proConnect started.")
 
 				Me.EventMan.RegisterEventDumperExtensionType(GetType(clEmbeddedSQLInstallEventDumperExtension))
-				Me.ConnectionMan.DatabaseType = CType(900, enDBMSTypes)
+				Me.ConnectionMan.DatabaseType = enDBMSTypes.SQLClient
 				Me.ConnectionMan.DefaultDatabaseName = "cemfu"
 
 				' Order: registry, then the default database file, then LocalDB defaults, then the
 				' local default. The connection window is a last resort.
 				If Not Me.ConnectionMan.LoadFromRegistry() Then
 
-					Me.ConnectionMan.DatabaseType = CType(900, enDBMSTypes)
+					Me.ConnectionMan.DatabaseType = enDBMSTypes.SQLClient
 					Me.GlobalLogger.AppendLine(Me.ProductInternalCode, enGlobalLoggerSeverity.Warn, "Cannot read database connection string from Windows registry")
 
 					' Without the default file, the remote default is used.
@@ -1155,7 +1155,7 @@ Namespace Global.Jallavik.Macchine.App
 
 						End If
 						If Not boDefaultLocalDBConnectionStringFound Then
-							Me.ConnectionMan.DatabaseType = CType(900, enDBMSTypes)
+							Me.ConnectionMan.DatabaseType = enDBMSTypes.SQLClient
 							Me.ConnectionMan.MyConnection.ConnectionString = Me.ConnectionMan.DefaultLocalConnection.ConnectionString
 						End If
 
@@ -1222,7 +1222,7 @@ Namespace Global.Jallavik.Macchine.App
 					Dim diLoadTables As Global.Jallavik.DataObjects.Library.Interfaces.IDataObject(Of DataSet) = New Global.Jallavik.DataObjects.Library.DataObjectFactory("cemfu.sqlclient", My.Application.Info.DirectoryPath).Create(Of DataSet)("UtenteConfigurazione")
 					Dim iTempConfigRowCount As Integer = 0
 					Using cCommand As New Global.Jallavik.DataObjects.Library.DataObjectCommand("FillGlobal", Guid.NewGuid(), {"UtenteConfigurazione", "Statistiche"})
-						cCommand.KeyType = CType(1, Global.Jallavik.DataObjects.Library.Enums.enKeyType)
+						cCommand.KeyType = Global.Jallavik.DataObjects.Library.Enums.enKeyType.Item
 						cCommand.LoadParameters("UtenteConfigurazione").Configuration("Global") = "GLOBAL"
 						cCommand.LoadParameters("UtenteConfigurazione").ClearBeforeFill = True
 						diLoadTables.Fill(dsglobal, cCommand)
@@ -1462,10 +1462,10 @@ Namespace Global.Jallavik.Macchine.App
 			Dim gTempLoginDirectiveGUID As Guid = Guid.Empty
 			' An empty Localisation counts as Italian.
 			Dim sTempLocalisation As String = If(String.IsNullOrEmpty(BaseApp.Localisation), "it", BaseApp.Localisation.ToLowerInvariant())
-			' After the cutoff date, a company still on 98/37/CE is told to switch. Only role 10
+			' After the cutoff date, a company still on 98/37/CE is told to switch. Only an Amministratore
 			' can accept, and the new directive matches the language.
 			If gDirettivaGUID = Me.GlobalGUID("98/37/CE") AndAlso Now >= #12/29/2009# Then
-				If clUtente.CurrentUser.Ruolo = 10 Then
+				If clUtente.CurrentUser.Ruolo = enRuoliUtente.Amministratore Then
 					If Me.EventMan.Generate(11691, New String() {GetString("29 dicembre 2009"), GetString("2006/42/CE")}) Then
 						If Me.EventMan.Display() = enMsgBoxResult.Yes Then
 							If sTempLocalisation = "it" Then

@@ -521,7 +521,7 @@ Namespace UI.Tree.Nodes
 
 #Region "Private Members"
 
-        Private iEnableDisableCheckState As Framework.UI.Enums.enEnableDisableCheckState = CType(0, Framework.UI.Enums.enEnableDisableCheckState)
+        Private iEnableDisableCheckState As Framework.UI.Enums.enEnableDisableCheckState = Framework.UI.Enums.enEnableDisableCheckState.Unchecked
 
         Private iNodoSX As Integer
         Private iNodoDX As Integer
