@@ -123,11 +123,11 @@ Public Class doDocFTASSchedaVR
                 ' on the command, and its message is added to the result text.
                 sSaveResult = sSaveResult & " " & ex.Message
                 command.LastException = ex
-                command.CommandState = CType(666, enDataObjectCommandState)
+                command.CommandState = enDataObjectCommandState.Aborted
             Catch ex As Exception
                 sSaveResult = sSaveResult & " " & ex.Message
                 command.LastException = ex
-                command.CommandState = CType(666, enDataObjectCommandState)
+                command.CommandState = enDataObjectCommandState.Aborted
             Finally
                 ' Set in Finally so that ReturnValue carries either the counts or the error
                 ' text.

@@ -104,12 +104,12 @@ Public Class doDocFTLM
                     ' prefix. Any exception skips the remaining steps, including the deletes.
                     sb.Append(dbex.Message)
                     command.LastException = dbex
-                    command.CommandState = CType(666, enDataObjectCommandState)
+                    command.CommandState = enDataObjectCommandState.Aborted
                 Catch ex As Exception
                     sb.Append("!")
                     sb.Append(ex.Message)
                     command.LastException = ex
-                    command.CommandState = CType(666, enDataObjectCommandState)
+                    command.CommandState = enDataObjectCommandState.Aborted
                 Finally
                     ' This runs in Finally, so ReturnValue is always closed and set, even
                     ' after an error.

@@ -264,7 +264,7 @@ Public Class doDocFTMC
         'filtro per ovverride del messaggio usando commandState >= a 666
         'che fa comparire il messaggio di errore a prescindere nel client
         'per fare l'override nel SAVING dell'oggetto nella form
-        command.CommandState = CType(666, enDataObjectCommandState)
+        command.CommandState = enDataObjectCommandState.Aborted
 
       Catch ex As Exception
         Message &= " " & ex.Message
@@ -273,7 +273,7 @@ Public Class doDocFTMC
         'filtro per ovverride del messaggio usando commandState >= a 666
         'che fa comparire il messaggio di errore a prescindere nel client
         'per fare l'override nel SAVING dell'oggetto nella form
-        command.CommandState = CType(666, enDataObjectCommandState)
+        command.CommandState = enDataObjectCommandState.Aborted
 
       Finally
         ' Runs on success and on failure. Exceptions are not rethrown, so callers must check
