@@ -350,28 +350,28 @@ Namespace UI
                 '1) Recupera il Valore Grado
                 Dim Pos As Integer = 1
                 Dim i As Integer
-                Dim sNum, iRead As String
+                Dim sNum, sRead As String
                 For i = enCALVIVANSingleItem.Gravita To enCALVIVANSingleItem.Rischio
                     ' Each search starts just after the previous "&", so the scores are taken in
                     ' enum order. A field that is not numeric reads as 0.
                     Pos = InStr(Pos, sNumeri, "&")
                     sNum = ""
-                    iRead = CStr(0)
+                    sRead = CStr(0)
                     If Pos >= 1 Then
                         Pos = Pos + 1
                         sNum = Trim(Mid(sNumeri, Pos, 2))
                     End If
                     If Not IsNumeric(sNum) Then
-                        iRead = CStr(0)
+                        sRead = CStr(0)
                     Else
-                        iRead = CStr(CInt(sNum))
+                        sRead = CStr(CInt(sNum))
                     End If
                     Select Case i
-                        Case enCALVIVANSingleItem.Gravita : Me.GValue = CInt(iRead)
-                        Case enCALVIVANSingleItem.Frequenza : Me.FValue = CInt(iRead)
-                        Case enCALVIVANSingleItem.Probabilita : Me.PValue = CInt(iRead)
-                        Case enCALVIVANSingleItem.Evitabilita : Me.EValue = CInt(iRead)
-                        Case enCALVIVANSingleItem.Rischio : Me.RValue = CInt(iRead)
+                        Case enCALVIVANSingleItem.Gravita : Me.GValue = CInt(sRead)
+                        Case enCALVIVANSingleItem.Frequenza : Me.FValue = CInt(sRead)
+                        Case enCALVIVANSingleItem.Probabilita : Me.PValue = CInt(sRead)
+                        Case enCALVIVANSingleItem.Evitabilita : Me.EValue = CInt(sRead)
+                        Case enCALVIVANSingleItem.Rischio : Me.RValue = CInt(sRead)
                     End Select
                 Next
 
