@@ -102,7 +102,7 @@ Namespace Export.HTML.Tips
             ' The enum converts to Boolean here. Any nonzero verbosity builds the tip, and the
             ' zero value returns an empty string.
             If TipVerbosity Then
-                sb = New StringBuilder(CInt(1024))
+                sb = New StringBuilder(1024)
                 Try
 
                     ' The icon path is computed before the markup is built. A subclass that throws
@@ -284,7 +284,7 @@ Namespace Export.HTML.Tips
         ''' ----------------------------------------------------------------------
         Public Overridable Function GetImagePath(ByRef rowSource As TDataRow) As String
             ' Passes a maximum width of 0. Subclasses customise the two-argument overload.
-            Return GetImagePath(rowSource, CInt(0))
+            Return GetImagePath(rowSource, 0)
         End Function
 
         ''' ----------------------------------------------------------------------
@@ -401,7 +401,7 @@ Namespace Export.HTML.Tips
         '''  ----------------------------------------------------------------------
         Protected Overridable Sub proAppendException(ByVal sb As StringBuilder, ByVal ex As Exception)
             ' A builder created here is local to this call and is not seen by the caller.
-            If sb Is Nothing Then sb = New StringBuilder(CInt(1024))
+            If sb Is Nothing Then sb = New StringBuilder(1024)
 
             String.Format("Si è verificata un'eccezione in fase di generazione dell'anteprima. " & _
                                                             "\par\par{0}{1}{2}", _

@@ -21,7 +21,7 @@ Public Class doDocFTDC
 
     Public Function Fill(ds As DataSet, ByVal command As DataObjectCommand) As DataSet Implements IDataObject(Of DataSet).Fill
         Dim cemfuDS As cemfuDataSet = TryCast(ds, cemfuDataSet)
-        If BeforeFill(CType(Me, IDataObject(Of System.Data.DataSet)), cemfuDS, command) Then
+        If BeforeFill(Me, cemfuDS, command) Then
 
             Dim sKeys As String = String.Empty
             Dim cKey As Guid = Guid.Empty
@@ -155,7 +155,7 @@ Public Class doDocFTDC
             End If
         End If
 
-        AfterFill(CType(Me, IDataObject(Of System.Data.DataSet)), ds, command)
+        AfterFill(Me, ds, command)
         Return ds
     End Function
 
@@ -167,7 +167,7 @@ Public Class doDocFTDC
 
     Public Function Update(ds As DataSet, command As DataObjectCommand) As DataSet Implements IDataObject(Of DataSet).Update
         Dim cemfuDS As cemfuDataSet = TryCast(ds, cemfuDataSet)
-        If BeforeUpdate(CType(Me, IDataObject(Of System.Data.DataSet)), cemfuDS, command) Then
+        If BeforeUpdate(Me, cemfuDS, command) Then
 
 
             Dim RowCount As Integer = 0
@@ -222,14 +222,14 @@ Public Class doDocFTDC
             End Try
         End If
 
-        AfterUpdate(CType(Me, IDataObject(Of System.Data.DataSet)), cemfuDS, command)
+        AfterUpdate(Me, cemfuDS, command)
         Return ds
     End Function
 
     Public Function Execute(ds As DataSet, command As DataObjectCommand) As DataSet Implements IDataObject(Of DataSet).Execute
         Dim cemfuDS As cemfuDataSet = TryCast(ds, cemfuDataSet)
         If cemfuDS Is Nothing Then cemfuDS = New cemfuDataSet()
-        If BeforeExecute(CType(Me, IDataObject(Of System.Data.DataSet)), cemfuDS, command) Then
+        If BeforeExecute(Me, cemfuDS, command) Then
             ' The command name is matched case-insensitively. Names other than "fillindex" run
             ' only the Before/After hooks.
             Select Case command.Name.ToLower()
@@ -237,7 +237,7 @@ Public Class doDocFTDC
                     command.ReturnValue = FillIndex(ds, command)
             End Select
         End If
-        AfterExecute(CType(Me, IDataObject(Of System.Data.DataSet)), cemfuDS, command)
+        AfterExecute(Me, cemfuDS, command)
 
         ' The result is a new cemfuDataSet when the input was not one, but FillIndex still
         ' receives the original ds.

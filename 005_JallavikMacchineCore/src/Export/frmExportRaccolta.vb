@@ -81,7 +81,7 @@ Public Class frmExportRaccolta : Implements IAppWinStyle
             ' One collection is exported per run.
             command.Progress.ItemCount = 1
 
-            command.KeyValue = CStr(comRaccolta.SelectedItem.ToString())
+            command.KeyValue = comRaccolta.SelectedItem.ToString()
 
             dobAgg.Execute(myDS, command)
         Catch ex As Exception

@@ -1125,7 +1125,7 @@ Namespace Import
         End Sub
 
         Private Sub buHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buHelp.Click
-            Help.ShowHelp(Me, hlpProv.HelpNamespace, hlpProv.GetHelpKeyword(DirectCast(Me, Control)))
+            Help.ShowHelp(Me, hlpProv.HelpNamespace, hlpProv.GetHelpKeyword(Me))
         End Sub
 
         Private frmSubOptions As frmSubExpImp = Nothing

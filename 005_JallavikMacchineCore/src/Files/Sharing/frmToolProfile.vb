@@ -369,7 +369,7 @@ Public Class frmToolProfile
         InitializeComponent()
 
         ' Aggiungere le eventuali istruzioni di inizializzazione dopo la chiamata a InitializeComponent().
-        If Framework.App.BaseApp.Current.ThemeMan IsNot Nothing Then Framework.App.BaseApp.Current.ThemeMan.ApplyApplicationStyle(CType(Me, Control))
+        If Framework.App.BaseApp.Current.ThemeMan IsNot Nothing Then Framework.App.BaseApp.Current.ThemeMan.ApplyApplicationStyle(Me)
 
     End Sub
     
