@@ -738,8 +738,8 @@ Namespace Global.Jallavik.Macchine.App
                             Dim sTableName As String = row("Tabella").ToString()
                             Dim sTableDesc As String = row("TabellaDS").ToString()
 
-                            Dim snuSearchByTableName As String = String.Format("mnuSearchIn{0}", sTableName)
-                            Dim mnuSearchByTableName As New ToolStripMenuItem(sTableDesc, Nothing, AddressOf mnuSearchInTable_Click, snuSearchByTableName)
+                            Dim sSearchByTableName As String = String.Format("mnuSearchIn{0}", sTableName)
+                            Dim mnuSearchByTableName As New ToolStripMenuItem(sTableDesc, Nothing, AddressOf mnuSearchInTable_Click, sSearchByTableName)
                             ' The table name in Tag is the key mnuSearchInTable_Click uses to
                             ' toggle that table.
                             mnuSearchByTableName.Tag = sTableName

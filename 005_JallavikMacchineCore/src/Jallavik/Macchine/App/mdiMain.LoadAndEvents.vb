@@ -228,7 +228,7 @@ Namespace Global.Jallavik.Macchine.App
             End If
         End Sub
 
-        Private Sub OnUpdatesStateChagned(sender As absAutoUpdater, e As Framework.EventArgs(Of enDownloaderState))
+        Private Sub OnUpdatesStateChanged(sender As absAutoUpdater, e As Framework.EventArgs(Of enDownloaderState))
             If clThreadSafeCalls.InvokeRequired Then
                 clThreadSafeCalls.Invoke(UpdatesStateChangedEventDelegate, New Object() {sender, e})
             Else
@@ -330,7 +330,7 @@ Namespace Global.Jallavik.Macchine.App
 
 #Region " Event "
 
-        Private Sub mnuUsersMan_CheckAuthenticationRoles(ByVal sender2 As Macchine.Core.Users.UserMan, ByVal args As Framework.CancelEventArgs(Of clUtente))
+        Private Sub mnuUsersMan_CheckAuthenticationRoles(ByVal sender As Macchine.Core.Users.UserMan, ByVal args As Framework.CancelEventArgs(Of clUtente))
             ' Only a switch to a user with a lower Ruolo than the current one requires closing the
             ' open windows.
             If args.Value.Ruolo < clUtente.CurrentUser.Ruolo Then
@@ -349,7 +349,7 @@ Namespace Global.Jallavik.Macchine.App
         ''' <summary>
         ''' Switching locale re-enables database backup and restore.
         ''' </summary>
-        Private Sub mnuLocaleITE_Click(sender As Object, e As EventArgs) Handles mnuViewLocaleITA.Click, mnuLocaleITA.Click
+        Private Sub mnuLocaleITA_Click_BackupRestore(sender As Object, e As EventArgs) Handles mnuViewLocaleITA.Click, mnuLocaleITA.Click
             mnuFileBackupDB.Enabled = True
             mnuFileRestoreDB.Enabled = True
         End Sub

@@ -140,7 +140,7 @@ Namespace Global.Jallavik.Macchine.App
                     End Try
                 End Sub
             ' Per la gestione della notifica di aggiornamento dello stato
-            UpdatesStateChangedEventDelegate = AddressOf Me.OnUpdatesStateChagned
+            UpdatesStateChangedEventDelegate = AddressOf Me.OnUpdatesStateChanged
         End Sub
 
         Public Property UpdatesAvailableChangedDelegate As UpdatesAvailableChangedEventHandler(Of Framework.EventArgs(Of Boolean)) _
@@ -827,9 +827,9 @@ Namespace Global.Jallavik.Macchine.App
                 }
             ' The filter excludes type 'CKL' rows and rows with a non-zero SYS flag. A null SYS
             ' counts as zero.
-            Dim dheProg As New OpenManFormEventArgs("Norma", String.Empty, " (Tipo <> 'CKL') AND ((SYS IS null) OR (SYS = 0)) ", lprmParameters)
+            Dim args As New OpenManFormEventArgs("Norma", String.Empty, " (Tipo <> 'CKL') AND ((SYS IS null) OR (SYS = 0)) ", lprmParameters)
             ' Apriamo il form
-            FormManager.Current.Open(dheProg)
+            FormManager.Current.Open(args)
             ' Carichiamo la form di Navigazione
             If (Me.frmPanelNormativa IsNot Nothing AndAlso
                 Not Me.PanelNormativa.Visible) Then Me.PanelNormativa.Activate()
