@@ -218,8 +218,7 @@ Render:
                                  valueOriginal As Object, _
                                  sColumnName As String, _
                                  sender As DataObjectCommand) As Object
-                            Dim Value As Object = Nothing
-                            Return Value
+                            Return Nothing
                         End Function
 
                     ' Only the presence of the key is tested, not its value. When present, the

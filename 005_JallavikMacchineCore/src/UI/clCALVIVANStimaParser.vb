@@ -404,16 +404,12 @@ Namespace UI
             Next
         End Sub
         Public Overrides Function ToString() As String
-            Dim sCALVIVAN As String
             ' The current values go through the same formatting path as stored strings, so
             ' OutputFormat applies here too.
-            sCALVIVAN = Me.ToStringExternal(ValoreDB, 1)
-            Return sCALVIVAN
+            Return Me.ToStringExternal(ValoreDB, 1)
         End Function
         Public Overridable Function ToStringExternal(ByVal sVal As String) As String
-            Dim sCALVIVAN As String
-            sCALVIVAN = Me.ToStringExternal(sVal, 1)
-            Return sCALVIVAN
+            Return Me.ToStringExternal(sVal, 1)
         End Function
         Public Overridable Function ToStringExternal(ByVal sVal As String, ByVal iVersion As Integer) As String
             Dim sStimaCALVIVAN As String = String.Empty

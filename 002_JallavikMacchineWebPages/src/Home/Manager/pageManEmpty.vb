@@ -39,8 +39,7 @@ Namespace Home.Manager
                 ' those placeholders back into the text, so a derived class can format the result
                 ' a second time. For page 2 the bounds are 22 and 43, which selects rows 22 to 42,
                 ' that is 21 rows.
-                Dim sQuery As String = String.Format(OFFSET_MASK_SQLSERVER, "{0}", "{1}", "{2}", (CurrentPage - 1) * RESULTS_PER_PAGE + 1, CurrentPage * RESULTS_PER_PAGE + 1)
-                Return sQuery
+                Return String.Format(OFFSET_MASK_SQLSERVER, "{0}", "{1}", "{2}", (CurrentPage - 1) * RESULTS_PER_PAGE + 1, CurrentPage * RESULTS_PER_PAGE + 1)
             End Get
         End Property
 
