@@ -22,11 +22,11 @@ Namespace Base
         ''' class, then defer to the full overload.
         ''' </summary>
         Public Overloads Shared Function GetClassName(byOptions As enBsButtonOptions) As String
-            Return GetClassName(byOptions, 0, False, String.Empty)
+            Return GetClassName(byOptions, enBsButtonSizes.NOT_SET, False, String.Empty)
         End Function
 
         Public Overloads Shared Function GetClassName(byOptions As enBsButtonOptions, sClass As String) As String
-            Return GetClassName(byOptions, 0, False, sClass)
+            Return GetClassName(byOptions, enBsButtonSizes.NOT_SET, False, sClass)
         End Function
 
         Public Overloads Shared Function GetClassName(byOptions As enBsButtonOptions, bySize As enBsButtonSizes) As String
@@ -62,7 +62,7 @@ Namespace Base
 
             ' Zero adds no size class, leaving the Bootstrap default size. A value other than the
             ' three listed cases also adds nothing.
-            If bySize > 0 Then
+            If bySize > enBsButtonSizes.NOT_SET Then
                 Select Case bySize
                     Case enBsButtonSizes.xs_extrasmall
                         sb.Append(" btn-xs")
@@ -91,40 +91,40 @@ Namespace Base
         ''' </summary>
         Public Sub New(ByVal bytype As enButtonType, byOptions As enBsButtonOptions, ByRef cParentTagNEW As INavajoTag)
 
-            Me.New(bytype, byOptions, 0, False, cParentTagNEW, String.Empty, String.Empty, String.Empty, Nothing)
+            Me.New(bytype, byOptions, enBsButtonSizes.NOT_SET, False, cParentTagNEW, String.Empty, String.Empty, String.Empty, Nothing)
 
         End Sub
 
         Public Sub New(ByVal bytype As enButtonType, byOptions As enBsButtonOptions, ByRef cParentTagNEW As INavajoTag, sClassNEW As String)
 
-            Me.New(bytype, byOptions, 0, False, cParentTagNEW, sClassNEW, String.Empty, String.Empty, Nothing)
+            Me.New(bytype, byOptions, enBsButtonSizes.NOT_SET, False, cParentTagNEW, sClassNEW, String.Empty, String.Empty, Nothing)
 
         End Sub
 
 
         Public Sub New(ByVal bytype As enButtonType, byOptions As enBsButtonOptions, ByRef cParentTagNEW As INavajoTag, sClassNEW As String, sIDNEW As String)
 
-            Me.New(bytype, byOptions, 0, False, cParentTagNEW, sClassNEW, sIDNEW, String.Empty, Nothing)
+            Me.New(bytype, byOptions, enBsButtonSizes.NOT_SET, False, cParentTagNEW, sClassNEW, sIDNEW, String.Empty, Nothing)
 
         End Sub
 
 
         Public Sub New(ByVal bytype As enButtonType, byOptions As enBsButtonOptions, ByRef cParentTagNEW As INavajoTag, sClassNEW As String, sIDNEW As String, sStyleNEW As String)
 
-            Me.New(bytype, byOptions, 0, False, cParentTagNEW, sClassNEW, sIDNEW, sStyleNEW, Nothing)
+            Me.New(bytype, byOptions, enBsButtonSizes.NOT_SET, False, cParentTagNEW, sClassNEW, sIDNEW, sStyleNEW, Nothing)
 
         End Sub
 
         Public Sub New(ByVal bytype As enButtonType, byOptions As enBsButtonOptions, ByRef cParentTagNEW As INavajoTag, ByVal ParamArray cAttributesNEW() As clNavajoTagAttribute)
 
-            Me.New(bytype, byOptions, 0, False, cParentTagNEW, String.Empty, String.Empty, String.Empty, cAttributesNEW)
+            Me.New(bytype, byOptions, enBsButtonSizes.NOT_SET, False, cParentTagNEW, String.Empty, String.Empty, String.Empty, cAttributesNEW)
 
         End Sub
 
         Public Sub New(ByVal bytype As enButtonType, byOptions As enBsButtonOptions, ByRef cParentTagNEW As INavajoTag, sClassNEW As String,
                        ByVal cAttributesNEW As clNavajoTagAttribute())
 
-            Me.New(bytype, byOptions, 0, False, cParentTagNEW, sClassNEW, String.Empty, String.Empty, cAttributesNEW)
+            Me.New(bytype, byOptions, enBsButtonSizes.NOT_SET, False, cParentTagNEW, sClassNEW, String.Empty, String.Empty, cAttributesNEW)
 
         End Sub
 
@@ -132,7 +132,7 @@ Namespace Base
         Public Sub New(ByVal bytype As enButtonType, byOptions As enBsButtonOptions, ByRef cParentTagNEW As INavajoTag, sClassNEW As String, sIDNEW As String,
                        ByVal cAttributesNEW As clNavajoTagAttribute())
 
-            Me.New(bytype, byOptions, 0, False, cParentTagNEW, sClassNEW, sIDNEW, String.Empty, cAttributesNEW)
+            Me.New(bytype, byOptions, enBsButtonSizes.NOT_SET, False, cParentTagNEW, sClassNEW, sIDNEW, String.Empty, cAttributesNEW)
 
         End Sub
 
@@ -140,7 +140,7 @@ Namespace Base
         Public Sub New(ByVal bytype As enButtonType, byOptions As enBsButtonOptions, ByRef cParentTagNEW As INavajoTag, sClassNEW As String,
                        sIDNEW As String, sStyleNEW As String, ByVal cAttributesNEW As clNavajoTagAttribute())
 
-            Me.New(bytype, byOptions, 0, False, cParentTagNEW, sClassNEW, sIDNEW, sStyleNEW, cAttributesNEW)
+            Me.New(bytype, byOptions, enBsButtonSizes.NOT_SET, False, cParentTagNEW, sClassNEW, sIDNEW, sStyleNEW, cAttributesNEW)
 
         End Sub
 

@@ -28,7 +28,7 @@ Namespace Components
 
       Return tagBsDivButtonGroup.GetClassName( _
       byClass, _
-      0, _
+      enBsButtonSizes.NOT_SET, _
       String.Empty)
 
     End Function
@@ -39,7 +39,7 @@ Namespace Components
 
       Return tagBsDivButtonGroup.GetClassName( _
       byClass, _
-      0, _
+      enBsButtonSizes.NOT_SET, _
       sClass)
 
     End Function
@@ -72,7 +72,7 @@ Namespace Components
 
       ' Zero means "no size", and every overload without a size passes 0. Any size value other
       ' than the three cases below adds nothing either.
-      If bySize > 0 Then
+      If bySize > enBsButtonSizes.NOT_SET Then
         Select Case bySize
           Case enBsButtonSizes.xs_extrasmall
             oSB.Append(" btn-group-xs")
@@ -105,7 +105,7 @@ Namespace Components
 
       Call MyClass.New( _
       byClass, _
-      0, _
+      enBsButtonSizes.NOT_SET, _
       cParentTagNEW, _
       String.Empty, _
       String.Empty, _
@@ -121,7 +121,7 @@ Namespace Components
 
       Call MyClass.New( _
       byClass, _
-      0, _
+      enBsButtonSizes.NOT_SET, _
       cParentTagNEW, _
       sClassNEW, _
       String.Empty, _
@@ -138,7 +138,7 @@ Namespace Components
 
       Call MyClass.New( _
       byClass, _
-      0, _
+      enBsButtonSizes.NOT_SET, _
       cParentTagNEW, _
       sClassNEW, _
       sIDNEW, _
@@ -156,7 +156,7 @@ Namespace Components
 
       Call MyClass.New( _
       byClass, _
-      0, _
+      enBsButtonSizes.NOT_SET, _
       cParentTagNEW, _
       sClassNEW, _
       sIDNEW, _
@@ -172,7 +172,7 @@ Namespace Components
 
       Call MyClass.New( _
       byClass, _
-      0, _
+      enBsButtonSizes.NOT_SET, _
       cParentTagNEW, _
       String.Empty, _
       String.Empty, _
@@ -189,7 +189,7 @@ Namespace Components
 
       Call MyClass.New( _
       byClass, _
-      0, _
+      enBsButtonSizes.NOT_SET, _
       cParentTagNEW, _
       sClassNEW, _
       String.Empty, _
@@ -207,7 +207,7 @@ Namespace Components
 
       Call MyClass.New( _
       byClass, _
-      0, _
+      enBsButtonSizes.NOT_SET, _
       cParentTagNEW, _
       sClassNEW, _
       sIDNEW, _
@@ -226,7 +226,7 @@ Namespace Components
 
       Call MyClass.New( _
       byClass, _
-      0, _
+      enBsButtonSizes.NOT_SET, _
       cParentTagNEW, _
       sClassNEW, _
       sIDNEW, _

@@ -50,7 +50,7 @@ Public Class clSearchEngineManager
 
         Dim sTitle As String = sFilter
 
-        Using tagBsCount As New tagBsDivButtonGroup(0, 0, cParentTag, String.Empty, String.Format(SEARCH_ARRAY_TABS_MASK, cEngine.Name))
+        Using tagBsCount As New tagBsDivButtonGroup(Jallavik.Macchine.Web.Core.Bootstrap.Core.Enums.enBsDivButtonGroupClass.btn_group, Jallavik.Macchine.Web.Core.Bootstrap.Core.Enums.enBsButtonSizes.NOT_SET, cParentTag, String.Empty, String.Format(SEARCH_ARRAY_TABS_MASK, cEngine.Name))
 
             Using tagBsButton As New tagBsDropDownButton(0, 2, 0, tagBsCount)
 
