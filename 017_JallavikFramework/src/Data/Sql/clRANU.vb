@@ -286,7 +286,7 @@ Namespace Jallavik.Framework.Data.Sql
 			BAREHDefaultSQLScript = Sub(sender As Object, e As BackupRestoreRANUActionEventArgs)
 										Try
 											BaseApp.Current.EventMan.SilentMode = True
-											BaseApp.Current.GlobalLogger.AppendLine("Backup", CType(6, enGlobalLoggerSeverity), "CALL:proBackupDatabaseWithSQLScript()")
+											BaseApp.Current.GlobalLogger.AppendLine("Backup", enGlobalLoggerSeverity.Info, "CALL:proBackupDatabaseWithSQLScript()")
 											BaseApp.Current.GlobalLogger.AppendLine("Backup")
 											If Not Me.proBackupDatabaseWithSQLScript() Then
 												e.Status = enRANUActionStatus.Failed
@@ -295,7 +295,7 @@ Namespace Jallavik.Framework.Data.Sql
 											End If
 										Catch ex As Exception
 											e.Status = enRANUActionStatus.Failed
-											BaseApp.Current.GlobalLogger.[Append]("Backup", CType(9, enGlobalLoggerSeverity), ex)
+											BaseApp.Current.GlobalLogger.[Append]("Backup", enGlobalLoggerSeverity.Critical, ex)
 										Finally
 											rDlgBAR.ActionDelegate = Nothing
 											If e.Status = enRANUActionStatus.OK Then
@@ -312,7 +312,7 @@ Namespace Jallavik.Framework.Data.Sql
 			BAREHDefaultLibrary = Sub(sender As Object, e As BackupRestoreRANUActionEventArgs)
 									  Try
 										  BaseApp.Current.EventMan.SilentMode = True
-										  BaseApp.Current.GlobalLogger.AppendLine("Backup", CType(6, enGlobalLoggerSeverity), "CALL:proBackupDatabaseWithLibrary()")
+										  BaseApp.Current.GlobalLogger.AppendLine("Backup", enGlobalLoggerSeverity.Info, "CALL:proBackupDatabaseWithLibrary()")
 										  BaseApp.Current.GlobalLogger.AppendLine("Backup")
 										  If Not Me.proBackupDatabaseWithLibrary() Then
 											  e.Status = enRANUActionStatus.ReTry
@@ -321,7 +321,7 @@ Namespace Jallavik.Framework.Data.Sql
 										  End If
 									  Catch ex As Exception
 										  e.Status = enRANUActionStatus.ReTry
-										  BaseApp.Current.GlobalLogger.[Append]("Backup", CType(9, enGlobalLoggerSeverity), ex)
+										  BaseApp.Current.GlobalLogger.[Append]("Backup", enGlobalLoggerSeverity.Critical, ex)
 									  Finally
 										  If e.Status = enRANUActionStatus.OK Then
 											  rDlgBAR.ActionDelegate = Nothing
@@ -349,7 +349,7 @@ Namespace Jallavik.Framework.Data.Sql
 											   End If
 										   Catch ex As Exception
 											   e.Status = If(Me.AskTryDefault, enRANUActionStatus.AskUserAndRetry, enRANUActionStatus.Failed)
-											   BaseApp.Current.GlobalLogger.[Append]("Backup", CType(9, enGlobalLoggerSeverity), ex)
+											   BaseApp.Current.GlobalLogger.[Append]("Backup", enGlobalLoggerSeverity.Critical, ex)
 										   Finally
 											   If e.Status = enRANUActionStatus.OK Then
 												   rDlgBAR.ActionDelegate = Nothing
@@ -381,7 +381,7 @@ Namespace Jallavik.Framework.Data.Sql
 											 End If
 										 Catch ex As Exception
 											 e.Status = enRANUActionStatus.ReTry
-											 BaseApp.Current.GlobalLogger.[Append]("Backup", CType(9, enGlobalLoggerSeverity), ex)
+											 BaseApp.Current.GlobalLogger.[Append]("Backup", enGlobalLoggerSeverity.Critical, ex)
 										 Finally
 											 If e.Status = enRANUActionStatus.OK Then
 												 rDlgBAR.ActionDelegate = Nothing
@@ -403,7 +403,7 @@ Namespace Jallavik.Framework.Data.Sql
 									 e.Status = enRANUActionStatus.ReTry
 									 Me.proFillDump("Backup")
 								 Catch ex As Exception
-									 BaseApp.Current.GlobalLogger.[Append]("Backup", CType(9, enGlobalLoggerSeverity), ex)
+									 BaseApp.Current.GlobalLogger.[Append]("Backup", enGlobalLoggerSeverity.Critical, ex)
 								 Finally
 									 If e.Status <> enRANUActionStatus.OK Then
 										 rDlgBAR.ActionDelegate = BAREHCustomLibrary
@@ -418,7 +418,7 @@ Namespace Jallavik.Framework.Data.Sql
 									 e.Status = enRANUActionStatus.ReTry
 									 Me.proFillDump("Backup")
 								 Catch ex As Exception
-									 BaseApp.Current.GlobalLogger.[Append]("Backup", CType(9, enGlobalLoggerSeverity), ex)
+									 BaseApp.Current.GlobalLogger.[Append]("Backup", enGlobalLoggerSeverity.Critical, ex)
 								 Finally
 									 If e.Status <> enRANUActionStatus.OK Then
 										 rDlgBAR.ActionDelegate = BAREHDefaultLibrary
@@ -447,7 +447,7 @@ Namespace Jallavik.Framework.Data.Sql
 			BAREHDefaultSQLScript = Sub(sender As Object, e As BackupRestoreRANUActionEventArgs)
 										Try
 											BaseApp.Current.EventMan.SilentMode = True
-											BaseApp.Current.GlobalLogger.AppendLine("Restore", CType(6, enGlobalLoggerSeverity), "CALL:proRestoreDatabaseWithSQLScript()")
+											BaseApp.Current.GlobalLogger.AppendLine("Restore", enGlobalLoggerSeverity.Info, "CALL:proRestoreDatabaseWithSQLScript()")
 											BaseApp.Current.GlobalLogger.AppendLine("Restore")
 											If Not Me.proRestoreDatabaseWithSQLScript() Then
 												e.Status = enRANUActionStatus.Failed
@@ -456,7 +456,7 @@ Namespace Jallavik.Framework.Data.Sql
 											End If
 										Catch ex As Exception
 											e.Status = enRANUActionStatus.Failed
-											BaseApp.Current.GlobalLogger.[Append]("Restore", CType(9, enGlobalLoggerSeverity), ex)
+											BaseApp.Current.GlobalLogger.[Append]("Restore", enGlobalLoggerSeverity.Critical, ex)
 										Finally
 											rDlgBAR.ActionDelegate = Nothing
 											If e.Status = enRANUActionStatus.OK Then
@@ -471,7 +471,7 @@ Namespace Jallavik.Framework.Data.Sql
 			BAREHDefaultLibrary = Sub(sender As Object, e As BackupRestoreRANUActionEventArgs)
 									  Try
 										  BaseApp.Current.EventMan.SilentMode = True
-										  BaseApp.Current.GlobalLogger.AppendLine("Restore", CType(6, enGlobalLoggerSeverity), "CALL:proRestoreDatabaseWithLibrary()")
+										  BaseApp.Current.GlobalLogger.AppendLine("Restore", enGlobalLoggerSeverity.Info, "CALL:proRestoreDatabaseWithLibrary()")
 										  BaseApp.Current.GlobalLogger.AppendLine("Restore")
 										  If Not Me.proRestoreDatabaseWithLibrary() Then
 											  e.Status = enRANUActionStatus.ReTry
@@ -480,7 +480,7 @@ Namespace Jallavik.Framework.Data.Sql
 										  End If
 									  Catch ex As Exception
 										  e.Status = enRANUActionStatus.ReTry
-										  BaseApp.Current.GlobalLogger.[Append]("Restore", CType(9, enGlobalLoggerSeverity), ex)
+										  BaseApp.Current.GlobalLogger.[Append]("Restore", enGlobalLoggerSeverity.Critical, ex)
 									  Finally
 										  If e.Status = enRANUActionStatus.OK Then
 											  rDlgBAR.ActionDelegate = Nothing
@@ -506,7 +506,7 @@ Namespace Jallavik.Framework.Data.Sql
 											   End If
 										   Catch ex As Exception
 											   e.Status = If(Me.AskTryDefault, enRANUActionStatus.AskUserAndRetry, enRANUActionStatus.Failed)
-											   BaseApp.Current.GlobalLogger.[Append]("Restore", CType(9, enGlobalLoggerSeverity), ex)
+											   BaseApp.Current.GlobalLogger.[Append]("Restore", enGlobalLoggerSeverity.Critical, ex)
 										   Finally
 											   If e.Status = enRANUActionStatus.OK Then
 												   rDlgBAR.ActionDelegate = Nothing
@@ -533,7 +533,7 @@ Namespace Jallavik.Framework.Data.Sql
 											 End If
 										 Catch ex As Exception
 											 e.Status = enRANUActionStatus.ReTry
-											 BaseApp.Current.GlobalLogger.[Append]("Restore", CType(9, enGlobalLoggerSeverity), ex)
+											 BaseApp.Current.GlobalLogger.[Append]("Restore", enGlobalLoggerSeverity.Critical, ex)
 										 Finally
 											 If e.Status = enRANUActionStatus.OK Then
 												 rDlgBAR.ActionDelegate = Nothing
@@ -550,7 +550,7 @@ Namespace Jallavik.Framework.Data.Sql
 									 e.Status = enRANUActionStatus.ReTry
 									 Me.proFillDump("Restore")
 								 Catch ex As Exception
-									 BaseApp.Current.GlobalLogger.[Append]("Restore", CType(9, enGlobalLoggerSeverity), ex)
+									 BaseApp.Current.GlobalLogger.[Append]("Restore", enGlobalLoggerSeverity.Critical, ex)
 								 Finally
 									 If e.Status <> enRANUActionStatus.OK Then
 										 rDlgBAR.ActionDelegate = BAREHCustomLibrary
@@ -563,7 +563,7 @@ Namespace Jallavik.Framework.Data.Sql
 									 e.Status = enRANUActionStatus.ReTry
 									 Me.proFillDump("Restore")
 								 Catch ex As Exception
-									 BaseApp.Current.GlobalLogger.[Append]("Restore", CType(9, enGlobalLoggerSeverity), ex)
+									 BaseApp.Current.GlobalLogger.[Append]("Restore", enGlobalLoggerSeverity.Critical, ex)
 								 Finally
 									 If e.Status <> enRANUActionStatus.OK Then
 										 rDlgBAR.ActionDelegate = BAREHDefaultLibrary
@@ -880,7 +880,7 @@ Namespace Jallavik.Framework.Data.Sql
 						' values.
 						Dim oLoggerInfoDictionary As New Dictionary(Of Object, Object)(8)
 
-						App.BaseApp.Current.GlobalLogger.AppendLine("Backup", CType(6, enGlobalLoggerSeverity), "_______ Library _______")
+						App.BaseApp.Current.GlobalLogger.AppendLine("Backup", enGlobalLoggerSeverity.Info, "_______ Library _______")
 
 						oLoggerInfoDictionary.Add("Connection.DatabaseName", dbName)
 
@@ -895,14 +895,14 @@ Namespace Jallavik.Framework.Data.Sql
 						oLoggerInfoDictionary.Add("Server.InstanceName", oServer.InstanceName)
 						oLoggerInfoDictionary.Add("Server.Edition", oServer.Edition)
 
-						App.BaseApp.Current.GlobalLogger.[Append]("Backup", CType(6, enGlobalLoggerSeverity), oLoggerInfoDictionary)
+						App.BaseApp.Current.GlobalLogger.[Append]("Backup", enGlobalLoggerSeverity.Info, oLoggerInfoDictionary)
 						App.BaseApp.Current.GlobalLogger.AppendLine("Backup")
 
 						' This shares a Try with the logging, so a logging error skips it. Either
 						' failure is only logged at severity 8 and never stops the backup.
 						oServer.KillAllProcesses(dbName)
 					Catch ex As Exception
-						App.BaseApp.Current.GlobalLogger.[Append]("Backup", CType(8, enGlobalLoggerSeverity), ex)
+						App.BaseApp.Current.GlobalLogger.[Append]("Backup", enGlobalLoggerSeverity.Warning, ex)
 						'Ignore!
 					End Try
 
@@ -1010,7 +1010,7 @@ Namespace Jallavik.Framework.Data.Sql
 							oCommand.Parameters("@SetDescription").Value = Me.SetDescription
 						End If
 
-						App.BaseApp.Current.GlobalLogger.[Append]("Backup", CType(6, enGlobalLoggerSeverity), oCommand)
+						App.BaseApp.Current.GlobalLogger.[Append]("Backup", enGlobalLoggerSeverity.Info, oCommand)
 						App.BaseApp.Current.GlobalLogger.AppendLine("Backup")
 
 						nRowsAffected = oCommand.ExecuteNonQuery()
@@ -1070,7 +1070,7 @@ Namespace Jallavik.Framework.Data.Sql
 
 						Dim oLoggerInfoDictionary As New Dictionary(Of Object, Object)(8)
 
-						App.BaseApp.Current.GlobalLogger.AppendLine("Restore", CType(6, enGlobalLoggerSeverity), "_______ Library _______")
+						App.BaseApp.Current.GlobalLogger.AppendLine("Restore", enGlobalLoggerSeverity.Info, "_______ Library _______")
 
 						oLoggerInfoDictionary.Add("Connection.DatabaseName", sDatabaseName)
 
@@ -1085,7 +1085,7 @@ Namespace Jallavik.Framework.Data.Sql
 						oLoggerInfoDictionary.Add("Server.InstanceName", oServer.InstanceName)
 						oLoggerInfoDictionary.Add("Server.Edition", oServer.Edition)
 
-						App.BaseApp.Current.GlobalLogger.[Append]("Restore", CType(6, enGlobalLoggerSeverity), oLoggerInfoDictionary)
+						App.BaseApp.Current.GlobalLogger.[Append]("Restore", enGlobalLoggerSeverity.Info, oLoggerInfoDictionary)
 						App.BaseApp.Current.GlobalLogger.AppendLine("Restore")
 
 						' Switches to master first so this connection is not among the sessions on
@@ -1094,7 +1094,7 @@ Namespace Jallavik.Framework.Data.Sql
 						oServer.KillAllProcesses(sDatabaseName)
 
 					Catch ex As Exception
-						App.BaseApp.Current.GlobalLogger.[Append]("Restore", CType(8, enGlobalLoggerSeverity), ex)
+						App.BaseApp.Current.GlobalLogger.[Append]("Restore", enGlobalLoggerSeverity.Warning, ex)
 						'Ignore!
 					End Try
 
@@ -1121,17 +1121,17 @@ Namespace Jallavik.Framework.Data.Sql
 								If dtHeaderBackupSet.Rows.Count > 0 Then
 									nSetNumber = dtHeaderBackupSet.Rows.Count
 									Me.SetNumber = nSetNumber
-									App.BaseApp.Current.GlobalLogger.[Append]("Restore", CType(6, enGlobalLoggerSeverity), dtHeaderBackupSet)
+									App.BaseApp.Current.GlobalLogger.[Append]("Restore", enGlobalLoggerSeverity.Info, dtHeaderBackupSet)
 									App.BaseApp.Current.GlobalLogger.AppendFormatLine("Restore", enGlobalLoggerSeverity.Info, "Selected set: {0}", Me.SetNumber)
 									App.BaseApp.Current.GlobalLogger.AppendLine("Restore")
 								End If
 							End If
 						Catch ex As Exception
-							App.BaseApp.Current.GlobalLogger.[Append]("Restore", CType(8, enGlobalLoggerSeverity), ex)
+							App.BaseApp.Current.GlobalLogger.[Append]("Restore", enGlobalLoggerSeverity.Warning, ex)
 						Finally
 							If nSetNumber <= 0 Then
 								nSetNumber = 1
-								App.BaseApp.Current.GlobalLogger.AppendLine("Restore", CType(8, enGlobalLoggerSeverity), "Warning! Set number is now 1 by default!")
+								App.BaseApp.Current.GlobalLogger.AppendLine("Restore", enGlobalLoggerSeverity.Warning, "Warning! Set number is now 1 by default!")
 							End If
 						End Try
 					End If
@@ -1196,17 +1196,17 @@ Namespace Jallavik.Framework.Data.Sql
 								If dtHeaderBackupSet.Rows.Count > 0 Then
 									nSetNumber = dtHeaderBackupSet.Rows.Count
 									Me.SetNumber = nSetNumber
-									App.BaseApp.Current.GlobalLogger.[Append]("Restore", CType(6, enGlobalLoggerSeverity), dtHeaderBackupSet)
+									App.BaseApp.Current.GlobalLogger.[Append]("Restore", enGlobalLoggerSeverity.Info, dtHeaderBackupSet)
 									App.BaseApp.Current.GlobalLogger.AppendFormatLine("Restore", enGlobalLoggerSeverity.Info, "Selected set: {0}", Me.SetNumber)
 									App.BaseApp.Current.GlobalLogger.AppendLine("Restore")
 								End If
 							End If
 						Catch ex As Exception
-							App.BaseApp.Current.GlobalLogger.[Append]("Restore", CType(8, enGlobalLoggerSeverity), ex)
+							App.BaseApp.Current.GlobalLogger.[Append]("Restore", enGlobalLoggerSeverity.Warning, ex)
 						Finally
 							If nSetNumber <= 0 Then
 								nSetNumber = 1
-								App.BaseApp.Current.GlobalLogger.AppendLine("Restore", CType(8, enGlobalLoggerSeverity), "Warning! Set number is now 1 by default!")
+								App.BaseApp.Current.GlobalLogger.AppendLine("Restore", enGlobalLoggerSeverity.Warning, "Warning! Set number is now 1 by default!")
 							End If
 						End Try
 					End If
@@ -1217,7 +1217,7 @@ Namespace Jallavik.Framework.Data.Sql
 					' and replace.
 					Dim sMasterSwitchCommand As String = "USE MASTER;"
 					Using oCommand As New SqlCommand(sMasterSwitchCommand, cConnection)
-						App.BaseApp.Current.GlobalLogger.[Append]("Restore", CType(6, enGlobalLoggerSeverity), oCommand)
+						App.BaseApp.Current.GlobalLogger.[Append]("Restore", enGlobalLoggerSeverity.Info, oCommand)
 						App.BaseApp.Current.GlobalLogger.AppendLine("Restore")
 						nRowsAffected = oCommand.ExecuteNonQuery()
 					End Using
@@ -1228,7 +1228,7 @@ Namespace Jallavik.Framework.Data.Sql
 						' "[a]]b]".
 						Dim sOffLineCommand As String = String.Format("ALTER DATABASE [{0}] SET OFFLINE WITH ROLLBACK IMMEDIATE;", sDatabaseName.Replace("]", "]]"))
 						Using oCommand As New SqlCommand(sOffLineCommand, cConnection)
-							App.BaseApp.Current.GlobalLogger.[Append]("Restore", CType(6, enGlobalLoggerSeverity), oCommand)
+							App.BaseApp.Current.GlobalLogger.[Append]("Restore", enGlobalLoggerSeverity.Info, oCommand)
 							App.BaseApp.Current.GlobalLogger.AppendLine("Restore")
 							nRowsAffected += oCommand.ExecuteNonQuery()
 						End Using
@@ -1237,7 +1237,7 @@ Namespace Jallavik.Framework.Data.Sql
 						' and the restore is still attempted.
 						sOnLine = String.Format("ALTER DATABASE [{0}] SET ONLINE;", sDatabaseName.Replace("]", "]]"))
 					Catch ex As Exception
-						App.BaseApp.Current.GlobalLogger.[Append]("Restore", CType(8, enGlobalLoggerSeverity), ex)
+						App.BaseApp.Current.GlobalLogger.[Append]("Restore", enGlobalLoggerSeverity.Warning, ex)
 					End Try
 
 					Try
@@ -1255,13 +1255,13 @@ Namespace Jallavik.Framework.Data.Sql
 							oCommand.Parameters.Add("@FileNumber", SqlDbType.SmallInt)
 							oCommand.Parameters("@FileNumber").Value = nSetNumber
 
-							App.BaseApp.Current.GlobalLogger.[Append]("Restore", CType(6, enGlobalLoggerSeverity), oCommand)
+							App.BaseApp.Current.GlobalLogger.[Append]("Restore", enGlobalLoggerSeverity.Info, oCommand)
 							App.BaseApp.Current.GlobalLogger.AppendLine("Restore")
 							nRowsAffected += oCommand.ExecuteNonQuery()
 
 						End Using
 					Catch ex As Exception
-						App.BaseApp.Current.GlobalLogger.[Append]("Restore", CType(9, enGlobalLoggerSeverity), ex)
+						App.BaseApp.Current.GlobalLogger.[Append]("Restore", enGlobalLoggerSeverity.Critical, ex)
 						If throwIfError Then
 							' The error is kept so the database is brought back online before the
 							' error is rethrown.
@@ -1271,7 +1271,7 @@ Namespace Jallavik.Framework.Data.Sql
 						' Runs whether the restore succeeded or failed.
 						If Not String.IsNullOrEmpty(sOnLine) Then
 							Using oCommand As New SqlCommand(sOnLine, cConnection)
-								App.BaseApp.Current.GlobalLogger.[Append]("Restore", CType(6, enGlobalLoggerSeverity), oCommand)
+								App.BaseApp.Current.GlobalLogger.[Append]("Restore", enGlobalLoggerSeverity.Info, oCommand)
 								App.BaseApp.Current.GlobalLogger.AppendLine("Restore")
 								nRowsAffected += oCommand.ExecuteNonQuery()
 
@@ -1315,15 +1315,15 @@ Namespace Jallavik.Framework.Data.Sql
 			   {"OverrideSet", Me.OverrideSet},
 			   {"Date", String.Concat(Now.ToLongDateString, " - ", Now.ToLongTimeString)}
 			   }
-			App.BaseApp.Current.GlobalLogger.AppendLine(sArea, CType(6, enGlobalLoggerSeverity), "_____ Info _____")
-			App.BaseApp.Current.GlobalLogger.[Append](sArea, CType(6, enGlobalLoggerSeverity), detailsDictionary)
+			App.BaseApp.Current.GlobalLogger.AppendLine(sArea, enGlobalLoggerSeverity.Info, "_____ Info _____")
+			App.BaseApp.Current.GlobalLogger.[Append](sArea, enGlobalLoggerSeverity.Info, detailsDictionary)
 
 			Try
 				Dim dtContent As DataTable = Me.GetBackupContent(Me.SetDevice)
-				App.BaseApp.Current.GlobalLogger.AppendLine(sArea, CType(6, enGlobalLoggerSeverity), "Backup file sets :")
-				App.BaseApp.Current.GlobalLogger.Append(sArea, CType(6, enGlobalLoggerSeverity), dtContent)
+				App.BaseApp.Current.GlobalLogger.AppendLine(sArea, enGlobalLoggerSeverity.Info, "Backup file sets :")
+				App.BaseApp.Current.GlobalLogger.Append(sArea, enGlobalLoggerSeverity.Info, dtContent)
 			Catch ex As Exception
-				App.BaseApp.Current.GlobalLogger.AppendLine(sArea, CType(6, enGlobalLoggerSeverity), "Backup file sets : empty?")
+				App.BaseApp.Current.GlobalLogger.AppendLine(sArea, enGlobalLoggerSeverity.Info, "Backup file sets : empty?")
 			Finally
 				App.BaseApp.Current.GlobalLogger.AppendLine(sArea)
 			End Try
@@ -1339,7 +1339,7 @@ Namespace Jallavik.Framework.Data.Sql
 			Dim sArea As String = "Backup;Restore"
 			If cError IsNot Nothing Then
 				If cError.Class = 0 Then
-					App.BaseApp.Current.GlobalLogger.AppendLine(sArea, CType(6, enGlobalLoggerSeverity), cError.Message)
+					App.BaseApp.Current.GlobalLogger.AppendLine(sArea, enGlobalLoggerSeverity.Info, cError.Message)
 				Else
 					Dim sErrorDisctionary As New Dictionary(Of Object, Object) From _
 					  {
@@ -1352,8 +1352,8 @@ Namespace Jallavik.Framework.Data.Sql
 					  {"Source", cError.Source},
 					  {"State", cError.State}
 					  }
-					App.BaseApp.Current.GlobalLogger.AppendLine(sArea, CType(8, enGlobalLoggerSeverity), "_____ Error _____")
-					App.BaseApp.Current.GlobalLogger.[Append](sArea, CType(8, enGlobalLoggerSeverity), sErrorDisctionary)
+					App.BaseApp.Current.GlobalLogger.AppendLine(sArea, enGlobalLoggerSeverity.Warning, "_____ Error _____")
+					App.BaseApp.Current.GlobalLogger.[Append](sArea, enGlobalLoggerSeverity.Warning, sErrorDisctionary)
 					App.BaseApp.Current.GlobalLogger.AppendLine(sArea)
 				End If
 			End If
@@ -1442,7 +1442,7 @@ Namespace Jallavik.Framework.Data.Sql
 					proFillError(sql_error)
 				Next
 			Else
-				App.BaseApp.Current.GlobalLogger.AppendLine("Backup;Restore", CType(6, enGlobalLoggerSeverity), e.Message)
+				App.BaseApp.Current.GlobalLogger.AppendLine("Backup;Restore", enGlobalLoggerSeverity.Info, e.Message)
 				App.BaseApp.Current.GlobalLogger.AppendLine("Backup;Restore")
 			End If
 		End Sub
