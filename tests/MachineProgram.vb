@@ -92,7 +92,7 @@ Namespace Jallavik.Tests
             Global.Jallavik.Framework.UI.HtmlRenderer.BaseHtmlRenderingHelper.SetCurrent(GetType(Global.Jallavik.Macchine.Core.UI.HtmlRenderer.CEMHtmlRenderingHelper))
             Assert.True(Call_("proInit"))
             ' The connection as the program's connection window saves it, which proConnect reads back.
-            app.ConnectionMan.DatabaseType = CType(900, Global.Jallavik.Framework.Data.enDBMSTypes)
+            app.ConnectionMan.DatabaseType = Global.Jallavik.Framework.Data.enDBMSTypes.SQLClient
             app.ConnectionMan.MyConnection.ConnectionString = sConnection
             app.ConnectionMan.SaveToRegistry()
             ' The data sets' table adapters read it through their settings provider.
