@@ -114,8 +114,7 @@ Namespace CrystalDecisions.CrystalReports.Engine
             Dim sExpr As String = rxField.Replace(sFormula, Function(m) "[" & m.Groups(2).Value.Trim() & "]")
             sExpr = Regex.Replace(sExpr, """([^""]*)""", Function(m) "'" & m.Groups(1).Value.Replace("'", "''") & "'")
             Try
-                Dim selected As DataRow() = dt.Select(sExpr)
-                Return selected
+                Return dt.Select(sExpr)
             Catch ex As Exception
                 c.Notes.Add(String.Format("Selection formula not applied to {0}: {1}", sTable, ex.Message))
                 Return rows

@@ -197,8 +197,7 @@ Friend Module SqlTranslator
     Public Function Parse(sql As String) As List(Of Stmt)
         Dim toks = Tokenize(sql)
         Dim i = 0
-        Dim list = ParseList(toks, i, False)
-        Return list
+        Return ParseList(toks, i, False)
     End Function
 
     Private Function ParseList(toks As List(Of Tok), ByRef i As Integer, inBlock As Boolean) As List(Of Stmt)
