@@ -95,7 +95,7 @@ Namespace Jallavik.Framework.Data
             Try
                 If iDBMSType > enDBMSTypes.None Then
                     If iDBMSType <> CurrentDBMSType Then
-                        If iDBMSType < 900 Then
+                        If iDBMSType < enDBMSTypes.SQLClient Then
                             Dim sDirectory As String = My.Application.Info.DirectoryPath
                             Dim sLibFileName As String = String.Empty
                             If Not dicLibraries.TryGetValue(iDBMSType, sLibFileName) Then
@@ -212,7 +212,7 @@ Namespace Jallavik.Framework.Data
             Dim ret As System.Collections.Generic.Dictionary(Of System.Type, System.Type) = Nothing
             If iDBMSType = enDBMSTypes.None Then
                 ret = Nothing
-            ElseIf iDBMSType < 900 Then
+            ElseIf iDBMSType < enDBMSTypes.SQLClient Then
                 ret = New System.Collections.Generic.Dictionary(Of System.Type, System.Type) From {
                         {GetType(Common.DbCommand), Nothing},
                         {GetType(Common.DbCommandBuilder), Nothing},

@@ -148,7 +148,7 @@ Namespace Jallavik.Framework.Data.Sql
     Public Overridable ReadOnly Property DefaultLocalConnection As DbConnectionStringBuilder
       Get
         ' A type of zero or less means no database is selected, so there is no builder.
-        If DatabaseType <= 0 Then Return Nothing
+        If DatabaseType <= enDBMSTypes.None Then Return Nothing
 
         Return Me.DefaultLocalConnection(DatabaseType)
       End Get
@@ -160,7 +160,7 @@ Namespace Jallavik.Framework.Data.Sql
     Public Overridable ReadOnly Property DefaultLocalConnection(iDBMSType As enDBMSTypes, sPath As String) As DbConnectionStringBuilder
       Get
         Dim bld As DbConnectionStringBuilder = Nothing
-        If iDBMSType > 0 Then
+        If iDBMSType > enDBMSTypes.None Then
           If dicDefaultLocalConnections IsNot Nothing Then
             ' Builders are built once per type and cached. sPath only counts on the first call for
             ' a type, so a later call with another path returns the builder made from the earlier
@@ -212,7 +212,7 @@ Namespace Jallavik.Framework.Data.Sql
 
     Public Overridable ReadOnly Property DefaultRemoteConnection As DbConnectionStringBuilder
       Get
-        If DatabaseType <= 0 Then Return Nothing
+        If DatabaseType <= enDBMSTypes.None Then Return Nothing
 
         Return Me.DefaultRemoteConnection(DatabaseType)
       End Get
@@ -291,7 +291,7 @@ Namespace Jallavik.Framework.Data.Sql
 
     Public ReadOnly Property MyConnection As DbConnectionStringBuilder
       Get
-        If DatabaseType > 0 Then
+        If DatabaseType > enDBMSTypes.None Then
           If bldMyConnection Is Nothing Then
             ' The builder is created empty from the factory for the current type and kept until
             ' DatabaseType changes.
@@ -664,7 +664,7 @@ Namespace Jallavik.Framework.Data.Sql
       Dim sDatabaseFilePath As String = Nothing
       Dim sFolder As String = sPath
 
-      If DatabaseType > 0 Then
+      If DatabaseType > enDBMSTypes.None Then
 
         ' The folder must already end with a separator. For example, "C:\App\" + "Shop" + "sdf"
         ' gives "C:\App\Shop.sdf".
@@ -700,7 +700,7 @@ Namespace Jallavik.Framework.Data.Sql
       Dim sFolder As String = Nothing
 
       Try
-        If DatabaseType > 0 Then
+        If DatabaseType > enDBMSTypes.None Then
 
           sFileFormat = "{0}{1}.{2}"
           sFolder = Me.DefaultDatabasePath
@@ -761,10 +761,10 @@ Namespace Jallavik.Framework.Data.Sql
       Dim iResult As DialogResult = DialogResult.None
       Try
 
-        If DatabaseType > 0 Then
+        If DatabaseType > enDBMSTypes.None Then
           ' Types below 900 pick a file through the dialog. Types from 900 up are handed to the
           ' delegate.
-          If DatabaseType < 900 Then
+          If DatabaseType < enDBMSTypes.SQLClient Then
             Dim boEnd As Boolean = True
             Dim clDataToolsFactory As DataToolsFactory = DataToolsFactory.Current(DatabaseType)
             ' The dialog reopens until a chosen file passes the connection test or the user closes
@@ -893,7 +893,7 @@ Namespace Jallavik.Framework.Data.Sql
       Dim bld As DbConnectionStringBuilder = Nothing
 
       Try
-        If iDBMSType > 0 Then
+        If iDBMSType > enDBMSTypes.None Then
 
           Dim clDataToolsFactory As DataToolsFactory = DataToolsFactory.Current(iDBMSType)
 
