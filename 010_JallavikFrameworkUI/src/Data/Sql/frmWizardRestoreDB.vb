@@ -92,7 +92,7 @@ Public Class frmWizardRestoreDB
         End Set
     End Property
 
-    Private byLastStatus As enRANUActionStatus = 0
+    Private byLastStatus As enRANUActionStatus = enRANUActionStatus.Unknown
 
     <Browsable(False)> <Localizable(False)> <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
     Public Property LastStatus() As enRANUActionStatus
