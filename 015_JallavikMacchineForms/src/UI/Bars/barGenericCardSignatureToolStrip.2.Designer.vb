@@ -1,6 +1,0 @@
-Namespace UI.Bars
-  Partial Public Class barGenericCardSignatureToolStrip
-    Inherits ToolStrip
-
-  End Class
-End Namespace
