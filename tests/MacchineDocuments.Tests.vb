@@ -13,7 +13,7 @@ Namespace Jallavik.Tests
 
         ''' <summary>
         ''' The hazard-based risk assessment (VR2) offers its card bar the default signer and role of a card, which the
-        ''' card helpers that it shares with the requirement-based one (frmDocVRVR1.8.vb) take from the VR2 document
+        ''' card helpers that it shares with the requirement-based one (frmDocVRVR1.CardHelpers.vb) take from the VR2 document
         ''' the window holds before they fall back to the current user.
         ''' </summary>
         <Fact>

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' What the two risk-assessment windows (frmDocVRVR1, frmDocVRVR2) share: the picture, signature and background-load
-''' helpers of their card fields, written once in frmDocVRVR1.8.vb, the rows they read and the members of each window
+''' helpers of their card fields, written once in frmDocVRVR1.CardHelpers.vb, the rows they read and the members of each window
 ''' that they use.
 ''' </summary>
 Public MustInherit Class frmDocVR

@@ -7,7 +7,7 @@ Imports Jallavik.Framework.UI.Menu
 Namespace UI.Bars
 ''' <summary>
 ''' Toolbar item hosting a two-row table (signature, job role), each with a text box and a "..."
-''' button (the table, its events and FirmaChanged/MansioneChanged stand in ucTecnicoMansioneToolStripItem.2.vb);
+''' button (the table, its events and FirmaChanged/MansioneChanged stand in ucTecnicoMansioneToolStripItem.Panel.vb);
 ''' this part lets a host that knows the item as an ISupportContextMenuClick receive ExecuteUICommand.
 ''' </summary>
 Partial Public Class ucTecnicoMansioneToolStripItem
