@@ -324,8 +324,8 @@ Public Class clNodoPericolo
         ' turned into a subtractive pair. For example, 1994 gives m=1, d=1, c=4, l=1, x=4, v=0,
         ' units=4, so the result is "mcmxciv". Thousands repeat "m" with no upper bound.
         Dim tot As Integer = iNumeroArabo
-        Dim iM900 As Integer = tot \ 1000
-        tot -= iM900 * 1000
+        Dim iM1000 As Integer = tot \ 1000
+        tot -= iM1000 * 1000
         '
         Dim iD500 As Integer = tot \ 500
         tot -= iD500 * 500
@@ -342,7 +342,7 @@ Public Class clNodoPericolo
         Dim iV5 As Integer = tot \ 5
         tot -= iV5 * 5
         '
-        sr = StrDup(iM900, "m")
+        sr = StrDup(iM1000, "m")
 
         If iC100 = 4 Then
             'cm

@@ -414,7 +414,7 @@ Partial Public Class frmDocCartello
 #Region " Aggiunta Nodi "
 
     Public Overloads Function AggiungiNodo(ByVal iQta As Integer, ByVal boCapitolo As Boolean, ByVal iPos As enPosizione, ByVal iTipoNumerazione As enTipoNumerazione) As Boolean
-        Dim fParendRidondntassegnazione As clNodoCartello = Nothing, fPrevSibling As clNodoCartello = Nothing
+        Dim fParent As clNodoCartello = Nothing, fPrevSibling As clNodoCartello = Nothing
         Dim iPrevInnerIndex As Integer = 0, iPrevInnerIndexCopy As Integer = 0
         Dim nNewNodo As clNodoCartello
         Dim boRet As Boolean
@@ -426,18 +426,18 @@ Partial Public Class frmDocCartello
 
         Select Case iPos
             Case enPosizione.Dentro
-                fParendRidondntassegnazione = TryCast(tvStruttura.SelectedNode, clNodoCartello)
-                If Not fParendRidondntassegnazione Is Nothing AndAlso fParendRidondntassegnazione.GetNodeCount(False) > 0 Then
-                    fPrevSibling = TryCast(fParendRidondntassegnazione.Nodes(fParendRidondntassegnazione.Nodes.Count - 1), clNodoCartello)
+                fParent = TryCast(tvStruttura.SelectedNode, clNodoCartello)
+                If Not fParent Is Nothing AndAlso fParent.GetNodeCount(False) > 0 Then
+                    fPrevSibling = TryCast(fParent.Nodes(fParent.Nodes.Count - 1), clNodoCartello)
                 End If
             Case enPosizione.Dopo
                 fPrevSibling = TryCast(tvStruttura.SelectedNode, clNodoCartello)
                 If Not fPrevSibling Is Nothing AndAlso Not fPrevSibling.Parent Is Nothing Then
-                    fParendRidondntassegnazione = fPrevSibling.Parent
+                    fParent = fPrevSibling.Parent
                     ' Inserting after the last child of a parent is handled as appending inside
                     ' that parent, so the new nodes get consecutive InnerIndex values instead of
                     ' copy numbers. A root node keeps its parent as Nothing and stays "Dopo".
-                    If fParendRidondntassegnazione.LastNode Is fPrevSibling Then
+                    If fParent.LastNode Is fPrevSibling Then
                         iPos = enPosizione.Dentro
                     End If
                 End If
@@ -452,7 +452,7 @@ Partial Public Class frmDocCartello
                         iPos = enPosizione.Dopo
                     End If
                     If Not fPrevSibling.Parent Is Nothing Then
-                        fParendRidondntassegnazione = fPrevSibling.Parent
+                        fParent = fPrevSibling.Parent
                     End If
                 End If
             Case Else
@@ -496,26 +496,26 @@ Partial Public Class frmDocCartello
 
             Select Case iPos
                 Case enPosizione.Dentro
-                    fParendRidondntassegnazione.Nodes.Add(nNewNodo)
+                    fParent.Nodes.Add(nNewNodo)
                     nNewNodo.InnerIndex = fI + iPrevInnerIndex
                 Case enPosizione.Dopo
-                    If fParendRidondntassegnazione Is Nothing Then
+                    If fParent Is Nothing Then
                         ' Each node goes at the anchor's index plus the loop counter, and the
                         ' anchor itself does not move. With the anchor at index 3 and iQta 2, the
                         ' new nodes land at 4 and 5, in order.
                         tvStruttura.Nodes.Insert(fPrevSibling.Index + fI, nNewNodo)
                     Else
-                        fParendRidondntassegnazione.Nodes.Insert(fPrevSibling.Index + fI, nNewNodo)
+                        fParent.Nodes.Insert(fPrevSibling.Index + fI, nNewNodo)
                     End If
                     nNewNodo.InnerIndex = iPrevInnerIndex
                     nNewNodo.InnerIndexCopy = fI + iPrevInnerIndexCopy
                 Case enPosizione.Prima
-                    If fParendRidondntassegnazione Is Nothing Then
+                    If fParent Is Nothing Then
                         ' The anchor's Index is read again on every pass and grows by one after
                         ' each insert, so the new nodes stay in creation order directly before it.
                         tvStruttura.Nodes.Insert(fPrevSibling.Index, nNewNodo)
                     Else
-                        fParendRidondntassegnazione.Nodes.Insert(fPrevSibling.Index, nNewNodo)
+                        fParent.Nodes.Insert(fPrevSibling.Index, nNewNodo)
                     End If
                     nNewNodo.InnerIndex = iPrevInnerIndex
                     nNewNodo.InnerIndexCopy = fI + iPrevInnerIndexCopy

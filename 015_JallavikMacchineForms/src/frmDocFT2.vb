@@ -2838,29 +2838,29 @@ Public Class frmDocFT2
                     ' A saved blob is left as it is. A new row copies its flags, type, code,
                     ' text and preview, without content, under a new GUID; the type defaults
                     ' to USR.
-                    Dim frew As cemfuDataSet.fraBLOBRow = ds.fraBLOB.NewfraBLOBRow
+                    Dim rowNewBlob As cemfuDataSet.fraBLOBRow = ds.fraBLOB.NewfraBLOBRow
                     gNewGuid = Guid.NewGuid
-                    frew.GUID = gNewGuid
-                    frew.SYS = (Not rowBlob.IsSYSNull) AndAlso rowBlob.SYS
-                    frew.Tipo = If(rowBlob.IsTipoNull, "USR", rowBlob.Tipo)
-                    frew.SetOggettoNull()
+                    rowNewBlob.GUID = gNewGuid
+                    rowNewBlob.SYS = (Not rowBlob.IsSYSNull) AndAlso rowBlob.SYS
+                    rowNewBlob.Tipo = If(rowBlob.IsTipoNull, "USR", rowBlob.Tipo)
+                    rowNewBlob.SetOggettoNull()
                     If Not rowBlob.IsCINull Then
-                        frew.CI = rowBlob.CI
+                        rowNewBlob.CI = rowBlob.CI
                     Else
-                        frew.SetCINull()
+                        rowNewBlob.SetCINull()
                     End If
                     If Not rowBlob.IsDSNull Then
-                        frew.DS = rowBlob.DS
+                        rowNewBlob.DS = rowBlob.DS
                     Else
-                        frew.SetDSNull()
+                        rowNewBlob.SetDSNull()
                     End If
                     If Not rowBlob.IsAnteprimaNull Then
-                        frew.Anteprima = rowBlob.Anteprima
+                        rowNewBlob.Anteprima = rowBlob.Anteprima
                     Else
-                        frew.SetAnteprimaNull()
+                        rowNewBlob.SetAnteprimaNull()
                     End If
-                    If frew.RowState = DataRowState.Detached Then
-                        ds.fraBLOB.AddfraBLOBRow(frew)
+                    If rowNewBlob.RowState = DataRowState.Detached Then
+                        ds.fraBLOB.AddfraBLOBRow(rowNewBlob)
                     End If
 
                 End If

@@ -377,21 +377,21 @@ Partial Public Class frmDocVRVR1
 
     Private Function priNewSchedaOrEdit(ByVal byApp As Byte) As docFTVRSchedaRow
         Dim rowScheda As docFTVRSchedaRow = Nothing
-        Dim bash As BaseNode = tvStruttura.SelectedNode
+        Dim tmpNode As BaseNode = tvStruttura.SelectedNode
         ' Chapter nodes (Tipo "CAP") cannot hold a card. Selecting one, or no node, raises event
         ' 14111 offset by iErrorCodeIncrement and returns Nothing.
-        If (bash IsNot Nothing AndAlso bash.CurrentRow IsNot Nothing AndAlso bash.CurrentRow("Tipo") <> "CAP") Then
-            rowScheda = priNewSchedaOrEdit(DirectCast(bash.CurrentRow, RequisitoRow), byApp)
+        If (tmpNode IsNot Nothing AndAlso tmpNode.CurrentRow IsNot Nothing AndAlso tmpNode.CurrentRow("Tipo") <> "CAP") Then
+            rowScheda = priNewSchedaOrEdit(DirectCast(tmpNode.CurrentRow, RequisitoRow), byApp)
             If rowScheda IsNot Nothing Then
                 ' Clearing the backing field when the same requirement is already selected means
                 ' the SelectedRequisito assignment below does not start from an equal value.
-                If ((SelectedRequisito Is bash.CurrentRow)) Then
+                If ((SelectedRequisito Is tmpNode.CurrentRow)) Then
                     rowSelectedRequisito = Nothing
                 End If
                 If ((SelectedCard Is rowScheda)) Then
                     rowSelectedCard = Nothing
                 End If
-                SelectedRequisito = DirectCast(bash.CurrentRow, RequisitoRow)
+                SelectedRequisito = DirectCast(tmpNode.CurrentRow, RequisitoRow)
             End If
         Else
             BaseApp.Current.EventMan.Generate(14111 + iErrorCodeIncrement)

@@ -321,14 +321,14 @@ Partial Public Class frmDocVRVR1
             End If
 
             If (Not Me.SelectedRow Is Nothing) AndAlso (Not Me.grdAR.CurrentRow Is Nothing) Then
-               Dim drv As DataGridViewGeneralCell = CType(Me.grdAR.Rows(Me.grdAR.CurrentRow.Index).Cells(0), DataGridViewGeneralCell)
+               Dim cfield As DataGridViewGeneralCell = CType(Me.grdAR.Rows(Me.grdAR.CurrentRow.Index).Cells(0), DataGridViewGeneralCell)
 
-               If drv.Tipo = "EDI" Then
+               If cfield.Tipo = "EDI" Then
                   Return True
                Else
-                  If String.IsNullOrEmpty(drv.Tipo) Then
-                     Dim g3 As Guid = drv.GUID
-                     Dim rowField As cemfuDataSet.docFTVRSchedaARCampoRow = CType(Me.ConsumerDataSource, cemfuDataSet).docFTVRSchedaARCampo.FindByGUID(g3)
+                  If String.IsNullOrEmpty(cfield.Tipo) Then
+                     Dim guidValue As Guid = cfield.GUID
+                     Dim rowField As cemfuDataSet.docFTVRSchedaARCampoRow = CType(Me.ConsumerDataSource, cemfuDataSet).docFTVRSchedaARCampo.FindByGUID(guidValue)
 
                      If (Not rowField Is Nothing) AndAlso (Not rowField.IsTipoNull) AndAlso (rowField.Tipo = "EDI") Then
                         Return True

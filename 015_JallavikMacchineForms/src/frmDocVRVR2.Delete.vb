@@ -137,11 +137,11 @@ Partial Public Class frmDocVRVR2
 				' whose NodoSX and NodoDX lie inside its own pair. Sorting by NodoSX
 				' descending deletes children before their parent. A null NodoSX or NodoDX
 				' counts as 0.
-				Dim cici = ds.norPericolo.Select(String.Format(" NodoSX >= {0} AND NodoDX <= {1} ", NodoSx, NodoDx), " NodoSX DESC ")
-				If cici IsNot Nothing AndAlso cici.Length > 0 Then
+				Dim rowsDaEliminare = ds.norPericolo.Select(String.Format(" NodoSX >= {0} AND NodoDX <= {1} ", NodoSx, NodoDx), " NodoSX DESC ")
+				If rowsDaEliminare IsNot Nothing AndAlso rowsDaEliminare.Length > 0 Then
 
 					Dim NodiEliminati As Integer = 0
-					For Each pericolo As cemfuDataSet.norPericoloRow In cici
+					For Each pericolo As cemfuDataSet.norPericoloRow In rowsDaEliminare
 						If pericolo.RowState <> DataRowState.Deleted Then
 							'TODELETE
 							If Not priDelPericolo(pericolo) Then Exit For
@@ -154,14 +154,14 @@ Partial Public Class frmDocVRVR2
 						Dim strWhere As String = String.Format(" NodoDX > {0} OR NodoSX > {1} ", pos, pos)
 						' Select skips rows already marked Deleted, so only the surviving rows
 						' are renumbered.
-						Dim ciciAGGIORNARE = ds.norPericolo.Select(strWhere, " NodoSX ASC ")
-						If ciciAGGIORNARE IsNot Nothing AndAlso ciciAGGIORNARE.Length > 0 Then
+						Dim rowsDaAggiornare = ds.norPericolo.Select(strWhere, " NodoSX ASC ")
+						If rowsDaAggiornare IsNot Nothing AndAlso rowsDaAggiornare.Length > 0 Then
 							' Each removed node frees two numbers. For example, deleting a
 							' subtree with NodoSX 3 and NodoDX 8 removes three nodes, so shift
 							' is 6 and pos is 2. An ancestor with NodoSX 1 and NodoDX 10 then
 							' gets NodoDX 4.
 							Dim shift As Integer = NodiEliminati * 2
-							For Each pericolo As cemfuDataSet.norPericoloRow In ciciAGGIORNARE
+							For Each pericolo As cemfuDataSet.norPericoloRow In rowsDaAggiornare
 								If pericolo.RowState <> DataRowState.Deleted Then
 									' Ancestors only have NodoDX above pos, so only their
 									' right value moves. Rows further right have both values
@@ -436,12 +436,12 @@ Partial Public Class frmDocVRVR2
 
 	Private Function priDeleteRelARCampoRequisito() As Integer
 		Dim rtn As Integer = 0
-		Dim ard As Integer = 0
+		Dim iKept As Integer = 0
 		Try
 			Dim lisDelete As List(Of cemfuDataSet.relARCampoRequisitoRow) = Nothing
 			Dim ds As cemfuDataSet = Me.ConsumerDataSource
 			Dim tbl = ds.relARCampoRequisito
-			Dim checkLock As Integer = 0
+			Dim iToDelete As Integer = 0
 			Dim blnOk = False
 			If tbl.Rows.Count > 0 Then
 
@@ -457,46 +457,46 @@ Partial Public Class frmDocVRVR2
 									lisDelete.Add(joinRow)
 								End If
 							Else
-								ard += 1
+								iKept += 1
 							End If
 						Else
-							ard += 1
+							iKept += 1
 						End If
 					End If
 				Next
 
 			End If
 
-			' checkLock holds the number of links that will be deleted, those whose field's
-			' Stato starts with "RW". ard counts the links that are kept, because their field
+			' iToDelete holds the number of links that will be deleted, those whose field's
+			' Stato starts with "RW". iKept counts the links that are kept, because their field
 			' is not "RW" or cannot be found.
-			checkLock = If(lisDelete Is Nothing, 0, lisDelete.Count)
+			iToDelete = If(lisDelete Is Nothing, 0, lisDelete.Count)
 
 			' The prompt is chosen from the pair of counts. Nothing is deleted unless the user
 			' answers Yes.
-			If checkLock = 0 AndAlso ard = 0 Then
+			If iToDelete = 0 AndAlso iKept = 0 Then
 				'locked
 				blnOk = BaseApp.Current.EventMan.Generate(15460, CI)
-			ElseIf checkLock = 0 AndAlso ard = 1 Then
+			ElseIf iToDelete = 0 AndAlso iKept = 1 Then
 				'SINGOLO Requisito
 				blnOk = BaseApp.Current.EventMan.Generate(15461, CI)
-			ElseIf checkLock = 0 AndAlso ard > 1 Then
+			ElseIf iToDelete = 0 AndAlso iKept > 1 Then
 				'Requisito Plurale...
-				blnOk = BaseApp.Current.EventMan.Generate(15469, CI, ard.ToString)
-			ElseIf checkLock = 1 AndAlso ard = 0 Then
+				blnOk = BaseApp.Current.EventMan.Generate(15469, CI, iKept.ToString)
+			ElseIf iToDelete = 1 AndAlso iKept = 0 Then
 				'MULTIREQUISITO AGGREGABILE
 				blnOk = BaseApp.Current.EventMan.Generate(15471, CI)
-			ElseIf checkLock = 1 AndAlso ard = 1 Then
+			ElseIf iToDelete = 1 AndAlso iKept = 1 Then
 				'MULTIREQUISITO AGGREGABILE
 				blnOk = BaseApp.Current.EventMan.Generate(15472, CI)
-			ElseIf checkLock = 1 AndAlso ard > 1 Then
+			ElseIf iToDelete = 1 AndAlso iKept > 1 Then
 				'MULTIREQUISITO AGGREGABILE
-				blnOk = BaseApp.Current.EventMan.Generate(15479, CI, (checkLock + ard).ToString)
-			ElseIf ard = 0 Then
-				blnOk = BaseApp.Current.EventMan.Generate(15489, checkLock.ToString, CI)
+				blnOk = BaseApp.Current.EventMan.Generate(15479, CI, (iToDelete + iKept).ToString)
+			ElseIf iKept = 0 Then
+				blnOk = BaseApp.Current.EventMan.Generate(15489, iToDelete.ToString, CI)
 			Else
 				'MULTIREQUISITO AGGREGABILE
-				blnOk = BaseApp.Current.EventMan.Generate(15481, CI, (checkLock + ard).ToString, ard.ToString, checkLock.ToString)
+				blnOk = BaseApp.Current.EventMan.Generate(15481, CI, (iToDelete + iKept).ToString, iKept.ToString, iToDelete.ToString)
 			End If
 
 			If blnOk Then

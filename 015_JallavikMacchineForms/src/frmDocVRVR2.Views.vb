@@ -642,11 +642,11 @@ Partial Public Class frmDocVRVR2
             Dim rowsrelVRSchedaPericolo() As cemfuDataSet.relVRSchedaPericoloRow = rowPericolo.GetrelVRSchedaPericoloRows
             If rowsrelVRSchedaPericolo IsNot Nothing AndAlso rowsrelVRSchedaPericolo.Length > 0 Then
 
-                Dim listen As List(Of cemfuDataSet.docFTVRSchedaRow) = Nothing
-                Dim listear As List(Of cemfuDataSet.docFTVRSchedaARRow) = Nothing
+                Dim lSchede As List(Of cemfuDataSet.docFTVRSchedaRow) = Nothing
+                Dim lSchedeAR As List(Of cemfuDataSet.docFTVRSchedaARRow) = Nothing
 
-                Dim toArrayen() As cemfuDataSet.docFTVRSchedaRow = Nothing
-                Dim toArrayear() As cemfuDataSet.docFTVRSchedaARRow = Nothing
+                Dim aSchede() As cemfuDataSet.docFTVRSchedaRow = Nothing
+                Dim aSchedeAR() As cemfuDataSet.docFTVRSchedaARRow = Nothing
 
                 For Each rowrelVRSchedaPericolo As cemfuDataSet.relVRSchedaPericoloRow In rowsrelVRSchedaPericolo
 
@@ -654,21 +654,21 @@ Partial Public Class frmDocVRVR2
 
                     If rowScheda IsNot Nothing Then
 
-                        If listen Is Nothing Then
-                            listen = New List(Of cemfuDataSet.docFTVRSchedaRow) From {rowScheda}
+                        If lSchede Is Nothing Then
+                            lSchede = New List(Of cemfuDataSet.docFTVRSchedaRow) From {rowScheda}
                         Else
-                            listen.Add(rowScheda)
+                            lSchede.Add(rowScheda)
                         End If
 
                         Dim rowsSchedaAR() As cemfuDataSet.docFTVRSchedaARRow = rowScheda.GetdocFTVRSchedaARRows
                         If rowsSchedaAR IsNot Nothing AndAlso rowsSchedaAR.Length > 0 Then
 
-                            If listear Is Nothing Then
+                            If lSchedeAR Is Nothing Then
                                 ' AR rows are gathered in link order across all cards of the
                                 ' hazard.
-                                listear = New List(Of cemfuDataSet.docFTVRSchedaARRow)(rowsSchedaAR)
+                                lSchedeAR = New List(Of cemfuDataSet.docFTVRSchedaARRow)(rowsSchedaAR)
                             Else
-                                listear.AddRange(rowsSchedaAR)
+                                lSchedeAR.AddRange(rowsSchedaAR)
                             End If
 
                         End If
@@ -676,23 +676,23 @@ Partial Public Class frmDocVRVR2
 
                 Next rowrelVRSchedaPericolo
 
-                toArrayen = If(listen Is Nothing, Nothing, listen.ToArray)
-                toArrayear = If(listear Is Nothing, Nothing, listear.ToArray)
+                aSchede = If(lSchede Is Nothing, Nothing, lSchede.ToArray)
+                aSchedeAR = If(lSchedeAR Is Nothing, Nothing, lSchedeAR.ToArray)
 
                 ' Only in BACKGROUND mode, when cards exist but none of their AR rows are in
                 ' the dataset, are the AR rows loaded here under a wait cursor.
-                If Me.SyncMode = "BACKGROUND" AndAlso toArrayear Is Nothing AndAlso toArrayen IsNot Nothing Then
+                If Me.SyncMode = "BACKGROUND" AndAlso aSchedeAR Is Nothing AndAlso aSchede IsNot Nothing Then
 
                     ' In Background lavora senza progress
                     Using oWait = New clWaitCursor
 
-                        toArrayear = Me.priLoadRequisitoSchedeAR(toArrayen)
+                        aSchedeAR = Me.priLoadRequisitoSchedeAR(aSchede)
 
                     End Using
 
                 End If
 
-                rowsRes = New Tuple(Of cemfuDataSet.relVRSchedaPericoloRow(), cemfuDataSet.docFTVRSchedaRow(), cemfuDataSet.docFTVRSchedaARRow())(rowsrelVRSchedaPericolo, toArrayen, toArrayear)
+                rowsRes = New Tuple(Of cemfuDataSet.relVRSchedaPericoloRow(), cemfuDataSet.docFTVRSchedaRow(), cemfuDataSet.docFTVRSchedaARRow())(rowsrelVRSchedaPericolo, aSchede, aSchedeAR)
 
             ElseIf boLoadFromDB Then
 

@@ -81,7 +81,7 @@ Partial Public Class frmToolVREditing
 
     Public Function ShowItem(ByVal objItem As Object) As Boolean _
           Implements IWinManagerToolWindow.ShowItem
-        Dim obo As Boolean
+        Dim boRet As Boolean
 
         'Selezione della sezione
         Dim iSezione As Integer = If(
@@ -104,7 +104,7 @@ Partial Public Class frmToolVREditing
         Activate()
         Me.Select()
 
-        Return obo
+        Return boRet
     End Function
 
     ''' <summary>
