@@ -212,7 +212,7 @@ Partial Public Class frmToolVREditing
                     If String.IsNullOrEmpty(mReturn) Then
                         mReturn = sVoce
                     Else
-                        mReturn &= "; " & sVoce
+                        mReturn &= USERCONDS_SEP & sVoce
                     End If
                 End If
             Next

@@ -503,8 +503,8 @@ Partial Public Class frmToolVREditing
                         ' Conditions are stored as one string separated by "; ". For example,
                         ' "A; B" gives A and B, and a single value with no separator is added
                         ' as is.
-                        If lCondizioni.Length > 0 AndAlso lCondizioni.Contains("; ") Then
-                            Me.lisCondVR.AddRange(lCondizioni.Split(New String() {"; "}, StringSplitOptions.RemoveEmptyEntries))
+                        If lCondizioni.Length > 0 AndAlso lCondizioni.Contains(USERCONDS_SEP) Then
+                            Me.lisCondVR.AddRange(lCondizioni.Split(New String() {USERCONDS_SEP}, StringSplitOptions.RemoveEmptyEntries))
                         ElseIf Not String.IsNullOrEmpty(lCondizioni) Then
                             Me.lisCondVR.Add(lCondizioni)
                         End If
