@@ -138,7 +138,7 @@ Partial Public Class frmDocMC
             sText = Me.CI & " (" & BaseApp.GetString("Targa") & ")"
             Me.ToolTipText = Me.CI & " (" & BaseApp.GetString("Targa di Marcatura CE") & ")"
         End If
-        CType(Me, Form).Text = sText
+        Me.Text = sText
         TabText = sText
     End Sub
 

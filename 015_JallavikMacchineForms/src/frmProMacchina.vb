@@ -1353,7 +1353,7 @@ Partial Public Class frmProMacchina
                 Dim msg As New frmMsgBoxExtraInfoHtml
                 msg.BaseStylesheet = absPreviewHTML(Of DataRow).DefaultStyleSheet
                 msg.Info = sRetVal
-                msg.ShowDialog(CType(Me, IWin32Window))
+                msg.ShowDialog(Me)
             End If
         Catch ex As Exception
             BaseApp.Current.GlobalLogger.Append(ex)
