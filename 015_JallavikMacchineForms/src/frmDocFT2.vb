@@ -1720,10 +1720,10 @@ Public Class frmDocFT2
     <Obsolete("Funzione deprecatata che sara' rimossa in futuro")> _
     Private Sub priSetDS(ByRef ds2 As cemfuDataSet, ByRef nNodo As clNodoFT, ByRef iSX As Integer)
         Dim boNuoviRecord As Boolean = False
-        Dim fysFT As cemfuDataSet.FascicoloTecnicoDataTable = ds2.FascicoloTecnico
-        Dim frFT As cemfuDataSet.FascicoloTecnicoRow = fysFT.FindByGUID(nNodo.GUID)
+        Dim ftTable As cemfuDataSet.FascicoloTecnicoDataTable = ds2.FascicoloTecnico
+        Dim frFT As cemfuDataSet.FascicoloTecnicoRow = ftTable.FindByGUID(nNodo.GUID)
         If frFT Is Nothing Then
-            frFT = fysFT.NewFascicoloTecnicoRow
+            frFT = ftTable.NewFascicoloTecnicoRow
             frFT.GUID = nNodo.GUID
             frFT.GUIDP_Macchina = Parameters.ObjectGUID
             If Not String.IsNullOrEmpty(nNodo.DS) Then
@@ -1783,7 +1783,7 @@ Public Class frmDocFT2
         ' A new row is added only after its children are processed and both NodoSX and NodoDX
         ' are set.
         If boNuoviRecord Then
-            fysFT.AddFascicoloTecnicoRow(frFT)
+            ftTable.AddFascicoloTecnicoRow(frFT)
         End If
     End Sub
 
@@ -1924,14 +1924,14 @@ Public Class frmDocFT2
 
             If Not e.Node Is Nothing Then
                 Dim nNodo As clNodoFT = DirectCast(e.Node, clNodoFT)
-                Dim fysFT As cemfuDataSet.FascicoloTecnicoDataTable = _
+                Dim ftTable As cemfuDataSet.FascicoloTecnicoDataTable = _
                     DirectCast(Me.ConsumerDataSource, cemfuDataSet).FascicoloTecnico
-                Dim frFT As cemfuDataSet.FascicoloTecnicoRow = fysFT.FindByGUID(nNodo.GUID)
+                Dim frFT As cemfuDataSet.FascicoloTecnicoRow = ftTable.FindByGUID(nNodo.GUID)
                 ' Nodes added in the tree, whether new entries or templates, have no row until
                 ' they are first selected. The row is created here, and priSetDS creates the
                 ' remaining ones before saving.
                 If frFT Is Nothing Then
-                    frFT = fysFT.NewFascicoloTecnicoRow
+                    frFT = ftTable.NewFascicoloTecnicoRow
                     frFT.GUID = nNodo.GUID
                     frFT.GUIDP_Macchina = Parameters.ObjectGUID
                     frFT.Tipo = nNodo.GroupName
@@ -1963,7 +1963,7 @@ Public Class frmDocFT2
                         frFT.Localizzazione = BaseApp.Localisation.ToUpperInvariant
                     End If
 
-                    fysFT.AddFascicoloTecnicoRow(frFT)
+                    ftTable.AddFascicoloTecnicoRow(frFT)
                 End If
 
                 ' verifico se nodo è documento di sistema
