@@ -41,7 +41,7 @@ Namespace Base
 
         ''' <summary>
         ''' Builds the class attribute in a fixed order: "btn", then the option class, then the size
-        ''' class, then any caller classes. For example, enBsButtonSizes.sm_small with sClass
+        ''' class, then "active" when boActive is set, then any caller classes. For example, enBsButtonSizes.sm_small with sClass
         ''' "pull-right" and an option value of 0 gives "btn btn-sm pull-right".
         ''' </summary>
         Public Shared Function GetClassName(ByVal byOptions As enBsButtonOptions, ByVal bySize As enBsButtonSizes, ByVal boActive As Boolean, ByVal sClass As String) As String
@@ -74,6 +74,10 @@ Namespace Base
                         sbClass.Append(" btn-lg")
                 End Select
 
+            End If
+
+            If boActive Then
+                sbClass.Append(" active")
             End If
 
             ' Null and empty are treated alike and append nothing. Any other text, including
