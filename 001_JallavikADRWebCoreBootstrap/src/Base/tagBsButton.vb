@@ -43,7 +43,7 @@ Public Class tagBsButton
 
     ''' <summary>
     ''' Builds the space-separated class list in a fixed order: "btn", then the option name, then
-    ''' the size class, then sClass. Every result starts with "btn", whatever the other inputs are.
+    ''' the size class, then "active" when boActive is set, then sClass. Every result starts with "btn", whatever the other inputs are.
     ''' </summary>
     Public Shared Function GetClassName(byOptions As Enums.enBsButtonOptions, bySize As Enums.enBsButtonSizes, boActive As Boolean, sClass As String) As String
         Const _STR_button As String = "btn"
@@ -68,6 +68,9 @@ Public Class tagBsButton
                 Case Enums.enBsButtonSizes.lg_large
                     oClass.Append(" btn-lg")
             End Select
+        End If
+        If boActive Then
+            oClass.Append(" active")
         End If
         ' sClass is appended as given and is not trimmed, so any surrounding spaces in it reach
         ' the output.
