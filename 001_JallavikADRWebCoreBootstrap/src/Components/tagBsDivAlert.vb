@@ -62,6 +62,7 @@ Namespace Components
                           $"alert {byOptionNEW.ToString.Replace("_"c, "-"c)} {sClassNEW.Trim}".TrimEnd),
                        sIDNEW, sStyleNEW,
                        absTagGlobalAttributes.AttributeMixer(cAttributesNEW, New clNavajoTagAttribute() {New clNavajoTagAttribute("role", "alert")}))
+            byOption = byOptionNEW
         End Sub
     End Class
 End Namespace
