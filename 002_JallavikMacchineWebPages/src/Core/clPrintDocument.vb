@@ -400,7 +400,7 @@ Public Class clPrintDocumentCollection
     ''' Restituisce un iteratore sugli elementi contenuti nella collezione corrente
     ''' </summary>
     Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-        Return If(Me.dicInternal IsNot Nothing, Me.dicInternal.Values.GetEnumerator(), Nothing)
+        Return Me.GetEnumerator()
     End Function
     ''' <summary>
     ''' Lista interna contenente l'insieme di Documenti da stampare
