@@ -1247,7 +1247,7 @@ Namespace Core
 
             'Validazioni
             If (cPrintReportQueueOwner.PrintReportQueue.Count = 0 AndAlso cPrintReportQueueOwner.CurrentState = enPrintReportState.Running AndAlso cPrintReportQueueOwner.CurrentOperation.HasFlag(enPrintReportOperations.Export)) Then
-                If (cPrintReportQueueOwner.CurrentOperation.HasFlag(enPrintReportOperations.Export) AndAlso TypeOf (cPrintReportQueueOwner) Is clPrintMachinery) Then
+                If (cPrintReportQueueOwner.CurrentOperation.HasFlag(enPrintReportOperations.Export) AndAlso TypeOf (cPrintReportQueueOwner) Is clPrintMachinery AndAlso Not String.IsNullOrEmpty(CType(cPrintReportQueueOwner, clPrintMachinery).ExportFileName)) Then
                     Dim cMac As clPrintMachinery = CType(cPrintReportQueueOwner, clPrintMachinery)
                     If (Not String.IsNullOrEmpty(cMac.ExportFileName)) Then
                         ' For a machinery with a target file, its documents are queued again with
