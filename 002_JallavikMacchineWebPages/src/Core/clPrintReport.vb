@@ -308,13 +308,13 @@ Public Class clPrintReportCollection
     End Property
     Private iCountLimit As Integer
     ''' <summary>
-    ''' Restituisce un valore true se è impostata una quantità massima di elementi
+    ''' Restituisce un valore true se la quantità massima di elementi è nulla o negativa
     ''' </summary>
     Public Overridable ReadOnly Property IsReadOnly As Boolean Implements ICollection(Of clPrintReport).IsReadOnly
         Get
-            ' True whenever a positive limit is set; the constructor sets Integer.MaxValue, so a
-            ' new collection reports True.
-            Return CountLimit > 0
+            ' True only when the limit is zero or negative; the constructor sets Integer.MaxValue, so a
+            ' new collection reports False.
+            Return CountLimit <= 0
         End Get
     End Property
     ''' <summary>
@@ -333,8 +333,8 @@ Public Class clPrintReportCollection
             Return result
         End Get
         Set(value As clPrintReport)
-            ' Writes only when IsReadOnly is False, that is when CountLimit is zero or negative,
-            ' while the Add methods accept items only below a positive CountLimit.
+            ' Writes only when IsReadOnly is False, that is when CountLimit is positive, as the
+            ' Add methods do.
             If Not Me.IsReadOnly Then
                 If Me.dicInternal Is Nothing Then
                     If value IsNot Nothing Then
@@ -404,6 +404,7 @@ Public Class clPrintReportCollection
                 Exit For
             Next item
             Me.dicInternal.Remove(oldest.Key)
+            Me.dicInternal = New Dictionary(Of Guid, clPrintReport)(Me.dicInternal)
         End If
         'aggiunge il nuovo elemento
         Me.Add(row)
@@ -495,7 +496,7 @@ Public Class clPrintReportCollection
     ''' Restituisce un iteratore sugli elementi contenuti nella collezione corrente
     ''' </summary>
     Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-        Return If(Me.dicInternal IsNot Nothing, Me.dicInternal.Values.GetEnumerator(), Nothing)
+        Return Me.GetEnumerator()
     End Function
     ''' <summary>
     ''' Lista interna contenente l'insieme di report da inviare in stampa
