@@ -32,13 +32,20 @@ Namespace Gentelella.Base
                         If tagHHeader Is Nothing Then
                             tagHHeader = New tagH(3)
                             tagHHeader.Tags.Append(sHeader, enStringContent.Text)
+                            If Not String.IsNullOrEmpty(sSmall) Then
+                                tagFSmall = New tagF(enFStyle.Small)
+                                tagFSmall.Tags.Append(sSmall, enStringContent.Text)
+                                tagHHeader.Tags.Add(tagFSmall)
+                            End If
                             TitleLeft.Tags.Add(tagHHeader)
 
                         Else
                             ' Index 0 is the header text, because proInit and the branch above
-                            ' always append the text before any small tag.
+                            ' always append the text before any small tag, which is put back after it.
                             tagHHeader.Tags.RemoveAt(0)
+                            If tagFSmall IsNot Nothing Then tagHHeader.Tags.Remove(tagFSmall)
                             tagHHeader.Tags.Append(sHeader, enStringContent.Text)
+                            If tagFSmall IsNot Nothing Then tagHHeader.Tags.Add(tagFSmall)
 
                         End If
 
@@ -48,6 +55,8 @@ Namespace Gentelella.Base
                         If tagHHeader IsNot Nothing AndAlso tagDivTitleLeft IsNot Nothing Then
                             TitleLeft.Tags.Remove(tagHHeader)
                             tagHHeader = Nothing
+                            tagFSmall = Nothing
+                            sSmall = String.Empty
 
                         End If
 
