@@ -28,13 +28,23 @@ Namespace Gentelella.Base
                         tagHHeader = New Navajo.Base.tagH(3)
                         tagHHeader.Tags.Append(sHeader)
 
+                        If Not String.IsNullOrEmpty(sSmall) Then
+                            tagFSmall = New Navajo.Base.tagF(Navajo.Core.Enums.enFStyle.Small)
+                            tagFSmall.Tags.Append(sSmall)
+
+                            tagHHeader.Tags.Add(tagFSmall)
+
+                        End If
+
                         TitleLeft.Tags.Add(tagHHeader)
 
                     Else
-                        ' The header text is the h3's first child. Only that child is replaced, so
-                        ' a small tag already inside the h3 stays there.
+                        ' The header text is the h3's first child. That child is replaced, and a
+                        ' small tag already inside the h3 is put back after it.
                         tagHHeader.Tags.RemoveAt(0)
+                        If tagFSmall IsNot Nothing Then tagHHeader.Tags.Remove(tagFSmall)
                         tagHHeader.Tags.Append(sHeader)
+                        If tagFSmall IsNot Nothing Then tagHHeader.Tags.Add(tagFSmall)
 
                     End If
 
@@ -43,6 +53,7 @@ Namespace Gentelella.Base
                         TitleLeft.Tags.Remove(tagHHeader)
 
                         tagHHeader = Nothing
+                        tagFSmall = Nothing
 
                     End If
 
