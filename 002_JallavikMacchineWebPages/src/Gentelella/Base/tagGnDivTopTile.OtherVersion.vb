@@ -335,6 +335,9 @@ Namespace Gentelella.Base
 
             Dim sCount As String = OnValueProviding()
 
+            If tagDivTileStats IsNot Nothing Then Me.Tags.Remove(tagDivTileStats)
+            tagDivIcon = Nothing : tagFIcon = Nothing : tagDivCount = Nothing : tagHHeader = Nothing : tagPSmall = Nothing
+
             tagDivTileStats = New tagDiv("tile-stats")
 
             'Icona
@@ -430,6 +433,9 @@ Namespace Gentelella.Base
             Catch ex As Exception
                 ' On failure nothing is reported, so listeners keep their previous value.
                 sCount = "0"
+
+                'Scrivo il Log
+                App.Current.GlobalLogger.Append(ex)
 
             End Try
 
