@@ -32,11 +32,15 @@ Namespace Gentelella.Base
                         If tagHHeader Is Nothing Then
                             tagHHeader = New tagH(2)
                             tagHHeader.Tags.Append(sHeader, enStringContent.Text)
-                            XTitle.Tags.Add(tagHHeader)
+                            XTitle.Tags.Insert(0, tagHHeader)
 
                         Else
                             tagHHeader.Tags.RemoveAt(0)
                             tagHHeader.Tags.Append(sHeader, enStringContent.Text)
+                            If tagFSmall IsNot Nothing Then
+                                tagHHeader.Tags.Remove(tagFSmall)
+                                tagHHeader.Tags.Add(tagFSmall)
+                            End If
 
                         End If
 
@@ -46,6 +50,8 @@ Namespace Gentelella.Base
                         If tagHHeader IsNot Nothing AndAlso tagDivXTitle IsNot Nothing Then
                             XTitle.Tags.Remove(tagHHeader)
                             tagHHeader = Nothing
+                            tagFSmall = Nothing
+                            sSmall = Nothing
 
                         End If
                     End If
