@@ -35,13 +35,26 @@ Namespace Gentelella.Base
 
                         tagHHeader.Tags.Append(sHeader)
 
-                        XTitle.Tags.Add(tagHHeader)
+                        If Not String.IsNullOrEmpty(sSmall) Then
+                            tagFSmall = If(String.IsNullOrEmpty(PanelID),
+                                New Navajo.Base.tagF(Navajo.Core.Enums.enFStyle.Small),
+                                New Navajo.Base.tagF(Navajo.Core.Enums.enFStyle.Small, String.Empty, PanelID & "-small"))
+
+                            tagFSmall.Tags.Append(sSmall)
+
+                            tagHHeader.Tags.Add(tagFSmall)
+
+                        End If
+
+                        XTitle.Tags.Insert(0, tagHHeader)
 
                     Else
                         ' The header text is the h2's first child. Only that child is replaced, so
-                        ' a small tag already inside the h2 stays there.
+                        ' a small tag already inside the h2 stays there, after the text.
                         tagHHeader.Tags.RemoveAt(0)
+                        If tagFSmall IsNot Nothing Then tagHHeader.Tags.Remove(tagFSmall)
                         tagHHeader.Tags.Append(sHeader)
+                        If tagFSmall IsNot Nothing Then tagHHeader.Tags.Add(tagFSmall)
 
                     End If
 
@@ -50,6 +63,7 @@ Namespace Gentelella.Base
                         XTitle.Tags.Remove(tagHHeader)
 
                         tagHHeader = Nothing
+                        tagFSmall = Nothing
 
                     End If
 
@@ -188,7 +202,7 @@ Namespace Gentelella.Base
             End If
 
             ' The clearfix follows the header. A header added later through the Header setter goes
-            ' after it.
+            ' before it.
             tagDivXTitle.Tags.Append("<div class=""clearfix""></div>", Navajo.Core.Enums.enStringContent.Clean)
 
             ' The title is added before the content div is created, so the title renders first.
