@@ -36,8 +36,8 @@ Namespace Gentelella.Core
         Public Overrides Function ToString() As String
             Dim sbResult As New StringBuilder("{ ")
             ' Single quotes are removed because the title sits inside a single-quoted JavaScript
-            ' string; "L'officina" becomes "Lofficina".
-            sbResult.AppendFormat("title: '{0}'", Me.Title.Replace("'", String.Empty))
+            ' string; "L'officina" becomes "Lofficina". Backslashes and line breaks are escaped.
+            sbResult.AppendFormat("title: '{0}'", Me.Title.Replace("\", "\\").Replace("'", String.Empty).Replace(vbCr, "\r").Replace(vbLf, "\n"))
             ' JavaScript Date months run from 0 to 11, so month 3 is written as 2. Timed events
             ' keep only hour and minute; seconds are dropped and allDay is omitted.
             If Me.AllDay Then
