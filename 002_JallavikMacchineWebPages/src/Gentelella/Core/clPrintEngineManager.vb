@@ -258,11 +258,14 @@ Namespace Gentelella.Core
                                        End Function) _
                                 .OrderBy(Function(rowFT)
                                              ' The machinery grouping below depends on this sort.
-                                             ' Each machine's rows stay adjacent only as long as
-                                             ' machines have distinct CI values. A null CI sorts
+                                             ' Each machine's rows stay adjacent: machines with the
+                                             ' same CI value are then ordered by GUID. A null CI sorts
                                              ' as an empty string, ahead of the others.
                                              Return If(rowFT.MacchinaRow.IsCINull, String.Empty, rowFT.MacchinaRow.CI)
                                          End Function) _
+                                .ThenBy(Function(rowFT)
+                                            Return rowFT.MacchinaRow.GUID
+                                        End Function) _
                                 .ThenBy(Function(rowFT)
                                             Return If(rowFT.IsNodoSXNull, 0, rowFT.NodoSX)
                                         End Function) _
@@ -461,6 +464,7 @@ Namespace Gentelella.Core
                                 End If
 
                                 ' Coda
+                                If cSelection.PrintReportQueue IsNot Nothing Then
                                 For Each cQueueItem As clPrintReport In cSelection.PrintReportQueue
                                     If Me.proGenerateQueueTableRowSingle(cTElement,
                                                                          cQueueItem,
@@ -469,6 +473,7 @@ Namespace Gentelella.Core
                                         iReturnValue += 1
                                     End If
                                 Next
+                                End If
 
                             End Using
 
