@@ -682,7 +682,7 @@ Public Class clSearchEngineManager
                                 buttonApri.Tags.Append(BaseApp.GetString("Apri"), 0)
                             End Using
                             cColButtons.Tags.AppendLine()
-                            Using proGetSearchActionButton(cParentTag, cSearchEngine, 16)
+                            Using proGetSearchActionButton(cColButtons, cSearchEngine, 16)
                             End Using
                         End Using
 
