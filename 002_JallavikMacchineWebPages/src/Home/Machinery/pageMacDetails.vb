@@ -44,6 +44,7 @@ Namespace Home.Machinery
     Public Overrides Function Sync() As Boolean
       If (MyBase.Sync()) Then
         '-- Button Events --
+        RemoveHandler Me.GeneratingContent, AddressOf pageMacDetails_GeneratingContent
         AddHandler Me.GeneratingContent, AddressOf pageMacDetails_GeneratingContent
 
         '-- Fill Schedda di Riferimento --
