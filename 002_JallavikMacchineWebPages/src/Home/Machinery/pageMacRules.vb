@@ -105,10 +105,11 @@ Namespace Home.Machinery
       With (Me)
 
         '''Apre
-        If (New Macchine.Core.frmToolNorme With {.DataSource = Me.DataSource _
+        Using frmNorme As New Macchine.Core.frmToolNorme With {.DataSource = Me.DataSource _
             , .MacchinaGUID = Me.Guid _
             , .flDiscardChanges = False
-          }).ShowDialog = Windows.Forms.DialogResult.OK Then
+          }
+        If frmNorme.ShowDialog = Windows.Forms.DialogResult.OK Then
 
           '''Manda il nuovo valore alla tabella
           .UpdateItem()
@@ -117,6 +118,7 @@ Namespace Home.Machinery
           .Parent.ReloadCurrentPage()
 
         End If 'ShowDialog = Windows.Forms.DialogResult.OK
+        End Using 'frmNorme
 
       End With
 
@@ -397,7 +399,7 @@ Namespace Home.Machinery
               Dim cNewGroup As String = If(tNormaRel.IsAreaNull, String.Empty, tNormaRel.Area)
 
               '''Se sono usciti dal gruppo
-              If Not cNewGroup = cActualGroup Then
+              If tTElement Is Nothing OrElse Not cNewGroup = cActualGroup Then
 
                 '''E' la fine del gruppo attualmente aperto?
                 If tTElement IsNot Nothing Then
