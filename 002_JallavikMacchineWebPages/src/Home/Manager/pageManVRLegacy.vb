@@ -431,7 +431,7 @@ SELECT  COUNT ([dbo].[FascicoloTecnico].[GUID])
                     ' The query string and fragment are removed on the client, so CURRENT_URL
                     ' holds only the path. The Replace above matches only the exact lowercase
                     ' "/vrlegacy.html".
-                    _script.Tags.Append(String.Format("var CURRENT_URL = '{0}'.split('#')[0].split('?')[0];", _CurrentURL))
+                    _script.Tags.Append(String.Format("var CURRENT_URL = '{0}'.split('#')[0].split('?')[0];", System.Web.HttpUtility.JavaScriptStringEncode(_CurrentURL)))
                 End Using
                 '***
                 bRet = True
