@@ -99,7 +99,7 @@ Namespace Home.Search
                 sbCode.AppendLine("} else {")
                 sbCode.AppendFormat("modal.find(""#confirmActionModalPrompt"").text(""{0} '"" + sQuery + ""'?"")", BaseApp.GetString("Sei sicuro di voler rimuovere la ricerca"))
                 sbCode.AppendLine("}")
-                sbCode.AppendLine("$(""#actionOk"").click(function(){")
+                sbCode.AppendLine("$(""#actionOk"").off(""click"").click(function(){")
                 sbCode.AppendLine("$('#confirmActionModal').modal('hide')")
                 ' Action and name go into the query string unencoded, so search names must be
                 ' URL-safe to reach manage.html intact.
