@@ -100,6 +100,7 @@ Namespace UI.Bars
 				End If
 
 				tgLi = New tagLi(tgUl)
+				iCont += 1
 				If bEnabled Then
 					Dim sTAG As String = If(r.IsNull("Tag"), String.Empty, r("Tag").ToString().Trim())
 					Dim sToolTipText As String = If(r.IsNull("ToolTipText"), String.Empty, r("ToolTipText").ToString().Trim())
