@@ -156,7 +156,7 @@ Public Class tagNavTopNavigation
             Dim tagSpanHeader As New tagSpan
             Dim tagSpanSpan As tagSpan
             tagSpanSpan = New tagSpan
-            tagSpanSpan.Tags.Append(cNews.Category)
+            tagSpanSpan.Tags.Append(cNews.Category, Jallavik.Framework.UI.Navajo.Core.Enums.enStringContent.Dirty)
             ' For a date, Nothing means the type's default value. Items with no date show only the
             ' category.
             If cNews.pubDate <> Nothing Then
@@ -169,7 +169,7 @@ Public Class tagNavTopNavigation
             End If
 
             Dim tagSpanMessage As tagSpan = New tagSpan("message")
-            tagSpanMessage.Tags.Append(cNews.Title)
+            tagSpanMessage.Tags.Append(cNews.Title, Jallavik.Framework.UI.Navajo.Core.Enums.enStringContent.Dirty)
             tagANews.Tags.Add(tagSpanHeader)
             tagANews.Tags.Add(tagSpanMessage)
             tagLiNews = New tagLi
@@ -318,8 +318,8 @@ Public Class tagNavTopNavigation
                             Dim tagLiNotizia As tagLi = DirectCast(proAppendNews(DirectCast(itemNews, clRSSItem), iCount), tagLi)
                             If tagLiNotizia IsNot Nothing Then
                                 tagUlCollectionNews.Add(tagLiNotizia)
-                                If iCount > 5 Then Exit For
                                 iCount += 1
+                                If iCount > 5 Then Exit For
                             End If
                         End If
                     Next
