@@ -299,7 +299,7 @@ Partial Public Class tagNavTopNavigation
 
             End If
 
-            subjectSpan.Tags.Append(cNews.Category)
+            subjectSpan.Tags.Append(cNews.Category, enStringContent.Dirty)
 
             ' Data di pubblicazione
             If cNews.pubDate <> Date.MinValue Then
@@ -322,7 +322,7 @@ Partial Public Class tagNavTopNavigation
             ' Titolo della notizia
             Dim titleSpan As New tagSpan("message")
 
-            titleSpan.Tags.Append(cNews.Title)
+            titleSpan.Tags.Append(cNews.Title, enStringContent.Dirty)
 
             ' The image span, when present, comes before the category/date block and the title
             ' inside the link.
@@ -544,11 +544,10 @@ Partial Public Class tagNavTopNavigation
                 ' Fewer than two non-empty lines give no links at all.
                 If (cValues IsNot Nothing) AndAlso (cValues.Length >= 2) Then
 
-                    ' Lines are read in pairs, text then link. An odd count makes the last pair
-                    ' read past the end of the array, and the Catch then drops every link built by
-                    ' this call. Blank lines were removed by the split, so they never shift the
-                    ' pairing.
-                    For i = 0 To cValues.Length - 1 Step 2
+                    ' Lines are read in pairs, text then link. With an odd count the last,
+                    ' unpaired line is ignored. Blank lines were removed by the split, so they
+                    ' never shift the pairing.
+                    For i = 0 To cValues.Length - 2 Step 2
 
                         ' Testo sul \a link
                         Dim sToken As String = cValues(i)
@@ -601,6 +600,8 @@ Partial Public Class tagNavTopNavigation
             ' Any failure returns Nothing rather than a partial array; user_Provider treats
             ' Nothing and an empty array alike.
             cItems = Nothing
+
+            BaseApp.Current.GlobalLogger.Append(ex)
 
         End Try
 
