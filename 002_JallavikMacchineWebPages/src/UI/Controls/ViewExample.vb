@@ -240,6 +240,7 @@ Namespace UI.Controls
 					' Checking tagDivProfileInfo avoids the ProfileInfo getter creating an empty
 					' container just to remove something from it.
 					If Me.tagSpanGreetings IsNot Nothing AndAlso Me.tagDivProfileInfo IsNot Nothing Then Me.ProfileInfo.Tags.Remove(Me.tagSpanGreetings)
+					Me.tagSpanGreetings = Nothing
 				End If
 			End Set
 		End Property
@@ -267,6 +268,7 @@ Namespace UI.Controls
 
 				Else
 					If Me.tagHHeader IsNot Nothing AndAlso Me.tagDivProfileInfo IsNot Nothing Then Me.ProfileInfo.Tags.Remove(Me.tagHHeader)
+					Me.tagHHeader = Nothing
 				End If
 			End Set
 		End Property
@@ -292,6 +294,7 @@ Namespace UI.Controls
 
 				Else
 					If Me.tagSpanSmall IsNot Nothing AndAlso Me.tagDivProfileInfo IsNot Nothing Then Me.ProfileInfo.Tags.Remove(Me.tagSpanSmall)
+					Me.tagSpanSmall = Nothing
 				End If
 			End Set
 		End Property
@@ -321,6 +324,7 @@ Namespace UI.Controls
 					' Checking tagDivProfilePic avoids the ProfilePic getter creating an empty
 					' picture container.
 					If Me.tagImgIcon IsNot Nothing AndAlso Me.tagDivProfilePic IsNot Nothing Then Me.ProfilePic.Tags.Remove(Me.tagImgIcon)
+					Me.tagImgIcon = Nothing
 				End If
 			End Set
 		End Property
