@@ -859,7 +859,7 @@ Protected Overridable Function proStartCurrentJob(ByVal iCurrentOperation As enP
    '
   Else
    '
-   boResult = True
+   boResult = False
    '
   End If
   '
@@ -1344,7 +1344,8 @@ Protected Overridable Function proGetCurrentPrintPageParametersAndType() As Tupl
     '
    Catch ex As Exception
     '
-    e.Cancel = True
+    BaseApp.Current.GlobalLogger.Append("PrintEngine", ex)
+    e.Result = CInt(enPrintReportState.EndedWithErrors)
     Return
     '
    Finally
