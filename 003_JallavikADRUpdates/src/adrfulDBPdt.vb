@@ -534,8 +534,9 @@ Public Class patchDB_021_201103
 
             Using ta As ADR.Datasets.adrfuDataSetTableAdapters.fraBLOBTableAdapter = New ADR.Datasets.adrfuDataSetTableAdapters.fraBLOBTableAdapter
                 ' Only a newly inserted row is pending here. When the logo already existed
-                ' there is nothing to save, so Update returns 0 and RunFix returns False.
-                bRes = (ta.Update(dsADR.fraBLOB) = 1)
+                ' there is nothing to save, so Update is expected to return 0.
+                Dim iPending As Integer = If(dsADR.fraBLOB.GetChanges() Is Nothing, 0, 1)
+                bRes = (ta.Update(dsADR.fraBLOB) = iPending)
             End Using
 
         Catch ex As Exception
