@@ -142,9 +142,9 @@ Public Class patchDB_032_201303
             End If
 
             Using oTA As New adrfuDataSetTableAdapters.EtichettaTableAdapter
-                ' True when Update wrote at least one row. If zero rows are written, the result is
-                ' False.
-                boRes = (oTA.Update(oDS.Etichetta) > 0)
+                ' True when Update wrote at least one row and the AXF images were stored. If zero
+                ' rows are written, the result is False.
+                boRes = (oTA.Update(oDS.Etichetta) > 0) AndAlso boRes
             End Using
         Catch ex As Exception
             Jallavik.Framework.App.BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Errore, ex)
