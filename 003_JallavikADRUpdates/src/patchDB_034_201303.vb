@@ -97,7 +97,7 @@ Public Class patchDB_034_201303
             End If
 
             'Controllo se ho fatto tutte le modifiche
-            bReturn = (iSalvati = Me.ItemCount)
+            bReturn = (Me.ItemCount > 0 AndAlso iSalvati = Me.ItemCount)
 
             ' The patch succeeds only if every row in the file was saved; one failure makes it
             ' fail while the other rows stay written.
