@@ -76,9 +76,9 @@ Public Class patchDB_038_201501
 
       ' Salvataggio delle modifiche
       Using ta1 As New Datasets.adrfuDataSetTableAdapters.EtichettaTableAdapter
-        ' The step's result is whatever this save reports: true only when at least one label row
-        ' is written.
-        bReturn = ta1.Update(dsPatch.Etichetta) > 0
+        ' The save runs only when the images were set; the step is true only when at least one
+        ' label row is written.
+        bReturn = bReturn AndAlso ta1.Update(dsPatch.Etichetta) > 0
       End Using
 
     Catch ex As Exception
