@@ -86,9 +86,9 @@ Public Class patchDB_039_201501
 
         ' Salvataggio delle modifiche
         Using ta1 As New Datasets.adrfuDataSetTableAdapters.CALVIVANTableAdapter
-          ' When 3509 was already present, zero rows are written and the step returns false
-          ' after logging "not modified".
-          bReturn = ta1.Update(rowCALVIVAN) > 0
+          ' When 3509 was already present, zero rows are written and the step still succeeds,
+          ' since the desired state is already in place.
+          bReturn = (rowCALVIVAN.RowState = System.Data.DataRowState.Unchanged) OrElse (ta1.Update(rowCALVIVAN) > 0)
         End Using
 
         If bReturn Then
