@@ -181,7 +181,7 @@ Public Class patchDB_040_201504
 
       ' Success requires every XML row to be saved or already up to date. For example, 314 rows
       ' with one failed save gives 313 of 314 and false.
-      bReturn = (iRowsOK = ItemCount)
+      bReturn = (iRowsOK > 0) AndAlso (iRowsOK = ItemCount)
       BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix",
                                                     Log.enGlobalLoggerSeverity.ActionOK,
                                                     "Salvati {0} CALVIVAN su {1} totali previsti",
