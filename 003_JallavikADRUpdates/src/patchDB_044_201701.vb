@@ -102,8 +102,8 @@ Public Class patchDB_044_201701
 
             Using adpt As New adrfuDataSetTableAdapters.EtichettaTableAdapter
                 ' A single batch update writes the inserts and image changes for both rows.
-                ' The result is True when at least one row was written.
-                fResult = (adpt.Update(dsADR.Etichetta) > 0)
+                ' The result is True when at least one row was written and both label steps succeeded.
+                fResult = (adpt.Update(dsADR.Etichetta) > 0) AndAlso fResult
             End Using
 
         Catch ex As Exception
