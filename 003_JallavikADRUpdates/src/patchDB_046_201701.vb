@@ -54,11 +54,11 @@ Imports System.IO
             ItemCurrent = 0
             ItemCount = 234
             Using CSV As New CsvReader(New StreamReader(sNomeFile), True, Chr(9))
-                ' Subtracting 2 means the last column of every record is never applied. For
-                ' example, 20 columns give nFields 18, so fields 2 to 18 are read and field 19
-                ' is skipped. A file with a single column goes to the "no fields" branch.
-                Dim nFields As Integer = CSV.FieldCount - 2
-                If nFields >= 0 Then
+                ' nFields is the index of the last column. For example, 20 columns give
+                ' nFields 19, so fields 2 to 19 are read. A file with a single column goes
+                ' to the "no fields" branch.
+                Dim nFields As Integer = CSV.FieldCount - 1
+                If nFields >= 1 Then
                     Dim arrFields() As String = CSV.GetFieldHeaders()
                     If arrFields(0).Trim() = "RowState" AndAlso arrFields(1).Trim() = "ID" Then
                         ' This dataset is only for lookups. The adapter clears it before each
@@ -87,7 +87,7 @@ Imports System.IO
 
                                     If Not rig Is Nothing Then
                                         ' The loop starts at 2, so RowState and ID are never
-                                        ' written, and it stops one column before the last.
+                                        ' written, and it runs up to the last column.
                                         For numField As Integer = 2 To nFields
                                             Dim sVal As String = CSV(numField).Trim()
                                             ' "=" marks a value that stays unchanged. Headers
