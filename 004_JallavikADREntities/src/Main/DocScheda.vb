@@ -262,7 +262,7 @@ Namespace Main
         ''' </summary>
         Public Function GetSupportedLocalisation() As String Implements IDocumentEntity.GetSupportedLocalisation
 
-            Dim currLoc As String = BaseApp.Localisation.ToUpperInvariant()
+            Dim currLoc As String = If(BaseApp.Localisation, String.Empty).ToUpperInvariant()
 
             ' An empty but non-null Localizzazione still replaces the application value and then
             ' falls to "IT".
