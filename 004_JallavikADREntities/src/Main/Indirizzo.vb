@@ -61,7 +61,7 @@ Public Class Indirizzo
             If Me.Cap IsNot Nothing AndAlso Not String.IsNullOrEmpty(Me.Cap.Trim) Then
 
                 If sbCompleteStr Is Nothing Then
-                    sbCompleteStr = New StringBuilder(Me.Cap)
+                    sbCompleteStr = New StringBuilder(Me.Cap.Trim)
                 Else
                     sbCompleteStr.AppendFormat(" {0}", Me.Cap.Trim)
                 End If
@@ -72,7 +72,7 @@ Public Class Indirizzo
             If Me.Citta IsNot Nothing AndAlso Not String.IsNullOrEmpty(Me.Citta.Trim) Then
 
                 If sbCompleteStr Is Nothing Then
-                    sbCompleteStr = New StringBuilder(Me.Citta)
+                    sbCompleteStr = New StringBuilder(Me.Citta.Trim)
                 Else
                     sbCompleteStr.AppendFormat(" {0}", Me.Citta.Trim)
                 End If
@@ -85,7 +85,7 @@ Public Class Indirizzo
             If Me.Nazione IsNot Nothing AndAlso Not String.IsNullOrEmpty(Me.Nazione.Trim) Then
 
                 If sbCompleteStr Is Nothing Then
-                    sbCompleteStr = New StringBuilder(Me.Nazione)
+                    sbCompleteStr = New StringBuilder(Me.Nazione.Trim)
                 Else
                     sbCompleteStr.AppendFormat(" - {0}", Me.Nazione.Trim)
                 End If
