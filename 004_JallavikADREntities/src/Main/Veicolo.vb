@@ -57,10 +57,10 @@ Namespace Main
 
 			Get
 
-				' Only Nothing falls through here. An empty CI is returned as it is, ahead of
+				' Nothing or an empty value falls through to the next field, CI ahead of
 				' Targa.
-				If Not CI Is Nothing Then Return CI
-				If Not Targa Is Nothing Then Return Targa
+				If Not String.IsNullOrEmpty(CI) Then Return CI
+				If Not String.IsNullOrEmpty(Targa) Then Return Targa
 
 				Return MyBase.DSComplete
 
@@ -105,9 +105,9 @@ Namespace Main
 											  ' The copy index goes onto CI when it is set,
 											  ' otherwise onto Targa.
 											  If Not String.IsNullOrEmpty(CI) Then
-												  CI = proAppendField(CI, args.CopyIndex, 100)
+												  CI = proAppendField(CI, args.CopyIndex, 50)
 											  Else
-												  Targa = proAppendField(Targa, args.CopyIndex, 100)
+												  Targa = proAppendField(Targa, args.CopyIndex, 10)
 											  End If
 
 											  ' NewParent may be a Guid or an Azienda. Nothing or
