@@ -83,7 +83,7 @@ Partial Public Class adrman
 
     ''' <summary>
     ''' Proposes the next document code in the form Tipo/year-number, numbered per type and year.
-    ''' Example: type "REL" with three existing "REL/" codes for that year gives
+    ''' Example: type "REL" whose highest existing "REL/" code for that year ends in 0003 gives
     ''' "REL/&lt;year&gt;-0004".
     ''' </summary>
     Public Function GetDefaultCI(ByRef cDoc As Doc) As String
@@ -101,9 +101,14 @@ Partial Public Class adrman
         ' after the type stops a "DOC" series from also counting codes of a longer type like
         ' "DOCX".
         Dim sPrefix As String = String.Format(sFormat, sTipo, dtData.Year.ToString("0000"), String.Empty)
-        ' Counts stored codes sharing the prefix and adds one, so an empty series starts at 0001.
-        ' Documents without a code are skipped by StartsWith.
-        nCount = Me.Doc.Count(Function(d) d.CI.StartsWith(sPrefix)) + 1
+        ' Takes the highest number among stored codes sharing the prefix and adds one, so an empty
+        ' series starts at 0001. Documents without a code are skipped by StartsWith.
+        nCount = 0
+        For Each sCI As String In Me.Doc.Where(Function(d) d.CI.StartsWith(sPrefix)).Select(Function(d) d.CI).ToList()
+            Dim nNum As Integer
+            If Integer.TryParse(sCI.Substring(sPrefix.Length), nNum) AndAlso nNum > nCount Then nCount = nNum
+        Next
+        nCount += 1
         ' The "0000" format pads to four digits but never truncates: 12 becomes "0012", and 10000
         ' stays "10000".
         Return String.Format(sFormat, sTipo, dtData.Year.ToString("0000"), nCount.ToString("0000"))
