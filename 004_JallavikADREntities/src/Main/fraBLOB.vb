@@ -127,10 +127,9 @@ Public Class fraBLOB
         If Not rowBlob.IsNull("Anteprima") Then
             Me.Anteprima = CType(rowBlob.Item("Anteprima"), Byte())
         Else
-            ' A missing preview is filled with the 16 bytes of the GUID. As a result, Anteprima is
-            ' never Nothing after this constructor, and GetIconIndex never adds the extra 1 for
+            ' A missing preview is left as Nothing, so GetIconIndex can add the extra 1 for
             ' these rows.
-            Me.Anteprima = guidBlob.ToByteArray
+            Me.Anteprima = Nothing
         End If
 
         If Not rowBlob.IsNull("Oggetto") Then
