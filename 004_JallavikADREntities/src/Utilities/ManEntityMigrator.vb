@@ -422,6 +422,10 @@ Namespace Utilities
                         End If
                     End Using
                 End Using
+                RemoveHandler BeforeDeReferencingSelection, BeforeDeReferencingSelectionDisableTipo
+                RemoveHandler BeforeDeReferencingSelection, BeforeDeReferencingSelectionEnableAnagraficaOnly
+                RemoveHandler BeforeDeReferencingSelection, BeforeDeReferencingSelectionEnableEventiOnly
+                RemoveHandler BeforeDeReferencingSelection, BeforeDeReferencingSelectionEnableDocumentiOnly
             End If
 
             ' Nothing here means the selection could not be dereferenced. The shortcut path
@@ -493,7 +497,7 @@ Namespace Utilities
                         ' The tables are attached to the selection dataset handed to
                         ' CopySelection. A DataTable that already belongs to another DataSet
                         ' cannot be added, and DataTableCollection.AddRange throws.
-                        If tableConfigs IsNot Nothing AndAlso tableConfigs.Length > 0 Then
+                        If DS IsNot Nothing AndAlso tableConfigs IsNot Nothing AndAlso tableConfigs.Length > 0 Then
                             DS.Tables.AddRange(tableConfigs)
                         End If
                         If Not DS Is Nothing Then
@@ -507,6 +511,7 @@ Namespace Utilities
                     End If
                 End Using
             End Using
+            RemoveHandler BeforeDeReferencingSelection, BeforeDeReferencingSelectionEnableForCopy
 
             Return DS
         End Function
@@ -594,14 +599,13 @@ Namespace Utilities
                                         ' A SYS value of Nothing counts as not system. System
                                         ' blobs get no Selection or Translator row, so no new GUID
                                         ' is assigned to them here.
-                                        If Not If(cBLOB.SYS, False) Then
+                                        If Not If(cBLOB.SYS, False) AndAlso Not tblTranslator.Rows.Cast(Of DataRow).Any(Function(r) cBLOB.GUID.Equals(r(0))) Then
 
                                             'Memorizza la dereferenziazione effettuata
                                             tblSelection.Rows.Add("fraBLOB", cBLOB)
                                             ' Translator columns are, by position: old GUID, type
-                                            ' name, new GUID. A blob linked from two selected
-                                            ' items is added twice, each time with its own new
-                                            ' GUID.
+                                            ' name, new GUID. A blob already in Translator is
+                                            ' not added again, so it keeps a single new GUID.
                                             tblTranslator.Rows.Add(cBLOB.GUID, "fraBLOB", Guid.NewGuid)
                                         End If
                                     End If
@@ -672,7 +676,7 @@ Namespace Utilities
                             For Each dipendenteRow As DataRow In aRowDipendenti
                                 Dim cDipendente As Main.Dipendente
                                 cDipendente = CType(dipendenteRow("Entity"), Main.Dipendente)
-                                BaseApp.Current.GlobalLogger.LogProgressBar(guidProgressBarAzienda, BaseApp.GetStringFormat("Dereferenziazione del dipendente '{0}'", cDipendente.DSComplete), 0)
+                                BaseApp.Current.GlobalLogger.LogProgressBar(guidProgressBarInternal, BaseApp.GetStringFormat("Dereferenziazione del dipendente '{0}'", cDipendente.DSComplete), 0)
                                 With cSourceContext
                                     Dim cRel As Main.relAziendaDipendente = Nothing
                                     ' Find takes the key values in the entity's key order, company
@@ -686,7 +690,7 @@ Namespace Utilities
                                     End If
                                 End With
 
-                                BaseApp.Current.GlobalLogger.LogProgressBar(guidProgressBarAzienda, BaseApp.GetStringFormat("Dereferenziazione del dipendente '{0}'", cDipendente.DSComplete), 1)
+                                BaseApp.Current.GlobalLogger.LogProgressBar(guidProgressBarInternal, BaseApp.GetStringFormat("Dereferenziazione del dipendente '{0}'", cDipendente.DSComplete), 1)
                             Next
 
                             BaseApp.Current.GlobalLogger.PopProgressBar(guidProgressBarInternal)
@@ -698,7 +702,7 @@ Namespace Utilities
                             For Each consulenteRow As DataRow In aRowConsulenti
                                 Dim cConsulente As Main.Consulente
                                 cConsulente = CType(consulenteRow("Entity"), Main.Consulente)
-                                BaseApp.Current.GlobalLogger.LogProgressBar(guidProgressBarAzienda, BaseApp.GetStringFormat("Dereferenziazione del consulente '{0}'", cConsulente.DSComplete), 0)
+                                BaseApp.Current.GlobalLogger.LogProgressBar(guidProgressBarInternal, BaseApp.GetStringFormat("Dereferenziazione del consulente '{0}'", cConsulente.DSComplete), 0)
                                 With cSourceContext
                                     Dim cRel As Main.relAziendaConsulente = Nothing
                                     ' Key order here is company GUID then consultant GUID. A pair
@@ -709,7 +713,7 @@ Namespace Utilities
                                         lngTotAziendaConsulente += 1
                                     End If
                                 End With
-                                BaseApp.Current.GlobalLogger.LogProgressBar(guidProgressBarAzienda, BaseApp.GetStringFormat("Dereferenziazione del consulente '{0}'", cConsulente.DSComplete), 1)
+                                BaseApp.Current.GlobalLogger.LogProgressBar(guidProgressBarInternal, BaseApp.GetStringFormat("Dereferenziazione del consulente '{0}'", cConsulente.DSComplete), 1)
                             Next
                             BaseApp.Current.GlobalLogger.PopProgressBar(guidProgressBarInternal)
                         End If
