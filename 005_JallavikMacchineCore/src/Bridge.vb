@@ -89,12 +89,13 @@ Public NotInheritable Class Bridge
 #Region "Critical Sections"
     Public Shared Sub ShowPrivacy()
         Try
-            Dim frmMSG As New frmMsgBoxExtraInfo
+            Using frmMSG As New frmMsgBoxExtraInfo
             With frmMSG
                 .Info = Jallavik.Framework.App.BaseApp.GetString(Nothing, "privacy", String.Empty)
                 .ReadOnlyInfo = True
             End With
             frmMSG.ShowDialog()
+            End Using
         Catch ex As Exception
             BaseApp.Current.GlobalLogger.Append(ex)
         End Try
@@ -142,7 +143,8 @@ Public NotInheritable Class Bridge
             Dim sTitle = BaseApp.GetString(sTopic)
             ' A missing or empty resource string shows no dialog at all.
             If Not String.IsNullOrEmpty(sTitle) Then
-                With New Framework.UI.App.frmMsgBoxExtraInfoHtml
+                Using frmTip As New Framework.UI.App.frmMsgBoxExtraInfoHtml
+                With frmTip
                     Dim sbHtml = New StringBuilder("<html><body>")
                     sbHtml.AppendFormat("<div class=""{0}"" style=""{1}"">",
                                         "htmltooltip",
@@ -155,6 +157,7 @@ Public NotInheritable Class Bridge
                     .Info = sbHtml.ToString()
                     .ShowDialog()
                 End With
+                End Using
             End If
         Catch ex As Exception
             BaseApp.Current.GlobalLogger.Append(ex)
