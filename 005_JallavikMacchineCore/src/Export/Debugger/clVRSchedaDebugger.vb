@@ -318,7 +318,7 @@ Namespace Export.Debugger
 				Dim filteredVRs = From scheda In Me.Source
 								  Join docAR In dts.docFTVRSchedaAR
 									   On scheda.GUID Equals If(docAR Is Nothing, Guid.Empty, docAR.GUIDP_VRScheda) And _
-										  String.Format("{0:X2}", BaseApp.NotNull(Of Integer)(CInt(scheda.Applicabile), 0)) Equals If(docAR IsNot Nothing AndAlso Not docAR.IsRevisioneNull(), BaseApp.NotNull(Of String)(docAR.Revisione, String.Empty), String.Empty)
+										  String.Format("{0:X2}", BaseApp.NotNull(Of Integer)(If(scheda.IsApplicabileNull(), 0, CInt(scheda.Applicabile)), 0)) Equals If(docAR IsNot Nothing AndAlso Not docAR.IsRevisioneNull(), BaseApp.NotNull(Of String)(docAR.Revisione, String.Empty), String.Empty)
 								  Join campo In dts.docFTVRSchedaARCampo
 									   On If(docAR Is Nothing, Guid.Empty, docAR.GUID) Equals If(campo Is Nothing, Guid.Empty, campo.GUIDP_AR)
 								  Join relPicture In dts.relRTFAllegato
@@ -402,10 +402,10 @@ Namespace Export.Debugger
 					Dim query = From scheda In Source
 								Group Join schedaAR In dts.docFTVRSchedaAR
 									On scheda.GUID Equals If(schedaAR Is Nothing, Guid.Empty, schedaAR.GUIDP_VRScheda) And _
-									   String.Format("{0:X2}", BaseApp.NotNull(Of Integer)(CInt(scheda.Applicabile), 0)) Equals If(schedaAR IsNot Nothing AndAlso Not schedaAR.IsRevisioneNull(), BaseApp.NotNull(Of String)(schedaAR.Revisione, String.Empty), String.Empty)
+									   String.Format("{0:X2}", BaseApp.NotNull(Of Integer)(If(scheda.IsApplicabileNull(), 0, CInt(scheda.Applicabile)), 0)) Equals If(schedaAR IsNot Nothing AndAlso Not schedaAR.IsRevisioneNull(), BaseApp.NotNull(Of String)(schedaAR.Revisione, String.Empty), String.Empty)
 									Into Group
 								From schedaAR In Group.DefaultIfEmpty()
-								Where scheda.Applicabile = CByte(enNormaApplicabile.Applicabile)
+								Where Not scheda.IsApplicabileNull() AndAlso scheda.Applicabile = CByte(enNormaApplicabile.Applicabile)
 								Select SchedaGUID = If(scheda Is Nothing, Convert.DBNull, CObj(scheda.GUID)),
 									AR = If(schedaAR Is Nothing, Nothing, schedaAR),
 									ARCI = If(schedaAR Is Nothing, String.Empty, If(schedaAR.IsCINull(), String.Empty, schedaAR.CI)),
