@@ -107,12 +107,12 @@ Public Class clFascicoloTecnicoPreviewHTML(Of TDataRow As cemfuDataSet.Fascicolo
                         Dim sContent = arTipCampoPreview.ToFormattedString(rowARVRsFTV)
                         If Not String.IsNullOrEmpty(sContent) Then
                             ' Each sheet's formatted text is used as a key with an empty value.
-                            ' Dictionary.Add throws if two sheets produce the same text.
+                            ' Sheets that produce the same text share one key.
                             If rValue Is Nothing Then
                                 rValue = New Generic.Dictionary(Of String, String)
-                                rValue.Add(sContent, String.Empty)
+                                rValue(sContent) = String.Empty
                             Else
-                                rValue.Add(sContent, String.Empty)
+                                rValue(sContent) = String.Empty
                             End If
                         End If
                     End If
