@@ -63,8 +63,9 @@ Namespace Export.RTF
                                            rowHeader As cemfuDataSet.ReportHeaderViewerRow)
 
       ' ivTipoDF starts as 1. A row with a null GUID_Norma gets the 98/37/CE layout, and
-      ' sLocaleTableName keeps its current value instead of becoming ReportDF1.
+      ' sLocaleTableName becomes ReportDF1 to match it.
       Dim ivTipoDF As Integer = 1
+      sLocaleTableName = "ReportDF1"
 
       Dim vsUte(0 To 6) As String ' Nome|Indirizzo|Citta|Provincia|CAP|Nazione|CittaF
       Dim vsMacc(0 To 6) As String ' CI|Tipo|Matricola|Anno|Revisione|Deno-Comm|Uso
