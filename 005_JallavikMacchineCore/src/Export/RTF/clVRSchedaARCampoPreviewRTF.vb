@@ -173,6 +173,7 @@ Namespace Export.RTF
         ' leaves the cell unpainted here and returns False.
         If iBMP IsNot Nothing Then
           graphics.DrawImage(iBMP, cellBounds)
+          iBMP.Dispose()
           boRet = True
         End If
       Catch ex As Exception
@@ -320,12 +321,12 @@ Namespace Export.RTF
                      On car.GUID Equals rel.GUID_norCartello _
                      Select car
 
-        ' The sort key is the Ordine of the sign's first relation row. When that is null or 0, the
+        ' The sort key is the Ordine of the sign's first relation row to this field. When that is null or 0, the
         ' sign's NodoSX is used, and 0 when both are null. OrderBy is stable, so equal keys keep
         ' the join order.
         Dim enumSignsData = enumRELCartelli.OrderBy(Function(car As Datasets.cemfuDataSet.norCartelloRow)
                                                       Dim iOrdine As Integer = 0
-                                                      Dim rels() As Datasets.cemfuDataSet.relARCampoCartelloRow = car.GetrelARCampoCartelloRows
+                                                      Dim rels() As Datasets.cemfuDataSet.relARCampoCartelloRow = rowSource.GetrelARCampoCartelloRows.Where(Function(rel) rel.GUID_norCartello.Equals(car.GUID)).ToArray
                                                       If rels IsNot Nothing AndAlso _
                                                          rels.Count > 0 AndAlso _
                                                          Not rels(0).IsOrdineNull Then
@@ -382,7 +383,7 @@ Namespace Export.RTF
                      Select req
         Dim enumFields As IOrderedEnumerable(Of Datasets.cemfuDataSet.RequisitoRow) = enumFieldsData.OrderBy(Function(req As Datasets.cemfuDataSet.RequisitoRow)
                                                                                                                Dim iOrdine As Integer = 0
-                                                                                                               Dim rels() As Datasets.cemfuDataSet.relARCampoRequisitoRow = req.GetrelARCampoRequisitoRows
+                                                                                                               Dim rels() As Datasets.cemfuDataSet.relARCampoRequisitoRow = rowSource.GetrelARCampoRequisitoRows.Where(Function(rel) rel.GUID_Requisito.Equals(req.GUID)).ToArray
                                                                                                                If rels IsNot Nothing AndAlso _
                                                                                                                   rels.Count > 0 AndAlso _
                                                                                                                   Not rels(0).IsOrdineNull Then
@@ -416,7 +417,7 @@ Namespace Export.RTF
                    Select per
         Dim enumFields As IOrderedEnumerable(Of Datasets.cemfuDataSet.norPericoloRow) = enumFieldsData.OrderBy(Function(per As Datasets.cemfuDataSet.norPericoloRow)
                                                                                                                 Dim iOrdine As Integer = 0
-                                                                                                                Dim rels() As Datasets.cemfuDataSet.relARCampoPericoloRow = per.GetrelARCampoPericoloRows
+                                                                                                                Dim rels() As Datasets.cemfuDataSet.relARCampoPericoloRow = rowSource.GetrelARCampoPericoloRows.Where(Function(rel) rel.GUID_norPericolo.Equals(per.GUID)).ToArray
                                                                                                                 If rels IsNot Nothing AndAlso _
                                                                                                                    rels.Count > 0 AndAlso _
                                                                                                                    Not rels(0).IsOrdineNull Then
@@ -498,7 +499,7 @@ Namespace Export.RTF
           Dim iCurrentColumn As Integer = 0
           Dim iCurrentRow As Integer = 0
           iBMPRET = New Bitmap(szSize.Width, szSize.Height)
-          Dim iGraph As Graphics = Graphics.FromImage(iBMPRET)
+          Using iGraph As Graphics = Graphics.FromImage(iBMPRET)
           iGraph.Clear(colBackGround)
           Using iFont As New Font("Tahoma", 8)
             Using iBrush As New SolidBrush(Color.Black)
@@ -546,10 +547,17 @@ Namespace Export.RTF
               End Using
             End Using
           End Using
+          End Using
         End If
       Catch ex As Exception
         iBMPRET = Nothing
         BaseApp.Current.GlobalLogger.Append(ex)
+      Finally
+        If dic IsNot Nothing Then
+          For Each pic As Drawing.Image In dic.Values
+            If pic IsNot Nothing Then pic.Dispose()
+          Next
+        End If
       End Try
       Return iBMPRET
     End Function
@@ -564,7 +572,7 @@ Namespace Export.RTF
         If RESSList IsNot Nothing AndAlso _
          RESSList.Count > 0 Then
           iBMPRET = New Bitmap(szSize.Width, szSize.Height)
-          Dim iGraph As Graphics = Graphics.FromImage(iBMPRET)
+          Using iGraph As Graphics = Graphics.FromImage(iBMPRET)
           Dim iCurY As Integer = 0
           iGraph.Clear(colBackGround)
           Using iFont As New Font("Tahoma", 8)
@@ -601,6 +609,7 @@ Namespace Export.RTF
               End Using
             End Using
           End Using
+          End Using
         End If
       Catch ex As Exception
         iBMPRET = Nothing
@@ -616,7 +625,7 @@ Namespace Export.RTF
         If hazardList IsNot Nothing AndAlso _
          hazardList.Count > 0 Then
           iBMPRET = New Bitmap(szSize.Width, szSize.Height)
-          Dim iGraph As Graphics = Graphics.FromImage(iBMPRET)
+          Using iGraph As Graphics = Graphics.FromImage(iBMPRET)
           Dim iCurY As Integer = 0
           iGraph.Clear(colBackGround)
           Using iFont As New Font("Tahoma", 8)
@@ -650,6 +659,7 @@ Namespace Export.RTF
               End Using
             End Using
           End Using
+          End Using
         End If
       Catch ex As Exception
         iBMPRET = Nothing
@@ -674,7 +684,7 @@ Namespace Export.RTF
           Dim iCurrentColumn As Integer = 0
           Dim iCurrentRow As Integer = 0
           iBMPRET = New Bitmap(szSize.Width, szSize.Height)
-          Dim iGraph As Graphics = Graphics.FromImage(iBMPRET)
+          Using iGraph As Graphics = Graphics.FromImage(iBMPRET)
           iGraph.Clear(colBackGround)
           Using iFont As New Font("Tahoma", 8)
             Using iBrush As New SolidBrush(Color.Black)
@@ -711,10 +721,17 @@ Namespace Export.RTF
               End Using
             End Using
           End Using
+          End Using
         End If
       Catch ex As Exception
         iBMPRET = Nothing
         BaseApp.Current.GlobalLogger.Append(ex)
+      Finally
+        If dic IsNot Nothing Then
+          For Each pic As Drawing.Image In dic.Values
+            If pic IsNot Nothing Then pic.Dispose()
+          Next
+        End If
       End Try
       Return iBMPRET
     End Function
