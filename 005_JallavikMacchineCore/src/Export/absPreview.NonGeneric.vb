@@ -52,8 +52,8 @@ Namespace Export
         ' ->Others.
         Private cBLOBMan As clBLOBMan
         ''' <summary>
-        ''' Keyed by CI only, not by table; a value cached from one table is returned for the same
-        ''' CI in any other. Emptied when Localizzazione changes.
+        ''' Keyed by table and CI, so each table keeps its own cached values. Emptied when
+        ''' Localizzazione changes.
         ''' </summary>
         Private dicLocaleCache As Dictionary(Of String, String)
         Private sLocalizzazione As String
@@ -254,6 +254,7 @@ Namespace Export
                             ' Chiudiamo.
                             brushText.Dispose()
                             brushText = Nothing
+                        End If
 
 
                             '
@@ -268,7 +269,6 @@ Namespace Export
                                 ' -> ROW change.
                                 y += 1
                             End If
-                        End If
                     Next
 
                     ' Clear the objects.
@@ -336,10 +336,11 @@ Namespace Export
             Dim sRet As String = sDefaultValue
             ' With locale "IT" the default text is returned untouched unless boForce is set. An
             ' empty CI always returns the default.
+            Dim sKey As String = sTable & ControlChars.NullChar & sCI
             If (Localizzazione <> "IT" Or boForce) And Not String.IsNullOrEmpty(sCI) Then
-                If (LocaleCache.ContainsKey(sCI)) Then
+                If (LocaleCache.ContainsKey(sKey)) Then
                     ' Elemento già in cache.
-                    sRet = LocaleCache(sCI)
+                    sRet = LocaleCache(sKey)
                 Else
                     Try
                         ' Rows.Find needs a primary key on the table. A missing table, a missing
@@ -353,7 +354,7 @@ Namespace Export
 
                                 ' Only found, non-null texts are cached; a miss is looked up again
                                 ' on every call.
-                                LocaleCache.Add(sCI, sRet)
+                                LocaleCache.Add(sKey, sRet)
                             End If
                         End If
                     Catch ex As Exception
@@ -374,10 +375,11 @@ Namespace Export
                                                      ByVal sTable As String,
                                                      ByVal boForce As Boolean) As String
             Dim sRet As String = sDefaultValue
+            Dim sKey As String = sTable & ControlChars.NullChar & sCI
             If (Localizzazione <> "IT" Or boForce) And Not String.IsNullOrEmpty(sCI) Then
-                If (LocaleCache.ContainsKey(sCI)) Then
+                If (LocaleCache.ContainsKey(sKey)) Then
                     ' Elemento già in cache.
-                    sRet = LocaleCache(sCI)
+                    sRet = LocaleCache(sKey)
                 Else
                     Try
                         Dim dtReport As DataTable = dsLocalReport.Tables(sTable)
@@ -394,7 +396,7 @@ Namespace Export
                                     ' Unlike the by-column method the value is not trimmed.
                                     sRet = drReport("Value").ToString
 
-                                    LocaleCache.Add(sCI, sRet)
+                                    LocaleCache.Add(sKey, sRet)
                                 End If
                             End If
                         End If
