@@ -88,11 +88,11 @@ Namespace Export
                 ' Trimming and upper-casing make " it" and "IT" the same value. This keeps the
                 ' comparisons with "IT" consistent, as well as the "Text" column suffix. A blank
                 ' value falls back to "IT".
-                value = value.Trim.ToUpperInvariant()
+                value = If(value, String.Empty).Trim.ToUpperInvariant()
                 If String.IsNullOrEmpty(value) Then
                     value = "IT"
                 End If
-                ' The cache is keyed by code only, not by language. Entries stored under the old
+                ' The cache is not keyed by language. Entries stored under the old
                 ' language would be returned for the new one, so the cache is emptied whenever the
                 ' value actually changes.
                 If value <> Me.sLocalizzazione Then
@@ -206,12 +206,12 @@ Namespace Export
             If (Me.Localizzazione <> "IT") Or boForce Then
                 ' Cerchiamo la traduzione del testo descrittivo della costante.
                 If Not String.IsNullOrEmpty(sCI) Then
-                    ' A hit returns the cached text without looking at sLocaleTable. The same code
-                    ' asked for from two tables, or through both the row and column methods, gets
-                    ' whichever text was cached first. Misses are never cached, so codes with no
-                    ' translation are looked up again on every call.
-                    If Me.LocaleCache.ContainsKey(sCI) Then
-                        sRet = Me.LocaleCache(sCI)
+                    ' Entries are keyed by table and code, so each table keeps its own text.
+                    ' Misses are never cached, so codes with no translation are looked up again
+                    ' on every call.
+                    Dim sKey As String = sLocaleTable & vbNullChar & sCI
+                    If Me.LocaleCache.ContainsKey(sKey) Then
+                        sRet = Me.LocaleCache(sKey)
                     Else
                         Try
                             If Me.dsLocalReport.Tables.Contains(sLocaleTable) Then
@@ -232,7 +232,7 @@ Namespace Export
                                             sRet = dr(sCol).ToString.Trim()
 
                                             ' Salvo per la prossima richiesta.
-                                            Me.LocaleCache.Add(sCI, sRet)
+                                            Me.LocaleCache.Add(sKey, sRet)
                                         End If
                                     End If
                                 End If
@@ -267,8 +267,9 @@ Namespace Export
             If (Me.Localizzazione <> "IT") Or boForce Then
                 ' Cerchiamo la traduzione del testo descrittivo della costante.
                 If Not String.IsNullOrEmpty(sCI) Then
-                    If Me.LocaleCache.ContainsKey(sCI) Then
-                        sRet = Me.LocaleCache(sCI)
+                    Dim sKey As String = sLocaleTable & vbNullChar & sCI
+                    If Me.LocaleCache.ContainsKey(sKey) Then
+                        sRet = Me.LocaleCache(sKey)
                     Else
                         Try
                             If Me.dsLocalReport.Tables.Contains(sLocaleTable) Then
@@ -289,7 +290,7 @@ Namespace Export
                                             ' Value returns the default and is looked up again
                                             ' next time.
                                             If Not String.IsNullOrEmpty(sRet) Then
-                                                Me.LocaleCache.Add(sCI, sRet)
+                                                Me.LocaleCache.Add(sKey, sRet)
                                             Else
                                                 sRet = sDefaultValue
                                             End If
