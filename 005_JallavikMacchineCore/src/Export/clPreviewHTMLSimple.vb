@@ -126,7 +126,7 @@ Public Class clPreviewHTMLSimple
 					sReportGUID = "ReportDC2"
 					' Type 3 takes its directive list from docFTDCDato rows instead of the fixed
 					' property table.
-					If (Not rowFT.IsTipoNull) AndAlso (rowFT.Tipo = "DC3") Then
+					If (rowFT IsNot Nothing) AndAlso (Not rowFT.IsTipoNull) AndAlso (rowFT.Tipo = "DC3") Then
 						nTipoDir = 3
 					Else
 						nTipoDir = 2
@@ -404,14 +404,15 @@ Public Class clPreviewHTMLSimple
 			'*** Luogo e Data ... 
 			sb.AppendLine("<p></p>")
 			Dim sLuogoData As String = String.Empty
-			If (Not rowDC.IsLuogoNull) Then sLuogoData = rowDC.Luogo + " "
+			If (Not rowDC.IsLuogoNull) Then sLuogoData = BaseApp.ReplaceHTMLEntities(rowDC.Luogo) + " "
 			If (Not rowDC.IsdtDocNull) Then sLuogoData = sLuogoData + BaseApp.Current.ThemeMan.ApplyApplicationDateFormat(rowDC.dtDoc)
 			' Place and date share one paragraph. The separating space is added only when a place
 			' is set.
 			sb.Append(priFormatBody(sLuogoData, False))
 
-		Catch
+		Catch ex As Exception
 			sRitorno = String.Empty
+			BaseApp.Current.GlobalLogger.Append(ex)
 		Finally
 			' This runs both after success and after a caught exception, so the caller always
 			' receives the text built up to that point.
@@ -615,12 +616,13 @@ Public Class clPreviewHTMLSimple
 
 			'*** Luogo e Data ... 
 			Dim sLuogoData As String = String.Empty
-			If (Not rowDF.IsLuogoNull) Then sLuogoData = rowDF.Luogo + " "
+			If (Not rowDF.IsLuogoNull) Then sLuogoData = BaseApp.ReplaceHTMLEntities(rowDF.Luogo) + " "
 			If (Not rowDF.IsdtDocNull) Then sLuogoData = sLuogoData + BaseApp.Current.ThemeMan.ApplyApplicationDateFormat(rowDF.dtDoc)
 			sb.Append(priFormatBody(sLuogoData, False))
 
-		Catch
+		Catch ex As Exception
 			sRitorno = String.Empty
+			BaseApp.Current.GlobalLogger.Append(ex)
 		Finally
 			sRitorno = sb.ToString()
 		End Try
@@ -740,7 +742,7 @@ Public Class clPreviewHTMLSimple
 			Dim sLuogoData As String = String.Empty
 			' The place comes from the technical file's CI, not from a Luogo field as in the
 			' declarations.
-			If (Not rowFT.IsCINull) Then sLuogoData = rowFT.CI + " "
+			If (rowFT IsNot Nothing) AndAlso (Not rowFT.IsCINull) Then sLuogoData = rowFT.CI + " "
 			If (Not rowMC.IsdtDocNull) Then sLuogoData = sLuogoData + BaseApp.Current.ThemeMan.ApplyApplicationDateFormat(rowMC.dtDoc)
 			sb.Append(priFormatBody(sLuogoData, False))
 
@@ -787,13 +789,13 @@ Public Class clPreviewHTMLSimple
 							Dim sField As String = String.Empty
 
 							'*** Stampo il CI del rischio ...
-							sb.AppendLine(priFormatTitle(String.Concat(vrq.CI, " (", rowReq.CI, ")"), enStiliTitolo.HeaderH2))
+							sb.AppendLine(priFormatTitle(String.Concat(If(vrq.IsCINull, String.Empty, vrq.CI), " (", If(rowReq Is Nothing OrElse rowReq.IsCINull, String.Empty, rowReq.CI), ")"), enStiliTitolo.HeaderH2))
 
 							'*** Condizione operativa ...
 							sField = GetVRFields(enASFieldTypes.CondizioneOperativa, vrq, False)
 							If (Not String.IsNullOrEmpty(sField)) Then
 								sb.AppendLine(priFormatTitle(proTrans("labCondizioneOperativa", "Condizione operativa", sReportGUID), enStiliTitolo.HeaderH3, False))
-								sb.AppendLine(priFormatBody(sField))
+								sb.AppendLine(priFormatBody(sField, False))
 								sField = String.Empty
 							End If
 
@@ -907,7 +909,7 @@ Public Class clPreviewHTMLSimple
 
 							'*** Stampo il CI del rischio ...
 							sb.AppendLine("<p><br /></p>")
-							sb.AppendLine(priFormatTitle(String.Concat(vrq.CI, " (", rowReq.CI, ")"), enStiliTitolo.HeaderH4))
+							sb.AppendLine(priFormatTitle(String.Concat(If(vrq.IsCINull, String.Empty, vrq.CI), " (", If(rowReq Is Nothing OrElse rowReq.IsCINull, String.Empty, rowReq.CI), ")"), enStiliTitolo.HeaderH4))
 
 							'*** Presunzione di conformità ...
 							sField = GetVRFields(enASFieldTypes.Requisiti, vrq, False)
@@ -1087,6 +1089,7 @@ Public Class clPreviewHTMLSimple
 						' Uses a fixed width of 220 on a white background. Only the HTML is kept;
 						' the composed image is not returned from here.
 						sRitorno = GetVRFieldSegnaletica(rowVR, boPlainText, 220, Color.White, imaRit)
+						If (imaRit IsNot Nothing) Then imaRit.Dispose()
 
 					Case enASFieldTypes.StimaRischio1, enASFieldTypes.StimaRischio2
 						Dim sSD As String = String.Empty
@@ -1117,6 +1120,7 @@ Public Class clPreviewHTMLSimple
 								' The drawn table is embedded as an extra paragraph after the
 								' notes.
 								If (imaSS IsNot Nothing) Then sRitorno = sRitorno + "<p>" + Helper.SimpleHTMLFromImage(imaSS) + "</p>"
+								If (imaSS IsNot Nothing) Then imaSS.Dispose()
 							Else
 								'*** Utenza Jallavik+ ...
 								Dim obj As New clCALVIVANStimaParser(sSD)
@@ -1425,14 +1429,14 @@ Public Class clPreviewHTMLSimple
 	''' </summary>
 	Private Function priAppendAzienda(ByVal rowAzienda As cemfuDataSet.AziendaRow) As Boolean
 		With rowAzienda
-			sb.AppendLine(priFormatBody(priFormatBody(proTrans("labAziendaRagioneSociale", "Azienda") + ": ", enStiliCorpo.Bold) + .RagioneSociale, False))
-			If (Not .IsIndirizzoNull) AndAlso (.Indirizzo.Trim() <> String.Empty) Then sb.AppendLine(priFormatBody(priFormatBody(proTrans("labAziendaIndirizzo", "Indirizzo") + ": ", enStiliCorpo.Bold) + .Indirizzo, False))
+			sb.AppendLine(priFormatBody(priFormatBody(proTrans("labAziendaRagioneSociale", "Azienda") + ": ", enStiliCorpo.Bold) + BaseApp.ReplaceHTMLEntities(.RagioneSociale), False))
+			If (Not .IsIndirizzoNull) AndAlso (.Indirizzo.Trim() <> String.Empty) Then sb.AppendLine(priFormatBody(priFormatBody(proTrans("labAziendaIndirizzo", "Indirizzo") + ": ", enStiliCorpo.Bold) + BaseApp.ReplaceHTMLEntities(.Indirizzo), False))
 			If (Not .IsCittaNull) AndAlso (.Citta.Trim() <> String.Empty) Then
 				Dim sCit As String = .Citta + " "
 				If (Not .IsProvinciaNull) AndAlso (.Provincia.Trim() <> String.Empty) Then sCit = sCit + "(" + .Provincia + ") "
 				If (Not .IsCAPNull) AndAlso (.CAP.Trim() <> String.Empty) Then sCit = sCit + .CAP + " "
 				If (Not .IsNazioneNull) AndAlso (.Nazione.Trim() <> String.Empty) Then sCit = sCit + .Nazione
-				sb.AppendLine(priFormatBody(priFormatBody(proTrans("labAziendaCitta", "Città") + ": ", enStiliCorpo.Bold) + sCit, False))
+				sb.AppendLine(priFormatBody(priFormatBody(proTrans("labAziendaCitta", "Città") + ": ", enStiliCorpo.Bold) + BaseApp.ReplaceHTMLEntities(sCit), False))
 			End If
 		End With
 
