@@ -122,7 +122,7 @@ Namespace Export
           Else
             sNomePropertyBag1 = "ProprietaDC2"
             sNomePropertyBag2 = "ReportDC2"
-            If Not rowFT1.IsTipoNull AndAlso (rowFT1.Tipo = "DC3") Then
+            If rowFT1 IsNot Nothing AndAlso Not rowFT1.IsTipoNull AndAlso (rowFT1.Tipo = "DC3") Then
               iTipoDC = 3
             Else
               iTipoDC = 2
@@ -1307,7 +1307,7 @@ Namespace Export
         Case enStiliTitolo.Corpo12GrassettoSinistraConRientro
           ' 24 half-points is 12 pt. \li284 indents by 284 twips, about 0.5 cm, and bold is
           ' switched off again before the paragraph ends.
-          priFormatTitle = "\pard\b\f0\fs24\li284" & sTesto & "\b0\par" & Environment.NewLine 'corpo 12
+          priFormatTitle = "\pard\b\f0\fs24\li284 " & sTesto & "\b0\par" & Environment.NewLine 'corpo 12
         Case Else
           priFormatTitle = sTesto
       End Select
