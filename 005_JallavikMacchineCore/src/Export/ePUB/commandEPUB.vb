@@ -205,10 +205,10 @@ Namespace Export.ePUB
                         ' A file longer than Integer.MaxValue bytes makes CInt throw
                         ' OverflowException.
                         Dim byRead As Byte() = brReader.ReadBytes(CInt(stStream.Length))
-                        Using smMemory As MemoryStream = New MemoryStream(byRead)
-                            brReader.Close()
-                            imaImage = Image.FromStream(smMemory)
-                        End Using
+                        ' The memory stream must stay open for as long as the image built from it.
+                        Dim smMemory As MemoryStream = New MemoryStream(byRead)
+                        brReader.Close()
+                        imaImage = Image.FromStream(smMemory)
                     End Using
                 End Using
             End If
@@ -223,10 +223,16 @@ Namespace Export.ePUB
         ''' as it was.
         ''' </summary>
         Protected Overridable Sub proSaveDefaultCover(ByVal sCoverFileName As String, ByVal sTitle As String, ByVal sDescription As String)
+            Dim imaPicture As Image = Nothing
+            Dim gPicture As Graphics = Nothing
+            Dim fTitleBase As Font = Nothing
+            Dim fDescriptionBase As Font = Nothing
+            Dim fTitle As Font = Nothing
+            Dim fDescription As Font = Nothing
             Try
                 'Initialization
-                Dim imaPicture = proLoadImage(sCoverFileName, False)
-                Dim gPicture = System.Drawing.Graphics.FromImage(imaPicture)
+                imaPicture = proLoadImage(sCoverFileName, False)
+                gPicture = System.Drawing.Graphics.FromImage(imaPicture)
 
                 'Zone di disegno per il Titolo ed il Sottotitolo
                 Dim rTitle As Rectangle
@@ -238,8 +244,10 @@ Namespace Export.ePUB
                 rDescription = New Rectangle(160, 350, 600, 350)
 
                 'Font ideale
-                Dim fTitle = proGetGoodSizeFont(rTitle, gPicture, sTitle, New Font("Verdana", 56))
-                Dim fDescription = proGetGoodSizeFont(rDescription, gPicture, sDescription, New Font("Verdana", 24, FontStyle.Italic))
+                fTitleBase = New Font("Verdana", 56)
+                fTitle = proGetGoodSizeFont(rTitle, gPicture, sTitle, fTitleBase)
+                fDescriptionBase = New Font("Verdana", 24, FontStyle.Italic)
+                fDescription = proGetGoodSizeFont(rDescription, gPicture, sDescription, fDescriptionBase)
 
                 'Disegno Titolo e Descrizione	
                 Using strStrT As New StringFormat
@@ -267,6 +275,13 @@ Namespace Export.ePUB
 
             Catch ex As Exception
                 Framework.App.BaseApp.Current.GlobalLogger.Append("Export", Framework.Core.Log.enGlobalLoggerSeverity.Error, ex)
+            Finally
+                If fTitle IsNot Nothing Then fTitle.Dispose()
+                If fDescription IsNot Nothing Then fDescription.Dispose()
+                If fTitleBase IsNot Nothing Then fTitleBase.Dispose()
+                If fDescriptionBase IsNot Nothing Then fDescriptionBase.Dispose()
+                If gPicture IsNot Nothing Then gPicture.Dispose()
+                If imaPicture IsNot Nothing Then imaPicture.Dispose()
             End Try
         End Sub
 
@@ -576,8 +591,8 @@ Namespace Export.ePUB
             Dim sDestinFolder = Me.TempPath & "\OPF\" & Me.Info.SubFolder
             Dim sFileName = String.Empty
 
+            Dim imaPicture As Image = Nothing
             Try
-                Dim imaPicture As Image = Nothing
 
                 ' The image is decoded and saved while the stream is still open. A read or save
                 ' error is logged, not rethrown.
@@ -607,7 +622,10 @@ Namespace Export.ePUB
                 End Using
 
             Catch ex As Exception
+                HtmlString = String.Empty
                 Framework.App.BaseApp.Current.GlobalLogger.Append("Export", Framework.Core.Log.enGlobalLoggerSeverity.Error, ex)
+            Finally
+                If imaPicture IsNot Nothing Then imaPicture.Dispose()
             End Try
 
             Return HtmlString
