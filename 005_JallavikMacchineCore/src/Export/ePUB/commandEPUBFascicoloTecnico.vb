@@ -588,7 +588,7 @@ Namespace Export.ePUB
 				If Not OrderedResults Is Nothing AndAlso OrderedResults.Count > 0 Then
 
 					sb.Append("<p>")
-					sb.Append("Norme applicate per la macchina " & BaseApp.ReplaceHTMLEntities(rowMacchina.CI) & ".")
+					sb.Append("Norme applicate per la macchina " & If(rowMacchina.IsCINull, String.Empty, BaseApp.ReplaceHTMLEntities(rowMacchina.CI)) & ".")
 					sb.AppendLine("</p>")
 
 					Dim sHeader As String = "<div class=""header3""><h3 class=""p_Heading3""><span class=""f_Heading3"">{0}</span></h3></div>"
@@ -608,7 +608,7 @@ Namespace Export.ePUB
 					Next
 				Else
 					sb.Append("<p>")
-					sb.Append("Nessuna norma selezionata per la macchina " & BaseApp.ReplaceHTMLEntities(rowMacchina.CI) & ".")
+					sb.Append("Nessuna norma selezionata per la macchina " & If(rowMacchina.IsCINull, String.Empty, BaseApp.ReplaceHTMLEntities(rowMacchina.CI)) & ".")
 					sb.AppendLine("</p>")
 
 				End If
