@@ -714,6 +714,7 @@ Namespace Export
                 ' command at export time.
                 Me.ExportConfig = oFrm.SelectedScope
             End If
+            oFrm.Dispose()
 
         End Sub
 
@@ -721,6 +722,7 @@ Namespace Export
             If Not String.IsNullOrEmpty(Me.DumpContent) Then
                 Dim cellForm As New Framework.UI.frmMsgBoxExtraInfo With {.Info = Me.DumpContent, .ReadOnlyInfo = True, .CancelVisible = False}
                 cellForm.ShowDialog()
+                cellForm.Dispose()
             End If
         End Sub
 
