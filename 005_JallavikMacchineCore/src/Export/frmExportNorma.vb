@@ -202,6 +202,7 @@ Partial Public Class frmExportNorma
 
         Catch ex As Exception
             BaseApp.Current.GlobalLogger.Append(ex)
+            If Not InternalCommand Is Nothing Then DirectCast(InternalCommand, ICommandTransfer).OperationState = enImpExpOperationState.Aborted
         Finally
             buOk.Enabled = True
         End Try
@@ -461,7 +462,7 @@ Partial Public Class frmExportNorma
         priEsporta()
         ' Aborted is set by the exception handler or by Cancel; in that case the success message
         ' is not generated.
-        If Not DirectCast(InternalCommand, ICommandTransfer).OperationState = enImpExpOperationState.Aborted Then
+        If Not InternalCommand Is Nothing AndAlso Not DirectCast(InternalCommand, ICommandTransfer).OperationState = enImpExpOperationState.Aborted Then
             If BaseApp.Current.EventMan.Generate(2601, txtFileName.Text) Then BaseApp.Current.EventMan.Display()
         End If
 
@@ -655,9 +656,9 @@ Partial Public Class frmExportNorma
 
             Windows.Forms.Application.DoEvents()
 
-            ' With a count of 1 the split returns at most one element, so sMsg(0) is what the
+            ' The text is split into lines, so sMsg(0), the first non-empty line, is what the
             ' label shows. The full text still reaches the detail window through DumpContent.
-            Dim sMsg() As String = e.Text.Split(Environment.NewLine, 1, StringSplitOptions.RemoveEmptyEntries)
+            Dim sMsg() As String = e.Text.Split(New String() {Environment.NewLine}, StringSplitOptions.RemoveEmptyEntries)
 
             If Not sMsg Is Nothing AndAlso sMsg.Length > 0 Then
 
