@@ -193,7 +193,7 @@ Namespace Files.Sharing
 
         End Function
 
-        Public Function SaveProfiles(ByVal gGUIDUtente As Guid) As String
+        Public Shared Function SaveProfiles(ByVal gGUIDUtente As Guid) As String
 
             Dim sResult As String = String.Empty
 
@@ -234,11 +234,18 @@ Namespace Files.Sharing
             Dim aProfiles As DataRow() = ProfileDataset.Tables("Profiles").Select(sFiltro, " ProfileType ASC, GUIDP_Utente DESC, Protocol DESC ")
 
             Dim oldProfile As Integer = -1
+            Dim lastProfile As Integer = -1
+            Dim boAllSync As Boolean = True
             For Each row As DataRow In aProfiles
 
                 Dim currentProfile As Integer = CInt(row("ProfileType"))
 
                 If (currentProfile = oldProfile) Then Continue For
+
+                If (currentProfile <> lastProfile) Then
+                    If (lastProfile <> -1 AndAlso oldProfile <> lastProfile) Then boAllSync = False
+                    lastProfile = currentProfile
+                End If
 
                 Select Case currentProfile
 
@@ -266,7 +273,9 @@ Namespace Files.Sharing
 
             Next
 
-            IsSync = boResult
+            If (lastProfile <> -1 AndAlso oldProfile <> lastProfile) Then boAllSync = False
+
+            IsSync = boResult AndAlso boAllSync
 
             Return IsSync
 
