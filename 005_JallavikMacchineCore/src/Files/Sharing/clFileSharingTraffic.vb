@@ -226,7 +226,7 @@ Namespace Files.Sharing
 					' A row with no State yet is treated as Working.
 					Dim oldstate As DownloaderState = If(rowTraffic.IsNull("State"), DownloaderState.Working, rowTraffic.Field(Of DownloaderState)("State"))
 					If (oldstate <> cDownloader.State) Or oldstate = DownloaderState.Working _
-						Or DownloaderState.WaitingForReconnect Then
+						Or oldstate = DownloaderState.WaitingForReconnect Then
 
 						rowTraffic("Size") = ByteFormatter.ToString(cDownloader.FileSize)
 						rowTraffic("Completed") = ByteFormatter.ToString(cDownloader.Transfered)
@@ -278,7 +278,7 @@ Namespace Files.Sharing
 
 					Dim oldstate As DownloaderState = If(rowTraffic.IsNull("State"), DownloaderState.Working, rowTraffic.Field(Of DownloaderState)("State"))
 					If (oldstate <> cUploader.State) Or oldstate = DownloaderState.Working _
-						Or DownloaderState.WaitingForReconnect Then
+						Or oldstate = DownloaderState.WaitingForReconnect Then
 
 						' The upload size is the size of the local file.
 						rowTraffic("Size") = ByteFormatter.ToString(cUploader.LocalFileSize)
@@ -477,19 +477,22 @@ Namespace Files.Sharing
 
 			If clThreadSafeCalls.InvokeRequired Then
 
-				' The timer is stopped before the removal is queued. Dispose raises Disposed,
+				' The timer is handled on the form's thread, where the refresh also runs. There it
+				' is stopped before the removal is queued. Dispose raises Disposed,
 				' whose handler queues the removal. The field is then cleared, so refreshing stays
 				' off until something sets it again.
-				If (Not timRefresher Is Nothing) Then
-					AddHandler timRefresher.Disposed, Sub(sender2, args)
-														  clThreadSafeCalls.BeginInvoke(invoke)
-													  End Sub
-					timRefresher.Stop()
-					timRefresher.Dispose()
-					timRefresher = Nothing
-				Else
-					clThreadSafeCalls.BeginInvoke(invoke)
-				End If
+				clThreadSafeCalls.BeginInvoke(New MethodInvoker(Sub()
+					If (Not timRefresher Is Nothing) Then
+						AddHandler timRefresher.Disposed, Sub(sender2, args)
+							clThreadSafeCalls.BeginInvoke(invoke)
+						End Sub
+						timRefresher.Stop()
+						timRefresher.Dispose()
+						timRefresher = Nothing
+					Else
+						clThreadSafeCalls.BeginInvoke(invoke)
+					End If
+				End Sub))
 
 			Else
 
@@ -572,11 +575,19 @@ Namespace Files.Sharing
 
 			' Every listener refreshes this captured row, whatever event fires.
 			Dim handlerState As New EventHandler(Sub(sender As Object, e As EventArgs)
-													 UpdateDownload(cDownloader, rowTraffic)
-												 End Sub)
+				If clThreadSafeCalls.InvokeRequired Then
+					clThreadSafeCalls.BeginInvoke(New MethodInvoker(Sub() UpdateDownload(cDownloader, rowTraffic)))
+				Else
+					UpdateDownload(cDownloader, rowTraffic)
+				End If
+			End Sub)
 			Dim handlerSegment As New EventHandler(Of SegmentEventArgs)(Sub(sender As Object, e As SegmentEventArgs)
-																		  UpdateDownload(cDownloader, rowTraffic)
-																	  End Sub)
+				If clThreadSafeCalls.InvokeRequired Then
+					clThreadSafeCalls.BeginInvoke(New MethodInvoker(Sub() UpdateDownload(cDownloader, rowTraffic)))
+				Else
+					UpdateDownload(cDownloader, rowTraffic)
+				End If
+			End Sub)
 
 			' Add listeners:
 			AddHandler cDownloader.Ending, handlerState
