@@ -128,7 +128,7 @@ Partial Class frmProProfiles
         '
         'buHelp
         '
-        Me.buHelp.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.buHelp.DialogResult = System.Windows.Forms.DialogResult.None
         resources.ApplyResources(Me.buHelp, "buHelp")
         Me.buHelp.Name = "buHelp"
         Me.buHelp.UseVisualStyleBackColor = True
