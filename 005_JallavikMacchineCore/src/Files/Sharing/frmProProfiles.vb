@@ -202,7 +202,7 @@ Public Class frmProProfiles
         ' An empty box stores -1. Text that is not numeric or is negative also stores -1 and
         ' clears the box, which raises this handler again with empty text.
         If xText <> String.Empty Then
-            xValue = If(IsNumeric(xText), CInt(xText), -1)
+            xValue = If(IsNumeric(xText) AndAlso Math.Abs(CDbl(xText)) <= Integer.MaxValue, CInt(xText), -1)
             If xValue < 0 Then
                 txtMaxTransfers.Text = String.Empty
             End If
