@@ -864,6 +864,7 @@ Namespace Import
                     frmMsgBox.CancelVisible = sKey = "CEM464.import:config.Execute.Message"
 
                     bContinue = frmMsgBox.ShowDialog(Me) = Windows.Forms.DialogResult.OK
+                    frmMsgBox.Dispose()
 
                 End If
 
@@ -956,7 +957,7 @@ Namespace Import
                     DirectCast(e.ExternalData, Dictionary(Of String, Object))("Table").ToString,
                     DirectCast(e.ExternalData, Dictionary(Of String, Object))("CI").ToString,
                     DirectCast(e.DatabaseData, Dictionary(Of String, Object))("Table").ToString,
-                    DirectCast(e.ExternalData, Dictionary(Of String, Object))("CI").ToString,
+                    DirectCast(e.DatabaseData, Dictionary(Of String, Object))("CI").ToString,
                     e.UserFeedBack.ToString
                     )
 
@@ -1066,7 +1067,7 @@ Namespace Import
 
                 Application.DoEvents()
 
-                Dim asRows() As String = e.Text.Split(CType(Environment.NewLine, Char()), 1, StringSplitOptions.RemoveEmptyEntries)
+                Dim asRows() As String = e.Text.Split(CType(Environment.NewLine, Char()), StringSplitOptions.RemoveEmptyEntries)
 
                 ' Empty text gives no entries, so the labels keep their previous text.
                 If asRows IsNot Nothing AndAlso asRows.Length > 0 Then
