@@ -453,6 +453,7 @@ Namespace Import
                     f = New Framework.UI.frmMsgBoxExtraInfo With {.Info = strMsg, .ReadOnlyInfo = True, .CancelVisible = (sKey = "CEM464.import:config.Execute.Message")}
 
                     bOK = (f.ShowDialog(Me) = DialogResult.OK)
+                    f.Dispose()
 
                 End If
 
@@ -481,7 +482,7 @@ Namespace Import
                     ' ExternalData and DatabaseData are read as dictionaries with "Table" and "CI"
                     ' keys. Any other shape throws and is swallowed below, so logging never
                     ' interrupts the conflict flow.
-                    strText = String.Format("{0} '{1}' ---> {2} '{3}' : {4}", CType(e.ExternalData, Dictionary(Of String, Object))("Table").ToString, CType(e.ExternalData, Dictionary(Of String, Object))("CI").ToString, CType(e.DatabaseData, Dictionary(Of String, Object))("Table").ToString, CType(e.ExternalData, Dictionary(Of String, Object))("CI").ToString, e.UserFeedBack.ToString)
+                    strText = String.Format("{0} '{1}' ---> {2} '{3}' : {4}", CType(e.ExternalData, Dictionary(Of String, Object))("Table").ToString, CType(e.ExternalData, Dictionary(Of String, Object))("CI").ToString, CType(e.DatabaseData, Dictionary(Of String, Object))("Table").ToString, CType(e.DatabaseData, Dictionary(Of String, Object))("CI").ToString, e.UserFeedBack.ToString)
                     BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.Debug, strText)
                 End If
 
@@ -945,6 +946,7 @@ Namespace Import
                     Next
 
                 End If
+                f.Dispose()
 
             End If
 
