@@ -70,6 +70,7 @@ Namespace Global.Jallavik.Macchine.App
                     o = clUtente.SystemUser.LoadLibreriaAutorizzazioni(str)
                     str.Close()
                 End Using
+                If Not o Then Return False
                 BaseApp.Current.GlobalLogger.AppendFormatLine(BaseApp.Current.ProductInternalCode, enGlobalLoggerSeverity.Status, "Authorization library loaded from file: {0}", aut_path)
 
                 '' alla fine carico le impostazioni utente di sistema
