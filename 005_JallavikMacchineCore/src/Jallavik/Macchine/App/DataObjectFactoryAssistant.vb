@@ -153,13 +153,14 @@ Namespace Global.Jallavik.Macchine.App
 				Dim oDao As IDataObject(Of DataSet) = DataObjectInstanceCache("norPericolo")
 				If Not oDao Is Nothing Then
 					' An empty collection name becomes Nothing, so the command receives no key.
-					Dim ocmd As New DataObjectCommand("FillRaccolte", If(String.IsNullOrEmpty(sRaccolta), Nothing, sRaccolta), "norPericolo")
-					' Summary tables are cleared and reloaded on every call.
-					ocmd.LoadParameters.ClearBeforeFill = True
-					If Not String.IsNullOrEmpty(sLocale) Then
-						ocmd.LoadParameters().Configuration("Locale") = sLocale
-					End If
-					oDao.Execute(ds, ocmd)
+					Using ocmd As New DataObjectCommand("FillRaccolte", If(String.IsNullOrEmpty(sRaccolta), Nothing, sRaccolta), "norPericolo")
+						' Summary tables are cleared and reloaded on every call.
+						ocmd.LoadParameters.ClearBeforeFill = True
+						If Not String.IsNullOrEmpty(sLocale) Then
+							ocmd.LoadParameters().Configuration("Locale") = sLocale
+						End If
+						oDao.Execute(ds, ocmd)
+					End Using
 					boRes = True
 				End If
 			Catch ex As Exception
@@ -174,13 +175,14 @@ Namespace Global.Jallavik.Macchine.App
 			Try
 				Dim oDao As IDataObject(Of DataSet) = DataObjectInstanceCache("norPericolo")
 				If Not oDao Is Nothing Then
-					Dim ocmd As New DataObjectCommand("GenerateShadowFromMaster", rowPericoloMaster, "norPericolo", "Statistiche")
-					ocmd.LoadParameters.ClearBeforeFill = False
-					ocmd.LoadParameters.FillLoadOption = LoadOption.PreserveChanges
-					oDao.Execute(ds, ocmd)
-					' ReturnValue holds the row produced by the command. A row of another type
-					' throws, which is caught and gives Nothing.
-					rowRes = CType(ocmd.ReturnValue, cemfuDataSet.norPericoloRow)
+					Using ocmd As New DataObjectCommand("GenerateShadowFromMaster", rowPericoloMaster, "norPericolo", "Statistiche")
+						ocmd.LoadParameters.ClearBeforeFill = False
+						ocmd.LoadParameters.FillLoadOption = LoadOption.PreserveChanges
+						oDao.Execute(ds, ocmd)
+						' ReturnValue holds the row produced by the command. A row of another type
+						' throws, which is caught and gives Nothing.
+						rowRes = CType(ocmd.ReturnValue, cemfuDataSet.norPericoloRow)
+					End Using
 				End If
 			Catch ex As Exception
 				rowRes = Nothing
@@ -194,8 +196,9 @@ Namespace Global.Jallavik.Macchine.App
 			Try
 				Dim oDao As IDataObject(Of DataSet) = DataObjectInstanceCache("norPericolo")
 				If Not oDao Is Nothing Then
-					Dim ocmd As New DataObjectCommand("RemoveUnUsedShadow", rowPericoloShadow, "norPericolo", "Statistiche")
-					oDao.Execute(ds, ocmd)
+					Using ocmd As New DataObjectCommand("RemoveUnUsedShadow", rowPericoloShadow, "norPericolo", "Statistiche")
+						oDao.Execute(ds, ocmd)
+					End Using
 					' Success means the command marked the row Deleted in ds. A row left in place
 					' gives False. No Update is made here, so persisting the deletion is up to the
 					' caller.
@@ -793,11 +796,12 @@ Namespace Global.Jallavik.Macchine.App
 						' Images lose their alpha channel and are stored as JPEG. If that step
 						' throws, the image is stored with ConvertToByte's default format instead.
 						Case "PIC", "CAR" ' = BitmapImage
-							Dim oImage As Image = Image.FromFile(sFullPathFileName)
+							Using oImage As Image = Image.FromFile(sFullPathFileName)
 							If Not oImage Is Nothing Then
 								Try
-									Dim oOpaqueImage As Image = oBLOBMan.ReplaceAlphaChannelWithColour(oImage)
-									rowBLOB.Oggetto = oBLOBMan.ConvertToByte(oOpaqueImage, Imaging.ImageFormat.Jpeg)
+									Using oOpaqueImage As Image = oBLOBMan.ReplaceAlphaChannelWithColour(oImage)
+										rowBLOB.Oggetto = oBLOBMan.ConvertToByte(oOpaqueImage, Imaging.ImageFormat.Jpeg)
+									End Using
 									rowBLOB.CI = oBLOBMan.LastCRC32
 									' Binary content and text content are exclusive, so DS is
 									' cleared whenever Oggetto is set.
@@ -812,6 +816,7 @@ Namespace Global.Jallavik.Macchine.App
 									End If
 								End Try
 							End If
+							End Using
 						Case "RTF", "TXT" ' = TXT file
 							' The second argument lets StreamReader detect the encoding from a
 							' byte order mark. Text goes into DS and Oggetto is cleared. CI is the
