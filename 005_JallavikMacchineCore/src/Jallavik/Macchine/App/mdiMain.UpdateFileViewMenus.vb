@@ -432,8 +432,9 @@ Namespace Global.Jallavik.Macchine.App
             Handles mnuFileExportCollection.Click
 
             If priCheckUserAuthorization(2675) Then
-                Dim frm As New Macchine.Core.Export.frmExportRaccoltaGenerica
-                frm.ShowDialog(Me)
+                Using frm As New Macchine.Core.Export.frmExportRaccoltaGenerica
+                    frm.ShowDialog(Me)
+                End Using
             End If
         End Sub
 
