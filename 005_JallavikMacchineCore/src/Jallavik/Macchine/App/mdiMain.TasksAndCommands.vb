@@ -481,6 +481,7 @@ Partial Public Class mdiMain
                                 GoHome()
                             End If
                         Catch exAfter As Exception
+                            BaseApp.Current.GlobalLogger.Append(exAfter)
                         End Try
                     End If
                 End Sub
