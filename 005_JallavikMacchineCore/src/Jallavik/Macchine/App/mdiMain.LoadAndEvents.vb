@@ -399,6 +399,7 @@ Namespace Global.Jallavik.Macchine.App
                         GoHome()
                     End If
                 Catch ex As Exception
+                    BaseApp.Current.GlobalLogger.Append(ex)
                 End Try
             End If
         End Sub
