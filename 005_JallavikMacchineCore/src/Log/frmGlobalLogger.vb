@@ -811,11 +811,12 @@ Public Class frmGlobalLogger
 
     Private Sub tbrConfig_Click(sender As System.Object, e As System.EventArgs) Handles tbrConfig.Click
 
-        Dim frm As New frmGlobalLoggerSettings()
+        Using frm As New frmGlobalLoggerSettings()
 
-        If frm.ShowDialog(Me) = DialogResult.OK Then
-            BaseApp.Current.EventMan.Display()
-        End If
+            If frm.ShowDialog(Me) = DialogResult.OK Then
+                BaseApp.Current.EventMan.Display()
+            End If
+        End Using
 
     End Sub
 
@@ -859,7 +860,7 @@ Public Class frmGlobalLogger
                             objProp.Add("CurrentID", cExt.CurrentID)
                             ' The connection string goes through the masking step before it
                             ' reaches the log.
-                            objProp.Add("ConnectionString", priMaskConnectionString(cExt.ConnectionMan.MyConnection("clGlobalLoggerSaverExtended").ConnectionString))
+                            If cExt.ConnectionMan IsNot Nothing Then objProp.Add("ConnectionString", priMaskConnectionString(cExt.ConnectionMan.MyConnection("clGlobalLoggerSaverExtended").ConnectionString))
                         End If
                         lDump.Add(objProp)
                     End If
