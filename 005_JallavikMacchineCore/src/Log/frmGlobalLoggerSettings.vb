@@ -39,6 +39,16 @@ Public Class frmGlobalLoggerSettings : Implements IAppWinStyle
                 Dim strDefaultPath As String = If(oParams(5) Is Nothing, String.Empty, oParams(5).ToString())
                 Dim intMode As Integer = If(IsNumeric(oParams(1)), CInt(oParams(1)), 0)
 
+                ' The comparison is exact and case-sensitive after trimming, so only "FILE" and
+                ' "DB" select a destination.
+                If strDestination = "FILE" Then
+                    opiSaveFile.Checked = True
+                ElseIf strDestination = "DB" Then
+                    opiSaveDB.Checked = True
+                Else
+                    opiSaveNo.Checked = True
+                End If
+
                 ' Only File, FileFull, 17 and 18 are recognised, and 17 and 18 also tick the idle
                 ' box. A non-numeric mode is read as 0. Any unrecognised value clears the
                 ' destination, so no saving is shown.
@@ -54,16 +64,6 @@ Public Class frmGlobalLoggerSettings : Implements IAppWinStyle
                 ElseIf intMode = 18 Then
                     opiSaveModeOnBufferFull.Checked = True
                     cheSaveModeIdle.Checked = True
-                Else
-                    strDestination = String.Empty
-                End If
-
-                ' The comparison is exact and case-sensitive after trimming, so only "FILE" and
-                ' "DB" select a destination.
-                If strDestination = "FILE" Then
-                    opiSaveFile.Checked = True
-                ElseIf strDestination = "DB" Then
-                    opiSaveDB.Checked = True
                 Else
                     opiSaveNo.Checked = True
                 End If
@@ -105,9 +105,10 @@ Public Class frmGlobalLoggerSettings : Implements IAppWinStyle
 
             If opiSaveFile.Checked Then
                 objParams(0) = "FILE"
-                ' An empty path is stored as Nothing so the next load selects the default folder.
+                ' An empty path or the default-folder option is stored as Nothing so the next load
+                ' selects the default folder.
                 objParams(5) = If( _
-                    String.IsNullOrEmpty(txtSaveFileCustomPath.Text), Nothing, txtSaveFileCustomPath.Text)
+                    opiSaveFileDefaultPath.Checked OrElse String.IsNullOrEmpty(txtSaveFileCustomPath.Text), Nothing, txtSaveFileCustomPath.Text)
             ElseIf opiSaveDB.Checked Then
                 objParams(0) = "DB"
             End If
