@@ -94,7 +94,7 @@ Namespace Time.Scheduler
 					iNewsCount = aItems.Count
 				End If
 			Catch ex As Exception
-				e.Value.LastTriggerException = LastException
+				e.Value.LastTriggerException = ex
 				e.Value.LastTriggerStatusMessage = BaseApp.GetString("Eccezione in fase di download delle notizie")
 				e.Cancel = True
 			Finally
