@@ -58,7 +58,7 @@ Public Class frmTaskScheduler
             If lTimestamp > 0 Then
                 Dim ts As New TimeSpan(lTimestamp)
 
-                e.Format = String.Format("{0:hh\h\:mm\m\:ss\s}", ts)
+                e.Format = String.Format("{0:00}h:{1:mm\m\:ss\s}", ts.Days * 24 + ts.Hours, ts)
 
                 Return
             End If
