@@ -176,22 +176,22 @@ Namespace UI
 							For Each fPigLoop As frmAnimatedForm In Me.lisPigs
 								If (fPigLoop IsNot fAnimatedLoop) Then
 									Dim bCollisionX As Boolean = False, bCollisionY As Boolean = False
-									If (fAnimatedLoop.Left <= fPigLoop.Right) Then
+									If (fAnimatedLoop.Left <= fPigLoop.Right AndAlso fAnimatedLoop.Left >= fPigLoop.Left) Then
 										If (fAnimatedLoop.SpeedIncrement.X < 0) Then
 											bCollisionX = True
 										End If
 									End If
-									If (fAnimatedLoop.Right >= fPigLoop.Left) Then
+									If (fAnimatedLoop.Right >= fPigLoop.Left AndAlso fAnimatedLoop.Right <= fPigLoop.Right) Then
 										If (fAnimatedLoop.SpeedIncrement.X > 0) Then
 											bCollisionX = True
 										End If
 									End If
-									If (fAnimatedLoop.Top <= fPigLoop.Bottom) Then
+									If (fAnimatedLoop.Top <= fPigLoop.Bottom AndAlso fAnimatedLoop.Top >= fPigLoop.Top) Then
 										If (fAnimatedLoop.SpeedIncrement.Y < 0) Then
 											bCollisionY = True
 										End If
 									End If
-									If (fAnimatedLoop.Bottom >= fPigLoop.Top) Then
+									If (fAnimatedLoop.Bottom >= fPigLoop.Top AndAlso fAnimatedLoop.Bottom <= fPigLoop.Bottom) Then
 										If (fAnimatedLoop.SpeedIncrement.Y > 0) Then
 											bCollisionY = True
 										End If
@@ -404,6 +404,7 @@ Namespace UI.Tree
 				If (Not String.IsNullOrEmpty(Me.ColumnLevel) AndAlso rowsSource(0).Table.Columns.Contains(Me.ColumnLevel)) Then
 					dcColumnLevel = rowsSource(0).Table.Columns(Me.ColumnLevel)
 				End If
+				Try
 				For Each rowLoop As DataRow In rowsSource
 					' Rows for which the factory returns Nothing are skipped and leave the level
 					' stack untouched.
@@ -427,7 +428,7 @@ Namespace UI.Tree
 							End If
 							' The leading blanks only set the level; they are stripped from the
 							' displayed text.
-							nCurrentNODE.Text = sANSI.Trim()
+							If (sANSI IsNot Nothing) Then nCurrentNODE.Text = sANSI.Trim()
 						Else
 							' Use level column.
 							iLevel = CInt(rowLoop(dcColumnLevel))
@@ -460,9 +461,11 @@ Namespace UI.Tree
 						Loop Until bAdded
 					End If
 				Next
+				Finally
 				If (tmeCurrent IsNot Nothing) Then
 					tmeCurrent.SuspendEvents = False
 				End If
+				End Try
 			End If
 			Return nRootDestination
 		End Function
