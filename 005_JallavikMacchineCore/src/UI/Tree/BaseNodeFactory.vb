@@ -29,10 +29,10 @@ Namespace UI.Tree
             If Not String.IsNullOrEmpty(sTableName) And Not String.IsNullOrEmpty(sParent) Then
                 oBaseNodeInfoAttribute = New BaseNodeInfoAttribute(sTableName, sParent)
             Else
-                ' With either name empty, the first key whose Oggetto or Parent matches wins, in
-                ' dictionary enumeration order.
+                ' With either name empty, the first key whose Oggetto, or non-empty Parent, matches
+                ' wins, in dictionary enumeration order.
                 For Each oBaseNodeInfoAttributeInArray As BaseNodeInfoAttribute In BaseNodes.Keys
-                    If oBaseNodeInfoAttributeInArray.Oggetto = sTableName OrElse oBaseNodeInfoAttributeInArray.Parent = sParent Then
+                    If oBaseNodeInfoAttributeInArray.Oggetto = sTableName OrElse (Not String.IsNullOrEmpty(sParent) AndAlso oBaseNodeInfoAttributeInArray.Parent = sParent) Then
                         oBaseNodeInfoAttribute = oBaseNodeInfoAttributeInArray
                         Exit For
                     End If
