@@ -415,7 +415,8 @@ Public Class BaseOrderedTreeModel : Implements Aga.Controls.Tree.ITreeModel
     ''' <summary>
     ''' When myRoot already belongs to a model, this model reuses that model's EventHandlerList.
     ''' Handlers added through either model then fire for events raised by both. That model must be
-    ''' a BaseTreeModel or the cast throws. Only a root with no model is taken over by this one.
+    ''' a BaseTreeModel or a BaseOrderedTreeModel, or the cast throws. Only a root with no model is
+    ''' taken over by this one.
     ''' </summary>
     Public Sub New(ByVal sTabella As String, ByVal myRoot As BaseNode)
         MyBase.New()
@@ -423,6 +424,8 @@ Public Class BaseOrderedTreeModel : Implements Aga.Controls.Tree.ITreeModel
         _tablename = sTabella
         If (_root.Model Is Nothing) Then
             Me.Events = New EventHandlerList : _root.Model = Me
+        ElseIf TypeOf _root.Model Is BaseOrderedTreeModel Then
+            Me.Events = CType(_root.Model, BaseOrderedTreeModel).Events
         Else
             Me.Events = CType(_root.Model, BaseTreeModel).Events
         End If
