@@ -223,7 +223,7 @@ Namespace UI.Tree
 
                 proCleanNode(nParent, dtNow, iTotNodes)
 
-                Return Nothing
+                Return nParent.Nodes
             Else
                 Return Nothing
             End If
