@@ -273,6 +273,7 @@ Namespace UI.Tree.Models
                 ' children.
                 Dim iTotPreviousNodes As Integer = nParent.Nodes.Count
 
+                Try
                 While drReader.Read
                     Dim guID As Guid = DirectCast(BaseApp.NotNull(drReader("GUID"), Guid.Empty), Guid)
                     Dim dtLastChange As Date = DirectCast(BaseApp.NotNull(drReader("dtModifica"), Date.MinValue), Date)
@@ -319,8 +320,10 @@ Namespace UI.Tree.Models
                     iNextChildIndex += 1
                 End While
 
-                ' The reader is closed only after it has been fully read on this path.
+                Finally
+                ' The reader is closed once reading ends, whether normally or by an exception.
                 drReader.Close()
+                End Try
                 drReader = Nothing
 
                 ' Must run after the loop, because staleness is judged by the stamps set during
