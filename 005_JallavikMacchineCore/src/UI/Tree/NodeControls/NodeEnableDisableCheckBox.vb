@@ -264,12 +264,16 @@ Public Class NodeEnableDisableCheckBox
 
                     If eOldCheckState <> eNewCheckState Then
                         Me.Parent.BeginUpdate()
-                        proSetCheckState(CurrentNode, eNewCheckState)
-                        Me.Parent.EndUpdate()
+                        Try
+                            proSetCheckState(CurrentNode, eNewCheckState)
+                        Finally
+                            Me.Parent.EndUpdate()
+                        End Try
                     End If
                 End If
             Catch ex As Exception
-
+                args.Handled = True
+                Throw
             End Try
             args.Handled = True
         End If
