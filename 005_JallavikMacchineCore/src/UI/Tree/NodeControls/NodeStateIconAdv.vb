@@ -34,7 +34,7 @@ Public Class NodeStateIconAdv
 
     Public Overrides Sub Draw(node As TreeNodeAdv, context As DrawContext)
         If ImageList IsNot Nothing Then
-            Dim sStateKey As String = GetValue(node).ToString
+            Dim sStateKey As String = Convert.ToString(GetValue(node))
             If ImageList.Images.ContainsKey(sStateKey) = True Then
                 Dim iImageIndex As Integer = ImageList.Images.IndexOfKey(sStateKey)
                 Dim bounds As Rectangle = GetBounds(node, context)
