@@ -231,9 +231,9 @@ Namespace UI.Tree
 
         ''' <summary>
         ''' Builds the icon key from a type prefix and the state. Only DEL, INU, TER and BLO keep
-        ''' their state. Any other state, including the default "ZZZ", falls back to the upper-cased
-        ''' prefix plus "ZZZ". For example, a line in state "ter" gives "Ma1TER", and a machine in
-        ''' state "ok" gives "MA0ZZZ".
+        ''' their state. Any other state, including the default "ZZZ", falls back to the prefix plus
+        ''' "ZZZ". For example, a line in state "ter" gives "Ma1TER", and a machine in state "ok"
+        ''' gives "Ma0ZZZ".
         ''' </summary>
         Public Overrides ReadOnly Property IconState() As String
             Get
@@ -252,7 +252,7 @@ Namespace UI.Tree
                     Case "DEL", "INU", "TER", "BLO"
                         Return strType & Me.Stato.ToUpperInvariant()
                     Case Else
-                        Return strType.ToUpperInvariant() & "ZZZ"
+                        Return strType & "ZZZ"
                 End Select
             End Get
         End Property
