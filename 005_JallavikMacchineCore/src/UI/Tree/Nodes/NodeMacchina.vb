@@ -210,13 +210,13 @@ Namespace UI.Tree.Nodes
                 End Select
 
                 ' Only BLO, DEL, INU and TER, in any case, get their own suffix, e.g. a Linea with
-                ' Stato "del" gives "Ma1DEL". Every other state gets "ZZZ" after the upper-cased
-                ' prefix. Stato must not be Nothing here.
+                ' Stato "del" gives "Ma1DEL". Every other state gets "ZZZ" after the prefix.
+                ' Stato must not be Nothing here.
                 Select Case Me.Stato.ToUpperInvariant
                     Case "BLO", "DEL", "INU", "TER"
                         sRet = sIconTipo & Me.Stato.ToUpperInvariant
                     Case Else
-                        sRet = sIconTipo.ToUpperInvariant & "ZZZ"
+                        sRet = sIconTipo & "ZZZ"
                 End Select
 
                 Return sRet
