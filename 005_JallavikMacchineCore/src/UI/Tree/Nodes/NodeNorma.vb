@@ -217,12 +217,12 @@ Namespace UI.Tree.Nodes
 				Else
 					Me.DS = String.Empty
 				End If
-				' A row without SYS, or with a null SYS, counts as a system norm and so gets only
-				' the read-only operations.
+				' A row without SYS, or with a null SYS, counts as a non-system norm, as in the
+				' reader path and the constructor.
 				If row.Table.Columns.Contains("SYS") AndAlso Not row.IsNull("SYS") Then
 					Me.IsSistema = CType(row("SYS"), Boolean)
 				Else
-					Me.IsSistema = True
+					Me.IsSistema = False
 				End If
 				If row.Table.Columns.Contains("Area") AndAlso Not row.IsNull("Area") Then
 					Me.Area = row("Area").ToString
