@@ -47,8 +47,8 @@ Namespace UI.Tree.Nodes
                 If iCheck <> value Then
                     iCheck = value
                     ' This keeps the "Check" column of the source row in step with the node when
-                    ' the node has a current row.
-                    If CurrentRow IsNot Nothing Then CurrentRow("Check") = value
+                    ' the node has a current row that has that column.
+                    If CurrentRow IsNot Nothing AndAlso CurrentRow.Table.Columns.Contains("Check") Then CurrentRow("Check") = value
                     proNotifyModel()
                 End If
             End Set
