@@ -33,12 +33,11 @@ Namespace UI.Tree.Nodes
             End Get
 
             Set(value As Boolean)
-                ' Every assignment replaces the machine dictionary, even when the value is
-                ' unchanged, so entries added through Linea are dropped. Sync assigns this on
-                ' every refresh.
+                ' An existing machine dictionary is kept while the value stays true, so entries
+                ' added through Linea survive. Sync assigns this on every refresh.
                 Me.boLinea = value
                 If Me.boLinea Then
-                    Me.dicLinee = New Dictionary(Of Guid, NodeMacchina)
+                    If Me.dicLinee Is Nothing Then Me.dicLinee = New Dictionary(Of Guid, NodeMacchina)
                     Me.MoreData = "(linea)"
                 Else
                     Me.dicLinee = Nothing
