@@ -850,7 +850,7 @@ Namespace UI
                     dictItemSource.Add(enISOSingleItem.Avoidance, "Av")
                     dictItemSource.Add(enISOSingleItem.ClassCL, "Cl")
 
-                    Dim g As Graphics = System.Drawing.Graphics.FromImage(imgInput)
+                    Using g As Graphics = System.Drawing.Graphics.FromImage(imgInput)
 
                     Dim tabVal As DataTable = InternalCells
 
@@ -883,16 +883,16 @@ Namespace UI
                                         ' codes exceeding every Fr, Pr and Av value. It holds only
                                         ' while the class is at most 15: Se 1 with class 16 would
                                         ' land on the first Se 2 cell (36). A shifted severity
-                                        ' such as 48 gives codes above every cell, so nothing
-                                        ' matches.
-                                        Dim sSelect As String = String.Format(" CellValue >= {0}", iValue + (Me.SeValue * 16))
+                                        ' such as 48 is first brought back to its plain value.
+                                        Dim iSeRow As Integer = If(Me.SeValue > 4, Me.SeValue \ 16, Me.SeValue)
+                                        Dim sSelect As String = String.Format(" CellValue >= {0}", iValue + (iSeRow * 16))
 
                                         Dim rowResults() As DataRow = tabVal.Select(sSelect, " CellValue ASC ")
 
                                         If (rowResults.Length > 0) Then
                                             rowCurr = rowResults(0)
                                         Else
-                                            rowCurr = tabVal.Rows.Find(New Object() {sColumn, 15})
+                                            rowCurr = tabVal.Rows.Find(New Object() {"CI", 15 + (iSeRow * 16)})
                                         End If
 
                                     Else
@@ -919,6 +919,8 @@ Namespace UI
                         End Using
 
                         sf.Dispose()
+
+                    End Using
 
                     End Using
 
@@ -1397,7 +1399,7 @@ Namespace UI
 
                     Dim iTable As Image = DrawTable()
 
-                    Dim g As Graphics = Graphics.FromImage(iResult)
+                    Using g As Graphics = Graphics.FromImage(iResult)
                     g.Clear(colBackGround)
 
                     Dim sCompleteText As String = Me.ToString()
@@ -1506,6 +1508,8 @@ Namespace UI
                             g.DrawImage(iTable, 0, szTableYTranslate, iTable.Width, iTable.Height)
                         End If
                     End If
+
+                    End Using
 
                 End If
 
