@@ -354,7 +354,7 @@ Namespace UI
 
                     ' After a match, ii points past the "&" at the first digit, so the next search
                     ' starts inside the current field and finds the following "&".
-                    ii = InStr(ii, sB0, "&")
+                    If ii >= 1 Then ii = InStr(ii, sB0, "&")
                     sTemp = String.Empty
                     sVal = CStr(0)
 
@@ -466,7 +466,7 @@ Namespace UI
 
                 For i As enRischioPesoIndice = enRischioPesoIndice.Gravita To enRischioPesoIndice.Rischio
 
-                    iPos2 = InStr(iPos2, sB0, "&")
+                    If iPos2 >= 1 Then iPos2 = InStr(iPos2, sB0, "&")
 
                     sTemp = String.Empty
 
