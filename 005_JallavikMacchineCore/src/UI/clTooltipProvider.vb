@@ -281,6 +281,7 @@ Public Class clToolTipProvider : Implements IToolTipProviderExtended
                                     ' taller but no wider than maxSide is left as is.
                                     Dim iHeight As Integer = (imgCurrent.Height * iMaxSide / imgCurrent.Width)
                                     img = Blob.ResizeFixedSize(imgCurrent, iMaxSide, iHeight, Color.Transparent)
+                                    If img IsNot imgCurrent Then imgCurrent.Dispose()
                                 Else
                                     img = imgCurrent
                                 End If
