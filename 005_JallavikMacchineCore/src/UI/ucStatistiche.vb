@@ -38,9 +38,8 @@ Public Class ucStatistiche
                 Dim pkCI As DataColumn = dtStatistiche.Columns.Add("CI", GetType(String))
                 dtStatistiche.Columns.Add("PropertyName", GetType(String))
                 dtStatistiche.Columns.Add("PropertyValue", GetType(String))
-                ' Init adds rows without clearing this table first. A second Init on the same
-                ' instance repeats a CI key, the add throws, and Init logs the error and returns
-                ' False.
+                ' Init clears this table before adding rows, so a second Init on the same
+                ' instance replaces the previous item's rows.
                 dtStatistiche.PrimaryKey = New DataColumn() {pkCI}
             End If
             Return Me.dsInternalSource
@@ -56,6 +55,7 @@ Public Class ucStatistiche
         Dim bReturn As Boolean = False
         Try
             If Not dsSource Is Nothing AndAlso dsSource.Tables.Contains("Statistiche") Then
+                Me.InternalSource.Tables("Statistiche").Rows.Clear()
                 Dim dtSource As DataTable = dsSource.Tables("Statistiche")
                 Dim rowSource As DataRow = Nothing
                 ' An empty source table skips the lookup, so rowSource stays Nothing and no rows
