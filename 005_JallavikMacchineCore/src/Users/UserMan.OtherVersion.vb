@@ -309,6 +309,7 @@ Public Class UserMan
                 ' The name is kept across calls, and the directory-server prompt is pre-filled
                 ' with it on the next Login.
                 If rowUserSelected IsNot Nothing Then sPreviousUserName = rowUserSelected.CI
+                frmLogin.Dispose()
 
             Else
                 ' Se è attivo il LDAP allora richiede le credenziali dove qui la password non viene memorizzata in chiaro nella cache ma hashed,
@@ -351,6 +352,7 @@ Public Class UserMan
                     End If
 
                 End If
+                frmCred.Dispose()
 
             End If
 
