@@ -9,15 +9,14 @@ Namespace WinManager.Events
 Public Class OpenProFormConsumerEventArgs
     Inherits OpenProFormEventArgs
 
-    Private cParentConsumer As IFactoryConsumer = Nothing
     Private gObjectGUIDResult As Guid
 
     Public Property ParentConsumer() As IFactoryConsumer
         Get
-            Return Me.cParentConsumer
+            Return MyBase.ParentConsumer
         End Get
         Set(ByVal value As IFactoryConsumer)
-            Me.cParentConsumer = value
+            MyBase.ParentConsumer = value
         End Set
     End Property
 
