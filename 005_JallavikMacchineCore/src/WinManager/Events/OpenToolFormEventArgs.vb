@@ -76,9 +76,9 @@ Public Class OpenToolFormEventArgs
 
         sMasterContentName = sMasterContentNEW
 
-        ' Only a consumer that is a Form becomes the master content; any other consumer leaves it
-        ' Nothing.
-        If TypeOf iMyConsumer Is Form Then
+        ' Only a consumer that is a DockContent becomes the master content; any other consumer
+        ' leaves it Nothing.
+        If TypeOf iMyConsumer Is DockContent Then
             'Set the Crate
             frmMasterContent = CType(iMyConsumer, DockContent)
         Else
