@@ -1485,7 +1485,7 @@ Namespace WinManager.Forms
                 If rowsSelect IsNot Nothing AndAlso rowsSelect.Count > 0 Then
                     'Verifico se già tradotto
                     Dim rowTrans As DataRow()
-                    rowTrans = tableSource.Select(String.Format(" Locale = '{0}' ", sLocaleOUT.ToUpperInvariant.Replace("'", "''")))
+                    rowTrans = tableSource.Select(String.Format(" Locale = '{0}' ", If(sLocaleOUT, String.Empty).ToUpperInvariant.Replace("'", "''")))
                     ' Counts as already translated when the output locale has as many rows as the
                     ' input locale, e.g. 12 "EN" rows and 12 "DE" rows. The method then returns
                     ' True without opening the dialog.
@@ -1530,8 +1530,8 @@ Namespace WinManager.Forms
                                     nRow.Item("Name") = sName
                                     nRow.Item("Value") = sValueTrans
                                     ' One new row is added per translated entry, keeping the
-                                    ' source Name and storing the output locale as passed.
-                                    nRow.Item("Locale") = sLocaleOUT
+                                    ' source Name and storing the output locale of the dialog.
+                                    nRow.Item("Locale") = frmTrans.LocaleOUT
                                     tableSource.Rows.Add(nRow)
                                 End If
                             Next
@@ -1610,6 +1610,7 @@ Namespace WinManager.Forms
         Protected Overridable Function proShareMe(ByVal rowReportTarget As DataRow, ByRef cMapi As Framework.Core.clMAPI) As Boolean
             Dim boRet As Boolean = False
             Dim args As New ReportManagerParametersCancelEventArgs(rowReportTarget, Me.ConsumerDataSource)
+            Me.ReportManager.Parameters = args
             If Me.ReportManager.OnPreparingDataForReport(args) Then
                 Dim FilePDF As String
                 ' The PDF path is registered with the application's temporary files.
@@ -1651,6 +1652,7 @@ Namespace WinManager.Forms
         Protected Overridable Function proShareMe(ByVal rowReportTarget As DataRow, ByRef dtmHelper As Win32.Classes.DataTransferManagerHelper) As Boolean
             Dim boRet As Boolean = False
             Dim args As New ReportManagerParametersCancelEventArgs(rowReportTarget, Me.ConsumerDataSource)
+            Me.ReportManager.Parameters = args
             If Me.ReportManager.OnPreparingDataForReport(args) Then
                 Dim FilePDF As String
                 FilePDF = Framework.App.TempFiles.AddFile("PDF")
@@ -1842,14 +1844,14 @@ Namespace WinManager.Forms
             Dim sErr As String = String.Empty
             If Not String.IsNullOrEmpty(sLastParseField) Then
                 sErr = Me.OnChangedFieldValue(sLastParseField, objLastParseValue)
-                sLastParseField = String.Empty
-                objLastParseValue = Nothing
                 boIsModi = True
                 If Not Me.IsModiChangedDelegate Is Nothing Then
                     Dim eModi As New FieldValueCancelEventArgs(sLastParseField, objLastParseValue)
                     eModi.ErrorMessage = sErr
                     Me.IsModiChangedDelegate.Invoke(Me, eModi)
                 End If
+                sLastParseField = String.Empty
+                objLastParseValue = Nothing
                 Return sErr
             Else
                 Return String.Empty
@@ -1981,7 +1983,7 @@ Namespace WinManager.Forms
                 sRet = Me.proValidateField(cKey)
                 If Not String.IsNullOrEmpty(sRet) Then
                     If stbMsg Is Nothing Then
-                        stbMsg = New System.Text.StringBuilder(sRet)
+                        stbMsg = New System.Text.StringBuilder().AppendLine(sRet)
                     Else
                         stbMsg.AppendLine(sRet)
                     End If
