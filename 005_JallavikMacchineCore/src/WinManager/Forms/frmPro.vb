@@ -191,8 +191,6 @@ Namespace WinManager.Forms
             If String.IsNullOrEmpty(Me.sLastParseField) = False Then
 
                 Dim sErrore As String = OnChangedFieldValue(Me.sLastParseField, Me.objLastParseValue)
-                Me.sLastParseField = String.Empty
-                Me.objLastParseValue = Nothing
                 ' The form becomes modified even when a handler returned an error message. The
                 ' error is only passed on to the delegate; it does not stop the edit.
                 boIsModi = True
@@ -201,6 +199,8 @@ Namespace WinManager.Forms
                     e.ErrorMessage = sErrore
                     IsModiChangedDelegate.Invoke(Me, e)
                 End If
+                Me.sLastParseField = String.Empty
+                Me.objLastParseValue = Nothing
                 Return sErrore
 
             End If
@@ -1359,12 +1359,12 @@ Namespace WinManager.Forms
 
                     Do
 
-                        ' The loop ends only when the duplicate count comes back as a numeric
-                        ' zero. A reply that is missing or not numeric keeps the previous count,
-                        ' which starts at -1, so a new GUID is drawn and checked again.
+                        ' The loop ends when the duplicate count comes back as a numeric zero. A
+                        ' reply that is missing or not numeric ends the check and keeps the
+                        ' current GUID.
                         command.KeyValue = gReturn
                         oggetto.Execute(Me.ConsumerDataSource, command)
-                        If command.ReturnValue IsNot Nothing AndAlso IsNumeric(command.ReturnValue) Then intCicli = CInt(command.ReturnValue)
+                        If command.ReturnValue IsNot Nothing AndAlso IsNumeric(command.ReturnValue) Then intCicli = CInt(command.ReturnValue) Else Exit Do
                         If intCicli <> 0 Then gReturn = System.Guid.NewGuid
 
                     Loop Until intCicli = 0
@@ -2096,10 +2096,10 @@ Namespace WinManager.Forms
                     Dim intIndex As Integer = CInt(pic.Tag)
                     If intIndex >= 0 Then
                         Dim list As ImageList = absIconManager.Current.Library(enIconSize.Grande)
-                        ' This centres the image in the clip rectangle. For example, a 45-pixel
+                        ' This centres the image in the control's client area. For example, a 45-pixel
                         ' box and a 32-pixel image give 6.5, which VB rounds half to even, so 6.
-                        Dim intX As Integer = (e.ClipRectangle.Width - list.ImageSize.Width) / 2
-                        Dim intY As Integer = (e.ClipRectangle.Height - list.ImageSize.Height) / 2
+                        Dim intX As Integer = (pic.ClientSize.Width - list.ImageSize.Width) / 2
+                        Dim intY As Integer = (pic.ClientSize.Height - list.ImageSize.Height) / 2
                         list.Draw(e.Graphics, New Point(intX, intY), intIndex)
                     End If
                 End If
