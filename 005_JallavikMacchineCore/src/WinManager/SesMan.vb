@@ -134,7 +134,10 @@ Public Class SesMan
                         Dim icon As Icon = DirectCast(If(rowIter.IsNull("Icon"), Nothing, rowIter("Icon")), Icon)
                         Dim dat As Date = CDate(If(rowIter.IsNull("LastActivity"), DateTime.MinValue, rowIter("LastActivity")))
                         Dim toolStripText As String = If(dat = DateTime.MinValue, text, BaseApp.GetStringFormat("{0} - (chiusura: {1})", text, TimeUtils.TimeSpanDS(dat)))
-                        Dim toolStripImage As Image = New Icon(icon, 16, 16).ToBitmap()
+                        Dim toolStripImage As Image
+                        Using iconSized As New Icon(icon, 16, 16)
+                            toolStripImage = iconSized.ToBitmap()
+                        End Using
                         ' Clicking reopens with the stored opening data, then deletes this row for
                         ' good, so each entry can be used once.
                         Dim toolStrip As New ToolStripMenuItem(toolStripText, toolStripImage,
@@ -256,6 +259,7 @@ Public Class SesMan
                 ' Accepting after Delete drops the row from the table, so a later Find by its GUID
                 ' returns Nothing.
                 Me.CurrentContent.AcceptChanges()
+                boRET = True
             End If
         Catch ex As Exception
             boRET = False
