@@ -714,6 +714,7 @@ Namespace WinManager
                     e.FormResult = pro.ShowDialog(owner)
                 End If
                 '************************End**********************
+                pro.Dispose()
 
                 'Aperto
                 boRes = True
@@ -964,7 +965,7 @@ Namespace WinManager
                     ' child table all match. Otherwise the first list of this type is reconfigured
                     ' in place, reloaded and activated, so no second list of the same type is
                     ' created here.
-                    If dfMANGUIDP = dfGUIDP And man.GridDataFilter = e.Filter And man.DataMemberTable = e.ObjectParent And man.DataMemberChildTable = e.Object Then
+                    If dfMANGUIDP = dfGUIDP And man.GridDataFilter = e.Filter And man.DataMemberTable = e.Object And man.DataMemberChildTable = e.ObjectParent Then
                         'Focus nel form
                         man.Activate()
                         boRes = True
@@ -1418,12 +1419,14 @@ Namespace WinManager
                             RemoveHandler frmProgress.StartingAsyncOperation, startingHandler
                             RemoveHandler frmProgress.AbortingAsyncOperation, abortingHandler
                             RemoveHandler frmProgress.LastPop, lastPopHandler
+                            frmProgress.Dispose()
 
                             'Cleanup
-                            If thdDelete.ThreadState = Threading.ThreadState.Running Then
-                                ' Only a thread still in the Running state is aborted, and this
+                            If thdDelete.IsAlive Then
+                                ' Only a thread still alive is aborted, and this
                                 ' happens before End Using disposes the command.
                                 thdDelete.Abort()
+                                thdDelete.Join()
                                 thdDelete = Nothing
                             End If
 
@@ -1660,12 +1663,14 @@ Namespace WinManager
                             RemoveHandler frmProgress.StartingAsyncOperation, startingHandler
                             RemoveHandler frmProgress.AbortingAsyncOperation, abortingHandler
                             RemoveHandler frmProgress.LastPop, lastPopHandler
+                            frmProgress.Dispose()
 
                             'Cleanup
-                            If thdClone.ThreadState = Threading.ThreadState.Running Then
-                                ' Aborted only if still Running, before End Using disposes the
+                            If thdClone.IsAlive Then
+                                ' Aborted only if still alive, before End Using disposes the
                                 ' command.
                                 thdClone.Abort()
+                                thdClone.Join()
                                 thdClone = Nothing
                             End If
 
@@ -1787,22 +1792,25 @@ Namespace WinManager
                     'Don't visualize a thing
                     DockPanelParent.SuspendLayout(True)
 
-                    'Now load session from DataSet
-                    boRes = cSession.LoadSessionFromDataSet(Me.MainDisplaySession, False)
+                    Try
+                        'Now load session from DataSet
+                        boRes = cSession.LoadSessionFromDataSet(Me.MainDisplaySession, False)
 
-                    'Manually requested the restore
-                    If boResetCount Then
-                        ' Reset after loading and whatever the load result, so a later call with
-                        ' this name finds nothing to restore. With boResetCount False the count is
-                        ' kept.
-                        cSession.RestorableContentsCount = 0
-                    End If
+                        'Manually requested the restore
+                        If boResetCount Then
+                            ' Reset after loading and whatever the load result, so a later call with
+                            ' this name finds nothing to restore. With boResetCount False the count is
+                            ' kept.
+                            cSession.RestorableContentsCount = 0
+                        End If
 
-                    'Enable interface
-                    DockPanelParent.ResumeLayout(True, True)
+                    Finally
+                        'Enable interface
+                        DockPanelParent.ResumeLayout(True, True)
 
-                    'Close the wait win
-                    frmLoadingWaitWin.CloseForm()
+                        'Close the wait win
+                        frmLoadingWaitWin.CloseForm()
+                    End Try
                 Else
                     'Ok, nothing to restore
                     boRes = True
