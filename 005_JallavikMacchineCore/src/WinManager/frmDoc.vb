@@ -627,8 +627,6 @@ Namespace WinManager
 		Friend Overridable Function OnChangedFieldValue() As String
 			If Not String.IsNullOrEmpty(sLastParseField) Then
 				Dim sError As String = OnChangedFieldValue(sLastParseField, objLastParseValue)
-				sLastParseField = String.Empty
-				objLastParseValue = Nothing
 				'
 				'modifica intervenuta => gestita tramite special
 				boIsModi = True
@@ -647,6 +645,8 @@ Namespace WinManager
 					'grazie a pseudo-notifica interna al dataset
 					IsModiChangedDelegate.Invoke(Me, fvccea)
 				End If
+				sLastParseField = String.Empty
+				objLastParseValue = Nothing
 				'
 				Return sError
 			Else
@@ -1317,6 +1317,7 @@ Namespace WinManager
 		Public Overridable Function Sync() As Boolean
 			Dim boResult As Boolean = False
 			If IsInit AndAlso OnBeforeSync() Then
+				proDSTablesAddRemoveEventHandlers(False)
 				Dim oggetto As IDataObject(Of DataSet) = factory.Create(Of DataSet)(DataMemberTable)
 				' The command name is derived from the table. For example, "FascicoloTecnico"
 				' gives "DOC.SyncFascicoloTecnico". It fills both the document table and
@@ -2391,6 +2392,7 @@ Namespace WinManager
 						End If
 						' Any result other than OK returns False and leaves the table untouched.
 						If frmTranslation.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+							If String.IsNullOrEmpty(sLocaleOUT) Then sLocaleOUT = frmTranslation.LocaleOUT
 							'scorrimento delle righe e gestione dell'inserimento  nella tabella sopra gestita...
 							'
 							For Each row As DataRow In rows
