@@ -1319,6 +1319,9 @@ Partial Public Class frmMan
             'Crea il provider del tooltip
             If tipProvider Is Nothing Then
                 Dim sVerbosita As String = clUtente.CurrentUser.Configurazione("CEM48D.View.TipVerbosity")
+                If Me.ConsumerDataSource Is Nothing Then
+                    Me.ConsumerDataSource = New Jallavik.Macchine.Datasets.cemfuDataSet
+                End If
                 Me.tipProvider = New clToolTipProvider(Me.ConsumerDataSource)
                 AddHandler Me.tipProvider.LoadingBlob, AddressOf Me.tipProvider_LoadingBlob
                 Me.grdMan.CustomToolTip = Me.tipProvider.GetToolTipInstance()
