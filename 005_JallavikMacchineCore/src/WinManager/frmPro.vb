@@ -183,14 +183,14 @@ Public Class frmPro
         If Not String.IsNullOrEmpty(sLastParseField) Then
             Dim sError As String
             sError = OnChangedFieldValue(sLastParseField, objLastParseValue)
-            sLastParseField = String.Empty
-            objLastParseValue = Nothing
             boIsModi = True
             If Not deleisModi Is Nothing Then
                 Dim e As New FieldValueEventArgs(sLastParseField, objLastParseValue)
                 e.ErrorMessage = sError
                 deleisModi(Me, e)
             End If
+            sLastParseField = String.Empty
+            objLastParseValue = Nothing
             Return sError
         End If
         Return String.Empty
@@ -1134,6 +1134,8 @@ Public Class frmPro
                 objCount.Execute(ds, cmdCount)
                 If Not cmdCount.ReturnValue Is Nothing AndAlso IsNumeric(cmdCount.ReturnValue) Then
                     iCount = CInt(cmdCount.ReturnValue)
+                Else
+                    Exit Do
                 End If
                 If Not iCount = 0 Then
                     gGuid = System.Guid.NewGuid
