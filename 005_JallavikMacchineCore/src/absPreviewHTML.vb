@@ -403,11 +403,11 @@ Namespace Export.HTML.Tips
             ' A builder created here is local to this call and is not seen by the caller.
             If sb Is Nothing Then sb = New StringBuilder(1024)
 
-            String.Format("Si è verificata un'eccezione in fase di generazione dell'anteprima. " & _
+            sb.Append(String.Format("Si è verificata un'eccezione in fase di generazione dell'anteprima. " & _
                                                             "\par\par{0}{1}{2}", _
                                                             Environment.NewLine, _
                                                             Environment.NewLine, _
-                                                            ex.Message)
+                                                            ex.Message))
         End Sub
 
 #End Region
