@@ -689,7 +689,7 @@ Public Class clHomeGenerator
 
   Protected Overridable Property ResultsInPage() As Integer
     Get
-      If Me.iResultsInPage > RESULTS_PER_PAGE Then
+      If Me.iResultsInPage >= RESULTS_PER_PAGE Then
         Me.iResultsInPage = 0
       End If
       Return Me.iResultsInPage
@@ -852,7 +852,7 @@ Public Class clHomeGenerator
                     domnAncora.Attributes.Item("href").Value = "#inizio"
 
                   End If
-                  If Not domnAncora.Attributes.HasAttribute("class") Then
+                  If Not domnElement.Attributes.HasAttribute("class") Then
                     Dim domnAttr As New DHtmlParser.DHtmlAttribute
                     domnAttr.Name = "class"
                     domnAttr.Value = String.Empty
@@ -1565,6 +1565,7 @@ Public Class clHomeGenerator
 
   Private Sub priGeneraHTMLNews()
     Dim sb As New StringBuilder(1024)
+    Dim boNewsError As Boolean = False
     Try
       'Andiamo a prendere il file dalle risorse
       Dim sRSSFeed As String = BaseApp.GetString("Link.News")
@@ -1585,7 +1586,7 @@ Public Class clHomeGenerator
         sbNews.Append(BaseApp.GetString("Indice"))
         sbNews.Append("</a></p>")
         sbNews.AppendLine()
-        sbNews.AppendFormat("{0}", item.Description)
+        sbNews.AppendFormat("{0}", WebUtility.HtmlEncode(Convert.ToString(item.Description)))
         sbNews.AppendLine("</blockquote>")
       Next
 
@@ -1605,11 +1606,19 @@ Public Class clHomeGenerator
       sb.AppendLine(sbNews.ToString)
 
     Catch ex As Exception
-
+      boNewsError = True
+      BaseApp.Current.GlobalLogger.Append(ex)
+      sb.Clear()
+      sb.AppendLine("<h2>Errore di caricamento</h2>")
+      sb.AppendFormat("<p>{0}</p>", WebUtility.HtmlEncode(ex.Message))
     Finally
       'Salviamo l'html in una variabile associata, forziamo il refresh della pagina di News
       Me.sLoadedNews = sb.ToString
       Me.GoToPage(clHomeGenerator.enHomeMenu.News)
+      If boNewsError Then
+        Me.sLoadedNews = String.Empty
+        Me.thrBackgroundNews = Nothing
+      End If
     End Try
   End Sub
 
@@ -2197,6 +2206,7 @@ Public Class clHomeGenerator
     Try
       'Modifichiamo la navigazione html in maniera tale da gestire la cronologia con eplicito refresh
       If Me.cEngine.RunningState = enSearchEngineRunningState.Running Then
+        RemoveHandler Me.cEngine.ChangingIndicate, AddressOf Me.cEngine_ChangingIndicate
         AddHandler Me.cEngine.ChangingIndicate, AddressOf Me.cEngine_ChangingIndicate
         AddHandler Me.cEngine.AppendingResult, AddressOf Me.cEngine_AppendingResult
       ElseIf Me.cEngine.RunningState = enSearchEngineRunningState.Ended Then
