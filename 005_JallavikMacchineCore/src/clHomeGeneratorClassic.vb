@@ -162,7 +162,7 @@ Partial Public Class clHomeGeneratorClassic
     ''' zero e verra' ricominciato ad incrementare</remarks>
     Protected Property ResultsInPage() As Integer
         Get
-            If iResultsInPage > RESULTS_PER_PAGE Then iResultsInPage = 0
+            If iResultsInPage >= RESULTS_PER_PAGE Then iResultsInPage = 0
             Return iResultsInPage
         End Get
         Set(ByVal value As Integer)
@@ -1038,6 +1038,7 @@ Partial Public Class clHomeGeneratorClassic
             GoToPage(enHomeMenu.Store)
         Catch ex As System.Exception
             BaseApp.Current.GlobalLogger.Append(ex)
+            thrBackgroundNews = Nothing
         End Try
     End Sub
 
@@ -1060,7 +1061,7 @@ Partial Public Class clHomeGeneratorClassic
                 If rwMacchina IsNot Nothing Then
                     sb.Append("<h3>Dati tecnici della macchina</h3>")
                     sb.Append("<table><tbody>")
-                    Dim strFormat As String = "<tr><td style=""width: 30%""><b>{0}</b>:<td><td style=""width: 70%"">{1}<td></tr>"
+                    Dim strFormat As String = "<tr><td style=""width: 30%""><b>{0}</b>:</td><td style=""width: 70%"">{1}</td></tr>"
                     'Nome (obbligatorio)
                     If Not rwMacchina.IsCINull Then
                         sb.AppendFormat(strFormat, "Nome", rwMacchina.CI)
