@@ -414,7 +414,12 @@ ORDER BY  [depth]
                 End If
                 ' CloseConnection ties the connection to the reader. The connection is closed when
                 ' whoever consumes e.DataReader closes it, so it is left open here.
-                e.DataReader = oCMD.ExecuteReader(CommandBehavior.CloseConnection)
+                Try
+                    e.DataReader = oCMD.ExecuteReader(CommandBehavior.CloseConnection)
+                Catch
+                    oConn.Dispose()
+                    Throw
+                End Try
                 e.Cancel = False
                 Framework.App.BaseApp.Current.GlobalLogger.WatchStop(Me.Name & "." & strDescTree, "Exiting event 'model_DataLoading_Archivio'.")
             End If
