@@ -378,7 +378,12 @@ ORDER BY  [dbo].[Norma].[CI] ASC;"
             Next
           End If
 
-          e.DataReader = cmdNew.ExecuteReader(CommandBehavior.CloseConnection)
+          Try
+            e.DataReader = cmdNew.ExecuteReader(CommandBehavior.CloseConnection)
+          Catch
+            cnNew.Close()
+            Throw
+          End Try
           e.Cancel = False
           Framework.App.BaseApp.Current.GlobalLogger.WatchStop(Me.Name & "." & sNodeGroupName, "Exiting event 'model_DataLoading_Normativa'.")
         End If
