@@ -201,38 +201,39 @@ Render:
         ' For a project this gives " Filter = 'PROGETTO.MAN' ".
         Dim sConfig = String.Format(" Filter = '{0}' ", sFilter)
 
-        Dim clFormClone As New frmClone(sConfig, Me)
-        clFormClone.SelectedGUID = Me.SelectedNode.GUID
-        clFormClone.ParentGUID = OrderedFTGuidParent
+        Using clFormClone As New frmClone(sConfig, Me)
+            clFormClone.SelectedGUID = Me.SelectedNode.GUID
+            clFormClone.ParentGUID = OrderedFTGuidParent
 
-        ' The clone runs only if Init succeeds and the dialog closes with OK.
-        If clFormClone.Init AndAlso clFormClone.ShowDialog(Me) = DialogResult.OK Then
-            Dim clEventArgs As New OpenProFormConsumerEventArgs(sDataMemberTable, Me.SelectedNode.GUID, clFormClone.Parameters)
+            ' The clone runs only if Init succeeds and the dialog closes with OK.
+            If clFormClone.Init AndAlso clFormClone.ShowDialog(Me) = DialogResult.OK Then
+                Dim clEventArgs As New OpenProFormConsumerEventArgs(sDataMemberTable, Me.SelectedNode.GUID, clFormClone.Parameters)
 
-            Select Case sDataMemberTable.ToLowerInvariant
-                Case "norma"
-                    ' Static keeps one delegate per form instance across calls. It returns Nothing
-                    ' for every row.
-                    Static DataObjectCommandSingleFieldValueGetterDelegate As DataObjectCommandSingleFieldValueGetterDelegate = _
-                        Function(rowOriginal As DataRow, _
-                                 valueOriginal As Object, _
-                                 sColumnName As String, _
-                                 sender As DataObjectCommand) As Object
-                            Return Nothing
-                        End Function
+                Select Case sDataMemberTable.ToLowerInvariant
+                    Case "norma"
+                        ' Static keeps one delegate per form instance across calls. It returns Nothing
+                        ' for every row.
+                        Static DataObjectCommandSingleFieldValueGetterDelegate As DataObjectCommandSingleFieldValueGetterDelegate = _
+                            Function(rowOriginal As DataRow, _
+                                     valueOriginal As Object, _
+                                     sColumnName As String, _
+                                     sender As DataObjectCommand) As Object
+                                Return Nothing
+                            End Function
 
-                    ' Only the presence of the key is tested, not its value. When present, the
-                    ' requisito title and description getters yield Nothing.
-                    If clEventArgs.Parameters.ContainsKey("IsCustom") Then
-                        clEventArgs.Parameters.Add("Requisito;GETTER.REQUISITO.TITOLO", DataObjectCommandSingleFieldValueGetterDelegate)
-                        clEventArgs.Parameters.Add("Requisito;GETTER.REQUISITO.DS", DataObjectCommandSingleFieldValueGetterDelegate)
-                    End If
-            End Select
+                        ' Only the presence of the key is tested, not its value. When present, the
+                        ' requisito title and description getters yield Nothing.
+                        If clEventArgs.Parameters.ContainsKey("IsCustom") Then
+                            clEventArgs.Parameters.Add("Requisito;GETTER.REQUISITO.TITOLO", DataObjectCommandSingleFieldValueGetterDelegate)
+                            clEventArgs.Parameters.Add("Requisito;GETTER.REQUISITO.DS", DataObjectCommandSingleFieldValueGetterDelegate)
+                        End If
+                End Select
 
-            clEventArgs.ParentConsumer = Me
-            ' The tree reloads only when the clone reports success.
-            If FormManager(Of WinManager.WinManager).Current.OpenPerfClone(clEventArgs) Then FormManager.Current.OnReload(clEventArgs)
-        End If
+                clEventArgs.ParentConsumer = Me
+                ' The tree reloads only when the clone reports success.
+                If FormManager(Of WinManager.WinManager).Current.OpenPerfClone(clEventArgs) Then FormManager.Current.OnReload(clEventArgs)
+            End If
+        End Using
     End Sub
 
 
