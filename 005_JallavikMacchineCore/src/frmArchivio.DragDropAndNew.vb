@@ -181,7 +181,7 @@ Partial Public Class frmArchivio
                             sTPD_Principale = "VR1"
                         End If
                     Case "S20", "DC1", "DC3", "DC4", "DF1", "DF2", "DI2", "DF3"
-                        nGUIDNorma = nNodeMacchina.GUIDDirettiva
+                        If nNodeMacchina IsNot Nothing Then nGUIDNorma = nNodeMacchina.GUIDDirettiva
                         sTPD_Principale = proGetTipoDichiarazione(nProcessoMarcatura, nGUIDNorma)
                     Case "S30", "VR2", "CR2"
                         sTPD_Principale = "VR2"
