@@ -54,10 +54,10 @@ Public Class frmHome : Inherits DockContent
 
     Private Sub webHome_Navigating(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserNavigatingEventArgs) Handles webHome.Navigating
 
-        ' Only file URLs, such as the generated temp page, load in place. Any other link is
-        ' cancelled and offered to the generator first. If the generator does not handle it, the
-        ' link opens in a new window.
-        If Not e.Url.IsFile Then
+        ' Only file URLs, such as the generated temp page, and the blank page that DocumentText
+        ' loads first, load in place. Any other link is cancelled and offered to the generator
+        ' first. If the generator does not handle it, the link opens in a new window.
+        If Not e.Url.IsFile AndAlso Not String.Equals(e.Url.AbsoluteUri, "about:blank", StringComparison.OrdinalIgnoreCase) Then
             e.Cancel = True
             If Not htmGen.Navigate(e.Url) Then webHome.Navigate(e.Url, True)
         End If
