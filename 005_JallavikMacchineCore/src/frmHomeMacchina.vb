@@ -344,11 +344,12 @@ Public Class frmHomeMacchina
         ' Only frmToolNorme is handled, matched case-insensitively. For other names iRitorno is
         ' left untouched.
         If sWIN.ToLower = "frmtoolnorme" Then
-            Dim Win As New frmToolNorme
-            Win.DataSource = ds
-            Win.MacchinaGUID = GUID
-            Win.flDiscardChanges = False
-            iRitorno = Win.ShowDialog(Me)
+            Using Win As New frmToolNorme
+                Win.DataSource = ds
+                Win.MacchinaGUID = GUID
+                Win.flDiscardChanges = False
+                iRitorno = Win.ShowDialog(Me)
+            End Using
             If iRitorno = Windows.Forms.DialogResult.OK Then
                 ' Only a confirmed dialog reloads the machine data and returns to the standards
                 ' page.
