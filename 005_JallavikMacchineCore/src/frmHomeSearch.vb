@@ -223,6 +223,11 @@ Public Class frmHomeSearch
                         If Thr IsNot Nothing Then
                             Thr.Start()
                         End If
+                        If My.Settings.SearchTimerRefresh Then
+                            RemoveHandler timRefresh.Tick, AddressOf timRefresh_Tick
+                            AddHandler timRefresh.Tick, AddressOf timRefresh_Tick
+                            timRefresh.Enabled = True
+                        End If
                     End If
                 End If
             End If
