@@ -194,7 +194,7 @@ Public Class frmNavajoBrowser : Inherits Jallavik.Framework.UI.DockingSuite.Dock
       Else
         ' Print and export are hidden first, so an aborted navigation does not leave them bound to
         ' the previous page.
-        Me.ReportSupportPage = Nothing
+        If Not sender Is cReportSupportPage Then Me.ReportSupportPage = Nothing
         If Not sender Is Nothing Then
           BaseApp.Current.GlobalLogger.WatchStart(cServer.Domain, "Entering event 'server_Navigating_FromHTMLSource'.")
           If Not Me.tbrPrevious Is Nothing Then Me.tbrPrevious.Enabled = False
@@ -217,6 +217,8 @@ Public Class frmNavajoBrowser : Inherits Jallavik.Framework.UI.DockingSuite.Dock
           BaseApp.Current.GlobalLogger.WatchStop(cServer.Domain, "Exiting event 'server_Navigating_FromHTMLSource'.")
         ElseIf String.IsNullOrEmpty(e.RedirectUrl) Then
           BaseApp.OpenURL(e.Value)
+          Me.PendingNavigation = False
+          Me.proConsumePendingEvents()
         Else
           Me.webView.Navigate(e.RedirectUrl)
         End If
@@ -237,7 +239,7 @@ Public Class frmNavajoBrowser : Inherits Jallavik.Framework.UI.DockingSuite.Dock
       If clThreadSafeCalls.InvokeRequired Then
         clThreadSafeCalls.Invoke(New EventHandler(AddressOf server_Navigating_FromFileSource), sender, e)
       Else
-        Me.ReportSupportPage = Nothing
+        If Not sender Is cReportSupportPage Then Me.ReportSupportPage = Nothing
         If Not sender Is Nothing Then
           BaseApp.Current.GlobalLogger.WatchStart(cServer.Domain, "Entering event 'server_Navigating_FromFileSource'.")
           If Not Me.tbrPrevious Is Nothing Then Me.tbrPrevious.Enabled = False
@@ -264,6 +266,8 @@ Public Class frmNavajoBrowser : Inherits Jallavik.Framework.UI.DockingSuite.Dock
           BaseApp.Current.GlobalLogger.WatchStop(cServer.Domain, "Exiting event 'server_Navigating_FromFileSource'.")
         ElseIf String.IsNullOrEmpty(e.RedirectUrl) Then
           BaseApp.OpenURL(e.Value)
+          Me.PendingNavigation = False
+          Me.proConsumePendingEvents()
         Else
           Me.webView.Navigate(e.RedirectUrl)
         End If
@@ -343,17 +347,18 @@ Public Class frmNavajoBrowser : Inherits Jallavik.Framework.UI.DockingSuite.Dock
         ' Cancel starts True, so closing the dialog or any exception refuses the login; only OK
         ' clears it.
         e.Cancel = True
-        Dim f As New frmGenericCredentials()
-        f.Prompt = e.Prompt
-        If Not String.IsNullOrEmpty(e.UserName) Then f.UserName = e.UserName
-        If Not String.IsNullOrEmpty(e.Password) Then f.Password = e.Password
-        If e.UserNameReadOnly() Then f.UserNameReadOnly = True
-        If f.ShowDialog() = Windows.Forms.DialogResult.OK Then
-          ' A read-only user name keeps the server's value even if the dialog returns one.
-          If Not e.UserNameReadOnly() Then e.UserName = f.UserName
-          e.Password = f.Password
-          e.Cancel = False
-        End If
+        Using f As New frmGenericCredentials()
+          f.Prompt = e.Prompt
+          If Not String.IsNullOrEmpty(e.UserName) Then f.UserName = e.UserName
+          If Not String.IsNullOrEmpty(e.Password) Then f.Password = e.Password
+          If e.UserNameReadOnly() Then f.UserNameReadOnly = True
+          If f.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            ' A read-only user name keeps the server's value even if the dialog returns one.
+            If Not e.UserNameReadOnly() Then e.UserName = f.UserName
+            e.Password = f.Password
+            e.Cancel = False
+          End If
+        End Using
       End If
     Catch EX As Exception
       e.Cancel = True
@@ -381,6 +386,7 @@ Public Class frmNavajoBrowser : Inherits Jallavik.Framework.UI.DockingSuite.Dock
       Dim sText As String = webView.StatusText()
       ' Identical consecutive texts are skipped so the log is not refilled on every mouse move.
       If sText <> sLastStatusText Then
+        sLastStatusText = sText
         If String.IsNullOrEmpty(sText) Then
           BaseApp.Current.GlobalLogger.Clear("Indicate")
         Else
@@ -390,7 +396,6 @@ Public Class frmNavajoBrowser : Inherits Jallavik.Framework.UI.DockingSuite.Dock
           If Not String.IsNullOrEmpty(sDescription) Then sText = sDescription
           BaseApp.Current.GlobalLogger.AppendLine("Indicate", sText)
         End If
-        sLastStatusText = sText
       End If
     End If
   End Sub
@@ -511,8 +516,9 @@ Public Class frmNavajoBrowser : Inherits Jallavik.Framework.UI.DockingSuite.Dock
 
 
   Private Sub tbrHomeSettings_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tbrProxySettings.Click, mnuToolsProxy.Click
-    Dim f As New Jallavik.Framework.App.frmProxySettings
-    f.ShowDialog(Me)
+    Using f As New Jallavik.Framework.App.frmProxySettings
+      f.ShowDialog(Me)
+    End Using
   End Sub
   ''' <summary>
   ''' Home goes back to the address that the browser was opened on (URL), keeping the history.
