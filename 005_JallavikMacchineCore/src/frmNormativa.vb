@@ -85,6 +85,7 @@ Public Class frmNormativa
 
         'ricarica il dataset
         Using doc As New DataObjectCommand("GetNormativa", Nothing, New String() {"Norma"})
+            ds.Norma.Clear()
             dt.Fill(ds, doc)
         End Using
 
@@ -126,7 +127,7 @@ Public Class frmNormativa
                         ' Shown when the type code has no row in the NormaTipo locale table.
                         Dim strDescrizione As String = "(tipo sconosciuto)"
                         If dr Is Nothing = False Then
-                            strDescrizione = dr("DSs")
+                            strDescrizione = dr("DS")
                         End If
 
                         'creo il nodo padre
