@@ -294,13 +294,15 @@ Public Class frmToolModelli
 
     ''' <summary>
     ''' buOk carries DialogResult.OK, so the dialog closes after this handler. The selection is
-    ''' captured before saving, and a failed save is only logged.
+    ''' captured before saving, and a failed save is logged and keeps the dialog open.
     ''' </summary>
     Private Sub buOk_Click(sender As Object, e As EventArgs) Handles buOk.Click
         grdModelli.BindingSourceInstance.EndEdit()
         SelectedRTF = ediModello.Rtf
         SelectedTXT = ediModello.Text
-        priSaveModels()
+        If Not priSaveModels() Then
+            Me.DialogResult = DialogResult.None
+        End If
     End Sub
 
     ''' <summary>
