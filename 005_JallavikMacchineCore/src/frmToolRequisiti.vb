@@ -400,7 +400,7 @@ Public Class frmToolRequisiti
                 ' mi.Name is a GUID string, so it needs no quote escaping.
                 Dim SearchExpression As String = String.Format(" GUIDP_DOC = '{0}' ", mi.Name)
                 Dim rows() As cemfuDataSet.MacchinaRequisitiConformiViewRow = Me.DataSource.MacchinaRequisitiConformiView.Select(SearchExpression, " Scheda ASC ")
-                Me.grdRequisiti.ColumnCheckVisible = False
+                Me.grdRequisiti.ColumnCheckVisible = True
                 If rows IsNot Nothing AndAlso rows.Length > 0 Then
                     For Each req In rows
                         If Not req.IsGUID_RequisitoNull Then
