@@ -57,7 +57,7 @@ Public Class DataObjectCommandHelper
 	''' <param name="command">the instance of the DataObjectCommand to be tested</param>
 	Public Shared ReadOnly Property IsPerformanceDelete(ByVal command As DataObjectCommand) As Boolean
 		Get
-			Return IsType(command, "perfdelete")
+			Return (command IsNot Nothing) AndAlso IsType(command, "perfdelete")
 		End Get
 	End Property
 	''' <summary>
