@@ -186,9 +186,8 @@ Public Class DataObjectCommandImpExp
                     Dim decompress_Count As Integer = 1
                     Dim decompress_lenChunck As Integer = 10000
                     Dim decompress_chunk(decompress_lenChunck - 1) As Byte
-                    ' Read errors are swallowed and Finally still returns whatever was
-                    ' decompressed so far. Corrupt input gives partial bytes, not an exception. A
-                    ' Nothing input throws before this Try.
+                    ' Read errors are swallowed and Nothing is returned. Corrupt input gives
+                    ' Nothing, not an exception. A Nothing input throws before this Try.
                     Try
                         'Leggo blocchi di bytes fino alla fine 
                         decompress_Count = decompress_Zio.Read(decompress_chunk, 0, decompress_lenChunck)
@@ -196,12 +195,12 @@ Public Class DataObjectCommandImpExp
                             decompress_ToBytes.Write(decompress_chunk, 0, decompress_Count)
                             decompress_Count = decompress_Zio.Read(decompress_chunk, 0, decompress_lenChunck)
                         Loop
+                        'Trsaformo in byte l'array decompresso
+                        byRitorno = decompress_ToBytes.ToArray()
                     Catch ex As Exception
                     Finally
                         decompress_Zio.Flush()
                         decompress_Zio.Close()
-                        'Trsaformo in byte l'array decompresso
-                        byRitorno = decompress_ToBytes.ToArray()
                     End Try
                 End Using
             End Using
@@ -552,7 +551,7 @@ Public Class DataObjectCommandImpExp
                     If isCompress Then byStream = Compress(byStream)
 
                     ' Scrivo il file di destinazione
-                    Using wrFile As New FileStream(sDestinationFileName, FileMode.OpenOrCreate, FileAccess.Write)
+                    Using wrFile As New FileStream(sDestinationFileName, FileMode.Create, FileAccess.Write)
                         wrFile.Write(byStream, 0, byStream.Length)
                         wrFile.Flush()
                         wrFile.Close()
@@ -865,7 +864,7 @@ Public Class DataObjectCommandImpExp
                         If byRitorno < enCheckFileVersion.NotCompatibleVersion Then
                             ' Determino la configurazione dell'importazione
                             dicImportConfig = proGetImportConfigFromExternal()
-                            IgnoreSYSField = (ImportConfig("CEM464.import:config.IgnoreSYSField") = "ALL")
+                            IgnoreSYSField = IgnoreSYSField OrElse (ImportConfig("CEM464.import:config.IgnoreSYSField") = "ALL")
                             Progress.ItemCurrent = 0
                             ' Reading ExternalRecordCount builds the table list if it is not built
                             ' yet.
