@@ -235,14 +235,15 @@ Public Class DataObjectCommandProgress
                     ' An increment of 0 only refreshes the message. A negative increment moves the
                     ' count back.
                     If iIncrement <> 0 Then
-                        drProgress("CurrentRow") = iCurr + iIncrement
+                        iCurr = iCurr + iIncrement
+                        drProgress("CurrentRow") = iCurr
 
                         Dim iPerc As Integer = 0
 
                         If iTot > 0 Then
                             ' The division is done in Double and CInt rounds half to even, so 1 of
                             ' 8 gives 12.5 -> 12 and 3 of 8 gives 37.5 -> 38. The percentage and
-                            ' the message below both use the count read before this call's
+                            ' the message below both use the count after this call's
                             ' increment. Nothing clamps the result, so a count above TotRows gives
                             ' more than 100.
                             iPerc = CInt((100 * iCurr) / iTot)
