@@ -47,7 +47,7 @@ Public Class frmDocEsenzione
 
                         ' This only shows the ONU selector. No row is added here and boResult
                         ' stays True.
-                        SelectorTool.ShowItem(Current)
+                        If SelectorTool IsNot Nothing Then SelectorTool.ShowItem(Current)
 
                     Case "tbrAddONU"
 
@@ -496,7 +496,7 @@ Public Class frmDocEsenzione
 
             If grdRows.Context IsNot Context Then grdRows.Context = Context
 
-            If grdRows.CurrentParent IsNot Current Then
+            If grdRows.CurrentParent IsNot Current.Doc Then
                 grdRows.CurrentParent = Current.Doc
             End If
 
@@ -633,7 +633,7 @@ Public Class frmDocEsenzione
                 ReportManager.ReportParameter(enDefaultReportParameters.PARAMID_LOCALREPORTDATASOURCE.ToString) =
                     BaseApp(Of Jallavik.ADR.App.ADRApp).Current.LocalReportDataSource.Tables("LocalReportESE")
 
-                ReportManager.ReportParameter(CStr(Jallavik.ADR.Reports.Enums.enReportCustomParameters.LOCALISATION)) = "en"
+                ReportManager.ReportParameter(Jallavik.ADR.Reports.Enums.enReportCustomParameters.LOCALISATION.ToString) = "en"
 
             Else
                 ReportManager.ReportParameter(enDefaultReportParameters.PARAMID_LOCALREPORTDATASOURCE.ToString) = Nothing
