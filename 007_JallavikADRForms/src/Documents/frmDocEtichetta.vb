@@ -170,7 +170,7 @@ Partial Public Class frmDocEtichetta
         End If
 
         BaseApp.Current.GlobalLogger.Clear("Indicate")
-        BaseApp.Current.GlobalLogger.Clear("Indicate.RTF")
+        BaseApp.Current.GlobalLogger.Clear("Indicate.HTML")
     End Sub
 
 #End Region
