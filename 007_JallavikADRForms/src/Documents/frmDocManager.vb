@@ -231,7 +231,7 @@ Partial Public Class frmDocManager
         ' When a GUID is given, the form reloads only if that GUID is one of its rows. Without a
         ' GUID it reloads when no object is named, or when the name matches its parent object or
         ' current entity.
-        If Not e.ObjectGUID = Guid.Empty AndAlso Me.CurrentTable.Columns.Contains("GUID") Then
+        If Not e.ObjectGUID = Guid.Empty AndAlso Me.CurrentTable IsNot Nothing AndAlso Me.CurrentTable.Columns.Contains("GUID") Then
             Dim arrResult As DataRow()
             Dim strSelect As String
 
@@ -579,9 +579,13 @@ Partial Public Class frmDocManager
                 cParameters = New JSONParameters
                 cParameters.UseBaseType = True
 
-                ' Only Current, the first selected entity, is serialized. The count in the message
-                ' below is the size of the selection.
-                strJSON = JSON.Instance.ToJSON(Me.Current, cParameters)
+                ' A single selected entity is serialized alone; several are serialized as a list.
+                ' The count in the message below is the size of the selection.
+                If Me.CurrentList.Count = 1 Then
+                    strJSON = JSON.Instance.ToJSON(Me.Current, cParameters)
+                Else
+                    strJSON = JSON.Instance.ToJSON(Me.CurrentList, cParameters)
+                End If
 
                 Dim objPackage As New DataObject
                 ' autoConvert is False, so the data is offered only under this exact custom
@@ -1516,6 +1520,9 @@ Partial Public Class frmDocManager
             Me.CurrentTable = dtMerged
 
             boDone = True
+
+        Else
+            Me.CurrentTable = Nothing
 
         End If
 
