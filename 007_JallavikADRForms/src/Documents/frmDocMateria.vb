@@ -47,10 +47,9 @@ Namespace Documents
             Return rowSelectedONU
         End Get
         Protected Set(value As adrdata.ONURow)
-            ' Only clearing a row that was set disables the buttons. Clearing an already empty
-            ' selection takes the Else branch and enables them whenever a ReportManager exists,
-            ' which is why OnSync disables them again afterwards.
-            If rowSelectedONU IsNot Nothing AndAlso value Is Nothing Then
+            ' Clearing the selection disables the buttons. Setting a row enables them whenever a
+            ' ReportManager exists.
+            If value Is Nothing Then
                 proDisableReportButtons(False)
             Else
                 proDisableReportButtons(ReportManager IsNot Nothing)
@@ -177,11 +176,12 @@ Namespace Documents
 
             iIDONU = colIDs(0)
 
-            ' Only the first selected ID is used. This adapter keeps its default ClearBeforeFill,
-            ' so the ONU table is emptied before the row is loaded.
+            ' Only the first selected ID is used. ClearBeforeFill is turned off, so rows already
+            ' loaded in the ONU table are kept when the row is loaded.
             rowONU = DataSource.ONU.FindByID(iIDONU)
             If rowONU Is Nothing Then
                 Using ta As New adrdataTableAdapters.ONUTableAdapter
+                    ta.ClearBeforeFill = False
                     ta.FillByID(DataSource.ONU, iIDONU)
                 End Using
                 rowONU = DataSource.ONU.FindByID(iIDONU)
@@ -222,8 +222,7 @@ Namespace Documents
             End If
 
             SelectedONU = Nothing
-            ' Needed because the SelectedONU setter above enables the buttons when the selection
-            ' was already Nothing.
+            ' Keeps the report buttons disabled until an ONU is selected.
             proDisableReportButtons(False)
         Catch ex As Exception
             BaseApp.Current.GlobalLogger.Append(ex)
@@ -274,7 +273,7 @@ Namespace Documents
                     ' The English text replaces ONUDS in the cached row, and AcceptChanges keeps
                     ' that from counting as a pending edit. Rows already cached skip this, so it
                     ' runs once per ID.
-                    If BaseApp.Localisation.ToLowerInvariant = "en" Then
+                    If rowRes IsNot Nothing AndAlso Not String.IsNullOrEmpty(BaseApp.Localisation) AndAlso BaseApp.Localisation.ToLowerInvariant = "en" Then
                         If Not rowRes.IsDescriptionNull Then
                             rowRes.ONUDS = rowRes.Description
                             DataSource.AcceptChanges()
