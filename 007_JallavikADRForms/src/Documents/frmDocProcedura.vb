@@ -262,7 +262,7 @@ Partial Public Class frmDocProcedura
                         Where rel.GUIDP_Item = Me.Current.GUID AndAlso
                             Not rel.fraBLOB Is Nothing AndAlso
                             rel.fraBLOB.CI = sCI AndAlso
-                            rel.fraBLOB.Localizzazione = Me.Current.Localizzazione AndAlso
+                            rel.fraBLOB.Localizzazione = sLocalisation AndAlso
                             rel.fraBLOB.Tipo = "RAP").Count
 
             ' The second argument is the literal "{0}", so the default caption keeps a
