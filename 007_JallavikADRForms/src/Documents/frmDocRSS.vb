@@ -196,10 +196,11 @@ Namespace Documents
 
                 Using New clWaitCursor()
 
-                    ' The list still bound to the grid is emptied before reloading, so the old
-                    ' items are not shown if the sync fails.
+                    ' The list bound to the grid is unbound and emptied before reloading, so the
+                    ' old items are not shown if the sync fails.
                     If Me.feedItems IsNot Nothing Then
 
+                        Me.grdNews.DataSource = Nothing
                         Me.feedItems.Clear()
 
                     End If
