@@ -72,8 +72,11 @@ Namespace Documents
               ' The handler is attached only around this one NewRow call, so only the row it
               ' creates gets this substance. Later rows added by other commands stay untouched.
               AddHandler oIDataCRUD.eAfterNewItem, hNewONURow
-              bRet = oIGrdPageOper.NewRow
-              RemoveHandler oIDataCRUD.eAfterNewItem, hNewONURow
+              Try
+                bRet = oIGrdPageOper.NewRow
+              Finally
+                RemoveHandler oIDataCRUD.eAfterNewItem, hNewONURow
+              End Try
             Else
               bRet = oIGrdPageOper.NewRow
             End If
@@ -345,6 +348,7 @@ Namespace Documents
       Catch ex As Exception
         ' Any failure yields Nothing instead of a partly built grid.
         oRet = Nothing
+        Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
       End Try
       Return oRet
     End Function
