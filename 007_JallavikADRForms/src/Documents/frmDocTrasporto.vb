@@ -130,8 +130,11 @@ Partial Public Class frmDocTrasporto
                             ' row created from the chosen ONU is filled from it. It is removed
                             ' right after, so later rows do not copy this ONU.
                             AddHandler grdRows.eAfterNewItem, afterNewItem
-                            ret = grdRows.NewRow
-                            RemoveHandler grdRows.eAfterNewItem, afterNewItem
+                            Try
+                                ret = grdRows.NewRow
+                            Finally
+                                RemoveHandler grdRows.eAfterNewItem, afterNewItem
+                            End Try
                         Else
                             ret = grdRows.NewRow
                         End If
