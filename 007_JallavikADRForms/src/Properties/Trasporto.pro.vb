@@ -211,7 +211,7 @@ Public Class frmProTrasporto
         Dim bErrorDisplayed As Boolean = False
 
         e.Managed = True
-        If e.Name = buStatus.Name Then
+        If buStatus IsNot Nothing AndAlso e.Name = buStatus.Name Then
             bOk = OnExecuteChangingStatus(sender, e)
         ElseIf e.Name.StartsWith("tbrAddress") Then
             bOk = OnExecuteAddressCommand(sender, e)
@@ -574,6 +574,7 @@ Public Class frmProTrasporto
             If grdDipendenti.Init Then
 
                 ' Imposta i setter e getter delle relazioni del grid con l'entita
+                RemoveHandler grdDipendenti.eGetRelationWithEntityParent, AddressOf grdDipendenti_eGetRelationWithEntityParent
                 AddHandler grdDipendenti.eGetRelationWithEntityParent, AddressOf grdDipendenti_eGetRelationWithEntityParent
 
                 If Not grdDipendenti.Sync(Context) Then
@@ -581,9 +582,11 @@ Public Class frmProTrasporto
                 Else
 
                     ' Aggiunge il collaboratore all'equipaggio
+                    RemoveHandler grdDipendenti.eSetRelationWithEntityParent, AddressOf grdDipendenti_eSetRelationWithEntityParent
                     AddHandler grdDipendenti.eSetRelationWithEntityParent, AddressOf grdDipendenti_eSetRelationWithEntityParent
 
                     ' Rimuove il collaboratore dall'equipaggio
+                    RemoveHandler grdDipendenti.eDelRelationWithEntityParent, AddressOf grdDipendenti_eDelRelationWithEntityParent
                     AddHandler grdDipendenti.eDelRelationWithEntityParent, AddressOf grdDipendenti_eDelRelationWithEntityParent
 
                 End If
