@@ -414,7 +414,7 @@ Public Class frmProConsulente
         If e.Managed Then Exit Sub      'Se il comando è gestito, non faccio nulla in questa gestione.
         e.Managed = True
 
-        If e.Name = buStatus.Name Then
+        If buStatus IsNot Nothing AndAlso e.Name = buStatus.Name Then
             bAllGood = OnExecuteChangingStatus(sender, e)
         ElseIf e.Name.StartsWith("tbrAddress") Then
             bAllGood = OnExecuteAddressCommand(sender, e)
