@@ -76,7 +76,7 @@ Partial Public Class frmProContenitore
             Dim res As Boolean = True
             Dim disMsg As Boolean = False
             e.Managed = True
-            If e.Name = buStatus.Name Then
+            If buStatus IsNot Nothing AndAlso e.Name = buStatus.Name Then
                 res = Me.OnExecuteChangingStatus(sender, e)
             Else
                 e.Managed = False
