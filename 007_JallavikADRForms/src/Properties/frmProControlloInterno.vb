@@ -81,7 +81,7 @@ Public Class frmProControlloInterno
             ' button.
             e.Managed = True
 
-            If e.Name = buStatus.Name Then
+            If buStatus IsNot Nothing AndAlso e.Name = buStatus.Name Then
 
                 bRet = OnExecuteChangingStatus(sender, e)
 
