@@ -162,6 +162,7 @@ Partial Public Class frmProDipendente
         Catch ex As Exception
             bFunzReturn = False
             BaseApp.Current.EventMan.Generate(ex)
+            BaseApp.Current.EventMan.Display()
         Finally
             ' Cancelling e rejects the state change when the user answers No or an error occurs.
             e.Cancel = Not bFunzReturn
@@ -535,6 +536,9 @@ Partial Public Class frmProDipendente
             ' and cannot change relations.
             If grdAziende.Init Then
                 'assegno la lista di aziende abbinabili
+                RemoveHandler grdAziende.eGetRelationWithEntityParent, AddressOf grdAziende_eGetRelationWithEntityParent
+                RemoveHandler grdAziende.eSetRelationWithEntityParent, AddressOf grdAziende_eSetRelationWithEntityParent
+                RemoveHandler grdAziende.eDelRelationWithEntityParent, AddressOf grdAziende_eDelRelationWithEntityParent
                 AddHandler grdAziende.eGetRelationWithEntityParent, AddressOf grdAziende_eGetRelationWithEntityParent
                 If Not grdAziende.Sync(Context) Then
                     grdAziende.Enabled = False
@@ -558,6 +562,9 @@ Partial Public Class frmProDipendente
             ' The same rule applies as for the company grid.
             If grdMansioni.Init Then
                 'assegno la lista di mansioni abbinabili
+                RemoveHandler grdMansioni.eGetRelationWithEntityParent, AddressOf grdMansioni_eGetRelationWithEntityParent
+                RemoveHandler grdMansioni.eSetRelationWithEntityParent, AddressOf grdMansioni_eSetRelationWithEntityParent
+                RemoveHandler grdMansioni.eDelRelationWithEntityParent, AddressOf grdMansioni_eDelRelationWithEntityParent
                 AddHandler grdMansioni.eGetRelationWithEntityParent, AddressOf grdMansioni_eGetRelationWithEntityParent
                 If Not grdMansioni.Sync(Context) Then
                     grdMansioni.Enabled = False
