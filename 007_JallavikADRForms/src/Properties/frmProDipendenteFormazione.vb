@@ -144,7 +144,7 @@ Namespace Properties
 
             e.Managed = True
 
-            If e.Name = buStatus.Name Then
+            If buStatus IsNot Nothing AndAlso e.Name = buStatus.Name Then
                 blnOk = OnExecuteChangingStatus(sender, e)
             Else
                 ' Commands other than the status button are marked as unmanaged again, so other
