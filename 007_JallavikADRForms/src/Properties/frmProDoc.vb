@@ -88,7 +88,7 @@ Namespace Properties
                 'Lo gestisco solo io
                 e.Managed = True 'L'evento è gestito.
 
-                If e.Name = buStatus.Name Then
+                If buStatus IsNot Nothing AndAlso e.Name = buStatus.Name Then
                     cRet = OnExecuteChangingStatus(sender, e)
                 ElseIf e.Name.StartsWith("tbrRow") Or e.Name = "tbrAddONU" Then
                     Select Case e.Name
