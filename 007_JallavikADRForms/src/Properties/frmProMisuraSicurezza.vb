@@ -87,7 +87,7 @@ Namespace Properties
                 ' is handed back below when the command is not the status button.
                 e.Managed = True
 
-                If e.Name = buStatus.Name Then
+                If buStatus IsNot Nothing AndAlso e.Name = buStatus.Name Then
                     lres = OnExecuteChangingStatus(sender, e)
                 Else
                     e.Managed = False
