@@ -352,7 +352,7 @@ Public Class frmProVeicolo
             ' them.
             e.Managed = True
 
-            If e.Name = Me.buStatus.Name Then
+            If Me.buStatus IsNot Nothing AndAlso e.Name = Me.buStatus.Name Then
                 bRes = Me.OnExecuteChangingStatus(sender, e)
             Else
                 e.Managed = False
