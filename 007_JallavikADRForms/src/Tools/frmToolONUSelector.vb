@@ -225,6 +225,9 @@ Public Class frmToolONUSelector
         If Not String.IsNullOrEmpty(BarLayout) Then
 
             Try
+                RemoveHandler DropDownOpeningUICommand, New ExecuteUICommandCancelEventHandler(Of ExecuteUICommandCancelEventArgs)(AddressOf frmToolONUSelector_DropDownOpeningUICommand)
+                RemoveHandler ExecuteUICommand, New ExecuteUICommandCancelEventHandler(Of ExecuteUICommandCancelEventArgs)(AddressOf frmToolONUSelector_ExecuteUICommand)
+                RemoveHandler FormClosed, New FormClosedEventHandler(AddressOf frmToolONUSelector_FormClosed_Commands)
                 AddHandler DropDownOpeningUICommand, New ExecuteUICommandCancelEventHandler(Of ExecuteUICommandCancelEventArgs)(AddressOf frmToolONUSelector_DropDownOpeningUICommand)
                 AddHandler ExecuteUICommand, New ExecuteUICommandCancelEventHandler(Of ExecuteUICommandCancelEventArgs)(AddressOf frmToolONUSelector_ExecuteUICommand)
                 AddHandler FormClosed, New FormClosedEventHandler(AddressOf frmToolONUSelector_FormClosed_Commands)
@@ -369,6 +372,7 @@ Public Class frmToolONUSelector
                 ' Continues only when the old master was detached. If detaching threw,
                 ' CurrentMaster is still set and the call returns False.
                 If CurrentMaster Is Nothing Then
+                    Parameters = args
                     proUpdateTitle()
                     InitializeCommands()
 
