@@ -852,7 +852,7 @@ Public Class frmCALVIVANClass
     Protected Overridable Function proErrUpdateItem(ByVal ex As Exception) As Boolean
         If ex Is Nothing Then
             Return BaseApp.Current.EventMan.Generate(202, Me.Parameters.Object)
-        ElseIf TypeOf ex Is DBConcurrencyException Then
+        ElseIf TypeOf ex Is DbUpdateConcurrencyException Then
             ' A concurrency exception is reported with its own error code, apart from other save
             ' failures.
             Return BaseApp.Current.EventMan.Generate(210, ex, Me.Parameters.Object)
