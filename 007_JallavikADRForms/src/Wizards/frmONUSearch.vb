@@ -539,7 +539,9 @@ Partial Public Class frmONUSearch
                     ' Under English localisation the Description text replaces ONUDS.
                     ' AcceptChanges follows so the swap is not left as a pending row change. This
                     ' runs only when the row is first loaded, so it is never applied twice.
-                    If BaseApp.Localisation.ToLowerInvariant = "en" _
+                    If Not String.IsNullOrEmpty(BaseApp.Localisation) _
+                       AndAlso BaseApp.Localisation.ToLowerInvariant = "en" _
+                       AndAlso cOnuRow IsNot Nothing _
                        AndAlso Not cOnuRow.IsDescriptionNull Then
 
                         cOnuRow.ONUDS = cOnuRow.Description
@@ -613,7 +615,7 @@ Partial Public Class frmONUSearch
             Me.SelectedONU = Me.proGetOnuRow(Me.grdONU.CurrentID)
             ' A null Divieto counts as 1. The button is enabled only when the value is 1. For
             ' example, Divieto = 0 disables it, and null enables it.
-            boEnabled = (If(Me.SelectedONU.IsDivietoNull, 1L, Me.SelectedONU.Divieto) = 1L)
+            boEnabled = Me.SelectedONU IsNot Nothing AndAlso (If(Me.SelectedONU.IsDivietoNull, 1L, Me.SelectedONU.Divieto) = 1L)
 
         Else
             Me.SelectedONU = Nothing
@@ -1459,7 +1461,7 @@ Partial Public Class frmONUSearch
     Protected Overridable Function proErrUpdateItem(ByVal ex As Exception) As Boolean
         If ex Is Nothing Then
             Return BaseApp.Current.EventMan.Generate(202, Me.Parameters.Object)
-        ElseIf TypeOf ex Is DBConcurrencyException Then
+        ElseIf TypeOf ex Is DBConcurrencyException OrElse TypeOf ex Is DbUpdateConcurrencyException Then
             ' Concurrency conflicts get their own event code. All other exceptions share a generic
             ' one.
             Return BaseApp.Current.EventMan.Generate(210, ex, Me.Parameters.Object)
