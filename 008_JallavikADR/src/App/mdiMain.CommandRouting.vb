@@ -125,8 +125,9 @@ Partial Class mdiMain
                     End If
 
                 Case "mnuToolsProxySettings"
-                    Dim x As New frmProxySettings
-                    x.ShowDialog(Me)
+                    Using x As New frmProxySettings
+                        x.ShowDialog(Me)
+                    End Using
 
                 Case "mnuToolsReports"
                     Dim r As New clReportMan
