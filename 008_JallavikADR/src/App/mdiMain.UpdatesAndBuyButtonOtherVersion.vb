@@ -90,14 +90,11 @@ Partial Public Class mdiMain
 
     Private Sub timUpd_Tick(sender As Object, e As EventArgs) Handles timUpd.Tick
         'Aggiorna stato update
-        timUpd.Enabled = False
 
         If (Framework.App.BaseApp.Current.TasteSpicy IsNot Nothing) AndAlso _
             (Framework.App.BaseApp.Current.TasteSpicy.AutoUpdater IsNot Nothing) Then
             RefreshAutoUpdateState(Framework.App.BaseApp.Current.TasteSpicy.AutoUpdater)
         End If
-
-        timUpd.Enabled = True
     End Sub
 
     Private Sub AutoUpdater_StateChanged(sender As Object, e As System.EventArgs)
