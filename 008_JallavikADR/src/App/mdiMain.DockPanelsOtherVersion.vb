@@ -422,7 +422,7 @@ Partial Public Class mdiMain
                 bRet = True
             End If
         Catch ex As Exception
-            bRet = True
+            bRet = False
             BaseApp.Current.GlobalLogger.Append(ex)
         End Try
         Return bRet
@@ -645,6 +645,8 @@ Partial Public Class mdiMain
                                                             Me.GoHome()
                                                         End If
                                                     Catch ex As Exception
+                                                        BaseApp.Current.GlobalLogger.Append(ex)
+                                                        BaseApp.Current.EventMan.Generate(ex)
                                                     End Try
                                             End Select
                                         End Sub
