@@ -537,7 +537,7 @@ Partial Public Class mdiMain
 				End If
 
 				If txt.Contains(Environment.NewLine) Then
-					Dim appo() As String = txt.Split(Environment.NewLine.ToCharArray, 1, StringSplitOptions.RemoveEmptyEntries)
+					Dim appo() As String = txt.Split(New String() {Environment.NewLine}, StringSplitOptions.RemoveEmptyEntries)
 					If appo IsNot Nothing AndAlso appo.Length > 0 Then
 						labInfo.Text = appo(0).Replace(Environment.NewLine, String.Empty)
 					Else
