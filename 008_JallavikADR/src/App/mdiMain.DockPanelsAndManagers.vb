@@ -394,7 +394,7 @@ Partial Public Class mdiMain
             End If
             bCommandEnabled = True
         Catch ex As Exception
-            bCommandEnabled = True
+            bCommandEnabled = False
             BaseApp.Current.GlobalLogger.Append(ex)
         End Try
         Return bCommandEnabled
@@ -438,7 +438,7 @@ Partial Public Class mdiMain
             End If
         End Using
 
-        Dim cFrmGeneric As New frmAddItem()
+        Using cFrmGeneric As New frmAddItem()
         ' No companies and no consultants: only the entry whose Entity is exactly the combined
         ' string is offered.
         If iCountAzienda = 0 AndAlso iCountCons = 0 Then
@@ -483,6 +483,7 @@ Partial Public Class mdiMain
             End If
 
         End If
+        End Using
 
         ' If the dialog is cancelled, the result stays True.
         Return bResult
@@ -729,10 +730,10 @@ Partial Public Class mdiMain
                 End Try
             End If
         Next
-        ' MDI children also appear in Application.OpenForms, so this second pass reaches them
-        ' again. Only the IsModi check keeps a form from being saved twice.
+        ' MDI children also appear in Application.OpenForms, so this second pass skips them to
+        ' keep a form from being saved twice.
         For Each c As Form In Application.OpenForms
-            If TypeOf c Is IDataCRUDOperations Then
+            If TypeOf c Is IDataCRUDOperations AndAlso c.MdiParent IsNot Me Then
                 Try
                     With CType(c, IDataCRUDOperations)
                         If .IsModi Then
