@@ -70,7 +70,7 @@ Partial Public Class mdiMain
     End Sub
 
     Public Sub Login()
-        Dim frm As New frmLogin
+        Using frm As New frmLogin
         ' The home window is minimized before the modal login. The working company changes only
         ' when ButtonClicked is True.
         priRiduciHome()
@@ -79,6 +79,7 @@ Partial Public Class mdiMain
         If frm.ButtonClicked Then
             AziendaLavoro(frm.AziendaGUID, frm.AziendaCI)
         End If
+        End Using
     End Sub
 
     ''' <summary>
