@@ -546,7 +546,7 @@ Partial Public Class mdiMain
     Private Sub RANU_ActionStatusChanged(sender As Object, e As EventArgs(Of enRANUActionStatus))
 
         ' Only the Completed status acts. A True result from RunUpdates rebuilds the dock panel
-        ' and goes home without the splash screen, and exceptions are ignored.
+        ' and goes home without the splash screen, and exceptions are logged.
         If e.Value = enRANUActionStatus.Completed Then
             Try
                 Dim _aApp As ADRApp = DirectCast(BaseApp.Current, ADRApp)
@@ -556,6 +556,7 @@ Partial Public Class mdiMain
                     GoHome()
                 End If
             Catch _exc As Exception
+                BaseApp.Current.GlobalLogger.Append(_exc)
             End Try
         End If
 
