@@ -513,6 +513,7 @@ Namespace Core.UI.Grid
 
 					' Crea un buffer sull'area grafica per evitare flickering durante il refresh
 					Dim bg As BufferedGraphics = BufferedGraphicsManager.Current.Allocate(g, itemBounds)
+					Try
 
 					' Calcola lo stato di selezione dell'oggetto nella lista
 					Dim bSelected As Boolean = (Me.IsItemSelected And (Not Me.ListView.HideSelection Or Me.ListView.Focused))
@@ -586,7 +587,7 @@ Namespace Core.UI.Grid
 						' keeps the whole item area.
 						iIconIndex = Me.CacheIndex(sTipo)
 						If (iIconIndex >= 0) Then
-							Me.ImageListParent.Draw(g, 1, 1, 64, 64, iIconIndex)
+							Me.ImageListParent.Draw(g, itemBounds.X + 1, itemBounds.Y + 1, itemBounds.Height - 2, itemBounds.Height - 2, iIconIndex)
 							area = New Rectangle(itemBounds.X + itemBounds.Height, itemBounds.Y + 1, itemBounds.Width - itemBounds.Height, itemBounds.Height - 2)
 						End If
 					End If
@@ -612,7 +613,9 @@ Namespace Core.UI.Grid
 
 					' Rilascia il buffer
 					bg.Render()
+					Finally
 					bg.Dispose()
+					End Try
 
 					' Reported as drawn even when neither image nor icon was available.
 					bHasBeenDrawn = True
@@ -632,7 +635,7 @@ Namespace Core.UI.Grid
 			Dim bHasBeenDrawn As Boolean = False
 
 			If (Me.RowObject IsNot Nothing AndAlso
-				 TypeOf Me.RowObject Is DataRowView) Then
+				 TypeOf Me.RowObject Is relItemFraBLOB) Then
 
 				Dim iBlob As relItemFraBLOB = DirectCast(Me.RowObject, relItemFraBLOB)
 
@@ -688,7 +691,7 @@ Namespace Core.UI.Grid
 					Else
 						iIconIndex = Me.CacheIndex(sTipo)
 						If (iIconIndex >= 0) Then
-							Me.ImageListParent.Draw(g, 1, 1, 64, 64, iIconIndex)
+							Me.ImageListParent.Draw(g, itemBounds.X + 1, itemBounds.Y + 1, itemBounds.Height - 2, itemBounds.Height - 2, iIconIndex)
 						End If
 					End If
 
