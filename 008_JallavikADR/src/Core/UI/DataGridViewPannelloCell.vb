@@ -70,7 +70,9 @@ Namespace Core.UI
 				End If
 			End If
 
+			g.Dispose()
 			graphics.DrawImage(imgTmp, cellBounds)
+			imgTmp.Dispose()
 
 			PaintBorder(graphics, clipBounds, cellBounds, cellStyle, advancedBorderStyle)
 		End Sub
