@@ -175,6 +175,9 @@ Public Class ucGrdCALVIVAN
     ''' Integer.MinValue marks no current row.
     ''' </summary>
     Private iCurrentID As Integer = Integer.MinValue
+    ' Header fonts are created once and shared by all header cells.
+    Private fntHdrBold As Font = Nothing
+    Private fntHdrRegular As Font = Nothing
     '
     '
     ' distingue tra prima inizializzazione della griglia e successive
@@ -541,6 +544,8 @@ Public Class ucGrdCALVIVAN
     '
     Public Function Copy() As Boolean
 
+        If grdList.CurrentCell Is Nothing Then Return False
+
         ' SelectAll needs MultiSelect, so it is switched on only for the copy. In virtual mode
         ' every row is fetched for the clipboard.
         grdList.ClipboardCopyMode = DataGridViewClipboardCopyMode.EnableAlwaysIncludeHeaderText
@@ -670,19 +675,21 @@ Public Class ucGrdCALVIVAN
     '
     Private Sub grdList_ColumnHeaderMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles grdList.ColumnHeaderMouseClick
         Dim hdr As DataGridViewColumnHeaderCell = grdList.Columns(e.ColumnIndex).HeaderCell
+        If fntHdrBold Is Nothing Then fntHdrBold = New Font(grdList.DefaultCellStyle.Font, FontStyle.Bold)
+        If fntHdrRegular Is Nothing Then fntHdrRegular = New Font(grdList.DefaultCellStyle.Font, FontStyle.Regular)
 
         Select Case hdr.SortGlyphDirection
             Case SortOrder.Ascending
                 ' Each click cycles ascending, descending, none. Several columns can be sorted at
                 ' once.
                 hdr.SortGlyphDirection = SortOrder.Descending
-                hdr.Style.Font = New Font(grdList.DefaultCellStyle.Font, FontStyle.Bold)
+                hdr.Style.Font = fntHdrBold
             Case SortOrder.Descending
                 hdr.SortGlyphDirection = SortOrder.None
-                hdr.Style.Font = New Font(grdList.DefaultCellStyle.Font, FontStyle.Regular)
+                hdr.Style.Font = fntHdrRegular
             Case SortOrder.None
                 hdr.SortGlyphDirection = SortOrder.Ascending
-                hdr.Style.Font = New Font(grdList.DefaultCellStyle.Font, FontStyle.Bold)
+                hdr.Style.Font = fntHdrBold
         End Select
         '
         If (FilterMode = enGridFilterMode.enFilter) Then
