@@ -81,7 +81,11 @@ Namespace Core.UI.Grid
                     ' Local holds every Dipendente the context tracks, not just the rows this
                     ' query loaded. Anything else already tracked also appears. The binding list
                     ' follows later changes to Local.
-                    Me.SetDataSource(Context.Dipendente.Local.ToBindingList())
+                    If value IsNot Nothing Then
+                        Me.SetDataSource(Context.Dipendente.Local.ToBindingList())
+                    Else
+                        Me.SetDataSource(Nothing)
+                    End If
                 End If
             End Set
         End Property
