@@ -490,6 +490,8 @@ Public Class ucGrdDocRelazionePage(Of TEntityParent As {EntityBase, IDocumentEnt
 	Overridable Function Init() As Boolean Implements IDataCRUDOperations.Init
 		If Not boIsInit Then
 			'Gestione degli eventi
+			RemoveHandler Me.CellEditStarting, AddressOf Me_CellEditStarting
+			RemoveHandler Me.CellEditFinishing, AddressOf Me_CellEditFinishing
 			AddHandler Me.CellEditStarting, AddressOf Me_CellEditStarting
 			AddHandler Me.CellEditFinishing, AddressOf Me_CellEditFinishing
 
@@ -537,6 +539,7 @@ Public Class ucGrdDocRelazionePage(Of TEntityParent As {EntityBase, IDocumentEnt
 			Dim qBinding As BindingList(Of TEntityPage) = Nothing
 
 			Try
+				isNew = False
 				If isInit AndAlso OnBeforeNewItem() AndAlso OnNewItem() AndAlso OnAfterNewItem(Current) Then
 					qBinding = proGetBindingList()
 
@@ -1609,6 +1612,7 @@ Public Class ucGrdDocRelazionePage(Of TEntityParent As {EntityBase, IDocumentEnt
 
 			'Nuova riga
 			Try
+				isNew = False
 				If isInit AndAlso OnBeforeNewItem() AndAlso OnNewItem() AndAlso OnAfterNewItem(Current) Then
 					qBinding = proGetBindingList()
 
@@ -1711,6 +1715,7 @@ Public Class ucGrdDocRelazionePage(Of TEntityParent As {EntityBase, IDocumentEnt
 
 			'Elimina tutte le righe relative al documento che non sono necessarie alla norma.
 			qSet.RemoveRange(qItems)
+			qSet.RemoveRange(qSet.Local.Where(Function(item) item.GUIDP_Doc = Me.CurrentParent.GUID).ToList())
 
 			'Caricamento degli item
 			Dim strTableName As String = Context.GetTableName(Of TEntityPage)()
