@@ -570,6 +570,7 @@ Namespace Core.UI.Grid
                     ' Steps run in this order and stop at the first False. OnAfterNewItem receives
                     ' the row that OnNewItem just made current; a cancel at that point leaves the
                     ' new entity added to the context.
+                    Me.isNew = False
                     If (Me.isInit AndAlso Me.OnBeforeNewItem AndAlso Me.OnNewItem AndAlso Me.OnAfterNewItem(Me.Current)) Then
                         bsItem = Me.proGetBindingList
                         Me.isNew = Not (bsItem Is Nothing)
@@ -1003,6 +1004,7 @@ Namespace Core.UI.Grid
                 Dim bsItem As BindingList(Of TEntityRows) = Me.proGetBindingList
 
                 Try
+                    Me.isNew = False
                     If (Me.isInit AndAlso Me.OnBeforeNewItem AndAlso Me.OnNewItem AndAlso Me.OnAfterNewItem(Me.Current)) Then
                         bsItem = Me.proGetBindingList
                         Me.isNew = Not (bsItem Is Nothing)
