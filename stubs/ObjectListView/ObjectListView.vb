@@ -249,6 +249,12 @@ Namespace BrightIdeasSoftware
             Return Nothing
         End Function
 
+        ''' <summary>The model object of the row at an index; Nothing outside the rows.</summary>
+        Public Function GetModelObject(ByVal index As Integer) As Object
+            Dim olvi As OLVListItem = GetItem(index)
+            Return If(olvi Is Nothing, Nothing, olvi.RowObject)
+        End Function
+
 #End Region
 
 #Region "Building the rows"

@@ -88,7 +88,7 @@ Public Class ucGrdItemBlob : Inherits ucBaseDataListView
 
         ' A position outside 0 to Items.Count - 1 returns Nothing instead of throwing.
         If iPosition >= 0 AndAlso iPosition < Me.Items.Count Then
-            eoRet = ObjectToEntityBase(Me.Items(iPosition))
+            eoRet = ObjectToEntityBase(Me.GetModelObject(iPosition))
         End If
 
         Return eoRet
@@ -188,7 +188,7 @@ Public Class ucGrdItemBlob : Inherits ucBaseDataListView
             ' ordered by Ordine.
             boRet = Sync(
                 cContext,
-                Context.relItemFraBlob.Include(Function(r) r.fraBLOB).Select(Function(rel) rel).OrderBy(Function(rel) rel.Ordine)
+                cContext.relItemFraBlob.Include(Function(r) r.fraBLOB).Select(Function(rel) rel).OrderBy(Function(rel) rel.Ordine)
             )
         Catch ex As Exception
             BaseApp.Current.GlobalLogger.Append(ex)
