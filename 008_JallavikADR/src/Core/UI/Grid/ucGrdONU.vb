@@ -430,8 +430,8 @@ Public Class ucGrdONU
                 Dim sDESC As String = txtDS.Text.Trim
                 ' Reading Cells().Value on a virtual grid raises CellValueNeeded, so the search
                 ' pulls rows through the cache. Description values are therefore the upper-cased
-                ' display text, and String.Contains compares them case-sensitively.
-                For iPos As Integer = grdList.CurrentCell.RowIndex + 1 To iRowCount - 1
+                ' display text, so the typed description is upper-cased too.
+                For iPos As Integer = If(grdList.CurrentCell Is Nothing, 0, grdList.CurrentCell.RowIndex + 1) To iRowCount - 1
                     Dim oRow As DataGridViewRow = grdList.Rows(iPos)
                     If Not String.IsNullOrEmpty(sOnu) AndAlso IsNumeric(sOnu) Then
                         Dim oData As Object = oRow.Cells(1).Value
@@ -456,7 +456,7 @@ Public Class ucGrdONU
                     End If
                     If Not String.IsNullOrEmpty(sDESC) Then
                         Dim oData As Object = oRow.Cells(2).Value
-                        If Not oData Is Nothing AndAlso CStr(oData.ToString()).Contains(sDESC) Then
+                        If Not oData Is Nothing AndAlso CStr(oData.ToString()).ToUpperInvariant().Contains(sDESC.ToUpperInvariant()) Then
                             iTempRow = iPos
                             iTempCol = 2
                             Exit For
@@ -489,6 +489,9 @@ Public Class ucGrdONU
     ''' through CellValueNeeded. Header text is always included.
     ''' </summary>
     Public Function Copy() As Boolean
+        If grdList.CurrentCell Is Nothing Then
+            Return False
+        End If
         grdList.ClipboardCopyMode = DataGridViewClipboardCopyMode.EnableAlwaysIncludeHeaderText
         grdList.MultiSelect = True
         Dim iCurrentIdx As Integer = grdList.CurrentCell.RowIndex
@@ -667,7 +670,8 @@ Public Class ucGrdONU
         Dim oGrid As DataGridView = DirectCast(sender, DataGridView)
         Try
             If oGrid.Rows.Count = 0 AndAlso Not String.IsNullOrEmpty(EmptyMessage) Then
-                Using oGraph As Graphics = e.Graphics
+                Using oFont As New Font(oGrid.Font.OriginalFontName, 20)
+                    Dim oGraph As Graphics = e.Graphics
                     Dim oPoint As New Point(0, oGrid.ColumnHeadersHeight)
                     Dim oSize As New Size(oGrid.Width, oGrid.Height)
                     Dim oRect As New Rectangle(oPoint, oSize)
@@ -681,7 +685,7 @@ Public Class ucGrdONU
                             .Trimming = StringTrimming.Word
                         End With
 
-                        oGraph.DrawString(EmptyMessage, New Font(oGrid.Font.OriginalFontName, 20), Brushes.Black, oRect, oStringFormat)
+                        oGraph.DrawString(EmptyMessage, oFont, Brushes.Black, oRect, oStringFormat)
                     End Using
                 End Using
             End If
