@@ -43,7 +43,8 @@ Namespace Base
 
 
         ''' <summary>
-        ''' The result always starts with "btn", followed by the style, then the size, then sClass,
+        ''' The result always starts with "btn", followed by the style, then the size, then "active"
+        ''' when boActive is set, then sClass,
         ''' each separated by one space. For example, size sm_small with sClass "pull-right" and no
         ''' style gives "btn btn-sm pull-right".
         ''' </summary>
@@ -72,6 +73,10 @@ Namespace Base
                         sb.Append(" btn-lg")
 
                 End Select
+            End If
+
+            If boActive Then
+                sb.Append(" active")
             End If
 
             ' A null or empty sClass adds nothing. Any other value is appended as given, without
