@@ -471,7 +471,7 @@ Namespace Gentelella.Base
         ''' <summary>
         ''' The sender must be a BackgroundWorker. ReportProgress throws unless
         ''' WorkerReportsProgress is set on that worker. Any failure, including these, leaves sCount
-        ''' at "0". The field is written directly, so no tag is updated here.
+        ''' at "0" with the error logged. The field is written directly, so no tag is updated here.
         ''' </summary>
         Protected Overridable Sub wdg_DoWork(ByVal sender As Object, ByVal e As ComponentModel.DoWorkEventArgs)
             sCount = "0"
@@ -485,6 +485,8 @@ Namespace Gentelella.Base
 
             Catch ex As Exception
                 sCount = "0"
+
+                Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
 
             End Try
 
