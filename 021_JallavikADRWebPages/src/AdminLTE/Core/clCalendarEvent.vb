@@ -98,8 +98,8 @@ Namespace AdminLTE.Core
             Dim sbEvent As StringBuilder = New StringBuilder("{ ")
 
             ' Title must not be Nothing. Single quotes are dropped, not escaped, so "it's" becomes
-            ' "its" inside the quoted string.
-            sbEvent.AppendFormat("title: '{0}'", Me.Title.Replace("'", String.Empty))
+            ' "its" inside the quoted string. Backslashes and line breaks are escaped.
+            sbEvent.AppendFormat("title: '{0}'", Me.Title.Replace("\", "\\").Replace("'", String.Empty).Replace(vbCr, "\r").Replace(vbLf, "\n"))
 
             If Me.AllDay Then
                 ' JavaScript months are zero-based: Month 3 with Day 5 is written as new
