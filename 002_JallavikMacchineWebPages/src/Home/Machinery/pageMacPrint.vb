@@ -130,6 +130,8 @@ Namespace Home.Machinery
         Public Overrides Function Sync() As Boolean
             If MyBase.Sync() Then
                 Dim vSelection As clPrintMachinery = Me.Selection
+                RemoveHandler Me.GeneratingContent, AddressOf pageMacPrint_GeneratingContent_Queue
+                RemoveHandler Me.GeneratingContent, AddressOf pageMacPrint_GeneratingContent_Selection
                 ' A read-only selection is shown as a queue and is not refreshed. Any other
                 ' selection is rebuilt from the technical file.
                 If vSelection IsNot Nothing AndAlso vSelection.IsReadOnly Then
