@@ -81,6 +81,7 @@ Namespace Home.Machinery
         ''' </summary>
         Public Overrides Function Sync() As Boolean
             If MyBase.Sync() Then
+                RemoveHandler Me.GeneratingContent, AddressOf pageMacLimits_GeneratingContent
                 AddHandler Me.GeneratingContent, AddressOf pageMacLimits_GeneratingContent
                 Try
                     Dim FACT_FT = Me.Factory.Create(Of DataSet)("FascicoloTecnico")
