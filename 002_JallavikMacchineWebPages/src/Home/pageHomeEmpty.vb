@@ -559,9 +559,8 @@ Public MustInherit Class pageHomeEmpty
             'Appendo l'informazione dell'URL
             Using jsUrl As New tagScript(body)
                 ' Example: a CurrentURL whose ToString is "/home/dashboard.html" gives var
-                ' CURRENT_URL = '/home/dashboard.html'; the text is placed between single quotes
-                ' as it is.
-                jsUrl.Tags.Append(String.Format("var CURRENT_URL = '{0}';", CurrentURL.ToString))
+                ' CURRENT_URL = '/home/dashboard.html'; the text is escaped for the single quotes.
+                jsUrl.Tags.Append(String.Format("var CURRENT_URL = '{0}';", System.Web.HttpUtility.JavaScriptStringEncode(CurrentURL.ToString)))
             End Using
 
             bReturn = True
