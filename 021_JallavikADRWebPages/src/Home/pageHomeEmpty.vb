@@ -436,7 +436,7 @@ Namespace Home
         ' CURRENT_URL is defined before custom.js, so that script can read it at load time.
         If CurrentURL IsNot Nothing Then
           Using oScriptCurrentURL As New Navajo.Base.tagScript(body)
-            oScriptCurrentURL.Tags.Append(String.Format("var CURRENT_URL = '{0}';", CurrentURL.ToString))
+            oScriptCurrentURL.Tags.Append(String.Format("var CURRENT_URL = '{0}';", System.Web.HttpUtility.JavaScriptStringEncode(CurrentURL.ToString)))
           End Using
         End If
 
