@@ -40,7 +40,7 @@ Namespace Home
     Partial Public Class pageHomeNews
         ''' <summary>One news item: its title linking to the item, its date and its description.</summary>
         Protected Overridable Sub proAppendNews(feedItem As clRSSItem, divMain As tagBsDivContainer)
-            Using xPanel As New tagGnDivXPanel(divMain, feedItem.Title, BaseApp.Current.ThemeMan.ApplyApplicationDateFormat(feedItem.pubDate))
+            Using xPanel As New tagGnDivXPanel(divMain, System.Web.HttpUtility.HtmlEncode(feedItem.Title), BaseApp.Current.ThemeMan.ApplyApplicationDateFormat(feedItem.pubDate))
                 If Not String.IsNullOrEmpty(feedItem.Description) Then
                     Using p As New tagP(xPanel.XContent)
                         p.Tags.Append(feedItem.Description, enStringContent.Dirty)
