@@ -103,6 +103,17 @@ Namespace Jallavik.Tests
             Assert.Contains(sCaption, sHtml)
         End Sub
 
+        ''' <summary>
+        ''' The calendar's events are written as single-quoted script strings: a document code with a
+        ''' backslash and a description over two lines stay inside the string, as the same text.
+        ''' </summary>
+        <Fact>
+        Public Sub CalendarEvent_KeepsABackslashAndALineBreakInsideItsTitle()
+            Dim sEvent As String = New Jallavik.ADR.Web.Pages.AdminLTE.Core.clCalendarEvent("Consegna DDT 12\2026" & vbCrLf & "Lotto B", New Date(2026, 3, 5)).ToString()
+
+            Assert.Contains("title: 'Consegna DDT 12\\2026\r\nLotto B'", sEvent)
+        End Sub
+
         Private Shared Function CountOf(sText As String, sPart As String) As Integer
             Dim n As Integer = 0
             Dim i As Integer = sText.IndexOf(sPart, StringComparison.Ordinal)
