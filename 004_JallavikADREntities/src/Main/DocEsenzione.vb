@@ -112,7 +112,7 @@ Namespace Main
         Public Property [Localizzazione] As String Implements IDocumentEntity.Localizzazione
 
         Public Function GetSupportedLocalisation() As String Implements IDocumentEntity.GetSupportedLocalisation
-            Dim loc = App.BaseApp.Localisation.ToUpperInvariant()
+            Dim loc = If(App.BaseApp.Localisation, String.Empty).ToUpperInvariant()
 
             ' Any non-null Localizzazione, even an empty one, overrides the application setting.
             ' An empty one then falls to "IT".
