@@ -34,7 +34,7 @@ Namespace Main
         Public Property [Localizzazione] As String Implements IDocumentEntity.Localizzazione
 
         Public Function GetSupportedLocalisation() As String Implements IDocumentEntity.GetSupportedLocalisation
-            Dim loc = App.BaseApp.Localisation.ToUpperInvariant()
+            Dim loc = If(App.BaseApp.Localisation, String.Empty).ToUpperInvariant()
 
             If Localizzazione IsNot Nothing Then
                 loc = Localizzazione.ToUpperInvariant()
