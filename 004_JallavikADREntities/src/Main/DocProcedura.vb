@@ -79,7 +79,7 @@ Namespace Main
         End Property
 
         Public Function GetSupportedLocalisation() As String Implements IDocumentEntity.GetSupportedLocalisation
-            Dim loc = App.BaseApp.Localisation.ToUpperInvariant()
+            Dim loc = If(App.BaseApp.Localisation, String.Empty).ToUpperInvariant()
 
             If Localizzazione IsNot Nothing Then
                 loc = Localizzazione.ToUpperInvariant()
