@@ -63,7 +63,7 @@ Namespace Main
         ''' always "IT" or "EN". For example, "fr" gives "EN" and "it" gives "IT".
         ''' </summary>
         Public Function GetSupportedLocalisation() As String Implements IDocumentEntity.GetSupportedLocalisation
-            Dim language As String = BaseApp.Localisation.ToUpperInvariant()
+            Dim language As String = If(BaseApp.Localisation, String.Empty).ToUpperInvariant()
 
             ' An empty but non-Nothing Localizzazione still overrides the application setting and
             ' then resolves to "IT".
