@@ -162,7 +162,7 @@ Namespace Main
       Public Function GetSupportedLocalisation() As String Implements Interfaces.IDocumentEntity.GetSupportedLocalisation
          ' The document's own language wins over the application's. Empty falls back to IT, and
          ' any other code falls back to EN: "de" gives "EN", "" gives "IT".
-         Dim localSearch As String = BaseApp.Localisation.ToUpperInvariant
+         Dim localSearch As String = If(BaseApp.Localisation, String.Empty).ToUpperInvariant
          ' Only Nothing defers to BaseApp.Localisation. An empty Localizzazione still overrides it
          ' and so ends up as IT.
          If Me.Localizzazione IsNot Nothing Then localSearch = Me.Localizzazione.ToUpperInvariant
