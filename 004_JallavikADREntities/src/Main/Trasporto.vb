@@ -317,7 +317,7 @@ Namespace Main
         Public Function GetSupportedLocalisation() As String
             Dim sLocalisation As String
 
-            sLocalisation = BaseApp.Localisation.ToUpperInvariant
+            sLocalisation = If(BaseApp.Localisation, String.Empty).ToUpperInvariant
             ' Any non-Nothing row value overrides the application setting, even an empty one. So a
             ' row value of "" gives "IT" even when the application uses "EN".
             If Me.Localizzazione IsNot Nothing Then sLocalisation = Me.Localizzazione.ToUpperInvariant
