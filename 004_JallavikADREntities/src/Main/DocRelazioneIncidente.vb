@@ -818,7 +818,7 @@ Namespace Main
 
 			' The application localisation is the starting value, and the record's own
 			' Localizzazione overrides it.
-			Dim sSupportedLocalisation As String = BaseApp.Localisation.ToUpperInvariant
+			Dim sSupportedLocalisation As String = If(BaseApp.Localisation, String.Empty).ToUpperInvariant
 			' Any non-Nothing Localizzazione wins over the application setting, even an empty one.
 			' For example, "" replaces an application value of "en", and the next line then turns
 			' it into "IT".
