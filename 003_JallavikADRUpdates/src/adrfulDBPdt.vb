@@ -380,8 +380,8 @@ Public Class patchDB_020_201103
 
             Using ta As ADR.Datasets.adrfuDataSetTableAdapters.EtichettaTableAdapter = New ADR.Datasets.adrfuDataSetTableAdapters.EtichettaTableAdapter
                 ' True only when the adapter reports exactly one affected row, the inserted or
-                ' modified label.
-                bRes = (ta.Update(dsADR.Etichetta) = 1)
+                ' modified label, and the LQ images were stored.
+                bRes = (ta.Update(dsADR.Etichetta) = 1) AndAlso bRes
             End Using
 
         Catch ex As Exception
