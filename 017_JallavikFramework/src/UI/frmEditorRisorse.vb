@@ -424,7 +424,7 @@ Public Class frmEditorRisorse
 
                     bytXML = bm.Compress(bytXML)
 
-                    Using FS As New IO.FileStream(sFileName, IO.FileMode.OpenOrCreate, IO.FileAccess.Write)
+                    Using FS As New IO.FileStream(sFileName, IO.FileMode.Create, IO.FileAccess.Write)
                         FS.Write(bytXML, 0, bytXML.Length)
                         FS.Flush()
                         FS.Close()
