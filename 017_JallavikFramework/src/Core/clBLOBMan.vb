@@ -132,12 +132,12 @@ Namespace Jallavik.Framework.Core
                                 strOUT.Write(byBuffer, 0, iCount)
                                 iCount = strDefl.Read(byBuffer, 0, BUFFER_READ_SIZE)
                             Loop
+                            byReturn = strOUT.ToArray
                         Catch ex As Exception
                             BaseApp.Current.GlobalLogger.Append(ex)
                         Finally
                             strDefl.Flush()
                             strDefl.Close()
-                            byReturn = strOUT.ToArray
                         End Try
                     End Using
                 End Using
