@@ -100,6 +100,25 @@ Namespace Jallavik.Tests
             End Using
         End Sub
 
+        ''' <summary>The code proposed for a new document follows the highest of its series, also after one was deleted.</summary>
+        <Fact>
+        Public Sub GetDefaultCI_AfterADeletedDocument_ProposesAFreeCode()
+            Dim file = NewMainDatabase("adrman-ci",
+                "CREATE TABLE Doc (GUID UNIQUEIDENTIFIER PRIMARY KEY, GUIDP_Azienda UNIQUEIDENTIFIER, GUIDP_Consulente UNIQUEIDENTIFIER, " &
+                "Stato TEXT, dtDoc DATETIME, Tipo TEXT NOT NULL, CI TEXT, Revisione TEXT, DS TEXT)")
+            Dim cnn = MainConnection("adrman-ci", file)
+            Dim dt As New Date(2024, 3, 1)
+
+            Using adr As adrman = cnn.DbContextFactory.Create()
+                ' REL/2024-0002 was deleted: 0001 and 0003 remain
+                For Each sCI In {"REL/2024-0001", "REL/2024-0003"}
+                    adr.Doc.Add(New Doc With {.GUID = Guid.NewGuid(), .Stato = "ABI", .dtDoc = dt, .Tipo = "REL", .CI = sCI})
+                Next
+                Assert.Equal(2, adr.SaveChanges())
+                Assert.Equal("REL/2024-0004", adr.GetDefaultCI(New Doc With {.Tipo = "REL", .dtDoc = dt}))
+            End Using
+        End Sub
+
     End Class
 
 End Namespace
