@@ -119,6 +119,33 @@ Namespace Jallavik.Tests
             End Using
         End Sub
 
+        ''' <summary>A vehicle known by its plate alone is copied, as the archive's Copy and Paste do, with the copy's number on a plate that still fits.</summary>
+        <Fact>
+        Public Sub Copy_AVehicleWithAPlateOnly_SavesTheCopy()
+            Dim file = NewMainDatabase("adrman-copy", IO.File.ReadAllText(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Resources", "adrman.sql")))
+            Dim cnn = MainConnection("adrman-copy", file)
+            Dim gAzienda = Guid.NewGuid()
+            Dim veicolo As Veicolo
+
+            Using adr As adrman = cnn.DbContextFactory.Create()
+                adr.Azienda.Add(New Azienda With {.GUID = gAzienda, .Stato = "ABI", .NomeImpresa = "Trasporti Rossi"})
+                adr.Veicolo.Add(New Veicolo With {.GUID = Guid.NewGuid(), .GUIDP_Azienda = gAzienda, .Stato = "ABI", .Targa = "AB123CD",
+                                .GUID_TipoVeicolo = New Guid("04832479-d9fd-4436-99d7-7a6b53469c87")})
+                adr.SaveChanges()
+                veicolo = adr.Veicolo.Single()
+            End Using
+            ' as the archive's Paste does for each copied element
+            veicolo.UseDefaultDelegate = True
+
+            Assert.NotNull(New Global.Jallavik.ADR.Entities.Utilities.ManEntityMigrator().Copy(cnn, cnn, {veicolo}))
+
+            Using adr As adrman = cnn.DbContextFactory.Create()
+                Dim targhe = adr.Veicolo.Select(Function(v) v.Targa).ToList()
+                Assert.Equal(2, targhe.Count)
+                Assert.All(targhe, Sub(t) Assert.True(t.Length <= 10, t))
+            End Using
+        End Sub
+
     End Class
 
 End Namespace
