@@ -455,6 +455,7 @@ Namespace Export
 
             Catch ex As Exception
                 BaseApp.Current.GlobalLogger.Append("Export", enGlobalLoggerSeverity.Error, ex)
+                If cell IsNot Nothing Then CType(CType(cell, Global.Jallavik.DataObjects.Library.Interfaces.ICommandExporter), ICommandTransfer).OperationState = enImpExpOperationState.Aborted
 
             Finally
                 RemoveHandler Me.buCancel.Click, delePutHandler
@@ -830,9 +831,9 @@ Namespace Export
             If e.Severity >= enGlobalLoggerSeverity.Verbose Then
                 Application.DoEvents()
 
-                ' With a count of 1, Split returns the text as a single element, and it returns no
-                ' element for empty text. The length check then skips empty messages.
-                Dim rowsText() As String = e.Text.Split(Environment.NewLine.ToCharArray, 1, StringSplitOptions.RemoveEmptyEntries)
+                ' The text is split into lines, so the labels show its first non-empty line. Empty
+                ' text gives no element, and the length check then skips it.
+                Dim rowsText() As String = e.Text.Split(Environment.NewLine.ToCharArray, StringSplitOptions.RemoveEmptyEntries)
 
                 If rowsText IsNot Nothing AndAlso rowsText.Length > 0 Then
                     If e.TargetArea = "CheckFile" Then
