@@ -270,8 +270,10 @@ Public Class frmExportRaccoltaGenerica
         End If
       End If
     Catch ex As Exception
-      ' Errors are logged and not rethrown, so buOk_Click still goes on to its state check.
+      ' Errors are logged and not rethrown; the command is marked Aborted, so buOk_Click skips
+      ' the success message.
       Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
+      If InternalCommand IsNot Nothing Then CType(InternalCommand, ICommandTransfer).OperationState = enImpExpOperationState.Aborted
     Finally
       buOk.Enabled = True
     End Try
@@ -640,7 +642,7 @@ Public Class frmExportRaccoltaGenerica
   Private Sub buOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buOk.Click
     priEsporta()
     ' Event 2601 is raised unless the command ended aborted, whether by an exception or by Cancel.
-    If CType(InternalCommand, ICommandTransfer).OperationState <> enImpExpOperationState.Aborted Then
+    If InternalCommand IsNot Nothing AndAlso CType(InternalCommand, ICommandTransfer).OperationState <> enImpExpOperationState.Aborted Then
       If Framework.App.BaseApp.Current.EventMan.Generate(2601, txtFileName.Text) Then
         Framework.App.BaseApp.Current.EventMan.Display()
       End If
@@ -810,7 +812,7 @@ Public Class frmExportRaccoltaGenerica
     ' Every event is added to the dump. Only INFO and higher also update the label of its area.
     If e.Severity >= Framework.Core.Log.enGlobalLoggerSeverity.INFO Then
       Application.DoEvents()
-      Dim s() As String = e.Text.Split(Environment.NewLine, 1, StringSplitOptions.RemoveEmptyEntries)
+      Dim s() As String = e.Text.Split(New String() {Environment.NewLine}, StringSplitOptions.RemoveEmptyEntries)
       If s IsNot Nothing AndAlso s.Length > 0 Then
         If e.TargetArea = "CheckFile" Then
           picFileError.Image = Framework.Core.Log.clGlobalLogger.SeverityPictureSize16(e.Severity)
