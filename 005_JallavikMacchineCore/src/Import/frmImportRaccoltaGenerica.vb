@@ -437,7 +437,9 @@ Public Class frmImportRaccoltaGenerica
             If Not String.IsNullOrEmpty(sConfig) Then
                 ' Only the pre-import prompt shows Cancel, so it is the only prompt meant to stop
                 ' the import. An empty config value shows no dialog and returns True.
-                bSuccess = (New Framework.UI.frmMsgBoxExtraInfo With {.Info = sConfig, .ReadOnlyInfo = True, .CancelVisible = (sKey = "CEM464.import:config.Execute.Message")}).ShowDialog(Me) = System.Windows.Forms.DialogResult.OK
+                Using frmMsg As New Framework.UI.frmMsgBoxExtraInfo With {.Info = sConfig, .ReadOnlyInfo = True, .CancelVisible = (sKey = "CEM464.import:config.Execute.Message")}
+                    bSuccess = frmMsg.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK
+                End Using
             End If
         End If
 
@@ -449,7 +451,7 @@ Public Class frmImportRaccoltaGenerica
             ' The detail text is built only when the logger keeps Detail entries. Any failure
             ' while building it is ignored so logging never breaks the import.
             If BaseApp.Current.GlobalLogger.MinimalSeverity <= enGlobalLoggerSeverity.Detail Then
-                Dim sText As String = String.Format("{0} '{1}' ---> {2} '{3}' : {4}", e.ExternalData("Table").ToString, e.ExternalData("CI").ToString, e.DatabaseData("Table").ToString, e.ExternalData("CI").ToString, e.UserFeedBack.ToString)
+                Dim sText As String = String.Format("{0} '{1}' ---> {2} '{3}' : {4}", e.ExternalData("Table").ToString, e.ExternalData("CI").ToString, e.DatabaseData("Table").ToString, e.DatabaseData("CI").ToString, e.UserFeedBack.ToString)
                 BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.Detail, sText)
             End If
         Catch Ex As Exception
@@ -842,7 +844,7 @@ Public Class frmImportRaccoltaGenerica
         ' Only Notice or higher updates the labels. Lower entries reach only the dump.
         If e.Severity >= enGlobalLoggerSeverity.Notice Then
             Application.DoEvents()
-            Dim sLinee As String() = e.Text.Split(Environment.NewLine, 1, StringSplitOptions.RemoveEmptyEntries)
+            Dim sLinee As String() = e.Text.Split(New String() {Environment.NewLine}, StringSplitOptions.RemoveEmptyEntries)
 
             If sLinee IsNot Nothing AndAlso _
                 sLinee.Length > 0 Then
