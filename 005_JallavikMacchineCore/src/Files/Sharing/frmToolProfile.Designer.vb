@@ -185,7 +185,7 @@ Partial Class frmToolProfile
         'buHelp
         '
         resources.ApplyResources(Me.buHelp, "buHelp")
-        Me.buHelp.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.buHelp.DialogResult = System.Windows.Forms.DialogResult.None
         Me.buHelp.Name = "buHelp"
         Me.buHelp.UseVisualStyleBackColor = True
         '
