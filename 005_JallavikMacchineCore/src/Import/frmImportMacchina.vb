@@ -834,6 +834,7 @@ Namespace Import
                         cmdImportCommand.ImportConfig(de.Key) = de.Value
                     Next
                 End If
+                frmConfigurazione.Dispose()
 
                 boReturn = True
 
@@ -1246,6 +1247,7 @@ Namespace Import
                 msg.ReadOnlyInfo = True
                 msg.CancelVisible = False
                 msg.ShowDialog()
+                msg.Dispose()
 
             End If
 
