@@ -962,6 +962,7 @@ Namespace Import
                 nf = New Framework.UI.frmMsgBoxExtraInfo With {.Info = DumpContent, .ReadOnlyInfo = True, .CancelVisible = False}
 
                 nf.ShowDialog()
+                nf.Dispose()
 
             End If
 
