@@ -699,6 +699,7 @@ Public Class frmImportRaccoltaGenerica
                     InternalCommand.ImportConfig(oRow.Key) = oRow.Value
                 Next
             End If
+            frmSelectConfig.Dispose()
         End If
     End Sub
 
@@ -706,6 +707,7 @@ Public Class frmImportRaccoltaGenerica
         If Not String.IsNullOrEmpty(DumpContent) Then
             Dim frmView As New Framework.UI.frmMsgBoxExtraInfo With {.Info = DumpContent, .ReadOnlyInfo = True, .CancelVisible = False}
             frmView.ShowDialog()
+            frmView.Dispose()
         End If
     End Sub
 #End Region
