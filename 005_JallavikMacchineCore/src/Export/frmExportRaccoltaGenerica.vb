@@ -713,6 +713,7 @@ Public Class frmExportRaccoltaGenerica
       ' built.
       dicExportConfig = sub_cfg.SelectedScope
     End If
+    sub_cfg.Dispose()
 
   End Sub
 
@@ -724,6 +725,7 @@ Public Class frmExportRaccoltaGenerica
       f.ReadOnlyInfo = True
       f.CancelVisible = False
       f.ShowDialog()
+      f.Dispose()
     End If
   End Sub
 
