@@ -295,6 +295,7 @@ Public Class frmExportRaccolta : Implements IAppWinStyle
             ' yet, since priCreateCommand reads dicExportConfig just once.
             dicExportConfig = frm.SelectedScope
         End If
+        frm.Dispose()
     End Sub
 End Class
 End Namespace
