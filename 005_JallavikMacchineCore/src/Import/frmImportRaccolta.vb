@@ -384,13 +384,15 @@ Public Class frmImportRaccolta
 
             If (Not String.IsNullOrEmpty(sMessage)) Then
 
-                With New Framework.UI.frmMsgBoxExtraInfo
+                Using frmMsg As New Framework.UI.frmMsgBoxExtraInfo
+                With frmMsg
 
                     .Info = sMessage
                     .ReadOnlyInfo = True
                     .ShowDialog(Me)
 
                 End With
+                End Using
 
             End If
 
@@ -501,7 +503,8 @@ Public Class frmImportRaccolta
         If Not InternalCommand Is Nothing Then
             'dati in Import
             Dim sImportConfigValue As String = InternalCommand.ImportConfig("*")
-            With New frmSubExpImpAboutConfig
+            Using frmConfig As New frmSubExpImpAboutConfig
+            With frmConfig
                 .SetUnCheckAsStringEmpty = True
                 .Text = Me.buImportConfig.Text
                 ' TitleWin is itself a format string that takes the button text and the two verbs.
@@ -546,6 +549,7 @@ Public Class frmImportRaccolta
                 End If
 
             End With
+            End Using
         End If
     End Sub
 
