@@ -18,6 +18,24 @@ Namespace Jallavik.Tests
             Dim sRow As String = "File Sharing 1|True|Cartelli|FTP download e upload||ftp.officinerossi.local|||"
             Assert.Equal({"Profilo|Attivo|Tipo|Protocollo|Descrizione|Server|Porta|Percorso remoto|Utente remoto", sRow, sRow}, seen)
         End Sub
+
+        ''' <summary>The profile's window stays open through its Help button, so the profile typed in is still saved by OK.</summary>
+        <Fact>
+        Public Sub HelpKeepsTheProfileWindowAndItsEdits()
+            Dim seen As String() = RunBehindTheCheck(Of FileSharingRun, String())("tFileSharingHelp", False,
+                Function(run, cs, g) run.AddProfile(cs, "ftp.officinerossi.local", boHelp:=True))
+            Dim sRow As String = "File Sharing 1|True|Cartelli|FTP download e upload||ftp.officinerossi.local|||"
+            Assert.Equal({"Profilo|Attivo|Tipo|Protocollo|Descrizione|Server|Porta|Percorso remoto|Utente remoto", sRow, sRow}, seen)
+        End Sub
+
+        ''' <summary>A maximum of transfers typed beyond the integer range is refused as any invalid number, and the profile is saved.</summary>
+        <Fact>
+        Public Sub AMaxTransfersBeyondTheIntegerRangeIsCleared()
+            Dim seen As String() = RunBehindTheCheck(Of FileSharingRun, String())("tFileSharingMax", False,
+                Function(run, cs, g) run.AddProfile(cs, "ftp.officinerossi.local", sMaxTransfers:="99999999999"))
+            Dim sRow As String = "File Sharing 1|True|Cartelli|FTP download e upload||ftp.officinerossi.local|||"
+            Assert.Equal({"Profilo|Attivo|Tipo|Protocollo|Descrizione|Server|Porta|Percorso remoto|Utente remoto", sRow, sRow}, seen)
+        End Sub
     End Class
 
     ''' <summary>Works the file-sharing profiles window of the program run behind the licence check.</summary>
@@ -28,8 +46,10 @@ Namespace Jallavik.Tests
         ''' Clicks Strumenti > Profili di condivisione file, then Nuovo; in the profile's window picks the second type and
         ''' types the server, clicks OK; reads the list, clicks the window's OK (and the saved message's OK), opens the
         ''' window again, reads the list and closes it. Returns the column titles, then the rows read (cells joined by |).
+        ''' With boHelp, the profile's window's Help is clicked first; with sMaxTransfers, that is typed as the maximum of
+        ''' transfers before the server.
         ''' </summary>
-        Public Function AddProfile(ByVal sConnection As String, ByVal sServer As String) As String()
+        Public Function AddProfile(ByVal sConnection As String, ByVal sServer As String, Optional ByVal boHelp As Boolean = False, Optional ByVal sMaxTransfers As String = Nothing) As String()
             Dim seen As New List(Of String)
             Dim iStep As Integer = 0
             RunProgram(sConnection,
@@ -54,6 +74,15 @@ Namespace Jallavik.Tests
                             ' Nuovo shows the profile's window modally, so it is open by now unless it failed to open.
                             iStep = If(frmPro Is Nothing, 6, 3)
                             If frmPro Is Nothing Then Return False
+                            If boHelp Then
+                                boHelp = False
+                                iStep = 2
+                                CType(AllControls(frmPro).First(Function(c) c.Name = "buHelp"), Button).PerformClick()
+                                Return False
+                            End If
+                            If sMaxTransfers IsNot Nothing Then
+                                AllControls(frmPro).First(Function(c) c.Name = "txtMaxTransfers").Text = sMaxTransfers
+                            End If
                             AllControls(frmPro).OfType(Of ComboBox)().First(Function(c) c.Name = "comProfileType").SelectedIndex = 1
                             AllControls(frmPro).First(Function(c) c.Name = "txtServer").Text = sServer
                             CType(AllControls(frmPro).First(Function(c) c.Name = "buOk"), Button).PerformClick()
