@@ -1051,6 +1051,8 @@ Namespace Global.Jallavik.Macchine.App
 					boRetVal = clUtente.SystemUser.LoadLibreriaAutorizzazioni(fsSystemLibrary)
 					fsSystemLibrary.Close()
 				End Using
+				' A library that does not load (event 9603) fails proInit.
+				If Not boRetVal Then Me.EventMan.Display() : Return False
 				Me.GlobalLogger.AppendFormatLine(Me.ProductInternalCode, enGlobalLoggerSeverity.Info, "Authorization library loaded from file: '{0}'", sTempAuthorizationFileName)
 
 				Try
@@ -1071,8 +1073,6 @@ Namespace Global.Jallavik.Macchine.App
 					Me.GlobalLogger.Append(Me.ProductInternalCode, ex)
 				End Try
 
-				' The result of LoadLibreriaAutorizzazioni is overwritten here. Only an exception
-				' makes proInit fail.
 				boRetVal = True
 
 			Catch ex As Exception
