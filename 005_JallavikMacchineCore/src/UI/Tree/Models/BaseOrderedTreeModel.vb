@@ -128,6 +128,7 @@ Public Class BaseOrderedTreeModel
             ' by a row. Example: 5 children and a reader returning 3 of them plus 2 new rows leave
             ' previous at 2, and those 2 unmatched children go to Trash.
             Dim previous As Integer = nParent.Nodes.Count
+            Try
             Do While drData.Read()
                 Dim gGUID As Guid = BaseApp.NotNull(drData("GUID"), Guid.Empty)
                 Dim tModifica As DateTime = BaseApp.NotNull(drData("dtModifica"), DateTime.MinValue)
@@ -155,8 +156,10 @@ Public Class BaseOrderedTreeModel
                 End If
                 nodeindex += 1
             Loop
+            Finally
             'chiudo
             drData.Close()
+            End Try
             drData = Nothing
             proCleanNode(nParent, dtNew, previous)
             Return nParent.Nodes
