@@ -6,7 +6,8 @@ Imports Jallavik.Macchine.Datasets
 
 Namespace Jallavik.Tests
 
-    ''' <summary>Tests of 005 JallavikMacchineCore: the machinery program's start (login through UserMan).</summary>
+    ''' <summary>Tests of 005 JallavikMacchineCore: the machinery program's start (login through UserMan) and its
+    ''' risk estimate codes.</summary>
     Public Class MacchineCoreTests
 
         ''' <summary>A user row of the Utente table, as the login window lists them.</summary>
@@ -60,6 +61,28 @@ Namespace Jallavik.Tests
             Assert.False(um.LoadSelectedUserFromDataRow(rowBianchi, cRefused))
             Assert.Null(cRefused)
             Assert.Equal(9604, um.LastError)
+        End Sub
+
+        ''' <summary>
+        ''' A stored estimate code with fewer than five values (a version-0 code holds only its targets) is read
+        ''' and written out with the values it has; the missing ones read as 0, or ND in the text.
+        ''' </summary>
+        <Fact>
+        Public Sub EstimateCodeWithFewerValuesIsReadAndFormatted()
+            BaseApp.Current(GetType(FrameworkTestApp)).Start(New String() {})
+            Dim cTargets As New Jallavik.Macchine.Core.UI.clStimaParser("!!P")
+            Assert.True(cTargets.flPersone)
+            Assert.Equal(0, cTargets.GValue)
+
+            Dim cTwo As New Jallavik.Macchine.Core.UI.clStimaParser("A!!&03&04")
+            Assert.True(cTwo.flAmbiente)
+            Assert.Equal(3, cTwo.GValue)
+            Assert.Equal(4, cTwo.FValue)
+            Assert.Equal(0, cTwo.RValue)
+            Dim sText As String = cTwo.ToStringExternal("A!!&03&04", 1)
+            Assert.Contains("G(03)", sText)
+            Assert.Contains("F(04)", sText)
+            Assert.Contains("R(ND)", sText)
         End Sub
 
     End Class
