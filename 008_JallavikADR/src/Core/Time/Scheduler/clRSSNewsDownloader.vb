@@ -116,8 +116,7 @@ Namespace Core.Time.Scheduler
                 End If
 
             Catch ex As Exception
-                ' The exception stored is the channel's LastException.
-                e.Value.LastTriggerException = Me.LastException
+                e.Value.LastTriggerException = ex
                 e.Value.LastTriggerStatusMessage = BaseApp.GetString("Eccezione in fase di download delle notizie")
 
                 e.Cancel = True
