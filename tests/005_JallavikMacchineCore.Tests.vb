@@ -6,8 +6,8 @@ Imports Jallavik.Macchine.Datasets
 
 Namespace Jallavik.Tests
 
-    ''' <summary>Tests of 005 JallavikMacchineCore: the machinery program's start (login through UserMan) and its
-    ''' risk estimate codes.</summary>
+    ''' <summary>Tests of 005 JallavikMacchineCore: the machinery program's start (login through UserMan), its
+    ''' risk estimate codes and its log settings window.</summary>
     Public Class MacchineCoreTests
 
         ''' <summary>A user row of the Utente table, as the login window lists them.</summary>
@@ -83,6 +83,31 @@ Namespace Jallavik.Tests
             Assert.Contains("G(03)", sText)
             Assert.Contains("F(04)", sText)
             Assert.Contains("R(ND)", sText)
+        End Sub
+
+        ''' <summary>
+        ''' The log window's settings show the saving that is stored: to a file when the buffer is full, with no
+        ''' idle flush (not the defaults that choosing the file destination gives).
+        ''' </summary>
+        <Fact>
+        Public Sub LoggerSettingsShowTheStoredSavingMode()
+            BaseApp.Current(GetType(UiTestApp)).Start(New String() {})
+            Dim cSettings = BaseApp.Current.GlobalLogger.Settings
+            Dim oDestination As Object = cSettings("SaverDestination"), oMode As Object = cSettings("SaverMode")
+            cSettings("SaverDestination") = "FILE"
+            cSettings("SaverMode") = CByte(Framework.Core.Log.enGlobalLoggerSaverMode.FileFull)
+            Try
+                Using frm As New Jallavik.Macchine.Core.Log.frmGlobalLoggerSettings()
+                    frm.Show()
+                    Dim IsChecked = Function(sName As String) CType(frm.Controls.Find(sName, True).Single(), Windows.Forms.RadioButton).Checked
+                    Assert.True(IsChecked("opiSaveFile"))
+                    Assert.True(IsChecked("opiSaveModeOnBufferFull"))
+                    Assert.False(CType(frm.Controls.Find("cheSaveModeIdle", True).Single(), Windows.Forms.CheckBox).Checked)
+                End Using
+            Finally
+                cSettings("SaverDestination") = oDestination
+                cSettings("SaverMode") = oMode
+            End Try
         End Sub
 
     End Class
