@@ -70,7 +70,7 @@ Namespace Core.UI.Tree.NodeControls
       Else
         '-- logica originale
         ilImageList = ImageList
-        sIconKey = GetValue(node).ToString
+        sIconKey = Convert.ToString(GetValue(node))
       End If
 
       If ilImageList IsNot Nothing Then
