@@ -230,7 +230,7 @@ Namespace UI.Tree
         Protected Overrides Function GetIcon(ByVal node As Aga.Controls.Tree.TreeNodeAdv) As Image
             Dim im As Image = Nothing
             If Not ImageList Is Nothing Then
-                Dim sKey As String = GetValue(node).ToString
+                Dim sKey As String = Convert.ToString(GetValue(node))
                 If ImageList.Images.ContainsKey(sKey) Then
                     im = ImageList.Images(sKey)
                 End If
