@@ -813,7 +813,7 @@ Namespace WinManager
                     'in corso di attivazione, allora lo porto in primo piano
                     Dim GUIDPApertura As Guid = CType(If(frmManToOpen.KeyValue Is Nothing, Guid.Empty, frmManToOpen.KeyValue), Guid)
                     'Trovo la situazione idonea per attivare il manager allora lo mando in primo piano
-                    If (GUIDPApertura = GUIDP And frmManToOpen.GridDataFilter = e.Filter And frmManToOpen.DataMemberTable = e.ObjectParent And frmManToOpen.DataMemberChildTable = e.Object) Then
+                    If (GUIDPApertura = GUIDP And frmManToOpen.GridDataFilter = e.Filter And frmManToOpen.DataMemberTable = e.Object And frmManToOpen.DataMemberChildTable = e.ObjectParent) Then
                         frmManToOpen.Activate()
                         boOpenned = True
                         Exit For
@@ -1157,10 +1157,12 @@ Namespace WinManager
                             ' them runs against the command once Using disposes it.
                             RemoveHandler frmProgress.AbortingAsyncOperation, abortingHandler
                             RemoveHandler frmProgress.LastPop, lastPopHandler
+                            frmProgress.Dispose()
 
                             'Chiudo il thread se sopravvissuto
-                            If fndThread.ThreadState = Threading.ThreadState.Running Then
+                            If fndThread.IsAlive Then
                                 fndThread.Abort()
+                                fndThread.Join()
                                 fndThread = Nothing
                             End If
 
@@ -1459,10 +1461,12 @@ Namespace WinManager
                             RemoveHandler frmProgress.StartingAsyncOperation, startingHandler
                             RemoveHandler frmProgress.AbortingAsyncOperation, abortingHandler
                             RemoveHandler frmProgress.LastPop, lastPopHandler
+                            frmProgress.Dispose()
 
                             'Chiudo il thread se sopravvissuto
-                            If fndThread.ThreadState = Threading.ThreadState.Running Then
+                            If fndThread.IsAlive Then
                                 fndThread.Abort()
+                                fndThread.Join()
                                 fndThread = Nothing
                             End If
 
@@ -1834,10 +1838,12 @@ Namespace WinManager
                             RemoveHandler frmProgress.StartingAsyncOperation, startingHandler
                             RemoveHandler frmProgress.AbortingAsyncOperation, abortingHandler
                             RemoveHandler frmProgress.LastPop, lastPopHandler
+                            frmProgress.Dispose()
 
                             'Chiudo il thread se sopravvissuto
-                            If fndThread.ThreadState = Threading.ThreadState.Running Then
+                            If fndThread.IsAlive Then
                                 fndThread.Abort()
+                                fndThread.Join()
                                 fndThread = Nothing
                             End If
 
@@ -2151,10 +2157,12 @@ Namespace WinManager
                         RemoveHandler frmProgress.StartingAsyncOperation, startingHandler
                         RemoveHandler frmProgress.AbortingAsyncOperation, abortingHandler
                         RemoveHandler frmProgress.LastPop, lastPopHandler
+                        frmProgress.Dispose()
 
                         'Chiudo il thread se sopravvissuto
-                        If fndThread.ThreadState = Threading.ThreadState.Running Then
+                        If fndThread.IsAlive Then
                             fndThread.Abort()
+                            fndThread.Join()
                             fndThread = Nothing
                         End If
 
@@ -2371,6 +2379,7 @@ Namespace WinManager
                 ' The GUID is read after the dialog closes, so the caller gets whatever GUID the
                 ' form holds at that point.
                 e.ObjectGUIDResult = frmPro.GUID
+                frmPro.Dispose()
 
                 boOpenned = True
 
@@ -2615,16 +2624,19 @@ Namespace WinManager
                     ' after it.
                     Parent.SuspendLayout(True)
 
-                    boResult = session.LoadSessionFromDataSet(MainDisplaySession, False)
+                    Try
+                        boResult = session.LoadSessionFromDataSet(MainDisplaySession, False)
 
-                    If boResetCount Then
-                        ' The last restored session is recorded against the current user,
-                        ' whichever user's session was loaded.
-                        Extensions.clUtenteExtensions.SetLastRestoredSession(Framework.Users.clUtente.CurrentUser, sName)
-                    End If
+                        If boResetCount Then
+                            ' The last restored session is recorded against the current user,
+                            ' whichever user's session was loaded.
+                            Extensions.clUtenteExtensions.SetLastRestoredSession(Framework.Users.clUtente.CurrentUser, sName)
+                        End If
 
-                    Parent.ResumeLayout(True, True)
-                    frmLoadingWaitWin.CloseForm()
+                    Finally
+                        Parent.ResumeLayout(True, True)
+                        frmLoadingWaitWin.CloseForm()
+                    End Try
                 Else
                     boResult = True
                 End If
@@ -2670,12 +2682,15 @@ Namespace WinManager
 
                     Parent.SuspendLayout(True)
 
-                    ' Only the content with this GUID is loaded, and the last restored session is
-                    ' not updated.
-                    boResult = session.LoadContentFromGuid(MainDisplaySession, gGUIDContent)
+                    Try
+                        ' Only the content with this GUID is loaded, and the last restored session is
+                        ' not updated.
+                        boResult = session.LoadContentFromGuid(MainDisplaySession, gGUIDContent)
 
-                    Parent.ResumeLayout(True, True)
-                    frmLoadingWaitWin.CloseForm()
+                    Finally
+                        Parent.ResumeLayout(True, True)
+                        frmLoadingWaitWin.CloseForm()
+                    End Try
                 Else
                     boResult = True
                 End If
