@@ -1022,7 +1022,7 @@ Partial Public Class clHomeGeneratorClassic
                 strElencoHTML &= String.Format("<li><a href=""#{0}"">{1}</a></li>", iIndex, strTitolo)
                 'Compilo la sezione con il titolo e con una anchor
                 strNewsHTML &= String.Format("<a name=""{0}""></a><h4>{1}</h4><p><a href=""{2}"">Vai al sito</a> - <a href=""#indice"">Indice</a></p>", iIndex, strTitolo, priLinkNews(Convert.ToString(ritRSSItem.Link)))
-                strNewsHTML &= String.Format("<div id=""news"">{0}</div>", ritRSSItem.Description)
+                strNewsHTML &= String.Format("<div id=""news"">{0}</div>", System.Net.WebUtility.HtmlEncode(Convert.ToString(ritRSSItem.Description)))
             Next
             'Aggancio l'anchor indice al contenuto
             Dim sbNews As New Text.StringBuilder(1024)
