@@ -1647,7 +1647,7 @@ Public Class clHomeGenerator
           'Andiamo a visualizzare il titolo, la tipologia, la matricola e ....
           sb.AppendFormat("<h2>{0}</h2>", appCEM.GetStringByRow("labEtichettaMacchina", "ReportZZZ", "Dati tecnici e metodi"))
           sb.AppendLine("<table class=""view""><tbody>")
-          Dim sModel As String = "<tr><th style=""width:30%;text-align:right""><b>{0}</b><td><td style=""width: 70%"">{1}<td></tr>"
+          Dim sModel As String = "<tr><th style=""width:30%;text-align:right""><b>{0}</b></th><td style=""width: 70%"">{1}</td></tr>"
           'Stampiamo il CI della macchina
           If Not rowMac.IsCINull Then
             sb.AppendFormat(sModel, appCEM.GetStringByRow("labMacchinaCIDettagli", "ReportZZZ", "Nome:"), rowMac.CI)
