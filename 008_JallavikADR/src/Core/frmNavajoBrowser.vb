@@ -183,8 +183,9 @@ Public Class frmNavajoBrowser
                     If (ReportSupportPage IsNot Nothing) Then boValue = ReportSupportPage.ShareMe()
                 Case "mnuToolsProxy", "tbrProxySettings"
 
-                    Dim frm As New frmProxySettings
-                    frm.ShowDialog(Me)
+                    Using frm As New frmProxySettings
+                        frm.ShowDialog(Me)
+                    End Using
 
                 Case Else
                     e.Managed = False
@@ -434,7 +435,7 @@ Public Class frmNavajoBrowser
                 ' Reset first, so the previous page is disposed and the report commands are hidden
                 ' before the new page loads. They come back below only if the sender supports
                 ' reports.
-                ReportSupportPage = Nothing
+                If sender IsNot cReportSupportPage Then ReportSupportPage = Nothing
                 If (sender IsNot Nothing) Then
 
                     BaseApp.Current.GlobalLogger.WatchStart(cServer.Domain, "Entering event 'server_Navigating_FromHTMLSource'.")
@@ -472,6 +473,8 @@ Public Class frmNavajoBrowser
                     ' BaseApp.OpenURL, and otherwise the control follows the redirect.
                     If String.IsNullOrEmpty(e.RedirectUrl) Then
                         BaseApp.OpenURL(e.Value)
+                        PendingNavigation = False
+                        proConsumePendingEvents()
                     Else
                         webView.Navigate(e.RedirectUrl)
                     End If
@@ -494,7 +497,7 @@ Public Class frmNavajoBrowser
             If (clThreadSafeCalls.InvokeRequired) Then
                 clThreadSafeCalls.Invoke(New EventHandler(AddressOf server_Navigating_FromFileSource), sender, e)
             Else
-                ReportSupportPage = Nothing
+                If sender IsNot cReportSupportPage Then ReportSupportPage = Nothing
 
                 If (sender IsNot Nothing) Then
                     BaseApp.Current.GlobalLogger.WatchStart(cServer.Domain, "Entering event 'server_Navigating_FromFileSource'.")
@@ -534,6 +537,8 @@ Public Class frmNavajoBrowser
                 Else
                     If String.IsNullOrEmpty(e.RedirectUrl) Then
                         BaseApp.OpenURL(e.Value)
+                        PendingNavigation = False
+                        proConsumePendingEvents()
                     Else
                         webView.Navigate(e.RedirectUrl)
                     End If
@@ -617,17 +622,18 @@ Public Class frmNavajoBrowser
                 ' Cancel stays set unless the user confirms with OK, so closing the dialog or an
                 ' exception never returns credentials.
                 e.Cancel = True
-                Dim frm As New frmGenericCredentials()
-                frm.Prompt = e.Prompt
-                If Not String.IsNullOrEmpty(e.UserName) Then frm.UserName = e.UserName
-                If Not String.IsNullOrEmpty(e.Password) Then frm.Password = e.Password
-                If e.UserNameReadOnly Then frm.UserNameReadOnly = True
-                If (frm.ShowDialog = Windows.Forms.DialogResult.OK) Then
-                    ' A read-only user name is returned exactly as the server sent it.
-                    If Not e.UserNameReadOnly Then e.UserName = frm.UserName
-                    e.Password = frm.Password
-                    e.Cancel = False
-                End If
+                Using frm As New frmGenericCredentials()
+                    frm.Prompt = e.Prompt
+                    If Not String.IsNullOrEmpty(e.UserName) Then frm.UserName = e.UserName
+                    If Not String.IsNullOrEmpty(e.Password) Then frm.Password = e.Password
+                    If e.UserNameReadOnly Then frm.UserNameReadOnly = True
+                    If (frm.ShowDialog = Windows.Forms.DialogResult.OK) Then
+                        ' A read-only user name is returned exactly as the server sent it.
+                        If Not e.UserNameReadOnly Then e.UserName = frm.UserName
+                        e.Password = frm.Password
+                        e.Cancel = False
+                    End If
+                End Using
             End If
         Catch ex As Exception
             e.Cancel = True
@@ -659,6 +665,7 @@ Public Class frmNavajoBrowser
             ' Where cServer has a description for the URL, that description is shown instead.
             If (sText <> sLastStatusText) Then
 
+                sLastStatusText = sText
                 If String.IsNullOrEmpty(sText) Then
                     BaseApp.Current.GlobalLogger.Clear("Indicate")
                 Else
@@ -666,8 +673,6 @@ Public Class frmNavajoBrowser
                     If Not String.IsNullOrEmpty(sNewText) Then sText = sNewText
                     BaseApp.Current.GlobalLogger.AppendLine("Indicate", sText)
                 End If
-
-                sLastStatusText = sText
 
             End If
         End If
