@@ -38,8 +38,9 @@ Public Class frmHome : Inherits DockContent
 
   
     Private Sub tbrHomeSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbrHomeSettings.Click, mnuStrumentiHomeSettings.Click
-        Dim frmT As New frmProxySettings
-        frmT.ShowDialog(Me)
+        Using frmT As New frmProxySettings
+            frmT.ShowDialog(Me)
+        End Using
     End Sub
 
 #Region "Eventi WebBrowser"
