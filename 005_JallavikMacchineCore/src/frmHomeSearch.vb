@@ -141,8 +141,9 @@ Public Class frmHomeSearch
     End Sub
 
     Private Sub tbrHomeSettings_Click(ByVal sender As System.Object, ByVal e As EventArgs) Handles tbrHomeSettings.Click, mnuStrumentiHomeSettings.Click
-        Dim Frm As New frmProxySettings
-        Frm.ShowDialog(Me)
+        Using Frm As New frmProxySettings
+            Frm.ShowDialog(Me)
+        End Using
     End Sub
 
     Private Sub webHome_Navigating(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserNavigatingEventArgs) Handles webHome.Navigating
