@@ -334,12 +334,13 @@ Public Class frmTranslator
             RemoveHandler oLogFRM.StartingAsyncOperation, hStarting
             RemoveHandler oLogFRM.AbortingAsyncOperation, hAborting
             RemoveHandler oLogFRM.LastPop, hLastPop
+            oLogFRM.Dispose()
 
             ' chiamo l'istruzione di terminazione
-            If ThNew.ThreadState = Threading.ThreadState.Running Then
-                ' The worker is aborted only if it is still in the Running state once the log form
-                ' has closed.
+            If ThNew.IsAlive Then
+                ' The worker is aborted only if it is still alive once the log form has closed.
                 ThNew.Abort()
+                ThNew.Join()
                 ThNew = Nothing
             End If
 
