@@ -246,10 +246,11 @@ Public Class frmTranslator
             RemoveHandler cAT.m_ACGTC.StartingAsyncOperation, AddressOf cAT.m_ACGTC_StartingAsyncOperation
             RemoveHandler cAT.m_ACGTC.AbortingAsyncOperation, AddressOf cAT.m_ACGTC_AbortingAsyncOperation
             RemoveHandler cAT.m_ACGTC.LastPop, AddressOf cAT.m_ACGTC_LastPop
-            ' Only a worker whose state is exactly Running is aborted after the dialog closes; one
-            ' in any other state is left as it is.
-            If cAT.m_ACThread.ThreadState = Threading.ThreadState.Running Then
+            cAT.m_ACGTC.Dispose()
+            ' Only a worker still alive after the dialog closes is aborted.
+            If cAT.m_ACThread.IsAlive Then
                 cAT.m_ACThread.Abort()
+                cAT.m_ACThread.Join()
                 cAT.m_ACThread = Nothing
             End If
 
