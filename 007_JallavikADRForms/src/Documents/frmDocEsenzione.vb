@@ -190,15 +190,17 @@ Public Class frmDocEsenzione
                             AddHandler grdRows.eAfterNewItem, hAfterNewItem
 
                             boNeedRefresh = True
-                            boResult = grdRows.NewRow
+                            Try
+                                boResult = grdRows.NewRow
+                            Finally
+                                RemoveHandler grdRows.eBeforeNewItem, hBeforeNewItem
+                                RemoveHandler grdRows.eAfterNewItem, hAfterNewItem
+                            End Try
                             If boResult Then
                                 ' Forces the header to recalculate so the total and outcome
                                 ' include the new row.
                                 priViewTestata(True)
                             End If
-
-                            RemoveHandler grdRows.eBeforeNewItem, hBeforeNewItem
-                            RemoveHandler grdRows.eAfterNewItem, hAfterNewItem
 
                         Else
 
