@@ -261,7 +261,7 @@ Namespace FormManager.Forms
                 Return (BaseApp.Current.EventMan.Generate(202, Parameters.Description))
             Else
                 ' A concurrency conflict gets its own event, 210; every other exception uses 209.
-                If (TypeOf (ex) Is System.Data.DBConcurrencyException) Then
+                If (TypeOf (ex) Is System.Data.DBConcurrencyException) OrElse (TypeOf (ex) Is System.Data.Entity.Infrastructure.DbUpdateConcurrencyException) Then
                     Return BaseApp.Current.EventMan.Generate(210, ex, Parameters.Description)
                 Else
                     Return BaseApp.Current.EventMan.Generate(209, ex, Parameters.Description)
