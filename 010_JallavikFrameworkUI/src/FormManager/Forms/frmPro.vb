@@ -497,7 +497,7 @@ Public MustInherit Class frmPro
         If ex Is Nothing Then
             Return BaseApp.Current.EventMan.Generate(202, Me.Parameters.Description)
         Else
-            If TypeOf ex Is DBConcurrencyException Then
+            If TypeOf ex Is DBConcurrencyException OrElse TypeOf ex Is System.Data.Entity.Infrastructure.DbUpdateConcurrencyException Then
                 Return BaseApp.Current.EventMan.Generate(210, ex, Me.Parameters.Description)
             Else
                 Return BaseApp.Current.EventMan.Generate(209, ex, Me.Parameters.Description)
