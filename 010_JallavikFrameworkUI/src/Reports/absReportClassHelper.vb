@@ -192,7 +192,7 @@ Namespace Reports
                             Me.FormulaLocalisationTable.Rows.Count > 0 Then
 
                     'Get "selected" rows (based on report name set)
-                    Dim sReportName As String = CStr(Me.ReportParameter(CStr(Enums.enDefaultReportParameters.reportname)))
+                    Dim sReportName As String = CStr(Me.ReportParameter(Enums.enDefaultReportParameters.reportname.ToString))
                     ' Rows for this report and generic rows marked "-" are both taken. If the
                     ' report name parameter is unset, CStr gives Nothing and only "-" rows can
                     ' match.
