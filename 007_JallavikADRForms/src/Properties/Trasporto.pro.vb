@@ -190,6 +190,7 @@ Public Class frmProTrasporto
         Catch ex As Exception
             bOk = False
             BaseApp.Current.EventMan.Generate(ex)
+            BaseApp.Current.EventMan.Display()
         Finally
             ' A refused or failed change cancels the status command, so the status stays
             ' unchanged.
