@@ -535,6 +535,7 @@ Public Class frmProConsulente
         Catch ex As Exception
             bAllGood = False
             BaseApp.Current.EventMan.Generate(ex)
+            BaseApp.Current.EventMan.Display()
         Finally
             ' A declined or failed change cancels the command, so the status is not applied.
             e.Cancel = Not bAllGood
