@@ -63,6 +63,7 @@ Partial Public Class frmProContenitore
             End Select
         Catch ex As Exception
             res = False : Framework.App.BaseApp.Current.EventMan.Generate(ex)
+            Framework.App.BaseApp.Current.EventMan.Display()
         Finally
             ' This runs after exceptions too, so any failure cancels the command.
             e.Cancel = Not res
