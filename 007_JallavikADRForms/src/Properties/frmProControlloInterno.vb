@@ -57,6 +57,7 @@ Public Class frmProControlloInterno
         Catch ex As Exception
             bRet = False
             BaseApp.Current.EventMan.Generate(ex)
+            BaseApp.Current.EventMan.Display()
         Finally
             ' Set in Finally so that an exception also cancels the command, since bRet is then
             ' False.
