@@ -115,6 +115,7 @@ Namespace Properties
 
                 blnOk = False
                 BaseApp.Current.EventMan.Generate(ex)
+                BaseApp.Current.EventMan.Display()
 
             Finally
 
