@@ -73,6 +73,7 @@ Namespace Properties
                 cRet = False
 
                 BaseApp.Current.EventMan.Generate(ex)
+                BaseApp.Current.EventMan.Display()
             Finally
                 ' This runs in Finally, so an exception also cancels the command.
                 e.Cancel = (cRet = False)
