@@ -132,6 +132,7 @@ Namespace Properties
             Catch ex As Exception
                 mbResult = False
                 BaseApp.Current.EventMan.Generate(ex)
+                BaseApp.Current.EventMan.Display()
 
             Finally
 
