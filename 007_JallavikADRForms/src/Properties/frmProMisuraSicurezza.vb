@@ -64,6 +64,7 @@ Namespace Properties
             Catch ex As Exception
                 lres = False
                 BaseApp.Current.EventMan.Generate(ex)
+                BaseApp.Current.EventMan.Display()
             Finally
                 ' Cancel is set in Finally, so a thrown exception or a refused delete always
                 ' cancels the status change.
