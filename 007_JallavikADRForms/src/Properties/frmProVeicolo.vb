@@ -335,6 +335,7 @@ Public Class frmProVeicolo
         Catch ex As Exception
             bRes = False
             BaseApp.Current.EventMan.Generate(ex)
+            BaseApp.Current.EventMan.Display()
         Finally
             ' Runs on every path, so the caller always sees the outcome, including after an
             ' exception.
