@@ -227,6 +227,9 @@ Public Class frmProConsulente
             ' successful Sync, so a failed load leaves a disabled grid that cannot change links.
             If grdAziende.Init Then
 
+                RemoveHandler grdAziende.eGetRelationWithEntityParent, AddressOf grdAziende_eGetRelationWithEntityParent
+                RemoveHandler grdAziende.eSetRelationWithEntityParent, AddressOf grdAziende_eSetRelationWithEntityParent
+                RemoveHandler grdAziende.eDelRelationWithEntityParent, AddressOf grdAziende_eDelRelationWithEntityParent
                 AddHandler grdAziende.eGetRelationWithEntityParent, AddressOf grdAziende_eGetRelationWithEntityParent
                 If Not grdAziende.Sync(Context) Then
                     grdAziende.Enabled = False
