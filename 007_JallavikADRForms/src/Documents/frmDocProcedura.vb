@@ -437,6 +437,9 @@ Partial Public Class frmDocProcedura
             If Me.grdResponsabile.Init Then
                 Me.grdResponsabile.HeaderStyle = ColumnHeaderStyle.None
 
+                RemoveHandler Me.grdResponsabile.eGetRelationWithEntityParent, AddressOf Me.grdResponsabile_eGetRelationWithEntityParent
+                RemoveHandler Me.grdResponsabile.eSetRelationWithEntityParent, AddressOf Me.grdResponsabile_eSetRelationWithEntityParent
+                RemoveHandler Me.grdResponsabile.eDelRelationWithEntityParent, AddressOf Me.grdResponsabile_eDelRelationWithEntityParent
                 AddHandler Me.grdResponsabile.eGetRelationWithEntityParent, AddressOf Me.grdResponsabile_eGetRelationWithEntityParent
 
                 ' The get handler is attached before Sync. The set and delete handlers are
