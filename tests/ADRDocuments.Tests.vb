@@ -362,6 +362,76 @@ Namespace Jallavik.Tests
             End Try
         End Sub
 
+        ''' <summary>
+        ''' A new adviser's window, which has no status button (ADR keeps no states for advisers), adds an address with
+        ''' its Add address button: the description typed into the box it asks, after the "Sede legale" it starts with.
+        ''' </summary>
+        <Fact>
+        Public Sub NewAdviserTakesASecondAddressFromItsWindow()
+            Dim fCurrent = GetType(BaseApp).GetField("cCurrent", BindingFlags.Static Or BindingFlags.NonPublic)
+            Dim oOther = fCurrent.GetValue(Nothing)
+            fCurrent.SetValue(Nothing, Nothing)
+            Dim fManager = GetType(Global.Jallavik.Framework.UI.FormManager.FormManager).GetField("cCurrent", BindingFlags.Static Or BindingFlags.NonPublic)
+            Dim oOtherManager = fManager.GetValue(Nothing)
+            Dim main As mdiMain = Nothing
+            Dim gAzienda As Guid = Guid.NewGuid()
+            Dim lisAddresses As List(Of String) = Nothing
+            Dim exCommand As Exception = Nothing
+            ' The description of the new address, typed into the box that the Add address button asks it with
+            Dim tmrBox As New Timer With {.Interval = 200}
+            AddHandler tmrBox.Tick,
+                Sub()
+                    Dim box = Application.OpenForms.OfType(Of Global.Jallavik.Framework.UI.frmGenericInputBox)().FirstOrDefault()
+                    If box Is Nothing OrElse Not box.Visible Then Return
+                    tmrBox.Stop()
+                    box.Response = "Magazzino"
+                    box.DialogResult = DialogResult.OK
+                End Sub
+            ' Closing unsaved: No to the question on unsaved changes
+            Dim tmrNo As New Timer With {.Interval = 200}
+            AddHandler tmrNo.Tick,
+                Sub()
+                    Dim msg = Application.OpenForms.OfType(Of Global.Jallavik.Framework.App.frmMsgBox)().FirstOrDefault()
+                    If msg Is Nothing OrElse Not msg.Visible Then Return
+                    tmrNo.Stop()
+                    CType(Enumerable.Range(0, 3).Select(Function(i) msg.Controls.Find("buButton" & i, True).FirstOrDefault()).First(Function(b) b IsNot Nothing AndAlso b.Text = "No"), Button).PerformClick()
+                End Sub
+            ' The adviser's window, opened from the company: its Add address button, then closed unsaved
+            Dim tmrDialog As New Timer With {.Interval = 500}
+            AddHandler tmrDialog.Tick,
+                Sub()
+                    Dim pro = Application.OpenForms.OfType(Of Global.Jallavik.ADR.Forms.Properties.frmProConsulente)().FirstOrDefault()
+                    If pro Is Nothing OrElse Not pro.Visible Then Return
+                    tmrDialog.Stop()
+                    Try
+                        tmrBox.Start()
+                        CType(pro, ISupportContextMenuClick).OnExecuteUICommand(FindItem(pro, "tbrAddressAdd"), "tbrAddressAdd", Nothing)
+                        lisAddresses = CType(CType(pro, Object).Current, Consulente).relConsulenteIndirizzo.OrderBy(Function(r) r.Ordine).Select(Function(r) r.DS).ToList()
+                    Catch ex As Exception
+                        exCommand = ex
+                    End Try
+                    tmrNo.Start()
+                    pro.Close()
+                End Sub
+            Try
+                main = StartBehindTheCheck(gAzienda)
+                tmrDialog.Start()
+                Global.Jallavik.Framework.UI.FormManager.FormManager.Current.OpenPRO(New Global.Jallavik.Framework.UI.FormManager.Events.OpenProFormEventArgs("Consulente",
+                    New Dictionary(Of String, Object) From {{Global.Jallavik.Framework.UI.FormManager.Enums.enDefaultParameters.ParentGUID.ToString, gAzienda}}))
+                Application.DoEvents()
+                Assert.Null(exCommand)
+                Assert.Equal({"Sede legale", "Magazzino"}, lisAddresses)
+            Finally
+                tmrDialog.Dispose()
+                tmrBox.Dispose()
+                tmrNo.Dispose()
+                If main IsNot Nothing Then main.Dispose()
+                fCurrent.SetValue(Nothing, oOther)
+                fManager.SetValue(Nothing, oOtherManager)
+                System.Data.SQLite.SQLiteConnection.ClearAllPools()
+            End Try
+        End Sub
+
     End Class
 
 End Namespace
