@@ -46,6 +46,9 @@ Public Class ucGrdONU
     ''' Integer.MinValue means no row is selected.
     ''' </summary>
     Private iCurrentID As Integer = Integer.MinValue
+    ' Header fonts are created once and shared by all header cells.
+    Private fntHdrBold As Font = Nothing
+    Private fntHdrRegular As Font = Nothing
     Private boInit As Boolean = False
 #End Region
 
@@ -631,16 +634,18 @@ Public Class ucGrdONU
     ''' </summary>
     Private Sub grdList_ColumnHeaderMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles grdList.ColumnHeaderMouseClick
         Dim oHeaderCell As DataGridViewColumnHeaderCell = grdList.Columns(e.ColumnIndex).HeaderCell
+        If fntHdrBold Is Nothing Then fntHdrBold = New Font(grdList.DefaultCellStyle.Font, FontStyle.Bold)
+        If fntHdrRegular Is Nothing Then fntHdrRegular = New Font(grdList.DefaultCellStyle.Font, FontStyle.Regular)
         Select Case oHeaderCell.SortGlyphDirection
             Case SortOrder.Ascending
                 oHeaderCell.SortGlyphDirection = SortOrder.Descending
-                oHeaderCell.Style.Font = New Font(grdList.DefaultCellStyle.Font, FontStyle.Bold)
+                oHeaderCell.Style.Font = fntHdrBold
             Case SortOrder.Descending
                 oHeaderCell.SortGlyphDirection = SortOrder.None
-                oHeaderCell.Style.Font = New Font(grdList.DefaultCellStyle.Font, FontStyle.Regular)
+                oHeaderCell.Style.Font = fntHdrRegular
             Case SortOrder.None
                 oHeaderCell.SortGlyphDirection = SortOrder.Ascending
-                oHeaderCell.Style.Font = New Font(grdList.DefaultCellStyle.Font, FontStyle.Bold)
+                oHeaderCell.Style.Font = fntHdrBold
         End Select
         If FilterMode = enGridFilterMode.enFilter Then
             Filter()
