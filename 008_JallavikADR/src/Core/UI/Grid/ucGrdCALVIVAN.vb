@@ -480,7 +480,7 @@ Public Class ucGrdCALVIVAN
                 Dim sTxtValue As String = txtDS.Text.Trim()
                 ' The search starts at the row after the current one, so pressing again moves on
                 ' to the next match. It does not wrap to the top.
-                Dim iStart As Integer = grdList.CurrentCell.RowIndex + 1
+                Dim iStart As Integer = If(grdList.CurrentCell Is Nothing, 0, grdList.CurrentCell.RowIndex + 1)
                 Dim row As DataGridViewRow
                 '
                 For i As Integer = iStart To iRowCount - 1
@@ -512,9 +512,8 @@ Public Class ucGrdCALVIVAN
                     If Not String.IsNullOrEmpty(sTxtValue) Then
                         Dim oTxt As Object = row.Cells(3).Value
 
-                        ' String.Contains is ordinal and case sensitive, whereas the SQL LIKE used
-                        ' by Filter ignores ASCII case.
-                        If oTxt IsNot Nothing AndAlso oTxt.ToString.Contains(sTxtValue) Then
+                        ' Case is ignored, as the SQL LIKE used by Filter ignores ASCII case.
+                        If oTxt IsNot Nothing AndAlso oTxt.ToString.ToUpperInvariant().Contains(sTxtValue.ToUpperInvariant()) Then
                             iRow = i
                             iCol = 3
                             Exit For
