@@ -526,9 +526,12 @@ Namespace Core.UI.Grid
         ''' </summary>
         Public Overridable Function Init() As Boolean Implements IDataCRUDOperations.Init
             ' Setup runs until OnSyncExternal lets it through. If a handler cancels, isInit stays
-            ' False and the next Init call repeats all of it, AddHandler calls included.
+            ' False and the next Init call repeats all of it; the handlers are removed first so
+            ' they are attached once.
             If (Not (Me.isInit)) Then
                 '' attacca gli eventi custom
+                RemoveHandler Me.CellEditStarting, AddressOf Me.Me_CellEditStarting
+                RemoveHandler Me.CellEditFinishing, AddressOf Me.Me_CellEditFinishing
                 AddHandler Me.CellEditStarting, AddressOf Me.Me_CellEditStarting
                 AddHandler Me.CellEditFinishing, AddressOf Me.Me_CellEditFinishing
 
