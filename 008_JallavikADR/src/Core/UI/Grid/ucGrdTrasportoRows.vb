@@ -590,6 +590,7 @@ Namespace Core.UI.Grid
 
                 Try
 
+                    Me.isNew = False
                     If Me.isInit Then
                         If OnBeforeNewItem() Then
                             If OnNewItem() Then
@@ -1157,6 +1158,7 @@ Namespace Core.UI.Grid
 
                 Try
 
+                    Me.isNew = False
                     If Me.isInit Then
                         If OnBeforeNewItem() Then
                             If OnNewItem() Then
