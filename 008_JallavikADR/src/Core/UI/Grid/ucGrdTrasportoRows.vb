@@ -549,7 +549,10 @@ Namespace Core.UI.Grid
             If Not Me.isInit Then
 
                 ' These handlers are attached here rather than through Handles, so cell editing
-                ' uses the pickers only after Init has run.
+                ' uses the pickers only after Init has run. They are removed first, so an Init
+                ' repeated after a cancelled OnSyncExternal attaches them once.
+                RemoveHandler MyBase.CellEditStarting, AddressOf Me_CellEditStarting
+                RemoveHandler MyBase.CellEditFinishing, AddressOf Me_CellEditFinishing
                 AddHandler MyBase.CellEditStarting, AddressOf Me_CellEditStarting
                 AddHandler MyBase.CellEditFinishing, AddressOf Me_CellEditFinishing
 
