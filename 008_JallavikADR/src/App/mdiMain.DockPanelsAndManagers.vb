@@ -609,7 +609,7 @@ Partial Public Class mdiMain
                                     e As EventArgs(Of enRANUActionStatus))
         ' The UI is rebuilt only for a completed restore. FormManager is re-initialised on the
         ' existing dock panel and the dashboard is reopened only when RunUpdates returns True.
-        ' Errors here are swallowed, so a failure leaves the panels reset.
+        ' Errors here are reported, and a failure leaves the panels reset.
         If e.Value = enRANUActionStatus.Completed Then
             Try
                 Dim cApp As ADRApp = CType(BaseApp.Current, ADRApp)
@@ -619,7 +619,7 @@ Partial Public Class mdiMain
                     Me.GoHome()
                 End If
             Catch ex As Exception
-
+                BaseApp.Current.EventMan.Generate(ex)
             End Try
         End If
     End Sub
