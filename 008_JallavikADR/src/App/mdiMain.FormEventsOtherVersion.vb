@@ -477,9 +477,9 @@ Partial Public Class mdiMain
             End If
 
             If _sText.Contains(Environment.NewLine) Then
-                ' A multi-line message replaces the label text with its line breaks stripped,
-                ' while a single-line message is merged into the text already shown.
-                Dim _aLines As String() = _sText.Split(CType(Environment.NewLine, Char()), 1, StringSplitOptions.RemoveEmptyEntries)
+                ' A multi-line message replaces the label text with its first line, while a
+                ' single-line message is merged into the text already shown.
+                Dim _aLines As String() = _sText.Split(CType(Environment.NewLine, Char()), StringSplitOptions.RemoveEmptyEntries)
                 If _aLines IsNot Nothing AndAlso _aLines.Length > 0 Then
                     labInfo.Text = _aLines(0).Replace(Environment.NewLine, String.Empty)
                 Else
