@@ -390,8 +390,9 @@ Public Class frmTranslator
     End Sub
 
     Private Sub buProxy_Click(sender As Object, e As EventArgs) Handles buProxy.Click
-        Dim frmV As New frmProxySettings
-        frmV.ShowDialog(Me)
+        Using frmV As New frmProxySettings
+            frmV.ShowDialog(Me)
+        End Using
     End Sub
 
 #End Region
