@@ -308,8 +308,9 @@ Public Class frmTranslator
     End Sub
 
     Private Sub buProxy_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles buProxy.Click
-        Dim cProxyForm As New App.frmProxySettings
-        cProxyForm.ShowDialog(Me)
+        Using cProxyForm As New App.frmProxySettings
+            cProxyForm.ShowDialog(Me)
+        End Using
     End Sub
 
 #End Region
