@@ -249,7 +249,7 @@ Namespace Core.UI.Grid
 				MyBase.Context = value
 				' Only entities already loaded into the context's Local set are shown, so data
 				' must be loaded before the context is assigned.
-				SetDataSource(Context.Azienda.Local.ToBindingList)
+				SetDataSource(If(value Is Nothing, Nothing, Context.Azienda.Local.ToBindingList))
 			End Set
 		End Property
 
