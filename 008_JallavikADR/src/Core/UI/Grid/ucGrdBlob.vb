@@ -263,9 +263,8 @@ Public Class ucGrdBlob(Of TEntityParent As {EntityBase})
       If Not (value Is MyBase.Context) Then
         MyBase.Context = value
         ' Local holds every fraBLOB the context tracks, so the grid also shows blobs loaded into
-        ' this context elsewhere, not only those matched by Sync's query. The new value must not
-        ' be Nothing, since its fraBLOB set is read here.
-        Me.SetDataSource(Context.fraBLOB.Local.ToBindingList)
+        ' this context elsewhere, not only those matched by Sync's query. Nothing empties the grid.
+        Me.SetDataSource(If(value Is Nothing, Nothing, Context.fraBLOB.Local.ToBindingList))
       End If
     End Set
   End Property
