@@ -24,7 +24,7 @@ Namespace Core.UI.Grid
                 ' Reassigning the same context keeps the current binding.
                 If Not value Is MyBase.Context Then
                     MyBase.Context = value
-                    SetDataSource(MyBase.Context.Consulente.Local.ToBindingList)
+                    SetDataSource(If(value Is Nothing, Nothing, MyBase.Context.Consulente.Local.ToBindingList))
                 End If
             End Set
         End Property
