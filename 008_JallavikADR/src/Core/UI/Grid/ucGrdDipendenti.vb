@@ -21,7 +21,7 @@ Public Class ucGrdDipendenti
         'Devo evitare che il set avvenga se non ci sono cambiamenti
         MyBase.Context = value
         ' Local covers every Dipendente the context tracks, including ones loaded elsewhere.
-        Me.SetDataSource(MyBase.Context.Dipendente.Local.ToBindingList)
+        Me.SetDataSource(If(value Is Nothing, Nothing, MyBase.Context.Dipendente.Local.ToBindingList))
       End If
     End Set
   End Property
