@@ -36,7 +36,7 @@ Public Class ucGrdImportExportLog
             ' rows loaded into it later still show up.
             If value IsNot MyBase.Context Then
                 MyBase.Context = value
-                Call SetDataSource(Context.fraImportExportLog.Local.ToBindingList)
+                Call SetDataSource(If(value Is Nothing, Nothing, Context.fraImportExportLog.Local.ToBindingList))
             End If
         End Set
 
