@@ -70,7 +70,7 @@ Public Class ucGrdItemBlob : Inherits ucBaseDataListView
 
             If cContext IsNot value Then
                 cContext = value
-                Call SetDataSource(cContext.relItemFraBlob.Local.ToBindingList)
+                Call SetDataSource(If(value Is Nothing, Nothing, cContext.relItemFraBlob.Local.ToBindingList))
             End If
 
         End Set
