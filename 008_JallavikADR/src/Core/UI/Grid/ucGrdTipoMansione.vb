@@ -211,7 +211,7 @@ Namespace Core.UI.Grid
                     ' The grid shows every TipoMansione tracked by the context, not only those
                     ' loaded by Sync's query. Rows loaded elsewhere through the same context
                     ' appear too.
-                    SetDataSource(Context.TipoMansione.Local.ToBindingList)
+                    SetDataSource(If(value Is Nothing, Nothing, Context.TipoMansione.Local.ToBindingList))
                 End If
             End Set
         End Property
