@@ -126,7 +126,7 @@ Namespace UI
                     Dim strHeader As String = String.Empty
                     Dim rcH As Rectangle = itemBounds
                     If idx >= 0 Then
-                        ImageListParent.Draw(g, 1, 1, 64, 64, idx)
+                        ImageListParent.Draw(g, itemBounds.X + 1, itemBounds.Y + 1, 64, 64, idx)
                         ' With an icon, the text area starts one tile height to the right. A
                         ' 192x68 tile gives text 124 wide and 66 high at X+68.
                         rcH = New Rectangle(itemBounds.X + itemBounds.Height, itemBounds.Y + 1, itemBounds.Width - itemBounds.Height, itemBounds.Height - 2)
