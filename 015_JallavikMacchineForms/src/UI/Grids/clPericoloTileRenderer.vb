@@ -177,7 +177,7 @@ Namespace UI.Grids
                     If iImgIdx >= 0 Then
                         ' The icon is always 64×64, and the text starts after a square the height
                         ' of the tile. For bounds (0,0,300,70) the text is (70,1,230,68).
-                        Me.ImageListParent.Draw(g, 1, 1, 64, 64, iImgIdx)
+                        Me.ImageListParent.Draw(g, itemBounds.X + 1, itemBounds.Y + 1, 64, 64, iImgIdx)
                         recDesc = New Rectangle(itemBounds.X + itemBounds.Height, itemBounds.Y + 1, itemBounds.Width - itemBounds.Height, itemBounds.Height - 2)
                     End If
 
