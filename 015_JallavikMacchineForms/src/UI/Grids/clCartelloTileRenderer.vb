@@ -285,7 +285,7 @@ Namespace UI.Grids
                         If (idx >= 0) Then
                             ' The fallback icon is always drawn at 64×64, whatever the tile
                             ' height.
-                            Me.ImageListParent.Draw(g, 1, 1, 64, 64, idx)
+                            Me.ImageListParent.Draw(g, itemBounds.X + 1, itemBounds.Y + 1, 64, 64, idx)
                             recDesc = New Rectangle(itemBounds.X + itemBounds.Height, itemBounds.Y + 1, itemBounds.Width - itemBounds.Height, itemBounds.Height - 2)
                         End If
                     End If
