@@ -432,6 +432,33 @@ Namespace Jallavik.Tests
             End Try
         End Sub
 
+        <Fact>
+        Public Sub FindOfTheONUReportSelectsTheSubstanceTypedInLowerCase()
+            Dim fCurrent = GetType(BaseApp).GetField("cCurrent", BindingFlags.Static Or BindingFlags.NonPublic)
+            Dim oOther = fCurrent.GetValue(Nothing)
+            fCurrent.SetValue(Nothing, Nothing)
+            Dim fManager = GetType(Global.Jallavik.Framework.UI.FormManager.FormManager).GetField("cCurrent", BindingFlags.Static Or BindingFlags.NonPublic)
+            Dim oOtherManager = fManager.GetValue(Nothing)
+            Dim main As mdiMain = Nothing
+            Try
+                main = StartBehindTheCheck(Guid.NewGuid())
+                ' File > New > ONU substance: the ONU report; on its Find tab the name as the user types it (UN 1203, BENZINA)
+                FindItem(main, "mnuFileNewONU").PerformClick()
+                Application.DoEvents()
+                Dim doc = FindForm(Of Global.Jallavik.ADR.Forms.Documents.frmDocMateria)(main)
+                Dim grdONU = CType(doc.Controls.Find("grdONU", True)(0), ucGrdONU)
+                grdONU.FilterMode = Global.Jallavik.ADR.Core.UI.Enums.enGridFilterMode.enFind
+                grdONU.Controls.Find("txtDS", True)(0).Text = "benzina"
+                Assert.True(grdONU.Find())
+                Assert.Equal(3, grdONU.CurrentID)
+            Finally
+                If main IsNot Nothing Then main.Dispose()
+                fCurrent.SetValue(Nothing, oOther)
+                fManager.SetValue(Nothing, oOtherManager)
+                System.Data.SQLite.SQLiteConnection.ClearAllPools()
+            End Try
+        End Sub
+
     End Class
 
 End Namespace
