@@ -79,7 +79,7 @@ Namespace UI
                     If ctl.View = View.Tile Then
                         ' Drawing goes into an off-screen buffer, which is copied to the screen in
                         ' one step by Render.
-                        Dim bufferedGraphicsContext As BufferedGraphics = BufferedGraphicsManager.Current.Allocate(g, itemBounds)
+                        Using bufferedGraphicsContext As BufferedGraphics = BufferedGraphicsManager.Current.Allocate(g, itemBounds)
                         ' Highlighting follows the ListView rule: a selected item shows as
                         ' selected only when the control has focus or HideSelection is off.
                         Dim selected As Boolean = e.Item.Selected And (Not ctl.HideSelection Or ctl.Focused)
@@ -98,7 +98,7 @@ Namespace UI
                         boReturn = proDrawTile(g, itemBounds, rowObject, ctl, e.Item)
 
                         bufferedGraphicsContext.Render()
-                        bufferedGraphicsContext.Dispose()
+                        End Using
                     End If
                 End If
 
