@@ -113,7 +113,7 @@ Namespace UI.Grids
 
                     ' Draws into an off-screen buffer over the item bounds and copies it in one
                     ' step to avoid flicker.
-                    Dim buf As BufferedGraphics = BufferedGraphicsManager.Current.Allocate(g, itemBounds)
+                    Using buf As BufferedGraphics = BufferedGraphicsManager.Current.Allocate(g, itemBounds)
                     Dim isSelected As Boolean = e.Item.Selected And (Not grd.HideSelection Or grd.Focused)
 
                     g = buf.Graphics
@@ -132,7 +132,7 @@ Namespace UI.Grids
 
                     bReturn = proDrawTile(g, itemBounds, rowObject, grd, e.Item)
                     buf.Render()
-                    buf.Dispose()
+                    End Using
                 End If
             Catch ex As Exception
                 bReturn = False
