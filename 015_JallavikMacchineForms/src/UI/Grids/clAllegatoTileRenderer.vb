@@ -218,7 +218,7 @@ Namespace UI.Grids
                     ' Drawing goes to an off-screen buffer over the item bounds, and Render copies
                     ' it in one step so the tile does not flicker. Coordinates stay those of the
                     ' target surface.
-                    Dim buf As BufferedGraphics = BufferedGraphicsManager.Current.Allocate(g, itemBounds)
+                    Using buf As BufferedGraphics = BufferedGraphicsManager.Current.Allocate(g, itemBounds)
                     ' Selection is shown only when the list keeps it visible without focus, or
                     ' when the list has focus.
                     Dim isSelected As Boolean = Me.IsItemSelected And (Not Me.ListView.HideSelection Or Me.ListView.Focused)
@@ -306,7 +306,7 @@ Namespace UI.Grids
 
                     ' Render copies the buffer onto the list view, so it must run before Dispose.
                     buf.Render()
-                    buf.Dispose()
+                    End Using
 
 
                     bReturn = True
