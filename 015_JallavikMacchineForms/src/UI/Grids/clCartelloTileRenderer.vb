@@ -178,7 +178,7 @@ Namespace UI.Grids
 
                     ' Draws into an off-screen buffer over the item bounds and copies it in one
                     ' step to avoid flicker.
-                    Dim buf As BufferedGraphics = BufferedGraphicsManager.Current.Allocate(g, itemBounds)
+                    Using buf As BufferedGraphics = BufferedGraphicsManager.Current.Allocate(g, itemBounds)
                     ' Selection is shown only when the list keeps it visible without focus, or
                     ' when the list has focus.
                     Dim isSelected As Boolean = e.Item.Selected And (Not grd.HideSelection Or grd.Focused)
@@ -201,7 +201,7 @@ Namespace UI.Grids
                     ' always copied.
                     bReturn = proDrawTile(g, itemBounds, rowObject, grd, e.Item)
                     buf.Render()
-                    buf.Dispose()
+                    End Using
                 End If
             Catch ex As Exception
                 bReturn = False
