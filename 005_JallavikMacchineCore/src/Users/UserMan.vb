@@ -424,6 +424,7 @@ Namespace Users
                     ' The CI is remembered so it can pre-fill the user name in the directory
                     ' dialog on a later attempt.
                     If (ruwUserSelected IsNot Nothing) Then Me.PreviousUserName = ruwUserSelected.CI
+                    frmLogindialog.Dispose()
                 Else
                     'Autenticazione con gestione dati presenti su LDAP (ad Es. Active Directory)
                     Dim frmLogindialog As New Framework.UI.frmGenericCredentials
@@ -473,6 +474,7 @@ Namespace Users
                             BaseApp.Current.EventMan.Generate(Me.LastError, Me.PreviousUserName)
                         End If
                     End If
+                    frmLogindialog.Dispose()
                 End If
 
                 'N.B.: questo evento, se l'utente è selezionato, può causare
