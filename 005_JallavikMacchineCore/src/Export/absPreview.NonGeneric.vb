@@ -291,6 +291,14 @@ Namespace Export
 
 #Region " Methods [Internali & Overridable] "
 
+        ''' <summary>
+        ''' Escapes the characters that RTF treats as markup, so plain text is shown as is.
+        ''' </summary>
+        Protected Friend Shared Function proEscapeRTF(ByVal sText As String) As String
+            If String.IsNullOrEmpty(sText) Then Return sText
+            Return sText.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}")
+        End Function
+
         Protected Overridable Function proTrans(ByVal sCI As String,
                                                 ByVal sDefaultValue As String) As String
             ' Defaults: table "ReportDC2", no forcing, translation by row.

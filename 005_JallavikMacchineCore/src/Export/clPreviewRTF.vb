@@ -440,7 +440,7 @@ Namespace Export
         sb.Append(priFormatBody(sTmpData, enStiliCorpo.Corpo10NonGrassetto))
 
       Catch ex As Exception
-        Dim sTmp As String = "Si è verificata un'eccezione in fase di generazione dell'anteprima. \par\par" & Environment.NewLine & Environment.NewLine & priEscapeRTF(ex.Message)
+        Dim sTmp As String = "Si è verificata un'eccezione in fase di generazione dell'anteprima. \par\par" & Environment.NewLine & Environment.NewLine & proEscapeRTF(ex.Message)
         sb.AppendLine(priFormatBody(sTmp, enStiliCorpo.Corpo10GrassettoSinistra2TAB))
         sb.AppendLine(priFormatBody("Contattare Jallavik s.r.l. per assistenza.", enStiliCorpo.Corpo10NonGrassetto))
 
@@ -640,7 +640,7 @@ Namespace Export
         sb.Append(priFormatBody(sTmpData, enStiliCorpo.Corpo10NonGrassetto))
 
       Catch ex As Exception
-        Dim sTmp As String = "Si è verificata un'eccezione in fase di generazione dell'anteprima. \par\par" & Environment.NewLine & Environment.NewLine & priEscapeRTF(ex.Message)
+        Dim sTmp As String = "Si è verificata un'eccezione in fase di generazione dell'anteprima. \par\par" & Environment.NewLine & Environment.NewLine & proEscapeRTF(ex.Message)
         sb.AppendLine(priFormatBody(sTmp, enStiliCorpo.Corpo10GrassettoSinistra2TAB))
         sb.AppendLine(priFormatBody("Contattare Jallavik s.r.l. per assistenza.", enStiliCorpo.Corpo10NonGrassetto))
       Finally
@@ -785,7 +785,7 @@ Namespace Export
       Catch ex As Exception
         ' Unlike the document builders, a line break is added first so the error text starts on a
         ' new paragraph after a partly written card.
-        Dim sMessaggio As String = "Si è verificata un'eccezione in fase di generazione del testo RTF. \par\par" & Environment.NewLine & Environment.NewLine & priEscapeRTF(ex.Message)
+        Dim sMessaggio As String = "Si è verificata un'eccezione in fase di generazione del testo RTF. \par\par" & Environment.NewLine & Environment.NewLine & proEscapeRTF(ex.Message)
         priACapo()
         sb.AppendLine(priFormatBody(sMessaggio, enStiliCorpo.Corpo10GrassettoSinistra2TAB))
         sb.AppendLine(priFormatBody("Contattare Jallavik s.r.l. per assistenza.", enStiliCorpo.Corpo10NonGrassetto))
@@ -1251,13 +1251,13 @@ Namespace Export
         ' The company name is always printed with its label. Address and city lines print only the
         ' label when their value is null or blank.
         If .AziendaRagioneSociale.Trim <> String.Empty Then
-          sb.Append(priFormatBody(priEscapeRTF(.AziendaRagioneSociale), enStiliCorpo.Corpo10NonGrassetto))
+          sb.Append(priFormatBody(proEscapeRTF(.AziendaRagioneSociale), enStiliCorpo.Corpo10NonGrassetto))
         End If
         priACapo()
         'produttore indirizzo
         sb.Append(priFormatBody(proTrans("labAziendaIndirizzo", "Indirizzo") & ": ", enStiliCorpo.Corpo10GrassettoSinistra2TAB))
         If Not .IsAziendaIndirizzoNull AndAlso .AziendaIndirizzo.Trim <> String.Empty Then
-          sb.Append(priFormatBody(priEscapeRTF(.AziendaIndirizzo), enStiliCorpo.Corpo10NonGrassetto))
+          sb.Append(priFormatBody(proEscapeRTF(.AziendaIndirizzo), enStiliCorpo.Corpo10NonGrassetto))
         End If
         priACapo()
         'produttore luogo
@@ -1269,7 +1269,7 @@ Namespace Export
           If Not .IsAziendaProvinciaNull AndAlso .AziendaProvincia.Trim <> String.Empty Then sTmp &= "(" & .AziendaProvincia & ") "
           If Not .IsAziendaCAPNull AndAlso .AziendaCAP.Trim <> String.Empty Then sTmp &= .AziendaCAP & " "
           If Not .IsAziendaNazioneNull AndAlso .AziendaNazione.Trim <> String.Empty Then sTmp &= .AziendaNazione
-          sb.Append(priFormatBody(priEscapeRTF(sTmp), enStiliCorpo.Corpo10NonGrassetto))
+          sb.Append(priFormatBody(proEscapeRTF(sTmp), enStiliCorpo.Corpo10NonGrassetto))
         End If
       End With
       Return True
@@ -1288,14 +1288,6 @@ Namespace Export
     Private Sub priACapo()
       priACapo(1)
     End Sub
-
-    ''' <summary>
-    ''' Escapes the characters that RTF treats as markup, so plain text is shown as is.
-    ''' </summary>
-    Private Shared Function priEscapeRTF(ByVal sText As String) As String
-      If String.IsNullOrEmpty(sText) Then Return sText
-      Return sText.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}")
-    End Function
 
     Private Function priFormatTitle(sTesto As String, iOption As enStiliTitolo) As String
       Select Case iOption

@@ -355,7 +355,7 @@ Namespace Export.RTF
             End If
             ' The \par\par inside the message separates the notice from ex.Message. The newlines
             ' only keep the RTF source readable.
-            Dim sLine As String = String.Format("Si è verificata un'eccezione in fase di generazione dell'anteprima. \par\par{0}{1}{2}", Environment.NewLine, Environment.NewLine, proEscapeRTF(ex.Message))
+            Dim sLine As String = String.Format("Si è verificata un'eccezione in fase di generazione dell'anteprima. \par\par{0}{1}{2}", Environment.NewLine, Environment.NewLine, absPreview.proEscapeRTF(ex.Message))
             proAppendText(sb, sLine, enStiliCorpo.Corpo10GrassettoSinistra2TAB)
             proAppendText(sb, "Contattare Jallavik s.r.l. per assistenza.", enStiliCorpo.Corpo10NonGrassetto)
         End Sub
@@ -389,14 +389,6 @@ Namespace Export.RTF
             Return proGetSize(iOption, Me.Zoom)
         End Function
 
-        ''' <summary>
-        ''' Escapes the characters that RTF treats as markup, so plain text is shown as is.
-        ''' </summary>
-        Private Shared Function proEscapeRTF(ByVal sText As String) As String
-            If String.IsNullOrEmpty(sText) Then Return sText
-            Return sText.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}")
-        End Function
-
 #End Region
 
 #Region " Header Viewer "
@@ -415,13 +407,13 @@ Namespace Export.RTF
                 sLine = "{0}: "
                 proAppendText(sb, String.Format(sLine, proTrans("labAziendaRagioneSociale", "Azienda", "ReportDC2")), enStiliCorpo.Corpo10GrassettoSinistra2TAB)
                 If Not String.IsNullOrEmpty(rowHeader.AziendaRagioneSociale.Trim) Then
-                    proAppendText(sb, proEscapeRTF(rowHeader.AziendaRagioneSociale), enStiliCorpo.Corpo10NonGrassetto)
+                    proAppendText(sb, absPreview.proEscapeRTF(rowHeader.AziendaRagioneSociale), enStiliCorpo.Corpo10NonGrassetto)
                 End If
                 proAppendLine(sb)
                 'Secondo Test per Indirizzo-----------------------------------------
                 proAppendText(sb, String.Format(sLine, proTrans("labAziendaIndirizzo", "Indirizzo", "ReportDC2")), enStiliCorpo.Corpo10GrassettoSinistra2TAB)
                 If Not rowHeader.IsAziendaIndirizzoNull AndAlso Not String.IsNullOrEmpty(rowHeader.AziendaIndirizzo.Trim) Then
-                    proAppendText(sb, proEscapeRTF(rowHeader.AziendaIndirizzo), enStiliCorpo.Corpo10NonGrassetto)
+                    proAppendText(sb, absPreview.proEscapeRTF(rowHeader.AziendaIndirizzo), enStiliCorpo.Corpo10NonGrassetto)
                 End If
                 proAppendLine(sb)
 
@@ -447,7 +439,7 @@ Namespace Export.RTF
                     End If
                     ' No paragraph break follows the city line; the caller decides what comes
                     ' next.
-                    proAppendText(sb, proEscapeRTF(sbAppoggio.ToString), enStiliCorpo.Corpo10NonGrassetto)
+                    proAppendText(sb, absPreview.proEscapeRTF(sbAppoggio.ToString), enStiliCorpo.Corpo10NonGrassetto)
                 End If
                 bRet = True
             End If
