@@ -573,21 +573,16 @@ Namespace Files.Sharing
 			mapRowToTraffic.Item(rowTraffic) = cDownloader
 			mapTrafficToRow.Item(cDownloader) = rowTraffic
 
-			' Every listener refreshes this captured row, whatever event fires.
-			Dim handlerState As New EventHandler(Sub(sender As Object, e As EventArgs)
+			' Every listener refreshes this captured row, whatever event fires, on the form's thread.
+			Dim refresh As New MethodInvoker(Sub()
 				If clThreadSafeCalls.InvokeRequired Then
 					clThreadSafeCalls.BeginInvoke(New MethodInvoker(Sub() UpdateDownload(cDownloader, rowTraffic)))
 				Else
 					UpdateDownload(cDownloader, rowTraffic)
 				End If
 			End Sub)
-			Dim handlerSegment As New EventHandler(Of SegmentEventArgs)(Sub(sender As Object, e As SegmentEventArgs)
-				If clThreadSafeCalls.InvokeRequired Then
-					clThreadSafeCalls.BeginInvoke(New MethodInvoker(Sub() UpdateDownload(cDownloader, rowTraffic)))
-				Else
-					UpdateDownload(cDownloader, rowTraffic)
-				End If
-			End Sub)
+			Dim handlerState As New EventHandler(Sub(sender As Object, e As EventArgs) refresh())
+			Dim handlerSegment As New EventHandler(Of SegmentEventArgs)(Sub(sender As Object, e As SegmentEventArgs) refresh())
 
 			' Add listeners:
 			AddHandler cDownloader.Ending, handlerState
