@@ -36,11 +36,7 @@ Namespace Gentelella.Base
                         tagHHeader.Tags.Append(sHeader)
 
                         If Not String.IsNullOrEmpty(sSmall) Then
-                            tagFSmall = If(String.IsNullOrEmpty(PanelID),
-                                New Navajo.Base.tagF(Navajo.Core.Enums.enFStyle.Small),
-                                New Navajo.Base.tagF(Navajo.Core.Enums.enFStyle.Small, String.Empty, PanelID & "-small"))
-
-                            tagFSmall.Tags.Append(sSmall)
+                            tagFSmall = priNewSmall()
 
                             tagHHeader.Tags.Add(tagFSmall)
 
@@ -90,11 +86,7 @@ Namespace Gentelella.Base
 
                 If Not String.IsNullOrEmpty(sSmall) Then
                     If tagFSmall Is Nothing Then
-                        tagFSmall = If(String.IsNullOrEmpty(PanelID),
-                            New Navajo.Base.tagF(Navajo.Core.Enums.enFStyle.Small),
-                            New Navajo.Base.tagF(Navajo.Core.Enums.enFStyle.Small, String.Empty, PanelID & "-small"))
-
-                        tagFSmall.Tags.Append(sSmall)
+                        tagFSmall = priNewSmall()
 
                         tagHHeader.Tags.Add(tagFSmall)
 
@@ -176,6 +168,18 @@ Namespace Gentelella.Base
 
 #Region " INITIALIZER "
 
+        ''' <summary>The small tag of the subtitle, holding Small; without a PanelID it has no id.</summary>
+        Private Function priNewSmall() As Navajo.Base.tagF
+            Dim tagSmall As Navajo.Base.tagF = If(String.IsNullOrEmpty(PanelID),
+                New Navajo.Base.tagF(Navajo.Core.Enums.enFStyle.Small),
+                New Navajo.Base.tagF(Navajo.Core.Enums.enFStyle.Small, String.Empty, PanelID & "-small"))
+
+            tagSmall.Tags.Append(sSmall)
+
+            Return tagSmall
+
+        End Function
+
         Protected Sub proInit()
             tagDivXTitle = New Navajo.Base.tagDiv("x_title")
 
@@ -191,11 +195,7 @@ Namespace Gentelella.Base
             End If
 
             If Not String.IsNullOrEmpty(Small) AndAlso Not String.IsNullOrEmpty(Header) Then
-                tagFSmall = If(String.IsNullOrEmpty(PanelID),
-                    New Navajo.Base.tagF(Navajo.Core.Enums.enFStyle.Small),
-                    New Navajo.Base.tagF(Navajo.Core.Enums.enFStyle.Small, String.Empty, PanelID & "-small"))
-
-                tagFSmall.Tags.Append(Small)
+                tagFSmall = priNewSmall()
 
                 tagHHeader.Tags.Add(tagFSmall)
 
