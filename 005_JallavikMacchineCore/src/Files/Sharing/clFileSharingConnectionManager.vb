@@ -234,18 +234,13 @@ Namespace Files.Sharing
             Dim aProfiles As DataRow() = ProfileDataset.Tables("Profiles").Select(sFiltro, " ProfileType ASC, GUIDP_Utente DESC, Protocol DESC ")
 
             Dim oldProfile As Integer = -1
-            Dim lastProfile As Integer = -1
-            Dim boAllSync As Boolean = True
+            ' The profile types of which no row has synchronised yet.
+            Dim lisUnsynced As New HashSet(Of Integer)
             For Each row As DataRow In aProfiles
 
                 Dim currentProfile As Integer = CInt(row("ProfileType"))
 
                 If (currentProfile = oldProfile) Then Continue For
-
-                If (currentProfile <> lastProfile) Then
-                    If (lastProfile <> -1 AndAlso oldProfile <> lastProfile) Then boAllSync = False
-                    lastProfile = currentProfile
-                End If
 
                 Select Case currentProfile
 
@@ -268,14 +263,17 @@ Namespace Files.Sharing
                 If (boResult) Then
 
                     oldProfile = currentProfile
+                    lisUnsynced.Remove(currentProfile)
+
+                Else
+
+                    lisUnsynced.Add(currentProfile)
 
                 End If
 
             Next
 
-            If (lastProfile <> -1 AndAlso oldProfile <> lastProfile) Then boAllSync = False
-
-            IsSync = boResult AndAlso boAllSync
+            IsSync = boResult AndAlso lisUnsynced.Count = 0
 
             Return IsSync
 
