@@ -73,8 +73,8 @@ Namespace Core.UI.Tree
 
     ''' <summary>
     ''' Nothing sorts first, and a root sorts before any node that has a parent. A parent sorts
-    ''' before its direct child and siblings sort by Index. Otherwise the result is the comparison
-    ''' of the two parents, recursively.
+    ''' before its direct child and siblings sort by Index. Two roots do not sort before each other.
+    ''' Otherwise the deeper node is replaced by its parent, or both at equal depth, recursively.
     ''' </summary>
     Public Shared Operator <(ByVal n1 As BaseNode, ByVal n2 As BaseNode) As Boolean
       If n1 Is Nothing Then
@@ -84,7 +84,7 @@ Namespace Core.UI.Tree
       ElseIf n1 Is n2 Then
         Return False
       ElseIf n1.Parent Is Nothing Then
-        Return True
+        Return n2.Parent IsNot Nothing
       ElseIf n2.Parent Is Nothing Then
         Return False
       ElseIf n1 Is n2.Parent Then
@@ -94,9 +94,25 @@ Namespace Core.UI.Tree
       ElseIf n1.Parent Is n2.Parent Then
         Return n1.Index < n2.Index
       Else
+        Dim d1 As Integer = priDepth(n1)
+        Dim d2 As Integer = priDepth(n2)
+        If d1 > d2 Then
+          Return n1.Parent < n2
+        ElseIf d2 > d1 Then
+          Return n1 < n2.Parent
+        End If
         Return n1.Parent < n2.Parent
       End If
     End Operator
+
+    Private Shared Function priDepth(ByVal n As BaseNode) As Integer
+      Dim d As Integer = 0
+      While n.Parent IsNot Nothing
+        d += 1
+        n = n.Parent
+      End While
+      Return d
+    End Function
 
     ''' <summary>
     ''' &gt; and &gt;= are built as the negation of &lt;= and &lt;. They therefore inherit every
@@ -552,7 +568,7 @@ Namespace Core.UI.Tree
     Public Sub New(rdr As DbDataReader)
       ' Load is overridable and runs here, before the body of any derived constructor. An override
       ' therefore sees derived fields still uninitialised.
-      Me.New(If(rdr Is Nothing, String.Empty, rdr.ToString))
+      Me.New()
       Load(rdr)
     End Sub
 
@@ -635,10 +651,12 @@ Namespace Core.UI.Tree
         If (item Is Nothing) Then
           Throw New ArgumentNullException("item")
         End If
-        ' A replacement is carried out as a removal followed by an insertion, so the model
-        ' receives two events. Reassigning the same node works because RemoveAt detaches it first.
+        ' A replacement is carried out as removals followed by an insertion, so the model
+        ' receives an event for each. Reassigning the same node works because RemoveAt detaches it first.
+        Dim iOld As Integer = If(item._parent Is _owner, item._index, -1)
         Me.RemoveAt(index)
-        Me.InsertItem(index, item)
+        If item._parent Is _owner Then Me.RemoveAt(item._index)
+        Me.InsertItem(If(iOld >= 0 AndAlso iOld < index, index - 1, index), item)
       End Sub
 
     End Class
