@@ -90,12 +90,14 @@ Namespace Core.UI.Tree.Nodes
           AddChild(New NodeFolder("Contenitore", "Contenitori", Me.GUID))
           '-- consulenti
           AddChild(New NodeFolder("Consulente", "Consulenti", Me.GUID))
+          boEsito = True
         ElseIf nParent.GroupName = "EVENTI" Then
           ' Each folder gets Me.GUID as read now, so the GUID must be set before this runs.
           AddChild(New NodeFolder("ControlloInterno", "Controlli interni", Me.GUID))
           AddChild(New NodeFolder("EventoParticolare", "Eventi particolari", Me.GUID))
           AddChild(New NodeFolder("MisuraSicurezza", "Misure di sicurezza", Me.GUID))
           AddChild(New NodeFolder("Trasporto", "Trasporti", Me.GUID))
+          boEsito = True
         ElseIf nParent.GroupName = "DOCUMENTI" Then
           '-- dipendenti
           AddChild(New NodeFolder("Dipendente", "Dipendenti", Me.GUID))
@@ -105,6 +107,7 @@ Namespace Core.UI.Tree.Nodes
           AddChild(New NodeFolder("Consulente", "Consulenti", Me.GUID))
 
           AddChild(New NodeFolder("Trasporto", "Trasporti", Me.GUID))
+          boEsito = True
         End If
       Catch ex As Exception
         boEsito = False
