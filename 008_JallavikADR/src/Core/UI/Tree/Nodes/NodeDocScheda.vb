@@ -69,7 +69,7 @@ Public Class NodeDocScheda : Inherits BaseNodeDoc(Of DocScheda)
                 sDS = NotNull(rdr("CERDS"), String.Empty)
             Else
                 cod = NotNull(rdr("ONU"), String.Empty)
-                sDS = NotNull(rdr("ONUDS"), String.Empty)
+                If Not String.IsNullOrEmpty(cod) Then sDS = NotNull(rdr("ONUDS"), String.Empty)
             End If
 
             If Not String.IsNullOrEmpty(cod) AndAlso Not String.IsNullOrEmpty(sDS) Then
