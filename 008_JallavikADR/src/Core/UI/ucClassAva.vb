@@ -282,6 +282,8 @@ Namespace Core.UI
                             ' handler finds the code already in lisCaraPericoloSec, so nothing is
                             ' added twice, but it notifies the host once per checked item.
                             lisCara.SetItemChecked(i, True)
+                        Else
+                            lisCara.SetItemChecked(i, False)
                         End If
                     Next
                     '--------------------------------------------------------------------------------------------------------------------------------
