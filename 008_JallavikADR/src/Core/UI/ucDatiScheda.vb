@@ -108,6 +108,7 @@ Public Partial Class ucDatiScheda
         Set(ByVal value As Jallavik.ADR.Entities.Main.DocScheda)
             If (Not cCurrentDocScheda Is value) Then
                 cCurrentDocScheda = value
+                rowCurrentONU = Nothing
             End If
         End Set
     End Property
@@ -168,9 +169,9 @@ Public Partial Class ucDatiScheda
     <Browsable(False), EditorBrowsable(EditorBrowsableState.Never), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public ReadOnly Property CurrentONU As adrdataDataSet.ONURow
         Get
-            If (rowCurrentONU Is Nothing) AndAlso (Not Current Is Nothing) Then
+            If (rowCurrentONU Is Nothing) AndAlso (Not Current Is Nothing) AndAlso Current.IDONU.HasValue Then
                 ' Current never returns Nothing, so the first read always does the lookup.
-                ' Current.IDONU must have a value or .Value throws. If no row is found, the cache
+                ' The lookup runs only when Current.IDONU has a value. If no row is found, the cache
                 ' stays empty and the lookup runs again on the next read.
                 rowCurrentONU = Me.DataSource.ONU.FindByID(Current.IDONU.Value)
             End If
@@ -230,9 +231,11 @@ Public Partial Class ucDatiScheda
                     Next
                 End If
 
-                Me.comStatoFisico.Items.Add(BaseApp.GetString("Gassoso"))
-                Me.comStatoFisico.Items.Add(BaseApp.GetString("Liquido"))
-                Me.comStatoFisico.Items.Add(BaseApp.GetString("Solido"))
+                If Me.comStatoFisico.Items.Count = 0 Then
+                    Me.comStatoFisico.Items.Add(BaseApp.GetString("Gassoso"))
+                    Me.comStatoFisico.Items.Add(BaseApp.GetString("Liquido"))
+                    Me.comStatoFisico.Items.Add(BaseApp.GetString("Solido"))
+                End If
 
                 boResult = True
             End If
@@ -429,10 +432,11 @@ Public Partial Class ucDatiScheda
         Try
             Dim sMSGHTML As String = priFormatHTMLText(BaseApp.GetString("HTML_ucDatiScheda_labDDTWarningONU_GotFocus"))
             If Not String.IsNullOrEmpty(sMSGHTML) Then
-                Dim f As New frmMsgBoxExtraInfoHtml
-                f.BaseStylesheet = BaseApp.GetString("indicate")
-                f.Info = sMSGHTML
-                f.ShowDialog(Me)
+                Using f As New frmMsgBoxExtraInfoHtml
+                    f.BaseStylesheet = BaseApp.GetString("indicate")
+                    f.Info = sMSGHTML
+                    f.ShowDialog(Me)
+                End Using
             End If
         Catch ex As Exception
             BaseApp.Current.GlobalLogger.Append(ex)
