@@ -231,7 +231,7 @@ Public Class ucIndirizzi(Of TEntityParent As EntityBase)
 				cContext = value
 				' Binds to the entities the context is tracking locally. Assigning the same
 				' context again keeps the existing binding list.
-				Source.DataSource = cContext.Indirizzo.Local.ToBindingList()
+				Source.DataSource = If(cContext Is Nothing, Nothing, cContext.Indirizzo.Local.ToBindingList())
 			End If
 		End Set
 	End Property
