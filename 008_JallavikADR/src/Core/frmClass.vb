@@ -97,7 +97,7 @@ Partial Public Class frmClass
     Private Sub buClassSave_Click( _
                     ByVal sender As System.Object, _
                     ByVal e As System.EventArgs _
-                    )
+                    ) Handles buClassSave.Click
         If Not Me.buClassAVA.Checked Then
             Me.uClass.CreaRicerca()
         Else
@@ -188,7 +188,7 @@ Partial Public Class frmClass
 
             'CP
             .CP = Me.uClassAva.CP
-            .CPSec = Me.uClass.CPSec
+            .CPSec = Me.uClassAva.CPSec
 
             'Classificazione
             .ONU = Me.uClassAva.ONU
