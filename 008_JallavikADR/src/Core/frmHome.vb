@@ -121,14 +121,14 @@ Public Class frmHome
             For Each oRow As adrfuDataSet.docSchedaRow In docCALVIVAN.Rows
                 ' A missing CI shows the localized no-name text, and a missing dtDoc falls back to
                 ' the creation date.
-                Dim vRecent As New clRecentDocument(oRow.GUID, If(oRow.IsCINull, BaseApp.GetString("<senzanome>"), oRow.CI), If(oRow.IsdtDocNull, oRow.dtCreazione, oRow.dtDoc), oRow.Stato)
+                Dim vRecent As New clRecentDocument(oRow.GUID, If(oRow.IsCINull, BaseApp.GetString("<senzanome>"), oRow.CI), If(oRow.IsdtDocNull, oRow.dtCreazione, oRow.dtDoc), "DOC")
                 objRecents.Add(vRecent)
             Next
 
             ' These rows are appended after the docScheda rows, and SetObjects replaces the whole
             ' list.
             For Each oRow As adrfuDataSet.docEsenzioneRow In docONU.Rows
-                Dim vRecent As New clRecentDocument(oRow.GUID, If(oRow.IsCINull, BaseApp.GetString("<senzanome>"), oRow.CI), If(oRow.IsdtDocNull, oRow.dtCreazione, oRow.dtDoc), oRow.Stato)
+                Dim vRecent As New clRecentDocument(oRow.GUID, If(oRow.IsCINull, BaseApp.GetString("<senzanome>"), oRow.CI), If(oRow.IsdtDocNull, oRow.dtCreazione, oRow.dtDoc), "docESE")
                 objRecents.Add(vRecent)
             Next
 
@@ -221,8 +221,9 @@ Public Class frmHome
 
     Private Function priDocumentImageGetter(ByVal rowObject As Object) As Object
         Dim row As clRecentDocument = DirectCast(rowObject, clRecentDocument)
-        ' Every row gets the "docONU" key, which must match a name set in the constructor.
-        Return "docONU"
+        ' A sheet ("DOC") gets the "docONU" key, any other row its Tipo; each must match a name
+        ' set in the constructor.
+        Return If(row.Tipo = "DOC", "docONU", row.Tipo)
     End Function
 
     Private Sub lisRecenti_ItemSelectionChanged(sender As Object, e As ListViewItemSelectionChangedEventArgs) Handles lisRecenti.ItemSelectionChanged
@@ -230,8 +231,8 @@ Public Class frmHome
 
     Private Sub lisRecenti_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles lisRecenti.MouseDoubleClick
         If SelectedDocument IsNot Nothing Then
-            ' Tipo carries whatever Sync passed as the fourth argument, which is the row Stato
-            ' value.
+            ' Tipo carries whatever Sync passed as the fourth argument: "DOC" opens a sheet, any
+            ' other kind an exemption.
             RaiseEvent eApriRecente(SelectedDocument.Tipo, SelectedDocument.GUID)
             CloseForm()
         End If
