@@ -313,7 +313,7 @@ Public Class frmManONU
                 For Ciclo As Integer = 0 To arrTmp.Length - 1
 
                     ' Metti l'ultima revisione
-                    arrTmp(Ciclo).IDRevisione = LAST_REVISION
+                    If arrTmp(Ciclo).RowState <> DataRowState.Deleted Then arrTmp(Ciclo).IDRevisione = LAST_REVISION
 
                     ' Salva la riga
                     priRowChangeLogger(arrTmp(Ciclo), sbOutput)
@@ -392,7 +392,7 @@ Public Class frmManONU
                 For Ciclo As Integer = 0 To arrTmp.Length - 1
 
                     ' Metti l'ultima revisione
-                    arrTmp(Ciclo).IDRevisione = LAST_REVISION
+                    If arrTmp(Ciclo).RowState <> DataRowState.Deleted Then arrTmp(Ciclo).IDRevisione = LAST_REVISION
 
                     ' Salva la riga
                     priRowChangeLogger(arrTmp(Ciclo), sbOutput)
@@ -735,12 +735,12 @@ Public Class frmManONU
         For Each cmdTmp As String In liCommands
 
             ' Create
-            Dim cmdBuilder As System.Data.Common.DbCommand = priSQLiteActivateObject("SQLiteCommand", cmdTmp, cnn)
+            Using cmdBuilder As System.Data.Common.DbCommand = priSQLiteActivateObject("SQLiteCommand", cmdTmp, cnn)
             ' Each statement runs by itself with no transaction. A failing statement throws out of
             ' the method, so the True return only ever means that every statement ran.
             cmdBuilder.ExecuteNonQuery()
             Application.DoEvents()
-            cmdBuilder.Dispose()
+            End Using
         Next
 
         ' Ritorna
@@ -777,6 +777,8 @@ Public Class frmManONU
         ' FailIfMissing=False lets SQLite create the file. If the path already holds a database
         ' with these tables, the first CREATE TABLE throws.
         Dim cnn As System.Data.Common.DbConnection = priSQLiteActivateObject("SQLiteConnection", sConnStr)
+        Dim cmdBuilder As System.Data.Common.DbCommand = Nothing
+        Try
         cnn.Open()
         ' All tables are created before any row is inserted, including the lookup tables.
         If priSQLiteCreateDB(cnn) Then
@@ -832,7 +834,7 @@ Public Class frmManONU
 
                 ' Scrivi
                 If Not boDemo OrElse (boDemo And liIDs.Contains(onuRow.ID)) Then
-                    Dim cmdBuilder As System.Data.Common.DbCommand = priSQLiteActivateObject("SQLiteCommand", sSQLCommand, cnn)
+                    cmdBuilder = priSQLiteActivateObject("SQLiteCommand", sSQLCommand, cnn)
                     cmdBuilder.Parameters.Add(priSQLiteCreatePara("ID", onuRow))
                     cmdBuilder.Parameters.Add(priSQLiteCreatePara("ONU", onuRow))
                     cmdBuilder.Parameters.Add(priSQLiteCreatePara("ONUDS", onuRow))
@@ -880,10 +882,11 @@ Public Class frmManONU
             sSQLCommand = " INSERT INTO ONUfts SELECT * FROM ONU ORDER BY ID "
 
             ' Crealo
-            Dim cmdIndex As System.Data.Common.DbCommand = priSQLiteActivateObject("SQLiteCommand", sSQLCommand, cnn)
+            cmdBuilder = priSQLiteActivateObject("SQLiteCommand", sSQLCommand, cnn)
             ' ONUfts is filled in a single statement after every ONU row is in place, and it
             ' returns the total count copied.
-            proExport.Value += cmdIndex.ExecuteNonQuery
+            proExport.Value += cmdBuilder.ExecuteNonQuery
+            cmdBuilder.Dispose()
 
             ' Lascia prendere fiato alla GUI
             Application.DoEvents()
@@ -904,7 +907,7 @@ Public Class frmManONU
 
                 ' Scrivi
                 If Not boDemo OrElse (boDemo And liIDs.Contains(safRow.ID)) Then
-                    Dim cmdBuilder As System.Data.Common.DbCommand = priSQLiteActivateObject("SQLiteCommand", sSQLCommand, cnn)
+                    cmdBuilder = priSQLiteActivateObject("SQLiteCommand", sSQLCommand, cnn)
                     cmdBuilder.Parameters.Add(priSQLiteCreatePara("ID", safRow))
                     cmdBuilder.Parameters.Add(priSQLiteCreatePara("IndiceKS", safRow))
                     cmdBuilder.Parameters.Add(priSQLiteCreatePara("Area1", safRow))
@@ -937,7 +940,7 @@ Public Class frmManONU
 
                 ' Scrivi
                 If Not boDemo OrElse (boDemo And liIDs.Contains(secRow.ID)) Then
-                    Dim cmdBuilder As System.Data.Common.DbCommand = priSQLiteActivateObject("SQLiteCommand", sSQLCommand, cnn)
+                    cmdBuilder = priSQLiteActivateObject("SQLiteCommand", sSQLCommand, cnn)
                     cmdBuilder.Parameters.Add(priSQLiteCreatePara("ID", secRow))
                     cmdBuilder.Parameters.Add(priSQLiteCreatePara("flCisterna", secRow))
                     cmdBuilder.Parameters.Add(priSQLiteCreatePara("Valore1", secRow))
@@ -964,7 +967,7 @@ Public Class frmManONU
             ' An empty filter string selects every row. The lookup tables are written in ascending
             ' ID order.
             For Each itemRow As DataRow In BaseApp.Current.LocaleDataSet.Tables("adrClasse").Select(String.Empty, " ID ASC ")
-                Dim cmdBuilder As System.Data.Common.DbCommand = priSQLiteActivateObject("SQLiteCommand", sSQLCommand, cnn)
+                cmdBuilder = priSQLiteActivateObject("SQLiteCommand", sSQLCommand, cnn)
                 cmdBuilder.Parameters.Add(priSQLiteCreatePara("ID", itemRow))
                 cmdBuilder.Parameters.Add(priSQLiteCreatePara("CI", itemRow))
                 cmdBuilder.Parameters.Add(priSQLiteCreatePara("DS", itemRow))
@@ -978,7 +981,7 @@ Public Class frmManONU
             sSQLCommand = " INSERT INTO adrKemler ( ID, CI, DS, Description ) VALUES ( @ID, @CI, @DS, @Description ) "
 
             For Each itemRow As DataRow In BaseApp.Current.LocaleDataSet.Tables("adrKemler").Select(String.Empty, " ID ASC ")
-                Dim cmdBuilder As System.Data.Common.DbCommand = priSQLiteActivateObject("SQLiteCommand", sSQLCommand, cnn)
+                cmdBuilder = priSQLiteActivateObject("SQLiteCommand", sSQLCommand, cnn)
                 cmdBuilder.Parameters.Add(priSQLiteCreatePara("ID", itemRow))
                 cmdBuilder.Parameters.Add(priSQLiteCreatePara("CI", itemRow))
                 cmdBuilder.Parameters.Add(priSQLiteCreatePara("DS", itemRow))
@@ -992,7 +995,7 @@ Public Class frmManONU
             sSQLCommand = " INSERT INTO Etichetta ( ID, CI, Nome, DS, Description ) VALUES ( @ID, @CI, @Nome, @DS, @Description ) "
 
             For Each itemRow As adrfuDataSet.EtichettaRow In CType(dsADR.Etichetta.Select(String.Empty, " ID ASC "), adrfuDataSet.EtichettaRow())
-                Dim cmdBuilder As System.Data.Common.DbCommand = priSQLiteActivateObject("SQLiteCommand", sSQLCommand, cnn)
+                cmdBuilder = priSQLiteActivateObject("SQLiteCommand", sSQLCommand, cnn)
                 cmdBuilder.Parameters.Add(priSQLiteCreatePara("ID", itemRow))
                 cmdBuilder.Parameters.Add(priSQLiteCreatePara("CI", itemRow))
                 ' Every ".bmp" in the name is removed, for example "label1.bmp" becomes "label1".
@@ -1006,9 +1009,13 @@ Public Class frmManONU
             Next
         End If
 
+        Finally
+            If Not cmdBuilder Is Nothing Then cmdBuilder.Dispose()
+            cnn.Close()
+            cnn.Dispose()
+        End Try
+
         ' The export always reports True. Failures surface as exceptions thrown to the caller.
-        cnn.Close()
-        cnn.Dispose()
         proExport.Visible = False
 
         ' Ritorna
@@ -1277,13 +1284,16 @@ Public Class frmManONU
 
         ' Hai trovato qualcosa?
         If boDataFound Then
-            ' Yes saves and then lets the form close, No discards the changes, and Cancel keeps
-            ' the form open.
+            ' Yes saves and lets the form close only when nothing is left unsaved, No discards the
+            ' changes, and Cancel keeps the form open.
             Select Case MsgBox("Ci sono modifiche non salvate. Vuoi salvarle adesso?", MsgBoxStyle.Question Or MsgBoxStyle.YesNoCancel, "Modifiche non salvate")
                 Case MsgBoxResult.Yes
 
                     ' Salva
                     Salva()
+                    e.Cancel = dsADR.ONU.Select(Nothing, Nothing, DataViewRowState.Added Or DataViewRowState.ModifiedCurrent).Length > 0 _
+                        OrElse Not dsADR.Safety.GetChanges() Is Nothing _
+                        OrElse Not dsADR.Security.GetChanges() Is Nothing
                 Case MsgBoxResult.Cancel
 
                     ' Annulla
@@ -1546,8 +1556,15 @@ Public Class frmManONU
             ' Fai il filtro
             If Not String.IsNullOrEmpty(sFilter) Then
                 ' This replaces the whole filter, including the "INU" state filter set by buLoad.
-                bsONU.Filter = sFilter
-                mnuFilterApply.Text = "&Applica filtro (" & sFilter & ")"
+                Dim sOldFilter As String = bsONU.Filter
+                Try
+                    bsONU.Filter = sFilter
+                    mnuFilterApply.Text = "&Applica filtro (" & sFilter & ")"
+                Catch ex As System.Exception
+                    BaseApp.Current.GlobalLogger.Append(ex)
+                    bsONU.Filter = sOldFilter
+                    mnuFilterApply.Text = "&Applica filtro (manca qualcosa!)"
+                End Try
             Else
                 mnuFilterApply.Text = "&Applica filtro (manca qualcosa!)"
             End If
@@ -1684,12 +1701,14 @@ Public Class frmManONU
                                             e.CellBounds.Bottom)
 
                         ' Disegna la stringa
-                        e.Graphics.DrawString(CStr(e.Value), _
-                                              New Font(e.CellStyle.Font, FontStyle.Bold), _
-                                              Brushes.Black, _
-                                              e.CellBounds.X + 2, _
-                                              e.CellBounds.Y + 2, _
-                                              StringFormat.GenericDefault)
+                        Using fntBold As New Font(e.CellStyle.Font, FontStyle.Bold)
+                            e.Graphics.DrawString(CStr(e.Value), _
+                                                  fntBold, _
+                                                  Brushes.Black, _
+                                                  e.CellBounds.X + 2, _
+                                                  e.CellBounds.Y + 2, _
+                                                  StringFormat.GenericDefault)
+                        End Using
 
                         ' Prosegui!
                         e.Handled = True
