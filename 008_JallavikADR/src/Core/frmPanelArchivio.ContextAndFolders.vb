@@ -147,9 +147,9 @@ Namespace Core
           Dim lstAll As New List(Of EntityBase)(30)
           ' Sections are appended in a fixed order: Anagrafica, then Documenti, then Eventi. A
           ' company node therefore shows registry folders first and event folders last.
-          lstAll.AddRange(proGetAziendaFolders(cContextSync, nParent, frmPanelArchivio.enArchiveType.Anagrafica))
+          lstAll.AddRange(If(proGetAziendaFolders(cContextSync, nParent, frmPanelArchivio.enArchiveType.Anagrafica), New EntityBase() {}))
           lstAll.AddRange(proGetAziendaFolders(cContextSync, nParent, frmPanelArchivio.enArchiveType.Documenti))
-          lstAll.AddRange(proGetAziendaFolders(cContextSync, nParent, frmPanelArchivio.enArchiveType.Eventi))
+          lstAll.AddRange(If(proGetAziendaFolders(cContextSync, nParent, frmPanelArchivio.enArchiveType.Eventi), New EntityBase() {}))
           arResult = lstAll.ToArray()
 
         Case Else
