@@ -339,6 +339,7 @@ Partial Public Class frmPanelArchivio
 					Case "PRX" : sObjectName = "DocProcedura"
 					Case "CALVIVAN" : sObjectName = "docScheda.CALVIVAN"
 					Case "ONU" : sObjectName = "docScheda.ONU"
+					Case "ESE" : sObjectName = "DocEsenzione"
 					Case "CLA" : sObjectName = "DocRicerca"
 					Case Else : sObjectName = "Doc"
 				End Select
