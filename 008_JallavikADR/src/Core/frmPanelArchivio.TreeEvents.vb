@@ -27,6 +27,14 @@ Partial Public Class frmPanelArchivio
 
 #Region "Privates"
 
+    Private brSelectionBrush As SolidBrush
+
+    Private Function GetSelectionBrush() As SolidBrush
+        Dim cSelection As System.Drawing.Color = BaseApp.Current.ThemeMan.ApplicationColor(EasyRender.ApplicationUIElement.LineSelection)
+        If brSelectionBrush Is Nothing Then brSelectionBrush = New SolidBrush(cSelection) Else brSelectionBrush.Color = cSelection
+        Return brSelectionBrush
+    End Function
+
 #End Region
 
 #Region "Protected for Subclasing"
@@ -62,6 +70,11 @@ Partial Public Class frmPanelArchivio
 
         InitializeReload()
 
+    End Sub
+
+    Private Sub frmPanelArchivio_DisposedSelectionBrush(sender As Object, e As EventArgs) Handles Me.Disposed
+        If brSelectionBrush IsNot Nothing Then brSelectionBrush.Dispose()
+        brSelectionBrush = Nothing
     End Sub
 
     Sub New(ByVal byArchiveTypeNEW As frmPanelArchivio.enArchiveType)
@@ -169,12 +182,12 @@ Partial Public Class frmPanelArchivio
 
                 If e.Context.DrawSelection = Aga.Controls.Tree.DrawSelectionMode.Active Then
 
-                    e.BackgroundBrush = New SolidBrush(BaseApp.Current.ThemeMan.ApplicationColor(EasyRender.ApplicationUIElement.LineSelection))
+                    e.BackgroundBrush = GetSelectionBrush()
                     e.TextColor = Me.ForeColor
 
                 Else
 
-                    e.BackgroundBrush = New SolidBrush(BaseApp.Current.ThemeMan.ApplicationColor(EasyRender.ApplicationUIElement.LineSelection))
+                    e.BackgroundBrush = GetSelectionBrush()
 
                 End If
 
@@ -228,7 +241,7 @@ Partial Public Class frmPanelArchivio
 
     Private Sub tvStruttura_KeyUp(sender As Object, e As KeyEventArgs) Handles tvStruttura.KeyUp
 
-        If e.KeyData.HasFlag(Keys.Up) OrElse e.KeyData.HasFlag(Keys.Down) OrElse e.KeyData.HasFlag(Keys.PageUp) OrElse e.KeyData.HasFlag(Keys.PageDown) Then
+        If e.KeyCode = Keys.Up OrElse e.KeyCode = Keys.Down OrElse e.KeyCode = Keys.PageUp OrElse e.KeyCode = Keys.PageDown Then
             If Not proOpenNode() Then BaseApp.Current.EventMan.Display()
         End If
 
