@@ -175,10 +175,15 @@ Public Class clReportMan
 		Dim rptCurrent As ReportClass = CreateReport(Parameters.ReportClassName)
 
 		If rptCurrent IsNot Nothing Then
-			priForceSetRecordSelectionFormula(rptCurrent)
-			priForceSetDataSource(rptCurrent)
-			rptCurrent.ExportToDisk(Parameters.ExportFileFormat, Parameters.ExportFileName)
-			boReturn = True
+			Try
+				priForceSetRecordSelectionFormula(rptCurrent)
+				priForceSetDataSource(rptCurrent)
+				rptCurrent.ExportToDisk(Parameters.ExportFileFormat, Parameters.ExportFileName)
+				boReturn = True
+			Finally
+				rptCurrent.Close()
+				rptCurrent.Dispose()
+			End Try
 		End If
 		Return boReturn
 	End Function
@@ -193,6 +198,7 @@ Public Class clReportMan
 		Dim rptCurrent As ReportClass = CreateReport(Parameters.ReportClassName)
 
 		If rptCurrent IsNot Nothing Then
+			Try
 			priForceSetRecordSelectionFormula(rptCurrent)
 			priForceSetDataSource(rptCurrent)
 			If Parameters.PrintSettings IsNot Nothing Then
@@ -221,6 +227,10 @@ Public Class clReportMan
 				rptCurrent.PrintToPrinter(Parameters.PrintNumberOfCopies, Parameters.PrintIsCollated, Parameters.PrintNumberOfStartPage, Parameters.PrintNumberOfEndPage)
 				boReturn = True
 			End If
+			Finally
+				rptCurrent.Close()
+				rptCurrent.Dispose()
+			End Try
 		End If
 
 		Return boReturn
@@ -281,6 +291,9 @@ Public Class clReportMan
 				frmPrintPreviewCurrent.ShowDialog(Parameters.FormParent)
 				boReturn = True
 			End If
+			frmPrintPreviewCurrent.Dispose()
+			rptCurrent.Close()
+			rptCurrent.Dispose()
 
 		End If
 
