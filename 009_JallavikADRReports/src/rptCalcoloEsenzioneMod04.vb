@@ -120,6 +120,8 @@ Partial Public Class rptCalcoloEsenzioneMod04
 
             End If
 
+            bReturn = True
+
 
         Catch ex As Exception
             ' Errors are written to the global logger and not rethrown, so the caller only sees
