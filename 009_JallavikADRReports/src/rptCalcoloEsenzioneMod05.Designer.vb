@@ -236,6 +236,7 @@ Public Class rptCalcoloEsenzioneMod05
                                              .Localizzazione = esenzione.Localizzazione
                                            })
                 DataSetLinqOperators.CopyToDataTable(oQuery, oDsr.DocEsenzione, LoadOption.PreserveChanges)
+                bRet = True
 
               End If
             End If
