@@ -444,6 +444,7 @@ Public Class rptClassificazioneMod01
 
                 ' Carica le tabelle nel report 
                 Call AutoAssignDataSource(dsMain, dsData)
+                ExecuteQuery = True
 
             End If
 
