@@ -170,7 +170,7 @@ Partial Public Class rptDocBlobMod01
 
                 If qSource.Consulente.Rows.Count = 0 Then
                     Dim qConsulente As Object =
-                        From consulente As Consulente In mainObject.Consulente
+                        From consulente As Consulente In mainObject.Consulente.Local
                         Select _
                             consulente.GUID,
                             Stato = If(consulente.Stato Is Nothing, "ABI", consulente.Stato),
