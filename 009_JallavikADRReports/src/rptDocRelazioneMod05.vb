@@ -934,12 +934,39 @@ Public Class rptDocRelazioneMod05
 				' empty or only spaces is skipped: it is neither listed nor counted, though it
 				' can still trigger the document-change check below.
 				Dim sItemNominativo As String = If(rowOrig.Dipendente_Nominativo Is Nothing, String.Empty, rowOrig.Dipendente_Nominativo.Trim)
-				' Kept separately because it is compared with guidDocRelazione after the row
-				' has been processed.
+				' Kept separately because it is compared with guidDocRelazione before the row
+				' is processed.
 				Dim guidOrigDoc As Guid = rowOrig.GUIDP_Doc
 				'
 				'//--- Inizializza il GUID corrente
 				If guidDocRelazione = Guid.Empty Then guidDocRelazione = guidOrigDoc
+				'
+				'//--- Aggiunta riga Totale
+				If guidDocRelazione <> guidOrigDoc Then
+					If (nTot + _C1 + _C2) > 0 Then
+						' Crea nuova riga speciale
+						Dim rowTot As adrmanDataSet.DocRelazioneDipendenteViewRow = tableTarget.NewDocRelazioneDipendenteViewRow
+						' The total row gets a fresh GUID because it matches no source row.
+						rowTot.GUID = Guid.NewGuid
+						rowTot.GUIDP_DocRelazione = guidDocRelazione
+						' The total row is marked only by the role text "Totale". A real role with
+						' exactly that text would look the same in the view.
+						rowTot.TipoMansione_DS = "Totale"
+						' The integer counts are written into the string name columns through
+						' implicit conversion. For example, three names in column 1 and none
+						' elsewhere give C0 = "0", C1 = "3", C2 = "0".
+						rowTot.Dipendente_NominativoC0 = nTot
+						rowTot.Dipendente_NominativoC1 = _C1
+						rowTot.Dipendente_NominativoC2 = _C2
+						tableTarget.AddDocRelazioneDipendenteViewRow(rowTot)
+						'
+						nTot = 0
+						_C1 = 0
+						_C2 = 0
+					End If
+					sTipoMansione = String.Empty
+					guidDocRelazione = guidOrigDoc
+				End If
 				'//--- Check the row
 				If Not String.IsNullOrEmpty(sItemTipoMansione) AndAlso Not String.IsNullOrEmpty(sItemNominativo) Then
 					'//--- Elabora la riga
@@ -982,30 +1009,6 @@ Public Class rptDocRelazioneMod05
 							'
 							If rowProc.IsDipendente_NominativoC0Null Then rowProc.Dipendente_NominativoC0 = sItemNominativo Else rowProc.Dipendente_NominativoC0 += Environment.NewLine + sItemNominativo
 					End Select
-				End If
-				'
-				'//--- Aggiunta riga Totale
-				If guidDocRelazione <> guidOrigDoc AndAlso (nTot + _C1 + _C2) > 0 Then
-					' Crea nuova riga speciale
-					Dim rowTot As adrmanDataSet.DocRelazioneDipendenteViewRow = tableTarget.NewDocRelazioneDipendenteViewRow
-					' The total row gets a fresh GUID because it matches no source row.
-					rowTot.GUID = Guid.NewGuid
-					rowTot.GUIDP_DocRelazione = guidDocRelazione
-					' The total row is marked only by the role text "Totale". A real role with
-					' exactly that text would look the same in the view.
-					rowTot.TipoMansione_DS = "Totale"
-					' The integer counts are written into the string name columns through
-					' implicit conversion. For example, three names in column 1 and none
-					' elsewhere give C0 = "0", C1 = "3", C2 = "0".
-					rowTot.Dipendente_NominativoC0 = nTot
-					rowTot.Dipendente_NominativoC1 = _C1
-					rowTot.Dipendente_NominativoC2 = _C2
-					tableTarget.AddDocRelazioneDipendenteViewRow(rowTot)
-					'
-					nTot = 0
-					_C1 = 0
-					_C2 = 0
-					guidDocRelazione = guidOrigDoc
 				End If
 			Next
 
