@@ -198,20 +198,21 @@ Partial Public Class rptSchedaRifiuto2013
           Dim dtLocale As DataTable = dsLocalSource.Tables("adrLocalReport")
           Dim dtRows As DataTable = dsLocalSource.Tables("adrLocalReportRows")
           Dim currentLocale As String = String.Empty
+          Dim lociCaricati As New System.Collections.Generic.HashSet(Of String)
           ' Both label tables are emptied first, so repeated runs do not pile up rows from earlier
           ' calls or other languages.
           dsMain.adrLocaleReport.Clear()
           dsMain.adrLocaleReport2009.Clear()
           ' Sorting by Localizzazione puts sheets of the same language next to each other, so each
-          ' language's labels are imported once, when the locale changes, instead of once per
-          ' sheet.
+          ' language's labels are imported once, the first time the locale is met, instead of
+          ' once per sheet.
           For Each scheda As adrmanDataSet.DocSchedaRow In dsMain.DocScheda.Select(String.Empty, " Localizzazione ASC ")
             ' A sheet without a locale uses the application's localisation. Upper-casing both
-            ' sides keeps the case-sensitive comparison with currentLocale and the Locale filters
+            ' sides keeps the case-sensitive lookup in lociCaricati and the Locale filters
             ' consistent.
             Dim locScheda As String = If(scheda.IsLocalizzazioneNull(), App.BaseApp.Localisation.ToUpperInvariant, scheda.Localizzazione.ToUpperInvariant)
             Dim oLocale As String = locScheda
-            If locScheda <> currentLocale Then
+            If lociCaricati.Add(locScheda) Then
               currentLocale = locScheda
               ' Only header rows for this report's ID are taken. If the sheet's locale has none,
               ' English rows are loaded instead, so every sheet still gets labels.
@@ -222,9 +223,10 @@ Partial Public Class rptSchedaRifiuto2013
               End If
               For Each dr As DataRow In drLocales
                 If locScheda <> oLocale Then
-                  dr.Item("Locale") = oLocale
+                  ImportaConLocale(dsMain.adrLocaleReport, dr, locScheda)
+                Else
+                  dsMain.adrLocaleReport.ImportRow(dr)
                 End If
-                dsMain.adrLocaleReport.ImportRow(dr)
               Next
               ' Imported rows keep the row state they had in the source table; accepting changes
               ' marks them unchanged in the report dataset.
@@ -234,9 +236,10 @@ Partial Public Class rptSchedaRifiuto2013
               Dim Items As DataRow() = dtRows.Select(String.Format(" ( Locale = '{0}') ", oLocale))
               For Each dr As DataRow In Items
                 If locScheda <> oLocale Then
-                  dr.Item("Locale") = oLocale
+                  ImportaConLocale(dsMain.adrLocaleReport2009, dr, locScheda)
+                Else
+                  dsMain.adrLocaleReport2009.ImportRow(dr)
                 End If
-                dsMain.adrLocaleReport2009.ImportRow(dr)
               Next
               dsMain.adrLocaleReport2009.AcceptChanges()
             End If
@@ -255,6 +258,13 @@ Partial Public Class rptSchedaRifiuto2013
   Public Function EvokeCustomMethod(ByVal sMethodName As String) As Boolean Implements IReportWithExtendedFunctions.EvokeCustomMethod
     Return False
   End Function
+
+  Private Shared Sub ImportaConLocale(ByVal dtDest As DataTable, ByVal dr As DataRow, ByVal sLocale As String)
+    Dim dtCopia As DataTable = dr.Table.Clone()
+    dtCopia.ImportRow(dr)
+    dtCopia.Rows(0).Item("Locale") = sLocale
+    dtDest.ImportRow(dtCopia.Rows(0))
+  End Sub
 
 #End Region
 
