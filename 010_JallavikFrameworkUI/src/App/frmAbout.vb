@@ -21,7 +21,7 @@ Public Class frmAbout
         Set(ByVal value As String)
             sURL = value
             ' Keeps the visible link text in step with the address that both click handlers open.
-            lnkSito.Text = value
+            lnkSito.Text = URL
         End Set
     End Property
 
