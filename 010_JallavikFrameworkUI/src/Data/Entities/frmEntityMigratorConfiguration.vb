@@ -357,7 +357,8 @@ Namespace Data.Entities
                     End If
                 End If
             Catch ex As System.Exception
-                ' nulla
+                BaseApp.Current.EventMan.Generate(ex)
+                BaseApp.Current.EventMan.Display()
             End Try
         End Sub
         Protected Overridable Sub proGetDestinationConnectionFromWindow()
@@ -414,7 +415,8 @@ Namespace Data.Entities
                     End If
                 End If
             Catch ex As System.Exception
-                ' nulla
+                BaseApp.Current.EventMan.Generate(ex)
+                BaseApp.Current.EventMan.Display()
             End Try
         End Sub
         ''' <summary>
