@@ -18,7 +18,8 @@ Public Class frmConnect
     Public Shared Function GetDelegateFactory() As EventHandler(Of CancelEventArgs(Of Tuple(Of String, Boolean, DialogResult)))
         Return Sub(sender As Object, args As CancelEventArgs(Of Tuple(Of String, Boolean, DialogResult)))
                    ' The sender must be a clConnectionManager, otherwise DirectCast throws.
-                   With New frmConnect(DirectCast(sender, clConnectionManager))
+                   Using frm As New frmConnect(DirectCast(sender, clConnectionManager))
+                   With frm
 
                        .ConnectionString = args.Value.Item1
                        .ShowHints = args.Value.Item2
@@ -37,6 +38,7 @@ Public Class frmConnect
                            args.Cancel = True
                        End If
                    End With
+                   End Using
                End Sub
     End Function
 
@@ -271,7 +273,8 @@ Protected Overridable ReadOnly Property ConnectionStringBuilder() As SqlConnecti
 
     '1)Visualizzazione pannello di connessione AutoVerifica
     Private Sub buAva_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buAva.Click
-        With New frmConnectAva(ConnectionMan)
+        Using frmAva As New frmConnectAva(ConnectionMan)
+        With frmAva
             ' The user's edits are passed on to the advanced dialog.
             priSetConnectionString()
             .ConnectionString = ConnectionString
@@ -281,6 +284,7 @@ Protected Overridable ReadOnly Property ConnectionStringBuilder() As SqlConnecti
                 priSetFormFields()
             End If
         End With
+        End Using
     End Sub
 
 
