@@ -220,9 +220,9 @@ Partial Public Class frmWizardBackupDB
       ' Contains is case-sensitive, so only a data source spelled exactly "(LocalDB)" turns off
       ' the default-path retry. The same test guards the destination page and the browse button.
       Me.cEngine.AskTryDefault = Not Me.DataSource.Contains("(LocalDB)")
-      ' This form only ever sets OverrideSet to True and never back to False, so it stays set on
-      ' the same engine for later attempts.
-      If Me.opiSetOverride.Checked Then Me.cEngine.OverrideSet = True
+      ' OverrideSet follows the overwrite option on every attempt, so a later attempt on the
+      ' same engine uses the current choice.
+      Me.cEngine.OverrideSet = Me.opiSetOverride.Checked
 
       ' The status is stored before the Select so that OnAfterAction can report it. Only Completed
       ' and Failed return True and lead to the finish page. Any other status keeps the user on the
@@ -526,7 +526,7 @@ Partial Public Class frmWizardBackupDB
 
    Private Sub buBrowseServer_Click(sender As Object, e As EventArgs) Handles buBrowseServer.Click
       Dim boSupportFullBackupPath As Boolean = Not Me.DataSource.Contains("(LocalDB)")
-      Dim dlgForm As frmBrowseServerDirectories = New frmBrowseServerDirectories(Me.cEngine)
+      Using dlgForm As frmBrowseServerDirectories = New frmBrowseServerDirectories(Me.cEngine)
 
       If dlgForm.ShowDialog = DialogResult.OK Then
          Dim sFileName As String = dlgForm.FileName
@@ -540,6 +540,7 @@ Partial Public Class frmWizardBackupDB
          ' shown here.
          If Not Me.priFillSetHeader(Me.SetDevice) AndAlso (Not Me.IsNewFile) Then BaseApp.Current.EventMan.Display()
       End If
+      End Using
 
       If boSupportFullBackupPath = False Then Me.wizMain.NextEnabled = Not String.IsNullOrEmpty(Me.SetDevice)
    End Sub
