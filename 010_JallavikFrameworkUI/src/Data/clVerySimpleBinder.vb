@@ -106,7 +106,7 @@ Namespace Data
       If (Not sender Is Nothing) AndAlso (TypeOf sender Is Binding) Then
         ' Records which field was parsed and the parsed value. The BindingComplete that follows
         ' reads this record to raise the change events.
-        Me.LastParse = New Tuple(Of String, Object)(CType(sender, Binding).BindingMemberInfo.BindingField, e.Value)
+        Me.LastParse = New Tuple(Of String, Object)(CType(sender, Binding).BindingMemberInfo.BindingMember, e.Value)
         ' Mono's Binding raises no BindingComplete once it has written the value to the source: the change of
         ' the focused control is reported after the write, as the BindingComplete below does (a second call
         ' finds LastParse cleared and does nothing).
