@@ -59,11 +59,10 @@ Namespace FormManager.Events
       'Create new instances for stuff
       Me.sObject = cOriginal.Object
       Me.sObjectParent = cOriginal.ObjectParent
-      ' Both If branches yield the same reference. The new instance therefore shares the
-      ' parameters dictionary and the exclusion list with cOriginal, and an edit through either
-      ' instance is seen by both.
-      Me.dicPara = If(cOriginal.dicPara Is Nothing, Nothing, cOriginal.dicPara)
-      Me.lisExcludedPara = If(cOriginal.lisExcludedPara Is Nothing, Nothing, cOriginal.lisExcludedPara)
+      ' The new instance gets its own copies of the parameters dictionary and the exclusion
+      ' list, so an edit through either instance is not seen by the other.
+      Me.dicPara = If(cOriginal.dicPara Is Nothing, Nothing, New Dictionary(Of String, Object)(cOriginal.dicPara, cOriginal.dicPara.Comparer))
+      Me.lisExcludedPara = If(cOriginal.lisExcludedPara Is Nothing, Nothing, New List(Of String)(cOriginal.lisExcludedPara))
       ' HideFormAfterInit is carried over to the copy, but Description is not.
       Me.boHideFormAfterInit = cOriginal.HideFormAfterInit
       ' With the override cleared, Description returns Object again until it is set on the copy.

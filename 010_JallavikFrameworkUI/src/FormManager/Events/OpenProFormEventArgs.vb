@@ -79,8 +79,8 @@ Namespace FormManager.Events
     ''' <param name="cOriginal">The original instance to construct this new instance from.</param>
     ''' <param name="gObjectGUIDNEW">The object GUID to use for this new instance.</param>
     Public Sub New(ByVal cOriginal As OpenDocFormEventArgs, ByVal gObjectGUIDNEW As Guid)
-      ' The base copy shares the parameters dictionary and the exclusion list with cOriginal and
-      ' resets Description.
+      ' The base copy takes its own copies of the parameters dictionary and the exclusion list
+      ' and resets Description.
       MyBase.New(cOriginal, gObjectGUIDNEW)
 
       'Create new instances for stuff
