@@ -124,6 +124,8 @@ Namespace FormManager.Forms
                 ' False value leads to the error report below.
                 If (isInit AndAlso OnBeforeNewItem()) Then
                     isSync = OnNewItem()
+                ElseIf (isInit) Then
+                    isSync = False
                 End If
             Catch ex As Exception
                 isSync = False
@@ -164,7 +166,7 @@ Namespace FormManager.Forms
             ' result is then False because isModi is still True.
             If (isInit AndAlso
                 isModi AndAlso
-                String.IsNullOrEmpty(Binder.ValidateField())) Then
+                (Binder Is Nothing OrElse String.IsNullOrEmpty(Binder.ValidateField()))) Then
                 Dim objException As Exception = Nothing
                 Try
                     If (OnBeforeUpdate()) Then
@@ -1121,9 +1123,11 @@ Namespace FormManager.Forms
                     ' Valorizzo la icon size se alcuni menu items sono programmati
                     If (arrMenuItems IsNot Nothing AndAlso arrMenuItems.Length > 0) Then
                         ' The icon size comes from the theme's preferred size for document menus
-                        ' and is set before the items are added.
-                        Me.barMenu.ImageScalingSize = clContextMenuManager.DefaultImageScalingSize(
-                            BaseApp.Current.ThemeMan.PreferredImageSize(ApplicationUIElement.DocumentsMenuStrip))
+                        ' and is set before the items are added, when a theme manager exists.
+                        If BaseApp.Current.ThemeMan IsNot Nothing Then
+                            Me.barMenu.ImageScalingSize = clContextMenuManager.DefaultImageScalingSize(
+                                BaseApp.Current.ThemeMan.PreferredImageSize(ApplicationUIElement.DocumentsMenuStrip))
+                        End If
 
                         ' Aggiungo gli items alla toolbar
                         Me.barMenu.Items.AddRange(arrMenuItems)
@@ -1156,8 +1160,10 @@ Namespace FormManager.Forms
                     If (arrBarItems IsNot Nothing AndAlso arrBarItems.Length > 0) Then
                         ' The toolbar icon size is taken from the theme separately from the menu
                         ' size.
-                        Me.barMain.ImageScalingSize = clContextMenuManager.DefaultImageScalingSize(
-                            BaseApp.Current.ThemeMan.PreferredImageSize(ApplicationUIElement.DocumentsToolStrip))
+                        If BaseApp.Current.ThemeMan IsNot Nothing Then
+                            Me.barMain.ImageScalingSize = clContextMenuManager.DefaultImageScalingSize(
+                                BaseApp.Current.ThemeMan.PreferredImageSize(ApplicationUIElement.DocumentsToolStrip))
+                        End If
 
                         ' Aggiungo gli items alla toolbar
                         Me.barMain.Items.AddRange(arrBarItems)
