@@ -509,7 +509,7 @@ Namespace FormManager.Forms
             Dim boNewValue As Boolean = True
             Try
                 ' The base rollback runs first; the context's tracked entries are reset after it.
-                MyBase.RollBack()
+                boNewValue = MyBase.RollBack()
 
                 ' Find changed entities and reset their values,
                 For Each p_DBEntityEntry As DbEntityEntry In Context.ChangeTracker.Entries().Where(
@@ -529,6 +529,8 @@ Namespace FormManager.Forms
                                 p_DBEntityEntry.CurrentValues.SetValues(p_DBEntityEntry.OriginalValues)
                                 p_DBEntityEntry.State = EntityState.Unchanged
                         End Select
+                    Else
+                        boNewValue = False
                     End If
                 Next
             Catch ex As Exception
@@ -536,6 +538,7 @@ Namespace FormManager.Forms
                 ' rethrown. The loop stops at the first failure, so later entries may stay
                 ' changed.
                 BaseApp.Current.GlobalLogger.Append(ex)
+                boNewValue = False
             End Try
 
             Return boNewValue
