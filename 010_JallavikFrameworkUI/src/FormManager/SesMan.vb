@@ -144,7 +144,10 @@ Namespace FormManager
                             ' shown.
                             Dim strTextText As String = If(dateLastActivity = Nothing, strText, DC.App.BaseApp.GetStringFormat("{0} - (chiusura: {1})", strText, DC.Core.Time.TimeUtils.TimeSpanDS(dateLastActivity)))
 
-                            Dim imgTlsm As Image = New Icon(ico, 16, 16).ToBitmap
+                            Dim imgTlsm As Image
+                            Using icoSized As New Icon(ico, 16, 16)
+                                imgTlsm = icoSized.ToBitmap
+                            End Using
 
                             ' Reopens with the stored arguments, then deletes the history row
                             ' permanently so the entry leaves the menu. The lambda captures this
