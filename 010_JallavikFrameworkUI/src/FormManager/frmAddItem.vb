@@ -91,9 +91,9 @@ Public Class frmAddItem
                 If dicCategories.TryGetValue(SelectedCategory, lstFilter) Then
                     grdEntities.DataSource = lstFilter
                 Else
-                    ' An unknown or empty category shows the first list in dictionary order, not
-                    ' the first tab, and the return value stays Nothing.
-                    grdEntities.DataSource = dicCategories.Values.First
+                    ' An unknown or empty category shows the list of the first tab in sorted
+                    ' order, and the return value stays Nothing.
+                    grdEntities.DataSource = dicCategories(dicCategories.Keys.OrderBy(Function(s) s).First)
                 End If
             End If
         End If
