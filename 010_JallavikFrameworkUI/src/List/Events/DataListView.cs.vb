@@ -159,7 +159,13 @@ Namespace List.Renderer
                     If (objTemp IsNot Nothing) Then
                         ' Object = Object uses Visual Basic's late-bound comparison rather than
                         ' Equals, so values of different but convertible types can match.
-                        If (objTemp = Me.Aspect) Then
+                        Dim bMatch As Boolean = False
+                        Try
+                            bMatch = CBool(objTemp = Me.Aspect)
+                        Catch ex As InvalidCastException
+                            ' Values that cannot be compared are treated as not matching.
+                        End Try
+                        If (bMatch) Then
                             iCheckState = iKey
                             Exit For
                         End If
