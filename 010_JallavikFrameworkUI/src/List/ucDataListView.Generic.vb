@@ -346,6 +346,7 @@ Namespace List
                 ' own Index.
                 If boFastUnSafe Then
                     iIndex = 0
+                    Dim boFound As Boolean = False
                     ' The BindingSource list is expected to hold the entities themselves, so the
                     ' Object overload of ObjectToEntityBase is used.
                     For Each objCurrentRow As Object In Me.BindingSourceInstance.List
@@ -353,12 +354,12 @@ Namespace List
                         If Not objEntity Is Nothing Then
                             ' Matching is by GUID value here. The entity overload below matches by
                             ' reference instead.
-                            If objEntity.GUID = gGuid Then Exit For
+                            If objEntity.GUID = gGuid Then boFound = True : Exit For
                             iIndex += 1
                         End If
                     Next
                     'Then assigns the position...
-                    Me.BindingSourceInstance.Position = iIndex
+                    If boFound Then Me.BindingSourceInstance.Position = iIndex Else iIndex = -1
                 Else
                     For Each rowCurrentItem As ListViewItem In MyBase.Items
                         Dim objEntity As TEntityBase = Me.ObjectToEntityBase(rowCurrentItem)
@@ -393,16 +394,17 @@ Namespace List
             Try
                 If boFastUnSafe Then
                     iIndex = 0
+                    Dim boFound As Boolean = False
                     For Each objCurrentRow As Object In Me.BindingSourceInstance.List
                         Dim objEntity As TEntityBase = Me.ObjectToEntityBase(objCurrentRow)
                         If Not objEntity Is Nothing Then
                             'Verifies if the current instance is equals...
-                            If objEntity Is objEntityDestination Then Exit For
+                            If objEntity Is objEntityDestination Then boFound = True : Exit For
                             iIndex += 1
                         End If
                     Next
                     'Then assigns the position...
-                    Me.BindingSourceInstance.Position = iIndex
+                    If boFound Then Me.BindingSourceInstance.Position = iIndex Else iIndex = -1
                 Else
                     For Each rowCurrentItem As ListViewItem In MyBase.Items
                         Dim objEntity As TEntityBase = Me.ObjectToEntityBase(rowCurrentItem)
