@@ -715,7 +715,9 @@ Namespace List
                     If boFastUnSafe Then
                         I = 0
                         I = BindingSourceInstance.Find(PrimaryKeyName, key)
-                        BindingSourceInstance.Position = I
+                        If I >= 0 Then
+                            BindingSourceInstance.Position = I
+                        End If
                     Else
                         For Each itmX As Windows.Forms.ListViewItem In Items
                             If TypeOf itmX Is BrightIdeasSoftware.OLVListItem Then
