@@ -89,7 +89,7 @@ Namespace Navajo.Attributes
         '   Equals(obj as object) As Boolean
         Public Overrides Function Equals(obj As Object) As Boolean
             '   Cast and compare
-            Return CompareTo(CType(obj, NAVPageAttribute)) = 0
+            Return CompareTo(TryCast(obj, NAVPageAttribute)) = 0
         End Function
         '   GetHashCode() As Integer
         Public Overrides Function GetHashCode() As Integer
