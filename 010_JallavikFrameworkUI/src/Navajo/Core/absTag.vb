@@ -27,6 +27,8 @@ Namespace Navajo.Core
         Private sHTML As String
 
         Private disposedValue As Boolean
+        ' Set by the parent that streamed this tag whole (end tag included) when it adopted it.
+        Friend boStreamedWhole As Boolean = False
 
 #End Region
 
@@ -191,9 +193,9 @@ Namespace Navajo.Core
 #Region "Protected Event Handlers"
 
         ''' <summary>
-        ''' A tag that already names this tag as parent is accepted as is. An orphan is adopted,
-        ''' clears this tag's cache and is streamed to Source. This tag itself, or a tag owned by
-        ''' another parent, is rejected with an exception.
+        ''' A tag that already names this tag as parent is accepted as is; it clears this tag's
+        ''' cache. An orphan is adopted, clears this tag's cache and is streamed to Source. This tag
+        ''' itself, or a tag owned by another parent, is rejected with an exception.
         ''' </summary>
         Protected Overridable Sub Tags_eTagAdded(ByVal sender As Object, ByVal e As Framework.EventArgs(Of Interfaces.INavajoTag))
             If e.Value IsNot Nothing Then
@@ -205,9 +207,12 @@ Namespace Navajo.Core
                     e.Value.ParentTag = Me
                     If Source IsNot Nothing Then
                         Source.AppendLine(e.Value.HTML)
+                        If TypeOf e.Value Is absTag Then CType(e.Value, absTag).boStreamedWhole = True
                     End If
                 ElseIf e.Value.ParentTag IsNot Me Then
                     Throw New Exception("Cannot add the tag to the collection, 'cause it has already another parent tag")
+                Else
+                    HTML = String.Empty
                 End If
             End If
         End Sub
@@ -374,12 +379,13 @@ Namespace Navajo.Core
         ' IDisposable
         Protected Overridable Sub Dispose(ByVal disposing As Boolean)
             ' The first call writes the end tag into Source, closing the element streamed by the
-            ' constructor. Handlers are removed before the collections are cleared, so clearing
+            ' constructor, unless the parent streamed this tag whole when it adopted it. Handlers
+            ' are removed before the collections are cleared, so clearing
             ' does not call back into this tag. disposedValue is set even after an exception, so
             ' later calls do nothing.
             Try
                 If Not disposedValue Then
-                    proAppendTagEnd(Source)
+                    If Not boStreamedWhole Then proAppendTagEnd(Source)
                     If Attributes IsNot Nothing Then
                         RemoveHandler Attributes.eAttributeAdded, AddressOf Attributes_eAdded_eRemoved
                         RemoveHandler Attributes.eAttributeRemoved, AddressOf Attributes_eAdded_eRemoved
