@@ -246,7 +246,9 @@ Namespace Navajo.Core
 
         Public Function Remove(value As clNavajoTagAttribute) As Boolean Implements ICollection(Of clNavajoTagAttribute).Remove
 
-            Me.lisInternal.Remove(value)
+            If (Not Me.lisInternal.Remove(value)) Then
+                Return False
+            End If
             ' The removed event fires after the list removal, with the value that was passed in.
             Me.OnAttributeRemoving(value)
             Return True
@@ -294,9 +296,11 @@ Namespace Navajo.Core
 
         Public Sub RemoveAt(index As Integer) Implements IList(Of clNavajoTagAttribute).RemoveAt
 
-            ' This goes through Remove so the removed event fires. An out-of-range index throws
-            ' from the Item getter before anything is removed.
-            Me.Remove(Me.Item(index))
+            ' The element at the given index is removed and the removed event fires. An out-of-range
+            ' index throws from the Item getter before anything is removed.
+            Dim cAttribute As clNavajoTagAttribute = Me.Item(index)
+            Me.lisInternal.RemoveAt(index)
+            Me.OnAttributeRemoving(cAttribute)
 
         End Sub
 
