@@ -165,13 +165,13 @@ Namespace Navajo.Core
 
         ReadOnly Property IsSynchronized() As Boolean Implements System.Collections.ICollection.IsSynchronized
             Get
-                Return True
+                Return False
             End Get
         End Property
 
         ReadOnly Property SyncRoot() As Object Implements System.Collections.ICollection.SyncRoot
             Get
-                Return Nothing
+                Return DirectCast(lisInternal, System.Collections.ICollection).SyncRoot
             End Get
         End Property
 
@@ -280,8 +280,7 @@ Namespace Navajo.Core
 
         Public Sub Remove(ByVal value As Object) Implements System.Collections.IList.Remove
             ' eTagRemoved fires only after the item has left the list.
-            lisInternal.Remove(value)
-            If TypeOf value Is INavajoTag Then OnTagRemoving(value)
+            If lisInternal.Remove(value) AndAlso TypeOf value Is INavajoTag Then OnTagRemoving(value)
         End Sub
 
         Sub RemoveAt(ByVal index As Integer) Implements System.Collections.IList.RemoveAt
