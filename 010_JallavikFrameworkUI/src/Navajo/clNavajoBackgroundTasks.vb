@@ -93,7 +93,7 @@ Namespace Navajo
             Dim bgwNEW As BackgroundWorker = New BackgroundWorker
             Try
                 Dim handlerNEW As RunWorkerCompletedEventHandler = Sub(sender As Object, e As RunWorkerCompletedEventArgs)
-                                                                       Me.Task(sKey) = Nothing
+                                                                       If Me.Task(sKey) Is sender Then Me.Task(sKey) = Nothing
                                                                    End Sub
                 AddHandler bgwNEW.DoWork, deleDoWork
                 ' Without a progress handler WorkerReportsProgress is False, so calling
