@@ -94,6 +94,9 @@ Partial Public Class clNdujaGUI
 
 				Case "AlfredCheckUpdates"
 
+					' Set before the first await so the renderer sees the link as handled.
+					e.Handled = True
+
 					' This text also marks who set the blocked reason. The Finally block clears
 					' the reason only if it still holds this exact value, so a reason set
 					' elsewhere is kept.
