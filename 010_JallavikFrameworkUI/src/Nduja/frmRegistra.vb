@@ -355,9 +355,10 @@ Public Class frmRegistra : Implements IAppWinStyleWithGadgets, IAsyncNdujaActiva
     End Sub
 
     Private Sub lnkProxy_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkProxy.LinkClicked
-        Dim f As New frmProxySettings
-        ' Modal and owned by this form, so the sign-in stays blocked until it closes.
-        f.ShowDialog(Me)
+        Using f As New frmProxySettings
+            ' Modal and owned by this form, so the sign-in stays blocked until it closes.
+            f.ShowDialog(Me)
+        End Using
     End Sub
 
 #End Region
@@ -432,6 +433,7 @@ Public Class frmRegistra : Implements IAppWinStyleWithGadgets, IAsyncNdujaActiva
         Me.WaitMode = True
         If (Not Me.OnStartCheckNdujaCredentials()) Then
             ' Shows the pending message when no handler started the check.
+            Me.WaitMode = False
             BaseApp.Current.EventMan.Display()
         End If
     End Sub
@@ -452,7 +454,7 @@ Public Class frmRegistra : Implements IAppWinStyleWithGadgets, IAsyncNdujaActiva
         Catch ex As Exception
             boResult = False
             ' The exception is handed to the engine, which can report it through OperationChanged.
-            Me.TasteSpicy.OnOperationChanged(ex)
+            If (Not Me.TasteSpicy Is Nothing) Then Me.TasteSpicy.OnOperationChanged(ex)
         Finally
             ' Wait mode always ends, and the pending message is always displayed. The dialog
             ' closes only on success.
