@@ -1614,6 +1614,7 @@ Namespace Reports
             ' The handler that applies parameters, query, translation and custom methods to new
             ' reports is attached only here. An instance that never runs this overload, such as
             ' one built with PREVIEW_TYPE, does not get it.
+            RemoveHandler Me.ReportCreating, AddressOf Me.absReportMan_ReportCreating
             AddHandler Me.ReportCreating, AddressOf Me.absReportMan_ReportCreating
             Return AddReportTypes(sFolderPath)
 
@@ -2242,11 +2243,10 @@ Namespace Reports
             Dim diciReportSummarryInfoReportComments As IDictionary(Of String, String) = SplitComments(sReportSummaryInfoReportComments)
             If diciReportSummarryInfoReportComments IsNot Nothing AndAlso diciReportSummarryInfoReportComments.Count > 0 Then
                 ' Any localisation other than "en", compared case-insensitively, reads the "it"
-                ' entry. Item throws KeyNotFoundException when the chosen language has no entry,
-                ' and that exception is not caught here.
-                strToReturn = If(BaseApp.Localisation.ToLowerInvariant = "en", _
-                                 diciReportSummarryInfoReportComments.Item("en"), _
-                                 diciReportSummarryInfoReportComments.Item("it"))
+                ' entry. When the chosen language has no entry, the result is an empty string.
+                If Not diciReportSummarryInfoReportComments.TryGetValue(If(BaseApp.Localisation.ToLowerInvariant = "en", "en", "it"), strToReturn) Then
+                    strToReturn = String.Empty
+                End If
             End If
             Return strToReturn
         End Function
