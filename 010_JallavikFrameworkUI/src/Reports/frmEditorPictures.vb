@@ -412,11 +412,15 @@ Namespace Reports
             Dim fLoad As Boolean = False
             Dim imaSmallLayoutTemp As Image = Nothing
             Dim imaLargeLayoutTemp As Image = Nothing
+            Dim fCancelled As Boolean = False
             Try
-                ' FileName is a property passed ByRef, so Visual Basic writes the dialog result
-                ' back into it; when the dialog is cancelled FileName becomes empty and imaSource
-                ' stays Nothing.
-                If imaSource Is Nothing Then imaSource = proChoosePictureFromFile(FileName)
+                ' A local copy of FileName is passed ByRef, so a cancelled dialog leaves FileName
+                ' and the loaded picture as they were; imaSource then stays Nothing.
+                If imaSource Is Nothing Then
+                    Dim sFileNameTemp As String = FileName
+                    imaSource = proChoosePictureFromFile(sFileNameTemp)
+                    fCancelled = String.IsNullOrEmpty(sFileNameTemp)
+                End If
                 If imaSource IsNot Nothing Then
                     ' Piccolo
                     If RotationAngle = RotateFlipType.RotateNoneFlipNone Then
@@ -428,6 +432,7 @@ Namespace Reports
                         Dim bitPicture As Bitmap = New Bitmap(imaSource)
                         bitPicture.RotateFlip(RotationAngle)
                         imaSmallLayoutTemp = Blob.ResizeFixedSize(bitPicture, 500, 500, Color.White, AlignHorizontal, AlignVertical)
+                        bitPicture.Dispose()
                     End If
                     ' Grande
                     fLoad = proLoadPictureDetails(FileName, imaLargeLayoutTemp, imaSource)
@@ -439,11 +444,13 @@ Namespace Reports
                 imaSource = Nothing
                 BaseApp.Current.GlobalLogger.Append(exError)
             Finally
-                SmallLayoutImage = imaSmallLayoutTemp
-                LargeLayoutImage = imaLargeLayoutTemp
-                ' Keeps the unrotated source; rotation and alignment reloads start from it, so
-                ' angles replace each other instead of adding up.
-                OriginalLayoutImage = imaSource
+                If Not fCancelled Then
+                    SmallLayoutImage = imaSmallLayoutTemp
+                    LargeLayoutImage = imaLargeLayoutTemp
+                    ' Keeps the unrotated source; rotation and alignment reloads start from it, so
+                    ' angles replace each other instead of adding up.
+                    OriginalLayoutImage = imaSource
+                End If
             End Try
             Return fLoad
         End Function
@@ -515,6 +522,7 @@ Namespace Reports
             ' gives CInt(1414.28) = 1414 rows.
             Dim iImageHeight As Integer = CInt(bitPicture.Width * 297 / 210)
             imaReport = Blob.ResizeFixedSize(bitPicture, bitPicture.Width, iImageHeight, Color.White, AlignHorizontal, AlignVertical)
+            bitPicture.Dispose()
             ' Dettagli se vuoto
             If String.IsNullOrEmpty(Details) Then Details = proGetFileInfoXML(sFileNameInternal)
             ' Descrizione se vuota
