@@ -145,7 +145,7 @@ Public Class frmTipoReport
         Try
             Dim table As DataTable = dsTipoReport.Tables("TipoReport")
             For Each row As DataRow In table.Rows
-                Dim first As Boolean = True
+                Dim first As Boolean = row.IsNull("OggettoBLOB")
                 If (Not row.IsNull("Preview") AndAlso row.IsNull("OggettoBLOB")) Then
                     Dim sourceFile As String = row("Preview").ToString()
                     If (Not String.IsNullOrEmpty(sourceFile.Trim)) Then
@@ -155,7 +155,7 @@ Public Class frmTipoReport
                             ' that string already exist, the images are not loaded or added a
                             ' second time. Quotes are doubled so the name stays valid inside the
                             ' filter expression.
-                            Dim previewRowset As DataRow() = previewTable.Select(String.Format(" Preview = '{0}' ", sourceFile.Replace("'", "''")))
+                            Dim previewRowset As DataRow() = previewTable.Select(String.Format(" Preview = '{0}' ", sourceFile.Replace("'", "''")), "Ordine ASC")
                             If (previewRowset Is Nothing OrElse previewRowset.Length = 0) Then
                                 ' Preview holds resource names separated by semicolons. For
                                 ' example, "a;b;;c" yields three names, and the empty entry is
@@ -193,6 +193,9 @@ Public Class frmTipoReport
                                     Next
 
                                 End If
+                            Else
+                                row("OggettoBLOB") = previewRowset(0)("OggettoBLOB")
+                                first = False
                             End If
                         Catch ex As Exception
                             ' A failure here, such as a missing resource file, is logged and only
@@ -201,8 +204,8 @@ Public Class frmTipoReport
                         End Try
                     End If
                 End If
-                ' A report row ends with OggettoBLOB set only when this pass stored an image on
-                ' it.
+                ' A report row without OggettoBLOB ends with one set only when this pass stored an
+                ' image on it.
                 If (first) Then
                     row("OggettoBLOB") = Nothing
                 End If
