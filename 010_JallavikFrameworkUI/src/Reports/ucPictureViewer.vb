@@ -256,7 +256,7 @@ Public Class ucPictureViewer
             If (Not Framework.App.BaseApp.DesignMode) Then
                 ' The brush tiles from the client origin, and scrolling moves the child picture
                 ' rather than that origin, so the pattern stays fixed while the content scrolls.
-                Using tbBgRimozioneCliente As New TextureBrush(My.Resources.bgtile, Drawing2D.WrapMode.Tile)
+                Using imaBgTile As Drawing.Image = My.Resources.bgtile, tbBgRimozioneCliente As New TextureBrush(imaBgTile, Drawing2D.WrapMode.Tile)
                     ' With ControlStyles.Opaque nothing else erases the background; this clear
                     ' also shows through any transparent pixels of the tile.
                     e.Graphics.Clear(Me.BackColor)
