@@ -52,10 +52,9 @@ Partial Class TaskProgressBarUserControl
 				Return False
 			End If
 
-			' cTask is read from the register through the main context, not taken from the
-			' oTask argument, and the field is set directly, so the bar is reloaded explicitly
-			' below.
-			cTask = BaseRegister.c_get_UnCleaned_BaseEntiy(.oMainContext)
+			' cTask is taken from the oTask argument, and the field is set directly, so the bar
+			' is reloaded explicitly below.
+			cTask = oTask
 
 			oTaskProgressBar.c_load_TasK(Me.c_TaskDictionaryONE)
 
