@@ -55,6 +55,7 @@ Namespace Win32.Classes
     ''' </summary>
     Private Shared lisResolvedAssembly As List(Of Reflection.Assembly)
     Private Shared arrResolvedLocations As String()
+    Private Shared boResolveHandlersAdded As Boolean = False
 
     ''' <summary>
     ''' Data transfer manager for windows runtime, we use this while trying to share a file as a thumbnail without modifying the framework
@@ -157,6 +158,7 @@ Namespace Win32.Classes
           ' 
 
           ' Some assemblies will want to look into the data file to get some information, we do not have to load these assemblies, we just need to reflect on them 
+          If (Not boResolveHandlersAdded) Then
           AddHandler AppDomain.CurrentDomain.ReflectionOnlyAssemblyResolve, Function(sender As Object, args As ResolveEventArgs) Assembly.ReflectionOnlyLoad(args.Name)
           ' Namespaces referenced by the reflected metadata are resolved from the system metadata
           ' only, since no package folders are passed. Each resolved assembly is kept in the
@@ -173,6 +175,8 @@ Namespace Win32.Classes
                                                                                 args.ResolvedAssemblies.Add(asm)
                                                                               End If
                                                                             End Sub
+            boResolveHandlersAdded = True
+          End If
 
           ' Reflection-only load: the metadata is only inspected, and activation goes through the
           ' runtime's activation factory.
@@ -210,8 +214,8 @@ Namespace Win32.Classes
               Dim dlgHandler As Action(Of Object, Object) = Sub(s As Object, e As Object)
                                                               Try
                                                                 ' These are late-bound calls on Object, which need
-                                                                ' Option Strict Off. Any failure is swallowed and
-                                                                ' not logged, so the package keeps whatever was set
+                                                                ' Option Strict Off. Any failure is logged and
+                                                                ' not rethrown, so the package keeps whatever was set
                                                                 ' before the error.
                                                                 Dim dp = e.Request.Data
 
@@ -236,7 +240,7 @@ Namespace Win32.Classes
                                                                 End If
 
                                                               Catch ex As Exception
-
+                                                                BaseApp.Current.GlobalLogger.Append(Me.AREA, ex)
                                                               End Try
                                                             End Sub
               ' The event only accepts its own handler type, which is known only at run time. This
@@ -338,7 +342,7 @@ Namespace Win32.Classes
 
         Dim results = prov.CompileAssemblyFromSource(options, sSnippet)
 
-        If (results.Errors.Count > 0) Then
+        If (results.Errors.HasErrors) Then
 
 
           BaseApp.Current.GlobalLogger.AppendFormatLine(AREA, Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Error, "Generated {0} error(s) when building the code snippet:", results.Errors.Count)
