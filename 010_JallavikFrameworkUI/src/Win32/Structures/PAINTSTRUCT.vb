@@ -5,7 +5,7 @@ Namespace Win32.Structures
     ''' <summary>
     ''' Paint structure used for custom form paint
     ''' </summary>
-    <StructLayout(LayoutKind.Sequential, Pack:=4)>
+    <StructLayout(LayoutKind.Sequential, Pack:=8)>
     Public Structure PAINTSTRUCT
         ''' <summary>
         ''' Field order, the Pack setting and the 32-byte reserved tail must match the native
