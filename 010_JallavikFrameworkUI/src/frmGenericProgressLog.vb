@@ -502,10 +502,9 @@ Partial Public Class frmGenericProgressLog
                 ' is added only if the update succeeds, so a failed first push leaves no row
                 ' behind.
                 If dr Is Nothing Then
-                    CurrentLevel = CurrentLevel + 1
                     dr = dt.NewRow
                     dr("GUID") = gGUID
-                    dr("Level") = CurrentLevel
+                    dr("Level") = CurrentLevel + 1
                     dr("TotRows") = 0
                     dr("CurrentRow") = 0
                     dr("Progress") = 0
