@@ -70,7 +70,7 @@ Public Class clIconManager
 					If row.IsNull("flLinea") AndAlso row.IsNull("GUIDP_Macchina") Then
 						sKey = "Ma0" & sState
 
-					ElseIf (row("flLinea") = True) Then
+					ElseIf Not row.IsNull("flLinea") AndAlso (row("flLinea") = True) Then
 						sKey = "Ma1" & sState
 					Else
 						sKey = "Ma2" & sState
