@@ -124,7 +124,9 @@ Namespace Entities.AutoFixer.Core
         Protected Overridable Function proGetModelXDocumentCompressed() As Byte()
             Dim byRet() As Byte = Nothing
             Try
-                byRet = ConnectionMan.DbContextFactory.Create.GetModelXDocumentCompressed
+                Using cContext = ConnectionMan.DbContextFactory.Create
+                    byRet = cContext.GetModelXDocumentCompressed
+                End Using
             Catch ex As Exception
                 byRet = {60, 120, 109, 108, 62, 60, 47, 120, 109, 108, 62}
             End Try
