@@ -326,9 +326,9 @@ Namespace Entities
                                 '1° logger
                                 BaseApp.Current.GlobalLogger.LogProgressBar(gudDestinationProgressBarID, String.Format(sStringSaveFinal, sTypeName))
                                 drResults.Item("Saved") += cDestinationContext.SaveChanges
-                                'add to result
-                                dsResults.Tables(MIGRATOR_DATATABLE_RESULTS).Rows.Add(drResults)
                             End If
+                            'add to result
+                            If Not NeedCancel Then dsResults.Tables(MIGRATOR_DATATABLE_RESULTS).Rows.Add(drResults)
 
                         End If
 
@@ -486,9 +486,9 @@ Namespace Entities
                                     '1° logger
                                     BaseApp.Current.GlobalLogger.LogProgressBar(gudDestinationProgressBarID, String.Format(sStringSaveFinal, sTypeName))
                                     drResults.Item("Saved") += cDestinationContext.SaveChanges
-                                    'add to result
-                                    dsSourceSelection.Tables(MIGRATOR_DATATABLE_RESULTS).Rows.Add(drResults)
                                 End If
+                                'add to result
+                                If Not NeedCancel Then dsSourceSelection.Tables(MIGRATOR_DATATABLE_RESULTS).Rows.Add(drResults)
 
                             End If
 
@@ -713,9 +713,9 @@ Namespace Entities
                                     '1° logger
                                     BaseApp.Current.GlobalLogger.LogProgressBar(gudDestinationProgressBarID, String.Format(sStringSaveFinal, sTypeName))
                                     drResults.Item("Saved") += cDestinationContext.SaveChanges
-                                    'add to result
-                                    dsSourceSelection.Tables(MIGRATOR_DATATABLE_RESULTS).Rows.Add(drResults)
                                 End If
+                                'add to result
+                                If Not NeedCancel Then dsSourceSelection.Tables(MIGRATOR_DATATABLE_RESULTS).Rows.Add(drResults)
 
                             End If
 
@@ -926,6 +926,8 @@ Namespace Entities
 
             'Prima di tutto carico nella selezione le entity messe in lista (lisOriginal)
             For Each entEntity In lisOriginal
+                ' An entity already in the selection has been, or is being, dereferenced.
+                If IsInSelection(dtSelection, entEntity) Then Continue For
                 'Name of the entity loading (the base type in case of a dynamic proxy)
                 Dim tpEntityType As Type = entEntity.GetType
                 ' EF lazy-loading proxies are generated types in the DynamicProxies namespace.
@@ -936,10 +938,9 @@ Namespace Entities
                 'Entity references alla selezione: che potra' comunque essergi dopo che ha finito il giro con la sua entita da cui parte
                 'e magari completa le referenze potendo caricare tutto tranne i bloccati
                 dtSelection.Rows.Add(entEntityName, entEntity)
-                ' The selection is not checked for duplicates. An entity reached along two paths
-                ' gets two Selection rows and, if it derives from EntityBase, two Translator rows
-                ' with different new GUIDs. CopySelection then uses the first translation it
-                ' finds. Only EntityBase entities get a Translator row.
+                ' An entity reached along two paths is added to the selection only once, so it
+                ' gets one Selection row and, if it derives from EntityBase, one Translator row.
+                ' Only EntityBase entities get a Translator row.
                 If TypeOf entEntity Is EntityBase Then
                     'Prepare the translation table for the copy
                     dtTranslation.Rows.Add(DirectCast(entEntity, EntityBase).GUID, entEntityName, Guid.NewGuid)
@@ -1077,6 +1078,13 @@ Namespace Entities
 
             'Return the number of entities analyzed 
             Return iReturnCount
+        End Function
+
+        Private Shared Function IsInSelection(ByVal dtSelection As DataTable, ByVal entEntity As Object) As Boolean
+            For Each drSelected As DataRow In dtSelection.Rows
+                If drSelected.Item("Entity") Is entEntity Then Return True
+            Next
+            Return False
         End Function
 
 #End Region
