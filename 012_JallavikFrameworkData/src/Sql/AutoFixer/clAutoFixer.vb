@@ -115,9 +115,9 @@ Namespace Sql.AutoFixer
                                 ' Set connection manager
                                 cPatch.ConnectionMan = Parent
 
-                                ' bReturnValue is overwritten by each patch, so after both passes
-                                ' it holds the result of the last patch applied.
-                                bReturnValue = Me.ApplyPatch(cPatch, cPatchKey)
+                                ' bReturnValue is combined with each patch result, so after both
+                                ' passes it is True only if every patch applied succeeded.
+                                bReturnValue = Me.ApplyPatch(cPatch, cPatchKey) And bReturnValue
 
                                 ' The log is saved after every patch unless in silent mode. The
                                 ' Finally saves once more in any case.
@@ -143,7 +143,7 @@ Namespace Sql.AutoFixer
                                 ' Set connection manager
                                 cPatch.ConnectionMan = Parent
 
-                                bReturnValue = Me.ApplyPatch(cPatch, cPatchKey)
+                                bReturnValue = Me.ApplyPatch(cPatch, cPatchKey) And bReturnValue
 
                                 If Not Framework.App.BaseApp.Current.EventMan.SilentMode Then cSaver.Save()
 
