@@ -67,6 +67,7 @@ Namespace Sql
     Public Function Action() As enRANUActionStatus Implements IBackupRestoreProgress.Action
       'ci iscriviamo alle tracce dei loggers
       BaseApp.Current.GlobalLogger.Subscribe(Me)
+      Try
 
       ' Log subscription covers the whole loop so messages raised by the delegate reach the
       ' console. Without a delegate, Action returns the previous LastStatus, which is Unknown on
@@ -85,8 +86,10 @@ Namespace Sql
         Loop Until LastStatus = enRANUActionStatus.OK Or LastStatus = enRANUActionStatus.Failed Or ActionDelegate Is Nothing
       End If
 
+      Finally
       'ci disiscriviamo dalle tracce dei loggers
       BaseApp.Current.GlobalLogger.UnSubscribe(Me)
+      End Try
 
       ' From here LogEventTriggeredDelegate returns Nothing, so a later Action call no longer
       ' writes log text to the console.
