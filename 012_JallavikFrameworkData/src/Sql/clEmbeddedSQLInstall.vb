@@ -523,7 +523,8 @@ Public Class clEmbeddedSQLInstall
 		' Returns the result of Process.Start, which is True when a new setup process was
 		' launched. The call neither waits for setup to exit nor reads its exit code, so setup may
 		' still be running or may fail afterwards.
-		With New Process()
+		Using proc As New Process()
+		With proc
 			.StartInfo.FileName = SetupFileLocation
 			.StartInfo.Arguments = "/qb " & proBuildCommandLine()
 			' With shell execute off, the file is started directly, so SetupFileLocation must name
@@ -531,6 +532,7 @@ Public Class clEmbeddedSQLInstall
 			.StartInfo.UseShellExecute = False
 			Return .Start()
 		End With
+		End Using
 
 	End Function
 
@@ -547,7 +549,7 @@ Public Class clEmbeddedSQLInstall
 	Protected Function proBuildCommandLine() As String
 
 		' Every option is written as NAME=value followed by a space, so the result ends with a
-		' trailing space. With all defaults the result is: ADDLOCAL="All" SQLAUTOSTART=1
+		' trailing space. With all defaults the result is: INSTANCENAME="SQLEXPRESS" ADDLOCAL="All" SQLAUTOSTART=1
 		' SQLBROWSERAUTOSTART=0 DISABLENETWORKPROTOCOLS=1 ERRORREPORTING=1
 		Dim vsb As New StringBuilder(1024)
 
@@ -563,6 +565,10 @@ Public Class clEmbeddedSQLInstall
 
 		If Not String.IsNullOrEmpty(SqlDataDirectory) Then
 			vsb.AppendFormat("INSTALLSQLDATADIR=""{0}"" ", proEscapeValue(SqlDataDirectory))
+		End If
+
+		If Not String.IsNullOrEmpty(InstanceName) Then
+			vsb.AppendFormat("INSTANCENAME=""{0}"" ", proEscapeValue(InstanceName))
 		End If
 
 		If Not String.IsNullOrEmpty(ADDLOCAL) Then
