@@ -641,9 +641,8 @@ Namespace Sql
                   ' Only the entry named like the .mdf is extracted, and the name comparison is
                   ' exact and case-sensitive.
                   If entry.IsFile AndAlso entry.Name = sEntrySource Then
-                    ' File.Create truncates any existing file at sEntryPath, unlike the plain-copy
-                    ' branch below.
-                    Dim fsDbFile As System.IO.FileStream = System.IO.File.Create(sEntryPath)
+                    ' File.Create truncates any existing file at sEntryPath.
+                    Using fsDbFile As System.IO.FileStream = System.IO.File.Create(sEntryPath)
                     ' Data is read in 10000-byte chunks until the entry stream returns 0.
                     intSize = zis.Read(data, 0, intBuffSize)
                     While intSize > 0
@@ -652,6 +651,7 @@ Namespace Sql
                     End While
                     fsDbFile.Close()
                     fsDbFile.Dispose()
+                    End Using
                     bSourceFound = True
                     ' Clearing entry ends the scan at the first match; any later entries are
                     ' ignored.
@@ -664,8 +664,8 @@ Namespace Sql
               ' A zip without the expected entry is an error reported with the entry name.
               If Not bSourceFound Then Throw New System.IO.FileNotFoundException(BaseApp.GetStringFormat("Il file zip del backup non contiene il file {0}", sEntrySource), sEntrySource)
             Else 'Formato classico
-              ' File.Copy without overwrite throws if a file already exists at sEntryPath.
-              System.IO.File.Copy(sSourceFileName, sEntryPath)
+              ' File.Copy overwrites any file already at sEntryPath.
+              System.IO.File.Copy(sSourceFileName, sEntryPath, True)
             End If
           End If
         End With
