@@ -226,6 +226,7 @@ Public Class clReportMan
 
             priForceSetDataSource(rpt)
 
+			Try
 			If Me.Parameters.ExportFileFormat = Jallavik.Framework.UI.Reports.Enums.ExportFormatType.PortableDocFormat Then
 
 				Dim oDiskOpts As CrystalDecisions.Shared.DiskFileDestinationOptions = CrystalDecisions.Shared.ExportOptions.CreateDiskFileDestinationOptions()
@@ -248,10 +249,12 @@ Public Class clReportMan
 			Else
 				rpt.ExportToDisk(Me.Parameters.ExportFileFormat, Me.Parameters.ExportFileName)
 			End If
+			Finally
 			' The report is closed and disposed here, so it cannot be reused after this method
 			' returns.
 			rpt.Close()
 			rpt.Dispose()
+			End Try
 
 			RetValue = True
 		End If
@@ -401,6 +404,9 @@ Public Class clReportMan
                 frm.ShowDialog(Me.Parameters.FormParent)
                 RetValue = True
             End If
+            frm.SelectedReport.Close()
+            frm.SelectedReport.Dispose()
+            frm.Dispose()
         End If
 
         Return RetValue
