@@ -39,7 +39,7 @@ Public Class docFTQVR1
                 Dim tmpDS = DirectCast(ds, cemfuDataSet)
 
 
-                GUIDP_Documento = (From ft In tmpDS.FascicoloTecnico Where ft.Tipo.StartsWith("VR") Or ft.Tipo.StartsWith("VX") Or ft.Tipo = "CK1").First.GUID
+                GUIDP_Documento = (From ft In tmpDS.FascicoloTecnico Where ft.Tipo.StartsWith("VR") Or ft.Tipo.StartsWith("VX") Or ft.Tipo = "CK1" Or ft.Tipo = "CR2").First.GUID
 
 
                 GUIDP_Norma = tmpDS.docFTVR.FindByGUID(GUIDP_Documento).GUID_Norma
