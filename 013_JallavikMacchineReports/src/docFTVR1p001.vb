@@ -126,13 +126,13 @@ Public Class docFTVR1p001
                           On rel.GUIDP_VRScheda Equals scheda.GUID _
                               Group Join ar In .docFTVRSchedaAR _
                                   On scheda.GUID Equals If(ar Is Nothing, Guid.Empty, ar.GUIDP_VRScheda) _
-                                  And String.Format("{0:X2}", NotNull(scheda.Applicabile, 0)) Equals If(ar IsNot Nothing AndAlso Not ar.IsRevisioneNull, NotNull(ar.Revisione, String.Empty), String.Empty) _
+                                  And String.Format("{0:X2}", If(scheda.IsApplicabileNull, 0, scheda.Applicabile)) Equals If(ar IsNot Nothing AndAlso Not ar.IsRevisioneNull, NotNull(ar.Revisione, String.Empty), String.Empty) _
                                   Into Group _
                               From ar In Group.DefaultIfEmpty() _
                           Join campo In .docFTVRSchedaARCampo _
                             On If(ar Is Nothing, Guid.Empty, ar.GUID) Equals If(campo Is Nothing, Guid.Empty, campo.GUIDP_AR) _
-                              Where scheda.Applicabile <> enCEMFUCheckListApplicabile.NONAPPLICABILE And (Schede_List Is Nothing OrElse Schede_List.Contains(scheda)) _
-                              Order By req.NodoSX, If(ar IsNot Nothing AndAlso Not ar.IsCINull, NotNull(ar.CI, String.Empty), String.Empty), If(ar Is Nothing, Guid.Empty, ar.GUID), If(campo IsNot Nothing AndAlso Not campo.IsOrdineNull, NotNull(campo.Ordine, 0), 0) _
+                              Where If(scheda.IsApplicabileNull, 0, scheda.Applicabile) <> enCEMFUCheckListApplicabile.NONAPPLICABILE And (Schede_List Is Nothing OrElse Schede_List.Contains(scheda)) _
+                              Order By If(req.IsNodoSXNull, 0, req.NodoSX), If(ar IsNot Nothing AndAlso Not ar.IsCINull, NotNull(ar.CI, String.Empty), String.Empty), If(ar Is Nothing, Guid.Empty, ar.GUID), If(campo IsNot Nothing AndAlso Not campo.IsOrdineNull, NotNull(campo.Ordine, 0), 0) _
                         Select RequisitoGUID = req.GUID, RequisitoTipo = req.Tipo, RequisitoCI = If(req.IsCINull, String.Empty, req.CI), RequisitoTitolo = If(req.IsTitoloNull, String.Empty, req.Titolo), RequisitoScheda = If(Not req.IsSchedaNull, req.Scheda, 0), RequisitoDS = If(req.IsDSNull, String.Empty, req.DS), RequisitoNodoSX = If(req.IsNodoSXNull, 0, req.NodoSX), RequisitoNodoDX = If(req.IsNodoDXNull, 0, req.NodoDX), _
                       SchedaGUID = If(scheda Is Nothing, System.Convert.DBNull, scheda.GUID), SchedaGUIDP_DOC = If(scheda Is Nothing, GUIDP_Doc, scheda.GUIDP_DOC), NormaGUID = req.GUIDP_Norma, SchedaTipo = If(scheda Is Nothing, String.Empty, If(scheda.IsTipoNull, String.Empty, scheda.Tipo)), SchedaApplicabile = If(scheda IsNot Nothing AndAlso Not scheda.IsApplicabileNull, scheda.Applicabile, 0), SchedaConforme = If(scheda IsNot Nothing AndAlso Not scheda.IsConformeNull, scheda.Conforme, 0), _
                       SchedaDtScheda = If(scheda Is Nothing, System.Convert.DBNull, If(scheda.IsdtSchedaNull, System.Convert.DBNull, scheda.dtScheda)), SchedaFirma = If(scheda IsNot Nothing, If(Not scheda.IsFirmaNull, scheda.Firma, String.Empty), System.Convert.DBNull), SchedaMansione = If(scheda IsNot Nothing, If(Not scheda.IsMansioneNull, scheda.Mansione, String.Empty), System.Convert.DBNull), _
