@@ -104,7 +104,7 @@ Public Class docFTVR1s001
             If (ds IsNot Nothing AndAlso TypeOf (ds) Is Jallavik.Macchine.Datasets.cemfuDataSet) Then
                 Dim cDS As Jallavik.Macchine.Datasets.cemfuDataSet = CType(ds, Jallavik.Macchine.Datasets.cemfuDataSet)
 
-                Dim GUIDDoc As Guid = cDS.FascicoloTecnico.First(Function(ft As Datasets.cemfuDataSet.FascicoloTecnicoRow) ft.Tipo.StartsWith("VR") Or ft.Tipo.StartsWith("VX") Or ft.Tipo = "CK1").GUID
+                Dim GUIDDoc As Guid = cDS.FascicoloTecnico.First(Function(ft As Datasets.cemfuDataSet.FascicoloTecnicoRow) ft.Tipo.StartsWith("VR") Or ft.Tipo.StartsWith("VX") Or ft.Tipo = "CK1" Or ft.Tipo = "CR2").GUID
                 Dim renderAll As Boolean = True
                 Dim oSelected As Object = Parameter(enDefaultReportParameters.SelectedCards.ToString())
                 Dim SelectedScede As IEnumerable(Of Datasets.cemfuDataSet.docFTVRSchedaRow) = If(oSelected IsNot Nothing AndAlso TypeOf oSelected Is IEnumerable(Of Datasets.cemfuDataSet.docFTVRSchedaRow), CType(oSelected, IEnumerable(Of Datasets.cemfuDataSet.docFTVRSchedaRow)), Nothing)
