@@ -136,7 +136,7 @@ Public Class frmPrintPreview
         End If
 
         ' SET FORM TITLE
-        Me.Text = If(String.IsNullOrEmpty(sReportTitle), sFormTitle, String.Format("{0} - {1} {2}", sFormTitle, sReportTitle, Me.uPrw.ReportTitle))
+        Me.Text = If(String.IsNullOrEmpty(sReportTitle), sFormTitle, String.Format("{0} - {1}", sFormTitle, sReportTitle))
 
         ' CALL DELEGATE IF PRESENT
         If Me.FormLoadedDelegate IsNot Nothing Then
