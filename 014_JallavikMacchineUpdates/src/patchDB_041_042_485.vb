@@ -278,7 +278,6 @@ Public Class patchDB_041_485
                     ' Each repeated import of the same GUID adds one to both counters.
                     stat.ContatoreImportazioni += 1
                     stat.ContatoreModifiche += 1
-                    stat.dtCreazione = Now
                     stat.dtModifica = Now
                 End If
 
@@ -552,7 +551,6 @@ Public Class patchDB_042_485
                     stat.UtenteModificaCI = "CEM485"
                     stat.ContatoreImportazioni += 1
                     stat.ContatoreModifiche += 1
-                    stat.dtCreazione = Now
                     stat.dtModifica = Now
                 End If
 
