@@ -177,6 +177,7 @@ Public Class patchDB_003_406
             ' Progress runs over every row and field pair, e.g. 200 rows with 5 fields give
             ' 1000 steps. A table with no rows gives 0 and skips the loop.
             ItemCount = rows.Length * campi.Count
+            ItemCurrent = 0
             BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Trovate {0} righe su {1} campi", rows.Length, campi.Count)
             'Correzioni
             If ItemCount > 0 Then
