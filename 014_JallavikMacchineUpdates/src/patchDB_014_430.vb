@@ -303,11 +303,8 @@ Public Class patchDB_014_430
 
           Else
             'Aggiorno le statistiche...
-            stRow.UtenteCreazioneCI = "JallavikMacchine430"
             stRow.UtenteModificaCI = "JallavikMacchine430"
-            stRow.dtCreazione = Now
             stRow.dtModifica = Now
-            stRow.SetdtCreazioneNull()
           End If
 
           'E infine lo aggiungo alla collezione...
