@@ -237,7 +237,6 @@ Public Class patchDB_025_446
                     ' 6.
                     rowSTAT.ContatoreImportazioni += 1
                     rowSTAT.ContatoreModifiche += 1
-                    rowSTAT.dtCreazione = Now
                     rowSTAT.dtModifica = Now
                 End If
                 '>>>>>>>> Statistiche
