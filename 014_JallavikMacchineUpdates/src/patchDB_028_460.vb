@@ -107,9 +107,10 @@ Public Class patchDB_028_460
             count = RunCommand("UPDATE norCartello SET GruppoTematico = '" + GruppoTematico_EN + "' WHERE GruppoTematico is null AND Localizzazione = 'EN' ")
             BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "{0} cartelli spostati dentro la raccolta '{1}'", count, GruppoTematico_EN)
         Catch ex As Exception
-            ' An exception here is only logged. The result stays what the column step set, even if
-            ' a later update failed.
+            ' An exception here is logged and the patch reports failure, so a failed update is
+            ' run again on the next attempt.
             BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Exception, ex)
+            RetValue = False
         End Try
         Return RetValue
     End Function
