@@ -87,6 +87,7 @@ Public Class patchDB_030_471
                 ' The migration runs only in the run that adds the column. Once the column exists,
                 ' later runs skip it, so existing signs are not copied into a second master.
                 If RetValue Then
+                    RetValue = False
                     Dim norCartelloTable As New norCartelloDataTable
                     Dim norCartelloNewTable As New norCartelloDataTable
                     Using norCartelloTA As New norCartelloTableAdapter
