@@ -275,7 +275,6 @@ Public Class patchDB_038_480
                     rowStats.UtenteModificaCI = "CEM480"
                     rowStats.ContatoreImportazioni += 1
                     rowStats.ContatoreModifiche += 1
-                    rowStats.dtCreazione = Now()
                     rowStats.dtModifica = Now()
                 End If
 
