@@ -347,7 +347,6 @@ Public Class patchDB_039_481
                     ' An existing statistic is counted once more as imported and as modified.
                     rowSTAT.ContatoreImportazioni += 1
                     rowSTAT.ContatoreModifiche += 1
-                    rowSTAT.dtCreazione = Now
                     rowSTAT.dtModifica = Now
                 End If
 
