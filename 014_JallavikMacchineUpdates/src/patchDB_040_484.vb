@@ -232,6 +232,7 @@ Public Class patchDB_040_484
             End If
         Catch ex As Exception
             BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+            bOK = False
         End Try
 
         Return bOK
