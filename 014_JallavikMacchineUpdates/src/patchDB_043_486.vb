@@ -333,7 +333,6 @@ Public Class patchDB_043_486
           ' 4.
           rowSTA.ContatoreImportazioni += 1
           rowSTA.ContatoreModifiche += 1
-          rowSTA.dtCreazione = DateAndTime.Now
           rowSTA.dtModifica = DateAndTime.Now
         End If
 
