@@ -306,7 +306,6 @@ Public Class patchDB_046_4180900
           StatRow.UtenteModificaCI = "CEM4180900"
           StatRow.ContatoreImportazioni = StatRow.ContatoreImportazioni + 1
           StatRow.ContatoreModifiche = StatRow.ContatoreModifiche + 1
-          StatRow.dtCreazione = Now
           StatRow.dtModifica = Now
         End If
 
