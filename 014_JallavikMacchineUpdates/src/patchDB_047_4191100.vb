@@ -375,7 +375,6 @@ Public Class patchDB_047_4191100
           StatRow.UtenteModificaCI = "CEM4230600"
           StatRow.ContatoreImportazioni = StatRow.ContatoreImportazioni + 1
           StatRow.ContatoreModifiche = StatRow.ContatoreModifiche + 1
-          StatRow.dtCreazione = Now
           StatRow.dtModifica = Now
         End If
 
