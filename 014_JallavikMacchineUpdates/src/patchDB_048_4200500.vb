@@ -448,7 +448,6 @@ Public Class patchDB_048_4200500
           rs.ContatoreImportazioni = rs.ContatoreImportazioni + 1
           rs.ContatoreModifiche = rs.ContatoreModifiche + 1
 
-          rs.dtCreazione = Now
           rs.dtModifica = Now
         End If
 
