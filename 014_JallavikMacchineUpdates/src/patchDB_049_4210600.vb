@@ -228,7 +228,7 @@ Public Class patchDB_049_4210600
     Catch ex As Exception
       App.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Unexpected, ex)
     Finally
-      bReturn = True
+      bReturn = (iRecordSaved = 2)
     End Try
 
     ' #######################################################
