@@ -373,7 +373,6 @@ Public Class patchDB_051_4230600
                     rowSTA.UtenteModificaCI = "CEM4230600"
                     rowSTA.ContatoreImportazioni += 1
                     rowSTA.ContatoreModifiche += 1
-                    rowSTA.dtCreazione = Now
                     rowSTA.dtModifica = Now
 
                 End If
