@@ -827,7 +827,7 @@ Partial Class frmDocDCDC4
         resources.ApplyResources(Me.txtInstallazione, "txtInstallazione")
         Me.txtInstallazione.Name = "txtInstallazione"
         Me.txtInstallazione.ReadOnly = True
-        Me.txtInstallazione.Tag = "OrgIndirizzo"
+        Me.txtInstallazione.Tag = "Installazione"
         '
         'labRintracciabilita
         '
