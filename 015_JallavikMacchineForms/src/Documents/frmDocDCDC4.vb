@@ -322,6 +322,7 @@ Public Class frmDocDCDC4
             ' Field-change handling runs only while the form is editable, so flNorma01 and
             ' OrgScelta changes refresh their tabs only in edit mode.
             If value Then
+                RemoveHandler eChangedFieldValue, AddressOf Me.frmDocDCDC4_eChangedFieldValue
                 AddHandler eChangedFieldValue, AddressOf Me.frmDocDCDC4_eChangedFieldValue
             Else
                 RemoveHandler eChangedFieldValue, AddressOf Me.frmDocDCDC4_eChangedFieldValue
