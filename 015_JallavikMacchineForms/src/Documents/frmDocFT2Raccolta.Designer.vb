@@ -33,8 +33,8 @@ Partial Class frmDocFT2Raccolta
       '
       'hlpProv
       '
-      Me.hlpProv.HelpNamespace = "C:\Users\Utente\AppData\Local\Microsoft\VisualStudio\14.0\ProjectAssemblies\vdw21r9" & _
-    "b01\Resources\Help\Help.chm"
+      Me.hlpProv.HelpNamespace = System.IO.Path.Combine(System.Windows.Forms.Application.StartupPath, _
+    "Resources\Help\Help.chm")
       '
       'panMain
       '
