@@ -1398,9 +1398,11 @@ Partial Public Class frmDocFT2Raccolta
          Dim rowsFT As EnumerableRowCollection(Of FascicoloTecnicoRow) = ds.FascicoloTecnico.Where(
             Function(rowFT As FascicoloTecnicoRow) As Boolean
                Dim boIncluso As Boolean
-               ' Rows are taken from the whole loaded FascicoloTecnico table. Any row tied to a
-               ' machine is excluded.
+               ' Only rows of the selected collection are taken. Any row tied to a machine is
+               ' excluded.
                If Not rowFT.IsGUIDP_MacchinaNull() Then
+                  boIncluso = False
+               ElseIf SelectedCollection Is Nothing OrElse rowFT.IsGUIDP_RaccoltaNull() OrElse rowFT.GUIDP_Raccolta <> SelectedCollection.GUID Then
                   boIncluso = False
                Else
                   Dim sTipo As String = If(rowFT.IsTipoNull(), String.Empty, rowFT.Tipo)
@@ -1615,7 +1617,6 @@ Partial Public Class frmDocFT2Raccolta
             If nodoPadre IsNot Nothing Then
                If nodoPadre.PrevNode IsNot Nothing Then
                   nodoPadre = CType(nodoPadre.PrevNode, clNodoFT)
-               Else
                   iPosition = enGenericTreeStructureEditCommandTypes.After
                End If
                If nodoPadre.Parent IsNot Nothing Then
