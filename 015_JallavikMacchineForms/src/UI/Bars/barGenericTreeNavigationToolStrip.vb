@@ -300,8 +300,8 @@ Namespace UI.Bars
                     '' Notifica del cambio avvenuto
                     Dim oSelectedMenu As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
 
-                    Me.buNodeStatus.Text = If(oSelectedMenu.Tag Is Nothing, oSelectedMenu.Text, oSelectedMenu.Tag.ToString)
-                    Me.buNodeStatus.Image = oSelectedMenu.Image
+                    Me.Stato = If(oSelectedMenu.Tag Is Nothing, oSelectedMenu.Text, oSelectedMenu.Tag.ToString)
+                    Me.StatoImage = oSelectedMenu.Image
 
                 End If
 
