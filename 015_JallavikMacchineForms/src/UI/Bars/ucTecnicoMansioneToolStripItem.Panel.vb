@@ -515,6 +515,9 @@ Partial Public Class ucTecnicoMansioneToolStripItem
         buMansioneDefault.Text = "..."
         buMansioneDefault.UseVisualStyleBackColor = True
         AddHandler buMansioneDefault.Click, AddressOf buMansioneDefault_Click
+
+        panMain.ResumeLayout(False)
+        panMain.PerformLayout()
         '
         'Font
         '
