@@ -136,8 +136,9 @@ Namespace UI.Controls
                 If boEnableControls = value Then Return
                 boEnableControls = value
 
-                ' This needs txtDS, which exists only after InitializeMoreComponent has run.
-                Me.txtDS.ReadOnly = value = False
+                ' txtDS exists only after InitializeMoreComponent has run, so the flag is stored and
+                ' applied only when the box exists.
+                If Me.txtDS IsNot Nothing Then Me.txtDS.ReadOnly = value = False
             End Set
         End Property
 
@@ -181,10 +182,11 @@ Namespace UI.Controls
         Public Property Testo() As String
             Get
                 ' Unlike the sheet editor, this is the caption's plain text.
+                If Me.txtDS Is Nothing Then Return String.Empty
                 Return Me.txtDS.Text
             End Get
             Set(ByVal value As String)
-                Me.txtDS.Text = value
+                If Me.txtDS IsNot Nothing Then Me.txtDS.Text = value
             End Set
         End Property
 
@@ -407,6 +409,7 @@ Namespace UI.Controls
             If EnableControls = False Then Exit Sub
             ' The handler is attached only while the editor has focus, so RTF assigned through
             ' Testo from code does not raise UserChangedText.
+            RemoveHandler InternalEditor.RTFTextChanged, AddressOf rtfEditor_RTFTextChanged
             AddHandler InternalEditor.RTFTextChanged, AddressOf rtfEditor_RTFTextChanged
         End Sub
 
