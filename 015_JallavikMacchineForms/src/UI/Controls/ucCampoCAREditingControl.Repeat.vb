@@ -432,11 +432,14 @@ Partial Public Class ucCampoCAREditingControl
                     ' Creazione cartelli (e preview miniature)
                     Using New clWaitCursor
                         grdCollection.Freeze()
-                        boValue = DataObjectFactoryAssistant.Instance(Me.Factory).SyncCartelliByRaccoltaAndLocale(Me.DataSourceInternal, sNewSelectedCollectionName, Me.LocalizzazioneDocumento)
-                        If (boValue) Then
-                            Me.IsSyncCollection(sNewSelectedCollectionName) = True
-                        End If
-                        grdCollection.Unfreeze()
+                        Try
+                            boValue = DataObjectFactoryAssistant.Instance(Me.Factory).SyncCartelliByRaccoltaAndLocale(Me.DataSourceInternal, sNewSelectedCollectionName, Me.LocalizzazioneDocumento)
+                            If (boValue) Then
+                                Me.IsSyncCollection(sNewSelectedCollectionName) = True
+                            End If
+                        Finally
+                            grdCollection.Unfreeze()
+                        End Try
                     End Using
                 End If
             Else
