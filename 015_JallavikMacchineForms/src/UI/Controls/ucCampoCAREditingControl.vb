@@ -174,6 +174,7 @@ Partial Public Class ucCampoCAREditingControl
                 If Not result Then
                     Using cWait As New clWaitCursor
                         grdCollection.Freeze()
+                        Try
                         result = DataObjectFactoryAssistant.Instance(Factory).SyncCartelliByRaccoltaAndLocale( _
                             DirectCast(DataSourceInternal, DataSet), sNewSelectedCollectionName, LocalizzazioneDocumento)
                         If result Then
@@ -181,13 +182,16 @@ Partial Public Class ucCampoCAREditingControl
                             ' is retried on the next request.
                             IsSyncCollection(sNewSelectedCollectionName) = True
                         End If
+                        Finally
                         grdCollection.Unfreeze()
+                        End Try
                     End Using
                 End If
                 'Diversamente si seleziona la raccolta di tutti i cartelli previsti dal campo presenti in anagrafica
             ElseIf (DataSourceInternal.norCartelloGruppoView.Rows.Count > 0) Then
                 Using cWait As New clWaitCursor
                     grdCollection.Freeze()
+                    Try
                     Dim sGruppoTematico As String
                     For Each row As cemfuDataSet.norCartelloGruppoViewRow In DataSourceInternal.norCartelloGruppoView.Rows
                         sGruppoTematico = If(row.IsGruppoTematicoNull, String.Empty, row.GruppoTematico)
@@ -200,7 +204,9 @@ Partial Public Class ucCampoCAREditingControl
                             IsSyncCollection(sGruppoTematico) = True
                         End If
                     Next
+                    Finally
                     grdCollection.Unfreeze()
+                    End Try
                 End Using
                 result = True
             Else
