@@ -540,7 +540,7 @@ Public Class ucCampoEDIEditingControl
     Private Sub grdCollection_GotFocus(sender As Object, e As EventArgs) _
                                       Handles grdCollection.GotFocus
         ' Recomputed on focus because LostFocus always disables delete.
-        Dim value As Boolean = (SelectedRow IsNot Nothing AndAlso grdCollection.Focused _
+        Dim value As Boolean = (IsEnabled AndAlso buSelect.Enabled AndAlso grdCollection.Focused _
                                 AndAlso grdCollection.SelectedObjects IsNot Nothing _
                                 AndAlso grdCollection.SelectedObjects.Count > 0)
 
@@ -551,7 +551,7 @@ Public Class ucCampoEDIEditingControl
                                               Handles grdCollection.SelectionChanged
         ' MultiSelect is off, so only the first selected object is shown.
         If grdCollection.SelectedObjects IsNot Nothing AndAlso grdCollection.SelectedObjects.Count > 0 Then
-            buUnSelect.Enabled = True
+            buUnSelect.Enabled = IsEnabled AndAlso buSelect.Enabled
             proViewRelation(grdCollection.SelectedObjects(0))
         Else
             buUnSelect.Enabled = False
