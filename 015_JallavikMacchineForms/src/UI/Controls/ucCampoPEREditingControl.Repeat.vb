@@ -321,15 +321,18 @@ Namespace UI.Controls
                         ' Core
                         Using New clWaitCursor
                             grdCollection.Freeze()
+                            Try
 
-                            boReturn = DataObjectFactoryAssistant.Instance(Me.Factory).SyncPericoliByRaccoltaAndLocale(DataSourceInternal, sNewSelectedCollectionName, LocalizzazioneDocumento)
-                            If (boReturn = True) Then
-                                ' The collection is marked as synced only after a successful load,
-                                ' so a failed load is retried on the next request.
-                                Me.IsSyncCollection(sNewSelectedCollectionName) = True
-                            End If
+                                boReturn = DataObjectFactoryAssistant.Instance(Me.Factory).SyncPericoliByRaccoltaAndLocale(DataSourceInternal, sNewSelectedCollectionName, LocalizzazioneDocumento)
+                                If (boReturn = True) Then
+                                    ' The collection is marked as synced only after a successful load,
+                                    ' so a failed load is retried on the next request.
+                                    Me.IsSyncCollection(sNewSelectedCollectionName) = True
+                                End If
 
-                            grdCollection.Unfreeze()
+                            Finally
+                                grdCollection.Unfreeze()
+                            End Try
                         End Using
 
                     End If
@@ -501,6 +504,9 @@ Namespace UI.Controls
 
                 ' Reset dell'array
                 dicMNUs.Clear()
+
+                ' Flag finale di ritorno
+                boReturn = True
 
             Catch ex As Exception
                 boReturn = False
