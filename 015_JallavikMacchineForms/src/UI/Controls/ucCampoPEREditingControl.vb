@@ -375,6 +375,7 @@ Namespace UI.Controls
                         Using Wait As New clWaitCursor()
                             'Prima di sync disabilita controllo visivo
                             Me.grdCollection.Freeze()
+                            Try
 
                             'Il metodo disabilita listino se trova 
                             boCollectionSynced = DataObjectFactoryAssistant.Instance(Me.Factory).SyncPericoliByRaccoltaAndLocale(Me.DataSourceInternal, sNewSelectedCollectionName, Me.LocalizzazioneDocumento)
@@ -386,8 +387,10 @@ Namespace UI.Controls
                                 Me.IsSyncCollection(sNewSelectedCollectionName) = True
                             End If
 
+                            Finally
                             'ripristina controllo visivo
                             Me.grdCollection.Unfreeze()
+                            End Try
                         End Using
                     End If
                 Else
@@ -400,6 +403,7 @@ Namespace UI.Controls
                         Using Wait As New clWaitCursor()
                             'Prima di sync disabilita controllo visivo
                             Me.grdCollection.Freeze()
+                            Try
 
                             For Each row As cemfuDataSet.norPericoloGruppoViewRow In Me.DataSourceInternal.norPericoloGruppoView.Rows
                                 Dim sGruppoTematico As String = If(row.IsGruppoTematicoNull(), String.Empty, row.GruppoTematico)
@@ -414,8 +418,10 @@ Namespace UI.Controls
                                     End If
                                 End If
                             Next
+                            Finally
                             'ripristina controllo visivo
                             Me.grdCollection.Unfreeze()
+                            End Try
                         End Using
                     End If
 
