@@ -907,6 +907,7 @@ Namespace UI.Controls
           End If
 
           If rowNorma Is Nothing Then
+            Me.tvStruttura.colStateIco.DataPropertyName = "IconStateScheda"
             ' Carica la struttura editabile nel treeview
             Me.tvStruttura.ReloadTree(Me.SelectedVR1)
 
