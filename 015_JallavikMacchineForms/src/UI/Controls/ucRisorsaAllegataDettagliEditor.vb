@@ -84,10 +84,10 @@ Public Class ucRisorsaAllegataDettagliEditor
             imaAnteprima = value
             Me.picPreview.Image = imaAnteprima
             If imaAnteprima IsNot Nothing Then
-                ' Only width is tested against the 128 px box: a 200 px wide image is zoomed, a
-                ' 100 px one is shown centered at its own size. Setting Nothing leaves the last
+                ' Width and height are tested against the 128 px box: an image larger in either is
+                ' zoomed, a smaller one is shown centered at its own size. Setting Nothing leaves the last
                 ' SizeMode in place.
-                If imaAnteprima.Width > picPreview.Width Then
+                If imaAnteprima.Width > picPreview.Width OrElse imaAnteprima.Height > picPreview.Height Then
                     picPreview.SizeMode = PictureBoxSizeMode.Zoom
                 Else
                     picPreview.SizeMode = PictureBoxSizeMode.CenterImage
