@@ -101,7 +101,7 @@ Public Class clRequisitiRenderer
                                 If oValue Is Nothing Then
                                     oValue = New System.Text.StringBuilder(sCI)
                                 Else
-                                    oValue.AppendLine(sCI)
+                                    oValue.AppendLine().Append(sCI)
                                 End If
                             End If
                         Next
