@@ -189,7 +189,7 @@ Namespace UI.Grids
 
           ' Rows left over from a longer earlier schema are hidden, not deleted, so a later
           ' refresh can reuse them.
-          proRemoveSchema(RowIndex)
+          RefreshSchema = proRemoveSchema(RowIndex)
         Catch ex As Exception
           RefreshSchema = False
           Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
