@@ -43,6 +43,7 @@ Partial Public Class ucBaseDocFTVRTreeView
     Private rowSelectedVR As docFTVRRow = Nothing
     Private dsDataSource As cemfuDataSet = Nothing
     Private cModel As ITreeModel
+    Private brDrawSelection As SolidBrush = Nothing
 
 #Region " > Data Tree Model Event-Handlers "
 
@@ -661,17 +662,17 @@ Partial Public Class ucBaseDocFTVRTreeView
     End Sub
 
     ''' <summary>
-    ''' Unlike the other events, adding a handler here also subscribes to
-    ''' tvStruttura.NodeMouseClick, and removing one unsubscribes once.
+    ''' Unlike the other events, adding the first handler here also subscribes to
+    ''' tvStruttura.NodeMouseClick, and removing the last one unsubscribes.
     ''' </summary>
     Public Custom Event NodeMouseClick As EventHandler(Of TreeNodeAdvMouseEventArgs)
         AddHandler(ByVal value As EventHandler(Of TreeNodeAdvMouseEventArgs))
             If (Me.Events("NodeMouseClick") Is Nothing) Then
                 Me.Events.AddHandler("NodeMouseClick", value)
+                AddHandler Me.tvStruttura.NodeMouseClick, AddressOf Me.tvStruttura_NodeMouseClick
             Else
                 Me.Events("NodeMouseClick") = System.Delegate.Combine(CType(Me.Events("NodeMouseClick"), EventHandler(Of TreeNodeAdvMouseEventArgs)), value)
             End If
-            AddHandler Me.tvStruttura.NodeMouseClick, AddressOf Me.tvStruttura_NodeMouseClick
         End AddHandler
         RemoveHandler(ByVal value As EventHandler(Of TreeNodeAdvMouseEventArgs))
             If (Me.Events("NodeMouseClick") Is Nothing) Then
@@ -679,7 +680,9 @@ Partial Public Class ucBaseDocFTVRTreeView
             Else
                 Me.Events("NodeMouseClick") = System.Delegate.Remove(CType(Me.Events("NodeMouseClick"), EventHandler(Of TreeNodeAdvMouseEventArgs)), value)
             End If
-            RemoveHandler Me.tvStruttura.NodeMouseClick, AddressOf Me.tvStruttura_NodeMouseClick
+            If (Me.Events("NodeMouseClick") Is Nothing) Then
+                RemoveHandler Me.tvStruttura.NodeMouseClick, AddressOf Me.tvStruttura_NodeMouseClick
+            End If
         End RemoveHandler
         RaiseEvent(sender As Object, e As TreeNodeAdvMouseEventArgs)
             If (Me.Events("NodeMouseClick") IsNot Nothing) Then
@@ -1172,7 +1175,7 @@ Partial Public Class ucBaseDocFTVRTreeView
                     Dim nAdvDes As TreeNodeAdv = Nothing
 
                     ' Search path into the tree. (A cycle)
-                    While (nAdvDes Is Nothing Or nParent IsNot Nothing)
+                    While (nAdvDes Is Nothing AndAlso nParent IsNot Nothing)
 
                         Dim Children As ReadOnlyCollection(Of TreeNodeAdv) = nParent.Children
                         nParent = Nothing
@@ -1276,7 +1279,7 @@ Partial Public Class ucBaseDocFTVRTreeView
                     Dim nAdvDes As TreeNodeAdv = Nothing
 
                     ' Search path into the tree. (A cycle)
-                    While (nAdvDes Is Nothing Or nParent IsNot Nothing)
+                    While (nAdvDes Is Nothing AndAlso nParent IsNot Nothing)
 
                         Dim Children As ReadOnlyCollection(Of TreeNodeAdv) = nParent.Children
                         nParent = Nothing
@@ -1463,14 +1466,23 @@ Partial Public Class ucBaseDocFTVRTreeView
         If (BaseApp.Current.ThemeMan IsNot Nothing) Then
             If (e.Context.DrawSelection = DrawSelectionMode.Active Or e.Context.DrawSelection = DrawSelectionMode.Inactive) Then
                 If (e.Context.DrawSelection = DrawSelectionMode.Active) Then
-                    e.BackgroundBrush = New SolidBrush(BaseApp.Current.ThemeMan.ApplicationColor(EasyRender.ApplicationUIElement.Trees))
+                    e.BackgroundBrush = Me.proDrawSelectionBrush()
                     e.TextColor = Me.ForeColor
                 Else
-                    e.BackgroundBrush = New SolidBrush(BaseApp.Current.ThemeMan.ApplicationColor(EasyRender.ApplicationUIElement.Trees))
+                    e.BackgroundBrush = Me.proDrawSelectionBrush()
                 End If
             End If
         End If
     End Sub
+
+    Private Function proDrawSelectionBrush() As SolidBrush
+        Dim clrTheme As System.Drawing.Color = BaseApp.Current.ThemeMan.ApplicationColor(EasyRender.ApplicationUIElement.Trees)
+        If (Me.brDrawSelection Is Nothing OrElse Me.brDrawSelection.Color <> clrTheme) Then
+            If (Me.brDrawSelection IsNot Nothing) Then Me.brDrawSelection.Dispose()
+            Me.brDrawSelection = New SolidBrush(clrTheme)
+        End If
+        Return Me.brDrawSelection
+    End Function
 
     ''' <summary>
     ''' Pairs with the BeginUpdate in Expanding, so loading the children repaints once.
