@@ -217,6 +217,15 @@ Partial Public Class ucProcessoMarcatura
     ''' </summary>
     Private fntEmptyMessageFont As Font = New Font(SystemFonts.MessageBoxFont.FontFamily, 22.0F, FontStyle.Regular)
     Private boNeedCustomDraw As Boolean = False
+    Private sbrSelection As SolidBrush = Nothing
+    Private Function getSelectionBrush() As SolidBrush
+        Dim clrSelection As Color = BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.Primary)
+        If Me.sbrSelection Is Nothing OrElse Me.sbrSelection.Color <> clrSelection Then
+            If Me.sbrSelection IsNot Nothing Then Me.sbrSelection.Dispose()
+            Me.sbrSelection = New SolidBrush(clrSelection)
+        End If
+        Return Me.sbrSelection
+    End Function
     ''' <summary>Istanza protetta usata per memorizzare il riferimento alla collezione
     '''          di eventuali convertitori dei nodi.
     ''' </summary>
@@ -383,6 +392,7 @@ Partial Public Class ucProcessoMarcatura
                     Me.barStruttura.AddMenuLayout = "VRX.PRO.TREE.SCX"
                     Me.barStruttura.ToolMenuLayout = "VRX.PRO.TOOL.SCX"
                     ' Assunzione della responsabilità di gestioni dei comandi.
+                    RemoveHandler Me.barStruttura.ExecuteUICommand, AddressOf ucProcessoMarcatura_ExecuteUICommand
                     AddHandler Me.barStruttura.ExecuteUICommand, AddressOf ucProcessoMarcatura_ExecuteUICommand
                     ' La colonna della spunta resta modificabile.
                     Me.colCheck.EditEnabled = True
@@ -657,7 +667,12 @@ Partial Public Class ucProcessoMarcatura
                 Case WM_PAINT
                     ' The border is never requested from here; proCustomPaintBackgroundBorderEx
                     ' runs only if a derived class passes True.
-                    Me.proCustomPaint(Graphics.FromHwnd(Me.Handle), False)
+                    Dim grPaint As Graphics = Graphics.FromHwnd(Me.Handle)
+                    Try
+                        Me.proCustomPaint(grPaint, False)
+                    Finally
+                        grPaint.Dispose()
+                    End Try
             End Select
         End If
     End Sub
@@ -848,6 +863,7 @@ Partial Public Class ucProcessoMarcatura
                     End Using
                     ' Pens.Black is owned by the system and must not be disposed.
                     grOutput.DrawPath(Pens.Black, grpMessagePath)
+                    grpMessagePath.Dispose()
                     ' Disegno la struttura con il messaggio.
                     grOutput.DrawString(Me.EmptyMessage, Me.EmptyMessageFont, penBorder.Brush, Me.rectEmptyMessageRectangle, strMessageFormat)
                 End Using
@@ -895,10 +911,10 @@ Partial Public Class ucProcessoMarcatura
                 ' selection colours. Active selection also switches the text to this control's
                 ' ForeColor, while inactive selection changes only the background.
                 If e.Context.DrawSelection = Aga.Controls.Tree.DrawSelectionMode.Active Then
-                    e.BackgroundBrush = New SolidBrush(BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.Primary))
+                    e.BackgroundBrush = Me.getSelectionBrush()
                     e.TextColor = Me.ForeColor
                 Else
-                    e.BackgroundBrush = New SolidBrush(BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.Primary))
+                    e.BackgroundBrush = Me.getSelectionBrush()
                 End If
             End If
         End If
