@@ -17,6 +17,7 @@ Public Class clCartelloTileRenderer
     Private dicCache As Generic.Dictionary(Of Guid, Drawing.Image)
     Private dicCacheIndex As Generic.Dictionary(Of String, Integer)
     Private sNeedLoadingPictures As String = String.Empty
+    Private lstRequestedPictures As New Generic.List(Of Guid)
 #End Region
 #Region " Properties "
     ''' <summary>
@@ -134,7 +135,7 @@ Public Class clCartelloTileRenderer
             If lgrd IsNot Nothing AndAlso lgrd.View = Windows.Forms.View.Tile Then
                 ' Drawing goes to an off-screen buffer of the item's size, copied out by Render in
                 ' one step to avoid flicker.
-                Dim bgc As Drawing.BufferedGraphics = Drawing.BufferedGraphicsManager.Current.Allocate(g, itemBounds)
+                Using bgc As Drawing.BufferedGraphics = Drawing.BufferedGraphicsManager.Current.Allocate(g, itemBounds)
                 Dim bIsItemSelected As Boolean = e.Item.Selected And (Not lgrd.HideSelection Or lgrd.Focused)
                 g = bgc.Graphics
 
@@ -152,7 +153,7 @@ Public Class clCartelloTileRenderer
                 bDrawed = Me.proDrawTile(g, itemBounds, rowObject, lgrd, e.Item)
 
                 bgc.Render()
-                bgc.Dispose()
+                End Using
             End If
         Catch ex As Exception
             bDrawed = False
@@ -186,7 +187,8 @@ Public Class clCartelloTileRenderer
                 ' drawn until the idle load brings it in.
                 If iImage Is Nothing AndAlso row.IsGUIDF_fraBlobNull = False Then
                     Dim rBlob As cemfuDataSet.fraBLOBRow = row.fraBLOBRow
-                    If rBlob Is Nothing Then
+                    If rBlob Is Nothing AndAlso Not Me.lstRequestedPictures.Contains(row.GUIDF_fraBlob) Then
+                        Me.lstRequestedPictures.Add(row.GUIDF_fraBlob)
                         If String.IsNullOrEmpty(Me.NeedLoadingPictures) Then
                             Me.NeedLoadingPictures = row.GUIDF_fraBlob.ToString
                         Else
@@ -233,7 +235,7 @@ Public Class clCartelloTileRenderer
                     sF.Trimming = Drawing.StringTrimming.Word
                     sF.Alignment = Drawing.StringAlignment.Near
                     sF.LineAlignment = Drawing.StringAlignment.Near
-                    g.DrawString(sText, grd.Font, Drawing.Brushes.Black, rTextBound)
+                    g.DrawString(sText, grd.Font, Drawing.Brushes.Black, rTextBound, sF)
                 End Using
 
                 bDrawed = True
