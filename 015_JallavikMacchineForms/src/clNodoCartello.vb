@@ -551,7 +551,7 @@ Public Class clNodoCartello
         nRitorno.CI = nNodoOrigine.CI
         nRitorno.ImageIndex = nNodoOrigine.ImageIndex
         nRitorno.SelectedImageIndex = nNodoOrigine.SelectedImageIndex
-        nRitorno.StateImageIndex = nNodoOrigine.SelectedImageIndex
+        nRitorno.StateImageIndex = nNodoOrigine.StateImageIndex
         ' Tag and Value are assigned, not cloned, so a reference-type payload is shared
         ' between source and copy.
         nRitorno.Tag = nNodoOrigine.Tag
