@@ -297,16 +297,16 @@ Public Class clNodoPericolo
         Dim iLowOffset As Integer = 96
 
         ' Indexes 1 to 26 map to "a" to "z" (Chr 97 to 122). From 27 on, one "a" is prepended per
-        ' full 27 and the rest is offset by one more: 27 gives "aa", 28 gives "ab", 54 gives
-        ' "aaa".
-        Dim iMultiplo As Integer = iNumeroArabo \ 27
-        Dim iRestante As Integer = iNumeroArabo - (iMultiplo * 27)
+        ' full block of 26 before the last letter: 27 gives "aa", 28 gives "ab", 52 gives "az",
+        ' 53 gives "aaa".
+        Dim iMultiplo As Integer = (iNumeroArabo - 1) \ 26
+        Dim iRestante As Integer = iNumeroArabo - (iMultiplo * 26)
         '
         If iMultiplo > 0 Then
-            'Multipli di 27
+            'Multipli di 26
             '
 
-            sr = StrDup(iMultiplo, "a") & Chr(iRestante + iLowOffset + 1)
+            sr = StrDup(iMultiplo, "a") & Chr(iRestante + iLowOffset)
 
         Else
             sr = Chr(iRestante + iLowOffset)
