@@ -204,10 +204,14 @@ Public Class frmClone
 
     Private Sub txtCopie_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtCopie.TextChanged
         ' IsNumeric also accepts non-integers. CInt rounds them with banker's rounding ("2.5"
-        ' gives 2), and text beyond the Integer range throws OverflowException. Zero or negative
+        ' gives 2), and text beyond the Integer range counts as zero. Zero or negative
         ' counts disable OK.
         If IsNumeric(txtCopie.Text) Then
-            iCopie = CInt(txtCopie.Text)
+            Try
+                iCopie = CInt(txtCopie.Text)
+            Catch ex As OverflowException
+                iCopie = 0
+            End Try
         Else
             iCopie = 0
         End If
@@ -298,9 +302,8 @@ Public Class frmClone
         If Not My.Settings.UseThreadForCopy Then
             Me.priCopyEntryPoint()
         Else
-            ' Only the first start creates a worker thread. thrCopy is never set back to Nothing
-            ' in this class, so a later start with threading on launches no new copy.
-            If Me.thrCopy Is Nothing Then
+            ' A new worker thread is created unless the previous one is still running.
+            If Me.thrCopy Is Nothing OrElse Not Me.thrCopy.IsAlive Then
                 '...Devo ricominciare da capo
                 Me.thrCopy = New Thread(AddressOf priCopyEntryPoint)
                 ' A background thread does not keep the process alive when the application exits.
