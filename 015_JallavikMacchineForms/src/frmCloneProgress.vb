@@ -120,12 +120,15 @@ Public Class frmCloneProgress : Implements IAppWinStyle
       BaseApp.Current.EventMan.Generate(2503)
       Dim res As enMsgBoxResult = BaseApp.Current.EventMan.Display()
       ' Only flags the command; the form stays open until the command reports its state.
-      If res = enMsgBoxResult.Yes Then command.Canceled = True
+      If res = enMsgBoxResult.Yes AndAlso command IsNot Nothing Then command.Canceled = True
 
    End Sub
 
    Private Sub frmCloneProgress_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
 
+      If command Is Nothing Then Return
+      ' The Canceled and Finished states have already raised their event.
+      If command.OperationState = enCloneOperationState.Canceled OrElse command.OperationState = enCloneOperationState.Finished Then Return
       If command.Canceled Then RaiseEvent eCancelled() Else RaiseEvent eFinished()
 
    End Sub
@@ -137,7 +140,7 @@ Public Class frmCloneProgress : Implements IAppWinStyle
          BaseApp.Current.EventMan.Generate(2503)
 
          If BaseApp.Current.EventMan.Display() = enMsgBoxResult.Yes Then
-            command.Canceled = True
+            If command IsNot Nothing Then command.Canceled = True
             e.Cancel = False
          Else
             e.Cancel = True
