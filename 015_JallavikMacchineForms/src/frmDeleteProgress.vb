@@ -212,7 +212,7 @@ Public Class frmDeleteProgress
         System.Windows.Forms.Application.DoEvents()
 
         ' Cominciamo....
-        timStart.Enabled = True
+        timStart.Enabled = boInit
 
     End Sub
 
