@@ -569,7 +569,7 @@ Partial Public Class frmDocAS
                         Next
                     End If
                     ' progressivo
-                    If oElem.CI.StartsWith(sVRQLocale) Then
+                    If Not oElem.IsCINull() AndAlso oElem.CI.StartsWith(sVRQLocale) Then
                         ' attribuisco nuovo UID
                         oElem.CI = String.Concat(sVRQLocale, iNewCount.ToString("000"))
                     End If
