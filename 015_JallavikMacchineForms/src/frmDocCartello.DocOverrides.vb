@@ -446,6 +446,7 @@ Partial Public Class frmDocCartello
                 If Not fPrevSibling Is Nothing Then
                     If Not fPrevSibling.PrevNode Is Nothing Then
                         fPrevSibling = CType(fPrevSibling.PrevNode, clNodoCartello)
+                        iPos = enPosizione.Dopo
                     Else
                         ' With no previous sibling the anchor stays the selected node, and the
                         ' insertion switches to "Dopo", after it.
@@ -523,6 +524,7 @@ Partial Public Class frmDocCartello
                     tvStruttura.Nodes.Add(nNewNodo)
                     nNewNodo.InnerIndex = fI + iPrevInnerIndex
             End Select
+            boRet = True
         Next
 
         ' The new nodes get their rows and the last one is selected, so the code and title typed next are its own
