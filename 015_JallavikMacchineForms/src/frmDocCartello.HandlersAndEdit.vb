@@ -329,7 +329,9 @@ Partial Class frmDocCartello
         If Not Me.SelectedNode Is Nothing Then
             Me.SelectedNode.Stato = comStato.SelectedValue
             If Me.SelectedNode.Stato = "HID" Then
-                Me.SelectedNode.NodeFont = New Font(Me.tvStruttura.Font, FontStyle.Strikeout)
+                If Me.SelectedNode.NodeFont Is Nothing OrElse Not Me.SelectedNode.NodeFont.Strikeout Then
+                    Me.SelectedNode.NodeFont = New Font(Me.tvStruttura.Font, FontStyle.Strikeout)
+                End If
                 Me.SelectedNode.ForeColor = System.Drawing.SystemColors.GrayText
             Else
                 Me.SelectedNode.NodeFont = Me.tvStruttura.Font
@@ -436,7 +438,7 @@ Partial Class frmDocCartello
 
 #Region " File Sharing Credentials "
     Private Sub FS_CredentialsRequired(ByVal sender As Object, ByVal e As Framework.UI.CredentialsRequiredEventArgs)
-        Dim nFrmLogin As New Framework.UI.frmGenericCredentials
+        Using nFrmLogin As New Framework.UI.frmGenericCredentials
         nFrmLogin.UserName = e.UserName
         nFrmLogin.UserNameReadOnly = e.UserNameReadOnly
         nFrmLogin.Password = String.Empty
@@ -447,6 +449,7 @@ Partial Class frmDocCartello
         Else
             e.Cancel = True
         End If
+        End Using
     End Sub
 #End Region
 
