@@ -344,7 +344,13 @@ Partial Public Class frmDocCartello
                         SelectedCartello.GUIDF_fraBlob = rNew.GUID
                         SelectedBLOB = rNew
 
+                        diaOpen.FileName = String.Empty
                         oReturnValue = Me.priObjectUpload(rNew, SelectedCartello)
+                        If (oReturnValue AndAlso String.IsNullOrEmpty(diaOpen.FileName)) Then
+                            SelectedCartello.SetGUIDF_fraBlobNull()
+                            SelectedBLOB = Nothing
+                            rAUX.fraBLOB.RemovefraBLOBRow(rNew)
+                        End If
                     Else
 
                         ' Without file sharing the row is added only if priObjectEdit succeeds. On
@@ -465,6 +471,8 @@ Partial Public Class frmDocCartello
 
                     End If
 
+                    If imgPreview IsNot Nothing Then imgPreview.Dispose()
+                    If oNewPicture IsNot Nothing Then oNewPicture.Dispose()
                     oReturnValue = True
                 End If
 
@@ -517,9 +525,8 @@ Partial Public Class frmDocCartello
                 Dim tempPRFileName As String = TempFiles.AddFile(If(rowStatsFileType Is Nothing, ".CAR", rowStatsFileType.PropertyValue))
                 Dim sCanalePath As String = If(rowStatsFilePath Is Nothing, String.Empty, rowStatsFilePath.PropertyValue)
 
-                ' A resource that records a sharing URL can be downloaded only through a
-                ' file-sharing profile.
-                If (FSProfile Is Nothing AndAlso String.IsNullOrEmpty(sCanalePath) = False) Then
+                ' A resource can be downloaded only through a file-sharing profile.
+                If (FSProfile Is Nothing) Then
                     'Messaggio: "Non è possibile effettuare il download del canale non associato ad una risorsa non gestita in 'File Sharing'."
                     BaseApp.Current.EventMan.Generate(9966, sCanalePath)
                     boDownloadCheck = False
