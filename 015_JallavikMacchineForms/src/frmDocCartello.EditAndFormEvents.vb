@@ -85,6 +85,7 @@ Partial Public Class frmDocCartello
 
                     ' Fallback that stores the original image unprocessed. Exceptions raised here
                     ' are not caught in this method.
+                    If imaPreview IsNot Nothing Then imaPreview.Dispose()
                     imaPreview = priGetPreviewFromPicture(imaOggettoOriginal, False)
                     rowBLOB.Oggetto = BlobManager.ConvertToByte(imaOggettoOriginal, Imaging.ImageFormat.Jpeg)
                     rowBLOB.CI = BlobManager.LastCRC32
@@ -99,6 +100,10 @@ Partial Public Class frmDocCartello
                     OnSelectedBLOBChanged()
                     boCleanCanDo = True
 
+                Finally
+                    If imaPreview IsNot Nothing Then imaPreview.Dispose()
+                    If imaOggettoTrattato IsNot Nothing Then imaOggettoTrattato.Dispose()
+                    imaOggettoOriginal.Dispose()
                 End Try
 
             End If
@@ -311,8 +316,12 @@ Partial Public Class frmDocCartello
                     Loop
 
                     If nParentNew Is Nothing Then
-                        tvStruttura.Nodes.Add(nNodo)
+                        If nNodo.Parent IsNot Nothing OrElse nNodo.TreeView Is Nothing Then
+                            nNodo.Remove()
+                            tvStruttura.Nodes.Add(nNodo)
+                        End If
                     ElseIf nParentNew IsNot nNodo.Parent Then
+                        nNodo.Remove()
                         nParentNew.Nodes.Add(nNodo)
                     End If
 
@@ -503,6 +512,7 @@ Partial Public Class frmDocCartello
                     Dim sNote As String = If(SelectedBLOB.IsNoteNull, String.Empty, SelectedBLOB.Note.Trim)
                     Dim bFlagLinkStato As Boolean = sNote.Contains("FS.URL")
 
+                    priClearPictures()
                     picOggetto.Image = If(SelectedBLOB.IsOggettoNull, Nothing, BlobManager.ConvertToImage(SelectedBLOB.Oggetto))
                     picAnteprima.Image = If(SelectedBLOB.IsAnteprimaNull, Nothing, BlobManager.ConvertToImage(SelectedBLOB.Anteprima))
 
@@ -538,8 +548,7 @@ Partial Public Class frmDocCartello
                     ' A plain sign with no image still shows the empty panel, so an image can be
                     ' loaded. Locked nodes and chapters hide it.
                     If Not SelectedNode.IsLocked AndAlso Not SelectedNode.IsCapitolo Then
-                        picOggetto.Image = Nothing
-                        picAnteprima.Image = Nothing
+                        priClearPictures()
 
                         panOggetto.Visible = True
                         buPictureSave.Enabled = False
@@ -555,6 +564,14 @@ Partial Public Class frmDocCartello
             buPictureSave.Enabled = False
         End If
 
+    End Sub
+    Private Sub priClearPictures()
+        Dim imaOld As Image = picOggetto.Image
+        picOggetto.Image = Nothing
+        If imaOld IsNot Nothing Then imaOld.Dispose()
+        imaOld = picAnteprima.Image
+        picAnteprima.Image = Nothing
+        If imaOld IsNot Nothing Then imaOld.Dispose()
     End Sub
     Private Sub frmDocCartello_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
