@@ -31,7 +31,7 @@ Partial Public Class frmDocCartello
             ' Se il file si trova all'interno di un DB, allora
             ' viene aggiunto al DS di cache in tempi successivi.
             cfileUploadOutcome = New FileUploadOutcome(rowBLOB.GUID, localFile)
-            rowNodoCartello = rowElemento.Row
+            If rowElemento IsNot Nothing Then rowNodoCartello = rowElemento.Row
             ' The element stays locked while the upload is pending. The completion handler
             ' releases it first, on success and on failure alike.
             If rowElemento IsNot Nothing Then rowElemento.IsLocked = True
@@ -102,6 +102,8 @@ Partial Public Class frmDocCartello
                                   If Not tempImage Is Nothing Then
                                       rowBLOB.Anteprima = Me.BlobManager.ConvertToByte(anteprima, Imaging.ImageFormat.Jpeg)
                                   End If
+                                  If anteprima IsNot Nothing Then anteprima.Dispose()
+                                  If tempImage IsNot Nothing Then tempImage.Dispose()
 
                               Else
 
@@ -110,7 +112,7 @@ Partial Public Class frmDocCartello
                                   ' Clearing the node's GUIDF_fraBlob afterwards keeps the node
                                   ' from pointing at the deleted attachment row.
                                   rowBLOB = Nothing
-                                  rowNodoCartello.SetGUIDF_fraBlobNull()
+                                  If rowNodoCartello IsNot Nothing Then rowNodoCartello.SetGUIDF_fraBlobNull()
                                   BaseApp.Current.EventMan.Display()
 
                               End If
@@ -171,6 +173,7 @@ Partial Public Class frmDocCartello
 
             End If
 
+            If Me.SelectedBLOB IsNot Nothing AndAlso Me.SelectedBLOB.GUID = e.GUID Then currentBLOB = Me.SelectedBLOB
             If currentBLOB Is Me.SelectedBLOB Then Me.OnSelectedBLOBChanged()
 
         Catch ex As Exception
