@@ -607,7 +607,7 @@ Partial Class frmDocDC
             If Not Me.ConsumerDataSource Is Nothing AndAlso TypeOf Me.ConsumerDataSource Is Datasets.cemfuDataSet Then
                 Dim dsDatiMacchina As Datasets.cemfuDataSet = CType(Me.ConsumerDataSource, Datasets.cemfuDataSet)
                 Dim rowDC As Datasets.cemfuDataSet.docFTDCRow = dsDatiMacchina.docFTDC.FindByGUID(Me.Parameters.ObjectGUID)
-                Dim rowDatiMacchina As Datasets.cemfuDataSet.ReportHeaderViewerRow = dsDatiMacchina.ReportHeaderViewer.FindByDocGUID(rowDC.GUID)
+                Dim rowDatiMacchina As Datasets.cemfuDataSet.ReportHeaderViewerRow = If(rowDC Is Nothing, Nothing, dsDatiMacchina.ReportHeaderViewer.FindByDocGUID(rowDC.GUID))
 
                 'copia il contenuto == la macchina collegata al DC è stata cambiata
                 If Not rowDC Is Nothing AndAlso Not rowDatiMacchina Is Nothing Then
@@ -991,6 +991,7 @@ Partial Class frmDocDC
                     End If
                 End If
             End With
+            frm.Dispose()
         End If
     End Sub
 
