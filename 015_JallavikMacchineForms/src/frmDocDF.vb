@@ -192,7 +192,7 @@ Partial Public Class frmDocDF
                 Dim cemdsTarget As cemfuDataSet = CType(ConsumerDataSource, cemfuDataSet)
 
                 Dim rowDF As docFTDFRow = cemdsTarget.docFTDF.FindByGUID(Parameters.ObjectGUID)
-                Dim rowHV As ReportHeaderViewerRow = cemdsTarget.ReportHeaderViewer.FindByDocGUID(rowDF.GUID)
+                Dim rowHV As ReportHeaderViewerRow = cemdsTarget.ReportHeaderViewer.FindByDocGUID(Parameters.ObjectGUID)
 
                 If rowDF IsNot Nothing AndAlso rowHV IsNot Nothing Then
                     'Carico la macchina sul documento
@@ -452,7 +452,7 @@ Partial Public Class frmDocDF
             ' Under the "98/37/CE" directive, buNormeT falls through to the norme picker too. In
             ' that case both buttons edit NormeNDS.
             If sender Is Me.buNormeT And Me.GUIDDirettiva <> BaseApp.Current.GlobalGUID("98/37/CE") Then
-                Dim dlgTT As New frmToolRequisiti()
+                Using dlgTT As New frmToolRequisiti()
 
                 ' As for the norms below: pending edits are committed, so the choice set on the row is a change to save.
                 bsOggetto.EndEdit()
@@ -472,8 +472,9 @@ Partial Public Class frmDocDF
                         rowDF.NormeTDS = sDS
                     End If
                 End If
+                End Using
             Else
-                Dim dlgTN As New frmToolNorme()
+                Using dlgTN As New frmToolNorme()
 
                 'ISSUE0002389 - Attivo sul caso sopra ma non sa come mai presenta lo stesso problema
                 bsOggetto.EndEdit()
@@ -494,6 +495,7 @@ Partial Public Class frmDocDF
                         rowDF.NormeNDS = sDS
                     End If
                 End If
+                End Using
             End If
         End If
     End Sub
@@ -821,9 +823,9 @@ Partial Public Class frmDocDF
 
                     cAutMin = clUtente.LibreriaAutorizzazioni(CEMUtente.enAutorizzazioni.UdATitolaritaCI)
 
-                    If clUtente.CurrentUser.Ruolo = enRuoliUtente.Admin Then
+                    If cAutMin IsNot Nothing AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.Admin Then
                         cAutMin.ValorePerGUID(Me.GUIDP_Azienda) = enValoreAutorizzazione.AllowAll
-                    Else
+                    ElseIf cAutMin IsNot Nothing Then
                         cAutMin.ValorePerGUID(Me.GUIDP_Progetto) = enValoreAutorizzazione.AllowAll
                     End If
                 Else
