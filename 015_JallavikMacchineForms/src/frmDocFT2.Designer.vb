@@ -31,7 +31,7 @@ Partial Class frmDocFT2
         '
         'hlpProv
         '
-        Me.hlpProv.HelpNamespace = "C:\Users\devuser\AppData\Local\Microsoft\VisualStudio\14.0\ProjectAssemblies\vdw21r9b01\Resources\Help\Help.chm"
+        Me.hlpProv.HelpNamespace = System.IO.Path.Combine(System.Windows.Forms.Application.StartupPath, "Resources\Help\Help.chm")
         '
         'panMain
         '
