@@ -337,7 +337,7 @@ Public Class frmDocFT2
     Public ReadOnly Property CanCopy() As Boolean Implements ISupportsEdit.CanCopy
 
         Get
-            Return Me.tvStruttura.Focus _
+            Return Me.tvStruttura.Focused _
                     AndAlso Not Me.tvStruttura.SelectedNode Is Nothing _
                     AndAlso Not Me.SelectedDocument Is Nothing _
                     AndAlso Not Me.SelectedExternalDocument Is Nothing
@@ -348,7 +348,7 @@ Public Class frmDocFT2
     Public ReadOnly Property CanCut() As Boolean Implements ISupportsEdit.CanCut
 
         Get
-            Return Me.tvStruttura.Focus _
+            Return Me.tvStruttura.Focused _
                     AndAlso Not Me.tvStruttura.SelectedNode Is Nothing _
                     AndAlso Not Me.SelectedDocument Is Nothing _
                     AndAlso Me.EnableControls _
@@ -362,7 +362,7 @@ Public Class frmDocFT2
         Get
             ' For a non-system document the node itself is deleted. A system document can only
             ' lose its attached resource, so a resource must be selected.
-            Return Me.tvStruttura.Focus _
+            Return Me.tvStruttura.Focused _
                     AndAlso Not Me.tvStruttura.SelectedNode Is Nothing _
                     AndAlso Not Me.SelectedDocument Is Nothing _
                     AndAlso Me.EnableControls _
@@ -1430,7 +1430,6 @@ Public Class frmDocFT2
             If Not nSelected Is Nothing Then
                 If Not nSelected.PrevNode Is Nothing Then
                     nSelected = DirectCast(nSelected.PrevNode, clNodoFT)
-                Else
                     iPosition = enGenericTreeStructureEditCommandTypes.After
                 End If
                 If Not nSelected.Parent Is Nothing Then
@@ -2385,6 +2384,7 @@ Public Class frmDocFT2
                         If Not Me.FSProfile Is Nothing Then
                             ' The upload runs in the background; the blob row is filled or
                             ' deleted when it completes.
+                            Me.SelectedExternalDocument = rowExtDoc
                             Me.priUploadObjectToFileSharing(sTipo, sFileName)
                         Else
                             ' slot documentale classico
@@ -2667,18 +2667,18 @@ Public Class frmDocFT2
                     Dim sFileName As String = String.Empty
 
                     If Me.priChooseObjectFromFile("PIC", sFileName, False) = System.Windows.Forms.DialogResult.OK Then
-                        Dim ima As Image = Image.FromFile(sFileName)
+                        Using ima As Image = Image.FromFile(sFileName)
                         If Not ima Is Nothing Then
                             Try
                                 Me.Blob.ReplaceAlphaChannelWithColour(ima)
                                 imaPrev = priGetObjectPreview(ima)
                             Catch ex As Exception
-                                rowBlob.Oggetto = Me.Blob.ConvertToByte(ima)
                                 If imaPrev Is Nothing Then
                                     imaPrev = priGetObjectPreview(ima)
                                 End If
                             End Try
                         End If
+                        End Using
                     End If
                 Else
                     Dim sTipo As String = If(rowBlob.IsTipoNull, String.Empty, rowBlob.Tipo)
@@ -3277,6 +3277,7 @@ Public Class frmDocFT2
                             End If
 
                         Catch ex As Exception
+                            BaseApp.Current.GlobalLogger.Append(ex)
                         Finally
                             frmLoadingWaitWin.CloseForm()
                         End Try
@@ -3406,7 +3407,7 @@ Public Class frmDocFT2
             rowBlob.Note = priGetFileInfoXML(sFileName)
             Select Case sTipo
                 Case "PIC", "CAR"
-                    Dim iObj As Image = Image.FromFile(sFileName)
+                    Using iObj As Image = Image.FromFile(sFileName)
                     If Not iObj Is Nothing Then
                         Try
                             ' Pictures are stored as JPEG, which has no alpha channel, so
@@ -3426,6 +3427,7 @@ Public Class frmDocFT2
                             End If
                         End Try
                     End If
+                    End Using
                 Case "RTF", "TXT"
                     ' Text files go into DS, with the CRC32 in hexadecimal as code and no
                     ' binary content.
@@ -3663,10 +3665,11 @@ Public Class frmDocFT2
                                         rowBlob.CI = Me.Blob.CRC32.GetCRC32(sFileName, False).ToString("X")
                                         Select Case sTipo
                                             Case "PIC", "CAR"
-                                                Dim iObj As Image = Image.FromFile(sFileName)
+                                                Using iObj As Image = Image.FromFile(sFileName)
                                                 If Not iObj Is Nothing Then
                                                     imaPrev = priGetObjectPreview(iObj)
                                                 End If
+                                                End Using
                                             Case Else
                                                 imaPrev = priGetObjectPreview(sFileName, sTipo, True)
                                         End Select
@@ -3804,7 +3807,7 @@ Public Class frmDocFT2
             Dim rowsFT As EnumerableRowCollection(Of cemfuDataSet.FascicoloTecnicoRow) = _
                 From rowFT As cemfuDataSet.FascicoloTecnicoRow _
                 In ds.FascicoloTecnico _
-                Where If(rowFT.IsGUIDP_MacchinaNull, _
+                Where rowFT.RowState <> DataRowState.Deleted AndAlso If(rowFT.IsGUIDP_MacchinaNull, _
                          False, _
                          rowFT.GUIDP_Macchina = Me.Parameters.ObjectGUID) _
                         AndAlso Not If(rowFT.IsStatoNull, String.Empty, rowFT.Stato) = "HID" _
@@ -4058,7 +4061,7 @@ Public Class frmDocFT2
     End Sub
 
     Private Sub FSProfile_CredentialsRequired(ByVal sender As Object, ByVal e As CredentialsRequiredEventArgs)
-        Dim frmCred As frmGenericCredentials = New frmGenericCredentials()
+        Using frmCred As frmGenericCredentials = New frmGenericCredentials()
         frmCred.UserName = e.UserName
         frmCred.UserNameReadOnly = e.UserNameReadOnly
         ' The password field starts empty every time, and a read-only user name is never
@@ -4073,6 +4076,7 @@ Public Class frmDocFT2
         Else
             e.Cancel = True
         End If
+        End Using
 
     End Sub
 
