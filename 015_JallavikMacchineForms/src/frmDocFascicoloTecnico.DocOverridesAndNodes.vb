@@ -412,11 +412,6 @@ Partial Public Class frmDocFascicoloTecnico
             Case frmToolAggiungi.eOKClickedEventArgs.enPosizione.Prima
                 rPrev = TryCast(tvStruttura.SelectedNode, clNodoFT)
                 If Not rPrev Is Nothing Then
-                    If Not rPrev.PrevNode Is Nothing Then
-                        rPrev = CType(rPrev.PrevNode, clNodoFT)
-                    Else
-                        iPos = frmToolAggiungi.eOKClickedEventArgs.enPosizione.Dopo
-                    End If
                     If Not rPrev.Parent Is Nothing Then rParent = rPrev.Parent
                 End If
             Case Else
@@ -464,6 +459,7 @@ Partial Public Class frmDocFascicoloTecnico
             rNew.Text = rNew.Text
             rNew.ImageIndex = iIco
             rNew.SelectedImageIndex = rNew.ImageIndex
+            boRet = True
         Next
         Me.IsTreeModi = True
         Return boRet
