@@ -482,6 +482,9 @@ Partial Public Class frmDocFascicoloTecnico
                             Me.rowBLOB.SetDSNull()
                             Me.priPreviewEdit(imaOggetto)
                         End Try
+                        If Me.picOggetto.Image IsNot imaOggetto AndAlso Me.picAnteprima.Image IsNot imaOggetto Then
+                            imaOggetto.Dispose()
+                        End If
                     End If
 
                 Case "RTF", "TXT"
@@ -506,11 +509,12 @@ Partial Public Class frmDocFascicoloTecnico
                     If boLinkFile = False Then
                         '-- salvo l'oggetto di riferimento
                         Me.rowBLOB.Oggetto = Me.cBlob.ConvertToByte(sFileName, False)
+                        Me.rowBLOB.CI = Me.cBlob.LastCRC32
                     Else
                         '-- salvo il link alfile di riferimento
                         Me.rowBLOB.SetOggettoNull()
+                        Me.rowBLOB.CI = Me.cBlob.CRC32.GetCRC32(sFileName, False).ToString("X")
                     End If
-                    Me.rowBLOB.CI = Me.cBlob.LastCRC32
                     Me.rowBLOB.SetDSNull()
                     '--
                     Try
@@ -519,6 +523,7 @@ Partial Public Class frmDocFascicoloTecnico
                         If icoOBJ IsNot Nothing Then
                             '-- creo le anteprime
                             Me.priPreviewEdit(icoOBJ)
+                            icoOBJ.Dispose()
                         Else
                             Me.priPreviewEdit(False)
                         End If
@@ -622,15 +627,22 @@ Partial Public Class frmDocFascicoloTecnico
             ' lands at (0, 16).
             Dim bitBITMAP As New Bitmap(32, 32, PixelFormat.Format32bppArgb)
             Dim g As Graphics = Graphics.FromImage(bitBITMAP)
-            g.Clear(Color.White)
-            g.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
-            Dim rectXR As Rectangle = New Rectangle(0, 0, 32, 32)
-            Dim sourRes As New Icon(icoSource, rectXR.Size)
-            g.DrawIconUnstretched(icoSource, rectXR)
-            '-- campo immagine non modificato
-            Me.priPreviewEdit(bitBITMAP, 32)
-            '--
-            g.Dispose()
+            Try
+                g.Clear(Color.White)
+                g.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
+                Dim rectXR As Rectangle = New Rectangle(0, 0, 32, 32)
+                Dim sourRes As New Icon(icoSource, rectXR.Size)
+                sourRes.Dispose()
+                g.DrawIconUnstretched(icoSource, rectXR)
+                '-- campo immagine non modificato
+                Me.priPreviewEdit(bitBITMAP, 32)
+                '--
+            Finally
+                g.Dispose()
+                If Me.picAnteprima.Image IsNot bitBITMAP Then
+                    bitBITMAP.Dispose()
+                End If
+            End Try
 
         End If
 
