@@ -520,7 +520,9 @@ Partial Public Class frmDocFascicoloTecnico
     Private Sub buSaveResource_Click(ByVal sender As Object, ByVal e As EventArgs) Handles buSaveResource.Click
         '-------------------------------------------------------------------------------------------------------
         'Salva il contenuto della risorsa su file esterno
-        ResourceSave()
+        If Not ResourceSave() Then
+            BaseApp.Current.EventMan.Display()
+        End If
     End Sub
 
     Private Sub buDownload_Click(ByVal sender As Object, ByVal e As EventArgs) Handles buDownload.Click
@@ -634,17 +636,18 @@ Partial Public Class frmDocFascicoloTecnico
 
     Private Sub FS_CredentialsRequired(ByVal sender As Object, ByVal e As CredentialsRequiredEventArgs)
         '-------------------------------------------------------------------------------------------------------
-        Dim auth As New frmGenericCredentials
-        auth.UserName = e.UserName
-        auth.UserNameReadOnly = e.UserNameReadOnly
-        auth.Password = String.Empty
-        If auth.ShowDialog(Me) = DialogResult.OK Then
-            If Not e.UserNameReadOnly Then e.UserName = auth.UserName
-            e.Password = auth.Password
-            e.Cancel = False
-        Else
-            e.Cancel = True
-        End If
+        Using auth As New frmGenericCredentials
+            auth.UserName = e.UserName
+            auth.UserNameReadOnly = e.UserNameReadOnly
+            auth.Password = String.Empty
+            If auth.ShowDialog(Me) = DialogResult.OK Then
+                If Not e.UserNameReadOnly Then e.UserName = auth.UserName
+                e.Password = auth.Password
+                e.Cancel = False
+            Else
+                e.Cancel = True
+            End If
+        End Using
     End Sub
 
     Private Sub barTitolo_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles barTitolo.Resize
