@@ -46,8 +46,8 @@ Partial Class frmDocLM
         '
         'hlpProv
         '
-        Me.hlpProv.HelpNamespace = "C:\Users\devuser\AppData\Local\Microsoft\VisualStudio\14.0\ProjectAssemblies\r1woy" & _
-    "fb501\Resources\Help\Help.chm"
+        Me.hlpProv.HelpNamespace = System.IO.Path.Combine(System.Windows.Forms.Application.StartupPath, _
+    "Resources\Help\Help.chm")
         '
         'panMain
         '
