@@ -89,11 +89,11 @@ Partial Public Class frmDocLM
 
                     cAutMin = clUtente.LibreriaAutorizzazioni(12354)
 
-                    If clUtente.CurrentUser.Ruolo = enRuoliUtente.Amministratori Then
+                    If cAutMin IsNot Nothing AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.Amministratori Then
                         ' Administrators get the extended value on the company GUID, DBOwner on
                         ' the project GUID; the setter and AbilitaControlli accept either one.
                         cAutMin.ValorePerGUID(Me.GUIDP_Azienda) = enValoreAutorizzazione.Estesa
-                    Else
+                    ElseIf cAutMin IsNot Nothing Then
                         cAutMin.ValorePerGUID(Me.GUIDP_Progetto) = enValoreAutorizzazione.Estesa
                     End If
 
