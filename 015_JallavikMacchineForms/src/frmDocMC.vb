@@ -860,7 +860,7 @@ Partial Public Class frmDocMC
             Dim guidItem As Guid = grdDati.SelectedGUID
             Dim rowTarga As cemfuDataSet.docFTMCDatoRow = CType(ConsumerDataSource, cemfuDataSet).docFTMCDato.FindByGUID(guidItem)
             If rowTarga IsNot Nothing Then
-                Dim actDlg As New frmToolMCDato(LocalizzazioneDocumento)
+                Using actDlg As New frmToolMCDato(LocalizzazioneDocumento)
                 actDlg.Dato = If(rowTarga.IsDatoNull, String.Empty, rowTarga.Dato)
                 actDlg.Valore = If(rowTarga.IsValoreNull, String.Empty, rowTarga.Valore)
                 If actDlg.ShowDialog = DialogResult.OK Then
@@ -875,6 +875,7 @@ Partial Public Class frmDocMC
                         rowTarga.Valore = actDlg.Valore
                     End If
                 End If
+                End Using
             End If
             bsTarga.ResetBindings(False)
         End If
@@ -886,7 +887,7 @@ Partial Public Class frmDocMC
     ''' saved.
     ''' </summary>
     Public Sub ShowPropertiesNewItem()
-        Dim frm As New frmToolMCDato(LocalizzazioneDocumento)
+        Using frm As New frmToolMCDato(LocalizzazioneDocumento)
         frm.Dato = String.Empty
         frm.Valore = String.Empty
         If frm.ShowDialog = DialogResult.OK Then
@@ -902,6 +903,7 @@ Partial Public Class frmDocMC
             oConsumerData.docFTMCDato.AdddocFTMCDatoRow(rowTarga)
             bsTarga.ResetBindings(False)
         End If
+        End Using
     End Sub
 
     Public Sub Undo() Implements ISupportsEdit.Undo
