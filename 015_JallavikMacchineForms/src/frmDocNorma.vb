@@ -460,9 +460,9 @@ Partial Public Class frmDocNorma
                     nNewNode.InnerIndexCopy = i + iInnerIndexCopy
                 Case frmToolAggiungi.eOKClickedEventArgs.enPosizione.Prima
                     If nPadre Is Nothing Then
-                        Me.tvStruttura.Nodes.Insert(nRiferimento.Index, nNewNode)
+                        Me.tvStruttura.Nodes.Insert(nRiferimento.Index + i, nNewNode)
                     Else
-                        nPadre.Nodes.Insert(nRiferimento.Index, nNewNode)
+                        nPadre.Nodes.Insert(nRiferimento.Index + i, nNewNode)
                     End If
                     nNewNode.InnerIndex = iInnerIndex
                     nNewNode.InnerIndexCopy = i + iInnerIndexCopy
