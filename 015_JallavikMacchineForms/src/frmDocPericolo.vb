@@ -517,6 +517,7 @@ Partial Public Class frmDocPericolo : Inherits Jallavik.Macchine.Core.WinManager
         Dim nSelected As clNodoPericolo = Nothing
         Dim iIndex As Integer = 0
         Dim iIndexCopy As Integer = 0
+        Dim iIndexPrima As Integer = 0
 
         ' Without a selected node, every position falls back to appending at the top level.
         If iPos <> frmToolAggiungi.eOKClickedEventArgs.enPosizione.InFondo AndAlso tvStruttura.SelectedNode Is Nothing Then
@@ -544,13 +545,12 @@ Partial Public Class frmDocPericolo : Inherits Jallavik.Macchine.Core.WinManager
             Case frmToolAggiungi.eOKClickedEventArgs.enPosizione.Prima
                 nSelected = TryCast(tvStruttura.SelectedNode, clNodoPericolo)
                 If nSelected IsNot Nothing Then
-                    ' With a previous sibling, that sibling becomes the reference for the
-                    ' insert index and numbering. Without one, the position becomes Dopo and
-                    ' the new nodes go right after the selected node.
+                    ' The new nodes go in at the selected node's index, just before it.
+                    ' With a previous sibling, that sibling becomes the reference for
+                    ' numbering. Without one, the selected node is the reference.
+                    iIndexPrima = nSelected.Index
                     If nSelected.PrevNode IsNot Nothing Then
                         nSelected = CType(nSelected.PrevNode, clNodoPericolo)
-                    Else
-                        iPos = frmToolAggiungi.eOKClickedEventArgs.enPosizione.Dopo
                     End If
                     If nSelected.Parent IsNot Nothing Then
                         nParent = nSelected.Parent
@@ -621,9 +621,9 @@ Partial Public Class frmDocPericolo : Inherits Jallavik.Macchine.Core.WinManager
                 Case frmToolAggiungi.eOKClickedEventArgs.enPosizione.Prima
                     ' Prima
                     If nParent Is Nothing Then
-                        tvStruttura.Nodes.Insert(nSelected.Index, nNew)
+                        tvStruttura.Nodes.Insert(iIndexPrima + iAdd - 1, nNew)
                     Else
-                        nParent.Nodes.Insert(nSelected.Index, nNew)
+                        nParent.Nodes.Insert(iIndexPrima + iAdd - 1, nNew)
                     End If
                     nNew.InnerIndex = iIndex
                     nNew.InnerIndexCopy = (iAdd + iIndexCopy)
