@@ -201,6 +201,7 @@ Imports System.Text
           ' matched by the WHERE clause, not only the rows whose values actually changed.
           Dim intRowCount As Integer = cmdUpdate.ExecuteNonQuery
           BaseApp.Current.EventMan.Generate(9711, CStr(intRowCount))
+          boSuccess = True
         End Using
       End Using
     Catch ex As Exception
