@@ -547,8 +547,8 @@ Imports Jallavik.Macchine.Forms.UI.Trees
             Dim guidScheda As Guid
             Dim guidNewCampo As Guid
             Dim aResultRow() As cemfuDataSet.docFTVRSchedaARCampoRow ' recupero gli eventuali campi
-            ' Ordine starts at 1, and a new field goes after the existing ones. With three fields
-            ' on the sheet it gets Ordine 4 and the title "Campo 4".
+            ' Ordine starts at 1, and a new field goes after the existing ones. With fields at
+            ' Ordine 1, 2 and 4 it gets Ordine 5 and the title "Campo 5".
             Dim iIndex As Integer = 1
 
             ' aggiungo il campo solo se c'è una scheda selezionata
@@ -563,7 +563,11 @@ Imports Jallavik.Macchine.Forms.UI.Trees
                 ' recupero gli eventuali campi
                 aResultRow = DirectCast(dDataSet.docFTVRSchedaARCampo.Select(String.Format(" GUIDP_AR = '{0}' ", guidScheda.ToString)), cemfuDataSet.docFTVRSchedaARCampoRow())
                 ' determino il nuovo ordine
-                If Not (aResultRow Is Nothing OrElse aResultRow.Length = 0) Then iIndex = aResultRow.Length + 1
+                If Not (aResultRow Is Nothing OrElse aResultRow.Length = 0) Then
+                    For Each dRowExisting As cemfuDataSet.docFTVRSchedaARCampoRow In aResultRow
+                        If Not dRowExisting.IsOrdineNull AndAlso dRowExisting.Ordine >= iIndex Then iIndex = dRowExisting.Ordine + 1
+                    Next
+                End If
 
                 ' richiedo il nuovo campo 
                 dRowCampo = dDataSet.docFTVRSchedaARCampo.NewdocFTVRSchedaARCampoRow
@@ -697,7 +701,7 @@ Imports Jallavik.Macchine.Forms.UI.Trees
                     Dim rowsCampoPic() As cemfuDataSet.docFTVRSchedaARCampoRow
 
                     ' calcolo il numero delle colonne
-                    sFilter &= " AND Tipo = 'EDI' "
+                    sFilter &= " AND (Tipo = 'EDI' OR Tipo IS NULL) "
                     rowsCampoPic = DirectCast(dDataSet.docFTVRSchedaARCampo.Select(sFilter), cemfuDataSet.docFTVRSchedaARCampoRow())
                     ' aggiungo il numero anche se questi non compaiono nella vista
                     If Not (rowsCampoPic Is Nothing OrElse rowsCampoPic.Length = 0) Then iMax += rowsCampoPic.Length
