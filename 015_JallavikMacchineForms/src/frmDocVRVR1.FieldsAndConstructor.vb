@@ -175,6 +175,7 @@ Partial Public Class frmDocVRVR1
             ' Closing the dialog in any way other than OK cancels the credential request.
             e.Cancel = True
         End If
+        frmCreds.Dispose()
     End Sub
 #End Region
 
