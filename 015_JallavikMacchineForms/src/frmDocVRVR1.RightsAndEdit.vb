@@ -167,7 +167,8 @@ Partial Public Class frmDocVRVR1
             If (CurrentUser.Ruolo = enRuoliUtente.Progettista) Or (CurrentUser.Ruolo = enRuoliUtente.Manager) Then
                proLoadRelazioni()
                cAutMin = CurrentUser.LibreriaAutorizzazioni(12354)
-               If CurrentUser.Ruolo = enRuoliUtente.Manager Then
+               If cAutMin Is Nothing Then
+               ElseIf CurrentUser.Ruolo = enRuoliUtente.Manager Then
                   cAutMin.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Massima
                Else
                   cAutMin.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Massima
@@ -299,7 +300,7 @@ Partial Public Class frmDocVRVR1
             Return False
          End If
 
-         If (Me.tvStruttura.Focused) AndAlso Not (Me.tvStruttura.SelectedNode Is Nothing) Then
+         If (Me.tvStruttura.tvStruttura.Focused) AndAlso Not (Me.tvStruttura.SelectedNode Is Nothing) Then
             Return True
          End If
 
@@ -403,10 +404,10 @@ Partial Public Class frmDocVRVR1
                            Dim fraRow As cemfuDataSet.fraBLOBRow = norRow.fraBLOBRow
 
                            If Not fraRow Is Nothing Then
-                              rowsClip.fraBLOB.ImportRow(fraRow)
+                              priImportOnce(rowsClip.fraBLOB, fraRow)
                            End If
 
-                           rowsClip.norCartello.ImportRow(norRow)
+                           priImportOnce(rowsClip.norCartello, norRow)
                         End If
 
                         rowsClip.relARCampoCartello.ImportRow(rel)
@@ -428,7 +429,7 @@ Partial Public Class frmDocVRVR1
                         Dim norRow As cemfuDataSet.norPericoloRow = rel.norPericoloRow
 
                         If Not (norRow Is Nothing) Then
-                           rowsClip.norPericolo.ImportRow(norRow)
+                           priImportOnce(rowsClip.norPericolo, norRow)
                         End If
 
                         rowsClip.relARCampoPericolo.ImportRow(rel)
@@ -463,6 +464,18 @@ Partial Public Class frmDocVRVR1
          BaseApp.Current.GlobalLogger.Append(ex)
       End Try
 
+   End Sub
+
+   Private Shared Sub priImportOnce(ByVal table As DataTable, ByVal row As DataRow)
+      Dim keys As DataColumn() = table.PrimaryKey
+      If keys.Length > 0 Then
+         Dim values(keys.Length - 1) As Object
+         For i As Integer = 0 To keys.Length - 1
+            values(i) = row(keys(i).ColumnName)
+         Next
+         If table.Rows.Contains(values) Then Return
+      End If
+      table.ImportRow(row)
    End Sub
 
    ''' <summary>
