@@ -745,9 +745,9 @@ Public Class frmNavajoBrowser
             If (tbrPrevious IsNot Nothing) Then tbrPrevious.Enabled = cServer.Chronology.CanGoBack
             If (tbrNext IsNot Nothing) Then tbrNext.Enabled = cServer.Chronology.CanGoNext
 
-            ' Each menu item copies the state just given to the toolbar button.
-            If (mnuViewPrevious IsNot Nothing) Then mnuViewPrevious.Enabled = tbrPrevious.Enabled
-            If (mnuViewNext IsNot Nothing) Then mnuViewNext.Enabled = tbrNext.Enabled
+            ' Each menu item takes the same chronology state as the toolbar button.
+            If (mnuViewPrevious IsNot Nothing) Then mnuViewPrevious.Enabled = cServer.Chronology.CanGoBack
+            If (mnuViewNext IsNot Nothing) Then mnuViewNext.Enabled = cServer.Chronology.CanGoNext
 
             ' Clear the flag before draining the queue, because proConsumePendingEvents does
             ' nothing while a navigation is pending.
