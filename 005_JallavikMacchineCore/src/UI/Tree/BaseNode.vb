@@ -89,15 +89,17 @@ Namespace UI.Tree
             End Sub
 
             ''' <summary>
-            ''' Replacing runs as a removal followed by an insert, so the model gets two events
-            ''' rather than a change event.
+            ''' Replacing runs as removals followed by an insert, so the model gets an event for
+            ''' each rather than a change event. A child of this owner is moved to the slot.
             ''' </summary>
             Protected Overrides Sub SetItem(ByVal index As Integer, ByVal item As BaseNode)
                 If item Is Nothing Then
                     Throw New ArgumentNullException("item")
                 End If
+                Dim iOld As Integer = If(item._parent Is _owner, item._index, -1)
                 RemoveAt(index)
-                InsertItem(index, item)
+                If item._parent Is _owner Then RemoveAt(item._index)
+                InsertItem(If(iOld >= 0 AndAlso iOld < index, index - 1, index), item)
             End Sub
 
         End Class
@@ -162,7 +164,8 @@ Namespace UI.Tree
         ''' <summary>
         ''' Orders nodes by tree position: Nothing sorts first, a root comes before any other node,
         ''' a parent before its direct child, siblings by Index, and nodes with different parents by
-        ''' comparing their parents. Example: siblings at index 1 and 3 give True.
+        ''' comparing the deeper node's parent, or both parents at equal depth. Two roots do not
+        ''' sort before each other. Example: siblings at index 1 and 3 give True.
         ''' </summary>
         Public Overloads Shared Operator <(ByVal n1 As BaseNode, ByVal n2 As BaseNode) As Boolean
             If n1 Is Nothing Then
@@ -172,7 +175,7 @@ Namespace UI.Tree
             ElseIf n1 Is n2 Then
                 Return False
             ElseIf n1.Parent Is Nothing Then
-                Return True
+                Return n2.Parent IsNot Nothing
             ElseIf n2.Parent Is Nothing Then
                 Return False
             ElseIf n1 Is n2.Parent Then
@@ -182,9 +185,25 @@ Namespace UI.Tree
             ElseIf n1.Parent Is n2.Parent Then
                 Return n1.Index < n2.Index
             Else
+                Dim d1 As Integer = priDepth(n1)
+                Dim d2 As Integer = priDepth(n2)
+                If d1 > d2 Then
+                    Return n1.Parent < n2
+                ElseIf d2 > d1 Then
+                    Return n1 < n2.Parent
+                End If
                 Return n1.Parent < n2.Parent
             End If
         End Operator
+
+        Private Shared Function priDepth(ByVal n As BaseNode) As Integer
+            Dim d As Integer = 0
+            While n.Parent IsNot Nothing
+                d += 1
+                n = n.Parent
+            End While
+            Return d
+        End Function
 
         ''' <summary>
         ''' Built from = and &lt; so all four operators agree.
