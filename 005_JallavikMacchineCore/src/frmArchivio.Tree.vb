@@ -172,7 +172,7 @@ Partial Public Class frmArchivio
 
         ' Checked on key release, so the selection has already moved and proOpenNode acts on the
         ' newly reached node.
-        If e.KeyData.HasFlag(Keys.Up) OrElse e.KeyData.HasFlag(Keys.Down) OrElse e.KeyData.HasFlag(Keys.PageUp) OrElse e.KeyData.HasFlag(Keys.PageDown) Then
+        If e.KeyCode = Keys.Up OrElse e.KeyCode = Keys.Down OrElse e.KeyCode = Keys.PageUp OrElse e.KeyCode = Keys.PageDown Then
 
             Me.proOpenNode()
 
