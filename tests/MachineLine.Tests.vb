@@ -42,6 +42,32 @@ Namespace Jallavik.Tests
                     Return True
                 End Function)
         End Sub
+
+        ''' <summary>A machine row with no line flag but a parent machine is a component: the lists give it the Ma2 icon.</summary>
+        <Fact>
+        Public Sub AComponentRowWithoutLineFlagGetsTheComponentIcon()
+            Global.Jallavik.Framework.App.BaseApp.Current(GetType(FrameworkTestApp)).Start(New String() {})
+            ' The program's locale data set lists the machine icons Ma0, Ma1 and Ma2 in its IconLibrary.
+            Dim tIcons As DataTable = Global.Jallavik.Framework.App.BaseApp.Current.LocaleDataSet.Tables("IconLibrary")
+            If tIcons Is Nothing Then
+                tIcons = Global.Jallavik.Framework.App.BaseApp.Current.LocaleDataSet.Tables.Add("IconLibrary")
+                For Each sCol In {"ID", "CI", "Para0", "Para1", "Mask"}
+                    tIcons.Columns.Add(sCol, If(sCol = "ID", GetType(Integer), If(sCol = "Mask", GetType(Boolean), GetType(String))))
+                Next
+                tIcons.Rows.Add(1, "Ma{Para0}{Para1}", "0;1;2", "ZZZ", DBNull.Value)
+            End If
+            Dim icons As New Global.Jallavik.Macchine.Icons.clIconManager
+            Global.Jallavik.Framework.UI.Icons.absIconManager.Current = icons
+            Dim t As New DataTable("Macchina")
+            t.Columns.Add("Stato", GetType(String))
+            t.Columns.Add("flLinea", GetType(Boolean))
+            t.Columns.Add("GUIDP_Macchina", GetType(Guid))
+            Dim row As DataRow = t.Rows.Add("ABI", DBNull.Value, Guid.NewGuid())
+            t.AcceptChanges()
+            Dim iExpected As Integer = icons.Library(Global.Jallavik.Framework.UI.Icons.enIconSize.Small).Images.IndexOfKey("Ma2ZZZ")
+            Assert.True(iExpected >= 0)
+            Assert.Equal(iExpected, icons.GetIconIndexFromLibraryForRow(row, DataRowState.Unchanged))
+        End Sub
     End Class
 
     ''' <summary>Works the new machine's window and its declaration in the program's own application domain.</summary>
