@@ -459,6 +459,23 @@ Namespace Jallavik.Tests
             End Try
         End Sub
 
+        ''' <summary>A waste sheet with no UN number opens with its physical states listed (its data control's Sync ran through).</summary>
+        <Fact>
+        Public Sub WasteSheetWithoutUNNumberListsItsPhysicalStates()
+            Dim gAzienda As Guid = Guid.NewGuid(), gScheda As Guid = Guid.NewGuid()
+            ADRDatesTextsTests.WithADR(gAzienda,
+                Sub(main, app)
+                    Using adr As adrman = app.ConnectionMan(ADRApp.MAIN_DB_KEY).DbContextFactory.Create()
+                        Dim cDoc As New Doc With {.GUID = Guid.NewGuid(), .Tipo = "CALVIVAN", .CI = "CALVIVAN/2026-0001", .dtDoc = Date.Today, .GUIDP_Azienda = gAzienda}
+                        adr.Doc.Add(cDoc)
+                        adr.DocScheda.Add(New DocScheda With {.GUID = gScheda, .GUIDP_Doc = cDoc.GUID, .CALVIVAN = "060101", .Localizzazione = "IT"})
+                        adr.SaveChanges()
+                    End Using
+                    Dim doc = ADRDatesTextsTests.OpenDoc("docScheda.CALVIVAN", gScheda)
+                    Assert.Equal(3, CType(doc.Controls.Find("comStatoFisico", True)(0), ComboBox).Items.Count)
+                End Sub)
+        End Sub
+
     End Class
 
 End Namespace
