@@ -94,10 +94,10 @@ Public Class docFTVR1p001
                 'Con questo report eseguo manualmente le query (così posso usare le funzioni LINQ sul dataset)
                 With CType(ds, cemfuDataSet)
                     ' First throws when no technical file row has a Tipo starting with VR or
-                    ' VX or equal to CK1. The catch below then logs it, and the method returns
+                    ' VX or equal to CK1 or CR2. The catch below then logs it, and the method returns
                     ' False before the view is touched. The GUID chosen here is used as the
                     ' fallback SchedaGUIDP_DOC and as the key for loading the header.
-                    Dim GUIDP_Doc As Guid = (From ft In .FascicoloTecnico Where ft.Tipo.StartsWith("VR") Or ft.Tipo.StartsWith("VX") Or ft.Tipo = "CK1").First.GUID
+                    Dim GUIDP_Doc As Guid = (From ft In .FascicoloTecnico Where ft.Tipo.StartsWith("VR") Or ft.Tipo.StartsWith("VX") Or ft.Tipo = "CK1" Or ft.Tipo = "CR2").First.GUID
                     ' TryCast gives Nothing when the parameter is unset or holds another type.
                     ' Nothing means no sheet filter, so every applicable sheet is reported.
                     ' When a list is given, Contains compares DataRow objects, which have
