@@ -115,15 +115,15 @@ Public Class docFTVR1s001
                             Join scheda As Datasets.cemfuDataSet.docFTVRSchedaRow In cDS.docFTVRScheda On rel.GUIDP_VRScheda Equals scheda.GUID _
                             Group Join ar As Datasets.cemfuDataSet.docFTVRSchedaARRow In cDS.docFTVRSchedaAR _
                                 On scheda.GUID Equals If(ar Is Nothing, Guid.Empty, ar.GUIDP_VRScheda) _
-                                And String.Format("{0:X2}", App.BaseApp.NotNull(Of Integer)(CInt(scheda.Applicabile), 0)) Equals If(ar IsNot Nothing AndAlso Not ar.IsRevisioneNull(), App.BaseApp.NotNull(Of String)(ar.Revisione, String.Empty), String.Empty) _
+                                And String.Format("{0:X2}", If(scheda.IsApplicabileNull(), 0, CInt(scheda.Applicabile))) Equals If(ar IsNot Nothing AndAlso Not ar.IsRevisioneNull(), App.BaseApp.NotNull(Of String)(ar.Revisione, String.Empty), String.Empty) _
                                 Into arGroup = Group _
                             From ar In arGroup.DefaultIfEmpty() _
                             Group Join campo As Datasets.cemfuDataSet.docFTVRSchedaARCampoRow In cDS.docFTVRSchedaARCampo _
                                 On If(ar Is Nothing, Guid.Empty, ar.GUID) Equals If(campo Is Nothing, Guid.Empty, campo.GUIDP_AR) _
                                 Into campoGroup = Group _
                             From campo In campoGroup.DefaultIfEmpty() _
-                            Where scheda.Applicabile <> 0 And (SelectedScede Is Nothing OrElse SelectedScede.Contains(scheda)) _
-                            Order By req.NodoSX, _
+                            Where If(scheda.IsApplicabileNull(), 0, scheda.Applicabile) <> 0 And (SelectedScede Is Nothing OrElse SelectedScede.Contains(scheda)) _
+                            Order By If(req.IsNodoSXNull(), 0, req.NodoSX), _
                                      If(ar IsNot Nothing AndAlso Not ar.IsCINull(), App.BaseApp.NotNull(Of String)(ar.CI, String.Empty), String.Empty), _
                                      If(ar Is Nothing, Guid.Empty, ar.GUID), _
                                      If(campo IsNot Nothing AndAlso Not campo.IsOrdineNull(), App.BaseApp.NotNull(Of Integer)(campo.Ordine, 0), 0) _
