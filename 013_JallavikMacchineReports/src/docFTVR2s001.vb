@@ -96,15 +96,15 @@ Public Class docFTVR2s001
                                Join scheda In cemfu.docFTVRScheda On rel.GUIDP_VRScheda Equals scheda.GUID
                                Group Join ar In cemfu.docFTVRSchedaAR _
                                  On scheda.GUID Equals If(ar Is Nothing, Guid.Empty, ar.GUIDP_VRScheda) _
-                                 And String.Format("{0:X2}", BaseApp.NotNull(Of Integer)(scheda.Applicabile, 0)) Equals If(ar IsNot Nothing AndAlso Not ar.IsRevisioneNull, BaseApp.NotNull(Of String)(ar.Revisione, String.Empty), String.Empty) _
+                                 And String.Format("{0:X2}", If(scheda.IsApplicabileNull, 0, scheda.Applicabile)) Equals If(ar IsNot Nothing AndAlso Not ar.IsRevisioneNull, BaseApp.NotNull(Of String)(ar.Revisione, String.Empty), String.Empty) _
                                  Into arGroup = Group
                                From ar In arGroup.DefaultIfEmpty
                                Group Join campo In cemfu.docFTVRSchedaARCampo _
                                  On If(ar Is Nothing, Guid.Empty, ar.GUID) Equals If(campo Is Nothing, Guid.Empty, campo.GUIDP_AR) _
                                  Into campoGroup = Group
                                From campo In campoGroup.DefaultIfEmpty
-                               Where scheda.Applicabile <> 0 And (schede Is Nothing OrElse schede.Contains(scheda))
-                               Order By per.NodoSX,
+                               Where If(scheda.IsApplicabileNull, 0, scheda.Applicabile) <> 0 And (schede Is Nothing OrElse schede.Contains(scheda))
+                               Order By If(per.IsNodoSXNull, 0, per.NodoSX),
                                  If(ar IsNot Nothing AndAlso Not ar.IsCINull, BaseApp.NotNull(Of String)(ar.CI, String.Empty), String.Empty),
                                  If(ar Is Nothing, Guid.Empty, ar.GUID),
                                  If(campo IsNot Nothing AndAlso Not campo.IsOrdineNull, BaseApp.NotNull(Of Integer)(campo.Ordine, 0), 0)
