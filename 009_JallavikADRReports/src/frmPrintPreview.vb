@@ -75,11 +75,9 @@ Public Class frmPrintPreview
 
         If Framework.App.BaseApp.Localisation.ToLowerInvariant = "en" Then
             Dim titolo As String = uPrw.ReportTitleLocale("en")
-            titolo = titolo & " " & uPrw.ReportTitle
             If Not String.IsNullOrEmpty(titolo) Then Me.Text = "Print preview - " & titolo
         Else
             Dim titolo As String = uPrw.ReportTitleLocale("it")
-            titolo = titolo & " " & uPrw.ReportTitle
             If Not String.IsNullOrEmpty(titolo) Then Me.Text = "Anteprima di stampa - " & titolo
         End If
 
