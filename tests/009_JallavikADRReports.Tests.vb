@@ -1,5 +1,6 @@
 Imports System.IO
 Imports Jallavik.ADR.Datasets
+Imports Jallavik.ADR.Entities.Main
 Imports Jallavik.ADR.Reports
 Imports Jallavik.Framework.App
 Imports Jallavik.Framework.UI.Reports.Enums
@@ -38,6 +39,33 @@ Namespace Jallavik.Tests
             Assert.Contains("<td>1203</td>", sHtml)
             Assert.Contains("<td>BENZINA</td>", sHtml)
             Assert.Contains("<td>ACETONE</td>", sHtml)
+        End Sub
+
+        ''' <summary>The staff page of the annual report (rptDocRelazioneMod05) as it groups the staff of the reports in the context.</summary>
+        Private Class StaffPage
+            Inherits rptDocRelazioneMod05
+            Public Sub Build(adr As adrman, table As adrmanDataSet.DocRelazioneDipendenteViewDataTable)
+                proOrderRowsForCR(adr, table)
+            End Sub
+        End Class
+
+        <Fact>
+        Public Sub ReportMod05_StaffOfTwoReports_EachReportKeepsItsOwnNamesAndTotal()
+            Dim cnn = AdrEntitiesTests.MainConnection("rpt009-staff", AdrEntitiesTests.NewMainDatabase("rpt009-staff"))
+            Dim gDocA As New Guid("00000000-0000-0000-0000-000000000001")
+            Dim gDocB As New Guid("00000000-0000-0000-0000-000000000002")
+            Dim table As New adrmanDataSet.DocRelazioneDipendenteViewDataTable()
+            Using adr As adrman = cnn.DbContextFactory.Create()
+                For Each item In {New With {.Doc = gDocA, .Nome = "Rossi", .Ordine = 1}, New With {.Doc = gDocA, .Nome = "Bianchi", .Ordine = 2}, New With {.Doc = gDocB, .Nome = "Verdi", .Ordine = 1}}
+                    adr.DocRelazioneDipendente.Add(New DocRelazioneDipendente With {.GUID = Guid.NewGuid(), .GUIDP_Doc = item.Doc, .TipoMansione_DS = "Autista", .Dipendente_Nominativo = item.Nome, .Ordine = CByte(item.Ordine)})
+                Next
+                Dim rpt As New StaffPage()
+                rpt.Build(adr, table)
+            End Using
+
+            ' Each report gets its own group row and its own total (names in column 0).
+            Dim rows = table.Rows.Cast(Of adrmanDataSet.DocRelazioneDipendenteViewRow)().Select(Function(r) String.Format("{0}|{1}|{2}", If(r.GUIDP_DocRelazione = gDocA, "A", "B"), r.TipoMansione_DS, r.Dipendente_NominativoC0.Replace(Environment.NewLine, ","))).ToArray()
+            Assert.Equal(New String() {"A|Autista|Rossi,Bianchi", "A|Totale|2", "B|Autista|Verdi", "B|Totale|1"}, rows)
         End Sub
 
     End Class
