@@ -39,6 +39,36 @@ Namespace Jallavik.Tests
             Assert.Contains("Stampa annullata", sPdf)
         End Sub
 
+        ''' <summary>The conformity report docFTVR1s001, which the report list offers for CR2 documents (docFTVR.CR2), on a CR2 document.</summary>
+        <Fact>
+        Public Sub ConformityReport1_OnACR2Document_ListsItsRequirements()
+            BaseApp.Current(GetType(UiTestApp)).Start(New String() {})
+            Dim ds As New cemfuDataSet() With {.EnforceConstraints = False}
+            Dim gDoc = Guid.NewGuid()
+            Dim ft = ds.FascicoloTecnico.NewFascicoloTecnicoRow()
+            ft.GUID = gDoc : ft.Tipo = "CR2"
+            ds.FascicoloTecnico.AddFascicoloTecnicoRow(ft)
+            Dim req = ds.Requisito.NewRequisitoRow()
+            req.GUID = Guid.NewGuid() : req.GUIDP_Norma = Guid.NewGuid() : req.Tipo = "REQ" : req.Titolo = "Protezioni fisse" : req.NodoSX = 1
+            ds.Requisito.AddRequisitoRow(req)
+            Dim scheda = ds.docFTVRScheda.NewdocFTVRSchedaRow()
+            scheda.GUID = Guid.NewGuid() : scheda.GUIDP_DOC = gDoc : scheda.Applicabile = 1
+            ds.docFTVRScheda.AdddocFTVRSchedaRow(scheda)
+            Dim rel = ds.relVRSchedaRequisito.NewrelVRSchedaRequisitoRow()
+            rel.GUIDP_VRScheda = scheda.GUID : rel.GUID_Requisito = req.GUID
+            ds.relVRSchedaRequisito.AddrelVRSchedaRequisitoRow(rel)
+            ' The header of the document is already loaded, as the document window hands it over.
+            Dim header = ds.ReportHeaderViewer.NewReportHeaderViewerRow()
+            header.DocGUID = gDoc : header.MacchinaGUID = Guid.NewGuid() : header.AziendaRagioneSociale = "Officine Rossi"
+            ds.ReportHeaderViewer.AddReportHeaderViewerRow(header)
+
+            Dim rpt As New docFTVR1s001()
+            rpt.Parameter("DataSetSource") = ds
+            Assert.True(rpt.ExecuteQuery())
+            Assert.Equal(1, ds.docFTVR1View.Rows.Count)
+            Assert.Equal("Protezioni fisse", ds.docFTVR1View.Rows(0)("RequisitoTitolo"))
+        End Sub
+
     End Class
 
 End Namespace
