@@ -141,7 +141,9 @@ Namespace Jallavik.Framework.AutoUpdater.Core
             Dim arModelXDocumentCompressed() As Byte = Nothing
 
             Try
-                arModelXDocumentCompressed = ConnectionMan.DbContextFactory.Create.GetModelXDocumentCompressed
+                Using cContext = ConnectionMan.DbContextFactory.Create
+                    arModelXDocumentCompressed = cContext.GetModelXDocumentCompressed
+                End Using
             Catch ex As Exception
                 arModelXDocumentCompressed = New Byte() {60, 120, 109, 108, 62, 60, 47, 120, 109, 108, 62}
             End Try
