@@ -327,9 +327,9 @@ Namespace Jallavik.Framework.Data.Entities
 
                 drNew("Saved") += cDestinationContext.SaveChanges
 
-                dsRitorno.Tables(MIGRATOR_DATATABLE_RESULTS).Rows.Add(drNew)
-
               End If
+
+              If Not Me.NeedCancel Then dsRitorno.Tables(MIGRATOR_DATATABLE_RESULTS).Rows.Add(drNew)
 
             End If
 
@@ -477,9 +477,9 @@ Namespace Jallavik.Framework.Data.Entities
 
                   drNew("Saved") += cDestinationContext.SaveChanges
 
-                  dsSourceSelection.Tables(MIGRATOR_DATATABLE_RESULTS).Rows.Add(drNew)
-
                 End If
+
+                If Not Me.NeedCancel Then dsSourceSelection.Tables(MIGRATOR_DATATABLE_RESULTS).Rows.Add(drNew)
 
               End If
 
@@ -685,9 +685,9 @@ Namespace Jallavik.Framework.Data.Entities
 
                   drNew("Saved") += cDestinationContext.SaveChanges
 
-                  dsSourceSelection.Tables(MIGRATOR_DATATABLE_RESULTS).Rows.Add(drNew)
-
                 End If
+
+                If Not Me.NeedCancel Then dsSourceSelection.Tables(MIGRATOR_DATATABLE_RESULTS).Rows.Add(drNew)
 
               End If
 
@@ -907,6 +907,9 @@ Namespace Jallavik.Framework.Data.Entities
 
       For Each oActual As Object In lisOriginal
 
+        ' An entity already in the selection has been, or is being, dereferenced.
+        If IsInSelection(dtSelection, oActual) Then Continue For
+
         Dim tActual As Type = oActual.GetType
         ' Entity Framework proxy types derive from the entity class, so the base type name is
         ' used. This keeps TypeName equal to the names in EntityTypes that the migrate and copy
@@ -1025,6 +1028,13 @@ Namespace Jallavik.Framework.Data.Entities
       ' are added to the Loaded column of the property row that loaded them.
       Return iRitorno
 
+    End Function
+
+    Private Shared Function IsInSelection(ByVal dtSelection As DataTable, ByVal oEntity As Object) As Boolean
+      For Each drSelected As DataRow In dtSelection.Rows
+        If drSelected("Entity") Is oEntity Then Return True
+      Next
+      Return False
     End Function
 
 #End Region
