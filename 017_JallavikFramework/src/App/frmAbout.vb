@@ -20,7 +20,7 @@ Public Class frmAbout
     End Get
     Set(sValue As String)
       sURL = sValue
-      lnkSito.Text = sValue
+      lnkSito.Text = URL
     End Set
   End Property
 
