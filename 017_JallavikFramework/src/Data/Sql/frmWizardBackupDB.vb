@@ -117,9 +117,7 @@ Public Class frmWizardBackupDB
         ' AskTryDefault is turned off only when the data source names "(LocalDB)"; every other
         ' source lets the engine try its default path.
         cEngine.AskTryDefault = Not (DataSource.Contains("(LocalDB)"))
-        If opiSetOverride.Checked Then
-            cEngine.OverrideSet = True
-        End If
+        cEngine.OverrideSet = opiSetOverride.Checked
 
         '.
         byLastStatus = cEngine.BackupDatabase
@@ -415,7 +413,7 @@ Public Class frmWizardBackupDB
         Dim boIsDesktopDB As Boolean = Not DataSource.Contains("(LocalDB)")
 
         '.
-        Dim frm As New frmBrowseServerDirectories(cEngine)
+        Using frm As New frmBrowseServerDirectories(cEngine)
         If (frm.ShowDialog() = Windows.Forms.DialogResult.OK) Then
             Dim sFile As String = frm.FileName
             ' The check is case-sensitive, so "dump" becomes "dump.bak" but "dump.BAK" becomes
@@ -430,6 +428,7 @@ Public Class frmWizardBackupDB
                 End If
             End If
         End If
+        End Using
 
         If Not (boIsDesktopDB) Then
             wizMain.NextEnabled = Not (String.IsNullOrEmpty(SetDevice))
