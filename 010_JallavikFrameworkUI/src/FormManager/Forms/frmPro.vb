@@ -382,9 +382,14 @@ Public MustInherit Class frmPro
         Dim lex As Exception = Nothing
 
         Try
-            ' If the form is not initialized, or a handler cancels eBeforeNewItem, isSync keeps
-            ' its previous value. When that value is False, the Finally block reports a failure.
-            If Me.isInit AndAlso Me.OnBeforeNewItem() Then Me.isSync = Me.OnNewItem()
+            ' If the form is not initialized, isSync keeps its previous value; a handler that
+            ' cancels eBeforeNewItem sets it False. When it is False, the Finally block reports a
+            ' failure.
+            If Me.isInit AndAlso Me.OnBeforeNewItem() Then
+                Me.isSync = Me.OnNewItem()
+            ElseIf Me.isInit Then
+                Me.isSync = False
+            End If
         Catch ex As Exception
             Me.isSync = False
             lex = ex
@@ -416,9 +421,9 @@ Public MustInherit Class frmPro
         Dim lex As Exception = Nothing
 
         ' Saves only an initialized form with changes and an empty result from
-        ' Binder.ValidateField. Binder must already exist, which proBindControls ensures when
-        ' Source is set. A validation failure returns False without generating an update error.
-        If (Me.isInit AndAlso Me.isModi) AndAlso String.IsNullOrEmpty(Me.Binder.ValidateField) Then
+        ' Binder.ValidateField. A form without a Binder (no Source was set) has no fields to
+        ' validate. A validation failure returns False without generating an update error.
+        If (Me.isInit AndAlso Me.isModi) AndAlso (Me.Binder Is Nothing OrElse String.IsNullOrEmpty(Me.Binder.ValidateField)) Then
             Try
                 If Me.OnBeforeUpdate Then
                     ' EndEdit pushes the pending edit of the current row into the data source
