@@ -824,13 +824,13 @@ Namespace Jallavik.Framework.UI
 #Region "Metodi pubblici"
         ''' <summary>
         ''' Moves the binding source to the row whose PrimaryKeyName equals key and returns that
-        ''' position. BindingSource.Find gives -1 when no row matches.
+        ''' position. BindingSource.Find gives -1 when no row matches, and the position is then kept.
         ''' </summary>
         Public Function Find(ByVal key As Object) As Integer
             Dim iRet As Integer = 0
 
             iRet = bsInternal.Find(PrimaryKeyName, key)
-            bsInternal.Position = iRet
+            If iRet >= 0 Then bsInternal.Position = iRet
 
             Return iRet
         End Function

@@ -1135,8 +1135,8 @@ Namespace Jallavik.Framework.UI.List
                 If Not String.IsNullOrEmpty(PrimaryKeyName) Then
 
                     ' The fast path returns a BindingSource position, which is not a ListView item
-                    ' index. BindingSource.Find returns -1 when the key is absent, and that value
-                    ' is still written to Position.
+                    ' index. BindingSource.Find returns -1 when the key is absent, and Position is
+                    ' then left where it was.
                     If boFastUnSafe = True Then
 
                         ' Inizializza il valore di ritorno
@@ -1146,7 +1146,7 @@ Namespace Jallavik.Framework.UI.List
                         nReturnedValue = BindingSourceInstance.Find(PrimaryKeyName, key)
 
                         ' Seleziona l'elemento 
-                        BindingSourceInstance.Position = nReturnedValue
+                        If nReturnedValue >= 0 Then BindingSourceInstance.Position = nReturnedValue
 
                     Else
 
