@@ -304,20 +304,20 @@ Namespace FormManager.Forms
 		End Function
 
 		''' <summary>
-		''' Always returns True; any exception is logged rather than thrown, and entries already
-		''' reverted stay reverted.
+		''' False when the base rollback fails, a handler cancels an entry or an exception is logged
+		''' (it is not thrown); entries already reverted stay reverted.
 		''' </summary>
 		Public Overrides Function RollBack() As Boolean
 			Dim boResult As Boolean = True
 			Try
-				MyBase.RollBack()
+				boResult = MyBase.RollBack()
 				Dim oEntries = Me.Context.ChangeTracker.Entries()
 				' Changing entry states alters the tracker's collection, so the list is
 				' materialised before the loop.
 				Dim oEntitiesToRollBack = oEntries.Where(Function(x) x.State <> EntityState.Unchanged).ToList() 'Save them here to avoid a "Collection was modified" error
 				For Each oEntry In oEntitiesToRollBack
 					' A cancelled entry keeps its pending change; the others are still reverted.
-					If Not Me.OnRollBackingEntity(oEntry) Then Continue For ' Check for Stop Event
+					If Not Me.OnRollBackingEntity(oEntry) Then boResult = False : Continue For ' Check for Stop Event
 					Select Case oEntry.State
 						Case EntityState.Added
 							oEntry.State = EntityState.Detached
@@ -332,6 +332,7 @@ Namespace FormManager.Forms
 				Next
 			Catch ex As Exception
 				BaseApp.Current.GlobalLogger.Append(ex)
+				boResult = False
 			End Try
 			Return boResult
 		End Function
