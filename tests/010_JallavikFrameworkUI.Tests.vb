@@ -69,6 +69,19 @@ Namespace Jallavik.Tests
             Return True
         End Function
 
+        ''' <summary>The objects written, in order.</summary>
+        Public ReadOnly Property Saved As New List(Of Guid)
+
+        Protected Overrides Function OnUpdate() As Boolean
+            Saved.Add(Parameters.ObjectGUID)
+            Return True
+        End Function
+
+        ''' <summary>An edit the window tracks itself (it binds no controls, so it has no binder).</summary>
+        Public Sub MarkEdited()
+            isModi = True
+        End Sub
+
         Public Overrides Function ActivateWithParameters(args As OpenDocFormEventArgs) As Boolean
             Activations.Add(args)
             Return MyBase.ActivateWithParameters(args)
@@ -181,6 +194,22 @@ Namespace Jallavik.Tests
                 Finally
                     frmDocEtichettaTest.SyncResult = True
                 End Try
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub UpdateItem_EditedWindowWithoutBinder_SavesTheObject()
+            StartedApp()
+            Using host As New Form With {.Width = 800, .Height = 600}
+                Dim fm As FM = InitManager(host)
+                Dim gEtichetta As Guid = Guid.NewGuid()
+                Dim doc As frmDocEtichettaTest = Assert.IsType(Of frmDocEtichettaTest)(fm.OpenDOC(New OpenDocFormEventArgs("ProvaEtichetta", gEtichetta)).Item2)
+                doc.MarkEdited()
+
+                Assert.True(doc.UpdateItem())
+
+                Assert.Equal(New Guid() {gEtichetta}, doc.Saved.ToArray())
+                Assert.False(doc.isModi)
             End Using
         End Sub
 
