@@ -247,6 +247,24 @@ Namespace Jallavik.Tests
         End Sub
     End Class
 
+    ''' <summary>A page whose body places a part built on its own before it is placed.</summary>
+    Public Class pagePartTest
+        Inherits Jallavik.Framework.UI.Navajo.Pages.absPage
+
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        Protected Overrides Sub proAppendTagBody()
+            Using oBody As New Jallavik.Framework.UI.Navajo.Base.tagBody(Me)
+                Using oPart As New Jallavik.Framework.UI.Navajo.Base.tagSpan(CType(Nothing, Jallavik.Framework.UI.Navajo.Core.Interfaces.INavajoTag))
+                    oPart.Tags.Append("part")
+                    oBody.Tags.Add(oPart)
+                End Using
+            End Using
+        End Sub
+    End Class
+
     ''' <summary>Stands where a program's Bridge class stands: a shared method a page's link names.</summary>
     Public Class BridgeTargetTest
         Public Shared Property LastTopic As String
@@ -283,6 +301,16 @@ Namespace Jallavik.Tests
             Assert.True(server.Navigate(New System.Uri("http://" & server.Domain & "/test/none.html")))
             Assert.IsType(Of Jallavik.Framework.UI.Navajo.Pages.page404)(shown(1).Item1)
             Assert.True(server.Chronology.CanGoBack)
+        End Sub
+
+        <Fact>
+        Public Sub Generate_PartBuiltApart_IsClosedOnce()
+            FormManagerTests.StartedApp()
+            Dim sHtml As String = New pagePartTest().Generate()
+
+            Assert.Contains("<span>", sHtml)
+            Assert.Equal(1, sHtml.Split(New String() {"</span>"}, StringSplitOptions.None).Length - 1)
+            Assert.EndsWith("</html>", sHtml.TrimEnd())
         End Sub
 
         <Fact>
