@@ -231,6 +231,30 @@ Namespace Jallavik.Tests
 
     End Class
 
+    ''' <summary>010: the list control the programs' lists are made of.</summary>
+    Public Class DataListViewTests
+
+        <Fact>
+        Public Sub Find_AbsentKey_KeepsTheCurrentRow()
+            FormManagerTests.StartedApp()
+            Dim dt As New DataTable()
+            dt.Columns.Add("ID", GetType(Guid))
+            For i As Integer = 1 To 3
+                dt.Rows.Add(Guid.NewGuid())
+            Next
+            Using lv As New Jallavik.Framework.UI.List.ucDataListView With {.PrimaryKeyName = "ID"}
+                lv.BindingSourceDataSource = dt
+                lv.BindingSourceInstance.Position = 2
+
+                Assert.Equal(-1, lv.Find(Guid.NewGuid()))
+
+                Assert.Equal(2, lv.BindingSourceInstance.Position)
+                Assert.Equal(dt.Rows(2)("ID"), lv.SelectedGUID)
+            End Using
+        End Sub
+
+    End Class
+
     ''' <summary>A page of the in-program web pages, registered by its attribute as the pages of 002 and 021 are.</summary>
     <Jallavik.Framework.UI.Navajo.Attributes.NAVPage("/test/hello.html", "Hello")>
     Public Class pageHelloTest
