@@ -97,11 +97,17 @@ Namespace Navajo.Core
                         ' This appends a snapshot of the child's markup. Later changes to the
                         ' child do not alter text already in Source.
                         Me.Source.AppendLine(e.Value.HTML)
+                        ' The tag is streamed whole here, so its Dispose writes no second end tag.
+                        If TypeOf e.Value Is absTag Then CType(e.Value, absTag).boStreamedWhole = True
 
                     End If
 
                 ElseIf (Not ReferenceEquals(e.Value.ParentTag, Me)) Then
                     Throw New Exception("Cannot add the tag to the collection, 'cause it has already another parent tag")
+
+                Else
+                    ' A tag made with this container as its parent is new content too.
+                    Me.HTML = String.Empty
 
                 End If
 
