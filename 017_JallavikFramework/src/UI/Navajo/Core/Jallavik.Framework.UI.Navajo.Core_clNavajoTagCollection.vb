@@ -140,13 +140,13 @@ Namespace Jallavik.Framework.UI.Navajo.Core
 
     Public ReadOnly Property IsSynchronized() As Boolean Implements System.Collections.ICollection.IsSynchronized
       Get
-        Return True
+        Return False
       End Get
     End Property
 
     Public ReadOnly Property SyncRoot() As Object Implements System.Collections.ICollection.SyncRoot
       Get
-        Return Nothing
+        Return CType(lisInternal, System.Collections.ICollection).SyncRoot
       End Get
     End Property
 
@@ -226,12 +226,10 @@ Namespace Jallavik.Framework.UI.Navajo.Core
     End Property
 
     ''' <summary>
-    ''' The removed event fires for any INavajoTag passed in, whether or not it was found in the
-    ''' list.
+    ''' The removed event fires for an INavajoTag only when it was found in the list and removed.
     ''' </summary>
     Public Sub Remove(ByVal value As Object) Implements System.Collections.IList.Remove
-      lisInternal.Remove(value)
-      If TypeOf (value) Is INavajoTag Then Me.OnTagRemoving(CType(value, INavajoTag))
+      If lisInternal.Remove(value) AndAlso TypeOf (value) Is INavajoTag Then Me.OnTagRemoving(CType(value, INavajoTag))
     End Sub
 
     ''' <summary>
