@@ -197,15 +197,17 @@ Namespace Reports
                     ' report name parameter is unset, CStr gives Nothing and only "-" rows can
                     ' match.
                     Dim sFilter As String = String.Format(" ReportName = '{0}' OR ReportName = '-' ", sReportName)
-                    ' Rows are grouped by consecutive Name, but ReportName is the primary sort
-                    ' key. A name found both under this report and under "-" is therefore built
-                    ' and assigned twice, once per ReportName, in ReportName descending order.
-                    Dim aryRows() As DataRow = Me.FormulaLocalisationTable.Select(sFilter, " ReportName DESC, Name ASC, Locale ASC ")
+                    ' Rows are grouped by consecutive ReportName and Name, ReportName being the
+                    ' primary sort key. A name found both under this report and under "-" is
+                    ' therefore built and assigned twice, once per ReportName, in ReportName
+                    ' ascending order, so the report's own formula is assigned last.
+                    Dim aryRows() As DataRow = Me.FormulaLocalisationTable.Select(sFilter, " ReportName ASC, Name ASC, Locale ASC ")
 
                     If aryRows IsNot Nothing AndAlso
                                     aryRows.Length > 0 Then
 
                         Dim sCurrentFormulaName As String = String.Empty
+                        Dim sCurrentReportName As String = String.Empty
                         Dim sCurrentLocale As String = String.Empty
 
                         ' An empty application localisation falls back to "IT" for choosing the
@@ -219,11 +221,12 @@ Namespace Reports
                         For Each row In aryRows
                             Dim sRowName As String = row.Field(Of String)("Name")
                             Dim sRowLocale As String = row.Field(Of String)("Locale")
+                            Dim sRowReportName As String = row.Field(Of String)("ReportName")
 
-                            ' A change of Name closes the previous formula's Select Case and
+                            ' A change of Name or ReportName closes the previous formula's Select Case and
                             ' assigns it before a new one is started. This needs rows with the
                             ' same Name to be adjacent, which the sort above provides.
-                            If sRowName <> sCurrentFormulaName Then
+                            If sRowName <> sCurrentFormulaName OrElse sRowReportName <> sCurrentReportName Then
                                 'A formula name change detected
                                 If formulaCaseSwitch IsNot Nothing Then
                                     ' Case Else is appended just before End Select, after all
@@ -251,6 +254,7 @@ Namespace Reports
                                 formulaCaseSwitch.AppendLine()
 
                                 sCurrentFormulaName = sRowName
+                                sCurrentReportName = sRowReportName
                                 sCurrentLocale = String.Empty
                             End If
 
