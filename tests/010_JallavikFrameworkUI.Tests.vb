@@ -368,4 +368,46 @@ Namespace Jallavik.Tests
 
     End Class
 
+    ''' <summary>A report's helper as the programs' report libraries derive it: it writes each formula it is given.</summary>
+    Public Class FormulaHelperTest
+        Inherits Jallavik.Framework.UI.Reports.absReportClassHelper
+
+        Public ReadOnly Property Assigned As New List(Of String)
+
+        Public Overrides Function TranslateReport() As Boolean
+            Return Me.TranslateReportFormula() >= 0
+        End Function
+
+        Public Overrides Function AssignSingleFormula(sName As String, sFormula As String, sReportName As String) As Integer
+            Assigned.Add(sName & ":" & sFormula)
+            Return 1
+        End Function
+    End Class
+
+    ''' <summary>010: a report's formulas are built from the formula table; the report's own rows win over the generic "-" ones.</summary>
+    Public Class ReportFormulaTests
+
+        <Fact>
+        Public Sub TranslateReport_OwnFormulaWinsOverTheGenericOne()
+            FormManagerTests.StartedApp()
+            Dim t As New DataTable("Formulas")
+            For Each sCol As String In {"Name", "Value", "Locale", "ReportName"}
+                t.Columns.Add(sCol, GetType(String))
+            Next
+            t.Rows.Add("Footer", "generic footer", "it", "-")
+            t.Rows.Add("Title", "generic title", "it", "-")
+            t.Rows.Add("Title", "own title", "it", "rptOrdini")
+            Dim helper As New FormulaHelperTest()
+            helper("reportname") = "rptOrdini"
+            helper("formulas") = t
+
+            Assert.True(helper.TranslateReport())
+
+            Dim sTitle As String = helper.Assigned.Last(Function(s) s.StartsWith("Title:"))
+            Assert.Contains("own title", sTitle)
+            Assert.DoesNotContain("generic", sTitle)
+        End Sub
+
+    End Class
+
 End Namespace
