@@ -410,4 +410,43 @@ Namespace Jallavik.Tests
 
     End Class
 
+    ''' <summary>The picture editor of a report (frmDocProcedura's pictures), its file dialog answered by Chosen (Nothing: cancelled).</summary>
+    Public Class frmEditorPicturesTest
+        Inherits Jallavik.Framework.UI.Reports.frmEditorPictures
+
+        Public Property Chosen As String
+
+        Protected Overrides Function proChoosePictureFromFile(ByRef sFileNameTemp As String) As Image
+            ' As the dialog does: the chosen file, or an empty name when the user cancels.
+            sFileNameTemp = If(Chosen, String.Empty)
+            If sFileNameTemp = String.Empty Then Return Nothing
+            FileName = sFileNameTemp
+            Return Image.FromFile(sFileNameTemp)
+        End Function
+    End Class
+
+    ''' <summary>010: the picture editor keeps the picture the user loaded.</summary>
+    Public Class EditorPicturesTests
+
+        <Fact>
+        Public Sub OpenAgainAndCancel_KeepsTheLoadedPicture()
+            FormManagerTests.StartedApp()
+            Dim sFile As String = IO.Path.Combine(NewTempFolder("pic010"), "mare.png")
+            Using bmp As New Bitmap(40, 20)
+                bmp.Save(sFile, Imaging.ImageFormat.Png)
+            End Using
+            Using frm As New frmEditorPicturesTest()
+                frm.Chosen = sFile
+                Assert.True(frm.LoadPicture())
+                frm.Chosen = Nothing
+                frm.LoadPicture()
+
+                Assert.Equal(sFile, frm.FileName)
+                Assert.NotNull(frm.OriginalLayoutImage)
+                Assert.NotNull(frm.LargeLayout)
+            End Using
+        End Sub
+
+    End Class
+
 End Namespace
