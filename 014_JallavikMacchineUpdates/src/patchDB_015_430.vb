@@ -217,7 +217,7 @@ Public Class patchDB_015_430
                     ' Statistiche: in questa procedura NON tengo conto degli id degli utenti dell'installazione di provenienza.
                     Dim localDS As cemfuDataSet = CType(tableCEM.DataSet, cemfuDataSet)
                     ' Statistics share the element's GUID. An existing statistics row gets new
-                    ' creation and modification data, but its counters are not changed.
+                    ' modification data, but its counters are not changed.
                     Dim localStsRow As cemfuDataSet.StatisticheRow = localDS.Statistiche.FindByGUID(idELM)
 
                     If localStsRow Is Nothing Then
@@ -238,9 +238,7 @@ Public Class patchDB_015_430
 
                     Else
 
-                        localStsRow.UtenteCreazioneCI = "JallavikMacchine430"
                         localStsRow.UtenteModificaCI = "JallavikMacchine430"
-                        localStsRow.dtCreazione = Now
                         localStsRow.dtModifica = Now
 
                     End If
