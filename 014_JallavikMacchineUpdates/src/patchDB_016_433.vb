@@ -169,7 +169,7 @@ Public Class patchDB_016_433
             Dim rowStatistiche As cemfuDataSet.StatisticheRow = .Statistiche.FindByGUID(uiGUID)
 
             ' A new statistics row starts with one import and one change. An existing row keeps
-            ' its counters and only gets its users and dates reset.
+            ' its counters and only gets its modification user and date reset.
             If rowStatistiche Is Nothing Then
               rowStatistiche = .Statistiche.NewStatisticheRow
               rowStatistiche.ContatoreEsportazioni = 0
@@ -184,9 +184,7 @@ Public Class patchDB_016_433
 
               .Statistiche.AddStatisticheRow(rowStatistiche)
             Else
-              rowStatistiche.UtenteCreazioneCI = "JallavikMacchine433"
               rowStatistiche.UtenteModificaCI = "JallavikMacchine433"
-              rowStatistiche.dtCreazione = Now
               rowStatistiche.dtModifica = Now
             End If
           End With
