@@ -168,6 +168,47 @@ Namespace Jallavik.Tests
             Assert.Equal({"CEM4230750", "CEM4230750", "Requisito"}, {statNew.UtenteCreazioneCI, statNew.UtenteModificaCI, statNew.Tabella})
         End Sub
 
+        ''' <summary>
+        ''' Patch 14 imports a requirement missing from the database; a statistics row already stored
+        ''' for its GUID keeps its creation user and date, and only its modification is stamped.
+        ''' </summary>
+        <Fact>
+        Public Sub Patch014_KeepsTheCreationOfAStoredStatisticsRow()
+            Dim cem As New Global.Jallavik.Macchine.Datasets.cemfuDataSet
+            CreateTable(cem.Norma)
+            CreateTable(cem.Requisito)
+            CreateTable(cem.Statistiche)
+            Dim gReq As Guid = Guid.NewGuid(), created As New Date(2015, 3, 1)
+            Execute("INSERT INTO Statistiche (GUID, ContatoreEsportazioni, ContatoreImportazioni, ContatoreModifiche, Tabella, UtenteCreazioneCI, UtenteModificaCI, dtCreazione, dtModifica) VALUES (@g, 0, 1, 2, 'Requisito', 'CEM', 'CEM', @d, @d)", "@g", gReq, "@d", created)
+            Dim pkg As New DataSet("UPD000014")
+            pkg.Tables.Add("Norma").Columns.Add("GUID", GetType(Guid))
+            Dim t As DataTable = pkg.Tables.Add("Requisito")
+            t.Columns.AddRange({New DataColumn("GUID", GetType(Guid)), New DataColumn("CI"), New DataColumn("NodoSX", GetType(Integer))})
+            t.Rows.Add(gReq, "1.1.1", 1)
+            Dim zipPath As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UPD000014.ZIP")
+            Using zip As New ICSharpCode.SharpZipLib.Zip.ZipOutputStream(IO.File.Create(zipPath))
+                zip.PutNextEntry(New ICSharpCode.SharpZipLib.Zip.ZipEntry("UPD000014.xml"))
+                pkg.WriteXml(zip, XmlWriteMode.WriteSchema)
+            End Using
+
+            Dim settings = CType(Type.GetType("Jallavik.Macchine.Datasets.My.MySettings, JallavikMacchineDatasets", True).GetProperty("Default").GetValue(Nothing), Configuration.ApplicationSettingsBase)
+            Dim previous As Object = settings("DatabaseConnectionString")
+            settings("DatabaseConnectionString") = connectionString
+            Try
+                Dim patch As New Global.Jallavik.Macchine.Updates.patchDB_014_430 With {.ConnectionMan = ConnectionManager()}
+                Assert.True(patch.RunFix())
+                Using taStat As New Global.Jallavik.Macchine.Datasets.cemfuDataSetTableAdapters.StatisticheTableAdapter
+                    taStat.Fill(cem.Statistiche)
+                End Using
+            Finally
+                settings("DatabaseConnectionString") = previous
+                IO.File.Delete(zipPath)
+            End Try
+            Dim stat = cem.Statistiche.FindByGUID(gReq)
+            Assert.Equal({"CEM", "JallavikMacchine430"}, {stat.UtenteCreazioneCI, stat.UtenteModificaCI})
+            Assert.Equal(created, stat.dtCreazione)
+        End Sub
+
         ''' <summary>A table of the program's database as the typed DataSet describes it.</summary>
         Private Sub CreateTable(table As DataTable)
             Dim types As New Dictionary(Of Type, String) From {
