@@ -209,6 +209,20 @@ Namespace Jallavik.Tests
             Assert.Equal(created, stat.dtCreazione)
         End Sub
 
+        ''' <summary>Patch 49 reports a failed table script, so the autofixer does not record it as applied.</summary>
+        <Fact>
+        Public Sub Patch049_FailsWhenItsScriptFails()
+            Execute("CREATE TABLE docFTLM (GUID uniqueidentifier NOT NULL PRIMARY KEY)")
+            Dim script As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UPD000049a.SQL")
+            IO.File.WriteAllText(script, "ALTER TABLE docFTLM ADD GUID uniqueidentifier NULL")
+            Try
+                Dim patch As New Global.Jallavik.Macchine.Updates.patchDB_049_4210600 With {.ConnectionMan = ConnectionManager()}
+                Assert.False(patch.RunFix())
+            Finally
+                IO.File.Delete(script)
+            End Try
+        End Sub
+
         ''' <summary>A table of the program's database as the typed DataSet describes it.</summary>
         Private Sub CreateTable(table As DataTable)
             Dim types As New Dictionary(Of Type, String) From {
