@@ -35,6 +35,8 @@ Namespace UI.Grids
 
         Private sNeedLoadingPictures As String = String.Empty
 
+        Private hsRequestedPictures As New HashSet(Of String)()
+
 #End Region
 
 #Region " Properties "
@@ -256,7 +258,7 @@ Namespace UI.Grids
                         ' The fraBLOB row is not in the data set yet, so its GUID is queued for
                         ' the idle load. The GUID is appended on every paint until that load runs,
                         ' so the queue can hold repeats.
-                        If drTmpLink Is Nothing Then
+                        If drTmpLink Is Nothing AndAlso Not Me.hsRequestedPictures.Contains(drTarget.GUID_fraBLOB.ToString()) Then
                             If String.IsNullOrEmpty(Me.NeedLoadingPictures) Then
                                 Me.NeedLoadingPictures = drTarget.GUID_fraBLOB.ToString()
                             Else
@@ -334,11 +336,9 @@ Namespace UI.Grids
 
                     Dim isSelected As Boolean = Me.IsItemSelected And (Not Me.ListView.HideSelection Or Me.ListView.Focused)
 
-                    If isSelected Then
-                        g.Clear(Me.ListView.HighlightBackgroundColor)
-                    Else
-                        g.Clear(Me.ListView.BackColor)
-                    End If
+                    Using bg As New SolidBrush(If(isSelected, Me.ListView.HighlightBackgroundColor, Me.ListView.BackColor))
+                        g.FillRectangle(bg, itemBounds)
+                    End Using
 
                     g.SmoothingMode = BrightIdeasSoftware.ObjectListView.SmoothingMode
                     g.PixelOffsetMode = PixelOffsetMode.HighQuality
@@ -357,7 +357,7 @@ Namespace UI.Grids
                     If imgTarget Is Nothing Then
                         Dim drTmpLink As cemfuDataSet.fraBLOBRow = drTarget.fraBLOBRow
 
-                        If drTmpLink Is Nothing Then
+                        If drTmpLink Is Nothing AndAlso Not Me.hsRequestedPictures.Contains(drTarget.GUID_fraBLOB.ToString()) Then
                             If String.IsNullOrEmpty(Me.NeedLoadingPictures) Then
                                 Me.NeedLoadingPictures = drTarget.GUID_fraBLOB.ToString()
                             Else
@@ -406,6 +406,7 @@ Namespace UI.Grids
 
 
             Dim bOK As Boolean = False
+            Dim sRequested As String = Me.NeedLoadingPictures
 
             Try
                 If (Not String.IsNullOrEmpty(Me.NeedLoadingPictures)) Then
@@ -425,8 +426,8 @@ Namespace UI.Grids
 
 
                         ' Lets pending messages run, including paints. GUIDs queued by those
-                        ' paints are cleared below, but the Invalidate repaint queues any that are
-                        ' still missing again.
+                        ' paints are cleared below, but the Invalidate repaint queues again any
+                        ' still missing that were not part of this load.
                         Application.DoEvents()
                     End If
                 End If
@@ -439,6 +440,7 @@ Namespace UI.Grids
                 ' fraBLOB rows are found. On any failure the handler is reattached and the whole
                 ' queue is retried on the next idle tick, with no limit.
                 If bOK Then
+                    Me.hsRequestedPictures.UnionWith(sRequested.Split(";"c))
                     Me.NeedLoadingPictures = String.Empty
                     Me.cParent.Invalidate()
                 Else
