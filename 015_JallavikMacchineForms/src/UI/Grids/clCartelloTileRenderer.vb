@@ -35,6 +35,8 @@ Namespace UI.Grids
 
         Private sNeedLoadingPictures As String = String.Empty
 
+        Private hsRequestedPictures As New HashSet(Of String)()
+
 #End Region
 
 #Region " Properties "
@@ -249,7 +251,7 @@ Namespace UI.Grids
                         ' The fraBLOB row is not loaded yet, so its GUID is queued for the idle
                         ' load. Repeated paints before that load can append the same GUID more
                         ' than once.
-                        If drTmpLink Is Nothing Then
+                        If drTmpLink Is Nothing AndAlso Not Me.hsRequestedPictures.Contains(drTarget.GUIDF_fraBlob.ToString()) Then
                             If String.IsNullOrEmpty(Me.NeedLoadingPictures) Then
                                 Me.NeedLoadingPictures = drTarget.GUIDF_fraBlob.ToString()
                             Else
@@ -332,6 +334,7 @@ Namespace UI.Grids
 
 
             Dim bOK As Boolean = False
+            Dim sRequested As String = Me.NeedLoadingPictures
 
             Try
                 If (Not String.IsNullOrEmpty(Me.NeedLoadingPictures)) Then
@@ -349,7 +352,8 @@ Namespace UI.Grids
 
 
                         ' Paints run here may queue GUIDs that are cleared below. The Invalidate
-                        ' repaint queues them again if they are still missing.
+                        ' repaint queues them again if they are still missing and were not part of
+                        ' this load.
                         Application.DoEvents()
                     End If
                 End If
@@ -362,6 +366,7 @@ Namespace UI.Grids
                 ' pictures. On any failure the handler is reattached and the whole queue is
                 ' retried on the next idle tick.
                 If bOK Then
+                    Me.hsRequestedPictures.UnionWith(sRequested.Split(";"c))
                     Me.NeedLoadingPictures = String.Empty
                     Me.cParent.Invalidate()
                 Else
