@@ -438,6 +438,7 @@ Namespace Core.UI.Grid
 
 
 		Private sNeedLoadingPictures As String = String.Empty
+		Private hsRequestedPictures As New HashSet(Of String)()
 		''' <summary>
 		''' Recupera la lista delle immagini marcate per necessità di caricamento
 		''' </summary>
@@ -555,8 +556,8 @@ Namespace Core.UI.Grid
 
 						' The BLOB is not loaded yet, so its GUID is appended to the ";"-separated
 						' pending list. Setting that list hooks Application.Idle. Each draw of a
-						' row still unloaded appends its GUID again.
-						If (oBlob Is Nothing) Then
+						' row still unloaded appends its GUID again until the idle run has taken it.
+						If (oBlob Is Nothing AndAlso Not Me.hsRequestedPictures.Contains(iBlob.GUIDP_fraBLOB.ToString())) Then
 							If (String.IsNullOrEmpty(Me.NeedLoadingPictures)) Then
 								Me.NeedLoadingPictures = iBlob.GUIDP_fraBLOB.ToString()
 							Else
@@ -628,7 +629,7 @@ Namespace Core.UI.Grid
 
 		''' <summary>
 		''' Same preview logic as the tile, without the title and without off-screen buffering. It
-		''' clears and draws straight on g.
+		''' fills the cell and draws straight on g.
 		''' </summary>
 		Protected Overridable Function proDrawImageCell(ByVal g As System.Drawing.Graphics, ByVal itemBounds As Rectangle) As Boolean
 
@@ -642,11 +643,9 @@ Namespace Core.UI.Grid
 				If (iBlob IsNot Nothing) Then
 
 					' Calcola lo stato di selezione dell'oggetto nella lista
-					If (Me.IsItemSelected And (Not Me.ListView.HideSelection Or Me.ListView.Focused)) Then
-						g.Clear(Me.ListView.HighlightBackgroundColor)
-					Else
-						g.Clear(Me.ListView.BackColor)
-					End If
+					Using bg As New SolidBrush(If(Me.IsItemSelected And (Not Me.ListView.HideSelection Or Me.ListView.Focused), Me.ListView.HighlightBackgroundColor, Me.ListView.BackColor))
+						g.FillRectangle(bg, itemBounds)
+					End Using
 
 					' Impostazioni iniziali per favorire la qualità del rendering dell'area grafica
 					g.SmoothingMode = ObjectListView.SmoothingMode
@@ -667,7 +666,7 @@ Namespace Core.UI.Grid
 
 						Dim oBlob As fraBLOB = iBlob.fraBLOB
 
-						If (oBlob Is Nothing) Then
+						If (oBlob Is Nothing AndAlso Not Me.hsRequestedPictures.Contains(iBlob.GUIDP_fraBLOB.ToString())) Then
 							If (String.IsNullOrEmpty(Me.NeedLoadingPictures)) Then
 								Me.NeedLoadingPictures = iBlob.GUIDP_fraBLOB.ToString()
 							Else
@@ -723,6 +722,7 @@ Namespace Core.UI.Grid
 				If (bSuccess) Then
 
 					' Pulisci l'elenco delle immagini a caricamento pendente
+					Me.hsRequestedPictures.UnionWith(Me.NeedLoadingPictures.Split(";"c))
 					Me.NeedLoadingPictures = String.Empty
 
 					' Effettua il redraw della lista per visualizzare 
