@@ -261,7 +261,7 @@ Namespace UI.Bars
 
     ''' <summary>
     ''' Only generated status menu items reach this handler. On acceptance the button shows the
-    ''' item's Tag, or its caption when there is no Tag. The Stato property is not updated.
+    ''' item's Tag, or its caption when there is no Tag, through Stato and StatoImage.
     ''' </summary>
     Private Sub command_Click(ByVal sender As Object, ByVal args As EventArgs)
       If sender IsNot Nothing AndAlso TypeOf sender Is ToolStripMenuItem Then
@@ -271,8 +271,8 @@ Namespace UI.Bars
         msSender = CType(sender, ToolStripMenuItem)
 
         If OnExecuteUICommand(sender, msSender.Name, msSender.Tag) Then
-          buNodeStatus.Text = If(msSender.Tag Is Nothing, msSender.Text, msSender.Tag.ToString())
-          buNodeStatus.Image = msSender.Image
+          Me.Stato = If(msSender.Tag Is Nothing, msSender.Text, msSender.Tag.ToString())
+          Me.StatoImage = msSender.Image
         End If
       End If
 
