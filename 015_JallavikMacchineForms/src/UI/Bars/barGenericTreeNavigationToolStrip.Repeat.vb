@@ -221,10 +221,9 @@ Namespace UI.Bars
 
         msSender = CType(sender, ToolStripMenuItem)
 
-        ' Shows the Tag when one is set, otherwise the caption. The text is set on the button
-        ' directly, so the Stato property keeps its previous value.
-        buNodeStatus.Text = If(msSender.Tag Is Nothing, msSender.Text, msSender.Tag.ToString())
-        buNodeStatus.Image = msSender.Image
+        ' Shows the Tag when one is set, otherwise the caption, through Stato and StatoImage.
+        Me.Stato = If(msSender.Tag Is Nothing, msSender.Text, msSender.Tag.ToString())
+        Me.StatoImage = msSender.Image
       End If
 
     End Sub
