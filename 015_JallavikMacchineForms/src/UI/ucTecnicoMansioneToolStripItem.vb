@@ -154,6 +154,8 @@ Public Class ucTecnicoMansioneToolStripItem
         Me.buMansioneDefault.Text = "..."
         Me.buMansioneDefault.UseVisualStyleBackColor = True
         AddHandler Me.buMansioneDefault.Click, AddressOf Me.buMansioneDefault_Click
+        Me.panMain.ResumeLayout(False)
+        Me.panMain.PerformLayout()
         '
         'ucTecnicoMansioneToolStripItem
         '
