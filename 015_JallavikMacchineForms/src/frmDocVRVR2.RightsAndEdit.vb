@@ -162,7 +162,7 @@ Partial Public Class frmDocVRVR2
         '
         'hlpProv
         '
-        Me.hlpProv.HelpNamespace = "C:\Users\DevUser\AppData\Local\Microsoft\VisualStudio\14.0\ProjectAssemblies\-51zrggv01\Resources\Help\Help.chm"
+        Me.hlpProv.HelpNamespace = System.IO.Path.Combine(System.Windows.Forms.Application.StartupPath, "Resources\Help\Help.chm")
         '
         'panMain
         '
