@@ -449,18 +449,21 @@ Partial Public Class ucCampoCAREditingControl
                 If (DataSourceInternal.norCartelloGruppoView.Rows.Count > 0) Then
                     Using New clWaitCursor
                         grdCollection.Freeze()
-                        For Each row As norCartelloGruppoViewRow In DataSourceInternal.norCartelloGruppoView.Rows
-                            Dim sGruppoTematico As String = If(row.IsGruppoTematicoNull, String.Empty, row.GruppoTematico)
-                            If (Not String.IsNullOrEmpty(sGruppoTematico)) Then
-                                If (Not Me.IsSyncCollection(sGruppoTematico)) Then
-                                    boValue = DataObjectFactoryAssistant.Instance(Me.Factory).SyncCartelliByRaccoltaAndLocale(Me.DataSourceInternal, sGruppoTematico, Me.LocalizzazioneDocumento)
-                                    If (boValue) Then
-                                        Me.IsSyncCollection(sGruppoTematico) = True
+                        Try
+                            For Each row As norCartelloGruppoViewRow In DataSourceInternal.norCartelloGruppoView.Rows
+                                Dim sGruppoTematico As String = If(row.IsGruppoTematicoNull, String.Empty, row.GruppoTematico)
+                                If (Not String.IsNullOrEmpty(sGruppoTematico)) Then
+                                    If (Not Me.IsSyncCollection(sGruppoTematico)) Then
+                                        boValue = DataObjectFactoryAssistant.Instance(Me.Factory).SyncCartelliByRaccoltaAndLocale(Me.DataSourceInternal, sGruppoTematico, Me.LocalizzazioneDocumento)
+                                        If (boValue) Then
+                                            Me.IsSyncCollection(sGruppoTematico) = True
+                                        End If
                                     End If
                                 End If
-                            End If
-                        Next row
-                        grdCollection.Unfreeze()
+                            Next row
+                        Finally
+                            grdCollection.Unfreeze()
+                        End Try
                     End Using
                 End If
                 ' Per-group failures are logged by the assistant call only; the all-collections
