@@ -570,6 +570,7 @@ Partial Public Class ucCampoCAREditingControl
                 Next mnuRemovedCollection
             End If
             dicRemovedCollections.Clear()
+            boValue = True
         Catch ex As Exception
             boValue = False
             BaseApp.Current.GlobalLogger.Append(ex)
