@@ -348,25 +348,28 @@ Namespace UI.Controls
                         ' removes the collection clause from the filter.
                         Using New clWaitCursor
                             grdCollection.Freeze()
+                            Try
 
-                            For Each rowGruppo As cemfuDataSet.norPericoloGruppoViewRow In DataSourceInternal.norPericoloGruppoView.Rows
-                                ' Imposta il valore del gruppo corrente
-                                Dim sNewSelectedCollectionNameSelf As String = If(rowGruppo.IsGruppoTematicoNull, String.Empty, rowGruppo.GruppoTematico)
+                                For Each rowGruppo As cemfuDataSet.norPericoloGruppoViewRow In DataSourceInternal.norPericoloGruppoView.Rows
+                                    ' Imposta il valore del gruppo corrente
+                                    Dim sNewSelectedCollectionNameSelf As String = If(rowGruppo.IsGruppoTematicoNull, String.Empty, rowGruppo.GruppoTematico)
 
-                                ' Forza la sincronizzazione dei pericoli
-                                If Not (String.IsNullOrEmpty(sNewSelectedCollectionNameSelf)) Then
-                                    If (Me.IsSyncCollection(sNewSelectedCollectionNameSelf) = False) Then
+                                    ' Forza la sincronizzazione dei pericoli
+                                    If Not (String.IsNullOrEmpty(sNewSelectedCollectionNameSelf)) Then
+                                        If (Me.IsSyncCollection(sNewSelectedCollectionNameSelf) = False) Then
 
-                                        boReturn = DataObjectFactoryAssistant.Instance(Me.Factory).SyncPericoliByRaccoltaAndLocale(DataSourceInternal, sNewSelectedCollectionNameSelf, LocalizzazioneDocumento)
-                                        If (boReturn = True) Then
-                                            Me.IsSyncCollection(sNewSelectedCollectionNameSelf) = True
+                                            boReturn = DataObjectFactoryAssistant.Instance(Me.Factory).SyncPericoliByRaccoltaAndLocale(DataSourceInternal, sNewSelectedCollectionNameSelf, LocalizzazioneDocumento)
+                                            If (boReturn = True) Then
+                                                Me.IsSyncCollection(sNewSelectedCollectionNameSelf) = True
+                                            End If
+
                                         End If
-
                                     End If
-                                End If
-                            Next
+                                Next
 
-                            grdCollection.Unfreeze()
+                            Finally
+                                grdCollection.Unfreeze()
+                            End Try
                         End Using
 
                     End If
