@@ -233,11 +233,14 @@ Partial Public Class frmToolVREditing
                 If Not mReturn Then
                     Using New clWaitCursor()
                         grdPericoliRaccolte.Freeze()
-                        mReturn = DataObjectFactoryAssistant.Instance(Factory).SyncPericoliByRaccoltaAndLocale(DataSourceInternal, sRaccoltaSelezionata, LocalizzazioneDocumento)
-                        If mReturn Then
-                            IsSyncRaccoltaPericoli(sRaccoltaSelezionata) = True
-                        End If
-                        grdPericoliRaccolte.Unfreeze()
+                        Try
+                            mReturn = DataObjectFactoryAssistant.Instance(Factory).SyncPericoliByRaccoltaAndLocale(DataSourceInternal, sRaccoltaSelezionata, LocalizzazioneDocumento)
+                            If mReturn Then
+                                IsSyncRaccoltaPericoli(sRaccoltaSelezionata) = True
+                            End If
+                        Finally
+                            grdPericoliRaccolte.Unfreeze()
+                        End Try
                     End Using
                 End If
             Else
@@ -248,17 +251,20 @@ Partial Public Class frmToolVREditing
                 If DataSourceInternal.norPericoloGruppoView.Rows.Count > 0 Then
                     Using New clWaitCursor()
                         grdPericoliRaccolte.Freeze()
-                        For Each gView As norPericoloGruppoViewRow In DataSourceInternal.norPericoloGruppoView.Rows
-                            Dim sGruppoTematico As String = If(gView.IsGruppoTematicoNull(), String.Empty, gView.GruppoTematico)
-                            If Not String.IsNullOrEmpty(sGruppoTematico) Then
-                                If Not IsSyncRaccoltaPericoli(sGruppoTematico) Then
-                                    If DataObjectFactoryAssistant.Instance(Factory).SyncPericoliByRaccoltaAndLocale(DataSourceInternal, sGruppoTematico, LocalizzazioneDocumento) Then
-                                        IsSyncRaccoltaPericoli(sGruppoTematico) = True
+                        Try
+                            For Each gView As norPericoloGruppoViewRow In DataSourceInternal.norPericoloGruppoView.Rows
+                                Dim sGruppoTematico As String = If(gView.IsGruppoTematicoNull(), String.Empty, gView.GruppoTematico)
+                                If Not String.IsNullOrEmpty(sGruppoTematico) Then
+                                    If Not IsSyncRaccoltaPericoli(sGruppoTematico) Then
+                                        If DataObjectFactoryAssistant.Instance(Factory).SyncPericoliByRaccoltaAndLocale(DataSourceInternal, sGruppoTematico, LocalizzazioneDocumento) Then
+                                            IsSyncRaccoltaPericoli(sGruppoTematico) = True
+                                        End If
                                     End If
                                 End If
-                            End If
-                        Next
-                        grdPericoliRaccolte.Unfreeze()
+                            Next
+                        Finally
+                            grdPericoliRaccolte.Unfreeze()
+                        End Try
                     End Using
                 End If
                 mReturn = True
