@@ -483,11 +483,14 @@ Partial Public Class frmToolVREditing
                 If Not mReturn Then
                     Using New clWaitCursor()
                         grdCartelliRaccolte.Freeze()
-                        mReturn = DataObjectFactoryAssistant.Instance(Factory).SyncCartelliByRaccoltaAndLocale(DataSourceInternal, sRaccoltaSelezionata, LocalizzazioneDocumento)
-                        If mReturn Then
-                            IsSyncRaccoltaCartelli(sRaccoltaSelezionata) = True
-                        End If
-                        grdCartelliRaccolte.Unfreeze()
+                        Try
+                            mReturn = DataObjectFactoryAssistant.Instance(Factory).SyncCartelliByRaccoltaAndLocale(DataSourceInternal, sRaccoltaSelezionata, LocalizzazioneDocumento)
+                            If mReturn Then
+                                IsSyncRaccoltaCartelli(sRaccoltaSelezionata) = True
+                            End If
+                        Finally
+                            grdCartelliRaccolte.Unfreeze()
+                        End Try
                     End Using
                 End If
             Else
@@ -496,17 +499,20 @@ Partial Public Class frmToolVREditing
                 If DataSourceInternal.norCartelloGruppoView.Rows.Count > 0 Then
                     Using New clWaitCursor()
                         grdCartelliRaccolte.Freeze()
-                        For Each gView As norCartelloGruppoViewRow In DataSourceInternal.norCartelloGruppoView.Rows
-                            Dim sGruppoTematico As String = If(gView.IsGruppoTematicoNull(), String.Empty, gView.GruppoTematico)
-                            If Not String.IsNullOrEmpty(sGruppoTematico) Then
-                                If Not IsSyncRaccoltaCartelli(sGruppoTematico) Then
-                                    If DataObjectFactoryAssistant.Instance(Factory).SyncCartelliByRaccoltaAndLocale(DataSourceInternal, sGruppoTematico, LocalizzazioneDocumento) Then
-                                        IsSyncRaccoltaCartelli(sGruppoTematico) = True
+                        Try
+                            For Each gView As norCartelloGruppoViewRow In DataSourceInternal.norCartelloGruppoView.Rows
+                                Dim sGruppoTematico As String = If(gView.IsGruppoTematicoNull(), String.Empty, gView.GruppoTematico)
+                                If Not String.IsNullOrEmpty(sGruppoTematico) Then
+                                    If Not IsSyncRaccoltaCartelli(sGruppoTematico) Then
+                                        If DataObjectFactoryAssistant.Instance(Factory).SyncCartelliByRaccoltaAndLocale(DataSourceInternal, sGruppoTematico, LocalizzazioneDocumento) Then
+                                            IsSyncRaccoltaCartelli(sGruppoTematico) = True
+                                        End If
                                     End If
                                 End If
-                            End If
-                        Next
-                        grdCartelliRaccolte.Unfreeze()
+                            Next
+                        Finally
+                            grdCartelliRaccolte.Unfreeze()
+                        End Try
                     End Using
                 End If
                 mReturn = True
