@@ -1160,6 +1160,7 @@ Namespace Documents
                 ' Attaching and detaching follow every assignment.
                 If (value) Then
 
+                    RemoveHandler Me.eChangedFieldValue, AddressOf frmDocDFDF3_eChangedFieldValue
                     AddHandler Me.eChangedFieldValue, AddressOf frmDocDFDF3_eChangedFieldValue
 
                 Else
