@@ -25,6 +25,17 @@ Namespace Jallavik.Tests
             Assert.Contains(ReopenedTitles("mnuToolManCartelli", "mnuNewCartelloInto", "Vietato fumare"), Function(s) s.EndsWith(" - Vietato fumare"))
         End Sub
 
+        ''' <summary>
+        ''' Tools > Sections with two collections of one document each: the print's preparing step selects the document
+        ''' of the collection chosen, not the other collection's.
+        ''' </summary>
+        <Fact>
+        Public Sub PrintingACollectionSelectsOnlyItsOwnDocuments()
+            Dim sResult As String() = RunBehindTheCheck(Of ArchiveRun, String())("tCollectionPrint", False, Function(run, cs, gMacchina) run.CollectionPrintFormula(cs))
+            Assert.Contains(sResult(1), sResult(0))
+            Assert.DoesNotContain(sResult(2), sResult(0))
+        End Sub
+
         ''' <summary>Runs the program on a new database and returns the tree's texts of the window reopened from the menu.</summary>
         Private Shared Function ReopenedTitles(ByVal sMenu As String, ByVal sNewItem As String, ByVal sTitle As String) As String()
             Return RunBehindTheCheck(Of ArchiveRun, String())("tArchive", False, Function(run, cs, gMacchina) run.TypeSaveReopen(cs, sMenu, sNewItem, sTitle))
@@ -102,6 +113,50 @@ Namespace Jallavik.Tests
             app.WindowsFormApplicationLoop()
             tim.Dispose()
             Return lisTexts.ToArray()
+        End Function
+
+        ''' <summary>
+        ''' Two collections of one document each in the database; opens Tools > Sections and runs the print's preparing
+        ''' step of a report; returns the record selection set, the GUID of the chosen collection's document and the other's.
+        ''' </summary>
+        Public Function CollectionPrintFormula(ByVal sConnection As String) As String()
+            Dim gRac() As Guid = {Guid.NewGuid(), Guid.NewGuid()}, gDoc() As Guid = {Guid.NewGuid(), Guid.NewGuid()}
+            Using cn As New SqlClient.SqlConnection(sConnection)
+                cn.Open()
+                For i As Integer = 0 To 1
+                    For Each sql As String In {"INSERT INTO Raccolta (GUID, Localizzazione, SYS, Stato, Tipo, Titolo) VALUES (@r, 'IT', 0, 'CRE', 'FT1', @t)",
+                                               "INSERT INTO FascicoloTecnico (GUID, GUIDP_Raccolta, CI, Localizzazione, NodoSX, NodoDX, Stato, Tipo, Titolo) VALUES (@d, @r, '1', 'IT', 1, 2, 'CRE', 'USR', @t)"}
+                        Using cmd As New SqlClient.SqlCommand(sql, cn)
+                            cmd.Parameters.AddWithValue("@r", gRac(i))
+                            cmd.Parameters.AddWithValue("@d", gDoc(i))
+                            cmd.Parameters.AddWithValue("@t", "Raccolta " & i)
+                            cmd.ExecuteNonQuery()
+                        End Using
+                    Next
+                Next
+            End Using
+            Dim sBefore As String = BaseApp.Localisation
+            BaseApp.Localisation = "it"
+            Dim sResult As String() = Nothing, iStep As Integer = 0
+            RunProgram(sConnection,
+                Function(ds As Global.Jallavik.Macchine.Datasets.cemfuDataSet, frmMain As Form) As Boolean
+                    Dim frmDoc = Application.OpenForms.OfType(Of Global.Jallavik.Macchine.Forms.Documents.frmDocFT2Raccolta)().FirstOrDefault(Function(f) f.Visible)
+                    If iStep = 0 Then
+                        iStep = 1
+                        Dim itm As ToolStripItem = CType(frmMain.GetType().GetProperty("mnuToolManSezioni", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frmMain), ToolStripItem)
+                        frmMain.BeginInvoke(CType(Sub() itm.PerformClick(), MethodInvoker))
+                        Return False
+                    End If
+                    If frmDoc Is Nothing OrElse Not frmDoc.isSync Then Return False
+                    ' What choosing the first collection in the window's collection list hands on.
+                    Dim drv As DataRowView = CType(frmDoc.ConsumerDataSource, Global.Jallavik.Macchine.Datasets.cemfuDataSet).Raccolta.DefaultView.Cast(Of DataRowView)().First(Function(v) CType(v("GUID"), Guid) = gRac(0))
+                    CType(frmDoc, Global.Jallavik.Framework.UI.Menu.ISupportContextMenuClickAndOpening).OnExecuteUICommand(frmDoc, "comCollection", drv)
+                    frmDoc.ReportManager.OnPreparingDataForReport("docFTR02")
+                    sResult = {frmDoc.ReportManager.RecordSelectionFormula, gDoc(0).ToString(), gDoc(1).ToString()}
+                    Return True
+                End Function)
+            BaseApp.Localisation = sBefore
+            Return sResult
         End Function
 
         Private Shared Function Forms(ByVal ctl As Control) As IEnumerable(Of Form)
