@@ -150,7 +150,7 @@ Namespace UI
                         strFormat.Trimming = StringTrimming.Word
                         strFormat.Alignment = StringAlignment.Near
                         strFormat.LineAlignment = StringAlignment.Near
-                        g.DrawString(strHeader, grd.Font, Brushes.Black, rcH)
+                        g.DrawString(strHeader, grd.Font, Brushes.Black, rcH, strFormat)
                     End Using
 
                     ' True only for hazard rows, so any other row object is left to default
