@@ -401,10 +401,10 @@ Public Class clNodoCartello
         Dim sRitorno As String = String.Empty
         Dim iASC As Integer = 96
         ' Values 1 to 26 give "a" to "z"; 27 gives "aa" and 28 gives "ab".
-        Dim iRestoN As Integer = iNumeroArabo \ 27                          'Per conoscere il numero di "a" da inserire
-        Dim iRestoC As Integer = iNumeroArabo - (iRestoN * 27)              'Per sapere quante "z" scrivere oppure quale carattere scrivere
+        Dim iRestoN As Integer = (iNumeroArabo - 1) \ 26                    'Per conoscere il numero di "a" da inserire
+        Dim iRestoC As Integer = iNumeroArabo - (iRestoN * 26)              'Per sapere quante "z" scrivere oppure quale carattere scrivere
         If (iRestoN > 0) Then
-            sRitorno = StrDup(iRestoN, "a") & Chr(iRestoC + iASC + 1)       'Per aggiungere il carattere calcolato alla fine delle "a"
+            sRitorno = StrDup(iRestoN, "a") & Chr(iRestoC + iASC)           'Per aggiungere il carattere calcolato alla fine delle "a"
         Else
             sRitorno = Chr(iRestoC + iASC)                                  'Per aggiornare l'alfabeto in base al numero calcolato
         End If
