@@ -300,14 +300,14 @@ Public Class clNodoFT
     ''' </summary>
     Private Function priConv123abc(ByVal iNumeroArabo As Integer) As String
         Dim sNumero As String = String.Empty
-        ' Values 1 to 26 map to "a" to "z" through their character codes counted from 96. The
-        ' quotient by 27 adds leading "a" characters, so 27 gives "aa" and 28 gives "ab".
+        ' Values 1 to 26 map to "a" to "z" through their character codes counted from 96. Each
+        ' full block of 26 before the last letter adds a leading "a", so 27 gives "aa" and 53 "aaa".
         Dim iDivision As Integer = 96
-        Dim iDecimali As Integer = iNumeroArabo \ 27
-        Dim iUnitarie As Integer = iNumeroArabo - (iDecimali * 27)
+        Dim iDecimali As Integer = (iNumeroArabo - 1) \ 26
+        Dim iUnitarie As Integer = iNumeroArabo - (iDecimali * 26)
 
         If iDecimali > 0 Then
-            sNumero = StrDup(iDecimali, "a") & Chr(iUnitarie + iDivision + 1)
+            sNumero = StrDup(iDecimali, "a") & Chr(iUnitarie + iDivision)
         Else
             sNumero = Chr(iUnitarie + iDivision)
         End If
