@@ -578,14 +578,14 @@ Namespace UI.Tree.Nodes
             Dim sRet As String = String.Empty
 
             Const intAscii As Integer = 96
-            ' Values are split into groups of 27, not 26. 1 gives "a", 26 gives "z", 27 gives "aa"
-            ' (one leading "a" plus Chr(97)) and 28 gives "ab". Output is lowercase, and
+            ' Each full block of 26 before the last letter adds a leading "a". 1 gives "a", 26 gives
+            ' "z", 27 gives "aa", 52 gives "az" and 53 gives "aaa". Output is lowercase, and
             ' ConvertiNumerazione upper-cases it when asked.
-            Dim i1 As Integer = iNumero \ 27
-            Dim iModulo As Integer = iNumero - (i1 * 27)
+            Dim i1 As Integer = (iNumero - 1) \ 26
+            Dim iModulo As Integer = iNumero - (i1 * 26)
 
             If i1 > 0 Then
-                sRet = StrDup(i1, "a") & Chr(iModulo + intAscii + 1)
+                sRet = StrDup(i1, "a") & Chr(iModulo + intAscii)
             Else
                 sRet = Chr(iModulo + intAscii)
             End If
