@@ -148,7 +148,7 @@ Public Class frmDeleteProgress
 
         If BaseApp.Current.EventMan.Display() = enMsgBoxResult.Yes Then
 
-            command.Canceled = True
+            If command IsNot Nothing Then command.Canceled = True
 
         End If
 
@@ -168,7 +168,7 @@ Public Class frmDeleteProgress
             BaseApp.Current.EventMan.Generate(enuSystemMessage.DeleteAbort)
             If BaseApp.Current.EventMan.Display() = enMsgBoxResult.Yes Then
 
-                command.Canceled = True
+                If command IsNot Nothing Then command.Canceled = True
                 e.Cancel = False
 
             Else
