@@ -36,6 +36,7 @@ Namespace Core.UI.Tree.TreeView
         Private cContext As ADR.Entities.Main.adrman = Nothing
         Private cCurrent As Doc = Nothing
         Private ilSmallImageList As ImageList
+        Private brDrawSelection As SolidBrush = Nothing
 
 #End Region
 
@@ -730,13 +731,22 @@ Namespace Core.UI.Tree.TreeView
             ' Active selection also takes the control's ForeColor for text.
             If e.Context.DrawSelection = DrawSelectionMode.Active Or e.Context.DrawSelection = DrawSelectionMode.Inactive Then
                 If e.Context.DrawSelection = DrawSelectionMode.Active Then
-                    e.BackgroundBrush = New SolidBrush(BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.BaseText))
+                    e.BackgroundBrush = Me.proDrawSelectionBrush()
                     e.TextColor = Me.ForeColor
                 Else
-                    e.BackgroundBrush = New SolidBrush(BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.BaseText))
+                    e.BackgroundBrush = Me.proDrawSelectionBrush()
                 End If
             End If
         End Sub
+
+        Private Function proDrawSelectionBrush() As SolidBrush
+            Dim clrTheme As Color = BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.BaseText)
+            If Me.brDrawSelection Is Nothing OrElse Me.brDrawSelection.Color <> clrTheme Then
+                If Me.brDrawSelection IsNot Nothing Then Me.brDrawSelection.Dispose()
+                Me.brDrawSelection = New SolidBrush(clrTheme)
+            End If
+            Return Me.brDrawSelection
+        End Function
 
         Private Sub tvStruttura_Expanded(sender As Object, e As TreeViewAdvEventArgs) Handles tvStruttura.Expanded
             Me.tvStruttura.EndUpdate()
