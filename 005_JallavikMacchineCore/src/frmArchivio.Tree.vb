@@ -111,12 +111,12 @@ Partial Public Class frmArchivio
 
                 If e.Context.DrawSelection = Aga.Controls.Tree.DrawSelectionMode.Active Then
 
-                    e.BackgroundBrush = New SolidBrush(Framework.App.BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.SelectorBack))
+                    e.BackgroundBrush = Me.priDrawSelectionBrush()
                     e.TextColor = Me.ForeColor
 
                 Else
 
-                    e.BackgroundBrush = New SolidBrush(Framework.App.BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.SelectorBack))
+                    e.BackgroundBrush = Me.priDrawSelectionBrush()
 
                 End If
 
@@ -125,6 +125,17 @@ Partial Public Class frmArchivio
         End If
 
     End Sub
+    Private brDrawSelection As SolidBrush = Nothing
+    Private Function priDrawSelectionBrush() As SolidBrush
+
+        Dim clrTheme As Color = Framework.App.BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.SelectorBack)
+        If Me.brDrawSelection Is Nothing OrElse Me.brDrawSelection.Color <> clrTheme Then
+            If Me.brDrawSelection IsNot Nothing Then Me.brDrawSelection.Dispose()
+            Me.brDrawSelection = New SolidBrush(clrTheme)
+        End If
+        Return Me.brDrawSelection
+
+    End Function
     ''' <summary>
     ''' Paired with BeginUpdate in Expanding, so redrawing stays suspended while the children load.
     ''' </summary>
