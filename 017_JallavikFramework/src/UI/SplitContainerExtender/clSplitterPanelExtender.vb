@@ -455,7 +455,12 @@ Namespace Jallavik.Framework.UI.SplitContainerExtender
                     Case CInt(NativeMethods.Message.WM_PAINT)
 
                         ' -> redraw
-                        Me.proCustomPaint(Graphics.FromHwnd(Parent.Handle), True)
+                        Dim grPaint As Graphics = Graphics.FromHwnd(Parent.Handle)
+                        Try
+                            Me.proCustomPaint(grPaint, True)
+                        Finally
+                            grPaint.Dispose()
+                        End Try
 
                     Case CInt(NativeMethods.Message.WM_NCCALCSIZE)
 
@@ -744,6 +749,7 @@ Namespace Jallavik.Framework.UI.SplitContainerExtender
                         End Using
 
                         grOutput.DrawPath(Pens.Black, grPath)
+                        grPath.Dispose()
 
                         ' The text is drawn with the panel's ForeColor, taken from the pen's
                         ' brush.
