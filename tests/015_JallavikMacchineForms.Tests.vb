@@ -54,6 +54,17 @@ Namespace Jallavik.Tests
             End Using
         End Sub
 
+        ''' <summary>
+        ''' A norm's items numbered with letters run a to z, aa to az, then aaa: the 53rd item is "aaa" (it was "a{", the
+        ''' character after z).
+        ''' </summary>
+        <Fact>
+        Public Sub TheFiftyThirdLetteredItemIsNumberedAaa()
+            Dim nNodo As New clNodoNorma()
+            Assert.Equal("az", nNodo.ConvertiAraboIn(52, Global.Jallavik.Macchine.Core.UI.enTipoNumerazione.lettere_minuscole_puntate))
+            Assert.Equal("aaa", nNodo.ConvertiAraboIn(53, Global.Jallavik.Macchine.Core.UI.enTipoNumerazione.lettere_minuscole_puntate))
+        End Sub
+
     End Class
 
 End Namespace
