@@ -330,9 +330,14 @@ Public Class frmClone
     Private Sub txtCopie_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) _
     Handles txtCopie.TextChanged
         ' IsNumeric accepts decimals and signs, and CInt rounds half to even: "2.5" gives 2, "3.5"
-        ' gives 4, "-1" gives -1. MaxLength 4 caps the count at 9999.
+        ' gives 4, "-1" gives -1. MaxLength 4 caps the count at 9999; an exponent beyond the Integer
+        ' range ("9e99") counts as zero.
         If (IsNumeric(txtCopie.Text)) Then
-            Me.iRepeatCount = CInt(txtCopie.Text)
+            Try
+                Me.iRepeatCount = CInt(txtCopie.Text)
+            Catch ex As OverflowException
+                Me.iRepeatCount = 0
+            End Try
         Else
             ' Empty or non-numeric text gives 0, which keeps OK disabled.
             Me.iRepeatCount = 0
