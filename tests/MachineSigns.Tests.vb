@@ -20,6 +20,16 @@ Namespace Jallavik.Tests
             Assert.Contains("S1 - Mio cartello", sTexts)
         End Sub
 
+        ''' <summary>
+        ''' Nuovo cartello prima, with the second of two new signs selected, puts the new sign between them (it went before
+        ''' the first).
+        ''' </summary>
+        <Fact>
+        Public Sub ASignAddedBeforeGoesJustBeforeTheSelectedOne()
+            Dim sCodes As String() = RunBehindTheCheck(Of SignsRun, String())("tSignsBefore", False, Function(run, cs, g) run.SignAddedBefore(cs))
+            Assert.Equal({"S1", "S3", "S2"}, sCodes.Skip(1).ToArray())
+        End Sub
+
     End Class
 
     ''' <summary>Runs the program in its own application domain and works its sign window.</summary>
@@ -61,6 +71,29 @@ Namespace Jallavik.Tests
                     Return False
                 End Function)
             Return sTexts
+        End Function
+
+        ''' <summary>
+        ''' In a new collection of Strumenti > Cartelli adds S1 and S2 with Nuovo cartello dopo, then S3 with Nuovo cartello
+        ''' prima, and saves; returns the codes heading the tree's texts.
+        ''' </summary>
+        Public Function SignAddedBefore(ByVal sConnection As String) As String()
+            Dim sCodes As String() = Nothing
+            RunProgram(sConnection,
+                Function(ds As cemfuDataSet, frmMain As Form) As Boolean
+                    Dim frmDoc As Form = Application.OpenForms.Cast(Of Form)().Concat(AllControls(frmMain).OfType(Of Form)()).FirstOrDefault(Function(f) TypeOf f Is Global.Jallavik.Macchine.Forms.frmDocCartello AndAlso f.Visible)
+                    If sCodes IsNot Nothing Then Return True
+                    If frmDoc Is Nothing Then MenuItem(frmMain, "mnuToolManCartelli").PerformClick() : Return False
+                    frmDoc.GetType().GetMethod("AggiungiRaccolta", New Type() {GetType(String)}).Invoke(frmDoc, New Object() {"Segnali"})
+                    For Each sCode As String In {"S1", "S2", "S3"}
+                        MenuItem(frmDoc, If(sCode = "S3", "mnuNewCartelloBefore", "mnuNewCartelloAfter")).PerformClick()
+                        ToolStripItemNamed(frmDoc, "txtCodice").Text = sCode
+                    Next
+                    sCodes = CType(frmDoc.Controls.Find("tvStruttura", True).First(), TreeView).Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text.Split(" "c)(0)).ToArray()
+                    ToolStripItemNamed(frmMain, "tbrSave").PerformClick()
+                    Return False
+                End Function)
+            Return sCodes
         End Function
 
         ''' <summary>The item of that name on the window's bars or in their menus, at any depth.</summary>
