@@ -377,6 +377,7 @@ Partial Public Class frmDocNorma
         Dim nRiferimento As clNodoNorma = Nothing
         Dim iInnerIndex As Integer = 0
         Dim iInnerIndexCopy As Integer = 0
+        Dim iIndicePrima As Integer = 0
 
         If iPos <> frmToolAggiungi.eOKClickedEventArgs.enPosizione.InFondo AndAlso tvStruttura.SelectedNode Is Nothing Then iPos = frmToolAggiungi.eOKClickedEventArgs.enPosizione.InFondo
 
@@ -400,12 +401,11 @@ Partial Public Class frmDocNorma
             Case frmToolAggiungi.eOKClickedEventArgs.enPosizione.Prima
                 nRiferimento = TryCast(tvStruttura.SelectedNode, clNodoNorma)
                 If nRiferimento IsNot Nothing Then
+                    ' The new nodes go in at the selected node's index, just before it. A
+                    ' first sibling has no previous node, so it is the numbering reference.
+                    iIndicePrima = nRiferimento.Index
                     If nRiferimento.PrevNode IsNot Nothing Then
                         nRiferimento = CType(nRiferimento.PrevNode, clNodoNorma)
-                    Else
-                        ' A first sibling has no previous node, so it becomes the Dopo
-                        ' reference itself.
-                        iPos = frmToolAggiungi.eOKClickedEventArgs.enPosizione.Dopo
                     End If
 
                     If nRiferimento.Parent IsNot Nothing Then
@@ -460,9 +460,9 @@ Partial Public Class frmDocNorma
                     nNewNode.InnerIndexCopy = i + iInnerIndexCopy
                 Case frmToolAggiungi.eOKClickedEventArgs.enPosizione.Prima
                     If nPadre Is Nothing Then
-                        Me.tvStruttura.Nodes.Insert(nRiferimento.Index + i, nNewNode)
+                        Me.tvStruttura.Nodes.Insert(iIndicePrima + i - 1, nNewNode)
                     Else
-                        nPadre.Nodes.Insert(nRiferimento.Index + i, nNewNode)
+                        nPadre.Nodes.Insert(iIndicePrima + i - 1, nNewNode)
                     End If
                     nNewNode.InnerIndex = iInnerIndex
                     nNewNode.InnerIndexCopy = i + iInnerIndexCopy
