@@ -251,11 +251,11 @@ Partial Class frmDocDC
                     ' -   admin       -> "tutto (255)" per la GUID specifica
                     ' -   utente1     -> "tutto (255)" per il GUID del progetto corrente
 
-                    If Framework.Users.clUtente.CurrentUser.Ruolo = Framework.Users.enRuoliUtente.Admin Then
+                    If cAutMin IsNot Nothing AndAlso Framework.Users.clUtente.CurrentUser.Ruolo = Framework.Users.enRuoliUtente.Admin Then
                         ' Admin gets Tutto on the company GUID, while Utente1 gets it on the
                         ' project GUID only.
                         cAutMin.ValorePerGUID(Me.GUIDP_Azienda) = Framework.Users.enValoreAutorizzazione.Tutto
-                    Else
+                    ElseIf cAutMin IsNot Nothing Then
                         cAutMin.ValorePerGUID(Me.GUIDP_Progetto) = Framework.Users.enValoreAutorizzazione.Tutto
                     End If
                 Else
