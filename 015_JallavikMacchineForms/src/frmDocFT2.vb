@@ -255,9 +255,9 @@ Public Class frmDocFT2
                     cAutMin = clUtente.LibreriaAutorizzazioni(12374)
                     ' Data entry users get read-write on the company, administrators on the
                     ' project.
-                    If (clUtente.CurrentUser.Ruolo = enRuoliUtente.DataEntry) Then
+                    If cAutMin IsNot Nothing AndAlso (clUtente.CurrentUser.Ruolo = enRuoliUtente.DataEntry) Then
                         cAutMin.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.ScritturaLettura
-                    Else
+                    ElseIf cAutMin IsNot Nothing Then
                         cAutMin.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.ScritturaLettura
                     End If
                 Else
