@@ -221,9 +221,9 @@ Partial Public Class frmDocMC
                     ' The result is cached in cAutMin, so this branch runs once per form.
                     MyBase.proLoadRelazioni()
                     cAutMin = clUtente.LibreriaAutorizzazioni(12354)
-                    If clUtente.CurrentUser.Ruolo = enRuoliUtente.Azienda Then
+                    If cAutMin IsNot Nothing AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.Azienda Then
                         cAutMin.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Admin
-                    Else
+                    ElseIf cAutMin IsNot Nothing Then
                         cAutMin.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Admin
                     End If
                 Else
