@@ -221,9 +221,9 @@ Partial Public Class frmDocVRVR2
                     'devo impostare A Tutti i progetti la autorizzazione
                     'qui le proprietà gestite vengono settate in accesso totale
 
-                    If clUtente.CurrentUser.Ruolo = enRuoliUtente.Progettista Then
+                    If cAutMin IsNot Nothing AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.Progettista Then
                         cAutMin.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Totale
-                    Else
+                    ElseIf cAutMin IsNot Nothing Then
                         cAutMin.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Totale
                     End If
                 Else
