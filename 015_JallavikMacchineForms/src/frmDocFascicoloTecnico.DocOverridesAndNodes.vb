@@ -194,10 +194,10 @@ Partial Public Class frmDocFascicoloTecnico
                 If clUtente.CurrentUser.Ruolo = enRuoliUtente.Cliente Or clUtente.CurrentUser.Ruolo = enRuoliUtente.TecnicoCerto Then
                     MyBase.proLoadRelazioni()
                     cAutMin = clUtente.LibreriaAutorizzazioni(12374)
-                    If clUtente.CurrentUser.Ruolo = enRuoliUtente.Cliente Then
+                    If cAutMin IsNot Nothing AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.Cliente Then
                         'Il progetto è dell'azienda
                         cAutMin.ValorePerGUID(Me.GUIDP_Azienda) = enValoreAutorizzazione.Modifica
-                    Else
+                    ElseIf cAutMin IsNot Nothing Then
                         cAutMin.ValorePerGUID(Me.GUIDP_Progetto) = enValoreAutorizzazione.Modifica
                     End If
                 Else
