@@ -1056,11 +1056,11 @@ Namespace Documents
                         cAutMin = clUtente.LibreriaAutorizzazioni(12354)
 
                         ' Role 2 gets 255 at company level, and role 1 gets it at project level.
-                        If (clUtente.CurrentUser.Ruolo = CType(2, enRuoliUtente)) Then
+                        If cAutMin IsNot Nothing AndAlso (clUtente.CurrentUser.Ruolo = CType(2, enRuoliUtente)) Then
 
                             cAutMin.ValorePerGUID(GUIDP_Azienda) = CType(255, enValoreAutorizzazione)
 
-                        Else
+                        ElseIf cAutMin IsNot Nothing Then
 
                             cAutMin.ValorePerGUID(GUIDP_Progetto) = CType(255, enValoreAutorizzazione)
 
