@@ -218,9 +218,9 @@ Partial Public Class frmDocAS
 
                     cAutMin = Framework.Users.clUtente.LibreriaAutorizzazioni(12354)
 
-                    If Framework.Users.clUtente.CurrentUser.Ruolo = Framework.Users.enRuoliUtente.SoloAzienda Then
+                    If cAutMin IsNot Nothing AndAlso Framework.Users.clUtente.CurrentUser.Ruolo = Framework.Users.enRuoliUtente.SoloAzienda Then
                         cAutMin.ValorePerGUID(Me.GUIDP_Azienda) = Framework.Users.enValoreAutorizzazione.FullControl
-                    Else
+                    ElseIf cAutMin IsNot Nothing Then
                         cAutMin.ValorePerGUID(Me.GUIDP_Progetto) = Framework.Users.enValoreAutorizzazione.FullControl
                     End If
 
