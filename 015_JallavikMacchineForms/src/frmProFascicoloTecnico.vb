@@ -415,10 +415,10 @@ Imports System.ComponentModel
                         MyBase.proLoadRelazioni()
                         Me.cAutMin = clUtente.LibreriaAutorizzazioni(12354)
 
-                        If (clUtente.CurrentUser.Ruolo = enRuoliUtente.Azienda) Then
+                        If Me.cAutMin IsNot Nothing AndAlso (clUtente.CurrentUser.Ruolo = enRuoliUtente.Azienda) Then
                             Me.cAutMin.ValorePerGUID(Me.GUIDP_Azienda) = _
                             enValoreAutorizzazione.Lettura_Scrittura_Eliminazione
-                        Else
+                        ElseIf Me.cAutMin IsNot Nothing Then
                             Me.cAutMin.ValorePerGUID(Me.GUIDP_Progetto) = _
                             enValoreAutorizzazione.Lettura_Scrittura_Eliminazione
                         End If
