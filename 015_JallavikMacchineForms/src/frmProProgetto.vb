@@ -151,7 +151,7 @@ Public Class frmProProgetto : Inherits frmPro
                         cAutMin = clUtente.LibreriaAutorizzazioni(enAutorizzazioneUtente.SelectProgettoGlobale)
                     ElseIf (GUIDP_Azienda <> Guid.Empty) Then
                         cAutMin = clUtente.LibreriaAutorizzazioni(enAutorizzazioneUtente.SelectProgettoAzienda)
-                        cAutMin.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Abilitato
+                        If cAutMin IsNot Nothing Then cAutMin.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Abilitato
                     ElseIf Not (isNew) Then
                         cAutMin = clUtente.LibreriaAutorizzazioni(enAutorizzazioneUtente.SelectProgetto)
                     End If
