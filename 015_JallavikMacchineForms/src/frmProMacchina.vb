@@ -327,8 +327,8 @@ Partial Public Class frmProMacchina
                     ElseIf GUIDP_Progetto <> Guid.Empty Then
                         MyBase.proLoadRelazioni()
                         cAutMin = clUtente.LibreriaAutorizzazioni(11154)
-                        cAutMin.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Totale
-                        If clUtente.CurrentUser.Ruolo = enRuoliUtente.CompanyManager Then
+                        If cAutMin IsNot Nothing Then cAutMin.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Totale
+                        If cAutMin IsNot Nothing AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.CompanyManager Then
                             cAutMin.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Totale
                         End If
                     ElseIf Not isNew Then
