@@ -595,8 +595,8 @@ Partial Public Class frmDocVRVR1
         '
         'hlpProv
         '
-        Me.hlpProv.HelpNamespace = "C:\Users\DevUser\AppData\Local\Microsoft\VisualStudio\14.0\ProjectAssemblies\6ouwr" & _
-            "8ve01\Resources\Help\Help.chm"
+        Me.hlpProv.HelpNamespace = System.IO.Path.Combine(System.Windows.Forms.Application.StartupPath, _
+            "Resources\Help\Help.chm")
         '
         'panMain
         '
