@@ -407,9 +407,8 @@ Partial Public Class frmDocVRVR2
             If Not Me.EnableControls Then
                 Return False
             End If
-            ' This checks focus on the outer tree control, while CanCopy and CanPaste check the
-            ' inner tvStruttura.
-            If tvStruttura.Focused AndAlso tvStruttura.SelectedNode IsNot Nothing Then
+            ' Focus is checked on the inner tvStruttura, as in CanCopy and CanPaste.
+            If tvStruttura.tvStruttura.Focused AndAlso tvStruttura.SelectedNode IsNot Nothing Then
                 Return True
             Else
                 Return Not Me.SelectedRow Is Nothing
