@@ -518,9 +518,9 @@ Partial Public Class frmDocVRVR2
                             'carico anche la immagine!
                             Dim rowCI As Datasets.cemfuDataSet.fraBLOBRow = rowNM.fraBLOBRow
                             If rowCI IsNot Nothing Then
-                                dsTmp.fraBLOB.ImportRow(rowCI)
+                                priImportOnce(dsTmp.fraBLOB, rowCI)
                             End If
-                            dsTmp.norCartello.ImportRow(rowNM)
+                            priImportOnce(dsTmp.norCartello, rowNM)
                         End If
                         ' The relation row is copied even when its norCartello parent is missing.
                         dsTmp.relARCampoCartello.ImportRow(rowRel)
@@ -540,7 +540,7 @@ Partial Public Class frmDocVRVR2
 
                         Dim rowNM As Datasets.cemfuDataSet.norPericoloRow = rowRel.norPericoloRow
                         If rowNM IsNot Nothing Then
-                            dsTmp.norPericolo.ImportRow(rowNM)
+                            priImportOnce(dsTmp.norPericolo, rowNM)
                         End If
                         dsTmp.relARCampoPericolo.ImportRow(rowRel)
 
@@ -572,6 +572,18 @@ Partial Public Class frmDocVRVR2
         Catch ex As Exception
             Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
+    End Sub
+
+    Private Shared Sub priImportOnce(ByVal table As DataTable, ByVal row As DataRow)
+        Dim keys As DataColumn() = table.PrimaryKey
+        If keys.Length > 0 Then
+            Dim values(keys.Length - 1) As Object
+            For i As Integer = 0 To keys.Length - 1
+                values(i) = row(keys(i).ColumnName)
+            Next
+            If table.Rows.Contains(values) Then Return
+        End If
+        table.ImportRow(row)
     End Sub
 
 
