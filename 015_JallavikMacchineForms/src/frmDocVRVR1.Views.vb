@@ -228,7 +228,7 @@ Partial Public Class frmDocVRVR1
                     If iCount > 0 Then
                         Dim i As Integer = 0, sTipo As String
                         'aggiungo eventuali placehoder
-                        sSelect = sSelect + " AND Tipo = 'EDI' "
+                        sSelect = sSelect + " AND (Tipo = 'EDI' OR Tipo IS NULL) "
                         Dim rowsCampiRed As cemfuDataSet.docFTVRSchedaARCampoRow() = CType(dsLocal.docFTVRSchedaARCampo.Select(sSelect), cemfuDataSet.docFTVRSchedaARCampoRow())
                         If rowsCampiRed IsNot Nothing Then
                             iCount = iCount + rowsCampiRed.Length
