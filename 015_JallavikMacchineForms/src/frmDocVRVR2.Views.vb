@@ -206,7 +206,7 @@ Partial Public Class frmDocVRVR2
                     Dim iIndex As Integer = 0
 
                     ' Controllo per eventuali campi EDI con due campi foto
-                    sFilter &= " AND Tipo = 'EDI' "
+                    sFilter &= " AND (Tipo = 'EDI' OR Tipo IS NULL) "
                     ' Appending to sFilter keeps the GUIDP_AR condition, so only this AR's EDI
                     ' fields are counted.
                     Dim oEDICampi() As cemfuDataSet.docFTVRSchedaARCampoRow = oData.docFTVRSchedaARCampo.Select(sFilter)
