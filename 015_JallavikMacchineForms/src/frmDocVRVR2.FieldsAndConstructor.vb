@@ -75,6 +75,7 @@ Partial Public Class frmDocVRVR2
             e.Cancel = True
 
         End If
+        frmMyCredentialsform.Dispose()
 
     End Sub
 
