@@ -488,6 +488,7 @@ Partial Public Class frmDocAS
         Else
             e.Cancel = True
         End If
+        frm.Dispose()
     End Sub
 
     Private Sub grdVR_eSpecialEditingVR(sender As Object, e As DataGridViewCellEventArgs)
