@@ -544,6 +544,7 @@ Namespace Documents
                         End If
 
                     End If
+                    frmSel.Dispose()
 
                 Else
 
@@ -589,6 +590,7 @@ Namespace Documents
                         End If
 
                     End If
+                    frmSel.Dispose()
 
                 End If
 
