@@ -555,10 +555,11 @@ Partial Public Class frmDocFascicoloTecnico
 
             If eROut = Windows.Forms.DialogResult.OK AndAlso Not String.IsNullOrEmpty(sFileName) Then
                 '-- localizzazione
-                Dim imaAnteprima As Image = Image.FromFile(sFileName)
+                Using imaAnteprima As Image = Image.FromFile(sFileName)
                 If imaAnteprima IsNot Nothing Then
                     Me.priPreviewEdit(imaAnteprima)
                 End If
+                End Using
             End If
 
         End If
