@@ -3442,10 +3442,11 @@ Public Class frmDocFT2
                     My.Settings.Save()
                     If Not boIsLink Then
                         rowBlob.Oggetto = Me.Blob.ConvertToByte(sFileName, False)
+                        rowBlob.CI = Me.Blob.LastCRC32
                     Else
                         rowBlob.SetOggettoNull()
+                        rowBlob.CI = Me.Blob.CRC32.GetCRC32(sFileName, False).ToString("X")
                     End If
-                    rowBlob.CI = Me.Blob.LastCRC32
                     rowBlob.SetDSNull()
                     rowPrev = priGetObjectPreview(sFileName, sTipo, boIsLink)
             End Select
