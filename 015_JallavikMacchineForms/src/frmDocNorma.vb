@@ -470,6 +470,7 @@ Partial Public Class frmDocNorma
                     Me.tvStruttura.Nodes.Add(nNewNode)
                     nNewNode.InnerIndex = i + iInnerIndex
             End Select
+            Ret = True
         Next
 
         IsTreeModi = True
