@@ -36,6 +36,12 @@ Namespace Jallavik.Tests
             Assert.DoesNotContain(sResult(2), sResult(0))
         End Sub
 
+        ''' <summary>A hazard added before the first hazard of a collection goes in just before it, not after it.</summary>
+        <Fact>
+        Public Sub AHazardAddedBeforeTheFirstOneGoesInJustBeforeIt()
+            Assert.True(RunBehindTheCheck(Of ArchiveRun, Boolean)("tArchiveBefore", False, Function(run, cs, gMacchina) run.AddBefore(cs)))
+        End Sub
+
         ''' <summary>Runs the program on a new database and returns the tree's texts of the window reopened from the menu.</summary>
         Private Shared Function ReopenedTitles(ByVal sMenu As String, ByVal sNewItem As String, ByVal sTitle As String) As String()
             Return RunBehindTheCheck(Of ArchiveRun, String())("tArchive", False, Function(run, cs, gMacchina) run.TypeSaveReopen(cs, sMenu, sNewItem, sTitle))
@@ -157,6 +163,58 @@ Namespace Jallavik.Tests
                 End Function)
             BaseApp.Localisation = sBefore
             Return sResult
+        End Function
+
+        ''' <summary>
+        ''' Opens the hazards window, adds a collection and a hazard into it, then a hazard before that one, and saves;
+        ''' returns whether the node just before the first hazard is the new one.
+        ''' </summary>
+        Public Function AddBefore(ByVal sConnection As String) As Boolean
+            Dim boRes As Boolean = False
+            Dim app As CEMApp = StartBehindTheCheck(sConnection)
+            Dim iStep As Integer = 0, dtEnd As Date = Now.AddSeconds(120)
+            Dim tim As New System.Windows.Forms.Timer With {.Interval = 1000}
+            Dim inv As New Control()
+            inv.CreateControl()
+            AddHandler tim.Tick,
+                Sub()
+                    inv.BeginInvoke(CType(
+                        Sub()
+                            Dim frmMain As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is mdiMain)
+                            For Each dlg As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso f.Visible AndAlso (f.Text.StartsWith("11690 ") OrElse f.Text.StartsWith("11691 "))).ToList()
+                                CType(dlg.Controls.Find(If(dlg.Text.StartsWith("11691 "), "buButton0", "buButton1"), True).First(), Button).PerformClick()
+                            Next
+                            If frmMain Is Nothing OrElse Not frmMain.Visible Then Return
+                            Dim frmDoc As Form = Forms(frmMain).FirstOrDefault(Function(f) f.Visible AndAlso TypeOf f Is Global.Jallavik.Macchine.Forms.frmDocPericolo)
+                            If Now > dtEnd Then iStep = 9
+                            Select Case iStep
+                                Case 0
+                                    iStep = 1
+                                    ItemNamed(frmMain, "mnuToolManPericoli").PerformClick()
+                                Case 1
+                                    If frmDoc Is Nothing Then Return
+                                    iStep = 9
+                                    Dim tv As TreeView = CType(frmDoc.Controls.Find("tvStruttura", True).First(), TreeView)
+                                    frmDoc.GetType().GetMethod("AggiungiRaccolta", New Type() {GetType(String)}).Invoke(frmDoc, New Object() {"Raccolta1"})
+                                    DocItem(frmDoc, frmMain, "mnuNewPericoloInto").PerformClick()
+                                    ' The hazard just added is the tree's only node.
+                                    Dim lisOld As List(Of TreeNode) = tv.Nodes.Cast(Of TreeNode)().ToList()
+                                    Dim nFirst As TreeNode = lisOld.Last()
+                                    tv.SelectedNode = nFirst
+                                    DocItem(frmDoc, frmMain, "mnuNewPericoloBefore").PerformClick()
+                                    boRes = nFirst.PrevNode IsNot Nothing AndAlso Not lisOld.Contains(nFirst.PrevNode)
+                                    DocItem(frmDoc, frmMain, "tbrSave").PerformClick()
+                                Case 9
+                                    tim.Stop()
+                                    frmMain.Close()
+                            End Select
+                        End Sub, MethodInvoker))
+                End Sub
+            tim.Start()
+            Assert.True(app.Login())
+            app.WindowsFormApplicationLoop()
+            tim.Dispose()
+            Return boRes
         End Function
 
         Private Shared Function Forms(ByVal ctl As Control) As IEnumerable(Of Form)
