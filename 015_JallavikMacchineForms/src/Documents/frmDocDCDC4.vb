@@ -250,11 +250,11 @@ Public Class frmDocDCDC4
                     MyBase.proLoadRelazioni()
 
                     cAutMin = clUtente.LibreriaAutorizzazioni(enObjectItem.DocFTDCDC_Win)
-                    If clUtente.CurrentUser.Ruolo = enRuoliUtente.Utilizzatore Then
+                    If cAutMin IsNot Nothing AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.Utilizzatore Then
                         ' Utilizzatore gets full rights on its company, Consulente on its project.
                         ' The result is cached in cAutMin for the life of the form.
                         cAutMin.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.RWCD
-                    Else
+                    ElseIf cAutMin IsNot Nothing Then
                         cAutMin.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.RWCD
                     End If
                 Else
