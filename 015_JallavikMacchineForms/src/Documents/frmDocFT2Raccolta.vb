@@ -608,9 +608,9 @@ Partial Public Class frmDocFT2Raccolta
                ' proLoadRelazioni runs before GUIDP_Azienda or GUIDP_Progetto is used as a key.
                MyBase.proLoadRelazioni()
                cAutMin = clUtente.LibreriaAutorizzazioni(12374)
-               If clUtente.CurrentUser.Ruolo = enRuoliUtente.ResponsabileAzienda Then
+               If cAutMin IsNot Nothing AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.ResponsabileAzienda Then
                   cAutMin.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Completa
-               Else
+               ElseIf cAutMin IsNot Nothing Then
                   cAutMin.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Completa
                End If
             Else
