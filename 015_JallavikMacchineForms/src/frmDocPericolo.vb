@@ -1323,8 +1323,12 @@ Partial Public Class frmDocPericolo : Inherits Jallavik.Macchine.Core.WinManager
                     ' other than the parent gets the node directly under it. Stopping at the
                     ' parent leaves the node where it is.
                     If nSourceNext Is Nothing Then
-                        tvStruttura.Nodes.Add(CType(nNodo, clNodoPericolo))
+                        If nNodo.Parent IsNot Nothing OrElse nNodo.TreeView Is Nothing Then
+                            nNodo.Remove()
+                            tvStruttura.Nodes.Add(CType(nNodo, clNodoPericolo))
+                        End If
                     ElseIf (nSourceNext IsNot nNodo.Parent) Then
+                        nNodo.Remove()
                         nSourceNext.Nodes.Add(CType(nNodo, clNodoPericolo))
                     End If
                     If (rowPer IsNot Nothing) Then
