@@ -632,8 +632,6 @@ Partial Public Class frmDocFascicoloTecnico
                 g.Clear(Color.White)
                 g.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
                 Dim rectXR As Rectangle = New Rectangle(0, 0, 32, 32)
-                Dim sourRes As New Icon(icoSource, rectXR.Size)
-                sourRes.Dispose()
                 g.DrawIconUnstretched(icoSource, rectXR)
                 '-- campo immagine non modificato
                 Me.priPreviewEdit(bitBITMAP, 32)
