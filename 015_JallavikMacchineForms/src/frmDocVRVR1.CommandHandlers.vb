@@ -256,14 +256,15 @@ Partial Public Class frmDocVRVR1
                     If sPrefix.Length + sModelName.Length > 255 Then sPrefix = sPrefix.Substring(0, 255 - sModelName.Length)
                 End If
             End If
-            Dim frmPicker As New frmToolModelli()
-            'ATTENZIONE --> forzare il nome del controllo con lo stesso usato per la netpaste e nei modelli
-            frmPicker.Filter = String.Format(sModelName, sPrefix)
-            ' If the picker is dismissed, e.Value and e.Cancel keep whatever the caller set.
-            If frmPicker.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                e.Value = frmPicker.SelectedRTF
-                e.Cancel = False
-            End If
+            Using frmPicker As New frmToolModelli()
+                'ATTENZIONE --> forzare il nome del controllo con lo stesso usato per la netpaste e nei modelli
+                frmPicker.Filter = String.Format(sModelName, sPrefix)
+                ' If the picker is dismissed, e.Value and e.Cancel keep whatever the caller set.
+                If frmPicker.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                    e.Value = frmPicker.SelectedRTF
+                    e.Cancel = False
+                End If
+            End Using
         Catch ex As Exception
             ' On error the insertion is cancelled and the exception is logged, not rethrown.
             e.Cancel = True
@@ -286,20 +287,21 @@ Partial Public Class frmDocVRVR1
                 Dim cell As DataGridViewGeneralCell = CType(grdAR.Rows(iRow).Cells(0), DataGridViewGeneralCell)
                 Dim ARCampoRow As cemfuDataSet.docFTVRSchedaARCampoRow = CType(ConsumerDataSource, cemfuDataSet).docFTVRSchedaARCampo.FindByGUID(cell.GUID)
                 Dim sPrefix As String = "*"
-                Dim frmPicker As New frmToolModelli()
-                'ATTENZIONE --> forzare il nome del controllo con lo stesso usato per la netpaste
-                Dim sname As String = "CEM476.docFTVRSchedaARCampo.{0}.Mod"
-                If Not ARCampoRow Is Nothing AndAlso Not ARCampoRow.IsTitoloNull Then
-                    'ATTENZIONE --> forzature a causa del filtro della classe INI.vb
-                    sPrefix = ARCampoRow.Titolo.Replace(" ", String.Empty).ToUpperInvariant
-                    sPrefix = sPrefix.Replace("'"c, String.Empty)
-                    sPrefix = sPrefix.Replace(""""c, String.Empty)
-                    If sPrefix.Length + sname.Length > 255 Then sPrefix = sPrefix.Substring(0, 255 - sname.Length)
-                End If
-                frmPicker.Filter = String.Format(sname, sPrefix)
-                If frmPicker.ShowDialog() = DialogResult.OK Then
-                    sModel = If(boRTF, frmPicker.SelectedRTF, frmPicker.SelectedTXT)
-                End If
+                Using frmPicker As New frmToolModelli()
+                    'ATTENZIONE --> forzare il nome del controllo con lo stesso usato per la netpaste
+                    Dim sname As String = "CEM476.docFTVRSchedaARCampo.{0}.Mod"
+                    If Not ARCampoRow Is Nothing AndAlso Not ARCampoRow.IsTitoloNull Then
+                        'ATTENZIONE --> forzature a causa del filtro della classe INI.vb
+                        sPrefix = ARCampoRow.Titolo.Replace(" ", String.Empty).ToUpperInvariant
+                        sPrefix = sPrefix.Replace("'"c, String.Empty)
+                        sPrefix = sPrefix.Replace(""""c, String.Empty)
+                        If sPrefix.Length + sname.Length > 255 Then sPrefix = sPrefix.Substring(0, 255 - sname.Length)
+                    End If
+                    frmPicker.Filter = String.Format(sname, sPrefix)
+                    If frmPicker.ShowDialog() = DialogResult.OK Then
+                        sModel = If(boRTF, frmPicker.SelectedRTF, frmPicker.SelectedTXT)
+                    End If
+                End Using
             End If
         Catch ex As Exception
             sModel = String.Empty
@@ -329,10 +331,11 @@ Partial Public Class frmDocVRVR1
                 Dim dsConsumer As cemfuDataSet = CType(ConsumerDataSource, cemfuDataSet)
                 For Each uARRow As cemfuDataSet.docFTVRSchedaARRow In dsClipboard.docFTVRSchedaAR
                     Dim gARGUID As Guid = Guid.NewGuid()
-                    ' This loop walks every field row in the clipboard dataset and attaches
-                    ' each one to the record currently being pasted. Each field gets a fresh
-                    ' GUID on every pass.
-                    For Each uRTFCampoRow As cemfuDataSet.docFTVRSchedaARCampoRow In dsClipboard.docFTVRSchedaARCampo
+                    ' This loop walks the field rows of the record currently being pasted in
+                    ' the clipboard dataset and attaches each one to it. Each field gets a
+                    ' fresh GUID.
+                    Dim uARCampoRows() As cemfuDataSet.docFTVRSchedaARCampoRow = CType(dsClipboard.docFTVRSchedaARCampo.Select(String.Format(" GUIDP_AR = '{0}' ", uARRow.GUID.ToString)), cemfuDataSet.docFTVRSchedaARCampoRow())
+                    For Each uRTFCampoRow As cemfuDataSet.docFTVRSchedaARCampoRow In uARCampoRows
                         Dim gARCampoGUID As Guid = Guid.NewGuid()
                         'ATTENZIONE --> pre-elaborazione dei cartelli
                         For Each uARCampoCartelloRow As cemfuDataSet.relARCampoCartelloRow In uRTFCampoRow.GetrelARCampoCartelloRows()
