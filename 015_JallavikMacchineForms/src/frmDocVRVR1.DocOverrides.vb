@@ -242,7 +242,7 @@ Partial Public Class frmDocVRVR1
         If Tipo = "CR2" Then
             sTitle = BaseApp.GetStringFormat("{0} (Conformità RESS)", CI)
         ElseIf Tipo = "CK1" Then
-            sTitle = String.Format("{0} (Check list)", CI)
+            sTitle = BaseApp.GetStringFormat("{0} (Check list)", CI)
         Else
             sTitle = BaseApp.GetStringFormat("{0} (Valutazione)", CI)
         End If
