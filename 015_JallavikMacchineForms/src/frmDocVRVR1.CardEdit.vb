@@ -44,7 +44,7 @@ Partial Public Class frmDocVRVR1
                 With CType(ConsumerDataSource, cemfuDataSet)
                     'per ricreare la scheda AR uso la prima scheda di stessa applicabilità
                     'in questo modo se cè un requisito predefinito mantiene la sua compilazione
-                    Dim sSelect As String = String.Format(" Tipo = 'SC1' AND Applicabile = {0} ", rowScheda.Applicabile)
+                    Dim sSelect As String = If(rowScheda.IsApplicabileNull, " Tipo = 'SC1' AND Applicabile IS NULL ", String.Format(" Tipo = 'SC1' AND Applicabile = {0} ", rowScheda.Applicabile))
                     Dim rowsSC As cemfuDataSet.docFTVRSchedaRow() = CType(.docFTVRScheda.Select(sSelect), cemfuDataSet.docFTVRSchedaRow())
                     Dim rowsCampi As cemfuDataSet.docFTVRSchedaARCampoRow() = Nothing
                     Dim guidRequisito As Guid = Guid.Empty
