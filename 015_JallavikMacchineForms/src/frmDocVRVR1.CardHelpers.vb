@@ -282,9 +282,9 @@ Partial Public Class frmDocVRVR1
             End If
 
         Catch ex As Exception
-            ' Unlike the other loaders, this exception is not logged. Callers see only
-            ' Nothing.
+            ' The exception is logged. Callers see only Nothing.
             lResult = Nothing
+            Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
         End Try
 
         Return lResult
@@ -470,6 +470,7 @@ Partial Public Class frmDocVR
         ' This is read right after converting pDataContent and before the preview is converted
         ' below, so CI follows the stored content. Keep this order.
         Dim pDataCRC32 As String = Blob.LastCRC32
+        imaOriginal.Dispose()
 
         ' rowFraBLOB starts as Nothing, so this method always adds a new fraBLOB row with a
         ' fresh GUID.
@@ -596,7 +597,7 @@ Partial Public Class frmDocVR
                                                                           End If
 
                                                                           ' Gestisce la fine della transazione su File Sharing
-                                                                          clFileSharingConnectionManager.Traffic.CounterUp(Me)
+                                                                          clFileSharingConnectionManager.Traffic.CounterDown(Me)
                                                                           clFileSharingConnectionManager.Traffic.ShowUpload(e.GUID)
 
                                                                       End Sub
