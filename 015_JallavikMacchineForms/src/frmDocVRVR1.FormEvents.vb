@@ -146,7 +146,7 @@ Partial Public Class frmDocVRVR1
                         ' and have a Tipo not starting with "SC" are kept, in tree order by
                         ' NodoSX.
                         Dim relRows = From req As cemfuDataSet.RequisitoRow In consDS.Requisito _
-                                    Where req.Tipo <> "CAP" _
+                                    Where (req.IsTipoNull OrElse req.Tipo <> "CAP") _
                                     And Me.lisNodeSelection.Contains(req.GUID) _
                                     Join rel In consDS.relVRSchedaRequisito On _
                                          req.GUID Equals rel.GUID_Requisito _
