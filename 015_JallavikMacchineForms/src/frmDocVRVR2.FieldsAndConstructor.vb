@@ -35,8 +35,10 @@ Partial Public Class frmDocVRVR2
 
         ' A null DS is compared as an empty string.
         Dim strCurrent As String = If(SelectedPericolo.IsDSNull, String.Empty, SelectedPericolo.DS)
-        Dim strNew As String = uEditorPericoloDS.Testo
-        If String.IsNullOrEmpty(strNew) Then
+        Dim strNew As String = If(uEditorPericoloDS.Testo, String.Empty)
+        ' Testo is RTF, so emptiness is judged on the editor's plain text.
+        Dim strTesto As String = If(uEditorPericoloDS.InternalEditor Is Nothing, strNew, uEditorPericoloDS.InternalEditor.Text)
+        If String.IsNullOrEmpty(strTesto) Then
             If strNew.Contains("\pict") Then
                 If strCurrent <> strNew Then SelectedPericolo.DS = strNew
             Else
