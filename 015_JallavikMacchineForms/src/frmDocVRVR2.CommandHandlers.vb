@@ -48,7 +48,7 @@ Partial Public Class frmDocVRVR2
                     gNewGUIDP = Guid.NewGuid
                     ' Each field gets a fresh GUID, and every relation row below is moved onto it
                     ' before the field itself is imported.
-                    For Each rowSCN As cemfuDataSet.docFTVRSchedaARCampoRow In cSource.docFTVRSchedaARCampo
+                    For Each rowSCN As cemfuDataSet.docFTVRSchedaARCampoRow In CType(cSource.docFTVRSchedaARCampo.Select(String.Format(" GUIDP_AR = '{0}' ", rowVRScheda.GUID.ToString)), cemfuDataSet.docFTVRSchedaARCampoRow())
                         gNewGUID = Guid.NewGuid
                         Dim rows() As cemfuDataSet.relRTFAllegatoRow
                         For Each relRTFAllegatoRow As cemfuDataSet.relARCampoCartelloRow In rowSCN.GetrelARCampoCartelloRows
@@ -486,6 +486,7 @@ Partial Public Class frmDocVRVR2
                 e.Value = frmTool.SelectedRTF
                 e.Cancel = False
             End If
+            frmTool.Dispose()
         Catch ex As Exception
             e.Cancel = True
             Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
@@ -527,6 +528,7 @@ Partial Public Class frmDocVRVR2
                 If frmTool.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                     rtfModel = If(boRTF, frmTool.SelectedRTF, frmTool.SelectedTXT)
                 End If
+                frmTool.Dispose()
             End If
 
         Catch ex As Exception
