@@ -41,9 +41,9 @@ Partial Public Class frmDocVRVR2
             If rowScheda IsNot Nothing Then
                 Dim ds As cemfuDataSet = Me.ConsumerDataSource
                 'verifico se posso aggiungere una AR
-                Dim sFilterSelect As String = String.Format(" Tipo = 'SC2' AND Applicabile = {0} ", rowScheda.Applicabile)
-                ' Applicabile is written into the filter as a number, so only SC2 cards with
-                ' exactly this applicability can serve as templates.
+                Dim sFilterSelect As String = If(rowScheda.IsApplicabileNull, " Tipo = 'SC2' AND Applicabile IS NULL ", String.Format(" Tipo = 'SC2' AND Applicabile = {0} ", rowScheda.Applicabile))
+                ' Applicabile is written into the filter as a number (or IS NULL when missing),
+                ' so only SC2 cards with exactly this applicability can serve as templates.
                 Dim arrRowSchede As cemfuDataSet.docFTVRSchedaRow() = ds.docFTVRScheda.Select(sFilterSelect)
                 Dim arrRowSchedaAR As cemfuDataSet.docFTVRSchedaARCampoRow() = Nothing
                 Dim guidScheda As Guid = Guid.Empty
