@@ -74,7 +74,7 @@ Partial Public Class frmDocVRVR2
 							If rowPericolo IsNot Nothing Then
 								' A null Tipo counts as "CAP". CAP hazards are skipped and not
 								' counted.
-								Dim tipoPericolo As String = If(rowPericolo.IsTipoNull, "CAP", rowPericolo.Tipo)
+								Dim tipoPericolo As String = If(rowPericolo.IsTipoNull, "CAP", rowPericolo.Tipo.ToUpperInvariant)
 								If tipoPericolo <> "CAP" Then
 									rtnScheda = priNewSchedaOrEdit(rowPericolo, byParametro, CByte(byCon))
 									blnOk = rtnScheda IsNot Nothing
@@ -405,10 +405,10 @@ Partial Public Class frmDocVRVR2
 				If stato.StartsWith("RW") Then
 					BaseApp.Current.EventMan.Generate(12073)
 					If BaseApp.Current.EventMan.Display = enMsgBoxResult.Yes Then
-						' The BLOB row is read before the link is deleted, because a deleted
-						' link row can no longer reach it.
-						Dim f As cemfuDataSet.fraBLOBRow = rowRel.fraBLOBRow
 						If rowRel.RowState <> DataRowState.Deleted Then
+							' The BLOB row is read before the link is deleted, because a deleted
+							' link row can no longer reach it.
+							Dim f As cemfuDataSet.fraBLOBRow = rowRel.fraBLOBRow
 							rowRel.Delete()
 							' Only a BLOB added in this session is deleted. A BLOB that was
 							' already saved is left untouched.
