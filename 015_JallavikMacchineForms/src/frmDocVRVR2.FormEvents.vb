@@ -104,9 +104,10 @@ Partial Public Class frmDocVRVR2
                             ' twice.
                             docFTVRSchedaSorted = (
                                 From per In .norPericolo
-                                Where (per.Tipo <> "CAP") And
+                                Where (per.RowState <> DataRowState.Deleted) AndAlso
+                                      (per.IsTipoNull OrElse per.Tipo <> "CAP") AndAlso
                                       Me.lisNodeSelection.Contains(per.GUID)
-                                Join rel In .relVRSchedaPericolo
+                                Join rel In .relVRSchedaPericolo.Where(Function(r As cemfuDataSet.relVRSchedaPericoloRow) r.RowState <> DataRowState.Deleted)
                                     On per.GUID Equals rel.GUID_norPericolo
                                 Join scheda In .docFTVRScheda.Where(
                                         Function(row As cemfuDataSet.docFTVRSchedaRow) As Boolean
