@@ -468,7 +468,7 @@ Partial Public Class frmDocVRVR2
 					e.Value = priGetDefaultMansione()
 				Case "DataScheda"
 					' Date.MinValue from the bar means no date, so the field is cleared.
-					boResult = priEditScheda(SelectedCard, "dtScheda", If(barScheda.DataScheda = Date.MinValue, Nothing, barScheda.DataScheda))
+					boResult = priEditScheda(SelectedCard, "dtScheda", If(barScheda.DataScheda = Date.MinValue, Nothing, CObj(barScheda.DataScheda)))
 				Case Else
 					e.Managed = False
 			End Select
