@@ -617,7 +617,14 @@ Public Class frmProAzienda
 
             If Not String.IsNullOrEmpty(strFileName) Then
 
-                Dim imgNew As Image = Image.FromFile(strFileName)
+                Dim imgNew As Image = Nothing
+
+                Try
+                    imgNew = Image.FromFile(strFileName)
+                Catch ex As Exception
+                    imgNew = Nothing
+                    BaseApp.Current.GlobalLogger.Append(ex)
+                End Try
 
                 If Not imgNew Is Nothing Then
                     With CType(Me.ConsumerDataSource, cemfuDataSet)
@@ -651,6 +658,12 @@ Public Class frmProAzienda
                         End If
 
                         row.Anteprima = Blob.ConvertToByte(imgThumbnail, Imaging.ImageFormat.Jpeg)
+
+                        imgThumbnail.Dispose()
+                        If Not imgLogo Is imgNew Then
+                            imgLogo.Dispose()
+                        End If
+                        imgNew.Dispose()
 
                         .fraBLOB.AddfraBLOBRow(row)
 
