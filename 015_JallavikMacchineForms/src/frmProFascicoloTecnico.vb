@@ -511,7 +511,10 @@ Imports System.ComponentModel
     Public Overrides Sub AbilitaControlli()
         Dim cAutorizzazione As clAutorizzazioneUtente = Me.AutorizzazioneUtente
 
-        If (cAutorizzazione.ID = 12354 Or cAutorizzazione.ID = 12374) Then
+        If (cAutorizzazione Is Nothing) Then
+            Me.EnableControls = False
+
+        ElseIf (cAutorizzazione.ID = 12354 Or cAutorizzazione.ID = 12374) Then
             If (cAutorizzazione.ValorePerGUID(Me.GUIDP_Azienda) = enValoreAutorizzazione.Lettura_Scrittura_Eliminazione _
             Or cAutorizzazione.ValorePerGUID(Me.GUIDP_Progetto) = enValoreAutorizzazione.Lettura_Scrittura_Eliminazione _
             Or cAutorizzazione.ValorePerGUID(Me.GUID) = enValoreAutorizzazione.Lettura_Scrittura_Eliminazione) Then
@@ -663,6 +666,7 @@ Imports System.ComponentModel
             ' detail controls for the new type.
             If (Me.sTipo <> sValue) Then
                 Me.sTipo = sValue
+                Me.sTipoDS = String.Empty
 
                 Try
                     Dim rowLocale As DataRow = _
