@@ -1195,6 +1195,7 @@ Partial Public Class frmProMacchina
                 Case Else
                     ' Other directives hide NormeA and refresh the procedure on every grid
                     ' selection, because the text depends on the selected row.
+                    RemoveHandler grdAllegatoIV.SelectedIndexChanged, AddressOf grdAllegatoIV_SelectedIndexChanged
                     sField = "MacchinaAllegatoIV03"
                     sLayoutName = "MAC.PRO.AIV"
                     boDefault = True
@@ -1378,7 +1379,7 @@ Partial Public Class frmProMacchina
                 ' in the dialog.
                 Dim cImgS As clImageStandard = Me.cStandards(iIndex)
 
-                Dim imBase As Image = Image.FromFile(sFilename)
+                Using imBase As Image = Image.FromFile(sFilename)
                 If imBase IsNot Nothing Then
                     ' Portrait images are turned to landscape before resizing.
                     If imBase.Height > imBase.Width Then
@@ -1414,6 +1415,8 @@ Partial Public Class frmProMacchina
                         rowFT.DS = String.Format(BaseApp.GetString("Immagine macchina '{0}' in formato {1}"), Me.CI, cImgS.ToString)
                     End If
                     rowFT.Anteprima = Me.Blob.ConvertToByte(imPreview, System.Drawing.Imaging.ImageFormat.Jpeg)
+                    imPreview.Dispose()
+                    imResizified.Dispose()
                     cDs.fraBLOB.AddfraBLOBRow(rowFT)
                     ' The new logo becomes the machine's logo only when a Macchina row is loaded.
                     If rowMacchinaParent IsNot Nothing Then rowMacchinaParent.GUIDF_fraBlob = rowFT.GUID
@@ -1422,6 +1425,7 @@ Partial Public Class frmProMacchina
                     Me.grdLogo.Find(rowFT.GUID, False)
                     Me.grdLogo.EnsureVisible(Me.grdLogo.SelectedIndex)
                 End If
+                End Using
             End If
         End If
     End Sub
@@ -1565,6 +1569,9 @@ Partial Public Class frmProMacchina
             ' failure flags the event as cancelled.
             If Not DataObjectFactoryAssistant.Instance(Me.Factory).GenerateDefaultFT(dsMain, Me.GUID, Me.ProcessoMarcatura) Then
                 e.Cancel = True
+            Else
+                Me.ProcessoMarcatura.AcceptChanges()
+                Me.IsProcessoMarcaturaModi = False
             End If
             frmLoadingWaitWin.CloseForm()
         End If
