@@ -476,7 +476,7 @@ Imports Jallavik.Macchine.Datasets
         Dim sSys, sKey As String
         Dim img As Image
 
-        Me.comTipo.SelectedValue.ToString()
+        If Me.comTipo.SelectedValue IsNot Nothing Then Me.comTipo.SelectedValue.ToString()
         sSys = If(Me.IsSys, "SYS", "ZZZ")
         ' For example, "DIR" gives "NorDIRZZZ", or "NorDIRSYS" when IsSys is set. A missing
         ' image keeps the previous one.
