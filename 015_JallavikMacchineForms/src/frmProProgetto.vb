@@ -215,7 +215,9 @@ Public Class frmProProgetto : Inherits frmPro
     Public Overrides Sub AbilitaControlli()
 
         With AutorizzazioneUtente
-            If (.ID = enAutorizzazioneUtente.SelectProgettoAzienda) Or (.ID = enAutorizzazioneUtente.UpdateProgettoAzienda) Then
+            If (AutorizzazioneUtente Is Nothing) Then
+                EnableControls = False
+            ElseIf (.ID = enAutorizzazioneUtente.SelectProgettoAzienda) Or (.ID = enAutorizzazioneUtente.UpdateProgettoAzienda) Then
                 If (CInt(.ValorePerGUID(GUIDP_Azienda)) = enValoreAutorizzazione.Abilitato) _
                 Or (CInt(.ValorePerGUID(GUID)) = enValoreAutorizzazione.Abilitato) Then
                     EnableControls = True
