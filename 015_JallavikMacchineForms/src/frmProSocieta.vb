@@ -421,6 +421,10 @@ Partial Public Class frmProSocieta
                         .Anteprima = Me.Blob.ConvertToByte(imgAnteprima, System.Drawing.Imaging.ImageFormat.Jpeg)
                     End With
 
+                    If imgAnteprima IsNot imgNew AndAlso imgAnteprima IsNot imgOggetto Then imgAnteprima.Dispose()
+                    If imgOggetto IsNot imgNew Then imgOggetto.Dispose()
+                    imgNew.Dispose()
+
                     cDS.fraBLOB.AddfraBLOBRow(cRow)
                     If cSociRow IsNot Nothing Then
                         ' A newly added logo becomes the company's current logo straight away.
@@ -740,7 +744,7 @@ Partial Public Class frmProSocieta
 
     Private Sub buLDAPServer_Click(sender As Object, e As EventArgs) Handles buLDAPServer.Click
 
-        Dim f As New frmConnectLDAP
+        Using f As New frmConnectLDAP
 
         If f.ShowDialog(Me) = DialogResult.OK Then
             If clUtenteLDAP.ConnectionMan.isModi Then
@@ -752,6 +756,7 @@ Partial Public Class frmProSocieta
 
             End If
         End If
+        End Using
 
     End Sub
 
