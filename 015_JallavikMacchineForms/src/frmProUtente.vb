@@ -234,7 +234,7 @@ Public Class frmProUtente
         Dim sOut As String = String.Empty
         Dim imaResized As Image = Nothing
         Try
-            Dim imaOriginal As Image = Image.FromFile(sFileName)
+            Using imaOriginal As Image = Image.FromFile(sFileName)
             If Not imaOriginal Is Nothing Then
                 Dim cBLOBMan As New Jallavik.Framework.Core.clBLOBMan()
                 ' Both sides must be at least 64 for a 64×64 result. For example, 200×150 becomes
@@ -248,6 +248,7 @@ Public Class frmProUtente
                     sOut = SetAvatar(imaResized)
                 End If
             End If
+            End Using
         Catch ex As Exception
             sOut = String.Empty
             imaResized = Nothing
@@ -609,8 +610,9 @@ Public Class frmProUtente
             bAbi = (cIndAut >= enAutorizzazioneElevata.PWD)
         End If
         If bAbi Then
-            Dim myfrmAutSistema As New frmAutSistema()
-            myfrmAutSistema.ShowDialog(Me)
+            Using myfrmAutSistema As New frmAutSistema()
+                myfrmAutSistema.ShowDialog(Me)
+            End Using
         End If
     End Sub
 #End Region
@@ -665,7 +667,7 @@ Public Class frmProUtente
 
 #Region " Avatar "
     Private Sub buPassword_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buPassword.Click
-        Dim myfrmGenericCredentials As New Jallavik.Framework.UI.frmGenericCredentials
+        Using myfrmGenericCredentials As New Jallavik.Framework.UI.frmGenericCredentials
         Dim sPassword1 As String = String.Empty, sPassword2 As String = String.Empty
         Dim cAutSystem = clUtente.SystemUser.Autorizzazioni(9679)
         ' An empty password is accepted only when the system user's 9679 authorization is Elevata.
@@ -677,7 +679,7 @@ Public Class frmProUtente
             sPassword1 = myfrmGenericCredentials.Password
             ' When an empty password is not allowed, nothing is saved, whether or not the message
             ' is shown.
-            If String.IsNullOrEmpty(sPassword1) And (Not bAbilitaPwd0) Then
+            If String.IsNullOrWhiteSpace(sPassword1) And (Not bAbilitaPwd0) Then
                 If BaseApp.Current.EventMan.Generate(9679, clUtente.SystemUser.Autorizzazioni(9679)) Then
                     BaseApp.Current.EventMan.Display()
                     Exit Sub
@@ -713,6 +715,7 @@ Public Class frmProUtente
                 End If
             End If
         End If
+        End Using
     End Sub
     Private Sub buOpenAvatar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buOpenAvatar.Click
         Dim mbr As enMsgBoxResult = enMsgBoxResult.OK
