@@ -137,7 +137,7 @@ Public Class frmProUtenteConfigurazione
     End Sub
 
     ''' <summary>
-    ''' This runs on every update, so the ID is reassigned each time the record is saved.
+    ''' This runs on every update, but the ID is only given to a record that does not have one yet.
     ''' </summary>
     Private Sub frmProUtenteConfigurazione_eBeforeUpdate(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.eBeforeUpdate
         Dim dr As DataRow = Nothing
@@ -163,12 +163,12 @@ Public Class frmProUtenteConfigurazione
                 sCriteriumFilter = "GUIDP_Utente is null"
             End If
 
-            ' The next ID is the count of current rows in the same scope plus one, with deleted
-            ' rows left out. For example, two rows for that user give ID 3, and four global rows
-            ' give ID 5.
-            iNextID = ConsumerDataSource.Tables(DataMemberTable).Select(sCriteriumFilter, String.Empty, DataViewRowState.CurrentRows).Length + 1
+            ' The next ID is the highest ID among current rows in the same scope plus one, with
+            ' deleted rows left out. For example, rows with IDs 1 and 4 for that user give ID 5.
+            Dim oMaxID As Object = ConsumerDataSource.Tables(DataMemberTable).Compute("Max(ID)", sCriteriumFilter)
+            iNextID = If(IsDBNull(oMaxID) OrElse oMaxID Is Nothing, 0, CInt(oMaxID)) + 1
 
-            dr.Item("ID") = iNextID
+            If dr.RowState = DataRowState.Added OrElse dr.IsNull("ID") Then dr.Item("ID") = iNextID
 
         Catch ex As Exception
             ' On failure the error is logged and not rethrown, so the save goes on. A record that
@@ -205,6 +205,8 @@ Public Class frmProUtenteConfigurazione
         Try
             ' The lookup runs only for keys that are in the suggestion list. Otherwise the type
             ' list goes back to its first entry.
+            txtValore.Visible = True
+            txtDato.Visible = True
             If txtDato.AutoCompleteCustomSource.Contains(txtDato.Text) Then
                 bsTipi.Position = bsTipi.Find("CI", txtDato.Text)
 
