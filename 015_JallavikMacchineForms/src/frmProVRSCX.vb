@@ -283,6 +283,7 @@ Public Class frmProVRSCX
                 ' already in one. The Catch below then returns False.
                 dsLocal.Tables.Add(dt)
                 ProcessoMarcatura = dsLocal
+                If ProcessoMarcatura IsNot dsLocal Then Return False
                 '
                 boRetVal = True
                 ' The change is reported under the field name "FT", with the whole new dataset as
