@@ -680,7 +680,9 @@ Public Class frmToolARCampoEditing
                 boResult = Me.RemoveHandlerFromMasterContent
             Else
                 If (Me.CurrentMasterContent IsNot Nothing) Then
+                    Dim dicSaved As Dictionary(Of String, Object) = If(Me.dicExtraParameters Is Nothing, Nothing, New Dictionary(Of String, Object)(Me.dicExtraParameters))
                     Me.RemoveHandlerFromMasterContent()
+                    Me.dicExtraParameters = dicSaved
                 End If
 
                 If (Me.CurrentMasterContent Is Nothing) Then
@@ -854,6 +856,7 @@ Public Class frmToolARCampoEditing
         End If
 
         Me.SelectedARCampo = rowItem
+        boResult = (rowItem IsNot Nothing)
         Me.Activate()
         Me.Select()
         Return boResult
