@@ -52,8 +52,15 @@ Public Class frmToolASEditing
 
             If Me.SelectedScheda IsNot Nothing Then
                 With Me.SelectedScheda
-                    ' A null date leaves the picker on its previous value.
-                    If .IsdtSchedaNull = False Then Me.comDocdtDoc.Value = .dtScheda
+                    ' A null date blanks the picker (a blank custom format): the date it still
+                    ' holds is not shown.
+                    If .IsdtSchedaNull = False Then
+                        Me.comDocdtDoc.Format = DateTimePickerFormat.Long
+                        Me.comDocdtDoc.Value = .dtScheda
+                    Else
+                        Me.comDocdtDoc.CustomFormat = " "
+                        Me.comDocdtDoc.Format = DateTimePickerFormat.Custom
+                    End If
                     If .IsFirmaNull = False Then
                         Me.txtDocFirma.Text = .Firma
                     Else
@@ -77,9 +84,14 @@ Public Class frmToolASEditing
 
     Private Sub comDocdtDoc_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles comDocdtDoc.ValueChanged
         If Me.Tag <> "!" AndAlso Me.SelectedScheda IsNot Nothing Then
+            Me.comDocdtDoc.Format = DateTimePickerFormat.Long
             Me.SelectedScheda.dtScheda = Me.comDocdtDoc.Value
             RaiseEvent eSpecialEditing()
         End If
+    End Sub
+    Private Sub comDocdtDoc_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles comDocdtDoc.CloseUp
+        ' Picking in a blank picker the date it still holds raises no ValueChanged: it is taken here.
+        If Me.comDocdtDoc.Format = DateTimePickerFormat.Custom Then comDocdtDoc_ValueChanged(sender, e)
     End Sub
     Private Sub txtDocFirma_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDocFirma.TextChanged
         If Me.Tag <> "!" AndAlso Me.SelectedScheda IsNot Nothing Then
