@@ -14,10 +14,11 @@ Public Class frmToolAggiungi
 
 
     ''' <summary>
-    ''' OK is enabled only when the quantity is numeric and both lists have a selection.
+    ''' OK is enabled only when the quantity is a whole number that fits an Integer and both lists have a selection.
     ''' </summary>
     Private Function priAbilitaOK() As Boolean
-        Return (IsNumeric(Me.txtQta.Text) And Me.comTipo.SelectedIndex >= 0 And Me.comDove.SelectedIndex >= 0)
+        Dim inQta As Integer
+        Return (Integer.TryParse(Me.txtQta.Text, inQta) And Me.comTipo.SelectedIndex >= 0 And Me.comDove.SelectedIndex >= 0)
     End Function
     Private Sub txtQta_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtQta.TextChanged
         Me.buOK.Enabled = priAbilitaOK()
