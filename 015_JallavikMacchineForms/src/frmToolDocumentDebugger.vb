@@ -32,6 +32,8 @@ Public Class frmToolDocumentDebugger
         ' failed, a user close really closes the window.
         If InitializeMoreComponent() Then
             AddHandler Me.FormClosing, AddressOf frmToolDocumentDebugger_FormClosing_UserClosing
+        Else
+            AddHandler Me.FormClosing, AddressOf frmToolDocumentDebugger_FormClosing
         End If
     End Sub
 
