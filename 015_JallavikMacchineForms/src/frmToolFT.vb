@@ -205,10 +205,13 @@ Public Class frmToolFT
                                                   Framework.App.BaseApp.Localisation.ToUpperInvariant)
                 End With
 
-                Call .Fill(dsCEM, cCmd)
+                Try
+                    Call .Fill(dsCEM, cCmd)
+                Finally
+                    Call cCmd.Dispose()
+                End Try
             End With
             
-            Call cCmd.Dispose()
             cCmd = Nothing
         End With
 
