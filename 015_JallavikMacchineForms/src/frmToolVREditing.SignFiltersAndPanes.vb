@@ -574,6 +574,8 @@ Partial Public Class frmToolVREditing
             AddHandler Me.lisConds.ItemCheck, AddressOf lisConds_ItemCheck
         End Try
 
+        Return True
+
     End Function
 
 End Class
