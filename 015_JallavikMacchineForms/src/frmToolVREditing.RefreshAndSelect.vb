@@ -920,7 +920,7 @@ Partial Public Class frmToolVREditing
             Dim old As String = tNOISOSRField
 
             'Va in edit della nota
-            Dim frmEditNote As New frmEditor
+            Using frmEditNote As New frmEditor
             frmEditNote.Rtf = tNOISOSRField
             If (frmEditNote.ShowDialog() = DialogResult.OK) Then
 
@@ -944,6 +944,7 @@ Partial Public Class frmToolVREditing
                     End If
                 End If
             End If
+            End Using
 
         End If
 
