@@ -824,10 +824,13 @@ Partial Public Class frmToolVREditing
             ' The conditions are saved only when the dialog's string changed, and the pane is
             ' refreshed only if the save succeeds.
             If (strNew <> strOld) AndAlso proSaveCondList(strNew) Then
-                ' Refresh del Pane node
+                ' Refresh del Pane node: the conditions pane is marked stale so it is rebuilt
+                IsPaneRefreshed(P0.PaneNode) = False
                 OnRefreshPaneNode()
             End If
         End If
+
+        frm.Dispose()
 
     End Sub
 
