@@ -374,11 +374,21 @@ Partial Public Class frmToolVREditing
                         ' This takes the row selected at attach time. Later changes arrive
                         ' through SelectedRowChanged, which is subscribed below.
                         Me.rowSelectedVR = selMasterContent.SelectedRow
+                        ' Panes filled for the previous master are marked stale.
+                        Me.IsPaneRefreshed(Nothing) = True
 
                         ' For a "CKL" document only the images band and the RESS band (band5)
                         ' stay on the bar. For every other type only band5 is removed. Setting
-                        ' Parent to Nothing takes a band off barSelection, and nothing in this
-                        ' method puts it back.
+                        ' Parent to Nothing takes a band off barSelection; all bands are put
+                        ' back and sorted first, so each attach starts from the full bar.
+                        Me.band0.Parent = Me.barSelection
+                        Me.band1.Parent = Me.barSelection
+                        Me.band2.Parent = Me.barSelection
+                        Me.band3.Parent = Me.barSelection
+                        Me.band4.Parent = Me.barSelection
+                        Me.band5.Parent = Me.barSelection
+                        Me.barSelection.Bands.Sort(New Guifreaks.NavigationBar.NaviBandOrderComparer)
+
                         If Me.Tipologia = "CKL" Then
 
                             'Setting listview
@@ -406,6 +416,7 @@ Partial Public Class frmToolVREditing
                         Else
 
                             'Bonifico elementi combo condizioni operative
+                            Me.lisCondDefault.Clear()
                             Me.lisCondDefault.AddRange(New String() {BaseApp.GetString("Normale"), BaseApp.GetString("Manutenzione"), _
                                                                                                 BaseApp.GetString("Emergenza")})
 
