@@ -16,7 +16,7 @@ Namespace Components
 	Public Class tagBsDropDownButton : Inherits tagBsButton
 
 		'- FIELDS
-		Private boHasNoText As Boolean
+		Private boHasNoText As Boolean = True
 		'- 
 		Public Overridable Property HasNoText() As Boolean
 			Get
