@@ -1882,6 +1882,7 @@ Public MustInherit Class BaseApp
                     If cEventMan IsNot Nothing Then cEventMan.Dispose()
                     If frmMainFormUpd IsNot Nothing Then
                         frmMainFormUpd.Close()
+                        frmMainFormUpd.Dispose()
                         frmMainFormUpd = Nothing
                     End If
                     If lisExtensions IsNot Nothing AndAlso lisExtensions.Count > 0 Then
