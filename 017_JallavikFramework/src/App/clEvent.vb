@@ -543,7 +543,9 @@ Public Class clEvent : Implements IDisposable
             If dele Is Nothing Then
                 ' ShowDialog returns a DialogResult, and its numbers match this MsgBoxResult, so
                 ' the cast maps the pressed button directly.
-                Return CType(objMsgBox.ShowDialog(), MsgBoxResult)
+                Using objMsgBox
+                    Return CType(objMsgBox.ShowDialog(), MsgBoxResult)
+                End Using
             Else
                 'Questi valori fanno scatenare evento rsCheck Changed
                 BaseApp.Current.ThreadSafeCalls.SetObjectProperty(objMsgBox, objMsgBox, "IDRif", Me.LastError.IDRif)
@@ -631,8 +633,8 @@ Public Class clEvent : Implements IDisposable
                 LastError.DebugInfo = Environment.StackTrace
                 LastError.ex = Nothing
             Else
-                'If DoNotResetException was True,have BaseApp.Generate(ex) to detected it
-                LastError.DoNotResetException = True
+                'If DoNotResetException was True, keep the prepared exception and clear the flag
+                LastError.DoNotResetException = False
             End If
 
             ' The order matters. priErrFind loads the template into LastError, priErrFormat builds
@@ -697,7 +699,7 @@ Public Class clEvent : Implements IDisposable
                 'Agganciala all'ultimo link usando la proprietà LinkData
                 Dim iIndex As Integer = Me.LinkPara.Count - 1
                 Dim lnkLink As LinkLabel.Link = Me.LinkPara.Item(iIndex)
-                If Not deleRequest Is Nothing AndAlso lnkLink.Name.StartsWith("") Then
+                If Not deleRequest Is Nothing AndAlso iIndex > 0 AndAlso lnkLink.Name.StartsWith("") Then
                     Me.LinkPara.Item(iIndex - 1).LinkData = cAutRichiesta
                     lnkLink.LinkData = deleRequest
                 Else
@@ -907,7 +909,7 @@ Public Class clEvent : Implements IDisposable
         Dim boInd As Boolean = False
         ' Returns False when no status bar is set or it has no item named sRiquadro.
         If Not Me.barStatusBar Is Nothing AndAlso Me.barStatusBar.Items.ContainsKey(sRiquadro) Then
-            sTesto = Replace(sTesto, "&", "&&", 1, 1)
+            sTesto = Replace(sTesto, "&", "&&")
             Me.barStatusBar.Items.Item(sRiquadro).Text = sTesto
             boInd = True
         End If
@@ -1398,8 +1400,10 @@ Public Class clEvent : Implements IDisposable
 
             ' Process Info ----------------------------------
             Me.priInfoAppTitle(sb, "Local Processes")
+            Dim arProcesses() As System.Diagnostics.Process = Nothing
             Try
-                For Each p As System.Diagnostics.Process In System.Diagnostics.Process.GetProcesses()
+                arProcesses = System.Diagnostics.Process.GetProcesses()
+                For Each p As System.Diagnostics.Process In arProcesses
                     Me.priInfoAppData(sb, p.ProcessName, String.Empty)
                     Me.priInfoAppData(sb, "ID", p.Id)
                     Me.priInfoAppData(sb, "Responding", p.Responding.ToString())
@@ -1411,6 +1415,12 @@ Public Class clEvent : Implements IDisposable
 
             Catch ex As Exception
 
+            Finally
+                If arProcesses IsNot Nothing Then
+                    For Each p As System.Diagnostics.Process In arProcesses
+                        p.Dispose()
+                    Next
+                End If
             End Try
 
             If Me.UseFrameworkUsers Then
