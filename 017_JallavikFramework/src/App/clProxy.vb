@@ -199,12 +199,13 @@ Namespace Jallavik.Framework.App
                         ' cancelled, a NetworkCredential with empty name and password is still
                         ' attached.
                         If (String.IsNullOrEmpty(Me.ProxyUserName) AndAlso String.IsNullOrEmpty((Me.ProxyPassword))) Then
-                            Dim frmAccess As New frmGenericCredentials()
+                            Using frmAccess As New frmGenericCredentials()
                             frmAccess.Prompt = BaseApp.GetString("Inserisci le credenziali d'accesso per il proxy:")
                             If (frmAccess.ShowDialog() = DialogResult.OK) Then
                                 Me.ProxyUserName = frmAccess.UserName
                                 Me.ProxyPassword = frmAccess.Password
                             End If
+                            End Using
                         End If
                         ngCredentials = New NetworkCredential(Me.ProxyUserName, Me.ProxyPassword)
                     End If
