@@ -701,13 +701,15 @@ Public Class frmMsgBox
                 ' Authorization data is shown as its readable form. Any other data is shown
                 ' through ToString in the extra-info dialog.
                 Dim sMsg As String = DirectCast(e.Link.LinkData, clAutorizzazioneUtente).ToHumanReadable
-                Dim frmInfo As New frmMsgBoxExtraInfo With {.Info = sMsg}
-                frmInfo.ShowDialog(Me)
+                Using frmInfo As New frmMsgBoxExtraInfo With {.Info = sMsg}
+                    frmInfo.ShowDialog(Me)
+                End Using
 
             Else
 
-                Dim frmInfo As New frmMsgBoxExtraInfo With {.Info = e.Link.LinkData.ToString()}
-                frmInfo.ShowDialog(Me)
+                Using frmInfo As New frmMsgBoxExtraInfo With {.Info = e.Link.LinkData.ToString()}
+                    frmInfo.ShowDialog(Me)
+                End Using
 
             End If
 
