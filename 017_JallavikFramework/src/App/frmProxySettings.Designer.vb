@@ -95,7 +95,7 @@ Partial Class frmProxySettings
         '
         'buHelp
         '
-        Me.buHelp.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.buHelp.DialogResult = System.Windows.Forms.DialogResult.None
         resources.ApplyResources(Me.buHelp, "buHelp")
         Me.buHelp.Name = "buHelp"
         Me.hlpProv.SetShowHelp(Me.buHelp, CType(resources.GetObject("buHelp.ShowHelp"), Boolean))
