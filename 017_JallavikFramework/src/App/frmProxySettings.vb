@@ -17,20 +17,20 @@ Public Class frmProxySettings
         Handles cheProxyNeedCredentials.CheckedChanged
         Me.opiUseDefaultCredentials.Enabled = Me.cheProxyNeedCredentials.Checked
         Me.opiUseCustomCredentials.Enabled = Me.cheProxyNeedCredentials.Checked
-        Me.txtUserName.ReadOnly = Not Me.opiUseCustomCredentials.Checked And Not Me.cheProxyNeedCredentials.Checked
-        Me.txtPassword.ReadOnly = Not Me.opiUseCustomCredentials.Checked And Not Me.cheProxyNeedCredentials.Checked
+        Me.txtUserName.ReadOnly = Not Me.opiUseCustomCredentials.Checked Or Not Me.cheProxyNeedCredentials.Checked
+        Me.txtPassword.ReadOnly = Not Me.opiUseCustomCredentials.Checked Or Not Me.cheProxyNeedCredentials.Checked
     End Sub
 
     Private Sub opiUseDefaultCredentials_CheckedChanged(sender As Object, e As EventArgs) _
         Handles opiUseDefaultCredentials.CheckedChanged
-        Me.txtUserName.ReadOnly = Not Me.opiUseCustomCredentials.Checked And Not Me.cheProxyNeedCredentials.Checked
-        Me.txtPassword.ReadOnly = Not Me.opiUseCustomCredentials.Checked And Not Me.cheProxyNeedCredentials.Checked
+        Me.txtUserName.ReadOnly = Not Me.opiUseCustomCredentials.Checked Or Not Me.cheProxyNeedCredentials.Checked
+        Me.txtPassword.ReadOnly = Not Me.opiUseCustomCredentials.Checked Or Not Me.cheProxyNeedCredentials.Checked
     End Sub
 
     Private Sub opiUseCustomCredentials_CheckedChanged(sender As Object, e As EventArgs) _
         Handles opiUseCustomCredentials.CheckedChanged
-        Me.txtUserName.ReadOnly = Not Me.opiUseCustomCredentials.Checked And Not Me.cheProxyNeedCredentials.Checked
-        Me.txtPassword.ReadOnly = Not Me.opiUseCustomCredentials.Checked And Not Me.cheProxyNeedCredentials.Checked
+        Me.txtUserName.ReadOnly = Not Me.opiUseCustomCredentials.Checked Or Not Me.cheProxyNeedCredentials.Checked
+        Me.txtPassword.ReadOnly = Not Me.opiUseCustomCredentials.Checked Or Not Me.cheProxyNeedCredentials.Checked
     End Sub
 
     Private Sub frmProxySettings_Load(sender As Object, e As EventArgs) _
@@ -56,17 +56,20 @@ Public Class frmProxySettings
     Private Sub buOk_Click(sender As Object, e As EventArgs) _
         Handles buOk.Click
         ' If any step throws, for example a port that CInt or UriBuilder rejects, the error is
-        ' logged and SaveSetting is not reached, yet the dialog still closes with OK.
+        ' logged, SaveSetting is not reached and the dialog stays open.
         Try
             Dim cProxy = BaseApp.Current.MyProxy
 
-            cProxy.UseDefaultWindowsProxy = Me.opiDefaultWindowsProxy.Checked
             ' A blank address leaves the previously stored proxy address untouched.
+            Dim cAddress As Uri = Nothing
             If Not String.IsNullOrEmpty(Me.txtAddress.Text.Trim) Then
                 Dim porta As Integer = 80
                 If IsNumeric(Me.txtPort.Text) Then porta = CInt(Me.txtPort.Text)
-                cProxy.ProxyAddress = New UriBuilder("http", Me.txtAddress.Text, porta).Uri
+                cAddress = New UriBuilder("http", Me.txtAddress.Text.Trim, porta).Uri
             End If
+
+            cProxy.UseDefaultWindowsProxy = Me.opiDefaultWindowsProxy.Checked
+            If cAddress IsNot Nothing Then cProxy.ProxyAddress = cAddress
             cProxy.ProxyNeedCredentials = Me.cheProxyNeedCredentials.Checked
             cProxy.ProxyUseDefaultCredentials = Me.opiUseDefaultCredentials.Checked
             cProxy.ProxyUserName = Me.txtUserName.Text
@@ -74,6 +77,7 @@ Public Class frmProxySettings
             cProxy.SaveSetting()
         Catch ex As Exception
             BaseApp.Current.GlobalLogger.Append(ex)
+            Me.DialogResult = DialogResult.None
         End Try
     End Sub
 
