@@ -34,12 +34,18 @@ Public Class ucMsgBoxEditor
     End Sub
 
     Private Sub buMostra_Click(sender As Object, e As EventArgs) Handles buMostra.Click
+        Dim buttons As Integer
+        Try
+            buttons = CInt(txtButtons.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            Return
+        End Try
         Dim myMsgBox As New frmMsgBox()
         With BaseApp.Current
             .ThreadSafeCalls.SetObjectProperty(myMsgBox, myMsgBox, "TitlePrompt", txtTitlePrompt.Text)
             .ThreadSafeCalls.SetObjectProperty(myMsgBox, myMsgBox, "TitleWIN", txtTitleWIN.Text)
-            ' The box stays editable, so CInt throws when its text is not a number.
-            .ThreadSafeCalls.SetObjectProperty(myMsgBox, myMsgBox, "Buttons", CInt(txtButtons.Text))
+            ' The box stays editable, so its text was converted above and the click is ignored when it is not a number.
+            .ThreadSafeCalls.SetObjectProperty(myMsgBox, myMsgBox, "Buttons", buttons)
             .ThreadSafeCalls.SetObjectProperty(myMsgBox, myMsgBox, "Prompt", txtPrompt.Text)
             Dim r As MsgBoxResult = myMsgBox.ShowDialog()
             MsgBox("E' stato premuto il tasto " & r.ToString)
