@@ -166,6 +166,7 @@ Partial Public Class clAutoUpdater
             End If
         Catch ex As Exception
             boOutput = False
+            BaseApp.Current.GlobalLogger.Append(AREA, ex)
         End Try
         Return boOutput
     End Function
@@ -394,9 +395,13 @@ Partial Public Class clAutoUpdater
                 Dim sUpdaterFile As String = Path.Combine(sTempFolderByVersion, "Update-" & BaseApp.Current.ProductInternalCode & ".exe")
                 Dim sPatcherFile As String = Path.Combine(sTempFolderByVersion, "PATCHER" & "." & "EXE")
                 BaseApp.Current.GlobalLogger.AppendFormatLine("Autoupdate", Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Info, BaseApp.GetString("Decompressione dell'update scaricato in {0}..."), New String() {sTempFolderByVersion})
-                If (Directory.Exists(sTempFolderByVersion)) Then Directory.Delete(sTempFolderByVersion, True)
-                Directory.CreateDirectory(sTempFolderByVersion)
-                objBLOBMan.UnZipFile(dwDownloader.LocalFile, sTempFolderByVersion)
+                Try
+                    If (Directory.Exists(sTempFolderByVersion)) Then Directory.Delete(sTempFolderByVersion, True)
+                    Directory.CreateDirectory(sTempFolderByVersion)
+                    objBLOBMan.UnZipFile(dwDownloader.LocalFile, sTempFolderByVersion)
+                Catch ex As Exception
+                    BaseApp.Current.GlobalLogger.Append(AREA, ex)
+                End Try
                 If (IO.File.Exists(sUpdaterFile)) Then
                     Settings.UpdatePatchFile = sUpdaterFile
                     BaseApp.Current.GlobalLogger.AppendFormatLine("Autoupdate", Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Info, BaseApp.GetString("Trovato updater in {0}..."), New String() {sUpdaterFile})
