@@ -729,13 +729,19 @@ Namespace Jallavik.Framework.AutoUpdater.Core
 
                 End Try
 
+                Dim boDeleteFailed = False
                 Try
                     If lisFilesToDelete IsNot Nothing AndAlso lisFilesToDelete.Count > 0 Then
                         For Each sFile In lisFilesToDelete
-                            If IO.File.Exists(sFile) Then
-                                IO.File.Delete(sFile)
-                                iCount += 1
-                            End If
+                            Try
+                                If IO.File.Exists(sFile) Then
+                                    IO.File.Delete(sFile)
+                                    iCount += 1
+                                End If
+                            Catch exFile As Exception
+                                boDeleteFailed = True
+                                BaseApp.Current.GlobalLogger.AppendFormatLine(AREA, enGlobalLoggerSeverity.Warning, BaseApp.GetString("Impossibile eliminare {0}, errore: {1}"), sFile, exFile.Message)
+                            End Try
                         Next
                     End If
 
@@ -743,7 +749,7 @@ Namespace Jallavik.Framework.AutoUpdater.Core
 
                 End Try
 
-                If iCount > 0 Then
+                If iCount > 0 AndAlso Not boDeleteFailed Then
                     ' Descritto in BUG E MILESTONES 065
                     UpdatesAvailable = False
 
@@ -1113,11 +1119,14 @@ Namespace Jallavik.Framework.AutoUpdater.Core
             Try
                 If Not Me.disposedValue Then
                     If disposing Then
+                        ' Sgancia gli handler dal downloader corrente
+                        Me.UPDDownloader = Nothing
+
                         ' Desottoscrive abbonamenti al servizio
                         If lisListeners IsNot Nothing AndAlso lisListeners.Count > 0 Then
 
                             ' Desottoscrive abbonamenti al servizio
-                            For Each oblSubcribed In lisListeners
+                            For Each oblSubcribed In New List(Of IAutoUpdaterBaseListener)(lisListeners)
                                 Me.UnSubscribe(oblSubcribed)
                             Next
 
