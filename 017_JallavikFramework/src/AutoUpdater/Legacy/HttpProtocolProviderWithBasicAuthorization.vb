@@ -106,11 +106,11 @@ Public Class HttpProtocolProviderWithBasicAuthorization
         ' A start of 0 sends no Range header, so the whole file is requested.
         If initialPosition <> 0 Then
             If endPosition = 0 Then
-                ' Without an end position the range is open, "bytes=N-". CInt throws
-                ' OverflowException for positions above Integer.MaxValue.
-                request.AddRange(CInt(initialPosition))
+                ' Without an end position the range is open, "bytes=N-". Positions are
+                ' passed as Long, so they may exceed Integer.MaxValue.
+                request.AddRange(initialPosition)
             Else
-                request.AddRange(CInt(initialPosition), CInt(endPosition))
+                request.AddRange(initialPosition, endPosition)
             End If
         End If
 
