@@ -127,6 +127,7 @@ Public Class clAutoUpdaterWS : Inherits absAutoUpdater
         End Get
     End Property
     Private sSystemInformationCache As String
+    Private boSystemInformationCacheCRC As Boolean
     Protected Overridable ReadOnly Property Parent As clBaseNdujaGUI
         Get
             Return cParent
@@ -134,7 +135,7 @@ Public Class clAutoUpdaterWS : Inherits absAutoUpdater
     End Property
     Protected Overridable ReadOnly Property SystemInformationCache(ByVal boFlagCRC As Boolean) As String
         Get
-            If String.IsNullOrEmpty(sSystemInformationCache) Then
+            If String.IsNullOrEmpty(sSystemInformationCache) OrElse boSystemInformationCacheCRC <> boFlagCRC Then
                 Dim dicInformations As Dictionary(Of String, Object) = Nothing
                 Try
                     Using cEventDumper As New EventDumper.clEventDumper
@@ -152,6 +153,7 @@ Public Class clAutoUpdaterWS : Inherits absAutoUpdater
                         Dim cCRC32 As New clCRC32
                         dicFilesToCheck = cCRC32.GetCRC32FromPath(My.Application.Info.DirectoryPath, True)
                     Catch ex As Exception
+                        BaseApp.Current.GlobalLogger.Append(AREA, ex)
                     Finally
                         dicInformations.Add("CurrentVersion.Platform", "x86")
                         If dicFilesToCheck IsNot Nothing AndAlso dicFilesToCheck.Count > 0 Then
@@ -169,7 +171,7 @@ Public Class clAutoUpdaterWS : Inherits absAutoUpdater
                 Catch ex As Exception
                     sSystemInformationCache = String.Empty
                 End Try
-
+                boSystemInformationCacheCRC = boFlagCRC
             End If
             Return sSystemInformationCache
         End Get
@@ -226,6 +228,7 @@ Public Class clAutoUpdaterWS : Inherits absAutoUpdater
             End If
         Catch ex As Exception
             boSuccess = False
+            BaseApp.Current.GlobalLogger.Append(AREA, ex)
         End Try
         Return boSuccess
     End Function
