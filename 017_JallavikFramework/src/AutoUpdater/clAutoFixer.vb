@@ -58,7 +58,7 @@ Public Class clAutoFixer
                     objPatch.ConnectionMan = Parent
 
                     If Not objPatch.RevisionCheck() Then
-                        Me.NeedRestart = objAttribute.Restart
+                        If objAttribute.Restart Then Me.NeedRestart = True
 
                         Dim strMsg As String = String.Format(BaseApp.GetString("Avvio installazione patch {0} - '{1}'..."), iPatchID, strPatchDescr)
                         BaseApp.Current.GlobalLogger.AppendLine("Autofix")
