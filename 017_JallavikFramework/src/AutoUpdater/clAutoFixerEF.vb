@@ -130,7 +130,7 @@ Namespace Jallavik.Framework.AutoUpdater
                         If Not _Patch.RevisionCheck() Then
                             'no, non c'e', si fa!
                             'Setto la proprieta' NeedRestart in base a quanto scritto nell'attributo Autofix
-                            NeedRestart = cur.Restart
+                            NeedRestart = NeedRestart OrElse cur.Restart
                             Dim strDesc = String.Format(BaseApp.GetString("Avvio installazione patch {0} - '{1}'..."), curString, desString)
                             BaseApp.Current.GlobalLogger.AppendLine(enGlobalLoggerSubject.Autofix)
                             ' The dash lines are the same length as the description, so they frame
