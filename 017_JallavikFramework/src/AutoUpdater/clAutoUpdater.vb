@@ -165,7 +165,7 @@ Public Class clAutoUpdater
                     Me.boUpdatesAvailable = False
                 End If
             Else
-                If (Me.thrRemoteListDownload Is Nothing) OrElse (Me.thrRemoteListDownload.ThreadState <> ThreadState.Running) Then
+                If (Me.thrRemoteListDownload Is Nothing) OrElse (Not Me.thrRemoteListDownload.IsAlive) Then
                     Me.thrRemoteListDownload = New Thread(AddressOf Me.priRemoteListDownload)
                     Me.thrRemoteListDownload.Name = "RemoteListDownload"
                     Me.thrRemoteListDownload.IsBackground = True
@@ -233,6 +233,9 @@ Public Class clAutoUpdater
             boReturn = True
         Catch ex As Exception
             boReturn = False
+            RemoveHandler Me.Ended, AddressOf Me.clAutoUpdater_Ended
+            RemoveHandler Me.Paused, AddressOf Me.clAutoUpdater_Paused
+            Me.Log = BaseApp.GetStringFormat("Errore durante il download degli aggiornamenti: {0}", ex.Message)
         End Try
 
         Return boReturn
@@ -393,6 +396,7 @@ Public Class clAutoUpdater
 
                 Using response As FtpWebResponse = CType(ftpsend.GetResponse(), FtpWebResponse)
                     Using responseStream As IO.Stream = response.GetResponseStream()
+                        Me.dsAutoUpdater.Clear()
                         Me.dsAutoUpdater.ReadXml(responseStream)
                         responseStream.Close()
                     End Using
@@ -482,7 +486,7 @@ Public Class clAutoUpdater
             If disposing Then
                 Me.disposedValue = True
 
-                If (Me.thrRemoteListDownload IsNot Nothing) AndAlso (Me.thrRemoteListDownload.ThreadState = ThreadState.Running) Then
+                If (Me.thrRemoteListDownload IsNot Nothing) AndAlso Me.thrRemoteListDownload.IsAlive Then
                     Me.thrRemoteListDownload.Abort()
                     Me.thrRemoteListDownload = Nothing
                 End If
