@@ -205,6 +205,7 @@ Namespace Jallavik.Framework.AutoUpdater
             Catch exErr As Exception
 
                 boResult = False
+                BaseApp.Current.EventMan.Generate(322, exErr)
 
             End Try
 
@@ -307,6 +308,7 @@ Namespace Jallavik.Framework.AutoUpdater
                 End If
             Catch exErr As Exception
                 boResult = False
+                BaseApp.Current.EventMan.Generate(322, exErr)
             End Try
 
 
