@@ -154,9 +154,9 @@ Namespace Jallavik.Framework.AutoUpdater
         Private Sub frmFixProgress_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
 
             ' Release the semaphor listener
+            If Not App.BaseApp.DesignMode Then App.BaseApp.Current.GlobalLogger.UnSubscribe(Me)
+            deleLogEventTriggeredDelegate = Nothing
             If AutoFixer IsNot Nothing Then
-                App.BaseApp.Current.GlobalLogger.UnSubscribe(Me)
-                deleLogEventTriggeredDelegate = Nothing
                 AutoFixer = Nothing
             End If
 
