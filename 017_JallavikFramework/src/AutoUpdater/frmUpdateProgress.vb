@@ -234,7 +234,8 @@ Public Class frmUpdateProgress
                            Else
                                txtLeft.Text = String.Format(sCompletedInText, TimeSpanFormatter.ToString(sender.Elapsed))
                                ' Calculate Average Speed
-                               txtProgressRateState.Text = $"{sender.Progress:0.00}% - {sender.FileSize / sender.Elapsed.TotalSeconds / 1024:0.00} Kb/s - {e.Value.ToString()}"
+                               Dim avgRate As Double = If(sender.Elapsed.TotalSeconds > 0, sender.FileSize / sender.Elapsed.TotalSeconds / 1024, 0.0)
+                               txtProgressRateState.Text = $"{sender.Progress:0.00}% - {avgRate:0.00} Kb/s - {e.Value.ToString()}"
                            End If
 
                            ' CInt rounds half to even, so 98.5 becomes 98 and 99.5 becomes 100.
