@@ -324,9 +324,9 @@ Namespace Jallavik.Framework.Core.ConsoleSupport
 						If sText2.StartsWith("/") Then
 							'Set the default color
 							System.Console.ResetColor()
-						ElseIf sText2.StartsWith("=") AndAlso [Enum].TryParse(Of ConsoleColor)(sText2.Substring(1), consoleDefaultForeColor) Then
+						ElseIf sText2.StartsWith("=") AndAlso [Enum].TryParse(Of ConsoleColor)(sText2.Substring(1), True, consoleDefaultForeColor) Then
 							System.Console.ForegroundColor = consoleDefaultForeColor
-						ElseIf sText2.StartsWith("@") AndAlso [Enum].TryParse(Of ConsoleColor)(sText2.Substring(1), consoleDefaultBackColor) Then
+						ElseIf sText2.StartsWith("@") AndAlso [Enum].TryParse(Of ConsoleColor)(sText2.Substring(1), True, consoleDefaultBackColor) Then
 							System.Console.BackgroundColor = consoleDefaultBackColor
 						Else
 							Console.Write(sText2)
