@@ -13,6 +13,7 @@ Public Class DelegateBindingList(Of T)
     Private deleFilterHandler As FilterHandlerDelegate
     Private lisUnfilteredBindingList As List(Of T)
     Private sFilter As String
+    Private bRefiltering As Boolean
 
     Public Overridable Property FilterHandler() As FilterHandlerDelegate
         Set(ByVal value As FilterHandlerDelegate)
@@ -39,7 +40,9 @@ Public Class DelegateBindingList(Of T)
 
     Protected Overridable Function proDoFilter(ByVal sValue As String) As Boolean
         Dim bReturn As Boolean = False
+        Dim lisPrevious As New List(Of T)(Me.Items)
 
+        bRefiltering = True
         Try
             Me.Clear()
 
@@ -60,6 +63,13 @@ Public Class DelegateBindingList(Of T)
             bReturn = True
         Catch ex As Exception
             bReturn = False
+            Me.Clear()
+            For Each oPrevious As T In lisPrevious
+                MyBase.Add(oPrevious)
+            Next
+            Throw
+        Finally
+            bRefiltering = False
         End Try
 
         Return (bReturn)
@@ -87,6 +97,20 @@ Public Class DelegateBindingList(Of T)
         sFilter = String.Empty
     End Sub
 
+
+    Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal item As T)
+        MyBase.InsertItem(index, item)
+        If (bRefiltering = False AndAlso UnfilteredBindingList Is Nothing = False) Then
+            UnfilteredBindingList.Add(item)
+        End If
+    End Sub
+
+    Protected Overrides Sub RemoveItem(ByVal index As Integer)
+        If (bRefiltering = False AndAlso UnfilteredBindingList Is Nothing = False) Then
+            UnfilteredBindingList.Remove(Me.Items(index))
+        End If
+        MyBase.RemoveItem(index)
+    End Sub
 
 #Region "Implements IBindingListView"
 
@@ -154,11 +178,16 @@ Public Class DelegateBindingList(Of T)
     '     Removes the current filter applied to the data source.
     Public Sub RemoveFilter() Implements IBindingListView.RemoveFilter
         If (UnfilteredBindingList Is Nothing = False) Then
-            Me.Clear()
+            bRefiltering = True
+            Try
+                Me.Clear()
 
-            For Each oCurrent As T In UnfilteredBindingList
-                MyBase.Add(oCurrent)
-            Next
+                For Each oCurrent As T In UnfilteredBindingList
+                    MyBase.Add(oCurrent)
+                Next
+            Finally
+                bRefiltering = False
+            End Try
 
             UnfilteredBindingList = Nothing
         End If
