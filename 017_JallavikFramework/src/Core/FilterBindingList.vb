@@ -17,7 +17,6 @@ Public Class FilterBindingList(Of T)
 	Public Sub AddRange(ByVal collection As IEnumerable(Of T))
 		For Each item As T In collection
 			Me.Add(item)
-			Me.ListUnfiltered.Add(item)
 		Next item
 	End Sub
 
@@ -124,14 +123,18 @@ Public Class FilterBindingList(Of T)
 	End Property
 
 	Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal item As T)
+		Dim lstUnfiltered As List(Of T) = Me.ListUnfiltered
 		MyBase.InsertItem(index, item)
 		If boFiltering = False Then
-			Me.ListUnfiltered.Insert(index, item)
+			lstUnfiltered.Insert(index, item)
 		End If
 	End Sub
 
 	Protected Overrides Sub RemoveItem(ByVal index As Integer)
+		Dim collectionItem As T = Me.Items(index)
+		Dim lstUnfiltered As List(Of T) = Me.ListUnfiltered
 		MyBase.RemoveItem(index)
+		lstUnfiltered.Remove(collectionItem)
 	End Sub
 
 	Protected Overrides Sub ClearItems()
@@ -144,8 +147,8 @@ Public Class FilterBindingList(Of T)
 	''' </summary>
 	Protected Overrides Sub SetItem(ByVal index As Integer, ByVal item As T)
 		Dim collectionItem As T = Me.Items(index)
-		MyBase.SetItem(index, item)
 		Dim iFindex As Integer = Me.ListUnfiltered.IndexOf(collectionItem)
+		MyBase.SetItem(index, item)
 		Me.ListUnfiltered(iFindex) = item
 	End Sub
 
@@ -234,7 +237,7 @@ Public Class FilterBindingList(Of T)
 			Case GetType(Double), GetType(Single)
 				Return Me.NumCompare(strSplit(1), CDbl(oPropVal), CDbl(strSplit(2)))
 			Case GetType(String)
-				Return Me.StringCompare(strSplit(1), oPropVal.ToString(), strSplit(2))
+				Return Me.StringCompare(strSplit(1), CStr(oPropVal), strSplit(2))
 			Case GetType(Byte)
 				Return Me.NumCompare(strSplit(1), CDbl(oPropVal), CDbl(strSplit(2)))
 			Case Else
