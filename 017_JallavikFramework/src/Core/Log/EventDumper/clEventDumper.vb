@@ -139,7 +139,7 @@ Public Class clEventDumper : Implements IDisposable
       If Not String.IsNullOrEmpty(BaseApp.Current.ConnectionKey) Then
         Me.AppendDumpData(_sbOutput, "Connection Profile", BaseApp.Current.ConnectionKey)
       End If
-      Me.AppendDumpData(_sbOutput, "Connection", BaseApp.Current(BaseApp.Current.ConnectionKey).MyConnection.ConnectionString)
+      Me.AppendDumpData(_sbOutput, "Connection", MaskConnectionString(BaseApp.Current(BaseApp.Current.ConnectionKey).MyConnection.ConnectionString))
       Me.AppendDumpData(_sbOutput, "Database version", BaseApp.Current(BaseApp.Current.ConnectionKey).Version)
       Me.AppendDumpData(_sbOutput, "Required database version", BaseApp.Current(BaseApp.Current.ConnectionKey).VersionRequired)
       Me.AppendDumpData(_sbOutput, "Command Line", System.Environment.CommandLine)
@@ -170,7 +170,7 @@ Public Class clEventDumper : Implements IDisposable
       Me.AppendDumpData(_sbOutput, "OS 64 Bit", System.Environment.Is64BitOperatingSystem)
       Me.AppendDumpData(_sbOutput, ".NET Framework Name", BaseApp.Current.EventMan.NETProductName)
       Me.AppendDumpData(_sbOutput, ".NET Framework Version", BaseApp.Current.EventMan.NETProductVersion)
-      Me.AppendDumpData(_sbOutput, "Internet Explorer Version", BaseApp.Current.EventMan.IEVersion.ToString)
+      Me.AppendDumpData(_sbOutput, "Internet Explorer Version", If(BaseApp.Current.EventMan.IEVersion Is Nothing, NOTHING_VALUE, BaseApp.Current.EventMan.IEVersion.ToString))
       ' NOTHING_VALUE replaces an empty version. An empty value would make AppendDumpData print
       ' only the label as a raw line.
       Me.AppendDumpData(_sbOutput, "Visual C++ Redist. version", If(String.IsNullOrEmpty(_strVCProductVersion), NOTHING_VALUE, _strVCProductVersion))
@@ -179,6 +179,7 @@ Public Class clEventDumper : Implements IDisposable
       Me.AppendDumpData(_sbOutput, "Has Shutdown Started", System.Environment.HasShutdownStarted)
 
       'Windows User data.
+      Dim _wiOwned As System.Security.Principal.WindowsIdentity = Nothing
       Try
         'Windows User data.
         Me.AppendDumpTitle(_sbOutput, "Windows User Data", BaseApp.Current.GlobalLogger.WatchElapsedTimeSpan(AREA).ToString)
@@ -192,6 +193,7 @@ Public Class clEventDumper : Implements IDisposable
           Me.AppendDumpData(_sbOutput, "Identity", "Current Thread")
         Else
           _wiCurrent = System.Security.Principal.WindowsIdentity.GetCurrent
+          _wiOwned = _wiCurrent
           Me.AppendDumpData(_sbOutput, "Identity", "Current Windows Session")
         End If
 
@@ -223,6 +225,8 @@ Public Class clEventDumper : Implements IDisposable
         End If
       Catch _ex As Exception
         'No data caught.
+      Finally
+        If _wiOwned IsNot Nothing Then _wiOwned.Dispose()
       End Try
 
       'Last error data.
@@ -434,8 +438,10 @@ Public Class clEventDumper : Implements IDisposable
 
       'Local process list.
       _intCurrentTitleIndex = Me.TitleIndex
+      Dim _arrAllProcesses() As Process = Nothing
       Try
-        Dim _lstProcesses() As Process = Process.GetProcesses.
+        _arrAllProcesses = Process.GetProcesses
+        Dim _lstProcesses() As Process = _arrAllProcesses.
                                            Where(Function(prc As Process) As Boolean
                                                    Return prc.ProcessName <> "svchost"
                                                  End Function).
@@ -520,6 +526,11 @@ Public Class clEventDumper : Implements IDisposable
 
       Finally
         Me.TitleIndex = _intCurrentTitleIndex
+        If _arrAllProcesses IsNot Nothing Then
+          For Each _prcAll As Process In _arrAllProcesses
+            _prcAll.Dispose()
+          Next
+        End If
       End Try
 
       'Extensions.
@@ -582,7 +593,7 @@ Public Class clEventDumper : Implements IDisposable
       If Not String.IsNullOrEmpty(BaseApp.Current.ConnectionKey) Then
         _rtnValue.Add("BaseApp.Current.ConnectionKey", BaseApp.Current.ConnectionKey)
       End If
-      _rtnValue.Add("BaseApp.Current.ConnectionMan.MyConnection.ConnectionString", BaseApp.Current(BaseApp.Current.ConnectionKey).MyConnection.ConnectionString)
+      _rtnValue.Add("BaseApp.Current.ConnectionMan.MyConnection.ConnectionString", MaskConnectionString(BaseApp.Current(BaseApp.Current.ConnectionKey).MyConnection.ConnectionString))
       _rtnValue.Add("BaseApp.Current.EventMan.DBVersion", BaseApp.Current(BaseApp.Current.ConnectionKey).Version)
       _rtnValue.Add("BaseApp.Current.EventMan.DBVersionRequired", BaseApp.Current(BaseApp.Current.ConnectionKey).VersionRequired)
       _rtnValue.Add("Environment.CommandLine", System.Environment.CommandLine)
@@ -809,7 +820,7 @@ Public Class clEventDumper : Implements IDisposable
             sbTarget.Append(If(_intLength > 0, _strLine.PadLeft(_intLength), _strLine.ToString))
             ' A line ending in "EOF" is written once, without newline, and is not counted.
             If Not _strLine.EndsWith("EOF") Then
-              sbTarget.AppendLine(_strLine)
+              sbTarget.AppendLine()
               Me.CurrentLine += 1
             End If
           End If
@@ -886,6 +897,22 @@ Public Class clEventDumper : Implements IDisposable
     End Try
   End Sub
 
+
+  ''' <summary>
+  ''' Returns the connection string without its password entries.
+  ''' </summary>
+  Private Shared Function MaskConnectionString(ByVal sConnection As String) As String
+    If String.IsNullOrEmpty(sConnection) Then Return sConnection
+    Try
+      Dim _csb As New System.Data.Common.DbConnectionStringBuilder()
+      _csb.ConnectionString = sConnection
+      _csb.Remove("Password")
+      _csb.Remove("Pwd")
+      Return _csb.ConnectionString
+    Catch _ex As ArgumentException
+      Return NOTHING_VALUE
+    End Try
+  End Function
 
 #Region "Extension Management"
 
