@@ -568,7 +568,7 @@ Namespace Jallavik.Framework.Core.Log
                     If lnkRichiesta.Name.StartsWith("linkConstant") Then
                         ' Il Link dell'autorizzazione è preceduto dal LinkData.
                         ' Devo aggiungere qui anche quella.
-                        LinkPara(i - 1).LinkData = cAutRichiesta
+                        If i > 0 Then LinkPara(i - 1).LinkData = cAutRichiesta
                         lnkRichiesta.LinkData = deleRequest
                         lnkRichiesta.Enabled = Not (deleRequest Is Nothing)
                     Else
@@ -1083,7 +1083,6 @@ Namespace Jallavik.Framework.Core.Log
 
                         Case (1), (2) : boReturn = proErrException(iID)
                     End Select
-                    boReturn = True
 
                 Else
                     ' L'ID è memorizzato nella tabella EventType
@@ -1653,7 +1652,11 @@ Namespace Jallavik.Framework.Core.Log
 
                 If dele Is Nothing Then
                     ' Utilizzo normale  Modal
-                    Return CType(frm.ShowDialog, enMsgBoxResult)
+                    Try
+                        Return CType(frm.ShowDialog, enMsgBoxResult)
+                    Finally
+                        frm.Dispose()
+                    End Try
                 Else
                     ' Modalità asincrona OBBLIGATORIO UI (per come è il codice)
                     If Not frm.Visible Then
