@@ -75,7 +75,7 @@ Namespace Jallavik.Framework.Core.Log
                 proInfoAppData(sRes, "Name", My.Computer.Name)
                 proInfoAppData(sRes, ".NET Framework Name", BaseApp.Current.EventMan.NETProductName)
                 proInfoAppData(sRes, ".NET Framework Version", BaseApp.Current.EventMan.NETProductVersion)
-                proInfoAppData(sRes, "Internet Explorer Version", BaseApp.Current.EventMan.IEVersion.ToString())
+                proInfoAppData(sRes, "Internet Explorer Version", If(BaseApp.Current.EventMan.IEVersion IsNot Nothing, BaseApp.Current.EventMan.IEVersion.ToString(), String.Empty))
                 ' This block has its own Try, so a failing server enumeration leaves the section
                 ' empty or partial and the report goes on. The title is already written either
                 ' way.
@@ -101,6 +101,7 @@ Namespace Jallavik.Framework.Core.Log
                     'ok andiamo avanti
                 End Try
 
+                Dim objOwnedIdentity As WindowsIdentity = Nothing
                 Try
                     proInfoAppTitle(sRes, "User Data")
                     Dim objSiteIdentity As WindowsIdentity = Nothing
@@ -110,7 +111,8 @@ Namespace Jallavik.Framework.Core.Log
                         objSiteIdentity = DirectCast(Threading.Thread.CurrentPrincipal.Identity, WindowsIdentity)
                         proInfoAppData(sRes, "Identity", "Current Thread")
                     Else
-                        objSiteIdentity = WindowsIdentity.GetCurrent
+                        objOwnedIdentity = WindowsIdentity.GetCurrent
+                        objSiteIdentity = objOwnedIdentity
                         proInfoAppData(sRes, "Identity", "Current Windows Session")
                     End If
 
@@ -139,6 +141,10 @@ Namespace Jallavik.Framework.Core.Log
 
                 Catch ex As Exception
                     'ok andiamo avanti
+                Finally
+                    If Not (objOwnedIdentity Is Nothing) Then
+                        objOwnedIdentity.Dispose()
+                    End If
                 End Try
 #End Region
 
@@ -206,7 +212,7 @@ Namespace Jallavik.Framework.Core.Log
                     End If
                     ' Shown only when the current user is synchronised, the same condition as the
                     ' block above.
-                    If Not (clUtente.SystemUser Is Nothing) AndAlso clUtente.CurrentUser.IsSync Then
+                    If Not (clUtente.SystemUser Is Nothing) AndAlso Not (clUtente.CurrentUser Is Nothing) AndAlso clUtente.CurrentUser.IsSync Then
                         proInfoAppTitle(sRes, "System Rules")
 
                         For Each objAutorizzazione As clAutorizzazioneUtente In clUtente.SystemUser.ListaAutorizzazioni()
@@ -359,13 +365,17 @@ Namespace Jallavik.Framework.Core.Log
                     ' One Try covers all processes. The first property read that throws ends the
                     ' section at that process, and nothing is reported about it.
                     For Each objProcess As Process In Process.GetProcesses()
-                        proInfoAppData(sRes, objProcess.ProcessName, String.Empty)
-                        proInfoAppData(sRes, "ID", objProcess.Id)
-                        proInfoAppData(sRes, "Responding", objProcess.Responding.ToString)
-                        proInfoAppData(sRes, "Start Time", objProcess.StartTime.ToString())
-                        proInfoAppData(sRes, "Main Window Title", objProcess.MainWindowTitle & " ")
-                        proInfoAppData(sRes, "Total Processor Time", objProcess.TotalProcessorTime.ToString)
-                        proInfoAppData(sRes, String.Empty, String.Empty)
+                        Try
+                            proInfoAppData(sRes, objProcess.ProcessName, String.Empty)
+                            proInfoAppData(sRes, "ID", objProcess.Id)
+                            proInfoAppData(sRes, "Responding", objProcess.Responding.ToString)
+                            proInfoAppData(sRes, "Start Time", objProcess.StartTime.ToString())
+                            proInfoAppData(sRes, "Main Window Title", objProcess.MainWindowTitle & " ")
+                            proInfoAppData(sRes, "Total Processor Time", objProcess.TotalProcessorTime.ToString)
+                            proInfoAppData(sRes, String.Empty, String.Empty)
+                        Finally
+                            objProcess.Dispose()
+                        End Try
                     Next
                 Catch ex As Exception
 
@@ -390,7 +400,7 @@ Namespace Jallavik.Framework.Core.Log
 
                     ' Like the authorizations block, this requires the current user to be
                     ' synchronised even though it dumps the system user.
-                    If Not (clUtente.SystemUser Is Nothing) AndAlso clUtente.CurrentUser.IsSync Then
+                    If Not (clUtente.SystemUser Is Nothing) AndAlso Not (clUtente.CurrentUser Is Nothing) AndAlso clUtente.CurrentUser.IsSync Then
                         Dim dtrOptions As DataRow() = clUtente.SystemUser.EsportaConfigurazione(String.Empty, DataViewRowState.None)
 
                         If Not dtrOptions Is Nothing AndAlso dtrOptions.Count > 0 Then
