@@ -130,7 +130,7 @@ Namespace Jallavik.Framework.Core.Log
             SaverMode = enGlobalLoggerSaverMode.None
             ' Five entries until a buffer-full save.
             BufferLimit = 5
-            MinimalSeverity = Logger.MinimalSeverity
+            If Logger IsNot Nothing Then MinimalSeverity = Logger.MinimalSeverity
             TargetArea = String.Empty
             ' The temp folder is used only to build a file name when FileName is empty at save
             ' time.
