@@ -51,8 +51,13 @@ Public Class PropertyComparer(Of T)
         If TypeOf xValue Is IComparable Then
             result = DirectCast(xValue, IComparable).CompareTo(yValue)
             ' If values don't implement IComparable but are equivalent
-        ElseIf xValue.Equals(yValue) Then
+        ElseIf Object.Equals(xValue, yValue) Then
             result = 0
+            ' A missing value sorts before any present value
+        ElseIf xValue Is Nothing Then
+            result = -1
+        ElseIf yValue Is Nothing Then
+            result = 1
             ' Values don't implement IComparable and are not equivalent, so compare as string values
         Else : result = xValue.ToString().CompareTo(yValue.ToString())
         End If
