@@ -90,6 +90,7 @@ Namespace Jallavik.Framework.Core.Time.Scheduler
         Private sTableTaskParameterList As String = String.Empty
 
         Private lisIdleTaskRows As List(Of DataRow) = Nothing
+        Private ReadOnly objIdleTaskRowsLock As New Object()
 
         ''' <summary>
         ''' EventHandlerList matches keys by reference, not by string value. The event names below
@@ -825,6 +826,7 @@ Namespace Jallavik.Framework.Core.Time.Scheduler
 
                         dicTaskTargetInstances.Remove(sTargetName)
                     Next
+                    boUnsubscribed = True
                 End If
                 proUnSubscribe(cTarget.GetType)
             End If
@@ -1344,6 +1346,7 @@ Namespace Jallavik.Framework.Core.Time.Scheduler
                             ' Application is running and FirstTrigger is enTaskFirstTrigger.WhenIdle: we need to handle 
                             ' idle state before executing the task.
                             '
+                            SyncLock objIdleTaskRowsLock
                             If lisIdleTaskRows Is Nothing Then
 
                                 ' Without a main form the WhenIdle flag is ignored and the task
@@ -1353,6 +1356,7 @@ Namespace Jallavik.Framework.Core.Time.Scheduler
 
                                 lisIdleTaskRows.Add(rowTask)
                             End If
+                            End SyncLock
 
                         Else
 
@@ -2240,6 +2244,7 @@ Namespace Jallavik.Framework.Core.Time.Scheduler
                 ' The handler is detached first, so one idle period runs the queue once;
                 ' proExecuteTasks attaches it again when it queues new rows.
                 Me.HasHandler("Idle") = False
+                Dim aryIdleRows As DataRow() = Nothing
                 '
                 ' Application is on idle, we look for tasks in the list of WhenIdle tasks
                 '
@@ -2255,7 +2260,11 @@ Namespace Jallavik.Framework.Core.Time.Scheduler
                     ' were queued.
                     Dim lngCurrentUnixTimeStamp As Long = TimeUtils.FromDateTimeToUTCUnixTimeStamp(Date.Now)
 
-                    For Each rowTask As DataRow In Me.lisIdleTaskRows
+                    SyncLock objIdleTaskRowsLock
+                        aryIdleRows = Me.lisIdleTaskRows.ToArray()
+                    End SyncLock
+
+                    For Each rowTask As DataRow In aryIdleRows
                         '
                         ' Executing all queued tasks
                         '
@@ -2264,8 +2273,14 @@ Namespace Jallavik.Framework.Core.Time.Scheduler
                 End If
 
                 ' If a queued task throws, for example a row deleted since queuing, the loop ends
-                ' in the Catch, Clear is not reached and the rows stay queued.
-                lisIdleTaskRows.Clear()
+                ' in the Catch, the rows are not removed and stay queued.
+                If aryIdleRows IsNot Nothing Then
+                    SyncLock objIdleTaskRowsLock
+                        For Each rowDone As DataRow In aryIdleRows
+                            lisIdleTaskRows.Remove(rowDone)
+                        Next
+                    End SyncLock
+                End If
 
             Catch objException As Exception
 
@@ -2434,7 +2449,28 @@ Namespace Jallavik.Framework.Core.Time.Scheduler
             If Not Me.disposedValue Then
                 If disposing Then
                     Try
-                        ' Only the timers are released here, and exceptions are swallowed.
+                        ' The timers and the application event handlers are released here, and
+                        ' exceptions are swallowed.
+                        If Me.HasHandler("ApplicationExit") Then
+
+                            RemoveHandler Application.ApplicationExit, AddressOf Application_ApplicationExit
+                            Me.HasHandler("ApplicationExit") = False
+                        End If
+                        If Me.HasHandler("Idle") Then
+
+                            Dim objDelegateProc As New EventHandler(Sub(sender As Object, e As EventArgs)
+                                                                        RemoveHandler Application.Idle, AddressOf Application_Idle
+                                                                        Me.HasHandler("Idle") = False
+                                                                    End Sub)
+
+                            If clThreadSafeCalls.InvokeRequired Then
+
+                                clThreadSafeCalls.Invoke(objDelegateProc, Me, Nothing)
+                            Else
+
+                                objDelegateProc.Invoke(Me, Nothing)
+                            End If
+                        End If
                         If dicInternalTimers IsNot Nothing AndAlso dicInternalTimers.Count > 0 Then
 
                             For Each kvpTimer As KeyValuePair(Of Integer, Timer) In dicInternalTimers
