@@ -374,7 +374,7 @@ Namespace Jallavik.Framework.Core.Time.Scheduler
                 ' VB string comparison treats Nothing and "" as equal, so assigning either to an
                 ' empty Description writes nothing.
                 If oldValue <> value Then
-                    InternalRow("Description") = value
+                    InternalRow("Description") = If(value Is Nothing, Convert.DBNull, CObj(value))
                 End If
             End Set
         End Property
