@@ -9,8 +9,8 @@ Namespace Jallavik.Framework.Core.Time
         ''' <param name="sRimpiazzo">Nuova stringa in cui sostituire N.D</param>
         Public Overloads Shared Function DateDS(ByVal dtSource As Date, ByVal boUsaDataRelativa As Boolean, ByVal sRimpiazzo As String, ByVal boAggiungiTempo As Boolean) As String
 
-            ' Date.MinValue stands for "no date" and yields the localized "N.D." text.
-            Dim sFrase As String = App.BaseApp.GetString("N.D.")
+            ' Date.MinValue stands for "no date" and yields the sRimpiazzo text.
+            Dim sFrase As String = sRimpiazzo
             If dtSource = Date.MinValue Then
                 'RESTITUISCE
                 Return sFrase
@@ -120,6 +120,7 @@ Namespace Jallavik.Framework.Core.Time
                 Else
                     'CALCOLA LO SPAZIO TEMPORALE TRA DTIN E ADESSO
                     voTS = dtIN.Subtract(Now())
+                    voTS = New TimeSpan(voTS.Ticks - (voTS.Ticks Mod TimeSpan.TicksPerMillisecond))
 
                     'INTERCETTA IL CASO IN CUI NON CI SIA DIFFERENZA TEMPORALE
                     If voTS.Ticks = 0 Then
