@@ -1,5 +1,6 @@
 Imports System.Drawing
 Imports System.IO
+Imports System.Linq
 
 Namespace Jallavik.Framework.Core
     Public Class clCRC32
@@ -139,11 +140,11 @@ Namespace Jallavik.Framework.Core
                 Dim lisEntries() As String
 
                 If (String.IsNullOrEmpty(sFilter)) Then
-                    ' In recursive mode, directories are listed through the same filter as files.
-                    ' A subfolder whose name does not match the filter is therefore never entered.
+                    ' In recursive mode, the filter applies to files only. Every subfolder is
+                    ' listed and entered whatever its name.
                     lisEntries = If(String.IsNullOrEmpty(sOriginalPath), IO.Directory.GetFiles(sCurrentPath), IO.Directory.GetFileSystemEntries(sCurrentPath))
                 Else
-                    lisEntries = If(String.IsNullOrEmpty(sOriginalPath), IO.Directory.GetFiles(sCurrentPath, sFilter), IO.Directory.GetFileSystemEntries(sCurrentPath, sFilter))
+                    lisEntries = If(String.IsNullOrEmpty(sOriginalPath), IO.Directory.GetFiles(sCurrentPath, sFilter), IO.Directory.GetDirectories(sCurrentPath).Concat(IO.Directory.GetFiles(sCurrentPath, sFilter)).ToArray())
                 End If
 
                 For Each sEntry As String In lisEntries
@@ -178,6 +179,9 @@ Namespace Jallavik.Framework.Core
 
             Catch ex As Exception
                 boReturn = False
+                If (String.IsNullOrEmpty(sOriginalPath) OrElse sCurrentPath = sOriginalPath) Then
+                    Throw
+                End If
             End Try
 
             Return boReturn
