@@ -299,7 +299,7 @@ Namespace Jallavik.Framework.Core
                     ' sets the root to the shell object for 
                     ' Getting disk Information later on 
                     '
-                    Dim loFolder As Shell32.Folder = loShell.NameSpace(System.IO.Path.GetDirectoryName(sFile))
+                    Dim loFolder As Shell32.Folder = loShell.NameSpace(System.IO.Path.GetDirectoryName(System.IO.Path.GetFullPath(sFile)))
                     '
                     ' this object was to check all properties 
                     ' that can be received, in this it is 29. 
