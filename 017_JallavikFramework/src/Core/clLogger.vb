@@ -195,7 +195,7 @@ Namespace Jallavik.Framework.Core
                     ' Each parameter is written as its name padded to 20 characters, a colon and
                     ' its value. An exception ends the listing silently, and lines already written
                     ' stay in the log.
-                    Append(sParaString, Para.ParameterName, Para.Value.ToString)
+                    Append(sParaString, Para.ParameterName, Convert.ToString(Para.Value))
                 Next
             Catch ex As Exception
                 ' non fare nulla se si verifica un'eccezione qui
@@ -207,7 +207,7 @@ Namespace Jallavik.Framework.Core
             OnLogChanged()
         End Sub
         Public Overridable Sub Insert(ByVal iIndex As Integer, ByVal sString As String)
-            Log.Insert(0, sString)
+            Log.Insert(iIndex, sString)
 
             OnLogChanged()
         End Sub
