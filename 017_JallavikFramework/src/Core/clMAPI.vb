@@ -145,7 +145,11 @@ Public Class clMAPI
 
         'here we make the call to send the MAPI enabled mail client
         '(usually Outlook) to compose a new mail message.
-        iLastError = CType(MAPISendMail(IntPtr.Zero, IntPtr.Zero, msg, iHow, 0), enMAPIReturnValues)
+        If ((lisAttachments Is Nothing = False) AndAlso (lisAttachments.Count > MAX_ATTACHMENTS)) Then
+            iLastError = enMAPIReturnValues.MAPI_E_TOO_MANY_FILES
+        Else
+            iLastError = CType(MAPISendMail(IntPtr.Zero, IntPtr.Zero, msg, iHow, 0), enMAPIReturnValues)
+        End If
 
         If (iLastError > enMAPIReturnValues.MAPI_E_USER_ABORT AndAlso iLastError <= enMAPIReturnValues.MAPI_E_UNICODE_NOT_SUPPORTED) Then
             MessageBox.Show(App.BaseApp.GetStringFormat("Non è stato possibile gestire il programma di posta predefinito. {0}Descrizione errore: '{1}'{2}Codice: {3} ({4}).", Environment.NewLine, GetLastErrorLocalizedDescription(), Environment.NewLine, CInt(iLastError), iLastError.ToString), App.BaseApp.Current.WindowsTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
