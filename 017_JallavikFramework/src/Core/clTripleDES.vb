@@ -37,6 +37,7 @@ Public Class clTripleDES
 
     Private Function priTransform(ByVal input() As Byte, ByVal CryptoTransform As ICryptoTransform) As Byte()
         Dim msMemory As New MemoryStream
+        Try
         Dim csCryptStream As New CryptoStream(msMemory, CryptoTransform, CryptoStreamMode.Write)
 
         csCryptStream.Write(input, 0, input.Length)
@@ -50,6 +51,10 @@ Public Class clTripleDES
         csCryptStream.Close()
 
         Return (output)
+        Finally
+            msMemory.Close()
+            CryptoTransform.Dispose()
+        End Try
     End Function
 
     Protected Sub New()
