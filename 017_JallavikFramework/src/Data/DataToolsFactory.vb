@@ -152,7 +152,7 @@ Namespace Jallavik.Framework.Data
                             End If
                         Else
                             If Not tTarget Is Nothing Then
-                                tRet = CType(Activator.CreateInstance(tTarget), T)
+                                tRet = CType(Activator.CreateInstance(tTarget, True), T)
                             End If
                         End If
                     End If
@@ -189,9 +189,14 @@ Namespace Jallavik.Framework.Data
                     Dim t As Type = asm.GetType("System.Data.SqlServerCe.SqlCeEngine")
                     Dim o As Object = Activator.CreateInstance(t, New Object() {sOriginalConnectionString})
                     If Not o Is Nothing Then
-                        Dim mi As Reflection.MethodInfo = t.GetMethod("Upgrade", New System.Type() {GetType(String)})
-                        mi.Invoke(o, New Object() {sDestinationConnectionString})
-                        boRet = True
+                        Try
+                            Dim mi As Reflection.MethodInfo = t.GetMethod("Upgrade", New System.Type() {GetType(String)})
+                            mi.Invoke(o, New Object() {sDestinationConnectionString})
+                            boRet = True
+                        Finally
+                            Dim d As IDisposable = TryCast(o, IDisposable)
+                            If Not d Is Nothing Then d.Dispose()
+                        End Try
                     End If
                 End If
             Catch ex As Exception
@@ -235,7 +240,7 @@ Namespace Jallavik.Framework.Data
                     {GetType(Common.DbDataAdapter), GetType(SqlClient.SqlDataAdapter)},
                     {GetType(Common.DbDataReader), GetType(SqlClient.SqlDataReader)},
                     {GetType(Common.DbException), GetType(SqlClient.SqlException)},
-                    {GetType(Common.DbProviderFactory), GetType(Common.DbProviderFactory)},
+                    {GetType(Common.DbProviderFactory), GetType(SqlClient.SqlClientFactory)},
                     {GetType(Common.DbParameter), GetType(SqlClient.SqlParameter)},
                     {GetType(Common.DbParameterCollection), GetType(SqlClient.SqlParameterCollection)},
                     {GetType(Common.DbTransaction), GetType(SqlClient.SqlTransaction)}
