@@ -163,7 +163,8 @@ Namespace Jallavik.Framework.Data.LINQ
         Return sWhereADD
       End Get
       Set(ByVal value As String)
-        ' Changing the filter does not reset a RowCount that was already computed.
+        ' Changing the filter resets a RowCount that was already computed.
+        If (sWhereADD <> value) Then iRowCount = Integer.MinValue
         sWhereADD = value
       End Set
     End Property
