@@ -134,7 +134,7 @@ Namespace Jallavik.Framework.Data.Sql
 
     Public Overridable ReadOnly Property DefaultLocalDB2014Connection As DbConnectionStringBuilder
       Get
-        If Environment.OSVersion.Version.Major > 5 And Environment.OSVersion.Version.Minor > 0 Then
+        If Environment.OSVersion.Version.Major > 6 OrElse (Environment.OSVersion.Version.Major = 6 AndAlso Environment.OSVersion.Version.Minor > 0) Then
           Return Me.DefaultLocalConnection(enDBMSTypes.SQLClientLocalDB2014)
         End If
 
@@ -666,7 +666,7 @@ Namespace Jallavik.Framework.Data.Sql
 
       If DatabaseType > enDBMSTypes.None Then
 
-        ' The folder must already end with a separator. For example, "C:\App\" + "Shop" + "sdf"
+        ' Apart from SQLite, the folder must already end with a separator. For example, "C:\App\" + "Shop" + "sdf"
         ' gives "C:\App\Shop.sdf".
         sDatabaseFilePath = "{0}{1}.{2}"
 
@@ -675,7 +675,7 @@ Namespace Jallavik.Framework.Data.Sql
           sFolder = My.Application.Info.DirectoryPath & "\"
         End If
         If DatabaseType = enDBMSTypes.SQLite Then
-          sDatabaseFilePath = String.Format(sDatabaseFilePath, sFolder, Me.DefaultDatabaseName, "sqlite")
+          sDatabaseFilePath = Path.Combine(sFolder, String.Format("{0}.{1}", Me.DefaultDatabaseName, "sqlite"))
         Else
           If DatabaseType = enDBMSTypes.SQLServerCE Then
             sDatabaseFilePath = String.Format(sDatabaseFilePath, sFolder, Me.DefaultDatabaseName, "sdf")
@@ -710,7 +710,7 @@ Namespace Jallavik.Framework.Data.Sql
             sFolder = My.Application.Info.DirectoryPath & "\"
           End If
           If DatabaseType = enDBMSTypes.SQLite Then
-            sOriginDatabaseFilePath = String.Format(sFileFormat, sFolder, Me.DefaultDatabaseName, "sqlite")
+            sOriginDatabaseFilePath = Path.Combine(sFolder, String.Format("{0}.{1}", Me.DefaultDatabaseName, "sqlite"))
           Else
             If DatabaseType = enDBMSTypes.SQLServerCE Then
               sOriginDatabaseFilePath = String.Format(sFileFormat, sFolder, Me.DefaultDatabaseName, "sdf")
@@ -771,7 +771,7 @@ Namespace Jallavik.Framework.Data.Sql
             ' it without a file.
             Do While boEnd
 
-              Dim ofdBrowser As New OpenFileDialog()
+              Using ofdBrowser As New OpenFileDialog()
               ofdBrowser.Title = BaseApp.GetString("Seleziona il file del database")
               ofdBrowser.Filter = BaseApp.Current.GetDialogFilter(If(DatabaseType = enDBMSTypes.SQLite, "SQLITE", "LDF"))
               ofdBrowser.FilterIndex = 1
@@ -813,6 +813,7 @@ Namespace Jallavik.Framework.Data.Sql
               Else
                 boEnd = False
               End If
+              End Using
             Loop
           Else
             If dele IsNot Nothing Then
@@ -930,7 +931,7 @@ Namespace Jallavik.Framework.Data.Sql
                 bld = Nothing
               End If
             Case enDBMSTypes.SQLClientLocalDB2014
-              If Environment.OSVersion.Version.Major > 5 And Environment.OSVersion.Version.Minor > 0 Then
+              If Environment.OSVersion.Version.Major > 6 OrElse (Environment.OSVersion.Version.Major = 6 AndAlso Environment.OSVersion.Version.Minor > 0) Then
                 bld.Add("Data Source", "(LocalDB)\MSSQLLocalDB")
                 bld.Add("AttachDBFilename", String.Format(sDatabaseFilePath, sPath, Me.DefaultDatabaseName, "mdf"))
                 bld.Add("Integrated Security", True)
