@@ -37,7 +37,7 @@ Namespace Jallavik.Framework.Data.Sql
 #Region "Public Methods"
         Public Overrides Function SupplyPageOfData(ByVal lowerPageBoundary As Integer, ByVal rowsPerPage As Integer) As DataTable
             Dim dt As DataTable = New DataTable
-            Dim sCommand As String = String.Format(PAGINATION_QUERY_MASK, SelectFields, OrderBY, SelectFields, TableName, WhereADD, TableName, lowerPageBoundary, lowerPageBoundary + rowsPerPage)
+            Dim sCommand As String = String.Format(PAGINATION_QUERY_MASK, SelectFields, OrderBY, SelectFields, TableName, WhereADD, TableName.Substring(TableName.LastIndexOf("."c) + 1), lowerPageBoundary, lowerPageBoundary + rowsPerPage)
             Using dbConn As DbConnection = factory.Activate(Of DbConnection)(ConnectionString)
                 dbConn.Open()
                 Using dbCmd As DbCommand = factory.Activate(Of DbCommand)(sCommand, dbConn)
@@ -71,7 +71,7 @@ Namespace Jallavik.Framework.Data.Sql
                             End If
                         End Using
                     Catch ex As Exception
-                        iCount = -1
+                        Throw
                     End Try
                     MyBase.RowCount = iCount
                 End If
