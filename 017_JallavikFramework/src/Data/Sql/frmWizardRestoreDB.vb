@@ -504,7 +504,9 @@ Namespace Jallavik.Framework.Data.Sql
 
             ' Refills on every show, including after Back. An empty SetDevice asks the engine for
             ' the default backup's content.
-            priFillSetHeader(SetDevice)
+            If Not priFillSetHeader(SetDevice) Then
+                BaseApp.Current.EventMan.Display()
+            End If
 
             ' For LocalDB a file is required: the default button is disabled and Next stays off
             ' until a path is set. For other sources Next is left as the previous page set it.
@@ -584,8 +586,8 @@ Namespace Jallavik.Framework.Data.Sql
             If frmTmpBrowse.ShowDialog() = DialogResult.OK Then
                 Dim sTmpFileName As String = frmTmpBrowse.FileName
 
-                ' "backup" becomes "backup.bak". The check is case-sensitive.
-                If Not sTmpFileName.EndsWith(".bak") Then
+                ' "backup" becomes "backup.bak". The check ignores case.
+                If Not sTmpFileName.EndsWith(".bak", StringComparison.OrdinalIgnoreCase) Then
                     sTmpFileName = String.Concat(sTmpFileName, ".bak")
                 End If
                 ' No separator is added here: "D:\Backup\" plus "db.bak" gives "D:\Backup\db.bak".
@@ -596,6 +598,7 @@ Namespace Jallavik.Framework.Data.Sql
                     BaseApp.Current.EventMan.Display()
                 End If
             End If
+            frmTmpBrowse.Dispose()
             ' Also runs when the dialog is cancelled, keeping Next tied to having a path for
             ' LocalDB.
             If Not bExternal Then
@@ -626,12 +629,20 @@ Namespace Jallavik.Framework.Data.Sql
         ''' </summary>
         Private Sub opiSetSelected_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles opiSetSelected.CheckedChanged
             If grdSetHeader.Rows.Count > 0 AndAlso grdSetHeader.CurrentRow IsNot Nothing Then
-                ' SetNumber is taken from the current row at the moment the option changes; row
-                ' index 0 gives set 1.
+                ' SetNumber is taken from the current row when the option changes and when the
+                ' current row changes; row index 0 gives set 1.
                 SetNumber = grdSetHeader.CurrentRow.Index + 1
             Else
                 ' With no rows or no current row, the number falls back to the last set.
                 SetNumber = 0
+            End If
+        End Sub
+        ''' <summary>
+        ''' Aggiorna il backup set selezionato al cambio della riga corrente.
+        ''' </summary>
+        Private Sub grdSetHeader_CurrentCellChanged(ByVal sender As Object, ByVal e As EventArgs) Handles grdSetHeader.CurrentCellChanged
+            If opiSetSelected.Checked Then
+                opiSetSelected_CheckedChanged(sender, e)
             End If
         End Sub
     #End Region
