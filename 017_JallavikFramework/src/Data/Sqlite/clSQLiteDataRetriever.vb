@@ -77,9 +77,9 @@ Namespace Jallavik.Framework.Data.Sqlite
         Public Overrides Property RowCount As Integer
             Get
 
-                ' A negative count means it has not been computed. A failed query stores
-                ' Int32.MinValue, which is still negative, so the next read runs the query again
-                ' instead of keeping the failure.
+                ' A negative count means it has not been computed. A failed query throws and leaves
+                ' the count negative, so the next read runs the query again instead of keeping the
+                ' failure.
                 If (MyBase.RowCount < 0) Then
                     ' Row count was not computed yet, so let's get it...
                     Dim iRowCount As Integer = Int32.MinValue
@@ -100,7 +100,7 @@ Namespace Jallavik.Framework.Data.Sqlite
 
                     Catch ex As Exception
 
-                        iRowCount = Int32.MinValue
+                        Throw
 
                     End Try
 
