@@ -1628,8 +1628,8 @@ Namespace Jallavik.Framework.Data
                                         rowTableResults("Occorrenze") = intOccorrenze + If(intReplaces = 0, 1, intReplaces)
 
                                         '-- aggiorna lo stato delle sostituzioni per questa ricerca
-                                        If intOccorrenze > ReplacesMax Then
-                                            ReplacesMax = intOccorrenze
+                                        If CInt(rowTableResults("Occorrenze")) > ReplacesMax Then
+                                            ReplacesMax = CInt(rowTableResults("Occorrenze"))
                                         End If
                                         ReplacesTot += If(intReplaces = 0, 1, intReplaces)
                                     End If
