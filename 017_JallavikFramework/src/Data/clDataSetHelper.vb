@@ -87,10 +87,10 @@ Namespace Jallavik.Framework.Data
                     For Each info As strFieldInfo In lisFieldInfo
                         If String.IsNullOrEmpty(info.RelationName) Then
                             Dim c As DataColumn = tableSource.Columns(info.FieldName)
-                            dt.Columns.Add(info.FieldAlias, c.DataType, c.Expression)
+                            dt.Columns.Add(info.FieldAlias, c.DataType)
                         Else
                             Dim c As DataColumn = tableSource.ParentRelations(info.RelationName).ParentTable.Columns(info.FieldName)
-                            dt.Columns.Add(info.FieldAlias, c.DataType, c.Expression)
+                            dt.Columns.Add(info.FieldAlias, c.DataType)
                         End If
                     Next
                 End If
