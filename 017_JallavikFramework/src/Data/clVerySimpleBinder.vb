@@ -10,6 +10,7 @@ Namespace Jallavik.Framework.Data
 #Region " Membri "
         Private sLastParseField As String = String.Empty
         Private objLastParseValue As Object = Nothing
+        Private bLastChangeCancel As Boolean = False
         Private tableDataSource As DataTable
         Private bsBindingSource As BindingSource
         Private dicDataBnd As New Dictionary(Of String, System.Windows.Forms.Binding)
@@ -52,7 +53,12 @@ Namespace Jallavik.Framework.Data
             ' Updates from record navigation or code leave the control unfocused, so they raise no
             ' change event. The field and value reported are the ones the last Parse stored.
             If (e.BindingCompleteContext = BindingCompleteContext.DataSourceUpdate AndAlso e.BindingCompleteState = BindingCompleteState.Success) AndAlso e.Binding.Control.Focused Then
-                OnChangedFieldValue()
+                bLastChangeCancel = False
+                Dim sError As String = OnChangedFieldValue()
+                If bLastChangeCancel OrElse Not String.IsNullOrEmpty(sError) Then
+                    e.Cancel = True
+                    If Not String.IsNullOrEmpty(sError) Then MessageBox.Show(sError)
+                End If
             End If
         End Sub
 
@@ -149,6 +155,7 @@ Namespace Jallavik.Framework.Data
             If Events("eChangedFieldValue") IsNot Nothing Then
                 Dim evArgs As New FieldValueEventArgs(sCampo, objValore)
                 RaiseEvent eChangedFieldValue(Me, evArgs)
+                bLastChangeCancel = evArgs.Cancel
                 Return evArgs.ErrorMessage
             End If
             Return String.Empty
