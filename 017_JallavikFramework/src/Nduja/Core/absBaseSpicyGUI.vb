@@ -285,6 +285,7 @@ Namespace Jallavik.Framework.Nduja.Core
                             End If
                         End Sub
 
+                    boResult = True
                 End If
 
             Catch ex As Exception
