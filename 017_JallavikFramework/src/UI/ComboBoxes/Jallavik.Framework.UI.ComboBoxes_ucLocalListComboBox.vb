@@ -235,11 +235,11 @@ Namespace Jallavik.Framework.UI.ComboBoxes
 						Me.Items.AddRange(lisccItems)
 					End If
 
+					boInit = True
+
 					If Not objSelectedLocaleCI Is Nothing Then
 						Me.SelectedLocaleCI = objSelectedLocaleCI
 					End If
-
-					boInit = True
 				End If
 			Catch ex As Exception
 				' Any failure leaves the control uninitialised and is logged rather than thrown.
