@@ -315,9 +315,9 @@ Namespace Jallavik.Framework.UI.ComboBoxes
                         Next
                         Me.Items.AddRange(oArray)
                     End If
-                    If Me.objSelectedLocaleCI IsNot Nothing Then Me.SelectedLocaleCI = objSelectedLocaleCI
-
                     Me.boInit = True
+
+                    If Me.objSelectedLocaleCI IsNot Nothing Then Me.SelectedLocaleCI = objSelectedLocaleCI
                 End If
 
             Catch ex As Exception
