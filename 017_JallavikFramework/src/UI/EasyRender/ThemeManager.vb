@@ -424,7 +424,7 @@ Namespace Jallavik.Framework.UI.EasyRender
           Dim iX As Integer = 0
           Dim iY As Integer = 0
           bmpRet = New Bitmap(szW, szH)
-          Dim g As Graphics = Graphics.FromImage(bmpRet)
+          Using g As Graphics = Graphics.FromImage(bmpRet)
           g.Clear(Color.White)
           For Each cValue As Color In dicColor.Values
             ' Swatch origin is (iX*18 + 2, iY*18 + 2). Column 3 of row 1 starts at (56,20).
@@ -441,6 +441,7 @@ Namespace Jallavik.Framework.UI.EasyRender
               iY += 1
             End If
           Next
+          End Using
         End If
       Catch ex As Exception
         BaseApp.Current.EventMan.Generate(599, ex)
@@ -488,7 +489,7 @@ Namespace Jallavik.Framework.UI.EasyRender
           boRet = Me.priGetColorList(dicColorNew, Render)
           Render.Apply()
         Else
-          boRet = True
+          boRet = False
         End If
 
       Catch ex As Exception
@@ -512,12 +513,10 @@ Namespace Jallavik.Framework.UI.EasyRender
 
         Dim imaBG As Image = Me.ApplicationImage(ApplicationUIElement.BackGround)
 
-        ' ToArgb packs alpha, red, green and blue into one signed Integer. For opaque colours this
-        ' orders by red first, then green, then blue. Navy (red 0) counts as dark, while Red (red
-        ' FF) does not. A colour with alpha below FF gives a more negative value and counts as
-        ' dark.
-        Dim boDarkColorMain As Boolean = cColorMain.ToArgb <= Color.DarkGray.ToArgb
-        Dim boDarkColorHead As Boolean = cColorCapBot.ToArgb <= Color.DarkGray.ToArgb
+        ' The perceived luminance of each colour is compared with that of DarkGray. Navy counts as
+        ' dark, while Lime, Cyan and Yellow do not. Alpha is not considered.
+        Dim boDarkColorMain As Boolean = priLuma(cColorMain) <= priLuma(Color.DarkGray)
+        Dim boDarkColorHead As Boolean = priLuma(cColorCapBot) <= priLuma(Color.DarkGray)
 
         If iawsTemp.TitleControls IsNot Nothing Then
           For Each cTmp As Control In iawsTemp.TitleControls
@@ -1151,6 +1150,10 @@ Namespace Jallavik.Framework.UI.EasyRender
 
 
 #End Region
+
+    Private Shared Function priLuma(ByVal c As Color) As Double
+      Return 0.2126 * c.R + 0.7152 * c.G + 0.0722 * c.B
+    End Function
 
     Private Sub priInitTable()
       ' Creazione della Tabella 
