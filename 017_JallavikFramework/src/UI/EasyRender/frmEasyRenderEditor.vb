@@ -57,6 +57,7 @@ Public Class frmEasyRenderEditor
             ' A name already in the theme list raises event 501 and returns False, and the caller
             ' displays it. An empty or cancelled input also returns False.
             If Not lsTemi.Contains(sRetVal) Then
+                lsTemi.Add(sRetVal)
                 cRender = New EasyRender
 
                 CurrentThemeCI = sRetVal
@@ -170,12 +171,14 @@ Public Class frmEasyRenderEditor
             ' The size follows panMain at this moment, for example 682 x 482 at the designer size.
             ' The background is cleared to black first, so any area DrawToBitmap leaves unpainted
             ' comes out black.
-            Dim bmpMenuStrip As New Bitmap(panMain.Width, panMain.Height, Imaging.PixelFormat.Format24bppRgb)
-            Dim gfxMenuStrip As Graphics = Graphics.FromImage(bmpMenuStrip)
-            gfxMenuStrip.Clear(Color.Black)
+            Using bmpMenuStrip As New Bitmap(panMain.Width, panMain.Height, Imaging.PixelFormat.Format24bppRgb)
+                Using gfxMenuStrip As Graphics = Graphics.FromImage(bmpMenuStrip)
+                    gfxMenuStrip.Clear(Color.Black)
+                End Using
 
-            panMain.DrawToBitmap(bmpMenuStrip, New Rectangle(0, 0, panMain.Width, panMain.Height))
-            bmpMenuStrip.Save(spath, Imaging.ImageFormat.Bmp)
+                panMain.DrawToBitmap(bmpMenuStrip, New Rectangle(0, 0, panMain.Width, panMain.Height))
+                bmpMenuStrip.Save(spath, Imaging.ImageFormat.Bmp)
+            End Using
 
         End If
 
@@ -194,8 +197,9 @@ Public Class frmEasyRenderEditor
             Dim sFile As String = diaOpen.FileName
 
             ' Image.FromFile keeps the file open for as long as the bitmap exists.
-            Dim bmpPalette As Bitmap = CType(Image.FromFile(sFile), Bitmap)
-            boRetVal = ThemeMan.LoadPicture(bmpPalette, cRender)
+            Using bmpPalette As Bitmap = CType(Image.FromFile(sFile), Bitmap)
+                boRetVal = ThemeMan.LoadPicture(bmpPalette, cRender)
+            End Using
 
             ' SelectedIndexChanged fires only when the index actually changes. If the view is
             ' already 0, the grid is not reloaded here.
