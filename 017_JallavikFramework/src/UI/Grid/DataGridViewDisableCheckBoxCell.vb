@@ -22,7 +22,8 @@ Public Class DataGridViewDisableCheckBoxCell
 			If FalseDisabledValue Is Nothing OrElse _
 			TrueDisabledValue Is Nothing OrElse _
 			Me.RowIndex < 0 OrElse _
-			Me.Value Is Nothing Then
+			Me.Value Is Nothing OrElse _
+			Me.Value Is DBNull.Value Then
 
 				Return enabledValue
 			End If
