@@ -35,9 +35,17 @@ Public Class DataGridViewSpecial
     Protected Overrides Function ProcessDialogKey(keyData As Keys) As Boolean
         ' Not passing Enter to the base keeps the grid from moving to the next row.
         If keyData = Keys.Enter Then
-            Return False
+            Return True
         End If
         Return MyBase.ProcessDialogKey(keyData)
+    End Function
+
+    Protected Overrides Function ProcessDataGridViewKey(e As KeyEventArgs) As Boolean
+        ' Not passing Enter to the base keeps the grid from moving to the next row.
+        If e.KeyData = Keys.Enter Then
+            Return True
+        End If
+        Return MyBase.ProcessDataGridViewKey(e)
     End Function
 
     Protected Overrides Sub OnCellClick(ByVal e As DataGridViewCellEventArgs)
