@@ -590,11 +590,11 @@ Partial Public Class ucGrid
             ' Quotes are doubled for the RowFilter expression, e.g. a'b becomes a''b.
             Dim sFilter As String = String.Format(" CI = '{0}' ", If(sLayoutName, String.Empty).Replace("'", "''"))
 
-            ' These settings change the shared TableLayout table itself. If existing IDs repeat,
-            ' setting Unique throws and LoadLayout returns False.
+            ' These settings change the shared TableLayout table itself. IDs need to be unique only
+            ' within a layout, which the primary key on ID and CI enforces.
             cID.AllowDBNull = False
             cID.ReadOnly = False
-            cID.Unique = True
+            cID.Unique = False
 
             cCI.AllowDBNull = False
             cCI.ReadOnly = False
