@@ -70,9 +70,9 @@ Public Class clSysImageListHelper
         If SmallImageListCollection.ContainsKey(sBasePath) Then
             iReturn = SmallImageListCollection.IndexOfKey(sBasePath)
         Else
-            ' An existing file always takes the extension route below. The per-file lookup runs
-            ' only for paths not on disk.
-            If Global.System.IO.File.Exists(sPath) Then
+            ' A path not on disk always takes the extension route below. The per-file lookup runs
+            ' only for existing files.
+            If Not Global.System.IO.File.Exists(sPath) Then
                 typeofImage = True
             End If
             If Not typeofImage Then
@@ -147,6 +147,7 @@ Public Class clSysImageListHelper
 
                     targetIco16 = New Icon(ExtractedIcon, New Size(16, 16))
                     targetIco32 = New Icon(ExtractedIcon, New Size(32, 32))
+                    ExtractedIcon.Dispose()
 
                     ' Reading Count before the add makes the new entry's index equal the old
                     ' count.
@@ -157,12 +158,14 @@ Public Class clSysImageListHelper
 
 
 
-                    ' Reads the field, not the property, so the large list is filled only if
-                    ' something already created it.
-                    If Not ilLargeImageList Is Nothing Then
+                    ' Reads the property, so the large list is created if needed and stays in
+                    ' step with the small list.
+                    If Not LargeImageList Is Nothing Then
                         ImagelistFixed.AddFromImage(targetIco32, LargeImageListCollection)
                         LargeImageListCollection.SetKeyName(iReturn, sBasePath)
                     End If
+                    targetIco16.Dispose()
+                    targetIco32.Dispose()
 
                 Else
 
