@@ -359,11 +359,16 @@ Namespace Jallavik.Framework.UI.Icons
         If imaOver IsNot Nothing Then
           ' The overlay is drawn at its own size from the top-left corner, on top of the already
           ' masked canvas.
-          Graphics.FromImage(bmpCanvas).DrawImage(imaOver, 0, 0)
+          Using graphOver As Graphics = Graphics.FromImage(bmpCanvas)
+            graphOver.DrawImage(imaOver, 0, 0)
+          End Using
         End If
 
       Catch ex As Exception
+        bmpCanvas.Dispose()
         Return imaOriginal
+      Finally
+        If bmpMask IsNot Nothing Then bmpMask.Dispose()
       End Try
 
       Return bmpCanvas
