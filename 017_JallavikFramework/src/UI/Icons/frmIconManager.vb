@@ -114,6 +114,11 @@ Public Class frmIconManager
                     targetimage.Save(diaSave.FileName, Global.System.Drawing.Imaging.ImageFormat.Png)
                 End If
 
+                targetimage.Dispose()
+                imgBase.Dispose()
+                If imgOverlay IsNot Nothing Then imgOverlay.Dispose()
+                If imgStatus IsNot Nothing Then imgStatus.Dispose()
+
             End If
             bRepeat = (MessageBox.Show("Vuoi continuare?", "Conferma", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes)
         Loop While bRepeat
