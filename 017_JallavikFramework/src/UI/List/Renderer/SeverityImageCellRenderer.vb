@@ -35,7 +35,7 @@ Namespace Jallavik.Framework.UI.List.Renderer
         ''' Returning the image itself makes the base renderer draw exactly what GetImage produces.
         ''' </summary>
         Protected Overrides Function GetImageSelector() As Object
-            Return MyBase.GetImage()
+            Return Me.GetImage()
         End Function
 
         Protected Overrides Function GetImage() As Image
