@@ -28,7 +28,7 @@ Public Class NAVPageAttribute : Inherits Attribute
 		Me.New(iErrorPageNEW, sDescriptionNEW, String.Empty, "navajo.fws", True)
 	End Sub
 	Sub New(ByVal iErrorPageNEW As Integer, ByVal sDescriptionNEW As String, ByVal sLocalisationNEW As String)
-		Me.New(iErrorPageNEW, sDescriptionNEW, String.Empty, "navajo.fws", True)
+		Me.New(iErrorPageNEW, sDescriptionNEW, sLocalisationNEW, "navajo.fws", True)
 	End Sub
 	Sub New(ByVal iErrorPageNEW As Integer, ByVal sDescriptionNEW As String, ByVal sLocalisationNEW As String, ByVal sDomainNEW As String, ByVal boOverrideNEW As Boolean)
 		iErrorPage = iErrorPageNEW
@@ -49,7 +49,7 @@ Public Class NAVPageAttribute : Inherits Attribute
 		Me.New(sNameNEW, sDescriptionNEW, String.Empty, "navajo.fws", False)
 	End Sub
 	Sub New(ByVal sNameNEW As String, ByVal sDescriptionNEW As String, ByVal sLocalisationNEW As String)
-		Me.New(sNameNEW, sDescriptionNEW, String.Empty, "navajo.fws", False)
+		Me.New(sNameNEW, sDescriptionNEW, sLocalisationNEW, "navajo.fws", False)
 	End Sub
 	Sub New(ByVal sNameNEW As String, ByVal sDescriptionNEW As String, ByVal sLocalisationNEW As String, ByVal sDomainNEW As String, ByVal boOverrideNEW As Boolean)
 		iErrorPage = 0
