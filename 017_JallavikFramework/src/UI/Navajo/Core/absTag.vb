@@ -19,7 +19,7 @@ Public MustInherit Class absTag : Implements INavajoTag, IDisposable
 	''' tag belongs to one tree only.
 	''' </summary>
 	Private Sub Tags_eTagAdded(ByVal sender As Object, ByVal e As EventArgs(Of INavajoTag))
-		Me.sToString = String.Empty
+		Me.ClearCachedText()
 		If Not e.Value Is Nothing Then
 			If Not e.Value.ParentTag Is Nothing Then
 				Throw New Exception("This tag has already a parent tag")
@@ -31,7 +31,7 @@ Public MustInherit Class absTag : Implements INavajoTag, IDisposable
 	''' Detaches the child so it can be added elsewhere, and clears the cached text.
 	''' </summary>
 	Private Sub Tags_eTagRemoved(ByVal sender As Object, ByVal e As EventArgs(Of INavajoTag))
-		Me.sToString = String.Empty
+		Me.ClearCachedText()
 		If Not e.Value Is Nothing Then
 			e.Value.ParentTag = Nothing
 		End If
@@ -40,7 +40,20 @@ Public MustInherit Class absTag : Implements INavajoTag, IDisposable
 	''' Appended text goes straight to the shared Source, indented one level below this tag.
 	''' </summary>
 	Private Sub Tags_eTextAppended(ByVal sender As Object, ByVal e As EventArgs(Of String))
+		Me.ClearCachedText()
 		Me.proAppend(Me.Source, e.Value)
+	End Sub
+	''' <summary>
+	''' Clears the cached text of this tag and of every ancestor.
+	''' </summary>
+	Private Sub ClearCachedText()
+		Dim cTag As INavajoTag = Me
+		While Not cTag Is Nothing
+			If TypeOf cTag Is absTag Then
+				DirectCast(cTag, absTag).sToString = String.Empty
+			End If
+			cTag = cTag.ParentTag
+		End While
 	End Sub
 #End Region
 #Region "Constructors and destructors"
@@ -60,6 +73,11 @@ Public MustInherit Class absTag : Implements INavajoTag, IDisposable
 		AddHandler Me.cTags.eTextAppended, AddressOf Me.Tags_eTextAppended
 		'============
 		Me.cAttributes = New clNavajoTagAttributeCollection
+		If Not cAttributesNEW Is Nothing Then
+			For Each item As clNavajoTagAttribute In cAttributesNEW
+				Me.cAttributes.Add(item)
+			Next
+		End If
 		'==============
 		If Not Me.Source Is Nothing AndAlso Not String.IsNullOrEmpty(Me.Name) Then
 			Me.proAppendTagStart(Me.Source)
