@@ -19,11 +19,11 @@ Public Class clNavajoTagAttribute
 #End Region
 #Region " Shared "
 	''' <summary>
-	''' Every name and value passes through here before being written, and is returned exactly as
-	''' given.
+	''' Every name and value passes through here before being written, and is returned with
+	''' markup characters encoded.
 	''' </summary>
 	Public Shared Function SanitizeString(sString As String) As String
-		Return sString
+		Return System.Net.WebUtility.HtmlEncode(sString)
 	End Function
 #End Region
 #Region " Properties "
