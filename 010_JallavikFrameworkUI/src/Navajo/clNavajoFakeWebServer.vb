@@ -230,7 +230,13 @@ Public Class clNavajoFakeWebServer
 		Dim cPageAttribute As New NAVPageAttribute(iErrorPage)
 		Dim [cType] As Type = Nothing
 		Dim PAG As INavajoPage = Nothing
-		If Me.ErrorPageTypes.TryGetValue(cPageAttribute, [cType]) Then
+		' Add-on pages registered for this server's domain take precedence over the built-in ones.
+		For Each kvp In Me.ErrorPageTypes
+			If kvp.Key.ErrorPage = iErrorPage AndAlso kvp.Key.Domain = Me.Domain Then
+				[cType] = kvp.Value
+			End If
+		Next
+		If [cType] IsNot Nothing OrElse Me.ErrorPageTypes.TryGetValue(cPageAttribute, [cType]) Then
 			PAG = Activator.CreateInstance([cType], True)
 			PAG.Parent = Me
 			PAG.Parameters = dicParameters
