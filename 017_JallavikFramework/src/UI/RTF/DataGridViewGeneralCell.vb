@@ -349,14 +349,14 @@ Public Class DataGridViewGeneralCell
             If dgrVisite.ShowHelpSystem AndAlso dgrVisite.CustomToolTip IsNot Nothing AndAlso String.IsNullOrEmpty(Tipo) Then
                 Dim rect As Rectangle = dgrVisite.GetCellDisplayRectangle(0, Me.RowIndex, True)
                 Dim stt As String = String.Empty
-                Dim nOfs1 As Integer = rect.Width - (If(imaStatoZZR Is Nothing, 0, imaStatoZZR.Width))
-                Dim nOfs2 As Integer = nOfs1 - (If(imaStatoRWZ Is Nothing, 0, imaStatoRWZ.Width))
+                Dim nOfs1 As Integer = rect.Width - (If(imaStatoZZR Is Nothing, 0, imaStatoZZR.Width + 2))
+                Dim nOfs2 As Integer = nOfs1 - (If(imaStatoRWZ Is Nothing, 0, imaStatoRWZ.Width + 2))
                 Dim posx As Integer = rect.X
                 ' Hit zones are measured from the cell's right edge, matching where
-                ' proPaintStateIcon draws. The rightmost slot, as wide as the print-state image,
-                ' is the print state. The next slot, as wide as the read/write image, is the edit
-                ' state. Example: width 200 with 16-pixel images gives nOfs1 = 184 and nOfs2 =
-                ' 168, so e.X = 170 shows the read/write tooltip.
+                ' proPaintStateIcon draws. The rightmost slot, the print-state image plus its
+                ' 2-pixel gap, is the print state. The next slot, the read/write image plus its
+                ' gap, is the edit state. Example: width 200 with 16-pixel images gives nOfs1 =
+                ' 182 and nOfs2 = 164, so e.X = 170 shows the read/write tooltip.
                 If e.X >= nOfs1 Then
                     If Stato.EndsWith("R") Then
                         stt = sToolTipTextStatoZZR
@@ -402,10 +402,10 @@ Public Class DataGridViewGeneralCell
                     If Not String.IsNullOrEmpty(Stato) AndAlso TypeOf Me.DataGridView Is rtfDataGridView Then
                         If dgrVisite.ShowHelpSystem AndAlso dgrVisite.CustomToolTip IsNot Nothing Then
                             Dim rect As Rectangle = dgrVisite.GetCellDisplayRectangle(0, Me.RowIndex, True)
-                            Dim nOfs1 As Integer = rect.Width - (If(imaStatoZZR Is Nothing, 0, imaStatoZZR.Width))
-                            Dim nOfs2 As Integer = nOfs1 - (If(imaStatoRWZ Is Nothing, 0, imaStatoRWZ.Width))
+                            Dim nOfs1 As Integer = rect.Width - (If(imaStatoZZR Is Nothing, 0, imaStatoZZR.Width + 2))
+                            Dim nOfs2 As Integer = nOfs1 - (If(imaStatoRWZ Is Nothing, 0, imaStatoRWZ.Width + 2))
                             Dim posx As Integer = rect.X
-                            ' Uses the same zones as OnMouseMove. A left click on the right slot
+                            ' Zones follow proPaintStateIcon, 2-pixel gaps included. A left click on the right slot
                             ' of a title row raises the print-scope change, and a click on the
                             ' slot to its left raises the read/write change.
                             If e.X >= nOfs1 Then
@@ -470,7 +470,7 @@ Public Class DataGridViewGeneralCell
     Public Function IsNull() As Boolean
         ' An alternative image makes the cell count as non-empty even when there is no value.
         Dim boIsNull As Boolean = Me.Value Is Nothing And AlternativeImage Is Nothing
-        If Formato = FORMATO_RTF AndAlso Not boIsNull Then
+        If Formato = FORMATO_RTF AndAlso Not boIsNull AndAlso Me.Value IsNot Nothing Then
             If String.IsNullOrEmpty(Me.Value.ToString) Then
                 boIsNull = True
             ElseIf rtfTextBox IsNot Nothing Then
@@ -527,7 +527,7 @@ Public Class DataGridViewGeneralCell
     Protected Overridable Sub proPaintGeneralTitle(ByVal graphics As System.Drawing.Graphics, ByVal cellBounds As System.Drawing.Rectangle, ByVal cellState As System.Windows.Forms.DataGridViewElementStates, ByVal value As Object, ByVal cellStyle As System.Windows.Forms.DataGridViewCellStyle, ByVal boTitleCell As Boolean)
         If value IsNot Nothing AndAlso Not String.IsNullOrEmpty(value.ToString) Then
             Dim boSelected As Boolean = cellState.HasFlag(DataGridViewElementStates.Selected)
-            Using brshFore As New SolidBrush(If(Me.Selected, cellStyle.SelectionForeColor, cellStyle.ForeColor))
+            Using brshFore As New SolidBrush(If(boSelected, cellStyle.SelectionForeColor, cellStyle.ForeColor))
                 Using strFormat As New StringFormat
                     Dim rctLayout As Rectangle
                     strFormat.Alignment = StringAlignment.Near
@@ -559,7 +559,7 @@ Public Class DataGridViewGeneralCell
     End Sub
     Protected Overridable Sub proPaintBackGround(ByVal graphics As System.Drawing.Graphics, ByVal cellBounds As System.Drawing.Rectangle, ByVal cellState As System.Windows.Forms.DataGridViewElementStates, ByVal cellStyle As System.Windows.Forms.DataGridViewCellStyle)
         Dim boSelected As Boolean = cellState.HasFlag(DataGridViewElementStates.Selected)
-        Using brshBack As New SolidBrush(If(Me.Selected, cellStyle.SelectionBackColor, cellStyle.BackColor))
+        Using brshBack As New SolidBrush(If(boSelected, cellStyle.SelectionBackColor, cellStyle.BackColor))
             graphics.FillRectangle(brshBack, cellBounds)
             brshBack.Dispose()
         End Using
