@@ -20,7 +20,7 @@ Public Class DataGridViewGeneralCellColumn
         Set(value As DataGridViewCell)
             ' Nothing passes this check; any other template must pass the type test, or the setter
             ' throws and the old template stays.
-            If value IsNot Nothing AndAlso Not value.GetType().IsAssignableFrom(GetType(DataGridViewGeneralCell)) Then Throw New InvalidCastException("Must be a DataGridViewGeneralCell")
+            If value IsNot Nothing AndAlso Not GetType(DataGridViewGeneralCell).IsAssignableFrom(value.GetType()) Then Throw New InvalidCastException("Must be a DataGridViewGeneralCell")
             MyBase.CellTemplate = value
         End Set
     End Property
