@@ -141,7 +141,7 @@ Public Class DataGridViewGeneralRowHeaderCell
         Dim isSelected As Boolean = CBool(cellState.HasFlag(DataGridViewElementStates.Selected))
 
         '' Background
-        Using backColorBrush As New SolidBrush(If(Selected, cellStyle.SelectionBackColor, cellStyle.BackColor))
+        Using backColorBrush As New SolidBrush(If(isSelected, cellStyle.SelectionBackColor, cellStyle.BackColor))
             graphics.FillRectangle(backColorBrush, cellBounds)
             backColorBrush.Dispose()
         End Using
