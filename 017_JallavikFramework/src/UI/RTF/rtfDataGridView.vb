@@ -581,7 +581,7 @@ Public Class rtfDataGridView
                     ' row, instead of becoming -1.
                     iRowIndex = (iRowIndex * 2) - 1
                 End If
-                If iRowIndex >= 0 AndAlso iRowIndex < Me.RowCount Then
+                If iRowIndex >= 0 AndAlso iRowIndex < Me.RowCount AndAlso Me.Rows(iRowIndex).Visible Then
                     Me.FirstDisplayedScrollingRowIndex = iRowIndex
                     ' The jump keeps the current column; it needs a current cell to read that
                     ' column from.
