@@ -213,10 +213,10 @@ Public Class frmTipoReport
         Dim BLOBMan As New clBLOBMan()
         Try
             For Each rowTipoReport As DataRow In dsTipoReport.Tables("TipoReport").Rows
-                Dim boDeleteImage As Boolean = True
-                ' Rows that already hold OggettoBLOB, or have no Preview key, fall through with
-                ' boDeleteImage True and get OggettoBLOB cleared, so previews only ever come from
-                ' the resource file.
+                Dim boDeleteImage As Boolean = rowTipoReport.IsNull("OggettoBLOB")
+                ' Rows that already hold OggettoBLOB keep it. Rows with no Preview key fall through
+                ' with boDeleteImage True and get OggettoBLOB cleared, so their previews only come
+                ' from the resource file.
                 If Not rowTipoReport.IsNull("Preview") AndAlso rowTipoReport.IsNull("OggettoBLOB") Then
                     Dim sPreview As String = rowTipoReport.Item("Preview").ToString()
                     If Not String.IsNullOrEmpty(sPreview.Trim) Then
