@@ -144,7 +144,7 @@ Public Class clToolStripCollection
         ' Items a listener refused stay in the list, so Count can be above zero after Clear.
         If Not lisTmp Is Nothing Then
             For Each it As ToolStrip In lisTmp
-                Me.Remove(it)
+                Me.lisInternal.Remove(it)
             Next
         End If
     End Sub
