@@ -523,8 +523,11 @@ Public Class clEditMenuManager
                 textbox.Paste()
 
             Case enMenuIndex.Delete
-                ' Delete replaces the selection with an empty string. With no selection nothing is
-                ' removed.
+                ' Delete replaces the selection with an empty string. With no selection the
+                ' character after the caret (or a whole line break) is removed.
+                If textbox.SelectionLength = 0 AndAlso textbox.SelectionStart < textbox.TextLength Then
+                    textbox.SelectionLength = If(String.CompareOrdinal(textbox.Text, textbox.SelectionStart, vbCrLf, 0, 2) = 0, 2, 1)
+                End If
                 textbox.SelectedText = String.Empty
 
             Case enMenuIndex.SelectAll
@@ -562,6 +565,9 @@ Public Class clEditMenuManager
                 combobox.SelectAll()
 
             Case enMenuIndex.Delete
+                If combobox.SelectionLength = 0 AndAlso combobox.SelectionStart < combobox.Text.Length Then
+                    combobox.SelectionLength = 1
+                End If
                 combobox.SelectedText = String.Empty
 
         End Select
@@ -602,7 +608,7 @@ Public Class clEditMenuManager
         ' Ticks are 100 ns units, so 1,000,000 ticks is 0.1 s and the toolbar refreshes at most
         ' about ten times a second however often the application goes idle. lngLastToolbarUpdate
         ' starts at 0, so the first idle pass always refreshes.
-        If lngTick > lngLastToolbarUpdate + 1000000 Then
+        If lngTick > lngLastToolbarUpdate + 1000000 OrElse lngTick < lngLastToolbarUpdate Then
             lngLastToolbarUpdate = lngTick
             Me.ManageToolbar()
         End If
