@@ -92,8 +92,8 @@ Partial Public Class frmAnimatedForm
             Me.Text = String.Empty
             Me.TopMost = True
             Me.alphaFT.ResumeLayout(False)
-            Me.ResumeLayout(False)
         End If
+        Me.ResumeLayout(False)
     End Sub
 
 End Class
