@@ -71,7 +71,7 @@ Public Class frmGenericInputBox
 	''' String.Empty, the same as an empty answer. A negative iMaxLength keeps the designer's limit.
 	''' </summary>
 	Public Shared Shadows Function ShowModal(ByVal sPrompt As String, ByVal sMorePrompt As String, ByVal sTitle As String, ByVal sDefault As String, ByVal iMaxLength As Integer) As String
-		Dim Wnd As New frmGenericInputBox
+		Using Wnd As New frmGenericInputBox
 		Dim sTxt As String = String.Empty
 		With Wnd
 			.Prompt = sPrompt
@@ -87,6 +87,7 @@ Public Class frmGenericInputBox
 			End If
 		End With
 		Return sTxt
+		End Using
 	End Function
 
 	Public Shared Shadows Function ShowModal(ByVal sPrompt As String, ByVal sTitle As String) As String
