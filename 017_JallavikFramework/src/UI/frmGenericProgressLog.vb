@@ -338,11 +338,10 @@ Namespace Jallavik.Framework.UI
                     Dim dtTmp As DataTable = Me.DataSource.Tables.Item(Me.TargetArea)
                     Dim dr As DataRow = dtTmp.Rows.Find(gGUID)
                     If dr Is Nothing Then
-                        Me.CurrentLevel += 1
 
                         dr = dtTmp.NewRow
                         dr.Item("GUID") = gGUID
-                        dr.Item("Level") = Me.CurrentLevel
+                        dr.Item("Level") = Me.CurrentLevel + 1
                         dr.Item("TotRows") = 0
                         dr.Item("CurrentRow") = 0
                         dr.Item("Progress") = 0
