@@ -425,14 +425,18 @@ Public Class ucCustomPaintTextBox
                 ' bitmap takes the full control size while the clip stays on the client area.
                 ' Errors are swallowed so a resize does not throw to the caller.
                 If ctrlSender.ClientSize <> bufferGraphics.ClipBounds.Size Then
+                    Dim bmpNew As New Bitmap(ctrlSender.Width, ctrlSender.Height)
+                    If bufferGraphics IsNot Nothing Then bufferGraphics.Dispose()
                     If bmp IsNot Nothing Then
                         bmp.Dispose()
                         bmp = Nothing
                     End If
-                    bmp = New Bitmap(ctrlSender.Width, ctrlSender.Height)
+                    bmp = bmpNew
                     bufferGraphics = Graphics.FromImage(bmp)
                     bufferGraphics.Clip = New Region(ctrlSender.ClientRectangle)
-                    outputGraphics = Graphics.FromHwnd(ctrlSender.Handle)
+                    Dim outputNew As Graphics = Graphics.FromHwnd(ctrlSender.Handle)
+                    If outputGraphics IsNot Nothing Then outputGraphics.Dispose()
+                    outputGraphics = outputNew
                     ' Repaints at once so the drawing matches the new size without waiting for the
                     ' next WM_PAINT.
                     proCustomPaint()
