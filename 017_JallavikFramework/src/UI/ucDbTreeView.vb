@@ -333,6 +333,7 @@ Namespace Jallavik.Framework.UI
             End Get
             Set(ByVal Value As Object)
                 If Value Is Nothing Then
+                    m_oDataSource = Nothing
                     m_currencyManager = Nothing
                     Nodes.Clear()
                     Return
@@ -387,7 +388,7 @@ Namespace Jallavik.Framework.UI
 
             If Not list Is Nothing Then
                 If ValueMember <> "" Then
-                    If index >= 0 AndAlso 0 < list.Count Then
+                    If index >= 0 AndAlso index < list.Count Then
                         Return m_currencyManager.GetItemProperties.Item(ValueMember).GetValue(list(index))
                     End If
                 End If
@@ -400,7 +401,7 @@ Namespace Jallavik.Framework.UI
 
             If Not list Is Nothing Then
                 If DisplayMember <> "" Then
-                    If index >= 0 AndAlso 0 < list.Count Then
+                    If index >= 0 AndAlso index < list.Count Then
                         Return m_currencyManager.GetItemProperties.Item(DisplayMember).GetValue(list(index))
                     End If
                 End If
@@ -443,7 +444,7 @@ Namespace Jallavik.Framework.UI
                             ' The row that starts a new group only creates the node and is not
                             ' consumed. The next pass sees the same row, now equal to OldValue,
                             ' and hands it to AddNodes for its children.
-                            If GroupByProp.GetValue(CurrItem).ToString <> OldValue Then
+                            If OldValue Is Nothing OrElse GroupByProp.GetValue(CurrItem).ToString <> OldValue Then
                                 OldValue = GroupByProp.GetValue(CurrItem).ToString
                                 If Not DisplayProp Is Nothing Then
                                     TempNode = New dbTreeNode(grp.Name, DisplayProp.GetValue(CurrItem).ToString, CurrItem, ValueProp.GetValue(List.Item(ListIndex)), grp.ImageIndex, grp.SelectedImageIndex, ListIndex)
@@ -522,17 +523,18 @@ Namespace Jallavik.Framework.UI
                     End If
                     Dim TempNode As dbTreeNode = Nothing
                     Dim CurrItem As Object
+                    Dim EntryItem As Object = List(currentListIndex)
 
-                    ' The loop stops as soon as the parent group's value differs from its value at
-                    ' entry. Control then returns to the caller so it can start the next sibling
-                    ' group.
-                    While currentListIndex < List.Count AndAlso Not PrevGroupByProp Is Nothing AndAlso PrevGroupByProp.GetValue(List(currentListIndex)).ToString = OldPrevGroupByProp
+                    ' The loop stops as soon as the value of the parent group, or of any outer
+                    ' group, differs from its value at entry. Control then returns to the caller so
+                    ' it can start the next sibling group.
+                    While currentListIndex < List.Count AndAlso Not PrevGroupByProp Is Nothing AndAlso PrevGroupByProp.GetValue(List(currentListIndex)).ToString = OldPrevGroupByProp AndAlso SameEnclosingGroups(currGroupIndex, EntryItem, List(currentListIndex))
                         '' se sono nella lista e se cambiando il raggruppamento e' cambiato il valore del raggruppamento
                         '' precedente allora mi devo fermare.
                         CurrItem = List(currentListIndex)
                         ' This uses the same create-then-recurse pattern as BuildTree: the row
                         ' that opens a group is read again as its first child.
-                        If GroupByProp.GetValue(CurrItem).ToString <> OldValue Then
+                        If OldValue Is Nothing OrElse GroupByProp.GetValue(CurrItem).ToString <> OldValue Then
                             OldValue = GroupByProp.GetValue(CurrItem).ToString
                             TempNode = New dbTreeNode(grp.Name, DisplayProp.GetValue(CurrItem).ToString, CurrItem, ValueProp.GetValue(List.Item(currentListIndex)), grp.ImageIndex, grp.SelectedImageIndex, currentListIndex)
                             currNodes.Add(TempNode)
@@ -598,6 +600,16 @@ Namespace Jallavik.Framework.UI
                 currentListIndex += 1
             End If
         End Sub
+
+        Private Function SameEnclosingGroups(ByVal groupCount As Integer, ByVal firstItem As Object, ByVal currItem As Object) As Boolean
+            For i As Integer = 0 To groupCount - 1
+                Dim prop As PropertyDescriptor = m_currencyManager.GetItemProperties.Item(CType(treeGroups(i), Group).GroupBy)
+                If prop.GetValue(firstItem).ToString <> prop.GetValue(currItem).ToString Then
+                    Return False
+                End If
+            Next
+            Return True
+        End Function
 
         '' Gestione dei gruppi in fase run-time
         Public Sub RemoveGroup(ByVal group As Group)
