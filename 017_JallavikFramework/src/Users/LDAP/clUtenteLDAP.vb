@@ -47,7 +47,7 @@ Public Class clUtenteLDAP
             Me.IsLogged = bResult
           End If
         Else
-          Dim oSearcher As DirectorySearcher = priGetSearcher(sUid, sPwd)
+          Using oSearcher As DirectorySearcher = priGetSearcher(sUid, sPwd), oRoot As DirectoryEntry = oSearcher.SearchRoot
           Dim oSearchResult As SearchResult = Nothing
           Dim sCIField As String = ConnectionMan.CurrentServerUserField
           Dim sPasswordField As String = ConnectionMan.CurrentServerPassField
@@ -63,7 +63,7 @@ Public Class clUtenteLDAP
           If oSearchResult IsNot Nothing Then
             Me("LDAP") = "TRUE"
 
-            Dim oDB As DirectoryEntry = oSearchResult.GetDirectoryEntry()
+            Using oDB As DirectoryEntry = oSearchResult.GetDirectoryEntry()
 
             Dim sCI As String = oDB.Properties(sCIField).Value.ToString()
 
@@ -81,11 +81,13 @@ Public Class clUtenteLDAP
             End If
 
             bResult = True
+            End Using
           Else
             BaseApp.Current.GlobalLogger.AppendFormatLine("User;Sync", enGlobalLoggerSeverity.DBGWarning, "LDAP user not found (filter: {0})", sFilter)
             BaseApp.Current.EventMan.Generate(9606, sUid)
             bResult = False
           End If
+          End Using
         End If
       End If
     Catch oEX As Exception
@@ -118,11 +120,11 @@ Public Class clUtenteLDAP
 
         sResult = "{" & sEncoding & "}" & sPassOUT
       Else
-        sResult = sPassIN
+        sResult = If(String.IsNullOrEmpty(sEncoding) OrElse sEncoding = "NULL", sPassIN, String.Empty)
       End If
     Catch ex As Exception
       BaseApp.Current.EventMan.Generate(9619, ex)
-      sResult = sPassIN
+      sResult = String.Empty
     End Try
 
     Return sResult
@@ -200,6 +202,10 @@ Public Class clUtenteLDAP
 
 #Region "Methods: LDAP"
   Public Function Bind(sUid As String, sPassCheck As String) As Boolean
+    If String.IsNullOrEmpty(sPassCheck) Then
+      Return False
+    End If
+
     Dim sIUserField As String = ConnectionMan.CurrentServerUserField
     Dim oLDAP As New System.DirectoryServices.Protocols.LdapDirectoryIdentifier(ConnectionMan.CurrentHost, ConnectionMan.CurrentPort, True, False)
 
@@ -246,6 +252,8 @@ Public Class clUtenteLDAP
             sResult = sOriginalPassword.Substring(1, iIndex - 1)
           End If
         End If
+      Else
+        sResult = String.Empty
       End If
     Catch ex As Exception
       BaseApp.Current.EventMan.Generate(9619, ex)
@@ -287,13 +295,17 @@ Public Class clUtenteLDAP
 
     Try
       If Not String.IsNullOrEmpty(ConnectionMan.CurrentProfileCI) Then
-        Dim oSearcher As DirectorySearcher = priGetSearcher()
+        Using oSearcher As DirectorySearcher = priGetSearcher(), oRoot As DirectoryEntry = oSearcher.SearchRoot
         Dim sCIField As String = ConnectionMan.CurrentServerUserField
 
         oSearcher.PropertiesToLoad.Add(sCIField)
         oSearcher.PageSize = Integer.MaxValue
+        oSearcher.Filter = String.Format("({0}=*)", sCIField)
 
-        iResult = oSearcher.FindAll().Count
+        Using oResults As SearchResultCollection = oSearcher.FindAll()
+          iResult = oResults.Count
+        End Using
+        End Using
       End If
     Catch oEX As Exception
       BaseApp.Current.EventMan.Generate(9619, oEX)
