@@ -86,7 +86,7 @@ Public Class frmConnectLDAP
   ''' </summary>
   Private Sub buTestLogin_Click(sender As Object, e As EventArgs) Handles buTestLogin.Click
     Try
-      Dim freCred As New frmGenericCredentials
+      Using freCred As New frmGenericCredentials
       freCred.Prompt = BaseApp.GetString("Inserisci le credenziali d'accesso così come configurate sul tuo server LDAP:")
       ' Earlier test credentials are offered again. They live only in memory for the life of the
       ' form.
@@ -111,6 +111,7 @@ Public Class frmConnectLDAP
           BaseApp.Current.EventMan.Display()
         End If
       End If
+      End Using
 
     Catch ex As Exception
       BaseApp.Current.EventMan.Generate(9619, ex)
