@@ -281,7 +281,7 @@ Namespace Jallavik.Framework.Users
                     ' vincoli di GUID, controlliamo se abbiano una GUID consentita in comune
                     For Each g As Guid In dicValorePerGUID.Keys
                         ' Appena trovata una GUID uguale con valore consentito interrompiamo il ciclo di controllo
-                        If dicOtherGUID.ContainsKey(g) AndAlso dicOtherGUID(g) = enValoreAutorizzazione.Consenti Then
+                        If dicValorePerGUID(g) = enValoreAutorizzazione.Consenti AndAlso dicOtherGUID.ContainsKey(g) AndAlso dicOtherGUID(g) = enValoreAutorizzazione.Consenti Then
                             bySuperA = enValoreAutorizzazione.Consenti
                             Exit For
                         End If
@@ -406,7 +406,11 @@ Namespace Jallavik.Framework.Users
     ''' Duplica gli attributi di questo oggetto
     ''' </summary>
     Public Function Clone() As Object Implements System.ICloneable.Clone
-        Return CType(Me.MemberwiseClone, clAutorizzazioneUtente)
+        Dim cNew As clAutorizzazioneUtente = CType(Me.MemberwiseClone, clAutorizzazioneUtente)
+        If dicValorePerGUID IsNot Nothing Then
+            cNew.dicValorePerGUID = New Dictionary(Of Guid, enValoreAutorizzazione)(dicValorePerGUID)
+        End If
+        Return cNew
     End Function
 
 #End Region
