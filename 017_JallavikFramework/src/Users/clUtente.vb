@@ -593,6 +593,7 @@ Namespace Jallavik.Framework.Users
             If Me.IsLogged Then
                 If Me.OnBeforeLogout Then
                     ' ** Logout **
+                    Me.IsLogged = False
                     '
                     boResult = Me.OnAfterLogout
                 Else
@@ -709,7 +710,9 @@ Namespace Jallavik.Framework.Users
                             '
                             If enUserFeedBack = enAutorizzazioneElevata.Consenti Or _
                                enUserFeedBack = enAutorizzazioneElevata.ConsentiQuestaSessione Then
-                                Me.Autorizzazioni(cSecurityAuthorization.ID).Valore = enValoreAutorizzazione.Consenti
+                                Dim cAdminAuth As clAutorizzazioneUtente = Me.GetAuthorization(cSecurityAuthorization.ID)
+                                cAdminAuth.Valore = enValoreAutorizzazione.Consenti
+                                Me.Autorizzazioni(cSecurityAuthorization.ID) = cAdminAuth
                             End If
                         End If
                         '
@@ -736,9 +739,10 @@ Namespace Jallavik.Framework.Users
                                         ' ... Consenti l'autorizzazione dell'utente 'Admin' all'utente corrente (elevazione dei privilegi)
                                         '
                                         ' ... Carichiamo il valore primario dell'autorizzazione e quelli secondari
-                                        Dim cMyAuth As clAutorizzazioneUtente = Me.Autorizzazioni(cSecurityAuthorization.ID)
+                                        Dim cMyAuth As clAutorizzazioneUtente = Me.GetAuthorization(cSecurityAuthorization.ID)
                                         Dim cRequestAuth As clAutorizzazioneUtente = cUserAuthorizing.Autorizzazioni(cSecurityAuthorization.ID)
                                         cMyAuth.Valore = cRequestAuth.Valore
+                                        Me.Autorizzazioni(cSecurityAuthorization.ID) = cMyAuth
                                         ' ... Aggiornamento flags secondari (solo uno questa
                                         '     parte in quanto garantisce solo estensioni e non
                                         '     quella di restrizioni permessi)
@@ -980,16 +984,17 @@ Namespace Jallavik.Framework.Users
             Dim frmt As New BinaryFormatter
             frmt.AssemblyFormat = FormatterAssemblyStyle.Simple
             frmt.Binder = New clAut2ToAut4DeserializationBinder()
-            lisOUT = DirectCast(frmt.Deserialize(strIN), FilterBindingList(Of clAutorizzazioneUtente))
+            Dim lisLoaded As FilterBindingList(Of clAutorizzazioneUtente) = DirectCast(frmt.Deserialize(strIN), FilterBindingList(Of clAutorizzazioneUtente))
             '
-            If lisOUT IsNot Nothing Then
-                For Each cAut In lisOUT
+            If lisLoaded IsNot Nothing Then
+                For Each cAut In lisLoaded
                     If cAut.UserGUID <> Me.UserGUID Then
                         BaseApp.Current.EventMan.Generate(9603, Me("CI", String.Empty).ToString, cAut.UserGUID.ToString)
                         Return False
                     End If
                 Next
                 '
+                lisOUT = lisLoaded
                 boResult = True
             End If
             '
