@@ -289,11 +289,12 @@ Public Class comAllegatiCompanion
                 End Using
             End If
         Catch ex As Exception
-            ' The error is logged and not rethrown, so the caller is not told. Any steps not
-            ' yet run are skipped.
+            ' The error is logged and stored on the command, so the caller is told. Any steps
+            ' not yet run are skipped.
             App.BaseApp.Current.GlobalLogger.Append(ex)
             sb.Append("!")
             sb.Append(ex.Message)
+            e.Command.LastException = ex
         Finally
             sb.Append("}")
             Me.proLog("AfterUpdate", sender, sb.ToString())
