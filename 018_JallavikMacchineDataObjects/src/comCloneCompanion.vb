@@ -479,9 +479,10 @@ Public Class comCloneCompanion
                         Select Case sTipo
                             Case "FT1", "FT2", "FT3"
                                 ' An FT root is given 1..2 directly without shifting anything. It
-                                ' has no parent row, so it is not removed from lisChild here.
+                                ' has no parent row, so it is removed from lisChild here.
                                 rowFT.NodoSX = 1
                                 rowFT.NodoDX = 2
+                                If lisChild IsNot Nothing AndAlso lisChild.Contains(rowFT) Then lisChild.Remove(rowFT)
                             Case "S10", "S20", "S30", "S40", "S50", "S60"
                                 'appendiamoli al nodo per sotto forma di Fascicolo Tecnico'
                                 If dctBase.TryGetValue("FT", rowFTParent) = False Then rowFTParent = Nothing
@@ -635,6 +636,10 @@ Public Class comCloneCompanion
                     gProgetto = rowMac.GUIDP_Progetto
                     gLinea = rowMac.GUID
                 Else
+                    If rowMac.GUIDP_Progetto <> gProgetto Then
+                        gProgetto = rowMac.GUIDP_Progetto
+                        gLinea = Guid.Empty
+                    End If
                     If gLinea <> Guid.Empty AndAlso rowMac.IsGUIDP_MacchinaNull = True Then
 
                         rowMac.GUIDP_Macchina = gLinea
@@ -825,6 +830,8 @@ Public Class comCloneCompanion
                     End If
 
                     BaseApp.Current.GlobalLogger.LogProgressBar(gLog2, String.Format(Constants.COPYINGCOMMAND_MASK, BaseApp.GetString("valutazioni dei rischi")), 1)
+                    BaseApp.Current.GlobalLogger.PopProgressBar(gLog2)
+                    gLog2 = Guid.Empty
                 End If
 
                 BaseApp.Current.GlobalLogger.LogProgressBar(gLog1, String.Format(Constants.COPYINGCOMMAND_MASK, BaseApp.GetString("valutazioni dei rischi")), 1)
