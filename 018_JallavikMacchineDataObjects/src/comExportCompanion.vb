@@ -262,7 +262,7 @@ Public Class comExportCompanion
                                     '  Scrivo riga
                                     oExportInterface.SaveFile(row2)
                                 End If
-                                e.Command.Progress.UpdateProgressBar(String.Format(FILLCOMMAND_MASK, strTable), 1)
+                                e.Command.Progress.UpdateProgressBar(String.Format(FILLCOMMAND_MASK, toTable), 1)
                             Next
                             e.Command.Progress.PopProgressBar()
                         End If
@@ -525,9 +525,10 @@ Public Class comExportCompanion
                                     e.Command.Progress.UpdateProgressBar(String.Format(FILLCOMMAND_MASK, toTable), 0)
                                     ' The key type keeps its default here, whereas
                                     ' BeforeExecute sets ExactValue.
-                                    Dim cmdi As New DataObjectCommand(toLabel, toKeyValue, {toTable})
-                                    cmdi.LoadParameters(String.Empty).ClearBeforeFill = True
-                                    child.Fill(e.Source, cmdi)
+                                    Using cmdi As New DataObjectCommand(toLabel, toKeyValue, {toTable})
+                                        cmdi.LoadParameters(String.Empty).ClearBeforeFill = True
+                                        child.Fill(e.Source, cmdi)
+                                    End Using
                                     Dim row2 As DataRow = e.Source.Tables(toTable).Rows.Find(toKeyValue)
 
                                     If row2 IsNot Nothing Then
