@@ -238,6 +238,7 @@ Public Class doAzienda
 				Using ta As New ArchivioViewTableAdapter
 					ta.Fill(dsT.ArchivioView)
 					If (gKey = Guid.Empty) Then
+						dsT.ArchivioView.DefaultView.RowFilter = String.Empty
 						command.ReturnValue = dsT.ArchivioView.DefaultView
 					Else
 						' The RowFilter stays on the table's DefaultView, and that same view
@@ -255,6 +256,7 @@ Public Class doAzienda
 					' FillByNe is the only difference from getarchivio.
 					ta.FillByNe(dsT.ArchivioView)
 					If (gKey = Guid.Empty) Then
+						dsT.ArchivioView.DefaultView.RowFilter = String.Empty
 						command.ReturnValue = dsT.ArchivioView.DefaultView
 					Else
 						dsT.ArchivioView.DefaultView.RowFilter = "AziendaGUID = '" & gKey.ToString & "'"
