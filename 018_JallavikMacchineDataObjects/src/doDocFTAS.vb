@@ -614,8 +614,9 @@ Public Class doDocFTAS
                     Using ta As New cemfuDataSetTableAdapters.ArchivioViewTableAdapter
                         ta.Fill(OutDs.ArchivioView)
                         If aziendaGUID = Guid.Empty Then
-                            ' ReturnValue is the table's own DefaultView, so a RowFilter set on it
-                            ' stays on that view for later users of the same dataset.
+                            ' ReturnValue is the table's own DefaultView, so a RowFilter left on it
+                            ' by an earlier call is cleared first.
+                            CType(OutDs.ArchivioView, DataTable).DefaultView.RowFilter = String.Empty
                             command.ReturnValue = CType(OutDs.ArchivioView, DataTable).DefaultView
                         Else
                             ' The filter text comes from a Guid's ToString, so it holds only hex
@@ -635,6 +636,7 @@ Public Class doDocFTAS
                         ' Same as getarchivio, but rows come from FillByNe.
                         ta.FillByNe(OutDs.ArchivioView)
                         If aziendaGUID = Guid.Empty Then
+                            CType(OutDs.ArchivioView, DataTable).DefaultView.RowFilter = String.Empty
                             command.ReturnValue = CType(OutDs.ArchivioView, DataTable).DefaultView
                         Else
                             CType(OutDs.ArchivioView, DataTable).DefaultView.RowFilter = "AziendaGUID = '" + aziendaGUID.ToString + "'"
