@@ -205,7 +205,7 @@ Public Class doDocFTDC
                 ' stored copy is re-read by GUID.
                 Dim custRow As DataRow = oex.Row
                 sRet &= " " & oex.Message & Environment.NewLine & _
-                         "Database  : " & priGetRowData(priGetCurrentRowInDB(custRow), DataRowVersion.Default) & Environment.NewLine & _
+                         "Database  : " & priGetRowData(priGetCurrentRowInDB(TryCast(custRow, cemfuDataSet.docFTDCRow)), DataRowVersion.Default) & Environment.NewLine & _
                          "Originale : " & priGetRowData(custRow, DataRowVersion.Original) & Environment.NewLine & _
                          "Proposta  : " & priGetRowData(custRow, DataRowVersion.Current)
                 command.LastException = oex
@@ -246,8 +246,9 @@ Public Class doDocFTDC
 
     Private Function priGetRowData(custRow As DataRow, RowVersion As DataRowVersion) As String
         Dim sLine As String = ""
+        If custRow Is Nothing OrElse Not custRow.HasVersion(RowVersion) Then Return sLine
 
-        For intCount = 0 To custRow.ItemArray.Length - 1
+        For intCount = 0 To custRow.Table.Columns.Count - 1
             ' Each column is wrapped in braces, for example values 5 and "abc" give "{5} {abc} ".
             ' A DBNull gives "{} ".
             sLine = sLine & "{" & custRow.Item(intCount, RowVersion).ToString & "} "
@@ -259,11 +260,13 @@ Public Class doDocFTDC
     ''' Returns Nothing when the declaration no longer exists in the database.
     ''' </summary>
     Private Function priGetCurrentRowInDB(RowWithError As cemfuDataSet.docFTDCRow) As cemfuDataSet.docFTDCRow
+        If RowWithError Is Nothing Then Return Nothing
+        Dim gKey As Guid = CType(RowWithError("GUID", If(RowWithError.RowState = DataRowState.Deleted, DataRowVersion.Original, DataRowVersion.Current)), Guid)
         Dim docFTDCTemp As New cemfuDataSet.docFTDCDataTable
         Using ta As New cemfuDataSetTableAdapters.docFTDCTableAdapter
-            ta.FillByDCGUID(docFTDCTemp, RowWithError.GUID)
+            ta.FillByDCGUID(docFTDCTemp, gKey)
         End Using
-        Return docFTDCTemp.FindByGUID(RowWithError.GUID)
+        Return docFTDCTemp.FindByGUID(gKey)
     End Function
 
     ' Public property 
