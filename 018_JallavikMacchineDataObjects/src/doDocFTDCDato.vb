@@ -525,7 +525,7 @@ Public Class doDocFTDCDato
                         ' Rows.Find needs a primary key on the view table and looks the row up
                         ' by ID. A saved row whose ID matches a catalog row updates that row
                         ' instead of adding a second one.
-                        Dim rtv As cemfuDataSet.docFTDCDatoViewRow = CType(dsView.Rows.Find(dRow.ID), cemfuDataSet.docFTDCDatoViewRow)
+                        Dim rtv As cemfuDataSet.docFTDCDatoViewRow = CType(dsView.Rows.Find(If(dRow.IsIDNull, 0, dRow.ID)), cemfuDataSet.docFTDCDatoViewRow)
                         If rtv IsNot Nothing Then
                             ' The saved CI, DS and Ordine take precedence over the catalog
                             ' values.
@@ -548,7 +548,7 @@ Public Class doDocFTDCDato
                             If Not dRow.IsIDNull Then
                                 rtv.ID = CType(dRow.ID, Short)
                             Else
-                                dRow.ID = 0
+                                rtv.ID = 0S
                             End If
 
                             If Not dRow.IsCINull Then
@@ -589,7 +589,7 @@ Public Class doDocFTDCDato
                             End If
 
                             ' Default
-                            rtv.flSelezione = False
+                            rtv.flSelezione = True
 
                             dsView.AdddocFTDCDatoViewRow(rtv)
 
