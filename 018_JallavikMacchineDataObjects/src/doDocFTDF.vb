@@ -232,7 +232,7 @@ Public Class doDocFTDF
                 Dim drow As DataRow = exSQL.Row
                 ' The conflict message holds three lines for the same row: the values now in
                 ' the database, the original values and the proposed values.
-                ret = ret & " " & exSQL.Message & Environment.NewLine & "Database  : " & priGetRowData(priGetCurrentRowInDB(DirectCast(drow, DataSets.cemfuDataSet.docFTDFRow)), DataRowVersion.Default) & Environment.NewLine & "Originale : " & priGetRowData(drow, DataRowVersion.Original) & Environment.NewLine & "Proposta  : " & priGetRowData(drow, DataRowVersion.Current)
+                ret = ret & " " & exSQL.Message & Environment.NewLine & "Database  : " & priGetRowData(priGetCurrentRowInDB(TryCast(drow, DataSets.cemfuDataSet.docFTDFRow)), DataRowVersion.Default) & Environment.NewLine & "Originale : " & priGetRowData(drow, DataRowVersion.Original) & Environment.NewLine & "Proposta  : " & priGetRowData(drow, DataRowVersion.Current)
                 command.LastException = exSQL
                 command.CommandState = enDataObjectCommandState.Aborted
             Catch ex As Exception
@@ -282,7 +282,8 @@ Public Class doDocFTDF
     ''' </summary>
     Private Function priGetRowData(ByVal custRow As DataRow, ByVal RowVersion As DataRowVersion) As String
         Dim ret As String = String.Empty
-        For c As Integer = 0 To custRow.ItemArray.Length - 1
+        If custRow Is Nothing OrElse Not custRow.HasVersion(RowVersion) Then Return ret
+        For c As Integer = 0 To custRow.Table.Columns.Count - 1
             ret = ret & "{" & custRow(c, RowVersion).ToString & "} "
         Next
         Return ret
@@ -293,10 +294,12 @@ Public Class doDocFTDF
     ''' untouched. The result is Nothing if the GUID is no longer in the database.
     ''' </summary>
     Private Function priGetCurrentRowInDB(RowWithError As DataSets.cemfuDataSet.docFTDFRow) As DataSets.cemfuDataSet.docFTDFRow
+        If RowWithError Is Nothing Then Return Nothing
+        Dim key As Guid = CType(RowWithError("GUID", If(RowWithError.RowState = DataRowState.Deleted, DataRowVersion.Original, DataRowVersion.Default)), Guid)
         Using tab As New DataSets.cemfuDataSetTableAdapters.docFTDFTableAdapter
             Dim table As New DataSets.cemfuDataSet.docFTDFDataTable
-            tab.FillByDFGUID(table, RowWithError.GUID)
-            Return table.FindByGUID(RowWithError.GUID)
+            tab.FillByDFGUID(table, key)
+            Return table.FindByGUID(key)
         End Using
     End Function
 
