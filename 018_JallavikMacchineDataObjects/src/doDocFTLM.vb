@@ -167,7 +167,7 @@ Public Class doDocFTLM
             ' Setting Nothing or an empty string makes the getter fall back to its fixed
             ' default.
             If String.IsNullOrEmpty(sDataObjectTable) Then
-                sDataObjectTable = "docFTVR"
+                sDataObjectTable = "docFTLM"
             End If
             Return Me.sDataObjectTable
         End Get
