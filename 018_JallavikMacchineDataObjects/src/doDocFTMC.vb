@@ -219,17 +219,17 @@ Public Class doDocFTMC
 
         Using da As New docFTMCTableAdapter
 
-          ' Only added and modified rows go in this pass. Deleted parents are held back until
-          ' their children have been removed.
-          RowsAffected = da.Update(cemfuDataSet.docFTMC.Select(Nothing, Nothing, DataViewRowState.Added Or DataViewRowState.ModifiedCurrent))
-          Message &= " docFTMC=" & RowsAffected
-
           If command.ChildTables.Contains("FascicoloTecnico") Then
             Using da2 As New FascicoloTecnicoTableAdapter
               RowsAffected = da2.Update(cemfuDataSet.FascicoloTecnico.Select(Nothing, Nothing, DataViewRowState.Added Or DataViewRowState.ModifiedCurrent))
               Message &= " FascicoloTecnico=" & RowsAffected
             End Using
           End If
+
+          ' Only added and modified rows go in this pass. Deleted parents are held back until
+          ' their children have been removed.
+          RowsAffected = da.Update(cemfuDataSet.docFTMC.Select(Nothing, Nothing, DataViewRowState.Added Or DataViewRowState.ModifiedCurrent))
+          Message &= " docFTMC=" & RowsAffected
 
           If command.ChildTables.Contains("docFTMCDato") Then
 
@@ -246,6 +246,13 @@ Public Class doDocFTMC
 
           RowsAffected = da.Update(cemfuDataSet.docFTMC.Select(Nothing, Nothing, DataViewRowState.Deleted))
           Message &= " docFTMC=" & RowsAffected
+
+          If command.ChildTables.Contains("FascicoloTecnico") Then
+            Using da2 As New FascicoloTecnicoTableAdapter
+              RowsAffected = da2.Update(cemfuDataSet.FascicoloTecnico.Select(Nothing, Nothing, DataViewRowState.Deleted))
+              Message &= " FascicoloTecnico=" & RowsAffected
+            End Using
+          End If
         End Using
 
       Catch ex As System.Data.DBConcurrencyException
@@ -256,7 +263,7 @@ Public Class doDocFTMC
         ' Shows three versions of the conflicting row: the one now in the database, the one
         ' originally read, and the one being saved.
         Message &= " " & ex.Message & Environment.NewLine & _
-          "Database  : " & priGetRowData(priGetCurrentRowInDB(CType(dataRow, cemfuDataSet.docFTMCRow)), DataRowVersion.Default) & Environment.NewLine & _
+          "Database  : " & priGetRowData(priGetCurrentRowInDB(TryCast(dataRow, cemfuDataSet.docFTMCRow)), DataRowVersion.Default) & Environment.NewLine & _
           "Originale : " & priGetRowData(dataRow, DataRowVersion.Original) & Environment.NewLine & _
           "Proposta  : " & priGetRowData(dataRow, DataRowVersion.Current)
 
@@ -300,7 +307,9 @@ Public Class doDocFTMC
     Dim i As Integer = 0
     Dim rowItem As String = String.Empty
 
-    While i < custRow.ItemArray.Length
+    If IsNothing(custRow) OrElse Not custRow.HasVersion(RowVersion) Then Return rowItem
+
+    While i < custRow.Table.Columns.Count
       rowItem &= "{" & custRow(i, RowVersion).ToString & "} "
       i += 1
     End While
@@ -315,11 +324,19 @@ Public Class doDocFTMC
   ''' </summary>
   Private Function priGetCurrentRowInDB(RowWithError As cemfuDataSet.docFTMCRow) As cemfuDataSet.docFTMCRow
 
+    If IsNothing(RowWithError) Then Return Nothing
+    Dim KeyGUID As Guid
+    If RowWithError.RowState = DataRowState.Deleted Then
+      KeyGUID = CType(RowWithError("GUID", DataRowVersion.Original), Guid)
+    Else
+      KeyGUID = RowWithError.GUID
+    End If
+
     Dim MyConflictedData As cemfuDataSet.docFTMCDataTable = New cemfuDataSet.docFTMCDataTable
     Using da As New docFTMCTableAdapter
-      da.FillByMCGUID(MyConflictedData, RowWithError.GUID)
+      da.FillByMCGUID(MyConflictedData, KeyGUID)
     End Using
-    Return MyConflictedData.FindByGUID(RowWithError.GUID)
+    Return MyConflictedData.FindByGUID(KeyGUID)
 
   End Function
 
@@ -408,7 +425,11 @@ Public Class doDocFTMC
         KeyValues = command.KeyValue.ToString
 
         If Not String.IsNullOrEmpty(KeyValues) AndAlso Not KeyValues.Contains(";") Then
-          KeyID = New Guid(KeyValues)
+          If Not Guid.TryParse(KeyValues, KeyID) Then
+            Dim cisUnchanged As clIndexDataset = TryCast(command.ReturnValue, clIndexDataset)
+            If cisUnchanged Is Nothing Then cisUnchanged = New clIndexDataset
+            Return cisUnchanged
+          End If
           KeyValues = String.Empty
         End If
 
