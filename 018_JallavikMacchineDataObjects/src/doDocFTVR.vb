@@ -67,7 +67,7 @@ Public Class doDocFTVR
                     Dim loadNorma As Boolean = command.ChildTables.Contains("Norma")
                     Dim loadExt As Boolean = command.ChildTables.Contains("docFTEsterno")
 
-                    If loadSchede Or loadPericolo Or loadNorma Then
+                    If loadSchede Or loadPericolo Or loadNorma Or loadExt Then
                         ' The filter decides which rows drive the child loads, and it may include
                         ' rows loaded by earlier fills.
                         Dim rows As docFTVRRow() = cmdhelper.Filter(dsCEM.docFTVR)
@@ -717,7 +717,7 @@ Public Class doDocFTVR
                 Try
                     'Modifichiamo alcuni valori CHECK in modo da permettere solo l'uso dei tre valori previsti
                     Dim rowFTEC As FascicoloTecnicoRow = rowVR.FascicoloTecnicoRow
-                    Dim strTipo As String = If(rowFTEC Is Nothing, String.Empty, rowFTEC.Tipo)
+                    Dim strTipo As String = If(rowFTEC Is Nothing OrElse rowFTEC.IsTipoNull, String.Empty, rowFTEC.Tipo)
                     ' For non-SC files, PER rows with Check 0 or 1 are stored as -2 or -1. The two
                     ' tests run in sequence, and a value set by the first never matches the
                     ' second.
