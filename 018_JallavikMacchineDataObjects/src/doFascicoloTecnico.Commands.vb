@@ -1018,8 +1018,9 @@ Partial Public Class doFascicoloTecnico
 
                     ' Legge tutte quelle assegnate e non alla macchina.
                     adp.FillByMacchinaGUIDRel(dsCEM.Norma, gMacchinaGUID)
-                    ' This second query adds to the rows from FillByMacchinaGUIDRel only while
-                    ' ClearBeforeFill is off.
+                    ' This second query adds to the rows from FillByMacchinaGUIDRel, so clearing is
+                    ' turned off before it runs.
+                    adp.ClearBeforeFill = False
                     If boExportAll Then
                         adp.FillByMacchinaGUID(dsCEM.Norma, gMacchinaGUID)
                     Else
