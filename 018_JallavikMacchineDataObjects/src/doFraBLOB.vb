@@ -293,7 +293,7 @@ Public Class doFraBLOB
             ' type or a sequence of types.
             Dim aTipi() As cef.Core.clImageStandard = {cef.Core.clImageStandard.Logo}
             If command.KeyValue IsNot Nothing AndAlso TypeOf (command.KeyValue) Is IEnumerable(Of cef.Core.clImageStandard) Then
-                aTipi = DirectCast(command.KeyValue, IEnumerable(Of cef.Core.clImageStandard))
+                aTipi = New List(Of cef.Core.clImageStandard)(DirectCast(command.KeyValue, IEnumerable(Of cef.Core.clImageStandard))).ToArray()
             ElseIf command.KeyValue IsNot Nothing AndAlso TypeOf (command.KeyValue) Is cef.Core.clImageStandard Then
                 aTipi = {DirectCast(command.KeyValue, cef.Core.clImageStandard)}
             End If
