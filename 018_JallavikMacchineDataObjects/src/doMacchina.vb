@@ -246,6 +246,8 @@ Public Class doMacchina
         ' ReturnValue ends up with a summary such as " returns  fraBLOB=2 Macchina=3",
         ' followed by the exception message when a save fails.
         Dim ReturnStr As String = " returns "
+        Dim RowsDeleted As Integer = 0
+        Dim selDeleted() As MacchinaRow = Nothing
 
         Try
 
@@ -256,7 +258,7 @@ Public Class doMacchina
                 ' written by the ordinary update below. Only after the related rows are saved
                 ' are they deleted again and sent to the database last. Rows that were added
                 ' and then deleted are detached and never show up here.
-                Dim selDeleted() As MacchinaRow =
+                selDeleted =
                     CType(dsCEM.Macchina.Select(Nothing,
                                                 Nothing,
                                                 DataViewRowState.Deleted),
@@ -349,7 +351,7 @@ Public Class doMacchina
 
                     Next
 
-                    Rows = TA_Macchina.Update(selDeleted)
+                    RowsDeleted = TA_Macchina.Update(selDeleted)
 
                 End If
 
@@ -377,7 +379,7 @@ Public Class doMacchina
 
                 End Try
 
-                ReturnStr &= " Macchina=" & CStr(Rows)
+                ReturnStr &= " Macchina=" & CStr(RowsDeleted)
 
             End Using
 
@@ -399,6 +401,13 @@ Public Class doMacchina
 
             ' The summary string replaces ReturnValue whether the save succeeded or failed.
             command.ReturnValue = ReturnStr
+
+            ' Restored rows that were not written as deletions are marked deleted again.
+            If selDeleted IsNot Nothing Then
+                For Each rowDeleted As MacchinaRow In selDeleted
+                    If rowDeleted.RowState <> DataRowState.Deleted AndAlso rowDeleted.RowState <> DataRowState.Detached Then rowDeleted.Delete()
+                Next
+            End If
 
         End Try
 
@@ -1372,7 +1381,7 @@ Public Class doMacchina
 
                         If Not BaseApp.IsNull(rdrSQL("flLinea")) Then
 
-                            bHasParentOnTree = CBool(rdrSQL("flLinea"))
+                            bHasParentOnTree = bHasParentOnTree OrElse CBool(rdrSQL("flLinea"))
 
                         End If
 
@@ -1519,7 +1528,7 @@ Public Class doMacchina
                 If relMacchinaNormaDataObject IsNot Nothing Then
 
                     Using relMacchinaNormaCommand As New Library.DataObjectCommand("FillForIndex",
-                                                                                   sKeyValues,
+                                                                                   mKeyValues,
                                                                                    New String() {"relMacchinaNorma"})
 
                         ' ClearBeforeFill is turned off so the links are added to ds alongside
