@@ -475,9 +475,10 @@ Public Class comDocFTDataObjectCompanion
                 End Using
             End If
         Catch ex As Exception
-            ' Exceptions are only logged, so the main update still goes ahead after a failed
-            ' FascicoloTecnico write.
+            ' Exceptions are logged and stored on the command, so a failed FascicoloTecnico
+            ' write marks the command as failed.
             BaseApp.Current.GlobalLogger.Append(ex)
+            e.Command.LastException = ex
         End Try
     End Sub
 
@@ -494,8 +495,9 @@ Public Class comDocFTDataObjectCompanion
                 End Using
             End If
         Catch ex As Exception
-            ' Exceptions are only logged and not stored on the command.
+            ' Exceptions are logged and stored on the command.
             BaseApp.Current.GlobalLogger.Append(ex)
+            e.Command.LastException = ex
         End Try
     End Sub
 #End Region
