@@ -795,12 +795,17 @@ Partial Public Class doPericolo
         Try
 
             Dim shadowChange As Macchine.Datasets.cemfuDataSet.norPericoloRow = CType(command.KeyValue, Macchine.Datasets.cemfuDataSet.norPericoloRow)
-            Dim relRows() As Macchine.Datasets.cemfuDataSet.relVRPericoloRow = shadowChange.GetrelVRPericoloRows
-            Dim sStato As String = If(shadowChange.IsStatoNull, "CRE", shadowChange.Stato)
+            Dim relRows() As Macchine.Datasets.cemfuDataSet.relVRPericoloRow = Nothing
+            Dim sStato As String = String.Empty
+
+            If shadowChange IsNot Nothing AndAlso shadowChange.RowState <> DataRowState.Deleted AndAlso shadowChange.RowState <> DataRowState.Detached Then
+                relRows = shadowChange.GetrelVRPericoloRows
+                sStato = If(shadowChange.IsStatoNull, "CRE", shadowChange.Stato)
+            End If
 
             ' Only shadows with no relVRPericolo child rows in the dataset are candidates.
-            ' They must also not already be deleted.
-            If shadowChange IsNot Nothing AndAlso relRows.Length = 0 AndAlso sStato = "SHA" AndAlso shadowChange.RowState <> DataRowState.Deleted Then
+            ' They must also not already be deleted or removed (relRows stays Nothing then).
+            If relRows IsNot Nothing AndAlso relRows.Length = 0 AndAlso sStato = "SHA" Then
 
                 'Se lo SHADOW ha nessuna VR collegata e non ha già superato gli stati di rimozione
                 'Lo elimina subito
