@@ -220,7 +220,7 @@ Public Class doRelARCampoRequisito
                             End If
                             If sV_GUID_RequisitoList IsNot Nothing Then
                                 If cBo1 Is Nothing Then cBo1 = Me.FactoryParent.Create(Of DataSet)("Requisito", True, False)
-                                Dim sSubCommand As DataObjectCommand = command.GetCopy(String.Concat(command.Name, "Requisito"), "Requisito", sV_GUID_RequisitoList.ToString)
+                                Dim sSubCommand As DataObjectCommand = command.GetCopy(String.Concat(command.Name, ".Requisito"), "Requisito", sV_GUID_RequisitoList.ToString)
                                 sSubCommand.KeyType = enKeyType.ItemList
                                 cBo1.Update(ds, sSubCommand)
                             End If
