@@ -179,7 +179,7 @@ Public Class doSocieta
                     ' Inserts and edits go out children first, then Societa, because a Societa row
                     ' points at fraBLOB through GUIDF_fraBlob and at Utente through
                     ' GUIDUtenteDefault. Deletions wait until every insert and edit is written,
-                    ' fraBLOB before Societa. For Utente, UtenteAutorizzazione and
+                    ' Societa before fraBLOB. For Utente, UtenteAutorizzazione and
                     ' UtenteConfigurazione only added and modified rows are sent.
                     If command.ChildTables.Contains("Utente") Then
                         Using da2 As New cemfuDataSetTableAdapters.UtenteTableAdapter
@@ -214,11 +214,13 @@ Public Class doSocieta
                     lRowCount = da.Update(ds2.Societa.Select(Nothing, Nothing, DataViewRowState.Added Or DataViewRowState.ModifiedCurrent))
                     sReturns += " Societa=" & lRowCount
 
+                    lRowCount = da.Update(ds2.Societa.Select(Nothing, Nothing, DataViewRowState.Deleted))
+                    sReturns += " Societa=" & lRowCount
+
                     'Ciclo di salvataggio delle tabelle figlie
 
                     Try
-                        ' A failure deleting fraBLOB rows is only logged, so the Societa deletions
-                        ' still run.
+                        ' A failure deleting fraBLOB rows is only logged.
                         If command.ChildTables.Contains("fraBLOB") Then
                             Using da2 As New cemfuDataSetTableAdapters.fraBLOBTableAdapter
                                 lRowCount = da2.Update(ds2.fraBLOB.Select(Nothing, Nothing, DataViewRowState.Deleted))
@@ -228,9 +230,6 @@ Public Class doSocieta
                     Catch ex As Exception
                         App.BaseApp.Current.GlobalLogger.Append(ex)
                     End Try
-
-                    lRowCount = da.Update(ds2.Societa.Select(Nothing, Nothing, DataViewRowState.Deleted))
-                    sReturns += " Societa=" & lRowCount
 
                 End Using
 
@@ -290,7 +289,7 @@ Public Class doSocieta
 
                             ' Sessions are loaded only when the caller asks for them.
                             If command.ChildTables.Contains("UtenteSessione") Then cmd.ChildTables.Add("UtenteSessione")
-                            Me.Fill(ds, cmd)
+                            Me.Fill(ds2, cmd)
 
                         End Using
 
