@@ -39,7 +39,8 @@ Public Class doStatistiche
                         If Guid.TryParse(keys, key) Then
                             keys = String.Empty
                         Else
-                            Return ds
+                            DataObjectHelper.AfterFill(Me, typedDS, command)
+                            Return typedDS
                         End If
                     End If
                 End If
