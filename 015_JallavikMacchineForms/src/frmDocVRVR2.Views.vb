@@ -405,8 +405,8 @@ Partial Public Class frmDocVRVR2
 #Region "Eventi form"
 
     ''' <summary>
-    ''' Counts cards by state for non-chapter hazards. A counter is assigned only when its
-    ''' select finds rows, so a zero count leaves the property's previous value.
+    ''' Counts cards by state for non-chapter hazards. The counters are reset first, so a zero
+    ''' count is shown as zero.
     ''' </summary>
     Private Sub priViewCounter()
 
@@ -426,6 +426,11 @@ Partial Public Class frmDocVRVR2
                 Dim sFilterCO As String = " Tipo = 'VR2' and (Applicabile = {0} and Conforme = {1}) "
 
                 Dim rowSchede() As cemfuDataSet.docFTVRSchedaRow
+
+                Me.SchedeNonApplicabili = 0
+                Me.SchedeConformi = 0
+                Me.SchedeNonConformi = 0
+                Me.SchedeApplicabili = 0
 
                 rowSchede = oData.docFTVRScheda.Select(String.Format(sFilterNA, 255))
                 Dim iTotApp As Integer = 0
@@ -629,8 +634,8 @@ Partial Public Class frmDocVRVR2
 
     ''' <summary>
     ''' Returns the link rows, their cards and the cards' AR rows. The card and AR arrays are
-    ''' Nothing, not empty, when nothing is found. Any exception returns Nothing without
-    ''' logging.
+    ''' Nothing, not empty, when nothing is found. Any exception is logged and returns
+    ''' Nothing.
     ''' </summary>
     Private Function priLoadPericoloSchede(ByVal rowPericolo As cemfuDataSet.norPericoloRow, ByVal boLoadFromDB As Boolean) As Tuple(Of cemfuDataSet.relVRSchedaPericoloRow(), cemfuDataSet.docFTVRSchedaRow(), cemfuDataSet.docFTVRSchedaARRow())
 
@@ -702,6 +707,7 @@ Partial Public Class frmDocVRVR2
 
         Catch ex As Exception
             rowsRes = Nothing
+            BaseApp.Current.GlobalLogger.Append(ex)
         End Try
 
         Return rowsRes
