@@ -442,6 +442,10 @@ Partial Public Class frmDocVRVR1
                     ' applicable.
                     rowsSchede = CType(ds.docFTVRScheda.Select(String.Format(sFilter255, Tipo, 255)), cemfuDataSet.docFTVRSchedaRow())
                     iApp = 0
+                    SchedeNonApplicabili = 0
+                    SchedeConformi = 0
+                    SchedeNonConformi = 0
+                    SchedeApplicabili = 0
 
 
                     'Tot:N.schede applicabili: d+e - N.schede conformi: f+g - N.schede non conformi: h+i - N.schede non applicabili: d - N.schede non esaminate: c
