@@ -479,6 +479,9 @@ Partial Public Class frmDocVRVR2
         End Get
     End Property
 
+    ' Set by Copy only once the clipboard holds the data, so Cut deletes nothing otherwise.
+    Private bCopiaRiuscita As Boolean = False
+
     ''' <summary>
     ''' Copia gli oggetti identificati nella form come selezionati
     ''' </summary>
@@ -487,6 +490,7 @@ Partial Public Class frmDocVRVR2
         ' Builds a standalone cemfuDataSet with the selected AR row, its field rows and each
         ' field's linked rows. Norma and Requisito contribute only their relation rows; Cartello
         ' also brings its norCartello row and image blob, and Pericolo its norPericolo row.
+        bCopiaRiuscita = False
         Try
             If Me.CanCopy Then
 
@@ -568,6 +572,7 @@ Partial Public Class frmDocVRVR2
                 ' application exits.
                 data.SetData(CLIPFORMAT, False, dsTmp)
                 Clipboard.SetDataObject(data)
+                bCopiaRiuscita = True
             End If
         Catch ex As Exception
             Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
@@ -601,6 +606,7 @@ Partial Public Class frmDocVRVR2
                     ' Copy must run before priDelSchedaAR, because once the row is deleted Copy
                     ' returns without setting the clipboard.
                     Me.Copy()
+                    If Not bCopiaRiuscita Then Return
                     'commando DELETE
                     '1) sbianco la scheda
                     Using New clWaitCursor
