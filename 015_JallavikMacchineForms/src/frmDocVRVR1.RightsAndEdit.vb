@@ -371,6 +371,7 @@ Partial Public Class frmDocVRVR1
    ''' </summary>
    Public Overloads Sub Copy() Implements ISupportsEditExtended.Copy
 
+      bCopiaRiuscita = False
       Try
          '--------------------------------------------------------------------------------------------------------
          Dim rowAR As cemfuDataSet.docFTVRSchedaARRow
@@ -455,6 +456,7 @@ Partial Public Class frmDocVRVR1
                   ' Without the copy flag, the data does not stay on the clipboard after the
                   ' application exits.
                   Clipboard.SetDataObject(d)
+                  bCopiaRiuscita = True
                End If
 
             End If
@@ -465,6 +467,9 @@ Partial Public Class frmDocVRVR1
       End Try
 
    End Sub
+
+   ' Set by Copy only once the clipboard holds the data, so Cut deletes nothing otherwise.
+   Private bCopiaRiuscita As Boolean = False
 
    Private Shared Sub priImportOnce(ByVal table As DataTable, ByVal row As DataRow)
       Dim keys As DataColumn() = table.PrimaryKey
@@ -502,6 +507,7 @@ Partial Public Class frmDocVRVR1
          ' Copy must run before the delete: Copy skips rows whose state is Deleted, so copying
          ' afterwards would leave the clipboard unchanged.
          Copy()
+         If Not bCopiaRiuscita Then Return
 
          Using New clWaitCursor
 
