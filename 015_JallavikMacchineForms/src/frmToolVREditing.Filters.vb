@@ -350,6 +350,7 @@ Partial Public Class frmToolVREditing
                 Next
             End If
             mRaccoltaPericoli.Clear()
+            mReturn = True
         Catch ex As Exception
             mReturn = False
             BaseApp.Current.GlobalLogger.Append(ex)
