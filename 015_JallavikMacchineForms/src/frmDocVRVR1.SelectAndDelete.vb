@@ -667,11 +667,11 @@ Partial Public Class frmDocVRVR1
                     ' This confirmation code is raised without iErrorCodeIncrement.
                     BaseApp.Current.EventMan.Generate(12073)
                     If (BaseApp.Current.EventMan.Display = enMsgBoxResult.Yes) Then
-                        ' The BLOB row is read before the link is deleted, because a deleted row's
-                        ' current values, parent lookups included, can no longer be read.
-                        Dim rowBlob As cemfuDataSet.fraBLOBRow = rowRel.fraBLOBRow
                         ' Legame
                         If (rowRel.RowState <> DataRowState.Deleted) Then
+                            ' The BLOB row is read before the link is deleted, because a deleted row's
+                            ' current values, parent lookups included, can no longer be read.
+                            Dim rowBlob As cemfuDataSet.fraBLOBRow = rowRel.fraBLOBRow
                             rowRel.Delete()
                             ' BLOB?
                             If (Not rowBlob Is Nothing) Then
