@@ -344,7 +344,7 @@ Partial Public Class frmDocVRVR1
                             Dim rowReq As cemfuDataSet.RequisitoRow = cemfuDS.Requisito.FindByGUID(guNS)
                             If (Not rowReq Is Nothing) Then
                                 ' Tipo barre escluso
-                                If (rowReq.Tipo <> "CAP") Then
+                                If (If(rowReq.IsTipoNull, "CAP", rowReq.Tipo.ToUpperInvariant) <> "CAP") Then
                                     boOk = Not Me.priNewSchedaOrEdit(rowReq, byApp, 128) _
                                                 Is Nothing
                                     If (boOk) Then
@@ -414,7 +414,7 @@ Partial Public Class frmDocVRVR1
                             Dim rowReq As cemfuDataSet.RequisitoRow = cemfuDS.Requisito.FindByGUID(guNS)
                             If (Not rowReq Is Nothing) Then
                                 ' Tipo barre escluso
-                                If (rowReq.Tipo <> "CAP") Then
+                                If (If(rowReq.IsTipoNull, "CAP", rowReq.Tipo.ToUpperInvariant) <> "CAP") Then
                                     boOk = Not Me.priNewSchedaOrEdit(rowReq, byApp, CType(byCon, Byte)) _
                                                 Is Nothing
                                     If (boOk) Then
