@@ -550,7 +550,7 @@ Partial Public Class frmDocVRVR1
                     boResult = Me.priEditScheda( _
                                     Me.SelectedCard, _
                                     "dtScheda", _
-                                    If(Me.barScheda.DataScheda = Date.MinValue, Date.MinValue, Me.barScheda.DataScheda))
+                                    If(Me.barScheda.DataScheda = Date.MinValue, Nothing, CObj(Me.barScheda.DataScheda)))
 
                 Case Else
                     e.Managed = False
