@@ -30,6 +30,21 @@ Namespace Jallavik.Tests
 
 
         ''' <summary>
+        ''' A card's date cleared in the card bar of either risk-assessment window (VR1 by requirement, VR2 by hazard)
+        ''' leaves the card with no date.
+        ''' </summary>
+        <Fact>
+        Public Sub ACardDateClearedInTheCardBarLeavesTheCardWithNoDate()
+            Dim domain As AppDomain = AppDomain.CreateDomain("CEMCardDate", Nothing, AppDomain.CurrentDomain.SetupInformation)
+            Try
+                Dim run As DocumentsRun = CType(domain.CreateInstanceAndUnwrap(GetType(DocumentsRun).Assembly.FullName, GetType(DocumentsRun).FullName), DocumentsRun)
+                Assert.Equal(New Boolean() {True, True}, run.ClearCardDate())
+            Finally
+                AppDomain.Unload(domain)
+            End Try
+        End Sub
+
+        ''' <summary>
         ''' Behind the licence check (the program's start steps before and after it, on the SQL Server stand-in), a
         ''' machine on 2006/42/CE gets its technical file from its CE-marking process; its risk assessment (VR2) opens
         ''' from the window manager as the archive opens it, Aggiungi > Pericolo adds a hazard whose description is
@@ -88,6 +103,35 @@ Namespace Jallavik.Tests
             End Using
         End Function
 
+
+        ''' <summary>
+        ''' In the VR1 and the VR2 window, a dated card is the selected one and its bar's date is cleared (Date.MinValue, as
+        ''' the bar reports no date); the bar's DataScheda command is run as the bar runs it. Returns, per window, whether
+        ''' the card's date is then null.
+        ''' </summary>
+        Public Function ClearCardDate() As Boolean()
+            Dim app As Global.Jallavik.Macchine.App.CEMApp = CType(BaseApp.Current(GetType(Global.Jallavik.Macchine.App.CEMApp)), Global.Jallavik.Macchine.App.CEMApp)
+            app.Start(New String() {})
+            Assert.True(CBool(GetType(Global.Jallavik.Macchine.App.CEMApp).GetMethod("proInit", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public, Nothing, Type.EmptyTypes, Nothing).Invoke(app, Nothing)))
+
+            Dim lisResult As New List(Of Boolean)
+            For Each frm As Form In New Form() {New frmDocVRVR1(), New frmDocVRVR2()}
+                Using frm
+                    Dim ds As New cemfuDataSet()
+                    Dim rowCard As cemfuDataSet.docFTVRSchedaRow = ds.docFTVRScheda.NewdocFTVRSchedaRow()
+                    rowCard.GUID = Guid.NewGuid()
+                    rowCard.dtScheda = New Date(2024, 5, 20)
+                    ds.docFTVRScheda.AdddocFTVRSchedaRow(rowCard)
+                    frm.GetType().GetField("rowSelectedCard", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(frm, rowCard)
+                    Dim bar As Object = frm.GetType().GetField("barScheda", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm)
+                    bar.GetType().GetProperty("DataScheda").SetValue(bar, Date.MinValue)
+                    Dim execute As MethodInfo = frm.GetType().GetMethod("OnExecuteSchedaCommand", BindingFlags.Instance Or BindingFlags.NonPublic)
+                    Assert.True(CBool(execute.Invoke(frm, New Object() {frm, New ExecuteUICommandCancelEventArgs("DataScheda")})))
+                    lisResult.Add(rowCard.IsdtSchedaNull())
+                End Using
+            Next
+            Return lisResult.ToArray()
+        End Function
 
         ''' <summary>
         ''' Starts the program on the database of the connection string behind the licence check (as the main window
