@@ -464,11 +464,12 @@ Partial Public Class frmDocAS
                     If Not String.IsNullOrEmpty(sTitolo) Then sPrefix = sTitolo.Replace(" ", String.Empty).Replace("'"c, String.Empty).ToUpperInvariant
                 End If
             End If
-            Dim frmPicker As New frmToolModelli()
-            frmPicker.Filter = String.Format(sName, sPrefix)
-            If frmPicker.ShowDialog() = DialogResult.OK Then
-                sModel = If(boRTF, frmPicker.SelectedRTF, frmPicker.SelectedTXT)
-            End If
+            Using frmPicker As New frmToolModelli()
+                frmPicker.Filter = String.Format(sName, sPrefix)
+                If frmPicker.ShowDialog() = DialogResult.OK Then
+                    sModel = If(boRTF, frmPicker.SelectedRTF, frmPicker.SelectedTXT)
+                End If
+            End Using
         Catch ex As Exception
             sModel = String.Empty
             BaseApp.Current.GlobalLogger.Append(ex)
