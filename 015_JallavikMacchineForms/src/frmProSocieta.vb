@@ -388,7 +388,13 @@ Partial Public Class frmProSocieta
 
             If Not String.IsNullOrEmpty(sFileName) Then
 
-                Dim imgNew As Image = Image.FromFile(sFileName)
+                Dim imgNew As Image = Nothing
+
+                Try
+                    imgNew = Image.FromFile(sFileName)
+                Catch ex As Exception
+                    BaseApp.Current.GlobalLogger.Append(ex)
+                End Try
 
                 If Not imgNew Is Nothing Then
                     Dim cDS As cemfuDataSet = Me.ConsumerDataSource
