@@ -1379,7 +1379,13 @@ Partial Public Class frmProMacchina
                 ' in the dialog.
                 Dim cImgS As clImageStandard = Me.cStandards(iIndex)
 
-                Using imBase As Image = Image.FromFile(sFilename)
+                Dim imBase As Image = Nothing
+                Try
+                    imBase = Image.FromFile(sFilename)
+                Catch ex As Exception
+                    BaseApp.Current.GlobalLogger.Append(ex)
+                End Try
+                Using imBase
                 If imBase IsNot Nothing Then
                     ' Portrait images are turned to landscape before resizing.
                     If imBase.Height > imBase.Width Then
