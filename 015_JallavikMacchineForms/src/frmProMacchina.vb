@@ -399,7 +399,9 @@ Partial Public Class frmProMacchina
         Dim autU As clAutorizzazioneUtente = AutorizzazioneUtente
         ' With 11154 or 11174, full rights on the company, project or item enable editing. The
         ' project grid stays locked so the owning project cannot be changed here.
-        If autU.ID = 11154 Or autU.ID = 11174 Then
+        If autU Is Nothing Then
+            EnableControls = False
+        ElseIf autU.ID = 11154 Or autU.ID = 11174 Then
             If autU.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Totale Or autU.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Totale Or autU.ValorePerGUID(GUID) = enValoreAutorizzazione.Totale Then
                 EnableControls = True
                 'Impedisce la modifica del parent.
