@@ -104,6 +104,7 @@ Partial Public Class frmToolVREditing
         Activate()
         Me.Select()
 
+        boRet = True
         Return boRet
     End Function
 
