@@ -65,6 +65,34 @@ Namespace Jallavik.Tests
             Assert.Equal("aaa", nNodo.ConvertiAraboIn(53, Global.Jallavik.Macchine.Core.UI.enTipoNumerazione.lettere_minuscole_puntate))
         End Sub
 
+        ''' <summary>
+        ''' The card editing tool shows the date of the card selected in it: a card without a date, selected after one
+        ''' with a date, leaves the date picker blank, not on the other card's date.
+        ''' </summary>
+        <Fact>
+        Public Sub TheCardEditorShowsNoDateForACardWithoutOne()
+            BaseApp.Current(GetType(FrameworkTestApp)).Start(New String() {})
+            Dim ds As New Global.Jallavik.Macchine.Datasets.cemfuDataSet()
+            ds.EnforceConstraints = False
+            Dim rowDated = ds.docFTASScheda.NewdocFTASSchedaRow()
+            rowDated.GUID = Guid.NewGuid()
+            rowDated.dtScheda = New Date(2024, 3, 15)
+            ds.docFTASScheda.AdddocFTASSchedaRow(rowDated)
+            Dim rowUndated = ds.docFTASScheda.NewdocFTASSchedaRow()
+            rowUndated.GUID = Guid.NewGuid()
+            ds.docFTASScheda.AdddocFTASSchedaRow(rowUndated)
+
+            Using frm As New frmToolASEditing()
+                frm.Show()
+                Dim dtp = CType(frm.Controls.Find("comDocdtDoc", True)(0), System.Windows.Forms.DateTimePicker)
+                frm.SelectedScheda = rowDated
+                Assert.Contains("2024", dtp.Text)
+                frm.SelectedScheda = rowUndated
+                Assert.Equal(String.Empty, dtp.Text.Trim())
+                Assert.True(rowUndated.IsdtSchedaNull)
+            End Using
+        End Sub
+
     End Class
 
 End Namespace
