@@ -85,6 +85,25 @@ Namespace Jallavik.Tests
             Assert.Contains("Senza indirizzo", sHtml)
         End Sub
 
+        ''' <summary>
+        ''' A drop-down button that shows only its caret (as the print engine's format menu writes it) carries the
+        ''' screen readers' "Toggle Dropdown" label; one with text does not.
+        ''' </summary>
+        <Fact>
+        Public Sub ADropDownButtonWithoutTextHasTheScreenReaderLabel()
+            Dim cNoParent As Jallavik.Framework.UI.Navajo.Core.Interfaces.INavajoTag = Nothing
+            Using cGroup As New Jallavik.Macchine.Web.Core.Bootstrap.Components.tagBsDivButtonGroup(Jallavik.Macchine.Web.Core.Bootstrap.Core.Enums.enBsDivButtonGroupClass.btn_group, cNoParent)
+                Using cButton As New Jallavik.Macchine.Web.Core.Bootstrap.Components.tagBsDropDownButton(Jallavik.Framework.UI.Navajo.Core.Enums.enButtonType.button, Jallavik.Macchine.Web.Core.Bootstrap.Core.Enums.enBsButtonOptions.btn_info, cGroup)
+                    Assert.Contains("<span class=""sr-only"">Toggle Dropdown</span>", cButton.HTML)
+                End Using
+                Using cButton As New Jallavik.Macchine.Web.Core.Bootstrap.Components.tagBsDropDownButton(Jallavik.Framework.UI.Navajo.Core.Enums.enButtonType.button, Jallavik.Macchine.Web.Core.Bootstrap.Core.Enums.enBsButtonOptions.btn_info, cGroup)
+                    cButton.Tags.Append("Filtro")
+                    Assert.Contains("Filtro", cButton.HTML)
+                    Assert.DoesNotContain("sr-only", cButton.HTML)
+                End Using
+            End Using
+        End Sub
+
     End Class
 
 End Namespace
