@@ -628,15 +628,17 @@ Partial Public Class doCartello
             Dim oShadowCartelloRow As cemfuDataSet.norCartelloRow = CType(command.KeyValue, cemfuDataSet.norCartelloRow)
             ' Child rows deleted in memory are still in the database until saved. The query
             ' below therefore excludes them by GUIDP_VR.
-            Dim oRelVRRows() As cemfuDataSet.relVRCartelloRow = oShadowCartelloRow.GetrelVRCartelloRows
+            Dim oRelVRRows() As cemfuDataSet.relVRCartelloRow = Nothing
+            Dim sState As String = String.Empty
+            If Not oShadowCartelloRow Is Nothing AndAlso oShadowCartelloRow.RowState <> DataRowState.Deleted AndAlso oShadowCartelloRow.RowState <> DataRowState.Detached Then
+                oRelVRRows = oShadowCartelloRow.GetrelVRCartelloRows
+                sState = If(oShadowCartelloRow.IsStatoNull, "CRE", oShadowCartelloRow.Stato)
+            End If
 
-            Dim sState As String = If(oShadowCartelloRow.IsStatoNull, "CRE", oShadowCartelloRow.Stato)
 
-
-            ' Only an unused shadow with state "SHA" that is not already deleted is
-            ' considered. A missing Stato counts as "CRE".
-            If Not oShadowCartelloRow Is Nothing AndAlso (oRelVRRows.Length = 0) AndAlso sState = "SHA" AndAlso _
-               oShadowCartelloRow.RowState <> DataRowState.Deleted Then
+            ' Only an unused shadow with state "SHA" that is not already deleted or removed is
+            ' considered (oRelVRRows stays Nothing then). A missing Stato counts as "CRE".
+            If Not oRelVRRows Is Nothing AndAlso (oRelVRRows.Length = 0) AndAlso sState = "SHA" Then
                 ' Cancello lo shadow non utilizzato...
                 If oShadowCartelloRow.RowState = DataRowState.Added Then
                     ' Se in Add basta effettuare il delete, non esisterà nel DB finale
