@@ -109,6 +109,42 @@ Namespace Jallavik.Tests
         End Sub
 
         ''' <summary>
+        ''' Directives the declaration holds but the catalog does not list (one with ID 7, one saved with no ID): ToView
+        ''' shows them ticked, and FromView right after, with nothing changed by the user, keeps both saved rows.
+        ''' </summary>
+        <Fact>
+        Public Sub ToViewThenFromView_KeepsSavedDirectivesTheCatalogDoesNotList()
+            BaseApp.Current(GetType(FrameworkTestApp)).Start(New String() {})
+            Dim ds As New cemfuDataSet()
+            Dim gFT = Guid.NewGuid()
+            Dim rowFT = ds.FascicoloTecnico.NewFascicoloTecnicoRow()
+            rowFT.GUID = gFT
+            rowFT.Tipo = "DC3"
+            rowFT.Localizzazione = "IT"
+            ds.FascicoloTecnico.AddFascicoloTecnicoRow(rowFT)
+            AddSaved(ds, gFT, 7, "IT")
+            AddSaved(ds, gFT, 8, "IT").SetIDNull()
+            ds.AcceptChanges()
+            Dim catalog As New DataTable("ReportDC3Properties")
+            For Each c In {"Locale", "Tipo", "TipoDocumento", "Ordine", "flObsoleto"}
+                catalog.Columns.Add(c, If(c = "flObsoleto", GetType(Boolean), GetType(String)))
+            Next
+
+            Using ocmd As New DataObjectCommand("ToView", gFT, "docFTDCDato")
+                ocmd.LoadParameters.Configuration("ReportDC3Properties") = catalog
+                DocFTDCDato().Execute(ds, ocmd)
+                Assert.True(CType(ocmd.ReturnValue, Boolean))
+            End Using
+            Assert.Equal({True, True}, ds.docFTDCDatoView.Select(Function(r) r.flSelezione).ToArray())
+            Using ocmd As New DataObjectCommand("FromView", gFT, "docFTDCDato")
+                DocFTDCDato().Execute(ds, ocmd)
+                Assert.True(CType(ocmd.ReturnValue, Boolean))
+            End Using
+
+            Assert.Null(ds.docFTDCDato.GetChanges())
+        End Sub
+
+        ''' <summary>
         ''' FillIndex on the SQL Server stand-in, whose database is made from the schema that 005 ships: the
         ''' "Azienda" data object, given a ";" list of companies as 005's copy and delete run it, indexes those
         ''' found (each with a new GUID) and queues their deletes; the other companies stay out of the index.
