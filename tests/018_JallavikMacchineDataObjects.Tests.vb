@@ -199,6 +199,52 @@ Namespace Jallavik.Tests
             End Using
         End Sub
 
+        ''' <summary>
+        ''' A declaration deleted here that another user already deleted on the SQL Server stand-in: saving it through the
+        ''' "docFTDC" data object reports the concurrency conflict through the command instead of throwing out of Update.
+        ''' </summary>
+        <Fact>
+        Public Sub Update_ReportsAConflictOnADeclarationAnotherUserDeleted()
+            Dim app As BaseApp = BaseApp.Current(GetType(FrameworkTestApp))
+            If app.GlobalLogger Is Nothing Then app.Start(New String() {})
+            Dim root As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+            While Not IO.File.Exists(IO.Path.Combine(root.FullName, "stubs", "SqlServer", "bin", "Debug", "SqlServerStandIn.exe"))
+                root = root.Parent
+            End While
+            Dim folder As String = NewTempFolder("t018c")
+            Dim port As Integer = FreePort()
+            Dim args As String = String.Format("""{0}"" --port {1} --db ""{2}"" --schema ""{3}""",
+                                               IO.Path.Combine(root.FullName, "stubs", "SqlServer", "bin", "Debug", "SqlServerStandIn.exe"), port,
+                                               IO.Path.Combine(folder, "cem.sqlite"), IO.Path.Combine(root.FullName, "005_JallavikMacchineCore", "src", "Resources", "cemfu.sql"))
+            Dim cs As String = String.Format("Data Source=127.0.0.1,{0};Initial Catalog=cemfu;User ID=cem;Password=cem", port)
+            ' The adapters of 019 read their connection string from the program's settings.
+            Dim settings = CType(Type.GetType("Jallavik.Macchine.Datasets.My.MySettings, JallavikMacchineDatasets", True).GetProperty("Default").GetValue(Nothing), Configuration.ApplicationSettingsBase)
+            Dim previous As Object = settings("DatabaseConnectionString")
+            Using server As Process = Process.Start(New ProcessStartInfo("mono", args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .CreateNoWindow = True})
+                Try
+                    Do : Loop Until server.StandardOutput.ReadLine().Contains("listening")
+                    settings("DatabaseConnectionString") = cs
+                    ' The declaration as this user loaded it; the database no longer holds it.
+                    Dim ds As New cemfuDataSet()
+                    Dim rowDC = ds.docFTDC.NewdocFTDCRow()
+                    rowDC.GUID = Guid.NewGuid()
+                    ds.docFTDC.AdddocFTDCRow(rowDC)
+                    ds.AcceptChanges()
+                    rowDC.Delete()
+
+                    Dim factory As New DataObjectFactory("cemfu.sqlclient", IO.Path.GetDirectoryName(GetType(Global.Jallavik.Macchine.DataObjects.doDocFTDCDato).Assembly.Location))
+                    Using ocmd As New DataObjectCommand("Update", Nothing, "docFTDC")
+                        factory.Create(Of DataSet)("docFTDC").Update(ds, ocmd)
+                        Assert.IsType(Of DBConcurrencyException)(ocmd.LastException)
+                        Assert.Equal(Enums.enDataObjectCommandState.Aborted, ocmd.CommandState)
+                    End Using
+                Finally
+                    settings("DatabaseConnectionString") = previous
+                    If Not server.HasExited Then server.Kill()
+                End Try
+            End Using
+        End Sub
+
         Private Shared Function FreePort() As Integer
             Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
             l.Start()
