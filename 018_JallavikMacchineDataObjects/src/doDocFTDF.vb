@@ -212,12 +212,8 @@ Public Class doDocFTDF
             Dim ret As String = " returns "
             Try
                 Using docFTDF As New DataSets.cemfuDataSetTableAdapters.docFTDFTableAdapter
-                    ' Added and modified documents are sent first, then FascicoloTecnico, and
-                    ' document deletions last. Deleted FascicoloTecnico rows are never sent by
-                    ' this method.
-                    result = docFTDF.Update(cemfuDS.docFTDF.Select(Nothing, Nothing, DataViewRowState.Added Or DataViewRowState.ModifiedCurrent))
-                    ret = ret & " docFTDF=" & result
-
+                    ' Added and modified FascicoloTecnico rows are sent first, then the
+                    ' documents, then document deletions, and FascicoloTecnico deletions last.
                     If command.ChildTables.Contains("FascicoloTecnico") Then
                         Using FascicoloTecnico As New DataSets.cemfuDataSetTableAdapters.FascicoloTecnicoTableAdapter
                             result = FascicoloTecnico.Update(cemfuDS.FascicoloTecnico.Select(Nothing, Nothing, DataViewRowState.Added Or DataViewRowState.ModifiedCurrent))
@@ -225,8 +221,18 @@ Public Class doDocFTDF
                         End Using
                     End If
 
+                    result = docFTDF.Update(cemfuDS.docFTDF.Select(Nothing, Nothing, DataViewRowState.Added Or DataViewRowState.ModifiedCurrent))
+                    ret = ret & " docFTDF=" & result
+
                     result = docFTDF.Update(cemfuDS.docFTDF.Select(Nothing, Nothing, DataViewRowState.Deleted))
                     ret = ret & " docFTDF=" & result
+
+                    If command.ChildTables.Contains("FascicoloTecnico") Then
+                        Using FascicoloTecnico As New DataSets.cemfuDataSetTableAdapters.FascicoloTecnicoTableAdapter
+                            result = FascicoloTecnico.Update(cemfuDS.FascicoloTecnico.Select(Nothing, Nothing, DataViewRowState.Deleted))
+                            ret = ret & " FascicoloTecnico=" & result
+                        End Using
+                    End If
                 End Using
             Catch exSQL As DBConcurrencyException
                 Dim drow As DataRow = exSQL.Row
@@ -240,8 +246,8 @@ Public Class doDocFTDF
                 command.LastException = ex
                 command.CommandState = enDataObjectCommandState.Aborted
             Finally
-                ' ReturnValue is set even on failure, for example " returns  docFTDF=2
-                ' FascicoloTecnico=1 docFTDF=0". Exceptions are not rethrown; callers must
+                ' ReturnValue is set even on failure, for example " returns  FascicoloTecnico=1
+                ' docFTDF=2 docFTDF=0". Exceptions are not rethrown; callers must
                 ' check CommandState.
                 command.ReturnValue = ret
             End Try
