@@ -180,8 +180,6 @@ Public Class doDocFTDC
                     ' Added and modified parents go first so new child rows can reference them.
                     ' Deleted children are sent before deleted parents at the end, so no child is
                     ' left pointing at a removed declaration.
-                    RowCount = ta.Update(cemfuDS.docFTDC.Select(Nothing, Nothing, DataViewRowState.Added Or DataViewRowState.ModifiedCurrent))
-                    sRet &= " docFTDC=" & RowCount
                     If command.ChildTables.Contains("FascicoloTecnico") Then
                         Using ta2 As New cemfuDataSetTableAdapters.FascicoloTecnicoTableAdapter
                             ' Only added and modified technical-file rows are sent here.
@@ -189,6 +187,8 @@ Public Class doDocFTDC
                             sRet &= " FascicoloTecnico=" & RowCount
                         End Using
                     End If
+                    RowCount = ta.Update(cemfuDS.docFTDC.Select(Nothing, Nothing, DataViewRowState.Added Or DataViewRowState.ModifiedCurrent))
+                    sRet &= " docFTDC=" & RowCount
                     If command.ChildTables.Contains("docFTDCDato") Then
                         Using ta2 As New cemfuDataSetTableAdapters.docFTDCDatoTableAdapter
                             RowCount = ta2.Update(cemfuDS.docFTDCDato.Select(Nothing, Nothing, DataViewRowState.Added Or DataViewRowState.ModifiedCurrent))
@@ -199,6 +199,12 @@ Public Class doDocFTDC
                     End If
                     RowCount = ta.Update(cemfuDS.docFTDC.Select(Nothing, Nothing, DataViewRowState.Deleted))
                     sRet &= " docFTDC=" & RowCount
+                    If command.ChildTables.Contains("FascicoloTecnico") Then
+                        Using ta2 As New cemfuDataSetTableAdapters.FascicoloTecnicoTableAdapter
+                            RowCount = ta2.Update(cemfuDS.FascicoloTecnico.Select(Nothing, Nothing, DataViewRowState.Deleted))
+                            sRet &= " FascicoloTecnico=" & RowCount
+                        End Using
+                    End If
                 End Using
             Catch oex As DBConcurrencyException
                 ' The report shows the row as now stored, as originally read, and as proposed. The
