@@ -404,20 +404,16 @@ Public Class doDocFTAS
         '
         If DataObjectHelper.BeforeUpdate(Me, OutDS, command) Then
             Dim numRec As Integer = 0
-            ' result collects one count per table, e.g. " returns  docFTAS=1 FascicoloTecnico=0
+            ' result collects one count per table, e.g. " returns  FascicoloTecnico=0 docFTAS=1
             ' Delete  docFTAS=0". On error the exception message is appended, and Finally stores
             ' the text in ReturnValue either way.
             Dim result As String = " returns "
             '
             Try
-                ' Inserts and changes are written first, docFTAS before its child tables.
-                ' Deletions follow afterwards, lowest level first, with docFTAS deleted last
-                ' through this same adapter.
+                ' Inserts and changes are written first, FascicoloTecnico before docFTAS and docFTAS
+                ' before its child tables. Deletions follow afterwards, lowest level first, with
+                ' docFTAS and then FascicoloTecnico deleted last.
                 Using ta As New cemfuDataSetTableAdapters.docFTASTableAdapter
-                    '
-                    numRec = ta.Update(OutDS.docFTAS.Select(Nothing, Nothing, DataViewRowState.Added Or DataViewRowState.ModifiedCurrent))
-                    result &= " docFTAS=" & numRec
-
                     '
                     ' 1. FascicoloTecnico - Aggiorno  master SubTable detailSG
                     '
@@ -428,6 +424,10 @@ Public Class doDocFTAS
                             result &= " FascicoloTecnico=" & numRec
                         End Using
                     End If
+
+                    '
+                    numRec = ta.Update(OutDS.docFTAS.Select(Nothing, Nothing, DataViewRowState.Added Or DataViewRowState.ModifiedCurrent))
+                    result &= " docFTAS=" & numRec
 
                     '
                     ' 2. FascicoloTecnico - Aggiorno Requisito
@@ -562,6 +562,12 @@ Public Class doDocFTAS
                     '
                     numRec = ta.Update(OutDS.docFTAS.Select(Nothing, Nothing, DataViewRowState.Deleted))
                     result &= " docFTAS=" & numRec
+                    If command.ChildTables.Contains("FascicoloTecnico") Then
+                        Using tm As New cemfuDataSetTableAdapters.FascicoloTecnicoTableAdapter
+                            numRec = tm.Update(OutDS.FascicoloTecnico.Select(Nothing, Nothing, DataViewRowState.Deleted))
+                            result &= " FascicoloTecnico=" & numRec
+                        End Using
+                    End If
                 End Using
             Catch ex_dbcc As System.Data.DBConcurrencyException
                 result &= " " & ex_dbcc.Message
