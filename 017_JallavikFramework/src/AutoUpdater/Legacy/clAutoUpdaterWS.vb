@@ -543,10 +543,14 @@ Public Class clAutoUpdaterWS : Inherits absAutoUpdater
                 Dim PatchBaseDirectory As String = Path.Combine(My.Computer.FileSystem.SpecialDirectories.Temp, Settings.UpdateProductCode)
                 Dim PatcherFileName As String = Path.Combine(PatchBaseDirectory, String.Concat("PATCHER.", UPDATE_TYPE_UPDATER))
                 BaseApp.Current.GlobalLogger.AppendFormatLine(Me.AREA, enGlobalLoggerSeverity.Info, BaseApp.GetString("Decompressione della patch scaricata in {0}..."), PatchBaseDirectory)
-                If IO.Directory.Exists(PatchBaseDirectory) Then IO.Directory.Delete(PatchBaseDirectory, True)
-                IO.Directory.CreateDirectory(PatchBaseDirectory)
+                Try
+                    If IO.Directory.Exists(PatchBaseDirectory) Then IO.Directory.Delete(PatchBaseDirectory, True)
+                    IO.Directory.CreateDirectory(PatchBaseDirectory)
 
-                cBlobMan.UnZipFile(OldDownloader.LocalFile, PatchBaseDirectory)
+                    cBlobMan.UnZipFile(OldDownloader.LocalFile, PatchBaseDirectory)
+                Catch ex As Exception
+                    BaseApp.Current.GlobalLogger.Append(Me.AREA, ex)
+                End Try
                 If IO.File.Exists(PatcherFileName) Then
                     Settings.UpdatePatchFile = PatcherFileName
                     BaseApp.Current.GlobalLogger.AppendFormatLine(Me.AREA, enGlobalLoggerSeverity.Info, BaseApp.GetString("Trovato patcher in {0}..."), PatcherFileName)
