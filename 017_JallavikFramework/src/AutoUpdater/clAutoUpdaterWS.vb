@@ -624,11 +624,15 @@ Namespace Jallavik.Framework.AutoUpdater
 
                     Me.Log = BaseApp.GetStringFormat("Decompressione della patch scaricata in {0}...", sTempFolder)
 
-                    If (IO.Directory.Exists(sTempFolder)) Then
-                        IO.Directory.Delete(sTempFolder, True)
-                    End If
-                    IO.Directory.CreateDirectory(sTempFolder)
-                    bm.UnZipFile(tgDownloader.LocalFile, sTempFolder)
+                    Try
+                        If (IO.Directory.Exists(sTempFolder)) Then
+                            IO.Directory.Delete(sTempFolder, True)
+                        End If
+                        IO.Directory.CreateDirectory(sTempFolder)
+                        bm.UnZipFile(tgDownloader.LocalFile, sTempFolder)
+                    Catch ex As Exception
+                        BaseApp.Current.GlobalLogger.Append(AREA, ex)
+                    End Try
 
                     If (IO.File.Exists(sPatchFile)) Then
                         Me.Settings.UpdatePatchFile = sPatchFile
