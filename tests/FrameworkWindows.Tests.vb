@@ -126,6 +126,28 @@ Namespace Jallavik.Tests
             Assert.Equal(DialogResult.Cancel, res)
         End Sub
 
+        ''' <summary>The proxy window opened and filled as a user does, then its OK button pressed.</summary>
+        Private Shared Function ProxyWindowOk(sAddress As String, sPort As String) As DialogResult
+            Using frm As New frmProxySettings()
+                frm.Show()
+                DirectCast(frm.Controls.Find("opiCustomProxy", True)(0), RadioButton).Checked = True
+                frm.Controls.Find("txtAddress", True)(0).Text = sAddress
+                frm.Controls.Find("txtPort", True)(0).Text = sPort
+                DirectCast(frm.Controls.Find("buOk", True)(0), Button).PerformClick()
+                Return frm.DialogResult
+            End Using
+        End Function
+
+        <Fact>
+        Public Sub ProxyAddressTypedWithSpacesIsSaved()
+            Dim app As BaseApp = StartedApp()
+
+            Assert.Equal(DialogResult.OK, ProxyWindowOk("  proxy.example  ", "3128"))
+
+            Assert.False(app.MyProxy.UseDefaultWindowsProxy)
+            Assert.Equal("http://proxy.example:3128/", app.MyProxy.ProxyAddress.ToString())
+        End Sub
+
     End Class
 
 End Namespace
