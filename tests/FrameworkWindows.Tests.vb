@@ -148,6 +148,18 @@ Namespace Jallavik.Tests
             Assert.Equal("http://proxy.example:3128/", app.MyProxy.ProxyAddress.ToString())
         End Sub
 
+        <Fact>
+        Public Sub ProxyPortOutOfRangeKeepsTheWindowOpenAndTheProxyUnchanged()
+            Dim app As BaseApp = StartedApp()
+            app.MyProxy.UseDefaultWindowsProxy = True
+            Dim uAddress As Uri = app.MyProxy.ProxyAddress
+
+            Assert.NotEqual(DialogResult.OK, ProxyWindowOk("proxy.example", "70000"))
+
+            Assert.True(app.MyProxy.UseDefaultWindowsProxy)
+            Assert.Same(uAddress, app.MyProxy.ProxyAddress)
+        End Sub
+
     End Class
 
 End Namespace
