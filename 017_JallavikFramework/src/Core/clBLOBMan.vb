@@ -275,7 +275,7 @@ Namespace Jallavik.Framework.Core
             imgReturn.SetResolution(imgSource.HorizontalResolution, imgSource.VerticalResolution)
 
             Using graphDestination As Graphics = Graphics.FromImage(imgReturn)
-                graphDestination.TranslateTransform(CSng(imgSource.Width / 2), CSng(imgSource.Height / 2))
+                graphDestination.TranslateTransform(CSng(iDestinationWidth / 2), CSng(iDestinationHeight / 2))
                 graphDestination.RotateTransform(snRotationAngle)
                 graphDestination.TranslateTransform(-CSng(imgSource.Width / 2), -CSng(imgSource.Height / 2))
                 graphDestination.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
@@ -371,13 +371,13 @@ Namespace Jallavik.Framework.Core
 
                             iCounter += 1
 
-                            Dim fsIN As FileStream = System.IO.File.OpenRead(fl.FullName)
+                            Using fsIN As FileStream = System.IO.File.OpenRead(fl.FullName)
 
                             ReDim buffer(CInt(fsIN.Length - 1))
 
                             fsIN.Read(buffer, 0, buffer.Length)
 
-                            Dim entry As String = fl.FullName.Remove(0, sSourceFolder.Length + 1).Replace("\", "/")
+                            Dim entry As String = fl.FullName.Remove(0, sSourceFolder.TrimEnd(IO.Path.DirectorySeparatorChar, IO.Path.AltDirectorySeparatorChar).Length + 1).Replace("\", "/")
 
                             Dim ze As New ZipEntry(entry)
 
@@ -394,6 +394,7 @@ Namespace Jallavik.Framework.Core
                             s.PutNextEntry(ze)
 
                             s.Write(buffer, 0, buffer.Length)
+                            End Using
 
                         Next
 
@@ -492,7 +493,7 @@ Namespace Jallavik.Framework.Core
                                         End If
                                     End If
                                 End If
-                                Dim sOutStream As FileStream = File.Create(sFileWrite)
+                                Using sOutStream As FileStream = File.Create(sFileWrite)
                                 iSize = sReader.Read(bBuffer, 0, BUFFER_SIZE)
                                 While iSize > 0
                                     sOutStream.Write(bBuffer, 0, iSize)
@@ -500,6 +501,7 @@ Namespace Jallavik.Framework.Core
                                 End While
                                 sOutStream.Close()
                                 sOutStream.Dispose()
+                                End Using
                             ElseIf tTheEntry.IsDirectory Then
                                 If Not Directory.Exists(sFileWrite) Then
                                     Directory.CreateDirectory(sFileWrite)
@@ -513,6 +515,7 @@ Namespace Jallavik.Framework.Core
                         End Try
                     End While
                 End Using
+                boReturn = True
             Catch ex As Exception
                 BaseApp.Current.GlobalLogger.Append(ex)
             End Try
@@ -532,16 +535,15 @@ Namespace Jallavik.Framework.Core
                     Dim zEntryIn As ZipEntry = sReader.GetNextEntry
                     While zEntryIn IsNot Nothing
                         Try
-                            Using msOut As New MemoryStream
+                            Dim msOut As New MemoryStream
                                 iSize = sReader.Read(bBuffer, 0, BUFFER_SIZE)
                                 While iSize > 0
                                     msOut.Write(bBuffer, 0, iSize)
                                     iSize = sReader.Read(bBuffer, 0, BUFFER_SIZE)
                                 End While
-                                msOut.Close()
+                                msOut.Position = 0
                                 ReDim Preserve msReturn(iCount)
                                 msReturn(iCount) = msOut
-                            End Using
                         Catch ex As Exception
                             BaseApp.Current.GlobalLogger.Append(ex)
                         End Try
@@ -678,10 +680,8 @@ Namespace Jallavik.Framework.Core
                 If boDecomprimi Then
                     byOrigine = DeCompress(byOrigine)
                 End If
-                Using strIN As New MemoryStream(byOrigine, 0, byOrigine.Length)
-                    imaReturn = Image.FromStream(strIN)
-                    strIN.Close()
-                End Using
+                Dim strIN As New MemoryStream(byOrigine, 0, byOrigine.Length)
+                imaReturn = Image.FromStream(strIN)
             Catch ex As Exception
                 BaseApp.Current.GlobalLogger.Append(ex)
             End Try
@@ -695,11 +695,12 @@ Namespace Jallavik.Framework.Core
                 bReturn = New Bitmap(bmpTMP)
                 bmpTMP.Dispose()
             Else
-                Dim fsStream As New FileStream(sFileName, FileMode.Open)
+                Using fsStream As New FileStream(sFileName, FileMode.Open)
                 Dim bnryReader As New BinaryReader(fsStream)
                 Dim msReader As New MemoryStream(bnryReader.ReadBytes(CInt(fsStream.Length)))
                 bnryReader.Close()
                 bReturn = Image.FromStream(msReader)
+                End Using
             End If
             Return bReturn
         End Function
