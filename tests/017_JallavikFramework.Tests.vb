@@ -222,4 +222,36 @@ Namespace Jallavik.Tests
 
     End Class
 
+    ''' <summary>017: the filterable list that holds a user's authorizations (clUtente, frmEditorAutorizzazioni).</summary>
+    Public Class FrameworkFilterBindingListTests
+
+        Private Shared Function NewAut(sOggetto As String) As Jallavik.Framework.Users.clAutorizzazioneUtente
+            Return New Jallavik.Framework.Users.clAutorizzazioneUtente(sOggetto, Jallavik.Framework.Users.enTipoAccesso.ReadOnlyAccess, Jallavik.Framework.Users.enRuoliUtente.Utente)
+        End Function
+
+        <Fact>
+        Public Sub ItemsAddedWithAddRangeComeBackOnceWhenTheFilterIsRemoved()
+            Dim lis As New Jallavik.Framework.Core.FilterBindingList(Of Jallavik.Framework.Users.clAutorizzazioneUtente)
+            lis.AddRange({NewAut("Documenti"), NewAut("Utenti")})
+
+            lis.Filter = "Oggetto = Documenti"
+            Assert.Equal(1, lis.Count)
+
+            lis.Filter = String.Empty
+            Assert.Equal(2, lis.Count)
+        End Sub
+
+        <Fact>
+        Public Sub SortingByAPropertyWithAMissingValuePutsItFirst()
+            Dim lis As New Jallavik.Framework.Core.FilterBindingList(Of Jallavik.Framework.Users.clAutorizzazioneUtente)
+            lis.AddRange({NewAut("Utenti"), NewAut(Nothing), NewAut("Documenti")})
+
+            Dim prop As System.ComponentModel.PropertyDescriptor = System.ComponentModel.TypeDescriptor.GetProperties(GetType(Jallavik.Framework.Users.clAutorizzazioneUtente))("Oggetto")
+            DirectCast(lis, System.ComponentModel.IBindingList).ApplySort(prop, System.ComponentModel.ListSortDirection.Ascending)
+
+            Assert.Equal(New String() {Nothing, "Documenti", "Utenti"}, lis.Select(Function(a) a.Oggetto).ToArray())
+        End Sub
+
+    End Class
+
 End Namespace
