@@ -416,9 +416,9 @@ Public Class frmWizardBackupDB
         Using frm As New frmBrowseServerDirectories(cEngine)
         If (frm.ShowDialog() = Windows.Forms.DialogResult.OK) Then
             Dim sFile As String = frm.FileName
-            ' The check is case-sensitive, so "dump" becomes "dump.bak" but "dump.BAK" becomes
-            ' "dump.BAK.bak".
-            If Not (sFile.EndsWith(".bak")) Then sFile &= ".bak"
+            ' The check ignores case, so "dump" becomes "dump.bak" while "dump.BAK" stays
+            ' "dump.BAK".
+            If Not (sFile.EndsWith(".bak", StringComparison.OrdinalIgnoreCase)) Then sFile &= ".bak"
             SetDevice = frm.PathWithoutFileName & sFile
             IsNewFile = frm.IsNewFile
             '---
