@@ -375,20 +375,17 @@ Public Class frmTranslator
 
             ' Abort
             If m_ACThread IsNot Nothing AndAlso m_ACThread.IsAlive Then
-                ' The worker is held while the confirmation is shown and resumed on either answer.
+                ' The worker keeps running while the confirmation is shown.
                 ' Stopping is only signalled through Translator.Canceled; the thread is not
                 ' aborted here.
-                m_ACThread.Suspend()
                 BaseApp.Current.EventMan.Generate(253)
                 ' Conferma interruzione..
                 If BaseApp.Current.EventMan.Display = enMsgBoxResult.Yes Then
                     e.Cancel = True
                     ' Abort
                     m_ACFrm.Translator.Canceled = True
-                    m_ACThread.Resume()
                 Else
                     e.Cancel = False
-                    m_ACThread.Resume()
                 End If
             Else
                 e.Cancel = True
