@@ -260,26 +260,22 @@ Public Class frmTranslator
 
                     If ThNew IsNot Nothing AndAlso ThNew.IsAlive Then
 
-                        ' The worker is paused while the confirmation is shown and resumed on both
-                        ' answers, so it never stays suspended after this handler.
-                        ThNew.Suspend()
+                        ' The worker keeps running while the confirmation is shown.
 
                         ' avviso il programmatore che tutti i thread saranno TERMINTI
                         BaseApp.Current.EventMan.Generate(253)
 
                         If BaseApp.Current.EventMan.Display() = enMsgBoxResult.Yes Then
 
-                            ' A Yes answer does not stop the worker here. It is resumed with
+                            ' A Yes answer does not stop the worker here. It goes on with
                             ' Translator.Canceled set, and hLastPop later reports the abort from
                             ' that flag.
                             e.Cancel = True
 
                             Me.Translator.Canceled = True
-                            ThNew.Resume()
 
                         Else
                             e.Cancel = False
-                            ThNew.Resume()
 
                         End If
                     Else
