@@ -366,8 +366,7 @@ Public Class frmWizardRestoreDB
                 boRes = True
             End If
         Catch ex As Exception
-            ' Event 1321 is only generated here. The buttons that load a file show it through
-            ' EventMan.Display; pagSource_Show does not.
+            ' Event 1321 is only generated here. The callers show it through EventMan.Display.
             boRes = Not BaseApp.Current.EventMan.Generate(1321, ex, sFileName)
             ' Display Non e' possibile caricare il contenuto del file di backup {0}
         Finally
@@ -459,7 +458,9 @@ Public Class frmWizardRestoreDB
         ' and Next waits until a file is chosen.
         Dim boIsWholeServer As Boolean = Not DataSource.Contains("(LocalDB)")
         ' Runs on every show, including the first, when SetDevice is still empty.
-        priFillSetHeader(SetDevice)
+        If Not priFillSetHeader(SetDevice) Then
+            BaseApp.Current.EventMan.Display()
+        End If
 
         If Not boIsWholeServer Then
             ' Lavoriamo con il solo file bak, quindi un solo set.
@@ -552,6 +553,7 @@ Public Class frmWizardRestoreDB
                 BaseApp.Current.EventMan.Display()
             End If
         End If
+        frm.Dispose()
 
         If Not boIsWholeServer Then
             wizMain.NextEnabled = Not String.IsNullOrEmpty(SetDevice)
@@ -582,13 +584,22 @@ Public Class frmWizardRestoreDB
 
     Private Sub opiSetSelected_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles opiSetSelected.CheckedChanged
 
-        ' Set numbers are 1-based: the third row gives SetNumber 3. The number is read only when
-        ' this option changes. Selecting another row afterwards leaves it unchanged.
+        ' Set numbers are 1-based: the third row gives SetNumber 3. The number is read when this
+        ' option changes and when the current row changes.
         If grdSetHeader.Rows.Count > 0 AndAlso grdSetHeader.CurrentRow IsNot Nothing Then
             ' ci spostiamo sulla riga corrente.
             SetNumber = grdSetHeader.CurrentRow.Index + 1
         Else
             SetNumber = 0
+        End If
+
+    End Sub
+
+    Private Sub grdSetHeader_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdSetHeader.CurrentCellChanged
+
+        ' Aggiorna il backup set selezionato al cambio della riga corrente.
+        If opiSetSelected.Checked Then
+            opiSetSelected_CheckedChanged(sender, e)
         End If
 
     End Sub
