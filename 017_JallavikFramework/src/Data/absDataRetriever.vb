@@ -118,6 +118,8 @@ Namespace Jallavik.Framework.Data
         End If
       End Get
       Set(ByVal value As String)
+        ' Changing the filter resets a RowCount that was already computed.
+        If (sWhereADD <> value) Then iRowCount = Integer.MinValue
         sWhereADD = value
       End Set
     End Property
