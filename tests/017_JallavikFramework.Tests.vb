@@ -106,6 +106,15 @@ Namespace Jallavik.Tests
             Assert.Equal("C:\Dati\", cm.DefaultDatabasePath)
         End Sub
 
+        <Fact>
+        Public Sub SQLiteDatabaseFileIsFoundInAFolderGivenWithoutATrailingSeparator()
+            Dim dir As String = TestSupport.NewTempFolder("fw017")
+            Dim cm As clConnectionManager = NewManager("Fw017Check", "Archivio", dir)
+            IO.File.WriteAllBytes(IO.Path.Combine(dir, "Archivio.sqlite"), New Byte() {})
+
+            Assert.True(cm.CheckDatabaseFile())
+        End Sub
+
     End Class
 
     ''' <summary>A theme manager as the programs derive it, with themes enabled.</summary>
