@@ -117,6 +117,28 @@ Namespace Jallavik.Tests
 
     End Class
 
+    ''' <summary>017: the DataSet retriever that pages a table of a DataSet.</summary>
+    Public Class FrameworkDataSetRetrieverTests
+
+        <Fact>
+        Public Sub ANewFilterOnTheSameRetrieverCountsTheRowsItKeeps()
+            Dim ds As New System.Data.DataSet()
+            Dim dt As System.Data.DataTable = ds.Tables.Add("Articoli")
+            dt.Columns.Add("ID", GetType(Integer))
+            dt.Columns.Add("Attivo", GetType(Boolean))
+            For i As Integer = 1 To 5
+                dt.Rows.Add(i, i <= 2)
+            Next
+            Dim dr As New Global.Jallavik.Framework.Data.LINQ.clDataSetRetriever(ds, "Articoli")
+            Assert.Equal(5, dr.RowCount)
+
+            dr.WhereADD = "Attivo = True"
+
+            Assert.Equal(2, dr.RowCount)
+        End Sub
+
+    End Class
+
     ''' <summary>A theme manager as the programs derive it, with themes enabled.</summary>
     Public Class FrameworkTestThemeManager
         Inherits ThemeManager
