@@ -233,12 +233,13 @@ Namespace Jallavik.Framework.UI.Navajo.Core
     End Sub
 
     ''' <summary>
-    ''' Removes by value, so with duplicates the first equal entry goes, which may sit before index.
+    ''' Removes the entry at index; a removed tag raises the removed event.
     ''' </summary>
     Public Sub RemoveAt(ByVal index As Integer) Implements System.Collections.IList.RemoveAt
       Dim objRemovingObject As Object
       objRemovingObject = Me.Item(index)
-      Me.Remove(objRemovingObject)
+      lisInternal.RemoveAt(index)
+      If TypeOf (objRemovingObject) Is INavajoTag Then Me.OnTagRemoving(CType(objRemovingObject, INavajoTag))
     End Sub
 
 #End Region
