@@ -284,8 +284,11 @@ Namespace Navajo.Core
         End Sub
 
         Sub RemoveAt(ByVal index As Integer) Implements System.Collections.IList.RemoveAt
-            ' This goes through Remove, so a tag removed by index still raises eTagRemoved.
-            Me.Remove(Me.Item(index))
+            ' Removes the entry at index, not the first equal one; a removed tag still raises
+            ' eTagRemoved.
+            Dim objRemoved As Object = Me.Item(index)
+            lisInternal.RemoveAt(index)
+            If TypeOf objRemoved Is INavajoTag Then OnTagRemoving(objRemoved)
         End Sub
 
 #End Region
