@@ -594,11 +594,12 @@ Public Class ucBaseDataListView : Inherits BrightIdeasSoftware.DataListView
             ' 'ab''c'. A Nothing name matches CI = ''.
             Dim sFilter As String = String.Format(" CI = '{0}' ", If(sLayoutName, String.Empty).Replace("'", "''"))
 
-            ' ID and CI become the shared table's primary key on every load. If ID values repeat
-            ' or are null, these assignments throw and the load fails through the Catch.
+            ' ID and CI become the shared table's primary key on every load. IDs need to be unique
+            ' only within a layout; if ID and CI pairs repeat or are null, these assignments throw
+            ' and the load fails through the Catch.
             colPK1.AllowDBNull = False
             colPK1.ReadOnly = False
-            colPK1.Unique = True
+            colPK1.Unique = False
 
             colPK2.AllowDBNull = False
             colPK2.ReadOnly = False
