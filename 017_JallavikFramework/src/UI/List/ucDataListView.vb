@@ -1352,16 +1352,16 @@ Namespace Jallavik.Framework.UI.List
                         Throw New Exception("La tabella TableLayout non contiene righe.")
                     End If
 
-                    ' The primary key (ID, CI) is set again on every load. ID must be unique
-                    ' across the whole table, not only within one layout. Duplicate or null values
-                    ' make this throw, and the load fails.
+                    ' The primary key (ID, CI) is set again on every load. IDs need to be unique
+                    ' only within a layout. Duplicate ID and CI pairs or null values make this
+                    ' throw, and the load fails.
                     Dim pkID As DataColumn = tTableLayout.Columns.Item("ID")
                     Dim pkCI As DataColumn = tTableLayout.Columns.Item("CI")
 
                     ' Impostazione della colonna PRIMARY KEY
                     pkID.AllowDBNull = False
                     pkID.ReadOnly = False
-                    pkID.Unique = True
+                    pkID.Unique = False
 
                     pkCI.AllowDBNull = False
                     pkCI.ReadOnly = False
