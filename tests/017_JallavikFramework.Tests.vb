@@ -285,4 +285,47 @@ Namespace Jallavik.Tests
 
     End Class
 
+    ''' <summary>017: a grid's disabled check box and the locale list, as the windows fill them.</summary>
+    Public Class FrameworkControlsTests
+
+        <Fact>
+        Public Sub DisableCheckBoxCellOnANullDatabaseFieldStaysEnabled()
+            Using grid As New System.Windows.Forms.DataGridView()
+                Dim col As New Jallavik.Framework.UI.Grid.DataGridViewDisableCheckBoxColumn()
+                col.FalseDisabledValue = 0
+                col.TrueDisabledValue = 1
+                grid.Columns.Add(col)
+                grid.Rows.Add(DBNull.Value)
+
+                Dim cell As Jallavik.Framework.UI.Grid.DataGridViewDisableCheckBoxCell = CType(grid.Rows(0).Cells(0), Jallavik.Framework.UI.Grid.DataGridViewDisableCheckBoxCell)
+
+                Assert.True(cell.Enabled)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub LocaleSetBeforeInitIsSelectedByInit()
+            BaseApp.Current(GetType(FrameworkTestApp)).Start(New String() {})
+            Dim ds As DataSet = BaseApp.Current.LocaleDataSet
+            If Not ds.Tables.Contains("LocalList") Then
+                Dim t As DataTable = ds.Tables.Add("LocalList")
+                t.Columns.Add("CI", GetType(String))
+                t.Columns.Add("DS", GetType(String))
+                t.Rows.Add("IT", "Italiano")
+                t.Rows.Add("EN", "English")
+            End If
+            Using combo As New Jallavik.Framework.UI.ComboBoxes.ucLocalListComboBox()
+                combo.ImageList = New System.Windows.Forms.ImageList()
+                combo.Sort = "CI ASC"
+                combo.SelectedLocaleCI = "IT"
+
+                Assert.True(combo.Init())
+
+                Assert.Equal("IT", combo.SelectedLocaleCI)
+                Assert.Equal("IT", CType(combo.SelectedItem, Jallavik.Framework.UI.ComboBoxes.ImageComboBoxItem).Key.ToString())
+            End Using
+        End Sub
+
+    End Class
+
 End Namespace
