@@ -312,7 +312,7 @@ Public Class frmEditorRisorse
                     'Carica tutto il file in memoria
                     Using FS As New IO.FileStream(sFileName, IO.FileMode.Open, IO.FileAccess.Read)
                         ' Convert.ToInt32 throws OverflowException for files over Int32.MaxValue
-                        ' bytes. The exception lands in the Catch below and clears the dataset.
+                        ' bytes. The exception lands in the Catch below and drops only this file.
                         ReDim bytXML(Convert.ToInt32(FS.Length))
                         FS.Read(bytXML, 0, Convert.ToInt32(FS.Length))
                         FS.Close()
@@ -382,9 +382,8 @@ Public Class frmEditorRisorse
         Catch ex As Exception
             'Catch di un qualsiasi errore
             boResult = False
-            ' Any failure drops the dataset already shown, not only the one being read. The form
-            ' falls back to the empty layout.
-            Me.DataSource = Nothing
+            ' A failure leaves the dataset already shown in place. Only the one being read is
+            ' dropped.
             'Gestione dell'errore
             BaseApp.Current.EventMan.Generate(ex)
         End Try
@@ -850,7 +849,7 @@ Public Class frmEditorRisorse
             If (Me.bsLocale.Current IsNot Nothing AndAlso TypeOf (Me.bsLocale.Current) Is DataRowView) Then
                 Dim rigaOriginal As DataRow = CType(Me.bsLocale.Current, DataRowView).Row
                 Dim tabDest As DataTable = CType(Me.buClone.Tag, DataTable)
-                Me.CopyRowToTable(rigaOriginal, tabDest)
+                Me.CopyRowToTable(New DataRow() {rigaOriginal}, tabDest)
             End If
         Else
             Me.buClone.ShowDropDown()
@@ -897,7 +896,7 @@ Public Class frmEditorRisorse
                     If (Me.bsLocale.Current IsNot Nothing AndAlso TypeOf (Me.bsLocale.Current) Is DataRowView) Then
                         Dim rigaOriginal As DataRow = CType(Me.bsLocale.Current, DataRowView).Row
 
-                        Me.CopyRowToTable(rigaOriginal, dtTarget)
+                        Me.CopyRowToTable(New DataRow() {rigaOriginal}, dtTarget)
                     End If
                 ElseIf (mnuContenitore Is Me.mnuCloneAllRecordsToExternal) Then
                     'Richiesto di clonare tutto il contenuto della tabella corrente
@@ -954,7 +953,7 @@ Public Class frmEditorRisorse
         If (Me.bsLocale.Current IsNot Nothing AndAlso TypeOf (Me.bsLocale.Current) Is DataRowView) Then
             Dim rigaOriginal As DataRow = CType(Me.bsLocale.Current, DataRowView).Row
             Dim tabDest As DataTable = Nothing
-            Me.CopyRowToTable(rigaOriginal, tabDest)
+            Me.CopyRowToTable(New DataRow() {rigaOriginal}, tabDest)
         End If
     End Sub
 
@@ -984,7 +983,9 @@ Public Class frmEditorRisorse
             Dim intColumn As Integer = Me.grd.CurrentCell.ColumnIndex
 
             For Each Row As DataRow In dtCurrent.Rows
-                Row(intColumn) = Nothing
+                If (Row.RowState <> DataRowState.Deleted) Then
+                    Row(intColumn) = Nothing
+                End If
             Next
 
         End If
@@ -1005,10 +1006,11 @@ Public Class frmEditorRisorse
             sb.AppendLine()
         Next
 
-        Dim frmShow As New frmMsgBoxExtraInfo
-        frmShow.Info = sb.ToString
-        frmShow.ReadOnlyInfo = True
-        frmShow.ShowDialog()
+        Using frmShow As New frmMsgBoxExtraInfo
+            frmShow.Info = sb.ToString
+            frmShow.ReadOnlyInfo = True
+            frmShow.ShowDialog()
+        End Using
     End Sub
 
 
@@ -1078,12 +1080,13 @@ Public Class frmEditorRisorse
     End Sub
 
     Private Sub buEditor_Click(sender As Object, e As EventArgs) Handles buEditor.Click
-        Dim frmEdit As New Jallavik.Framework.UI.RTF.frmEditor
-        frmEdit.Rtf = Me.txtEditor.Text
-        ' The text is written back only when the RTF editor closes with OK.
-        If (frmEdit.ShowDialog(Me) = Windows.Forms.DialogResult.OK) Then
-            Me.txtEditor.Text = frmEdit.Rtf
-        End If
+        Using frmEdit As New Jallavik.Framework.UI.RTF.frmEditor
+            frmEdit.Rtf = Me.txtEditor.Text
+            ' The text is written back only when the RTF editor closes with OK.
+            If (frmEdit.ShowDialog(Me) = Windows.Forms.DialogResult.OK) Then
+                Me.txtEditor.Text = frmEdit.Rtf
+            End If
+        End Using
     End Sub
 
     Private Sub frmEditorRisorse_Load(sender As Object, e As EventArgs) Handles MyBase.Load
