@@ -959,7 +959,8 @@ Namespace Jallavik.Framework.UI
                     Dim aFoundRows As DataRow() = tLayoutColumn.Select(sFilter, " ID ASC ")
 
                     ' When no row matches, nothing is added and the radio column built above is
-                    ' dropped. The call still returns True and records the layout name.
+                    ' dropped. The list is rebuilt empty, and the call still returns True and
+                    ' records the layout name.
                     If (aFoundRows IsNot Nothing) AndAlso (aFoundRows.Length > 0) Then
                         Dim ImageGetter As ImageGetterDelegate = Nothing
                         Dim PrimColumnToSort As OLVColumn = Nothing
@@ -1202,6 +1203,8 @@ Namespace Jallavik.Framework.UI
 
                         Me.RebuildColumns()
 
+                    Else
+                        Me.RebuildColumns()
                     End If
                 End If
                 boRet = True
