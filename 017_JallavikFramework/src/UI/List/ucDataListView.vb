@@ -1683,6 +1683,8 @@ Namespace Jallavik.Framework.UI.List
                         ' Ricostruisce le colonne
                         MyBase.RebuildColumns()
 
+                    Else
+                        MyBase.RebuildColumns()
                     End If
 
                 End If
