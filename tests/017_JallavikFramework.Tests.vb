@@ -328,4 +328,62 @@ Namespace Jallavik.Tests
 
     End Class
 
+    ''' <summary>017: a user's authorizations, as the programs assign, save and load them.</summary>
+    Public Class FrameworkUserTests
+
+        Private Shared Function NewUser(iAutID As Integer) As Jallavik.Framework.Users.clUtente
+            BaseApp.Current(GetType(FrameworkTestApp)).Start(New String() {})
+            Dim cUser As New Jallavik.Framework.Users.clUtente()
+            cUser.UserGUID = Guid.NewGuid()
+            Dim cAut As New Jallavik.Framework.Users.clAutorizzazioneUtente("Documento", Jallavik.Framework.Users.enTipoAccesso.ReadWriteAccess, Jallavik.Framework.Users.enRuoliUtente.Ospite)
+            cAut.ID = iAutID
+            cAut.ValoreDefault = Jallavik.Framework.Users.enValoreAutorizzazione.Consenti
+            cAut.AssegnaUtente(cUser)
+            Return cUser
+        End Function
+
+        <Fact>
+        Public Sub AuthorizationFileOfAnotherUserIsRefusedAndLeavesTheOwnAuthorizations()
+            Dim cRossi As Jallavik.Framework.Users.clUtente = NewUser(7)
+            Dim ms As IO.Stream = New IO.MemoryStream()
+            Assert.True(cRossi.SaveAutorizzazioni(ms))
+            Dim cBianchi As Jallavik.Framework.Users.clUtente = NewUser(3)
+
+            ms.Position = 0
+            Assert.False(cBianchi.LoadAutorizzazioni(ms))
+
+            Assert.Null(cBianchi.Autorizzazioni(7))
+            Assert.NotNull(cBianchi.Autorizzazioni(3))
+        End Sub
+
+        <Fact>
+        Public Sub ChangingOneUsersGuidValueLeavesTheTemplateAndOtherUsers()
+            BaseApp.Current(GetType(FrameworkTestApp)).Start(New String() {})
+            Dim gDoc As Guid = Guid.NewGuid()
+            Dim cTemplate As New Jallavik.Framework.Users.clAutorizzazioneUtente("Documento", Jallavik.Framework.Users.enTipoAccesso.ReadWriteAccess, Jallavik.Framework.Users.enRuoliUtente.Ospite)
+            cTemplate.ID = 5
+            cTemplate(gDoc) = Jallavik.Framework.Users.enValoreAutorizzazione.Consenti
+            Dim cRossi As New Jallavik.Framework.Users.clUtente() With {.UserGUID = Guid.NewGuid()}
+            Dim cBianchi As New Jallavik.Framework.Users.clUtente() With {.UserGUID = Guid.NewGuid()}
+            Dim cAutRossi As Jallavik.Framework.Users.clAutorizzazioneUtente = cTemplate.AssegnaUtente(cRossi)
+            Dim cAutBianchi As Jallavik.Framework.Users.clAutorizzazioneUtente = cTemplate.AssegnaUtente(cBianchi)
+
+            cAutRossi(gDoc) = Jallavik.Framework.Users.enValoreAutorizzazione.Nega
+
+            Assert.Equal(Jallavik.Framework.Users.enValoreAutorizzazione.Consenti, cTemplate(gDoc))
+            Assert.Equal(Jallavik.Framework.Users.enValoreAutorizzazione.Consenti, cAutBianchi(gDoc))
+        End Sub
+
+        <Fact>
+        Public Sub LogoutEndsTheSession()
+            Dim cRossi As Jallavik.Framework.Users.clUtente = NewUser(7)
+            Assert.True(cRossi.Login())
+
+            Assert.True(cRossi.Logout())
+
+            Assert.False(cRossi.IsLogged)
+        End Sub
+
+    End Class
+
 End Namespace
