@@ -775,7 +775,7 @@ Namespace Menu
       ' Date ticks are 100 nanoseconds, so 1,000,000 ticks is 100 ms: with Idle firing on every
       ' emptied message queue, the toolbar is refreshed at most ten times a second. Because the
       ' stored value starts at 0, the first Idle always refreshes.
-      If lngCurrentTicks > Me.lngLastToolbarUpdate + 1000000 Then
+      If lngCurrentTicks > Me.lngLastToolbarUpdate + 1000000 OrElse lngCurrentTicks < Me.lngLastToolbarUpdate Then
         lngLastToolbarUpdate = lngCurrentTicks
         priManageToolbar()
       End If
