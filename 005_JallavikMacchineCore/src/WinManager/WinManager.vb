@@ -1081,7 +1081,7 @@ Namespace WinManager
 
                                                                                                                End Sub ' StartingAsyncOperation
 
-                            ' The worker is paused while the user is asked. A confirmed abort and
+                            ' The worker keeps running while the user is asked. A confirmed abort and
                             ' an already ended worker both set e.Cancel to True, and a refusal
                             ' sets it to False.
                             Dim abortingHandler As EventHandler(Of System.ComponentModel.CancelEventArgs) = Sub(sender As Object, e As System.ComponentModel.CancelEventArgs)
@@ -1089,20 +1089,14 @@ Namespace WinManager
                                                                                                                    'Se il thread è attivo
                                                                                                                    If fndThread IsNot Nothing AndAlso fndThread.IsAlive Then
 
-                                                                                                                       fndThread.Suspend()
-
                                                                                                                        BaseApp.Current.EventMan.Generate(2403)
 
                                                                                                                        If BaseApp.Current.EventMan.Display = Global.Jallavik.Framework.Core.Log.enMsgBoxResult.Yes Then
                                                                                                                            'Se l'utente conferma di voler interrompere chiudo
                                                                                                                            e.Cancel = True
-                                                                                                                           ' Canceled is set before Resume, so the worker sees
-                                                                                                                           ' the flag as soon as it continues.
                                                                                                                            cmdDelete.Canceled = True
-                                                                                                                           fndThread.Resume()
                                                                                                                        Else
                                                                                                                            e.Cancel = False
-                                                                                                                           fndThread.Resume()
                                                                                                                        End If
 
                                                                                                                    Else
@@ -1391,14 +1385,12 @@ Namespace WinManager
 
                                                                                                                End Sub ' StartingAsyncOperation
 
-                            ' The worker is paused during the question. On Yes the command is
-                            ' flagged Canceled before the thread resumes.
+                            ' The worker keeps running during the question. On Yes the command is
+                            ' flagged Canceled.
                             Dim abortingHandler As EventHandler(Of System.ComponentModel.CancelEventArgs) = Sub(sender As Object, e As System.ComponentModel.CancelEventArgs)
 
                                                                                                                    'Se il thread è attivo
                                                                                                                    If fndThread IsNot Nothing AndAlso fndThread.IsAlive Then
-
-                                                                                                                       fndThread.Suspend()
 
                                                                                                                        BaseApp.Current.EventMan.Generate(2503)
 
@@ -1406,10 +1398,8 @@ Namespace WinManager
                                                                                                                            'Se l'utente conferma di voler interrompere chiudo
                                                                                                                            e.Cancel = True
                                                                                                                            cmdClone.Canceled = True
-                                                                                                                           fndThread.Resume()
                                                                                                                        Else
                                                                                                                            e.Cancel = False
-                                                                                                                           fndThread.Resume()
                                                                                                                        End If
 
                                                                                                                    Else
@@ -1770,8 +1760,6 @@ Namespace WinManager
                                                                                                                    'Se il thread è attivo
                                                                                                                    If fndThread IsNot Nothing AndAlso fndThread.IsAlive Then
 
-                                                                                                                       fndThread.Suspend()
-
                                                                                                                        BaseApp.Current.EventMan.Generate(2705)
 
                                                                                                                        If BaseApp.Current.EventMan.Display = Global.Jallavik.Framework.Core.Log.enMsgBoxResult.Yes Then
@@ -1779,10 +1767,8 @@ Namespace WinManager
                                                                                                                            e.Cancel = True
 
                                                                                                                            cmdImport.Canceled = True
-                                                                                                                           fndThread.Resume()
                                                                                                                        Else
                                                                                                                            e.Cancel = False
-                                                                                                                           fndThread.Resume()
                                                                                                                        End If
 
                                                                                                                    Else
@@ -2082,14 +2068,12 @@ Namespace WinManager
 
                                                                                                            End Sub ' StartingAsyncOperation
 
-                        ' The worker is paused during the question. On Yes the command is flagged
-                        ' Canceled before the thread resumes.
+                        ' The worker keeps running during the question. On Yes the command is flagged
+                        ' Canceled.
                         Dim abortingHandler As EventHandler(Of System.ComponentModel.CancelEventArgs) = Sub(sender As Object, e As System.ComponentModel.CancelEventArgs)
 
                                                                                                                'Se il thread è attivo
                                                                                                                If fndThread IsNot Nothing AndAlso fndThread.IsAlive Then
-
-                                                                                                                   fndThread.Suspend()
 
                                                                                                                    BaseApp.Current.EventMan.Generate(2603)
 
@@ -2098,10 +2082,8 @@ Namespace WinManager
                                                                                                                        e.Cancel = True
 
                                                                                                                        cmdExport.Canceled = True
-                                                                                                                       fndThread.Resume()
                                                                                                                    Else
                                                                                                                        e.Cancel = False
-                                                                                                                       fndThread.Resume()
                                                                                                                    End If
 
                                                                                                                Else
