@@ -331,9 +331,6 @@ Public Class WinManager
 							If thrMigration IsNot Nothing _
 									AndAlso thrMigration.IsAlive Then
 
-								' sospendilo per dare il tempo di rispondere alla domanda
-								thrMigration.Suspend()
-
 								' Event codes are offsets from the migration type: +1 done, +2
 								' error, +3 confirm stop, +4 cancelled.
 								Framework.App.BaseApp.Current.EventMan.Generate(iMigrationType + 3, New String() {})
@@ -346,13 +343,9 @@ Public Class WinManager
 									' flag asks the migrator to end its own work.
 									oMig.NeedCancel = True
 
-									' si occuperà di pulire la coda di processo
-									thrMigration.Resume()
-
 								Else
 
 									e.Cancel = False
-									thrMigration.Resume()
 
 								End If
 
@@ -671,9 +664,6 @@ Public Class WinManager
 							If thrCopying IsNot Nothing _
 									AndAlso thrCopying.IsAlive Then
 
-								' sospendilo per dare il tempo di rispondere alla domanda
-								thrCopying.Suspend()
-
 								Framework.App.BaseApp.Current.EventMan.Generate(2503, New String() {})
 
 								If Framework.App.BaseApp.Current.EventMan.Display = enMsgBoxResult.btnYes Then
@@ -682,13 +672,9 @@ Public Class WinManager
 
 									oMig.NeedCancel = True
 
-									' si occuperà di pulire la coda di processo
-									thrCopying.Resume()
-
 								Else
 
 									e.Cancel = False
-									thrCopying.Resume()
 
 								End If
 
