@@ -1351,27 +1351,21 @@ Namespace WinManager
                                 Sub(sender As Object, e As CancelEventArgs)
                                     'Check if thread is alive and running
                                     If thdDelete IsNot Nothing AndAlso thdDelete.IsAlive Then
-                                        'When here the thread is running. Suspend it and ask the user if really want to 
+                                        'When here the thread is running. Ask the user if really want to 
                                         'stop the async operation
-                                        thdDelete.Suspend()
-
                                         'Ask the user for confirmation
                                         BaseApp.Current.EventMan.Generate(2403)
-                                        ' The worker stays suspended while the question is open
-                                        ' and is resumed on both answers, so it is never left
-                                        ' suspended. Yes also sets the command's Canceled flag so
+                                        ' The worker keeps running while the question is open.
+                                        ' Yes sets the command's Canceled flag so
                                         ' Execute can stop; e.Cancel is True on Yes and False on
                                         ' No.
                                         If BaseApp.Current.EventMan.Display() = enMsgBoxResult.Yes Then
                                             'A) If the user chooses Abort, cancel the close, abort the async command
-                                            'and resume the thread until it will actually finish
                                             e.Cancel = True
                                             oDataObjectCommand.Canceled = True
-                                            thdDelete.Resume()
                                         Else
-                                            'B) If the user chooses Ignore, cancel th close, and resume the thread until it's done
+                                            'B) If the user chooses Ignore, cancel th close, and let the thread run until it's done
                                             e.Cancel = False
-                                            thdDelete.Resume()
                                         End If
 
                                     Else
@@ -1603,24 +1597,18 @@ Namespace WinManager
                                 Sub(sender As Object, e As CancelEventArgs)
                                     'Check if thread is alive and running
                                     If thdClone IsNot Nothing AndAlso thdClone.IsAlive Then
-                                        'When here the thread is running. Suspend it and ask the user if really want to 
+                                        'When here the thread is running. Ask the user if really want to 
                                         'stop the async operation
-                                        thdClone.Suspend()
-
                                         'Ask the user for confirmation
                                         BaseApp.Current.EventMan.Generate(2503)
-                                        ' As in OpenPerfDelete, the worker is resumed on both
-                                        ' answers and only Yes sets Canceled.
+                                        ' As in OpenPerfDelete, only Yes sets Canceled.
                                         If BaseApp.Current.EventMan.Display() = enMsgBoxResult.Yes Then
                                             'A) If the user chooses Abort, cancel the close, abort the async command
-                                            'and resume the thread until it will actually finish
                                             e.Cancel = True
                                             oDataObjectCommand.Canceled = True
-                                            thdClone.Resume()
                                         Else
-                                            'B) If the user chooses Ignore, cancel th close, and resume the thread until it's done
+                                            'B) If the user chooses Ignore, cancel th close, and let the thread run until it's done
                                             e.Cancel = False
-                                            thdClone.Resume()
                                         End If
 
                                     Else
