@@ -942,12 +942,12 @@ Namespace Jallavik.Framework.UI
                     ' becomes 'Cli''A'. A Nothing name filters on an empty CI.
                     Dim sFilter As String = String.Format(" CI = '{0}' ", If(sLayoutName, String.Empty).Replace("'", "''"))
 
-                    ' These settings are reapplied on every load. Making ID unique and setting the
-                    ' ID+CI primary key throw if the stored rows break them, so ID must be unique
-                    ' across all layouts, not just within one. That failure aborts the load.
+                    ' These settings are reapplied on every load. IDs need to be unique only within a
+                    ' layout; setting the ID+CI primary key throws if the stored rows break it. That
+                    ' failure aborts the load.
                     colID.AllowDBNull = False
                     colID.ReadOnly = False
-                    colID.Unique = True
+                    colID.Unique = False
 
                     colCI.AllowDBNull = False
                     colCI.ReadOnly = False
