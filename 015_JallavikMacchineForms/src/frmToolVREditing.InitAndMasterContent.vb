@@ -354,7 +354,9 @@ Partial Public Class frmToolVREditing
                     ' RemoveHandlerFromMasterContent clears CurrentMasterContent only when it
                     ' succeeds. If it fails, the check below finds the old master still set
                     ' and the new form is not attached at all.
+                    Dim dicSaved As Dictionary(Of String, Object) = If(Me.dicExtraParameters Is Nothing, Nothing, New Dictionary(Of String, Object)(Me.dicExtraParameters))
                     RemoveHandlerFromMasterContent()
+                    Me.dicExtraParameters = dicSaved
                 End If
                 ' This guard keeps the window from holding event handlers on two master forms
                 ' at once.
