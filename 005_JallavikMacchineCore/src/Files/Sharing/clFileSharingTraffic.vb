@@ -475,6 +475,34 @@ Namespace Files.Sharing
 											   End If
 										   End Sub)
 
+			priRemoveRow(invoke)
+		End Sub
+
+		Private Sub Instance_UploadAdded(ByVal sender As Object, ByVal e As UploaderEventArgs)
+			If clThreadSafeCalls.IsHandleCreated Then
+				clThreadSafeCalls.BeginInvoke(New MethodInvoker(Sub() priAddUpload(e.Uploader)))
+			Else
+				priAddUpload(e.Uploader)
+			End If
+		End Sub
+
+		Private Sub Instance_UploadRemoved(ByVal sender As Object, ByVal e As UploaderEventArgs)
+			Dim invoke = New MethodInvoker(Sub()
+											   Dim rowTraffic As DataRow = mapTrafficToRow.Item(e.Uploader)
+											   If Not (rowTraffic Is Nothing) Then
+												   rowTraffic.Delete()
+												   mapTrafficToRow.Item(e.Uploader) = Nothing
+												   mapRowToTraffic.Item(rowTraffic) = Nothing
+											   End If
+										   End Sub)
+
+			priRemoveRow(invoke)
+		End Sub
+
+		''' <summary>
+		''' Runs the removal of a row on the form's thread, after the refresher timer is stopped there.
+		''' </summary>
+		Private Sub priRemoveRow(ByVal invoke As MethodInvoker)
 			If clThreadSafeCalls.InvokeRequired Then
 
 				' The timer is handled on the form's thread, where the refresh also runs. There it
@@ -498,40 +526,6 @@ Namespace Files.Sharing
 
 				invoke.Invoke()
 
-			End If
-		End Sub
-
-		Private Sub Instance_UploadAdded(ByVal sender As Object, ByVal e As UploaderEventArgs)
-			If clThreadSafeCalls.IsHandleCreated Then
-				clThreadSafeCalls.BeginInvoke(New MethodInvoker(Sub() priAddUpload(e.Uploader)))
-			Else
-				priAddUpload(e.Uploader)
-			End If
-		End Sub
-
-		Private Sub Instance_UploadRemoved(ByVal sender As Object, ByVal e As UploaderEventArgs)
-			Dim invoke = New MethodInvoker(Sub()
-											   Dim rowTraffic As DataRow = mapTrafficToRow.Item(e.Uploader)
-											   If Not (rowTraffic Is Nothing) Then
-												   rowTraffic.Delete()
-												   mapTrafficToRow.Item(e.Uploader) = Nothing
-												   mapRowToTraffic.Item(rowTraffic) = Nothing
-											   End If
-										   End Sub)
-
-			If clThreadSafeCalls.InvokeRequired Then
-				If (Not timRefresher Is Nothing) Then
-					AddHandler timRefresher.Disposed, Sub(sender2, args)
-														  clThreadSafeCalls.BeginInvoke(invoke)
-													  End Sub
-					timRefresher.Stop()
-					timRefresher.Dispose()
-					timRefresher = Nothing
-				Else
-					clThreadSafeCalls.BeginInvoke(invoke)
-				End If
-			Else
-				invoke.Invoke()
 			End If
 		End Sub
 
