@@ -503,7 +503,7 @@ Public Class doUtenteConfigurazione
             ' clearing the table before the fill.
             Using da As New cemfuDataSetTableAdapters.UtenteConfigurazioneTableAdapter()
                ' Riempiamo la tabella Configurazione con i dati degli utente
-               da.FillByModelli(dsCEM.UtenteConfigurazione, clUtente.CurrentUser.UserGUID)
+               da.FillByModelli(dsCEM.UtenteConfigurazione, gKeyValue)
             End Using
 
          Case "FillAvatar"
@@ -631,7 +631,7 @@ Public Class doUtenteConfigurazione
                   drCEM.GUID = CType(dr("GUID"), Guid)
                   If GuidParentGUID <> Guid.Empty And drCEM.IsGUIDP_UtenteNull Then
                      drCEM.GUIDP_Utente = GuidParentGUID
-                  Else
+                  ElseIf GuidParentGUID = Guid.Empty Then
                      drCEM.SetGUIDP_UtenteNull()
                   End If
                   drCEM.ID = CInt(dr("ID"))
@@ -665,6 +665,10 @@ Public Class doUtenteConfigurazione
             Dim udoc As New DataObjectCommand("UpdateModelli", Nothing, New String() {"UtenteConfigurazione", "Statistiche"})
             ' All collected rows are saved with a single Update.
             Me.Update(ds2, udoc)
+            If udoc.CommandState = enDataObjectCommandState.Exception Then
+               command.LastException = udoc.LastException
+               command.CommandState = udoc.CommandState
+            End If
 
          End If
       End If
@@ -793,6 +797,7 @@ Public Class doUtenteConfigurazione
 
             Next
 
+            Dim sOldFilter As String = dsConf.Tables("Profiles").DefaultView.RowFilter
             For Each kp As KeyValuePair(Of String, cemfuDataSet.UtenteConfigurazioneRow) In dt
                Try
 
@@ -866,9 +871,15 @@ Public Class doUtenteConfigurazione
                End Try
             Next
 
+            dsConf.Tables("Profiles").DefaultView.RowFilter = sOldFilter
+
             ' Facciamo gli update richiesti.
             Dim udoc As New DataObjectCommand("UpdateProfili", Nothing, New String() {"UtenteConfigurazione", "Statistiche"})
             Me.Update(ds2, udoc)
+            If udoc.CommandState = enDataObjectCommandState.Exception Then
+               command.LastException = udoc.LastException
+               command.CommandState = udoc.CommandState
+            End If
 
          End If
       End If
@@ -983,6 +994,10 @@ Public Class doUtenteConfigurazione
 
             Dim udoc As New DataObjectCommand("UpdateGlobalLoggerSettings", Nothing, New String() {"UtenteConfigurazione", "Statistiche"})
             Me.Update(ds2, udoc)
+            If udoc.CommandState = enDataObjectCommandState.Exception Then
+               command.LastException = udoc.LastException
+               command.CommandState = udoc.CommandState
+            End If
 
          End If
 
