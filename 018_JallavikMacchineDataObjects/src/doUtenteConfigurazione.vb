@@ -394,7 +394,7 @@ Public Class doUtenteConfigurazione
                 While sqlReader.Read
                     Dim RowGUID As Guid = DirectCast(sqlReader("GUID"), Guid)
                     Dim NewGUID As Guid = Guid.NewGuid
-                    Dim RowPGUID As Guid = DirectCast(sqlReader("GUIDP_Utente"), Guid)
+                    Dim RowPGUID As Guid = If(sqlReader.IsDBNull(sqlReader.GetOrdinal("GUIDP_Utente")), Guid.Empty, DirectCast(sqlReader("GUIDP_Utente"), Guid))
                     ' The parent's new GUID is looked up among the replacements already
                     ' appended to the index.
                     Dim RowPNGUID As Guid = idxDS.FindReplaceGUID(RowPGUID)
@@ -481,7 +481,7 @@ Public Class doUtenteConfigurazione
             If FilterGuid = Guid.Empty Then FilterGuid = Jallavik.Framework.Users.clUtente.CurrentUser.UserGUID
 
             Using daUtenteConfigurazione As New Datasets.cemfuDataSetTableAdapters.UtenteConfigurazioneTableAdapter()
-                daUtenteConfigurazione.FillByModelli(dsCEM.UtenteConfigurazione, Jallavik.Framework.Users.clUtente.CurrentUser.UserGUID)
+                daUtenteConfigurazione.FillByModelli(dsCEM.UtenteConfigurazione, FilterGuid)
             End Using
 
         ElseIf command.Name = "FillAvatar" Then
@@ -595,7 +595,7 @@ Public Class doUtenteConfigurazione
                         cRow.GUID = dRow.Field(Of Guid)("GUID")
                         If keyGuid <> Guid.Empty And cRow.IsGUIDP_UtenteNull Then
                             cRow.GUIDP_Utente = keyGuid
-                        Else
+                        ElseIf keyGuid = Guid.Empty Then
                             cRow.SetGUIDP_UtenteNull()
                         End If
                         cRow.ID = dRow.Field(Of Integer)("ID")
