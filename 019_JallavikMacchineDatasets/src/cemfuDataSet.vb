@@ -50,11 +50,11 @@ Partial Public Class cemfuDataSet
             Get
                 ' This getter does not follow the pattern of the others. It has no Try block, so a
                 ' failed conversion reaches the caller as the raw exception instead of a
-                ' StrongTypingException. When the indexer yields Nothing, it returns a new Guid
-                ' rather than throwing.
+                ' StrongTypingException. When the indexer yields Nothing or DBNull, it returns a
+                ' new Guid rather than throwing.
                 Dim value As Object
                 value = Me(Me.tabledocFTASView.GUIDP_NormaColumn)
-                If (value Is Nothing) Then
+                If (value Is Nothing OrElse value Is Global.System.DBNull.Value) Then
                     Return New System.Guid()
                 Else
                     Return CType(value,System.Guid)
