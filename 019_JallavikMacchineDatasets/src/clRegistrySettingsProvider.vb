@@ -76,8 +76,11 @@ Public Class clRegistrySettingsProvider
             'otherwise return empty string
             Dim oPropValue As Object = My.Computer.Registry.GetValue(sSubFolderPath, spProperty.Name, spProperty.DefaultValue)
             ' Registry.GetValue returns the default only when the value is missing from an
-            ' existing key. When the key itself is missing it returns Nothing, and the setting
-            ' becomes an empty string.
+            ' existing key. When the key itself is missing it returns Nothing, so the default
+            ' is taken here instead.
+            If (oPropValue Is Nothing) Then
+                oPropValue = spProperty.DefaultValue
+            End If
             If (oPropValue IsNot Nothing) Then
                 sPropValue = oPropValue.ToString
             End If
