@@ -267,8 +267,8 @@ Namespace adrdataDataSetTableAdapters
             Me._adapter.InsertCommand = New Global.System.Data.SQLite.SQLiteCommand()
             Me._adapter.InsertCommand.Connection = Me.Connection
             Me._adapter.InsertCommand.CommandText = "INSERT INTO [main].[sqlite_default_schema].[CALVIVAN] ([ID], [CALVIVAN], [Classe], [SottoCl"& _ 
-                "asse], [Rifiuto], [StatoFisico], [ClassEN], [SubClass], [Waste]) VALUES (@ID, @CE"& _ 
-                "R, @Classe, @SottoClasse, @Rifiuto, @StatoFisico, @ClassEN, @SubClass, @Waste)"
+                "asse], [Rifiuto], [StatoFisico], [ClassEN], [SubClass], [Waste]) VALUES (@ID, @CA"& _ 
+                "LVIVAN, @Classe, @SottoClasse, @Rifiuto, @StatoFisico, @ClassEN, @SubClass, @Waste)"
             Me._adapter.InsertCommand.CommandType = Global.System.Data.CommandType.Text
             param = New Global.System.Data.SQLite.SQLiteParameter()
             param.ParameterName = "@ID"
