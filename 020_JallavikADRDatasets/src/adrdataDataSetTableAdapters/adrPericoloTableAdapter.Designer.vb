@@ -312,7 +312,7 @@ Namespace adrdataDataSetTableAdapters
             Me._commandCollection(1) = New Global.System.Data.SQLite.SQLiteCommand()
             Me._commandCollection(1).Connection = Me.Connection
             Me._commandCollection(1).CommandText = "SELECT DISTINCT adrPericolo.ID, adrPericolo.CI, adrPericolo.DS, adrPericolo.Descr"& _ 
-                "iption"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)&"FROM            adrPericolo INNER JOIN"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)&"                         adrCALVIVAN"& _ 
+                "iption"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)&"FROM            adrPericolo INNER JOIN"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)&"                         adrCER"& _ 
                 "ONU ON adrPericolo.ID = adrCERONU.IDP_Pericolo"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)&"WHERE        (adrCERON"& _ 
                 "U.IDP_CERID = @CERID)"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)&"ORDER BY adrPericolo.ID"
             Me._commandCollection(1).CommandType = Global.System.Data.CommandType.Text
@@ -326,7 +326,7 @@ Namespace adrdataDataSetTableAdapters
             Me._commandCollection(2) = New Global.System.Data.SQLite.SQLiteCommand()
             Me._commandCollection(2).Connection = Me.Connection
             Me._commandCollection(2).CommandText = "SELECT DISTINCT adrPericolo.ID, adrPericolo.CI, adrPericolo.DS, adrPericolo.Descr"& _ 
-                "iption"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)&"FROM            adrPericolo INNER JOIN"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)&"                         adrCALVIVAN"& _ 
+                "iption"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)&"FROM            adrPericolo INNER JOIN"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)&"                         adrCER"& _ 
                 "ONU ON adrPericolo.ID = adrCERONU.IDP_Pericolo"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)&"WHERE        (adrCERON"& _ 
                 "U.IDP_CERID = @CERID) AND (adrCERONU.StatoFisico = @StatoFisico)"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)&"ORDER BY"& _ 
                 " adrPericolo.ID"
