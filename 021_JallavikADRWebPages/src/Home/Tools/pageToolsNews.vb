@@ -122,7 +122,12 @@ Namespace Home.Tools
                     Dim sIndex As String = MyBase.Parameter("index")
                     If Not String.IsNullOrEmpty(sIndex) AndAlso IsNumeric(sIndex) Then
                         ' viene richiesta solo una notizia specifica
-                        Dim iIndex As Integer = CInt(sIndex)
+                        Dim iIndex As Integer = -1
+                        Try
+                            iIndex = CInt(sIndex)
+                        Catch ex As OverflowException
+                            iIndex = -1
+                        End Try
                         ' An out-of-range index leaves both bounds at Integer.MinValue. The header
                         ' still shows the feed, but no item is rendered.
                         If iIndex >= 0 AndAlso iIndex < Me.feedItems.Count Then
