@@ -388,7 +388,7 @@ Partial Public Class pageHomeDashboard : Inherits pageHomeEmpty
                                             ' type. Their description comes from the "DS" column
                                             ' of TipoDoc when a row matches.
                                             If Not coll.TryGetValue(sTIPO, cDC) Then
-                                                Dim dr As DataRow = tableTipoDoc.Rows.Find(sTIPO)
+                                                Dim dr As DataRow = If(tableTipoDoc Is Nothing, Nothing, tableTipoDoc.Rows.Find(sTIPO))
                                                 cDC = New clDocumentCount(sTIPO)
                                                 If dr IsNot Nothing Then
                                                     cDC.TipoDS = dr("DS")
