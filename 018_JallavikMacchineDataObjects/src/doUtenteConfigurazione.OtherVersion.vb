@@ -395,12 +395,11 @@ Public Class doUtenteConfigurazione
          con.Open()
          Using cmd As New SqlClient.SqlCommand(sbSql.ToString(), con)
             If sKeysParam IsNot Nothing Then cmd.Parameters.AddWithValue("@Keys", sKeysParam)
-            ' CType on a DBNull GUIDP_Utente throws, so every selected row must have a parent.
             Dim rdr As SqlClient.SqlDataReader = cmd.ExecuteReader()
             Do While rdr.Read()
                Dim gOldGUID As Guid = CType(rdr("GUID"), Guid)
                Dim gnewGUID As Guid = Guid.NewGuid()
-               Dim gOldGUIDP As Guid = CType(rdr("GUIDP_Utente"), Guid)
+               Dim gOldGUIDP As Guid = If(rdr.IsDBNull(rdr.GetOrdinal("GUIDP_Utente")), Guid.Empty, CType(rdr("GUIDP_Utente"), Guid))
                ' The parent's new GUID comes from the index, so users must be indexed before
                ' their configurations.
                Dim gNewGUIDP As Guid = dsIndex.FindReplaceGUID(gOldGUIDP)
