@@ -187,6 +187,7 @@ Public Class frmToolModelli
             Using Cmd As New DataObjectCommand("SetModelli", If(clUtente.CurrentUser.Ruolo <> enRuoliUtente.SuperUser, clUtente.CurrentUser.UserGUID, Guid.Empty), "UtenteConfigurazione")
                 Cmd.ReturnValue = dsModelli
                 doCEM.Execute(dsCEM, Cmd)
+                If Cmd.LastException IsNot Nothing Then Throw Cmd.LastException
             End Using
             bolDone = True
         Catch ex As Exception

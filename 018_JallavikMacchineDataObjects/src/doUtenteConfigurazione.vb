@@ -632,6 +632,10 @@ Public Class doUtenteConfigurazione
 
                 Using cmdLegacy As New Library.DataObjectCommand("UpdateModelli", Nothing, New String() {"UtenteConfigurazione", "Statistiche"})
                     Me.Update(dsCEM, cmdLegacy)
+                    If cmdLegacy.LastException IsNot Nothing Then
+                        command.LastException = cmdLegacy.LastException
+                        command.CommandState = cmdLegacy.CommandState
+                    End If
                 End Using
 
             End If
@@ -749,6 +753,7 @@ Public Class doUtenteConfigurazione
                 Next
 
                 'inoltre dichiaro i record di UtenteConfigurazione pronti per l'aggiornamento utilizzando le proprietà della tabella Profiles
+                Dim sOldFilter As String = dsProfiles.Tables("Profiles").DefaultView.RowFilter
                 For Each kvpUtenteConfigurazioneRiga As KeyValuePair(Of String, Datasets.cemfuDataSet.UtenteConfigurazioneRow) In dcUtenteConfigurazione
                     Try
                         ' A key that does not parse as a GUID throws here. Only that owner is
@@ -804,10 +809,16 @@ Public Class doUtenteConfigurazione
                     End Try
                 Next
 
+                dsProfiles.Tables("Profiles").DefaultView.RowFilter = sOldFilter
+
                 ' A single Update writes the added, modified and deleted rows together. A
-                ' failure is reported in that command's ReturnValue rather than thrown.
+                ' failure is not thrown: it is handed on in the caller's command.
                 Using cmdLegacy As New Library.DataObjectCommand("UpdateProfili", Nothing, New String() {"UtenteConfigurazione", "Statistiche"})
                     Me.Update(dsCEM, cmdLegacy)
+                    If cmdLegacy.LastException IsNot Nothing Then
+                        command.LastException = cmdLegacy.LastException
+                        command.CommandState = cmdLegacy.CommandState
+                    End If
                 End Using
 
             End If
@@ -882,6 +893,10 @@ Public Class doUtenteConfigurazione
 
                 Using saveCommand As New Library.DataObjectCommand("UpdateGlobalLoggerSettings", Nothing, New String() {"UtenteConfigurazione", "Statistiche"})
                     Me.Update(dsCEM, saveCommand)
+                    If saveCommand.LastException IsNot Nothing Then
+                        command.LastException = saveCommand.LastException
+                        command.CommandState = saveCommand.CommandState
+                    End If
                 End Using
 
                 bOK = True

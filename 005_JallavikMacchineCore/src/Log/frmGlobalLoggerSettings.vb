@@ -158,6 +158,7 @@ Public Class frmGlobalLoggerSettings : Implements IAppWinStyle
             objDS = New Datasets.cemfuDataSet()
             objDOC.ReturnValue = BaseApp.Current.GlobalLogger
             objDO.Execute(objDS, objDOC)
+            If objDOC.LastException IsNot Nothing Then Throw objDOC.LastException
 
             bolRet = True
 

@@ -195,6 +195,7 @@ Public Class frmToolProfile
             Dim cmd As New DataObjectCommand(strCommand, Nothing, "UtenteConfigurazione")
             cmd.ReturnValue = dsProfili
             doUser.Execute(ds, cmd)
+            If cmd.LastException IsNot Nothing Then Throw cmd.LastException
 
             priSaveProfiles = True
         Catch exc As Exception
