@@ -128,7 +128,12 @@ Namespace Home
                     ' 
                     Dim requestIndex As String = Me.Parameter("index")
                     ' 
-                    If (Not (String.IsNullOrEmpty(requestIndex))) AndAlso (IsNumeric(requestIndex)) Then : Dim iIndex As Integer = CInt(requestIndex)
+                    If (Not (String.IsNullOrEmpty(requestIndex))) AndAlso (IsNumeric(requestIndex)) Then : Dim iIndex As Integer = -1
+                        Try
+                            iIndex = CInt(requestIndex)
+                        Catch ex As OverflowException
+                            iIndex = -1
+                        End Try
                         ' 
                         ' Verifica la presenza della notizia in memoria e setta gli indici per la visualizzazione di una sola notizia
                         ' 
