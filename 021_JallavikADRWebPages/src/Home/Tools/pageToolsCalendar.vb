@@ -176,8 +176,8 @@ Namespace Home.Tools
         Public Overrides Function Init() As Boolean
             If MyBase.Init Then
 
-                ' If the locale data set has no TipoDoc table, tableTipoDoc stays Nothing and the
-                ' document lookup fails inside its Try block.
+                ' If the locale data set has no TipoDoc table, tableTipoDoc stays Nothing and every
+                ' document takes the generic label.
                 If BaseApp.Current.LocaleDataSet.Tables.Contains("TipoDoc") Then
                     tableTipoDoc = BaseApp.Current.LocaleDataSet.Tables("TipoDoc")
                 End If
@@ -493,10 +493,10 @@ Namespace Home.Tools
                                     Dim doc_dtScadenza As Date = BaseApp.NotNull(Of Object)(reader("dtScadenza"), Date.MinValue)
                                     Dim doc_dtConsegnaDirezione As Date = BaseApp.NotNull(Of Object)(reader("dtConsegnaDirezione"), Date.MinValue)
 
-                                    ' tableTipoDoc must have been loaded by Init, and Rows.Find
-                                    ' needs a primary key on TipoDoc. An unknown type falls back
-                                    ' to the generic "documento" label.
-                                    Dim rowTipoDoc As DataRow = tableTipoDoc.Rows.Find(doc_tipo)
+                                    ' Rows.Find needs a primary key on TipoDoc. An unknown type,
+                                    ' or no TipoDoc table, falls back to the generic "documento"
+                                    ' label.
+                                    Dim rowTipoDoc As DataRow = If(tableTipoDoc Is Nothing, Nothing, tableTipoDoc.Rows.Find(doc_tipo))
                                     Dim tdescr As String = If(rowTipoDoc Is Nothing, BaseApp.GetString("documento"), rowTipoDoc("DS").ToString.ToLowerInvariant)
 
                                     ' Both bounds are inclusive, matching the SQL. One row can add
