@@ -245,6 +245,77 @@ Namespace Jallavik.Tests
             End Using
         End Sub
 
+        ''' <summary>
+        ''' Text templates as 005's frmToolModelli saves them through the "UtenteConfigurazione" data object, on the SQL Server
+        ''' stand-in: a user's template, loaded with GetModelli, edited and saved again with SetModelli keyed by that user, stays
+        ''' the user's; and a save that fails (the server gone) hands its error on in the caller's command.
+        ''' </summary>
+        <Fact>
+        Public Sub SetModelli_KeepsAUsersTemplateTheirsAndReportsAFailedSave()
+            Dim app As BaseApp = BaseApp.Current(GetType(FrameworkTestApp))
+            If app.GlobalLogger Is Nothing Then app.Start(New String() {})
+            Dim root As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+            While Not IO.File.Exists(IO.Path.Combine(root.FullName, "stubs", "SqlServer", "bin", "Debug", "SqlServerStandIn.exe"))
+                root = root.Parent
+            End While
+            Dim folder As String = NewTempFolder("t018m")
+            Dim port As Integer = FreePort()
+            Dim args As String = String.Format("""{0}"" --port {1} --db ""{2}"" --schema ""{3}""",
+                                               IO.Path.Combine(root.FullName, "stubs", "SqlServer", "bin", "Debug", "SqlServerStandIn.exe"), port,
+                                               IO.Path.Combine(folder, "cem.sqlite"), IO.Path.Combine(root.FullName, "005_JallavikMacchineCore", "src", "Resources", "cemfu.sql"))
+            Dim cs As String = String.Format("Data Source=127.0.0.1,{0};Initial Catalog=cemfu;User ID=cem;Password=cem", port)
+            Dim settings = CType(Type.GetType("Jallavik.Macchine.Datasets.My.MySettings, JallavikMacchineDatasets", True).GetProperty("Default").GetValue(Nothing), Configuration.ApplicationSettingsBase)
+            Dim previous As Object = settings("DatabaseConnectionString")
+            Dim doUser = New DataObjectFactory("cemfu.sqlclient", IO.Path.GetDirectoryName(GetType(Global.Jallavik.Macchine.DataObjects.doDocFTDCDato).Assembly.Location)).Create(Of DataSet)("UtenteConfigurazione")
+            Dim gUser = Guid.NewGuid(), gModel = Guid.NewGuid()
+            ' The window's TextModels DataSet, and one run of a command on it as the window runs it.
+            Dim models = Function() As DataSet
+                             Dim dsM As New DataSet("TextModels")
+                             Dim tbl = dsM.Tables.Add("TextModels")
+                             tbl.Columns.Add("GUID", GetType(Guid))
+                             tbl.Columns.Add("ID", GetType(Integer))
+                             For Each c In {"Tipo", "CI", "DS", "DSTXT"}
+                                 tbl.Columns.Add(c, GetType(String))
+                             Next
+                             tbl.PrimaryKey = {tbl.Columns("GUID")}
+                             Return dsM
+                         End Function
+            Dim run = Function(name As String, dsCEM As cemfuDataSet, dsM As DataSet) As DataObjectCommand
+                          Dim ocmd As New DataObjectCommand(name, gUser, "UtenteConfigurazione")
+                          ocmd.ReturnValue = dsM
+                          doUser.Execute(dsCEM, ocmd)
+                          Return ocmd
+                      End Function
+            Using server As Process = Process.Start(New ProcessStartInfo("mono", args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .CreateNoWindow = True})
+                Try
+                    Do : Loop Until server.StandardOutput.ReadLine().Contains("listening")
+                    settings("DatabaseConnectionString") = cs
+                    ' The user writes a new template, then opens the window again and edits it.
+                    Dim dsNew = models()
+                    dsNew.Tables("TextModels").Rows.Add(gModel, 1, "TXT", "Saluti", "Cordiali saluti", "Cordiali saluti")
+                    Assert.Null(run("SetModelli", New cemfuDataSet(), dsNew).LastException)
+                    Dim dsCEM As New cemfuDataSet(), dsEdit = models()
+                    run("GetModelli", dsCEM, dsEdit)
+                    dsEdit.Tables("TextModels").Rows.Find(gModel)("DS") = "Distinti saluti"
+                    Assert.Null(run("SetModelli", dsCEM, dsEdit).LastException)
+                    Using cn As New SqlClient.SqlConnection(cs), cmd As New SqlClient.SqlCommand("SELECT GUIDP_Utente FROM UtenteConfigurazione WHERE GUID = @g", cn)
+                        cmd.Parameters.AddWithValue("@g", gModel)
+                        cn.Open()
+                        Assert.Equal(CObj(gUser), cmd.ExecuteScalar())
+                    End Using
+
+                    ' The server goes away before the next save.
+                    server.Kill()
+                    server.WaitForExit()
+                    dsEdit.Tables("TextModels").Rows.Find(gModel)("DS") = "Saluti"
+                    Assert.NotNull(run("SetModelli", dsCEM, dsEdit).LastException)
+                Finally
+                    settings("DatabaseConnectionString") = previous
+                    If Not server.HasExited Then server.Kill()
+                End Try
+            End Using
+        End Sub
+
         Private Shared Function FreePort() As Integer
             Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
             l.Start()
