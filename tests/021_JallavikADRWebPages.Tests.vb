@@ -38,18 +38,24 @@ Namespace Jallavik.Tests
 
             ''' <summary>
             ''' What the browser form does on its (STA) window thread: the page server with the pages,
-            ''' the HTML from its Navigating event. Returns the HTML and the edition's caption.
+            ''' the HTML from its Navigating event. Returns the HTML and the edition's caption. putData, if any,
+            ''' puts the page's data into the started application first.
             ''' </summary>
-            Public Function Navigate(sPage As String) As String()
+            Public Function Navigate(sPage As String, Optional putData As Action(Of BaseApp) = Nothing) As String()
                 Dim app As BaseApp = BaseApp.Current(GetType(Jallavik.ADR.App.ADRApp))
                 app.Start(New String() {})
                 FillLocaleTables(app.LocaleDataSet)
+                If putData IsNot Nothing Then putData(app)
                 Dim sHtml As String = Nothing
                 Dim exError As Exception = Nothing
                 Dim t As New Threading.Thread(
                     Sub()
                         Try
                             Dim server As New clNavajoFakeWebServer()
+                            ' The ADR program ships without the machinery program's pages, some of which take the same address.
+                            For Each att In server.PageTypes.Where(Function(p) p.Value.Assembly.GetName().Name = "JallavikMacchineWebPages").Select(Function(p) p.Key).ToList()
+                                server.PageTypes.Remove(att)
+                            Next
                             server.AddPageTypes(GetType(Jallavik.ADR.Web.Pages.Home.Misc.pageMiscSites).Assembly)
                             AddHandler server.Navigating, Sub(sender As Object, e As NavigatingCancelEventArgs) sHtml = e.Value
                             server.Navigate(New System.Uri("http://" & server.Domain & sPage))
@@ -65,13 +71,13 @@ Namespace Jallavik.Tests
             End Function
         End Class
 
-        Private Shared Function Navigate(sPage As String, ByRef sCaption As String) As String
+        Private Shared Function Navigate(sPage As String, ByRef sCaption As String, Optional putData As Action(Of BaseApp) = Nothing) As String
             Dim sDll As String = GetType(AdrPageRenderer).Assembly.Location
             Dim setup As New AppDomainSetup With {.ApplicationBase = IO.Path.GetDirectoryName(sDll), .ConfigurationFile = sDll & ".config"}
             Dim domain As AppDomain = AppDomain.CreateDomain("adr-pages", Nothing, setup)
             Try
                 Dim r = CType(domain.CreateInstanceAndUnwrap(GetType(AdrPageRenderer).Assembly.FullName, GetType(AdrPageRenderer).FullName), AdrPageRenderer)
-                Dim sRet As String() = r.Navigate(sPage)
+                Dim sRet As String() = r.Navigate(sPage, putData)
                 sCaption = sRet(1)
                 Return sRet(0)
             Finally
@@ -112,6 +118,49 @@ Namespace Jallavik.Tests
             Dim sEvent As String = New Jallavik.ADR.Web.Pages.AdminLTE.Core.clCalendarEvent("Consegna DDT 12\2026" & vbCrLf & "Lotto B", New Date(2026, 3, 5)).ToString()
 
             Assert.Contains("title: 'Consegna DDT 12\\2026\r\nLotto B'", sEvent)
+        End Sub
+
+        ''' <summary>
+        ''' The dashboard counts the documents of the ADR database by type and state; with no TipoDoc table in the
+        ''' locale data set the types are shown by their code, with their counts.
+        ''' </summary>
+        <Fact>
+        Public Sub Dashboard_WithoutTipoDocTable_ShowsTheDocumentCounts()
+            Dim sHtml As String = Navigate("/home/dashboard.html", Nothing,
+                Sub(app)
+                    If app.LocaleDataSet.Tables.Contains("TipoDoc") Then app.LocaleDataSet.Tables.Remove("TipoDoc")
+                    Dim sFile As String = IO.Path.Combine(NewTempFolder("adr-dashboard"), "adrman.sqlite")
+                    Using cn As New System.Data.SQLite.SQLiteConnection("Data Source=" & sFile), cmd = cn.CreateCommand()
+                        cn.Open()
+                        cmd.CommandText = "CREATE TABLE Doc (Tipo TEXT, Stato TEXT); INSERT INTO Doc VALUES (@t, @s), (@t, @s), (@t, @s)"
+                        cmd.Parameters.AddWithValue("@t", "ESE")
+                        cmd.Parameters.AddWithValue("@s", "CRE")
+                        cmd.ExecuteNonQuery()
+                    End Using
+                    app.ConnectionKey = "adr-dashboard"
+                    app.ConnectionMan("adr-dashboard").DatabaseType = Jallavik.Framework.Data.enDBMSTypes.SQLite
+                    app.ConnectionMan("adr-dashboard").MyConnection.ConnectionString = "Data Source=" & sFile
+                End Sub)
+
+            ' The tile of the documents in preparation: the type's code and its three documents.
+            Assert.Contains("Documenti in preparazione", sHtml)
+            Assert.Matches("info-box-text"">\s*ESE\s*</span>\s*<span class=""info-box-number"">\s*3\s*<", sHtml)
+        End Sub
+
+        ''' <summary>
+        ''' A news index that is a number beyond the integer range names no item: the page shows the feed's header
+        ''' and no item.
+        ''' </summary>
+        <Fact>
+        Public Sub News_IndexBeyondTheIntegerRange_ShowsTheFeedAndNoItem()
+            Dim sHtml As String = Navigate("/home/tools/news.html?index=99999999999", Nothing,
+                Sub(app)
+                    app.GlobalObject("RSSNewsDownloader.Title") = "Circolari ADR"
+                    app.GlobalObject("RSSNewsDownloader.Items") = New ArrayList From {New Jallavik.Framework.Net.RSS.clRSSItem()}
+                End Sub)
+
+            Assert.Contains("Circolari ADR", sHtml)
+            Assert.DoesNotContain("card-outline", sHtml)
         End Sub
 
         Private Shared Function CountOf(sText As String, sPart As String) As Integer
