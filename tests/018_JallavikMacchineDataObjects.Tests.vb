@@ -153,21 +153,11 @@ Namespace Jallavik.Tests
         Public Sub FillIndex_IndexesTheListedCompaniesFromTheDatabase()
             Dim app As BaseApp = BaseApp.Current(GetType(FrameworkTestApp))
             If app.GlobalLogger Is Nothing Then app.Start(New String() {})
-            Dim root As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-            While Not IO.File.Exists(IO.Path.Combine(root.FullName, "stubs", "SqlServer", "bin", "Debug", "SqlServerStandIn.exe"))
-                root = root.Parent
-            End While
-            Dim folder As String = NewTempFolder("t018")
-            Dim port As Integer = FreePort()
-            Dim args As String = String.Format("""{0}"" --port {1} --db ""{2}"" --schema ""{3}""",
-                                               IO.Path.Combine(root.FullName, "stubs", "SqlServer", "bin", "Debug", "SqlServerStandIn.exe"), port,
-                                               IO.Path.Combine(folder, "cem.sqlite"), IO.Path.Combine(root.FullName, "005_JallavikMacchineCore", "src", "Resources", "cemfu.sql"))
-            Dim cs As String = String.Format("Data Source=127.0.0.1,{0};Initial Catalog=cemfu;User ID=cem;Password=cem", port)
+            Dim cs As String = Nothing
             Dim cm As Global.Jallavik.Framework.Data.Sql.clConnectionManager = app.ConnectionMan(app.ConnectionKey)
             Dim previousType = cm.DatabaseType, previous As String = If(cm.MyConnection Is Nothing, Nothing, cm.MyConnection.ConnectionString)
-            Using server As Process = Process.Start(New ProcessStartInfo("mono", args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .CreateNoWindow = True})
+            Using server As Process = StartStandIn("t018", cs)
                 Try
-                    Do : Loop Until server.StandardOutput.ReadLine().Contains("listening")
                     Dim g1 = Guid.NewGuid(), g2 = Guid.NewGuid(), gOther = Guid.NewGuid()
                     Using cn As New SqlClient.SqlConnection(cs)
                         cn.Open()
@@ -207,22 +197,12 @@ Namespace Jallavik.Tests
         Public Sub Update_ReportsAConflictOnADeclarationAnotherUserDeleted()
             Dim app As BaseApp = BaseApp.Current(GetType(FrameworkTestApp))
             If app.GlobalLogger Is Nothing Then app.Start(New String() {})
-            Dim root As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-            While Not IO.File.Exists(IO.Path.Combine(root.FullName, "stubs", "SqlServer", "bin", "Debug", "SqlServerStandIn.exe"))
-                root = root.Parent
-            End While
-            Dim folder As String = NewTempFolder("t018c")
-            Dim port As Integer = FreePort()
-            Dim args As String = String.Format("""{0}"" --port {1} --db ""{2}"" --schema ""{3}""",
-                                               IO.Path.Combine(root.FullName, "stubs", "SqlServer", "bin", "Debug", "SqlServerStandIn.exe"), port,
-                                               IO.Path.Combine(folder, "cem.sqlite"), IO.Path.Combine(root.FullName, "005_JallavikMacchineCore", "src", "Resources", "cemfu.sql"))
-            Dim cs As String = String.Format("Data Source=127.0.0.1,{0};Initial Catalog=cemfu;User ID=cem;Password=cem", port)
+            Dim cs As String = Nothing
             ' The adapters of 019 read their connection string from the program's settings.
             Dim settings = CType(Type.GetType("Jallavik.Macchine.Datasets.My.MySettings, JallavikMacchineDatasets", True).GetProperty("Default").GetValue(Nothing), Configuration.ApplicationSettingsBase)
             Dim previous As Object = settings("DatabaseConnectionString")
-            Using server As Process = Process.Start(New ProcessStartInfo("mono", args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .CreateNoWindow = True})
+            Using server As Process = StartStandIn("t018c", cs)
                 Try
-                    Do : Loop Until server.StandardOutput.ReadLine().Contains("listening")
                     settings("DatabaseConnectionString") = cs
                     ' The declaration as this user loaded it; the database no longer holds it.
                     Dim ds As New cemfuDataSet()
@@ -254,16 +234,7 @@ Namespace Jallavik.Tests
         Public Sub SetModelli_KeepsAUsersTemplateTheirsAndReportsAFailedSave()
             Dim app As BaseApp = BaseApp.Current(GetType(FrameworkTestApp))
             If app.GlobalLogger Is Nothing Then app.Start(New String() {})
-            Dim root As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-            While Not IO.File.Exists(IO.Path.Combine(root.FullName, "stubs", "SqlServer", "bin", "Debug", "SqlServerStandIn.exe"))
-                root = root.Parent
-            End While
-            Dim folder As String = NewTempFolder("t018m")
-            Dim port As Integer = FreePort()
-            Dim args As String = String.Format("""{0}"" --port {1} --db ""{2}"" --schema ""{3}""",
-                                               IO.Path.Combine(root.FullName, "stubs", "SqlServer", "bin", "Debug", "SqlServerStandIn.exe"), port,
-                                               IO.Path.Combine(folder, "cem.sqlite"), IO.Path.Combine(root.FullName, "005_JallavikMacchineCore", "src", "Resources", "cemfu.sql"))
-            Dim cs As String = String.Format("Data Source=127.0.0.1,{0};Initial Catalog=cemfu;User ID=cem;Password=cem", port)
+            Dim cs As String = Nothing
             Dim settings = CType(Type.GetType("Jallavik.Macchine.Datasets.My.MySettings, JallavikMacchineDatasets", True).GetProperty("Default").GetValue(Nothing), Configuration.ApplicationSettingsBase)
             Dim previous As Object = settings("DatabaseConnectionString")
             Dim doUser = New DataObjectFactory("cemfu.sqlclient", IO.Path.GetDirectoryName(GetType(Global.Jallavik.Macchine.DataObjects.doDocFTDCDato).Assembly.Location)).Create(Of DataSet)("UtenteConfigurazione")
@@ -286,9 +257,8 @@ Namespace Jallavik.Tests
                           doUser.Execute(dsCEM, ocmd)
                           Return ocmd
                       End Function
-            Using server As Process = Process.Start(New ProcessStartInfo("mono", args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .CreateNoWindow = True})
+            Using server As Process = StartStandIn("t018m", cs)
                 Try
-                    Do : Loop Until server.StandardOutput.ReadLine().Contains("listening")
                     settings("DatabaseConnectionString") = cs
                     ' The user writes a new template, then opens the window again and edits it.
                     Dim dsNew = models()
@@ -315,6 +285,25 @@ Namespace Jallavik.Tests
                 End Try
             End Using
         End Sub
+
+        ''' <summary>
+        ''' Starts the SQL Server stand-in (built with the solution, above the tests' folder) on a new database in a new
+        ''' folder named after sFolder, with the shipped schema, and waits until it listens; cs is its connection string.
+        ''' </summary>
+        Private Shared Function StartStandIn(sFolder As String, ByRef cs As String) As Process
+            Dim root As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+            While Not IO.File.Exists(IO.Path.Combine(root.FullName, "stubs", "SqlServer", "bin", "Debug", "SqlServerStandIn.exe"))
+                root = root.Parent
+            End While
+            Dim port As Integer = FreePort()
+            Dim args As String = String.Format("""{0}"" --port {1} --db ""{2}"" --schema ""{3}""",
+                                               IO.Path.Combine(root.FullName, "stubs", "SqlServer", "bin", "Debug", "SqlServerStandIn.exe"), port,
+                                               IO.Path.Combine(NewTempFolder(sFolder), "cem.sqlite"), IO.Path.Combine(root.FullName, "005_JallavikMacchineCore", "src", "Resources", "cemfu.sql"))
+            cs = String.Format("Data Source=127.0.0.1,{0};Initial Catalog=cemfu;User ID=cem;Password=cem", port)
+            Dim server As Process = Process.Start(New ProcessStartInfo("mono", args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .CreateNoWindow = True})
+            Do : Loop Until server.StandardOutput.ReadLine().Contains("listening")
+            Return server
+        End Function
 
         Private Shared Function FreePort() As Integer
             Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)

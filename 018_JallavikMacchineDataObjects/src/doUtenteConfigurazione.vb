@@ -630,17 +630,27 @@ Public Class doUtenteConfigurazione
 
                 Next
 
-                Using cmdLegacy As New Library.DataObjectCommand("UpdateModelli", Nothing, New String() {"UtenteConfigurazione", "Statistiche"})
-                    Me.Update(dsCEM, cmdLegacy)
-                    If cmdLegacy.LastException IsNot Nothing Then
-                        command.LastException = cmdLegacy.LastException
-                        command.CommandState = cmdLegacy.CommandState
-                    End If
-                End Using
+                Me.priUpdate(dsCEM, "UpdateModelli", command)
 
             End If
 
         End If
+
+    End Sub
+
+    ''' <summary>
+    ''' Saves dsCEM's configuration rows under a command of its own, since Update writes its result
+    ''' into the command's ReturnValue, and hands a failure on in the caller's command.
+    ''' </summary>
+    Private Sub priUpdate(ByVal dsCEM As Datasets.cemfuDataSet, ByVal sName As String, ByVal command As Library.DataObjectCommand)
+
+        Using cmdUpdate As New Library.DataObjectCommand(sName, Nothing, New String() {"UtenteConfigurazione", "Statistiche"})
+            Me.Update(dsCEM, cmdUpdate)
+            If cmdUpdate.LastException IsNot Nothing Then
+                command.LastException = cmdUpdate.LastException
+                command.CommandState = cmdUpdate.CommandState
+            End If
+        End Using
 
     End Sub
 
@@ -753,7 +763,6 @@ Public Class doUtenteConfigurazione
                 Next
 
                 'inoltre dichiaro i record di UtenteConfigurazione pronti per l'aggiornamento utilizzando le proprietà della tabella Profiles
-                Dim sOldFilter As String = dsProfiles.Tables("Profiles").DefaultView.RowFilter
                 For Each kvpUtenteConfigurazioneRiga As KeyValuePair(Of String, Datasets.cemfuDataSet.UtenteConfigurazioneRow) In dcUtenteConfigurazione
                     Try
                         ' A key that does not parse as a GUID throws here. Only that owner is
@@ -763,8 +772,8 @@ Public Class doUtenteConfigurazione
                         Dim sEncodedXML As String = String.Empty
                         Dim sFilterProfiles As String = String.Format(" GUIDP_Utente = '{0}' ", kvpUtenteConfigurazioneRiga.Key)
 
-                        dsProfiles.Tables("Profiles").DefaultView.RowFilter = sFilterProfiles
-                        Dim dtFiltered As DataTable = dsProfiles.Tables("Profiles").DefaultView.ToTable
+                        ' A view of its own, so the caller's default view keeps its filter.
+                        Dim dtFiltered As DataTable = New DataView(dsProfiles.Tables("Profiles"), sFilterProfiles, String.Empty, DataViewRowState.CurrentRows).ToTable
 
                         If dtFiltered.Rows.Count > 0 Then
                             ' The owner GUID goes to the cipher together with the passphrase.
@@ -809,17 +818,9 @@ Public Class doUtenteConfigurazione
                     End Try
                 Next
 
-                dsProfiles.Tables("Profiles").DefaultView.RowFilter = sOldFilter
-
                 ' A single Update writes the added, modified and deleted rows together. A
                 ' failure is not thrown: it is handed on in the caller's command.
-                Using cmdLegacy As New Library.DataObjectCommand("UpdateProfili", Nothing, New String() {"UtenteConfigurazione", "Statistiche"})
-                    Me.Update(dsCEM, cmdLegacy)
-                    If cmdLegacy.LastException IsNot Nothing Then
-                        command.LastException = cmdLegacy.LastException
-                        command.CommandState = cmdLegacy.CommandState
-                    End If
-                End Using
+                Me.priUpdate(dsCEM, "UpdateProfili", command)
 
             End If
 
@@ -891,13 +892,7 @@ Public Class doUtenteConfigurazione
 
                 End Using
 
-                Using saveCommand As New Library.DataObjectCommand("UpdateGlobalLoggerSettings", Nothing, New String() {"UtenteConfigurazione", "Statistiche"})
-                    Me.Update(dsCEM, saveCommand)
-                    If saveCommand.LastException IsNot Nothing Then
-                        command.LastException = saveCommand.LastException
-                        command.CommandState = saveCommand.CommandState
-                    End If
-                End Using
+                Me.priUpdate(dsCEM, "UpdateGlobalLoggerSettings", command)
 
                 bOK = True
 
