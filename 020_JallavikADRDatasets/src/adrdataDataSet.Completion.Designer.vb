@@ -2060,7 +2060,7 @@ Partial Public Class adrdataDataSet
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
-        Public ReadOnly Property QTALigalvoLiaolumn() As Global.System.Data.DataColumn
+        Public ReadOnly Property QTALimitateColumn() As Global.System.Data.DataColumn
             Get
                 Return Me.columnQTALimitate
             End Get
@@ -5656,13 +5656,13 @@ Partial Public Class adrdataDataSet
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Public Function IsQTALimitateNull() As Boolean
-            Return Me.IsNull(Me.tableONU.QTALigalvoLiaolumn)
+            Return Me.IsNull(Me.tableONU.QTALimitateColumn)
         End Function
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Public Sub SetQTALimitateNull()
-            Me(Me.tableONU.QTALigalvoLiaolumn) = Global.System.Convert.DBNull
+            Me(Me.tableONU.QTALimitateColumn) = Global.System.Convert.DBNull
         End Sub
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -5999,13 +5999,13 @@ Partial Public Class adrdataDataSet
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Public Function IsQTALimitateNull() As Boolean
-            Return Me.IsNull(Me.tableONUfts.QTALigalvoLiaolumn)
+            Return Me.IsNull(Me.tableONUfts.QTALimitateColumn)
         End Function
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Public Sub SetQTALimitateNull()
-            Me(Me.tableONUfts.QTALigalvoLiaolumn) = Global.System.Convert.DBNull
+            Me(Me.tableONUfts.QTALimitateColumn) = Global.System.Convert.DBNull
         End Sub
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _

@@ -164,13 +164,13 @@ Partial Public Class adrdataDataSet
         Public Property QTALimitate() As Object
             Get
                 Try 
-                    Return CType(Me(Me.tableONUfts.QTALigalvoLiaolumn),Object)
+                    Return CType(Me(Me.tableONUfts.QTALimitateColumn),Object)
                 Catch e As Global.System.InvalidCastException
                     Throw New Global.System.Data.StrongTypingException("Il valore della colonna 'QTALimitate' nella tabella 'ONUfts' è DBNull.", e)
                 End Try
             End Get
             Set
-                Me(Me.tableONUfts.QTALigalvoLiaolumn) = value
+                Me(Me.tableONUfts.QTALimitateColumn) = value
             End Set
         End Property
         

@@ -428,13 +428,13 @@ Partial Public Class adrdataDataSet
         Public Property QTALimitate() As String
             Get
                 Try 
-                    Return CType(Me(Me.tableONU.QTALigalvoLiaolumn),String)
+                    Return CType(Me(Me.tableONU.QTALimitateColumn),String)
                 Catch e As Global.System.InvalidCastException
                     Throw New Global.System.Data.StrongTypingException("Il valore della colonna 'QTALimitate' nella tabella 'ONU' è DBNull.", e)
                 End Try
             End Get
             Set
-                Me(Me.tableONU.QTALigalvoLiaolumn) = value
+                Me(Me.tableONU.QTALimitateColumn) = value
             End Set
         End Property
         

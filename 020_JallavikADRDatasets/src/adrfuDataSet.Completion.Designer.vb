@@ -1677,7 +1677,7 @@ Partial Public Class adrfuDataSet
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
-        Public ReadOnly Property QTALigalvoLiaolumn() As Global.System.Data.DataColumn
+        Public ReadOnly Property QTALimitateColumn() As Global.System.Data.DataColumn
             Get
                 Return Me.columnQTALimitate
             End Get
@@ -3454,13 +3454,13 @@ Partial Public Class adrfuDataSet
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Public Function IsQTALimitateNull() As Boolean
-            Return Me.IsNull(Me.tabledocScheda.QTALigalvoLiaolumn)
+            Return Me.IsNull(Me.tabledocScheda.QTALimitateColumn)
         End Function
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Public Sub SetQTALimitateNull()
-            Me(Me.tabledocScheda.QTALigalvoLiaolumn) = Global.System.Convert.DBNull
+            Me(Me.tabledocScheda.QTALimitateColumn) = Global.System.Convert.DBNull
         End Sub
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _

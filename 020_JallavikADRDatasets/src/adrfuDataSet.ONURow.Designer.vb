@@ -506,13 +506,13 @@ Partial Public Class adrfuDataSet
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Public Function IsQTALimitateNull() As Boolean
-            Return Me.IsNull(Me.tableONU.QTALigalvoLiaolumn)
+            Return Me.IsNull(Me.tableONU.QTALimitateColumn)
         End Function
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Public Sub SetQTALimitateNull()
-            Me(Me.tableONU.QTALigalvoLiaolumn) = Global.System.Convert.DBNull
+            Me(Me.tableONU.QTALimitateColumn) = Global.System.Convert.DBNull
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _

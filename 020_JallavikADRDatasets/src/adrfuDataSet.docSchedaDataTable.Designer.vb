@@ -201,7 +201,7 @@ Partial Public Class adrfuDataSet
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
-        Public ReadOnly Property QTALigalvoLiaolumn() As Global.System.Data.DataColumn
+        Public ReadOnly Property QTALimitateColumn() As Global.System.Data.DataColumn
             Get
                 Return Me.columnQTALimitate
             End Get

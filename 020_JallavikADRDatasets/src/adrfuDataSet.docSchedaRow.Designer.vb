@@ -481,13 +481,13 @@ Partial Public Class adrfuDataSet
         Public Property QTALimitate() As String
             Get
                 Try 
-                    Return CType(Me(Me.tabledocScheda.QTALigalvoLiaolumn),String)
+                    Return CType(Me(Me.tabledocScheda.QTALimitateColumn),String)
                 Catch e As Global.System.InvalidCastException
                     Throw New Global.System.Data.StrongTypingException("Il valore della colonna 'QTALimitate' nella tabella 'docScheda' è DBNull.", e)
                 End Try
             End Get
             Set
-                Me(Me.tabledocScheda.QTALigalvoLiaolumn) = value
+                Me(Me.tabledocScheda.QTALimitateColumn) = value
             End Set
         End Property
         

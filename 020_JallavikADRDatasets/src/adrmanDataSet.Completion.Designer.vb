@@ -7192,7 +7192,7 @@ Partial Public Class adrmanDataSet
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
-        Public ReadOnly Property QTALigalvoLiaolumn() As Global.System.Data.DataColumn
+        Public ReadOnly Property QTALimitateColumn() As Global.System.Data.DataColumn
             Get
                 Return Me.columnQTALimitate
             End Get
@@ -17514,13 +17514,13 @@ Partial Public Class adrmanDataSet
         Public Property QTALimitate() As String
             Get
                 Try 
-                    Return CType(Me(Me.tableDocScheda.QTALigalvoLiaolumn),String)
+                    Return CType(Me(Me.tableDocScheda.QTALimitateColumn),String)
                 Catch e As Global.System.InvalidCastException
                     Throw New Global.System.Data.StrongTypingException("Il valore della colonna 'QTALimitate' nella tabella 'DocScheda' è DBNull.", e)
                 End Try
             End Get
             Set
-                Me(Me.tableDocScheda.QTALigalvoLiaolumn) = value
+                Me(Me.tableDocScheda.QTALimitateColumn) = value
             End Set
         End Property
 
@@ -17979,13 +17979,13 @@ Partial Public Class adrmanDataSet
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Public Function IsQTALimitateNull() As Boolean
-            Return Me.IsNull(Me.tableDocScheda.QTALigalvoLiaolumn)
+            Return Me.IsNull(Me.tableDocScheda.QTALimitateColumn)
         End Function
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Public Sub SetQTALimitateNull()
-            Me(Me.tableDocScheda.QTALigalvoLiaolumn) = Global.System.Convert.DBNull
+            Me(Me.tableDocScheda.QTALimitateColumn) = Global.System.Convert.DBNull
         End Sub
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
