@@ -39,7 +39,7 @@ Namespace Jallavik.Framework.AutoUpdater.Core
         ''' <summary>Version as text, such as "7.1.0".</summary>
         Public Overridable ReadOnly Property VersionDS As String
             Get
-                Return String.Format("{0}.{1}.{2}", Version(1), Version(2), Version(3))
+                Return String.Format("{0}.{1}.{2}", Version(VersionNumbers.Maggiore), Version(VersionNumbers.Minore), Version(VersionNumbers.Revisione))
             End Get
         End Property
 
@@ -55,7 +55,7 @@ Namespace Jallavik.Framework.AutoUpdater.Core
             Get
                 Dim asm As Assembly = If(Assembly.GetEntryAssembly(), Me.GetType().Assembly)
                 Dim v As Version = asm.GetName().Version
-                Dim needed As New Version(MinVersion(1), MinVersion(2), MinVersion(3))
+                Dim needed As New Version(MinVersion(VersionNumbers.Maggiore), MinVersion(VersionNumbers.Minore), MinVersion(VersionNumbers.Revisione))
                 Return New Version(v.Major, v.Minor, Math.Max(0, v.Build)) >= needed
             End Get
         End Property
@@ -185,7 +185,7 @@ Namespace Jallavik.Framework.AutoUpdater.Core
         Public Overridable Function RevisionApply() As Boolean
             Return RunCommand(" INSERT INTO fraVersione (ID, Primario, Secondario, Revisione, Prodotto, CI, DS, dtCreazione) " &
                               " VALUES (@ID, @Primario, @Secondario, @Revisione, @Prodotto, @CI, @DS, @dtCreazione) ",
-                              "@ID", ID, "@Primario", CShort(Version(1)), "@Secondario", CShort(Version(2)), "@Revisione", CShort(Version(3)),
+                              "@ID", ID, "@Primario", CShort(Version(VersionNumbers.Maggiore)), "@Secondario", CShort(Version(VersionNumbers.Minore)), "@Revisione", CShort(Version(VersionNumbers.Revisione)),
                               "@Prodotto", Prodotto, "@CI", CI, "@DS", DS, "@dtCreazione", DateTime.Now) = 1
         End Function
 
