@@ -260,7 +260,7 @@ Namespace Jallavik.Framework.UI.PropertyGridEx
         End Property
 
         Private Function priDocArea() As Control
-            Return If(DocCommentDescription.Parent, CType(DocCommentDescription, Control))
+            Return If(DocCommentDescription.Parent, DocCommentDescription)
         End Function
 
         ''' <summary>A picture shown behind the help area.</summary>
