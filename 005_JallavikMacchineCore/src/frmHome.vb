@@ -88,7 +88,7 @@ Public Class frmHome : Inherits DockContent
 
             ' Without a "GUIDSEL" parameter, the tree is left unchanged.
             If e.Parameters.TryGetValue("GUIDSEL", gdGS) Then
-                DirectCast(WinManager.WinManager.Current, WinManager.WinManager).EnsureVisibleInTree(e.Object, gdGS, True, True)
+                WinManager.WinManager.Current.EnsureVisibleInTree(e.Object, gdGS, True, True)
             End If
         End If
 
