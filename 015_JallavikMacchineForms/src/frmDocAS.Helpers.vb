@@ -270,17 +270,17 @@ Partial Public Class frmDocAS
     ''' </summary>
     Private Shared Function priTitoloCampo(iCampo As Integer) As String
         Select Case iCampo
-            Case 1 : Return "Condizioni operative"
-            Case 3 : Return "Pericoli"
-            Case 5 : Return "Localizzazione del pericolo"
-            Case 7 : Return "Stima del rischio iniziale"
-            Case 9 : Return "Provvedimenti"
-            Case 11 : Return "Indicazioni per il manuale"
-            Case 13 : Return "Segnaletica"
-            Case 15 : Return "Stima del rischio finale"
-            Case 17 : Return "Rischio residuo"
-            Case 19 : Return "Note"
-            Case 21 : Return "Requisiti"
+            Case enASFieldTypes.CondizioneOperativa : Return "Condizioni operative"
+            Case enASFieldTypes.Pericoli : Return "Pericoli"
+            Case enASFieldTypes.LocalizzazionePericolo : Return "Localizzazione del pericolo"
+            Case enASFieldTypes.StimaRischioIniziale : Return "Stima del rischio iniziale"
+            Case enASFieldTypes.Provvedimenti : Return "Provvedimenti"
+            Case enASFieldTypes.IndicazioniManuale : Return "Indicazioni per il manuale"
+            Case enASFieldTypes.Segnaletica : Return "Segnaletica"
+            Case enASFieldTypes.StimaRischioFinale : Return "Stima del rischio finale"
+            Case enASFieldTypes.RischioResiduo : Return "Rischio residuo"
+            Case enASFieldTypes.Note : Return "Note"
+            Case enASFieldTypes.Requisiti : Return "Requisiti"
             Case Else : Return String.Empty
         End Select
     End Function
@@ -297,7 +297,7 @@ Partial Public Class frmDocAS
             If iValue > 0 AndAlso iValue Mod 2 = 1 AndAlso Not lisCampi.Contains(iValue) AndAlso Not String.IsNullOrEmpty(priTitoloCampo(iValue)) Then lisCampi.Add(iValue)
         Next
         lisCampi.Sort()
-        Dim lisInCella As Integer() = {5, 9, 11, 17, 19}
+        Dim lisInCella As Integer() = {enASFieldTypes.LocalizzazionePericolo, enASFieldTypes.Provvedimenti, enASFieldTypes.IndicazioniManuale, enASFieldTypes.RischioResiduo, enASFieldTypes.Note}
 
         grdVR.SuspendLayout()
         Try
