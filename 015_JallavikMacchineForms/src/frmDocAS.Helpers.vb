@@ -80,7 +80,7 @@ Partial Public Class frmDocAS
         End If
         If bCon.HasValue Then
             ' Only an applicable card has a conformity.
-            If rowScheda.IsApplicabileNull OrElse rowScheda.Applicabile <> 1 Then Return boChanged
+            If rowScheda.IsApplicabileNull OrElse rowScheda.Applicabile <> enApplicabile.SI Then Return boChanged
             If rowScheda.IsConformeNull OrElse rowScheda.Conforme <> bCon.Value Then
                 rowScheda.Conforme = bCon.Value
                 boChanged = True
@@ -104,7 +104,7 @@ Partial Public Class frmDocAS
         rowNew.GUID = Guid.NewGuid
         rowNew.GUIDP_DOC = Me.Parameters.ObjectGUID
         rowNew.GUID_Requisito = rowReq.GUID
-        rowNew.Applicabile = 0
+        rowNew.Applicabile = enApplicabile.NonEsaminato
         rowNew.Conforme = 0
         ds.docFTASScheda.AdddocFTASSchedaRow(rowNew)
         Return rowNew
@@ -118,7 +118,7 @@ Partial Public Class frmDocAS
     ''' Adds an assessment to the selected applicable card, numbered after the ones it has.
     ''' </summary>
     Private Function priNuovaVR() As docFTASSchedaVRRow
-        If Me.SelectedCard Is Nothing OrElse Me.SelectedCard.IsApplicabileNull OrElse Me.SelectedCard.Applicabile <> 1 Then Return Nothing
+        If Me.SelectedCard Is Nothing OrElse Me.SelectedCard.IsApplicabileNull OrElse Me.SelectedCard.Applicabile <> enApplicabile.SI Then Return Nothing
         Dim ds As cemfuDataSet = DirectCast(Me.ConsumerDataSource, cemfuDataSet)
         Dim rowVR As docFTASSchedaVRRow = ds.docFTASSchedaVR.NewdocFTASSchedaVRRow
         rowVR.GUID = Guid.NewGuid
