@@ -18,7 +18,7 @@ Partial Public Class frmDocVRVR1
 
 #Region " Bars "
 
-    ' Above the hazard tree: add, tools and move commands of the structure.
+    ' Above the requirement tree: add, tools and move commands of the structure.
     Private barStruttura As barGenericTreeStructureEditToolStrip
 
     ' Above the detail: code, title and applicability of the selected requirement.
