@@ -8350,7 +8350,7 @@ Partial Public Class adrdataDataSet
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
-        Public Property CALVIVANColumn() As String
+        Public Property CALVIVAN() As String
             Get
                 Try 
                     Return CType(Me(Me.tableCALVIVAN.CALVIVANColumn),String)
