@@ -5401,17 +5401,6 @@ Partial Public Class adrdataDataSet
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
-        Public Property ONUColumn() As String
-            Get
-                Return CType(Me(Me.tableONU.ONUColumn),String)
-            End Get
-            Set
-                Me(Me.tableONU.ONUColumn) = value
-            End Set
-        End Property
-
-        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Public Property DisposizioniSpecialiColli() As String
             Get
                 Try 

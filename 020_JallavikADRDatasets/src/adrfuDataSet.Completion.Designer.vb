@@ -1864,21 +1864,6 @@ Partial Public Class adrfuDataSet
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
-        Public Property CALVIVANColumn() As String
-            Get
-                Try 
-                    Return CType(Me(Me.tableCALVIVAN.CALVIVANColumn),String)
-                Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException("Il valore della colonna 'CALVIVAN' nella tabella 'CALVIVAN' è DBNull.", e)
-                End Try
-            End Get
-            Set
-                Me(Me.tableCALVIVAN.CALVIVANColumn) = value
-            End Set
-        End Property
-
-        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Public Function IsCP_H3B_SNull() As Boolean
             Return Me.IsNull(Me.tableCALVIVAN.CP_H3B_SColumn)
         End Function
@@ -4163,21 +4148,6 @@ Partial Public Class adrfuDataSet
 
     Partial Public Class ONURow
         Inherits Global.System.Data.DataRow
-
-        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
-        Public Property ONUColumn() As String
-            Get
-                Try 
-                    Return CType(Me(Me.tableONU.ONUColumn),String)
-                Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException("Il valore della colonna 'ONU' nella tabella 'ONU' è DBNull.", e)
-                End Try
-            End Get
-            Set
-                Me(Me.tableONU.ONUColumn) = value
-            End Set
-        End Property
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
