@@ -775,7 +775,7 @@ Public Class frmProTrasporto
                 'Imposta l'icona nel pannello del titolo
                 panTitolo.PanelIconImageList = Jallavik.Framework.UI.Icons.absIconManager.Current.Library(Jallavik.Framework.UI.Icons.enIconSize.I32x32)
                 ' Same icon index, 98, as in the window description attribute.
-                panTitolo.PanelIconIndex = 98
+                panTitolo.PanelIconIndex = Trasporto.BASE_ICONINDEX
 
             End If
 

@@ -365,7 +365,7 @@ Public Class frmProConsulente
                 panIndirizzi.Controls.Add(uIndirizzi)
 
                 panTitolo.PanelIconImageList = Jallavik.Framework.UI.Icons.absIconManager.Current.Library(Jallavik.Framework.UI.Icons.enIconSize.Size32)
-                panTitolo.PanelIconIndex = 5
+                panTitolo.PanelIconIndex = Consulente.BASE_ICONINDEX
             End If
             MyBase.proInitControls()
         Catch ex As Exception

@@ -716,7 +716,7 @@ Partial Public Class frmProDipendente
                 panTitolo.PanelIconImageList = absIconManager.Current.Library(enIconSize.LargeIcon)
                 ' This is the same icon index as the one given in the form's window description
                 ' attribute.
-                panTitolo.PanelIconIndex = 58
+                panTitolo.PanelIconIndex = Dipendente.BASE_ICONINDEX
             End If
 
             MyBase.proInitControls()

@@ -342,7 +342,7 @@ Namespace Properties
 
             'ICONA per solo titolo form
             panTitolo.PanelIconImageList = absIconManager.Current.Library(enIconSize.Width32Xp24)
-            panTitolo.PanelIconIndex = 63
+            panTitolo.PanelIconIndex = DipendenteFormazione.BASE_ICONINDEX
 
         End Sub
 

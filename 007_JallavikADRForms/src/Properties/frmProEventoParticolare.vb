@@ -425,7 +425,7 @@ Namespace Properties
                 ' imposto l'icona del titolo del form
                 panTitolo.PanelIconImageList = Framework.UI.Icons.absIconManager.Current.Library(Jallavik.Framework.UI.Icons.enIconSize.Medium)
                 ' Matches iconIndex in the CALVIVANWindowDescription attribute.
-                panTitolo.PanelIconIndex = 88
+                panTitolo.PanelIconIndex = EventoParticolare.BASE_ICONINDEX
 
             End If
 

@@ -391,7 +391,7 @@ Namespace Properties
 
                 panTitolo.PanelIconImageList = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.i32)
                 ' Icon index 93 is the same index given in the window description attribute.
-                panTitolo.PanelIconIndex = 93
+                panTitolo.PanelIconIndex = MisuraSicurezza.BASE_ICONINDEX
             End If
         End Sub
 

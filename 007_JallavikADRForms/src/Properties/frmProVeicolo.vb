@@ -243,7 +243,7 @@ Public Class frmProVeicolo
 
             Me.panTitolo.PanelIconImageList = absIconManager.Current.Library(enIconSize.MicroBig)
             ' Same icon index as in the window description attribute.
-            Me.panTitolo.PanelIconIndex = 117
+            Me.panTitolo.PanelIconIndex = Veicolo.BASE_ICONINDEX
 
         End If
 
