@@ -23,8 +23,8 @@ End Interface
 ''' <summary>
 ''' IDs of ADR's messages that the windows raise through BaseApp.Current.EventMan.Generate, whose texts stand
 ''' in the program's message table (the EventType rows of the locale data set). The consultant's window uses
-''' them for its addresses: the numbers that its sibling windows (frmProDipendente, Trasporto) pass as literals
-''' for the same job, 11042 to confirm the removal of an address and 11040 when the address command fails.
+''' them for its addresses, and its sibling windows (frmProDipendente, Trasporto) the same numbers for the same
+''' job: 11042 to confirm the removal of an address and 11040 when the address command fails.
 ''' </summary>
 Public Enum enADRMessages As Integer
     Main_DataAccess_LogicError = 11040

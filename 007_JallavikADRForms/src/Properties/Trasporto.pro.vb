@@ -112,7 +112,7 @@ Public Class frmProTrasporto
 
                     If bOk Then Exit Select
 
-                    BaseApp.Current.EventMan.Generate(11040)
+                    BaseApp.Current.EventMan.Generate(enADRMessages.Main_DataAccess_LogicError)
 
                 Case "tbrAddressRen"
 
@@ -128,7 +128,7 @@ Public Class frmProTrasporto
 
                     If bOk Then Exit Select
 
-                    BaseApp.Current.EventMan.Generate(11040)
+                    BaseApp.Current.EventMan.Generate(enADRMessages.Main_DataAccess_LogicError)
 
                 Case Else
 

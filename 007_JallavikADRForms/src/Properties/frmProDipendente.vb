@@ -88,7 +88,7 @@ Partial Public Class frmProDipendente
                             End If
                         End If
                     End If
-                    If Not bFunzReturn Then BaseApp.Current.EventMan.Generate(11040)
+                    If Not bFunzReturn Then BaseApp.Current.EventMan.Generate(enADRMessages.Main_DataAccess_LogicError)
 
                 Case "tbrAddressRen"
                     bFunzReturn = False
@@ -99,7 +99,7 @@ Partial Public Class frmProDipendente
                             priViewIndirizzi()
                         End If
                     End If
-                    If Not bFunzReturn Then BaseApp.Current.EventMan.Generate(11040)
+                    If Not bFunzReturn Then BaseApp.Current.EventMan.Generate(enADRMessages.Main_DataAccess_LogicError)
 
                 Case Else
                     ' The command is not an address command handled here. The dispatcher resets
