@@ -54,18 +54,18 @@ Public Class doUtenteConfigurazione
 
                   Select Case helper.KeyType
 
-                     Case enKeyType.SingleRowKey
+                     Case enKeyType.Item
                         irow = da.FillByConfigurazioneGUID(dsCEM.UtenteConfigurazione, helper.SingleRecord)
 
-                     Case enKeyType.ParentKey
+                     Case enKeyType.Parent
                         irow = da.FillByUtenteGUID(dsCEM.UtenteConfigurazione, helper.SingleRecord)
 
-                     Case enKeyType.MultipleRowKey
+                     Case enKeyType.ItemList
                         ' The key list is passed with ';' as separator, the same separator used
                         ' for multiple keys elsewhere in this class.
                         irow = da.FillByItemList(dsCEM.UtenteConfigurazione, helper.MultipleRecords, ";")
 
-                     Case enKeyType.MultipleParentKey
+                     Case enKeyType.ParentList
                         irow = da.FillByParentList(dsCEM.UtenteConfigurazione, helper.MultipleRecords, ";")
 
                      Case Else
@@ -159,12 +159,12 @@ Public Class doUtenteConfigurazione
                sbStat.Append("!")
                sbStat.Append(ex.Message)
                command.LastException = ex
-               command.CommandState = enDataObjectCommandState.Exception
+               command.CommandState = enDataObjectCommandState.Aborted
             Catch exgen As System.Exception
                sbStat.Append("!")
                sbStat.Append(exgen.Message)
                command.LastException = exgen
-               command.CommandState = enDataObjectCommandState.Exception
+               command.CommandState = enDataObjectCommandState.Aborted
             Finally
                sbStat.Append("}")
                command.ReturnValue = sbStat.ToString()
@@ -258,7 +258,7 @@ Public Class doUtenteConfigurazione
    ''' <param name="e">Parametri da/verso il chiamante dell'evento.</param>
    Private Sub cmdhelper_Filter(sender As DataObjectCommandHelper(Of cemfuDataSet.UtenteConfigurazioneRow, cemfuDataSet.UtenteConfigurazioneDataTable), e As DataObjectCommandHelperFilterCancelEventArgs(Of cemfuDataSet.UtenteConfigurazioneRow, cemfuDataSet.UtenteConfigurazioneDataTable))
 
-      ' qui arrivano solo SingleRowKey, MultipleRowKey, ParentKey, MultipleParentKey
+      ' qui arrivano solo Item, ItemList, Parent, ParentList
       ' perchè le NoFilterRowKey e UndefinedKey sono smartizzate a monte del dataobject.
 
       ' filtro sulla GUID di configurazione
@@ -276,24 +276,24 @@ Public Class doUtenteConfigurazione
 
       Select Case sender.KeyType
 
-         Case enKeyType.SingleRowKey
+         Case enKeyType.Item
 
             ' Filtro per GUID interno
             sbfilter.AppendFormat(" GUID = '{0}' ", sender.SingleRecord)
             If useGlobal Then sbfilter.Append(" OR GUIDP_Utente IS NULL ")
 
-         Case enKeyType.ParentKey
+         Case enKeyType.Parent
 
             sbfilter.AppendFormat(" GUIDP_Utente = '{0}' ", sender.SingleRecord)
             If useGlobal Then sbfilter.Append(" OR GUIDP_Utente IS NULL ")
 
-         Case enKeyType.MultipleRowKey
+         Case enKeyType.ItemList
 
             ' Filtro per GUID interne
             sbfilter.AppendFormat(" ( '{0}' LIKE '%' + CONVERT(GUID,'System.String') + '%' ) ", sender.MultipleRecords)
             If useGlobal Then sbfilter.Append(" OR GUIDP_Utente IS NULL ")
 
-         Case enKeyType.MultipleParentKey
+         Case enKeyType.ParentList
 
             sbfilter.AppendFormat(" ( '{0}' LIKE '%' + CONVERT(ISNULL(GUIDP_Utente,''),'System.String') + '%' ) ", sender.MultipleRecords)
             If useGlobal Then sbfilter.Append(" OR GUIDP_Utente IS NULL ")
@@ -664,7 +664,7 @@ Public Class doUtenteConfigurazione
             Dim udoc As New DataObjectCommand("UpdateModelli", Nothing, New String() {"UtenteConfigurazione", "Statistiche"})
             ' All collected rows are saved with a single Update.
             Me.Update(ds2, udoc)
-            If udoc.CommandState = enDataObjectCommandState.Exception Then
+            If udoc.CommandState = enDataObjectCommandState.Aborted Then
                command.LastException = udoc.LastException
                command.CommandState = udoc.CommandState
             End If
@@ -875,7 +875,7 @@ Public Class doUtenteConfigurazione
             ' Facciamo gli update richiesti.
             Dim udoc As New DataObjectCommand("UpdateProfili", Nothing, New String() {"UtenteConfigurazione", "Statistiche"})
             Me.Update(ds2, udoc)
-            If udoc.CommandState = enDataObjectCommandState.Exception Then
+            If udoc.CommandState = enDataObjectCommandState.Aborted Then
                command.LastException = udoc.LastException
                command.CommandState = udoc.CommandState
             End If
@@ -993,7 +993,7 @@ Public Class doUtenteConfigurazione
 
             Dim udoc As New DataObjectCommand("UpdateGlobalLoggerSettings", Nothing, New String() {"UtenteConfigurazione", "Statistiche"})
             Me.Update(ds2, udoc)
-            If udoc.CommandState = enDataObjectCommandState.Exception Then
+            If udoc.CommandState = enDataObjectCommandState.Aborted Then
                command.LastException = udoc.LastException
                command.CommandState = udoc.CommandState
             End If
