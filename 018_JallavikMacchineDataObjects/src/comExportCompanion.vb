@@ -134,7 +134,7 @@ Public Class comExportCompanion
                 ' throws, and the error ends up in LastException.
                 Dim strTable = e.Command.ChildTables.Item(0)
 
-                ' Statistiche returns before the state changes to Reading and before any rows
+                ' Statistiche returns before the state changes to ProcessingData and before any rows
                 ' are added.
                 If strTable = "Statistiche" Then
                     Return
@@ -165,8 +165,8 @@ Public Class comExportCompanion
                     Dim fact = sender.FactoryParent
                     If fact IsNot Nothing AndAlso Not e.Command.Canceled Then
                         Dim child As IDataObject(Of DataSet) = Nothing
-                        ' A failed create is logged as NormalError and the table is skipped. A
-                        ' failed fill is logged as SystemError. Neither sets LastException, so
+                        ' A failed create is logged as Critical and the table is skipped. A
+                        ' failed fill is logged as Fatal. Neither sets LastException, so
                         ' the file is still saved later.
                         Try
                             child = fact.Create(Of DataSet)(strTable)
@@ -524,7 +524,7 @@ Public Class comExportCompanion
                                     Dim toLabel As String = String.Format("SyncForExport-{0}({1})", toTable, toKeyValue.ToString)
                                     e.Command.Progress.UpdateProgressBar(String.Format(FILLCOMMAND_MASK, toTable), 0)
                                     ' The key type keeps its default here, whereas
-                                    ' BeforeExecute sets ExactValue.
+                                    ' BeforeExecute sets Item.
                                     Using cmdi As New DataObjectCommand(toLabel, toKeyValue, {toTable})
                                         cmdi.LoadParameters(String.Empty).ClearBeforeFill = True
                                         child.Fill(e.Source, cmdi)

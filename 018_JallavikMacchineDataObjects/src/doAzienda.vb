@@ -27,7 +27,7 @@ Public Class doAzienda
 				ta.ClearBeforeFill = If(command.LoadParameters(String.Empty) Is Nothing, True, command.LoadParameters(String.Empty).ClearBeforeFill)
 				ta.GetAdapter.FillLoadOption = command.LoadParameters(String.Empty).FillLoadOption
 
-				' Only GUID, MultipleGUID and String load Azienda. Any other key type leaves
+				' Only Item, ItemList and Unknown load Azienda. Any other key type leaves
 				' iCount at 0, so the fraBLOB children below are skipped.
 				Select Case cmdhelper.KeyType
 					Case enKeyType.Item
@@ -47,8 +47,8 @@ Public Class doAzienda
 					ta2.ClearBeforeFill = If(command.LoadParameters("Progetto") Is Nothing, True, command.LoadParameters("Progetto").ClearBeforeFill)
 					ta2.GetAdapter.FillLoadOption = command.LoadParameters("Progetto").FillLoadOption
 
-					' GUID and GUIDP both load the projects of one company. MultipleGUIDP
-					' leaves Progetto unloaded. Every other key type, String included, loads
+					' Item and Parent both load the projects of one company. ParentList
+					' leaves Progetto unloaded. Every other key type, Unknown included, loads
 					' all projects.
 					Select Case cmdhelper.KeyType
 						Case enKeyType.Item
@@ -319,7 +319,7 @@ Public Class doAzienda
 			Case enKeyType.Parent
 				sFilter = String.Empty
 			Case enKeyType.ItemList
-				' MultipleGUID matches rows whose GUID text occurs anywhere in the ";" list.
+				' ItemList matches rows whose GUID text occurs anywhere in the ";" list.
 				' For example, "a1;b2" selects the rows with GUID a1 and b2.
 				sFilter = String.Format(" '{0}' LIKE '%' + CONVERT(GUID,'System.String') + '%' ", sender.MultipleRecords)
 			Case enKeyType.ParentList

@@ -366,7 +366,7 @@ Public Class doDocFTASSchedaVR
                 If doRelVRCartello IsNot Nothing Then
                     ' The relation rows are filled into ds itself with ClearBeforeFill off, so
                     ' they add to the rows already loaded. The ';'-joined list is passed with
-                    ' KeyType GUIDs_Item_List.
+                    ' KeyType ParentList.
                     Using CrdConfig As New DataObjectCommand("FillForIndex", CType(GUIDaschedeVR, Object), {"relVRCartello"})
                         CrdConfig.LoadParameters().ClearBeforeFill = False
                         CrdConfig.KeyType = enKeyType.ParentList

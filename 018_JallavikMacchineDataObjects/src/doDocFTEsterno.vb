@@ -365,7 +365,7 @@ Public Class doDocFTEsterno
 #Region "Command Helper event handlers"
 
 	Private Sub cmdhelper_Filter(sender As DataObjectCommandHelper(Of cemfuDataSet.docFTEsternoRow, cemfuDataSet.docFTEsternoDataTable), e As DataObjectCommandHelperFilterCancelEventArgs(Of cemfuDataSet.docFTEsternoRow, cemfuDataSet.docFTEsternoDataTable))
-		' La semantica standard di un KeyType "RecordKey" (Single) o "ListKey"(Multiple)
+		' La semantica standard di un KeyType "Item" (Single) o "ItemList"(Multiple)
 		' permette di effettuare le selezioni nei vari command per GUID, conoscendo esattamente 
 		' la semantica di come il dataobject è realizzato, possiamo direttamente verificare se nella
 		' DataTable in gioco sia implementato un GUID singolo o se il GUID verrà creato successivamente

@@ -60,8 +60,8 @@ Public Class doDocFTVRScheda
                         ' are excluded.
                         Dim rowsselected() As cemfuDataSet.docFTVRSchedaRow = cmdhelper.Filter(cds.docFTVRScheda)
                         If rowsselected IsNot Nothing AndAlso rowsselected.Length > 0 Then
-                            ' One sheet gives a single ForeignKey command. Several sheets give one
-                            ' ForeignKeys command with the joined list.
+                            ' One sheet gives a single Parent command. Several sheets give one
+                            ' ParentList command with the joined list.
                             If rowsselected.Length = 1 Then
                                 'record singolo
                                 Dim row As cemfuDataSet.docFTVRSchedaRow = rowsselected(0)
@@ -336,10 +336,10 @@ Public Class doDocFTVRScheda
     ''' </summary>
     Private Sub cmdhelper_Filter(sender As DataObjectCommandHelper(Of cemfuDataSet.docFTVRSchedaRow, cemfuDataSet.docFTVRSchedaDataTable), e As Events.DataObjectCommandHelperFilterCancelEventArgs(Of cemfuDataSet.docFTVRSchedaRow, cemfuDataSet.docFTVRSchedaDataTable))
         Dim rowfilter As String = String.Empty
-        '1 = PrimaryKey
-        '2 = PrimaryKeys
-        '16 = ForeignKey
-        '17 = ForeignKeys
+        '1 = Item
+        '2 = ItemList
+        '16 = Parent
+        '17 = ParentList
         Select Case sender.KeyType
             Case enKeyType.Item
                 rowfilter = String.Format(" GUID = '{0}' ", sender.SingleRecord)

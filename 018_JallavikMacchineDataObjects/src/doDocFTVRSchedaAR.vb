@@ -65,7 +65,7 @@ Public Class doDocFTVRSchedaAR
                         Dim rows As Datasets.cemfuDataSet.docFTVRSchedaARRow() = cmdhelper.Filter(dsOggetto.docFTVRSchedaAR)
                         If rows IsNot Nothing AndAlso rows.Length > 0 Then
                             ' One parent is passed as a Parent key holding its GUID. Several
-                            ' parents are joined as "g1;g2;…" and passed as MultipleParent.
+                            ' parents are joined as "g1;g2;…" and passed as ParentList.
                             If rows.Length = 1 Then
                                 Dim row As Datasets.cemfuDataSet.docFTVRSchedaARRow = CType(rows(0), Datasets.cemfuDataSet.docFTVRSchedaARRow)
                                 Dim dao = FactoryParent.Create(Of DataSet)("docFTVRSchedaARCampo", True, False)
@@ -271,7 +271,7 @@ Public Class doDocFTVRSchedaAR
                 ' produces.
                 sFilter = String.Format(" '{0}' LIKE '%' + CONVERT(GUID,'System.String') + '%' ", sender.MultipleRecords)
             Case enKeyType.ParentList
-                ' This is the same substring match as the MultipleKey case, tested against the
+                ' This is the same substring match as the ItemList case, tested against the
                 ' parent column instead of GUID.
                 sFilter = String.Format(" '{0}' LIKE '%' + CONVERT(GUIDP_VRScheda,'System.String') + '%' ", sender.MultipleRecords)
             Case Else

@@ -105,10 +105,10 @@ Public Class doDocFTVRSchedaARCampo
 						' Filtriamo per elenco Parent?
 							riga = cemfutad.FillByParent(cemfudt.docFTVRSchedaARCampo, cmdhelper.SingleRecord)
 						Case enKeyType.ItemList
-							' Filtriamo per elenco ValueKey separate da ';'
+							' Filtriamo per elenco Item separate da ';'
 							riga = cemfutad.FillByItemList(cemfudt.docFTVRSchedaARCampo, cmdhelper.MultipleRecords, ";")
 						Case enKeyType.ParentList
-							' Filtriamo per elenco ParentKey separate da ';'
+							' Filtriamo per elenco Parent separate da ';'
 							riga = cemfutad.FillByParentList(cemfudt.docFTVRSchedaARCampo, cmdhelper.MultipleRecords, ";")
 						Case Else
 							' Filtriamo TUTTO
@@ -128,9 +128,9 @@ Public Class doDocFTVRSchedaARCampo
 						' filter, rather than taking the whole table.
 						Dim rows() As docFTVRSchedaARCampoRow = cmdhelper.Filter(cemfudt.docFTVRSchedaARCampo)
 						If Not rows Is Nothing AndAlso rows.Length > 0 Then
-							' A single row is passed to each child as a ParentKey. Several rows
+							' A single row is passed to each child as a Parent key. Several rows
 							' are joined per child table into one ';' list, so each child table is
-							' filled once with a ParentKeyList; for example, three CAR rows give
+							' filled once with a ParentList; for example, three CAR rows give
 							' "g1;g2;g3".
 							If rows.Length = 1 Then
 								Dim arule As docFTVRSchedaARCampoRow = rows(0)

@@ -188,7 +188,7 @@ Partial Public Class doFascicoloTecnico
                                             End If
 
                                             ' One GUID goes as a single key. Several go as a
-                                            ' ";"-joined list with KeyType GUIDList: two AS1 rows
+                                            ' ";"-joined list with KeyType ItemList: two AS1 rows
                                             ' give "<guid1>;<guid2>".
                                             If lisSchedeGuids.Count = 1 Then
 
@@ -682,7 +682,7 @@ Partial Public Class doFascicoloTecnico
 
                 ' Legge TUTTI i DATI
                 cmdVR = command.GetCopy(String.Concat(command.Name, ".docFTVR"), "docFTVR", Nothing)
-                ' KeyType None makes the docFTVR data object load without a key.
+                ' KeyType Unknown makes the docFTVR data object load without a key.
                 cmdVR.KeyType = Enums.enKeyType.Unknown
 
             Else
@@ -1164,7 +1164,7 @@ Partial Public Class doFascicoloTecnico
 
                 ' No transaction wraps these steps: after a failure, the steps already saved stay
                 ' saved. Every exception is caught and kept in LastException, and CommandState
-                ' becomes ConcurrencyDBError for both kinds. Nothing is rethrown, so callers must
+                ' becomes Aborted for both kinds. Nothing is rethrown, so callers must
                 ' check CommandState.
                 Try
                     Using adp As New cemfuDataSetTableAdapters.FascicoloTecnicoTableAdapter
@@ -1393,7 +1393,7 @@ Partial Public Class doFascicoloTecnico
 
                         Dim bRes As Boolean = False
 
-                        ' Runs only with a ParentGUID key, which is the machine, and with the
+                        ' Runs only with a Parent key, which is the machine, and with the
                         ' process-schema DataSet in ReturnValue. On any failure ReturnValue
                         ' becomes Nothing; on success it still holds that DataSet.
                         If cmdhelper.KeyType = Enums.enKeyType.Parent Then

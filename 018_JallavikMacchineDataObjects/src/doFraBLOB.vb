@@ -164,7 +164,7 @@ Public Class doFraBLOB
                         sbMessage.AppendFormat("DELETE.{0}={1};", Table, rowsaffected)
                     End If
                 Catch dbex As System.Data.DBConcurrencyException
-                    ' Both catch branches set the RaceCondition state; only a concurrency failure
+                    ' Both catch branches set the Aborted state; only a concurrency failure
                     ' adds its message text, while any other error adds just "!".
                     sbMessage.Append(dbex.Message)
                     command.LastException = dbex

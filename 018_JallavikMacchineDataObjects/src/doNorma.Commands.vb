@@ -26,7 +26,7 @@ Imports Jallavik.Macchine.Datasets.cemfuDataSetTableAdapters
 #Region "IDataObject Implementation"
 
     ''' <summary>
-    ''' Only SingleRecord, MultipleRecords and the default key load Norma rows. Child tables are
+    ''' Only Item, ItemList and the default key load Norma rows. Child tables are
     ''' read only when that load returned at least one row.
     ''' </summary>
     Public Function Fill(ds As DataSet, command As DataObjectCommand) As DataSet Implements IDataObject(Of DataSet).Fill
@@ -76,8 +76,8 @@ Imports Jallavik.Macchine.Datasets.cemfuDataSetTableAdapters
                         ' when ClearBeforeFill is off.
                         Dim rFather() As cemfuDataSet.NormaRow = DareCommand.Filter(dsT.Norma)
                         If rFather IsNot Nothing AndAlso rFather.Length > 0 Then
-                            ' One parent is passed as FatherGUID. Several are joined into one
-                            ' MultipleFatherGUID list, for example "g1;g2;g3", so Requisito is
+                            ' One parent is passed as Parent. Several are joined into one
+                            ' ParentList key, for example "g1;g2;g3", so Requisito is
                             ' filled in a single call.
                             If rFather.Length = 1 Then
                                 Dim rTemp As cemfuDataSet.NormaRow = rFather(0)
@@ -115,7 +115,7 @@ Imports Jallavik.Macchine.Datasets.cemfuDataSetTableAdapters
                                 daT1.GetAdapter.FillLoadOption = command.LoadParameters("relRTFAllegato").FillLoadOption
                             End If
                             ' Attachments are read only for a single record or the default
-                            ' key. A MultipleRecords load gets no relRTFAllegato rows.
+                            ' key. An ItemList load gets no relRTFAllegato rows.
                             Select Case DareCommand.KeyType
 
                                 Case enKeyType.Item
@@ -353,7 +353,7 @@ Imports Jallavik.Macchine.Datasets.cemfuDataSetTableAdapters
 #End Region
 
     ''' <summary>
-    ''' SingleRecord matches GUID and FatherGUID matches GUIDP_Societa. The multiple keys match
+    ''' Item matches GUID and Parent matches GUIDP_Societa. The multiple keys match
     ''' a row when its GUID, converted to string, occurs inside the semicolon list, so the list
     ''' must use Guid.ToString format. Any other key type selects all rows.
     ''' </summary>

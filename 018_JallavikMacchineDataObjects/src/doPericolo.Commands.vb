@@ -755,7 +755,7 @@ Partial Public Class doPericolo
                         If Not masterChange.IsTipoNull Then shadowChange.Tipo = masterChange.Tipo Else shadowChange.Tipo = "CAP"
                         If Not masterChange.IsTipoNumerazioneNull Then shadowChange.TipoNumerazione = masterChange.TipoNumerazione Else shadowChange.SetTipoNumerazioneNull()
                         If Not masterChange.IsTitoloNull Then shadowChange.Titolo = masterChange.Titolo Else shadowChange.SetTitoloNull()
-                        ' Linking to the master lets the lookup filter and the GUIDMaster keys
+                        ' Linking to the master lets the lookup filter and the Parent keys
                         ' find this shadow again.
                         shadowChange.GUIDP_norPericoloMaster = masterChange.GUID
 

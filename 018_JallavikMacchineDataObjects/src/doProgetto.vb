@@ -58,8 +58,8 @@ Public Class doProgetto
                         theAdapter.ClearBeforeFill = command.LoadParameters(String.Empty).ClearBeforeFill
                         theAdapter.GetAdapter.FillLoadOption = command.LoadParameters(String.Empty).FillLoadOption
                     End If
-                    ' GUID loads one project, ParentGUID loads all projects of one Azienda,
-                    ' and idLista and ElencoDiParent take ";"-separated lists of project or
+                    ' Item loads one project, Parent loads all projects of one Azienda,
+                    ' and ItemList and ParentList take ";"-separated lists of project or
                     ' Azienda GUIDs. Any other key type loads the whole table.
                     Select Case cmdHelper.KeyType
                         Case Enums.enKeyType.Item
@@ -83,7 +83,7 @@ Public Class doProgetto
                             theAdapter.ClearBeforeFill = command.LoadParameters("Macchina").ClearBeforeFill
                             theAdapter.GetAdapter.FillLoadOption = command.LoadParameters("Macchina").FillLoadOption
                         End If
-                        ' For both GUID and ParentGUID, machines are filtered by project GUID
+                        ' For both Item and Parent, machines are filtered by project GUID
                         ' using SingleRecord.
                         Select Case cmdHelper.KeyType
                             Case Enums.enKeyType.Item
@@ -109,7 +109,7 @@ Public Class doProgetto
                                 theAdapter.ClearBeforeFill = command.LoadParameters("ProgettoLineaView").ClearBeforeFill
                                 theAdapter.GetAdapter.FillLoadOption = command.LoadParameters("ProgettoLineaView").FillLoadOption
                             End If
-                            ' Only the GUID key and unrecognised key types fill this view. The
+                            ' Only the Item key and unrecognised key types fill this view. The
                             ' other key types leave the table as it was.
                             Select Case cmdHelper.KeyType
                                 Case Enums.enKeyType.Item
@@ -177,7 +177,7 @@ Public Class doProgetto
                     msg = String.Concat(msg, " Progetto=", nRecords)
                 End Using
             Catch ex As DBConcurrencyException
-                ' Both catch blocks record the error on the command and set GenericError
+                ' Both catch blocks record the error on the command and set Aborted
                 ' instead of rethrowing. Rows already written by earlier adapter calls are not
                 ' rolled back here.
                 msg = String.Concat(msg, " ", ex.Message)

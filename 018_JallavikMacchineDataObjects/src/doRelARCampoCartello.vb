@@ -154,7 +154,7 @@ Public Class doRelARCampoCartello
                             Else
                                 ' With several rows, the keys are joined with ";" into one
                                 ' list, e.g. "k1;k2;k3", so that each related table is filled
-                                ' once as a PrimaryKeyList. A key shared by several rows
+                                ' once as an ItemList. A key shared by several rows
                                 ' appears in the list more than once.
                                 Dim sbpar, sbchi As System.Text.StringBuilder
                                 sbpar = Nothing
@@ -365,7 +365,7 @@ Public Class doRelARCampoCartello
 
     Private Sub cmdhelper_Filter(sender As DataObjectCommandHelper(Of relARCampoCartelloRow, relARCampoCartelloDataTable), e As DataObjectCommandHelperFilterCancelEventArgs(Of relARCampoCartelloRow, relARCampoCartelloDataTable))
         Dim flt As String = String.Empty
-        ' PrimaryKey filters on GUID_norCartello and Identity filters on GUIDP_ARCampo. Any
+        ' Item filters on GUID_norCartello and Parent filters on GUIDP_ARCampo. Any
         ' other key type leaves the filter empty, which matches every row.
         Select Case sender.KeyType
             Case enKeyType.Item

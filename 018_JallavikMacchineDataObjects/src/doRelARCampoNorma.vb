@@ -96,15 +96,15 @@ Public Function Fill(ds As DataSet, command As DataObjectCommand) As DataSet Imp
 
                 If FillNorma Or FillSchedaARCampo Then
 
-                    ' The in-memory filter picks its column from KeyType alone (Key and List
-                    ' use GUID_Norma, the composite types use GUIDP_ARCampo), not from the
+                    ' The in-memory filter picks its column from KeyType alone (Item and ItemList
+                    ' use GUID_Norma, Parent and ParentList use GUIDP_ARCampo), not from the
                     ' "Parent" setting that chose the adapter query.
                     Dim rows As relARCampoNormaRow() = cmdhelper.Filter(dsSpecifc.relARCampoNorma)
                     If rows IsNot Nothing AndAlso rows.Length > 0 Then
 
-                        ' One row is sent to the child as a Key command. Several rows are
+                        ' One row is sent to the child as an Item command. Several rows are
                         ' joined into a ";"-separated list, for example "g1;g2;g1", and sent
-                        ' as a List command. Duplicate GUIDs are not removed.
+                        ' as an ItemList command. Duplicate GUIDs are not removed.
                         If rows.Length = 1 Then
 
                             Dim row As relARCampoNormaRow = rows(0)

@@ -57,7 +57,7 @@ Public Class doRelARCampoPericolo
                         End If
                     End If
                     Select Case cmdhelper.KeyType
-                        ' PrimaryKey and CurrentRow both pass the single key. The value of
+                        ' Item and Parent both pass the single key. The value of
                         ' Parent, not the key type, decides which column it is matched
                         ' against.
                         Case enKeyType.Item, enKeyType.Parent
@@ -113,7 +113,7 @@ Public Class doRelARCampoPericolo
                                 End If
                             Else
                                 ' With several rows, the child keys are joined into one list
-                                ' and loaded in a single MultipleRecord call. For example,
+                                ' and loaded in a single ItemList call. For example,
                                 ' three rows give "g1;g2;g3". Keys are not de-duplicated, so
                                 ' rows sharing a hazard repeat its GUID.
                                 Dim multis As System.Text.StringBuilder = Nothing
@@ -342,7 +342,7 @@ Public Class doRelARCampoPericolo
 
     ''' <summary>
     ''' Builds the DataTable.Select expression that the command helper uses to pick rows.
-    ''' PrimaryKey matches GUID_norPericolo and CurrentRow matches GUIDP_ARCampo.
+    ''' Item matches GUID_norPericolo and Parent matches GUIDP_ARCampo.
     ''' </summary>
     Private Sub cmdhelper_Filter(sender As DataObjectCommandHelper(Of relARCampoPericoloRow, relARCampoPericoloDataTable), e As Events.DataObjectCommandHelperFilterCancelEventArgs(Of relARCampoPericoloRow, relARCampoPericoloDataTable))
 

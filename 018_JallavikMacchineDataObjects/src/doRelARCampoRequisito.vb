@@ -313,7 +313,7 @@ Public Class doRelARCampoRequisito
         Dim sFilter As String = String.Empty
         Select Case sender.KeyType
             Case enKeyType.Item
-                ' PrimaryKey matches on GUID_Requisito and String matches on GUIDP_ARCampo. The
+                ' Item matches on GUID_Requisito and Parent matches on GUIDP_ARCampo. The
                 ' same key value therefore selects different rows depending on the key type.
                 sFilter = String.Format(" GUID_Requisito = '{0}' ", sender.SingleRecord)
             Case enKeyType.Parent

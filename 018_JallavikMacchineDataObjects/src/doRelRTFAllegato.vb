@@ -86,7 +86,7 @@ Public Class doRelRTFAllegato
                 End Using
             Catch dbex As System.Data.DBConcurrencyException
                 ' A concurrency error is recorded like any other error: its message follows
-                ' the counts reached so far, and the state becomes FatalError.
+                ' the counts reached so far, and the state becomes Aborted.
                 sUpdated &= " " & dbex.Message : command.LastException = dbex : command.CommandState = enDataObjectCommandState.Aborted
             Catch ex As Exception
                 sUpdated &= " " & ex.Message : command.LastException = ex : command.CommandState = enDataObjectCommandState.Aborted

@@ -85,7 +85,7 @@ Public Class doRelVRCartello
                 End Using
             Catch dbex As System.Data.DBConcurrencyException
                 ' Both handlers record the error alike: the message is appended after any
-                ' counts, and the command is set to FatalError.
+                ' counts, and the command is set to Aborted.
                 sUpdated &= " " & dbex.Message : command.LastException = dbex : command.CommandState = enDataObjectCommandState.Aborted
             Catch ex As Exception
                 sUpdated &= " " & ex.Message : command.LastException = ex : command.CommandState = enDataObjectCommandState.Aborted

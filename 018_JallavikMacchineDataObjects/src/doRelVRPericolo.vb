@@ -84,7 +84,7 @@ Public Class doRelVRPericolo
                 End Using
             Catch dbex As System.Data.DBConcurrencyException
                 ' Concurrency errors are handled like any other: the message follows the
-                ' counts so far, and the state is set to FatalError.
+                ' counts so far, and the state is set to Aborted.
                 sUpdated &= " " & dbex.Message : command.LastException = dbex : command.CommandState = enDataObjectCommandState.Aborted
             Catch ex As Exception
                 sUpdated &= " " & ex.Message : command.LastException = ex : command.CommandState = enDataObjectCommandState.Aborted

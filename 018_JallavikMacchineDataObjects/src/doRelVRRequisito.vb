@@ -86,7 +86,7 @@ Public Class doRelVRRequisito
                 End Using
             Catch dbex As System.Data.DBConcurrencyException
                 ' A concurrency error gets the same handling as other errors: its message is
-                ' added after the counts, and the state becomes FatalError.
+                ' added after the counts, and the state becomes Aborted.
                 sUpdated &= " " & dbex.Message : command.LastException = dbex : command.CommandState = enDataObjectCommandState.Aborted
             Catch ex As Exception
                 sUpdated &= " " & ex.Message : command.LastException = ex : command.CommandState = enDataObjectCommandState.Aborted

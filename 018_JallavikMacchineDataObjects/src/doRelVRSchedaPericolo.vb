@@ -43,7 +43,7 @@ Public Class doRelVRSchedaPericolo
                         Case enKeyType.Parent, enKeyType.Item
                             Select Case sFillType
                                 Case "Parent1"
-                                    ' Parent and Primary keys both pass the single key value.
+                                    ' Parent and Item keys both pass the single key value.
                                     ' The "Parent" setting decides which fill method receives
                                     ' it.
                                     rowCount = taAdapter.FillByParent1(dsForFill.relVRSchedaPericolo, cmdHelper.SingleRecord)
@@ -89,9 +89,9 @@ Public Class doRelVRSchedaPericolo
                         ' drive the child loads.
                         Dim rowElements As dsCEMFU.relVRSchedaPericoloRow() = cmdHelper.Filter(dsForFill.relVRSchedaPericolo)
                         If rowElements IsNot Nothing AndAlso rowElements.Length > 0 Then
-                            ' With one row, each child is loaded by its Primary key. With
-                            ' several rows, the keys are joined with ";" and loaded as a
-                            ' ForeignList in a single call.
+                            ' With one row, each child is loaded by its Item key. With
+                            ' several rows, the keys are joined with ";" and loaded as an
+                            ' ItemList in a single call.
                             If rowElements.Length = 1 Then
                                 '----------------------------------------------------------------------------------------------
                                 Dim currentParentRow As dsCEMFU.relVRSchedaPericoloRow = rowElements(0)
@@ -102,7 +102,7 @@ Public Class doRelVRSchedaPericolo
                                     Dim cFactory As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("norPericolo", True, False)
                                     Dim cmdChild As DataObjectCommand = command.GetCopy(
                                         command.Name & ".norPericolo", "norPericolo", currentParentRow.GUID_norPericolo)
-                                    ' The copy's key type is set to Primary explicitly,
+                                    ' The copy's key type is set to Item explicitly,
                                     ' whatever key type the incoming command used.
                                     cmdChild.KeyType = enKeyType.Item
                                     cFactory.Fill(ds, cmdChild)
@@ -150,7 +150,7 @@ Public Class doRelVRSchedaPericolo
                                     Dim cFactory As IDataObject(Of DataSet) = FactoryParent.Create(Of DataSet)("norPericolo", True, False)
                                     Dim cmdChild As DataObjectCommand = command.GetCopy(
                                         command.Name & ".norPericolo", "norPericolo", varValues_norPericolo.ToString)
-                                    ' ForeignList tells the child object that its key value is
+                                    ' ItemList tells the child object that its key value is
                                     ' a semicolon-joined list, not a single key.
                                     cmdChild.KeyType = enKeyType.ItemList
                                     cFactory.Fill(ds, cmdChild)
@@ -389,7 +389,7 @@ Public Class doRelVRSchedaPericolo
         Dim sWhere As String = String.Empty
         Select Case sender.KeyType
             Case enKeyType.Item
-                ' A Primary key selects by GUID_norPericolo and a Parent key selects by
+                ' An Item key selects by GUID_norPericolo and a Parent key selects by
                 ' GUIDP_VRScheda. The list cases use the same two columns.
                 sWhere = String.Format(" GUID_norPericolo = '{0}' ", sender.SingleRecord)
             Case enKeyType.Parent

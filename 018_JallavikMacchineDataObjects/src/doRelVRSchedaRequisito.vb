@@ -118,9 +118,9 @@ Public Class doRelVRSchedaRequisito
 
 						If (arrDataRows IsNot Nothing AndAlso arrDataRows.Length > 0) Then
 
-							' With one row the Guid itself is the child key (KeyValue). With
+							' With one row the Guid itself is the child key (Item). With
 							' more rows the keys are joined into one string
-							' (MultipleKeyValue). For example, rows with keys A, B and C give
+							' (ItemList). For example, rows with keys A, B and C give
 							' "A;B;C".
 							If (arrDataRows.Length = 1) Then
 
@@ -415,7 +415,7 @@ Public Class doRelVRSchedaRequisito
 		Select Case sender.KeyType
 
 			Case enKeyType.Item
-				' KeyValue matches GUID_Requisito, while DataRow matches GUIDP_VRScheda.
+				' Item matches GUID_Requisito, while Parent matches GUIDP_VRScheda.
 				strFilter = String.Format(" GUID_Requisito = '{0}' ", sender.SingleRecord)
 
 			Case enKeyType.Parent

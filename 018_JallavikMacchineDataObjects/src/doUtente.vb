@@ -80,8 +80,8 @@ Public Class doUtente
 						' match the command key.
 						Dim arrRows() As cemfuDataSet.UtenteRow = cmdhelper.Filter(cemfuDs.Utente)
 						If Not arrRows Is Nothing AndAlso arrRows.Length > 0 Then
-							' With one row, children get a SingleRelation on its GUID. With
-							' several, they get a MultipleRelation on a list such as "a;b;c".
+							' With one row, children get a Parent key on its GUID. With
+							' several, they get a ParentList key on a list such as "a;b;c".
 							If arrRows.Length = 1 Then
 								Dim row As cemfuDataSet.UtenteRow = arrRows(0)
 								If bHasUtenteAutorizzazione Then

@@ -46,7 +46,7 @@ Public Class doUtenteConfigurazione
 
                             Case Enums.enKeyType.ItemList
                                 ' MultipleRecords is a ';'-separated list of configuration
-                                ' GUIDs, and ForeignList below takes user GUIDs in the same
+                                ' GUIDs, and ParentList below takes user GUIDs in the same
                                 ' form.
                                 nRC = taFill.FillByItemList(dsCEM.UtenteConfigurazione, fillhelper.MultipleRecords, ";")
 
