@@ -1,5 +1,4 @@
-' Missing type of the first commit, written from its callers (the ADR pages' top navigation bar,
-' whose badge shows the count of unread news).
+' Used by the ADR pages' top navigation bar, whose badge shows the count of unread news.
 Imports System.Text
 Imports Jallavik.Framework
 Imports Jallavik.Framework.UI.Navajo.Base

@@ -1,5 +1,5 @@
-' Missing type of the first commit, written from its callers (the ADR pages, whose pageHomeEmpty
-' inherits it and reads ResourcesRoot, VendorsPath, UseJQueryUI and proAppendBodyScript).
+' The base of the ADR pages: their pageHomeEmpty inherits it and reads ResourcesRoot, VendorsPath, UseJQueryUI
+' and proAppendBodyScript.
 Imports System.IO
 Imports Jallavik.Framework.UI.Navajo.Base
 

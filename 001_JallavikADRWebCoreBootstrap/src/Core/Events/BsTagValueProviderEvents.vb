@@ -1,5 +1,4 @@
-' Missing types of the first commit, written from their callers (tagBsSpanBadge here and the
-' ADR pages' tagAdDivDropDown and tagTopNavbar).
+' Used by tagBsSpanBadge here and the ADR pages' tagAdDivDropDown and tagTopNavbar.
 Imports Jallavik.Framework
 Imports Jallavik.Framework.UI.Navajo.Core.Interfaces
 
