@@ -1,5 +1,5 @@
-' Missing type of the first commit, written from its callers (the print engine, its managers and
-' the print pages): a print or export job, holding the machineries whose documents it prints.
+' A print or export job, holding the machineries whose documents it prints; used by the print engine, its
+' managers and the print pages.
 Imports Jallavik.Framework
 Imports Jallavik.Framework.UI.Reports
 Imports Jallavik.Framework.UI.Reports.Enums

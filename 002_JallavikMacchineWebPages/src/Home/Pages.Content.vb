@@ -280,7 +280,7 @@ End Namespace
 Namespace Home.Admin
 
     Partial Public Class pageAdminSettings
-        ''' <summary>The settings page's panel (the first commit names no setting that it shows).</summary>
+        ''' <summary>The settings page's panel, which shows no setting.</summary>
         Private Sub pageAdminSettings_GeneratingContent(sender As Object, e As CancelEventArgs(Of tagDiv))
             If e.Cancel OrElse e.Value Is Nothing Then Exit Sub
             Using New tagGnDivXPanel(e.Value, BaseApp.GetString("Impostazioni"))
