@@ -1,5 +1,5 @@
-' The base of the program's home pages (clHomeGenerator, clHomeGeneratorClassic), which the first commit names and
-' lacks: what frmHome, frmHomeMacchina and frmHomeSearch hold as htmGen. A generator writes the page into
+' The base of the program's home pages (clHomeGenerator, clHomeGeneratorClassic):
+' what frmHome, frmHomeMacchina and frmHomeSearch hold as htmGen. A generator writes the page into
 ' sbDocumentText and the temp file that the browser shows, keeps the page's named elements in FavouriteNodes, and
 ' turns the links that the page's user clicks into these events for the window that shows it.
 Imports System.ComponentModel

@@ -1,7 +1,6 @@
-' Missing type of the first commit, written from its callers (the export and import windows of
-' machines, norms and collections, through their "configuration" button): the window that shows the
-' settings of the transfer, those of the file or command (GlobalScope) and those of the user
-' (UserScope), and returns the ones the user keeps (SelectedScope).
+' The window that shows the settings of the transfer, those of the file or command (GlobalScope) and those of the
+' user (UserScope), and returns the ones the user keeps (SelectedScope). The export and import windows of machines,
+' norms and collections open it through their "configuration" button.
 
 ''' <summary>
 ''' Chooses the settings of an export or import: one of the two scopes, and in it the settings to apply.

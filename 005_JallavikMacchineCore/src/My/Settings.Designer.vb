@@ -1,7 +1,7 @@
 Option Strict On
 Option Explicit On
 
-' The program's own settings (My.Settings), user scoped, written from what the program reads and
+' The program's own settings (My.Settings), user scoped, that the program reads and
 ' writes: the last user (UtenteDS, UtenteGUID), the directive and database shown in the status bar
 ' (DirettivaDS, DatabaseDS), the login grid's grouping column and the search window's refresh timer.
 

@@ -1,5 +1,4 @@
-' Missing member of the first commit, written from its caller (clVRDebugger's constructor, whose
-' comment says the internal scheda debugger is made there): the debugger of the VRs' schede.
+' The debugger of the VRs' schede, which clVRDebugger's constructor makes.
 Imports System.Data
 Imports Jallavik.Macchine.Datasets
 

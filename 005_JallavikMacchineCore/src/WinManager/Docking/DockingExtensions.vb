@@ -1,5 +1,4 @@
-' Missing members of the first commit, written from their callers (DocFloatWindow and
-' WinManFloatWindowFactory): what they ask of DockPanelSuite's DockPane and FloatWindow.
+' What DocFloatWindow and WinManFloatWindowFactory ask of DockPanelSuite's DockPane and FloatWindow.
 Imports System.Runtime.CompilerServices
 Imports WeifenLuo.WinFormsUI.Docking
 

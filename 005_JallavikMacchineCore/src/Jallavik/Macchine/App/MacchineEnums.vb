@@ -1,8 +1,7 @@
-' Missing types of the first commit, written from their callers in this part. The members are the
-' names the callers use; values that the code compares against stored data take the values of
+' Values that the code compares against stored data take the values of
 ' the data (the Byte columns Applicabile and Conforme of the risk assessment rows, the authorization
 ' values of 017). The identifiers of messages, events and authorizations are keys of the program's
-' event and authorization libraries, which the first commit does not hold: each has a number of its own.
+' event and authorization libraries: each has a number of its own.
 
 ''' <summary>Applicability of a norm or requirement (the Byte column Applicabile; 0: not yet assessed).</summary>
 ''' The debugger of the schede reads a selection formula on 1 as Applicabile and on 255 as the other answer.

@@ -1,4 +1,4 @@
-' The start of the machinery program, which the first commit lacks: it creates the program's own CEMApp
+' The start of the machinery program: it creates the program's own CEMApp
 ' (BaseApp.Current) and sets it going. A first argument -c or -C (/c, /C), BaseConsole's console switch, runs the
 ' console commands (CEMConsole); any other start opens the main window (splash, connection, licence check, login,
 ' mdiMain).

@@ -1,5 +1,5 @@
-' The state of BaseProcessoMarcaturaTreeModel, which its partial class in BaseProcessoMarcaturaTreeModel.vb reads and
-' the first commit lacks: the same fields and event keys as BaseTreeModel's.
+' The state of BaseProcessoMarcaturaTreeModel, which its partial class in BaseProcessoMarcaturaTreeModel.vb reads:
+' the same fields and event keys as BaseTreeModel's.
 Namespace UI.Tree.Models
 
     Partial Public Class BaseProcessoMarcaturaTreeModel
