@@ -1,4 +1,4 @@
-' The constructors that the first commit lacks for these windows: like the ADR windows that have one
+' The constructors of these windows: like the ADR windows that have one
 ' (frmDocEtichetta, frmDocMateria, frmDocRSS, frmONUSearch), each builds its designer controls and then, outside the
 ' designer, its own controls (proInitControls: grids, trees, header panels, tool bars), which their Sync and
 ' handlers use; a window with commands of its own then hooks them and fills its tool bars (InitializeCommands, which

@@ -1,5 +1,4 @@
-' Missing types of the first commit, written from their callers in this part (the document and property
-' windows of ADR).
+' Types that the document and property windows of ADR use.
 
 ''' <summary>
 ''' Kind of item that a window adds to the summary tab of the "new item" list (the fifth argument of a
@@ -57,7 +56,7 @@ Namespace Icons
 
     ''' <summary>
     ''' Indexes of ADR's icons in the 16-pixel icon library that the property windows show in their title panel
-    ''' and in the "new item" list (their pictures are missing art: the library holds blank placeholders).
+    ''' and in the "new item" list (the library holds blank placeholders for their pictures).
     ''' </summary>
     Public Enum enCalvivanIcons16 As Integer
         IcoContenitore = 0

@@ -1,7 +1,7 @@
-' The window of ADR's reports (initial, annual and extraordinary: DocRelazione.RAI/RAA/RAX), which the first commit
-' lacks though it holds its base (Helpers.frmDocRelazione), its pages' controls (ucDocRelazioneRiquadri,
+' The window of ADR's reports (initial, annual and extraordinary: DocRelazione.RAI/RAA/RAX), built on its base
+' (Helpers.frmDocRelazione), its pages' controls (ucDocRelazioneRiquadri,
 ' ucDocRelazioneFirme, ucGrdDocRelazionePage) and the tree that lists a report's pages (ucBaseDocPageTreeView, from
-' the DocRelazionePages table). Written as its neighbour the accident report window (frmDocRelazioneIncidente) is:
+' the DocRelazionePages table). Laid out like its neighbour the accident report window (frmDocRelazioneIncidente):
 ' the tree of the pages on the left, the selected page on the right, a grid for the pages of rows and the panel of
 ' the report's own fields for the others.
 Imports System.ComponentModel

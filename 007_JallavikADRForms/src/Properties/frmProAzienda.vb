@@ -1,6 +1,6 @@
-' The property window of a company (Azienda.pro), which the first commit lacks: the archive and the main window's
-' new-item list ask for it by name, its base class stands in Helpers/forms.vb. Written after the consultant's window
-' (frmProConsulente): the company's data, its addresses (ucIndirizzi) and its state.
+' The property window of a company (Azienda.pro): the archive and the main window's
+' new-item list ask for it by name, its base class stands in Helpers/forms.vb. Like the consultant's window
+' (frmProConsulente), it shows the company's data, its addresses (ucIndirizzi) and its state.
 Imports Jallavik.ADR.Core.UI
 Imports Jallavik.ADR.Entities.Main
 Imports Jallavik.ADR.Entities.Main.Interfaces

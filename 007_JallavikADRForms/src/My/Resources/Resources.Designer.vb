@@ -1,5 +1,5 @@
-' The project's own resources (My.Resources.Resources): the pictures of the wizards' buttons. The first commit
-' holds neither this module nor its pictures; each picture is the blank placeholder of Resources.resx.
+' The project's own resources (My.Resources.Resources): the pictures of the wizards' buttons. Each picture is the
+' blank placeholder of Resources.resx.
 Namespace My.Resources
 
     <Global.Microsoft.VisualBasic.HideModuleNameAttribute()>
