@@ -856,7 +856,7 @@ Namespace Core
 
                             ElseIf (cReport.CurrentOperation <= enPrintReportOperations.UserSelection) Then
 
-                                ' Operations at or below Prepare need no work and count as
+                                ' Operations at or below UserSelection need no work and count as
                                 ' executed. This relies on the declared order of
                                 ' enPrintReportOperations.
                                 boReportExecuted = True
@@ -1035,7 +1035,7 @@ Namespace Core
                         'Rebuild delle macchine
                         For Each cMac As clPrintMachinery In cMachines
                             ' Each machinery is rebuilt with its own CurrentOperation and is set
-                            ' to Waiting. The return value is the total number of reports queued.
+                            ' to InQueue. The return value is the total number of reports queued.
                             RebuildPrintReportQueueOperationState = RebuildPrintReportQueueOperationState + Me.RebuildPrintReportQueueOperationState(cMac, cMac.CurrentOperation, enPrintReportState.InQueue)
                         Next
 
@@ -1271,7 +1271,7 @@ Namespace Core
                         proRebuildReportQueueForNextOperation = If(cPrintReportQueueOwner.PrintReportQueue Is Nothing, 0, cPrintReportQueueOwner.PrintReportQueue.Count)
                     End If
                 End If
-                ' The rebuild leaves the owner Waiting, so switching it back to Running raises
+                ' The rebuild leaves the owner InQueue, so switching it back to Running raises
                 ' QueueStateChanged again. A handler that cancels here turns the follow-up pass
                 ' into an abort.
                 If (proRebuildReportQueueForNextOperation > 0 AndAlso cPrintReportQueueOwner.IsProcessable AndAlso Not Me.OnQueueStateChanged(cPrintReportQueueOwner, Jallavik.Macchine.Web.Pages.Core.Enums.enPrintReportState.Running)) Then

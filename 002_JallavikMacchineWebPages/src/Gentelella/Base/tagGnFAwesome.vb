@@ -94,7 +94,7 @@ Namespace Gentelella.Base
 		End Property
 
 		''' <summary>
-		''' Every overload funnels into the last constructor: missing style becomes NonSpecified,
+		''' Every overload funnels into the last constructor: missing style becomes Italic,
 		''' missing class, ID and style text become empty strings, and missing attributes become
 		''' Nothing.
 		''' </summary>

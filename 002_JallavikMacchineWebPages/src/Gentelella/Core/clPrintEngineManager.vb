@@ -1690,7 +1690,7 @@ Namespace Gentelella.Core
                 Dim sFormatLabel As String
                 Dim cUri As System.Uri
 
-                ' The loop steps through every integer value from MSWord to MSExcel. Only formats
+                ' The loop steps through every integer value from WordForWindows to Excel. Only formats
                 ' for which Me(iCurrentFormat) is True get a menu entry.
                 For iCurrentFormat As ExportFormatType = ExportFormatType.WordForWindows To ExportFormatType.Excel
 

@@ -373,7 +373,7 @@ Public Class clSearchEngineManager
             Using tagBsCount As New tagP(cTagContainerPanelHeading)
                 Select Case cEngine.RunningState
 
-                    ' States up to and including Cancelling count as still running, and Ended
+                    ' States up to and including Aborting count as still running, and Ended
                     ' counts as finished. Every other state counts as cancelled, whether by the
                     ' user or by an error.
                     Case Is <= enSearchEngineRunningState.Aborting
@@ -434,7 +434,7 @@ Public Class clSearchEngineManager
 
                             Dim cSearchEngine As absSearchEngine = cLibraryItem
 
-                            ' The grouping matches the jumbotron: up to Cancelling is running,
+                            ' The grouping matches the jumbotron: up to Aborting is running,
                             ' Ended is finished, and everything else is cancelled.
                             Select Case cSearchEngine.RunningState
 
@@ -527,8 +527,8 @@ Public Class clSearchEngineManager
                 Dim tagBsHead As New tagH(4)
                 Dim tagBsAwesome As tagF = Nothing
 
-                ' Unlike the panels, this banner gives Cancelling its own case. Case Else covers
-                ' every state not listed, including those before Cancelling.
+                ' Unlike the panels, this banner gives Aborting its own case. Case Else covers
+                ' every state not listed, including those before Aborting.
                 Select Case cEngine.RunningState
                     Case enSearchEngineRunningState.Aborting
                         tagBsAlert = New tagBsDivAlert(3, String.Empty, sSearchName)
@@ -623,7 +623,7 @@ Public Class clSearchEngineManager
 
                             Select Case cSearchEngine.RunningState
 
-                                ' This table separates Cancelling from the states before it,
+                                ' This table separates Aborting from the states before it,
                                 ' unlike the grouping in GenerateSearchPanelGroups.
                                 Case Is < enSearchEngineRunningState.Aborting
                                     Using New tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fa_spinner, cColTitle, "fa-spin")

@@ -602,7 +602,7 @@ Namespace Home.Manager
 #Region "Protected proMakeList Function"
         ''' <summary>
         ''' Builds the body of an SQL IN list from the GUIDs this authorization grants with value
-        ''' A__. Two such GUIDs give "'g1', 'g2'".
+        ''' LetturaScrittura. Two such GUIDs give "'g1', 'g2'".
         ''' </summary>
         Protected Overridable Function proMakeList(iAutID As Integer) As StringBuilder
             Dim sbReturn As StringBuilder = Nothing
@@ -628,7 +628,7 @@ Namespace Home.Manager
             End If
 
             ' Returns Nothing when the authorization is missing, is Nessuno, has no entries, or
-            ' has no A__ entries. Callers test for Nothing and then keep their defaults.
+            ' has no LetturaScrittura entries. Callers test for Nothing and then keep their defaults.
             Return (sbReturn)
         End Function
 #End Region

@@ -26,7 +26,7 @@ Namespace Home.Manager
 
     ''' <summary>
     ''' Count query for the pager, filtered by role in the same way as QueryItems. When proMakeList
-    ''' returns Nothing for a Utente or AmministratoreAzienda, the base class query is returned
+    ''' returns Nothing for a Utente or ResponsabileAzienda, the base class query is returned
     ''' unchanged.
     ''' </summary>
     Public Overrides ReadOnly Property QueryCount As String
@@ -269,9 +269,9 @@ Namespace Home.Manager
     ''' Restituisce la stringa da utilizzare nella query per filtrare con le autorizzaioni (solo i GUID)
     ''' </summary>
     Protected Overridable Function proMakeList(iAutID As Integer) As System.Text.StringBuilder
-      ' Returns Nothing when the authorization is missing, is NessunPermesso, holds no GUIDs, or
-      ' grants TuttiIPermessi to none of them. Entries with lesser rights are skipped. Example:
-      ' {g1: TuttiIPermessi, g2: other, g3: TuttiIPermessi} gives 'g1', 'g3'.
+      ' Returns Nothing when the authorization is missing, is Nessuno, holds no GUIDs, or
+      ' grants LetturaScrittura to none of them. Entries with lesser rights are skipped. Example:
+      ' {g1: LetturaScrittura, g2: other, g3: LetturaScrittura} gives 'g1', 'g3'.
       Dim sbRes As System.Text.StringBuilder = Nothing
       Dim clAutorizzazione As clAutorizzazioneUtente = clUtente.CurrentUser.GetAuthorization(iAutID)
       Dim dAut As Dictionary(Of Guid, enValoreAutorizzazione)

@@ -80,7 +80,7 @@ Namespace UI.Controls
 			End Using
 
 			Using oP As New tagP(Me)
-				' Only the user's "CI" value is appended Encoded, so any markup characters in it
+				' Only the user's "CI" value is appended Dirty, so any markup characters in it
 				' are escaped. The surrounding text comes from BaseApp.GetStringFormat.
 				oP.Tags.Append(BaseApp.GetStringFormat("Ciao {0}! Per poter lavorare col software occorre inserire almeno un'azienda, un progetto e una macchina.", clUtente.CurrentUser.Campi("CI")), enStringContent.Dirty)
 				oP.Tags.AppendLine()

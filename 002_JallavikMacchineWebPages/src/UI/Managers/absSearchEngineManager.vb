@@ -96,7 +96,7 @@ Namespace UI.Managers
                 cEngine.DescriptionMask = "<br><b>{0}</b>: {1}"
                 ' An empty query falls back to the application's current search query.
                 cEngine.SearchedText = If(String.IsNullOrEmpty(sSearchQuery), cCurr.SearchQuery, sSearchQuery)
-                ' Table criteria apply only in Tabelle scope. With no tables, GetSearchScopeDS
+                ' Table criteria apply only in TableSelection scope. With no tables, GetSearchScopeDS
                 ' reports the whole database.
                 If cCurr.SearchScope = CEMApp.enSearchScope.TableSelection AndAlso cCurr.SearchTableList IsNot Nothing AndAlso cCurr.SearchTableList.Count > 0 Then
                     For Each sTable As String In cCurr.SearchTableList

@@ -69,7 +69,7 @@ Public Class wdgTileDocumentsCount
     End Function
 
     ''' <summary>
-    ''' Builds a quoted, comma-separated list of scope keys whose value is Permesso. For example,
+    ''' Builds a quoted, comma-separated list of scope keys whose value is LetturaScrittura. For example,
     ''' two such keys give "'k1', 'k2'". Returns Nothing when the authorization is missing or
     ''' Negato, has no scopes, or has no permitted scope.
     ''' </summary>

@@ -99,9 +99,9 @@ Namespace UI.Widgets
 
         ''' <summary>
         ''' This builds a list of quoted GUIDs separated by commas, taken only from entries valued
-        ''' Autorizzato. With two such entries it returns "'guid1', 'guid2'". It returns Nothing
+        ''' LetturaScrittura. With two such entries it returns "'guid1', 'guid2'". It returns Nothing
         ''' when the authorization is missing, is Nessuno, has a null or empty dictionary, or has no
-        ''' Autorizzato entry.
+        ''' LetturaScrittura entry.
         ''' </summary>
         Protected Overridable Function proMakeList(iAutID As Integer) As System.Text.StringBuilder
             Dim strResult As System.Text.StringBuilder = Nothing

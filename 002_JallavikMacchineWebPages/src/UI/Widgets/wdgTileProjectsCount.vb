@@ -93,7 +93,7 @@ Namespace UI.Widgets
         End Function
 
         ''' <summary>
-        ''' This returns only the entries valued Autorizzato, each quoted and separated by ", ". It
+        ''' This returns only the entries valued LetturaScrittura, each quoted and separated by ", ". It
         ''' returns Nothing in every case where no GUID qualifies. Guid.ToString gives hex digits
         ''' and hyphens, so the quotes are the only wrapping applied.
         ''' </summary>

@@ -62,7 +62,7 @@ Namespace AdminLTE.Base
         End Property
 
         ''' <summary>
-        ''' The render mode is fixed: the setter ignores the value passed and stores HTML_Internal.
+        ''' The render mode is fixed: the setter ignores the value passed and stores Dynamic.
         ''' </summary>
         Public Overrides Property RenderMode As enTagRenderMode
             Get

@@ -45,7 +45,7 @@ Namespace AdminLTE.Base
 		End Function
 
 		''' <summary>
-		''' Icon tags always use the Closed closing mode, whatever content they hold.
+		''' Icon tags always use the StartEnd closing mode, whatever content they hold.
 		''' </summary>
 		Public Overrides ReadOnly Property Closing As enClosingTag
 			Get

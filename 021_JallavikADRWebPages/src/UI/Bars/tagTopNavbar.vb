@@ -95,7 +95,7 @@ Namespace UI.Bars
             Dim cHref As New tagA("nav-link", tagA.Self, New clNavajoTagAttribute("data-toggle", "dropdown"))
             Dim cSymbol As New tagAdFAwesome(enSymbolsAwesome.fa_newspaper)
             cHref.Tags.Add(cSymbol)
-            ' NoEncode keeps the two non-breaking spaces as entities, which leaves a gap between
+            ' Clean keeps the two non-breaking spaces as entities, which leaves a gap between
             ' the icon and the badge.
             cHref.Tags.Append($"&nbsp;", enStringContent.Clean)
             cHref.Tags.Append($"&nbsp;", enStringContent.Clean)
