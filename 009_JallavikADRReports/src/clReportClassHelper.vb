@@ -1,4 +1,4 @@
-' Missing class of the first commit, written from its callers: every report class of this library
+' A class written from its callers: every report class of this library
 ' creates one with New clReportClassHelper(Me) and reads its parameters, DataSetSource and
 ' TranslateReport through it. The framework holds the base (absReportClassHelper) and each report
 ' library the class bound to its report engine, as with absReportMan and clReportMan.

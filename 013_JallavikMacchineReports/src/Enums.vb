@@ -1,4 +1,4 @@
-' Missing types of the first commit, written from their callers: report attributes of this library
+' Types written from their callers: report attributes of this library
 ' (docDC001, docFTVR2p001) give the first two where FMWReportAttribute takes the data version a report
 ' needs, so their members stand for the first version (0), which every database has; docFTVR1p001
 ' compares a card's Applicabile with the third (0 = not applicable, as the other reports test it).

@@ -1,4 +1,4 @@
-' Missing member of the first commit, written from its caller: rptCartello.EvokeCustomMethod runs
+' A member written from its caller: rptCartello.EvokeCustomMethod runs
 ' it when the sign window (015's frmDocCartello) asks for "JallavikCenterImage" with the picture's
 ' Width and Height. No .rpt layout is read here (see the Crystal Reports stand-in), so the picture's
 ' place is handed to the report as its formulas ImageLeft, ImageTop, ImageWidth and ImageHeight.

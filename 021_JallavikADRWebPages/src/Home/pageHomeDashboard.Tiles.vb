@@ -1,6 +1,5 @@
-' The members of pageHomeDashboard that its content handler calls and the first commit does not
-' hold: the tiles of the document counts, the favourites, and the content shown when there are no
-' documents yet.
+' The members of pageHomeDashboard that its content handler calls: the tiles of the document
+' counts, the favourites, and the content shown when there are no documents yet.
 Imports Jallavik.Framework
 Imports Jallavik.Framework.App
 Imports Jallavik.Framework.UI

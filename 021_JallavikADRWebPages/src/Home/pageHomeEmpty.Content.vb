@@ -1,5 +1,5 @@
-' The members of pageHomeEmpty that its body builder calls and the first commit does not hold:
-' the content header that GeneratingContentHeader's handlers fill, and the page's alerts.
+' The members of pageHomeEmpty that its body builder calls: the content header that
+' GeneratingContentHeader's handlers fill, and the page's alerts.
 Imports Navajo = Jallavik.Framework.UI.Navajo
 Imports Bootstrap = Jallavik.ADR.Web.Core.Bootstrap
 Imports Jallavik.ADR.Web.Pages.AdminLTE.Core.Events

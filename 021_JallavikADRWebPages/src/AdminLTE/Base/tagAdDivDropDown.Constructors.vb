@@ -1,5 +1,5 @@
 ' The constructors of tagAdDivDropDown that its other constructors and the top navigation bar
-' call and the first commit does not hold.
+' call.
 Imports Jallavik.ADR.Web.Core.Bootstrap.Core.Events
 Imports Jallavik.Framework.UI.Navajo.Core
 Imports Jallavik.Framework.UI.Navajo.Core.Interfaces

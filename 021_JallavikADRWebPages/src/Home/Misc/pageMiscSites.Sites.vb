@@ -1,4 +1,4 @@
-' The member of pageMiscSites that its content handler calls and the first commit does not hold.
+' The member of pageMiscSites that its content handler calls.
 Imports Jallavik.Framework.UI.Navajo.Base
 Imports Jallavik.Framework.UI.Navajo.Core.Enums
 Imports Jallavik.ADR.Web.Core.Bootstrap.Base

@@ -1,5 +1,4 @@
-' The fields of tagAsideSidebar, which its properties, menu builders and constructor use and the
-' first commit does not declare.
+' The fields of tagAsideSidebar, which its properties, menu builders and constructor use.
 Namespace UI.Bars
 
 	Partial Public Class tagAsideSidebar

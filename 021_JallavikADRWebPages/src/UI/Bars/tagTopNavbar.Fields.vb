@@ -1,5 +1,4 @@
-' The fields of tagTopNavbar, which its properties, task handlers and constructor use and the
-' first commit does not declare.
+' The fields of tagTopNavbar, which its properties, task handlers and constructor use.
 Imports Jallavik.ADR.Web.Core.Bootstrap.Components
 Imports Jallavik.ADR.Web.Pages.AdminLTE.Base
 Imports Jallavik.Framework.Core.Time.Scheduler
