@@ -71,7 +71,7 @@ Public Class clSearchEngineManager
                     Next rowResults
                 End If
 
-                tagBsButton.Tags.Append(BaseApp.GetStringFormat("Filtro ricerca: {0}", sTitle), 0)
+                tagBsButton.Tags.Append(BaseApp.GetStringFormat("Filtro ricerca: {0}", sTitle), enStringContent.Clean)
 
             End Using
 
@@ -88,7 +88,7 @@ Public Class clSearchEngineManager
 
                     Using tagBsDropDownFullResultsA As New tagA(Parent.CreateDomainURL("/home/search/results.html", dictResolver), tagBsDropDownItem)
 
-                        tagBsDropDownFullResultsA.Tags.Append(BaseApp.GetString("Tutto"), 0)
+                        tagBsDropDownFullResultsA.Tags.Append(BaseApp.GetString("Tutto"), enStringContent.Clean)
 
                     End Using
 
@@ -99,7 +99,7 @@ Public Class clSearchEngineManager
                 If tabCount.Rows.Count = 0 Then Exit Sub
 
                 Dim bAlteratedRowCurrent As Boolean = True
-                tagBsDropDownList.Tags.Append("<li role=""separator"" class=""divider""></li>", 0)
+                tagBsDropDownList.Tags.Append("<li role=""separator"" class=""divider""></li>", enStringContent.Clean)
 
                 For Each rowResults As DataRow In tabCount.Rows
 
@@ -124,7 +124,7 @@ Public Class clSearchEngineManager
                     Using tagBsDropDownItem As New tagLi(tagBsDropDownList, If(sFilter = sTabella, "active", String.Empty))
 
                         Using tagBsDropDownItemLink As New tagA(Parent.CreateDomainURL("/home/search/results.html", dictResolver), tagBsDropDownItem)
-                            tagBsDropDownItemLink.Tags.Append(rowResults("TabellaDS"), 1)
+                            tagBsDropDownItemLink.Tags.Append(rowResults("TabellaDS"), enStringContent.Dirty)
 
                             If bAlteratedRowCurrent AndAlso Not rowResults.IsNull("Occorrenze") Then
                                 Using New tagBsSpanBadge(Of Integer)(Sub(sender As INavajoTag, e As CancelEventArgs(Of Integer)) e.Value = CInt(rowResults("Occorrenze")), tagBsDropDownItemLink)
@@ -178,7 +178,7 @@ Public Class clSearchEngineManager
                         dictResolver.Add("filter", sFilter)
                     End If
                     Using taga As New tagA(Parent.CreateDomainURL("/home/search/results.html", dictResolver), tagLi)
-                        taga.Tags.Append(iPageIndex.ToString, 0)
+                        taga.Tags.Append(iPageIndex.ToString, enStringContent.Clean)
                     End Using
                 End Using
             Next iPageIndex
@@ -220,8 +220,8 @@ Public Class clSearchEngineManager
 
                 Using cTagH As New tagH(4, cTagBsPanelBody, "brief")
                     Using taga As New tagF(8, cTagH)
-                        taga.Tags.Append(String.Format("{0}.", i), 0)
-                        taga.Tags.Append(rowResult("TabellaDS"), 1)
+                        taga.Tags.Append(String.Format("{0}.", i), enStringContent.Clean)
+                        taga.Tags.Append(rowResult("TabellaDS"), enStringContent.Dirty)
                     End Using
 
                 End Using
@@ -229,16 +229,16 @@ Public Class clSearchEngineManager
                 Using cTagCol As New tagDiv(cTagBsPanelBody, "left col-xs-7")
 
                     Using cTagTitle As New tagH(2, cTagCol)
-                        cTagTitle.Tags.Append(rowResult("CI"), 1)
+                        cTagTitle.Tags.Append(rowResult("CI"), enStringContent.Dirty)
                     End Using
                     Using cTagText As New tagP(cTagCol)
-                        cTagText.Tags.Append(rowResult("DS"), 0)
+                        cTagText.Tags.Append(rowResult("DS"), enStringContent.Clean)
                     End Using
 
                 End Using
 
                 Using cTagCol As New tagDiv(cTagBsPanelBody, "right col-xs-5 text-center")
-                    cTagCol.Tags.Append("<img src=""images/img.jpg"" alt="""" class=""img-circle img-responsive"">", 0)
+                    cTagCol.Tags.Append("<img src=""images/img.jpg"" alt="""" class=""img-circle img-responsive"">", enStringContent.Clean)
                 End Using
 
             End Using
@@ -247,7 +247,7 @@ Public Class clSearchEngineManager
 
                 Using cTagCol As New tagDiv(cTagRowBody, "col-xs-12 col-sm-6 emphasis")
                     Using cTagRatings As New tagP(cTagCol, "ratings")
-                        cTagRatings.Tags.Append(rowResult("Occorrenze"), 0)
+                        cTagRatings.Tags.Append(rowResult("Occorrenze"), enStringContent.Clean)
                     End Using
                 End Using
 
@@ -292,7 +292,7 @@ Public Class clSearchEngineManager
 
             End Using
 
-            cParentTag.Tags.Append("<div class=""clearfix""></div>", 0)
+            cParentTag.Tags.Append("<div class=""clearfix""></div>", enStringContent.Clean)
 
         Next iRowIndex
 
@@ -309,13 +309,13 @@ Public Class clSearchEngineManager
         Using tagCardBody As New tagDiv(cParentTag, "card-body")
 
             Using cTagTitle As New tagH(4, tagCardBody, "card-title")
-                cTagTitle.Tags.Append(String.Format("{0}) {1}", i, rowResult("CI")), 1)
+                cTagTitle.Tags.Append(String.Format("{0}) {1}", i, rowResult("CI")), enStringContent.Dirty)
             End Using
             Using cTagSubtitle As New tagH(6, tagCardBody, "card-subtitle mb-2 text-muted")
-                cTagSubtitle.Tags.Append(rowResult("TabellaDS"), 1)
+                cTagSubtitle.Tags.Append(rowResult("TabellaDS"), enStringContent.Dirty)
             End Using
             Using cTagText As New tagP(tagCardBody, "card-text")
-                cTagText.Tags.Append(rowResult("DS"), 0)
+                cTagText.Tags.Append(rowResult("DS"), enStringContent.Clean)
             End Using
 
         End Using
@@ -340,7 +340,7 @@ Public Class clSearchEngineManager
                     Using New tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fa_folder_open, buttonApri)
                     End Using
 
-                    buttonApri.Tags.Append(BaseApp.GetString("Apri"), 0)
+                    buttonApri.Tags.Append(BaseApp.GetString("Apri"), enStringContent.Clean)
 
                 End Using
 
@@ -358,16 +358,16 @@ Public Class clSearchEngineManager
             ' button.
             If cEngine Is Nothing Then
                 Using tagBsHeader As New tagH(1, cTagContainerPanelHeading)
-                    tagBsHeader.Tags.Append(BaseApp.GetString("Nessuna ricerca effettuata"), 0)
+                    tagBsHeader.Tags.Append(BaseApp.GetString("Nessuna ricerca effettuata"), enStringContent.Clean)
                 End Using
                 Using tagBsCount As New tagP(cTagContainerPanelHeading)
-                    tagBsCount.Tags.Append(BaseApp.GetString("Per iniziare una nuova ricerca, inserisci il testo da cercare nella barra dei menù in alto a destra, quindi premi il pulsante a lato."), 0)
+                    tagBsCount.Tags.Append(BaseApp.GetString("Per iniziare una nuova ricerca, inserisci il testo da cercare nella barra dei menù in alto a destra, quindi premi il pulsante a lato."), enStringContent.Clean)
                 End Using
                 Exit Sub
             End If
 
             Using tagBsHeader As New tagH(1, cTagContainerPanelHeading)
-                tagBsHeader.Tags.Append(BaseApp.GetString("Nessun risultato trovato"), 0)
+                tagBsHeader.Tags.Append(BaseApp.GetString("Nessun risultato trovato"), enStringContent.Clean)
             End Using
 
             Using tagBsCount As New tagP(cTagContainerPanelHeading)
@@ -380,13 +380,13 @@ Public Class clSearchEngineManager
 
                         Using New tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fa_spinner, tagBsCount, "fa-spin")
                         End Using
-                        tagBsCount.Tags.Append(BaseApp.GetString("La ricerca è ancora in corso, potrebbero arrivare dei risultati!"), 0)
+                        tagBsCount.Tags.Append(BaseApp.GetString("La ricerca è ancora in corso, potrebbero arrivare dei risultati!"), enStringContent.Clean)
 
                     Case enSearchEngineRunningState.Ended
-                        tagBsCount.Tags.Append(BaseApp.GetString("La ricerca si è conclusa senza trovare risultati. Provare a inserire un testo diverso o modificare gli eventuali operatori logici inseriti."), 0)
+                        tagBsCount.Tags.Append(BaseApp.GetString("La ricerca si è conclusa senza trovare risultati. Provare a inserire un testo diverso o modificare gli eventuali operatori logici inseriti."), enStringContent.Clean)
 
                     Case Else
-                        tagBsCount.Tags.Append(BaseApp.GetString("La ricerca è stata annullata a causa di un errore o per scelta dell'utente. Per riavviare la ricerca, inserire nuovamente il testo da cercare."), 0)
+                        tagBsCount.Tags.Append(BaseApp.GetString("La ricerca è stata annullata a causa di un errore o per scelta dell'utente. Per riavviare la ricerca, inserire nuovamente il testo da cercare."), enStringContent.Clean)
 
                 End Select
 
@@ -514,10 +514,10 @@ Public Class clSearchEngineManager
                 Dim tagBsAlertQue As New tagP
                 Dim tagBsHead As New tagH(4)
                 Dim tagBsAwesome As New tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fa_exclamation_circle)
-                tagBsAlert = New tagBsDivAlert(4)
-                tagBsAlertQue.Tags.Append(BaseApp.GetString("Impossibile caricare i risultati della ricerca selezionata: ricerca non trovata."), 0)
+                tagBsAlert = New tagBsDivAlert(Jallavik.Macchine.Web.Core.Bootstrap.Core.Enums.enBsAlertOptions.alert_danger)
+                tagBsAlertQue.Tags.Append(BaseApp.GetString("Impossibile caricare i risultati della ricerca selezionata: ricerca non trovata."), enStringContent.Clean)
                 tagBsHead.Tags.Add(tagBsAwesome)
-                tagBsHead.Tags.Append(String.Concat(" ", BaseApp.GetString("Ricerca non trovata")), 0)
+                tagBsHead.Tags.Append(String.Concat(" ", BaseApp.GetString("Ricerca non trovata")), enStringContent.Clean)
                 tagBsAlert.Tags.AddRange({tagBsHead, tagBsAlertQue}, False)
             Else
 
@@ -531,23 +531,23 @@ Public Class clSearchEngineManager
                 ' every state not listed, including those before Aborting.
                 Select Case cEngine.RunningState
                     Case enSearchEngineRunningState.Aborting
-                        tagBsAlert = New tagBsDivAlert(3, String.Empty, sSearchName)
+                        tagBsAlert = New tagBsDivAlert(Jallavik.Macchine.Web.Core.Bootstrap.Core.Enums.enBsAlertOptions.alert_warning, String.Empty, sSearchName)
                         tagBsAwesome = New tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fa_spinner, "fa-spin")
                         sTextContent = BaseApp.GetString("La ricerca sta per essere annullata...")
                     Case enSearchEngineRunningState.Ended
-                        tagBsAlert = New tagBsDivAlert(1, String.Empty, sSearchName)
+                        tagBsAlert = New tagBsDivAlert(Jallavik.Macchine.Web.Core.Bootstrap.Core.Enums.enBsAlertOptions.alert_success, String.Empty, sSearchName)
                         tagBsAwesome = New tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fa_check_circle)
                         sTextContent = BaseApp.GetString("Ricerca completata con successo.")
                     Case enSearchEngineRunningState.Aborted
-                        tagBsAlert = New tagBsDivAlert(4, String.Empty, sSearchName)
+                        tagBsAlert = New tagBsDivAlert(Jallavik.Macchine.Web.Core.Bootstrap.Core.Enums.enBsAlertOptions.alert_danger, String.Empty, sSearchName)
                         tagBsAwesome = New tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fa_exclamation_circle)
                         sTextContent = BaseApp.GetString("La ricerca è stata annullata dall'utente.")
                     Case enSearchEngineRunningState.EndedWithExceptions
-                        tagBsAlert = New tagBsDivAlert(4, String.Empty, sSearchName)
+                        tagBsAlert = New tagBsDivAlert(Jallavik.Macchine.Web.Core.Bootstrap.Core.Enums.enBsAlertOptions.alert_danger, String.Empty, sSearchName)
                         tagBsAwesome = New tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fa_exclamation_circle)
                         sTextContent = BaseApp.GetString("La ricerca è stata annullata a causa di un'eccezione imprevista.")
                     Case Else
-                        tagBsAlert = New tagBsDivAlert(2, String.Empty, sSearchName)
+                        tagBsAlert = New tagBsDivAlert(Jallavik.Macchine.Web.Core.Bootstrap.Core.Enums.enBsAlertOptions.alert_info, String.Empty, sSearchName)
                         tagBsAwesome = New tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fa_spinner, "fa-spin")
                         sTextContent = BaseApp.GetString("Esecuzione della ricerca in corso...")
                 End Select
@@ -555,7 +555,7 @@ Public Class clSearchEngineManager
                 If tagBsAwesome IsNot Nothing Then
                     tagBsHead.Tags.Add(tagBsAwesome)
                 End If
-                tagBsHead.Tags.Append(String.Concat(" ", sTextContent), 0)
+                tagBsHead.Tags.Append(String.Concat(" ", sTextContent), enStringContent.Clean)
                 tagBsAlert.Tags.Add(tagBsHead)
                 tagBsAlert.Tags.AppendRow()
 
@@ -587,10 +587,10 @@ Public Class clSearchEngineManager
                     Using New tagTh(cTagTRow)
                     End Using
                     Using cColTitle As New tagTh(cTagTRow, String.Empty, String.Empty, "width: 40%")
-                        cColTitle.Tags.Append(BaseApp.GetString("Ricerca"), 0)
+                        cColTitle.Tags.Append(BaseApp.GetString("Ricerca"), enStringContent.Clean)
                     End Using
                     Using cColTitle As New tagTh(cTagTRow, String.Empty, String.Empty, "width: 60%")
-                        cColTitle.Tags.Append(BaseApp.GetString("Stato"), 0)
+                        cColTitle.Tags.Append(BaseApp.GetString("Stato"), enStringContent.Clean)
                     End Using
                     Using New tagTh(cTagTRow)
                     End Using
@@ -610,13 +610,13 @@ Public Class clSearchEngineManager
                     Using cTagTRow As New tagTr(cTagTBody)
 
                         Using rowHead As New tagTh(cTagTRow)
-                            rowHead.Tags.Append(iCountItems, 0)
+                            rowHead.Tags.Append(iCountItems, enStringContent.Clean)
                         End Using
 
                         Using cColTitle As New tagTh(cTagTRow, String.Empty, String.Empty, "width: 40%")
-                            cColTitle.Tags.Append(cSearchEngine.SearchedText, 1)
+                            cColTitle.Tags.Append(cSearchEngine.SearchedText, enStringContent.Dirty)
                             cColTitle.Tags.AppendLine()
-                            cColTitle.Tags.Append(GetSearchScopeDS(cSearchEngine), 0)
+                            cColTitle.Tags.Append(GetSearchScopeDS(cSearchEngine), enStringContent.Clean)
                         End Using
 
                         Using cColTitle As New tagTd(cTagTRow, String.Empty, String.Empty, "width: 60%")
@@ -628,27 +628,27 @@ Public Class clSearchEngineManager
                                 Case Is < enSearchEngineRunningState.Aborting
                                     Using New tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fa_spinner, cColTitle, "fa-spin")
                                     End Using
-                                    cColTitle.Tags.Append(BaseApp.GetString("In corso"), 0)
+                                    cColTitle.Tags.Append(BaseApp.GetString("In corso"), enStringContent.Clean)
 
                                 Case enSearchEngineRunningState.Aborting
                                     Using New tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fa_spinner, cColTitle, "fa-spin")
                                     End Using
-                                    cColTitle.Tags.Append(BaseApp.GetString("Annullamento in corso"), 0)
+                                    cColTitle.Tags.Append(BaseApp.GetString("Annullamento in corso"), enStringContent.Clean)
 
                                 Case enSearchEngineRunningState.Ended
                                     Using New tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fa_check_circle, cColTitle)
                                     End Using
-                                    cColTitle.Tags.Append(BaseApp.GetString("Terminata"), 0)
+                                    cColTitle.Tags.Append(BaseApp.GetString("Terminata"), enStringContent.Clean)
 
                                 Case enSearchEngineRunningState.Aborted
                                     Using New tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fa_exclamation_circle, cColTitle)
                                     End Using
-                                    cColTitle.Tags.Append(BaseApp.GetString("Annullata dall'utente"), 0)
+                                    cColTitle.Tags.Append(BaseApp.GetString("Annullata dall'utente"), enStringContent.Clean)
 
                                 Case Else
                                     Using New tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fa_exclamation_circle, cColTitle)
                                     End Using
-                                    cColTitle.Tags.Append(BaseApp.GetString("Annullata da un errore"), 0)
+                                    cColTitle.Tags.Append(BaseApp.GetString("Annullata da un errore"), enStringContent.Clean)
 
                             End Select
 
@@ -661,15 +661,15 @@ Public Class clSearchEngineManager
                                 ' The count comes from the unfiltered ResultsTable. Exactly one
                                 ' result gets the singular text, and zero gets the plural.
                                 If iResultsCount = 1 Then
-                                    tagSpan.Tags.Append(BaseApp.GetString("Un elemento trovato"), 0)
+                                    tagSpan.Tags.Append(BaseApp.GetString("Un elemento trovato"), enStringContent.Clean)
                                 Else
-                                    tagSpan.Tags.Append(BaseApp.GetStringFormat("{0} elementi trovati", iResultsCount), 0)
+                                    tagSpan.Tags.Append(BaseApp.GetStringFormat("{0} elementi trovati", iResultsCount), enStringContent.Clean)
                                 End If
                             End Using
 
                             Using tagSpan As New tagSpan(cColTitle, String.Empty, String.Format(SEARCH_ARRAY_INDICATE_MASK, cSearchEngine.Name))
                                 If Not String.IsNullOrEmpty(cSearchEngine.LastIndicate) Then
-                                    tagSpan.Tags.Append(String.Concat(" - ", cSearchEngine.LastIndicate), 0)
+                                    tagSpan.Tags.Append(String.Concat(" - ", cSearchEngine.LastIndicate), enStringContent.Clean)
                                 End If
                             End Using
 
@@ -679,7 +679,7 @@ Public Class clSearchEngineManager
                             Using buttonApri As New tagBsButton(0, 2, 16, cColButtons, New clNavajoTagAttribute() {New clNavajoTagAttribute("onclick", jsNavigate)})
                                 Using New tagGnFAwesome(Gentelella.Core.Enums.enSymbolsAwesome.fa_folder_open, buttonApri)
                                 End Using
-                                buttonApri.Tags.Append(BaseApp.GetString("Apri"), 0)
+                                buttonApri.Tags.Append(BaseApp.GetString("Apri"), enStringContent.Clean)
                             End Using
                             cColButtons.Tags.AppendLine()
                             Using proGetSearchActionButton(cColButtons, cSearchEngine, 16)
@@ -724,7 +724,7 @@ Public Class clSearchEngineManager
 
             ' The number shown beside the stars is the score divided by 10, so a score of 25 shows
             ' 2.5.
-            tagBsP.Tags.Append(sglPercentRange / DIV_DIVIDER, 0)
+            tagBsP.Tags.Append(sglPercentRange / DIV_DIVIDER, enStringContent.Clean)
 
             For i = 10 To 50 Step 10
                 Const iStar As Integer = 61445
@@ -798,7 +798,7 @@ Public Class clSearchEngineManager
         Dim cBsButton As New tagBsButton(0, 6, bySize, cParentTag, String.Empty, String.Empty, String.Empty, colAttributes.ToArray)
         Dim cButtonAwesome As New tagGnFAwesome(iIdIconButton)
         cBsButton.Tags.Add(cButtonAwesome)
-        cBsButton.Tags.Append(sTextButton, 0)
+        cBsButton.Tags.Append(sTextButton, enStringContent.Clean)
 
         Return cBsButton
 
