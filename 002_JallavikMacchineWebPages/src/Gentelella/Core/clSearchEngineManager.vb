@@ -157,8 +157,8 @@ Public Class clSearchEngineManager
         ' Pages hold 21 results, so 45 results give Ceiling(45/21) = 3 pages. A page of zero or
         ' less selects the last page, the same rule GenerateSearchPageResultsCardDeck uses, so the
         ' highlighted number matches the cards shown.
-        Dim iPageInUse As Integer = If(iPage <= 0, Math.Ceiling(tabResults.Rows.Count / 21), iPage)
-        Dim iMaxPage As Integer = Math.Ceiling(tabResults.Rows.Count / 21)
+        Dim iPageInUse As Integer = If(iPage <= 0, Math.Ceiling(tabResults.Rows.Count / RESULTS_PER_PAGE), iPage)
+        Dim iMaxPage As Integer = Math.Ceiling(tabResults.Rows.Count / RESULTS_PER_PAGE)
 
         ' When the filter matches no row, the filtered table is empty and no pagination list is
         ' written.
@@ -196,9 +196,9 @@ Public Class clSearchEngineManager
 
         If tabResults Is Nothing OrElse tabResults.Rows.Count <= 0 Then Exit Sub
 
-        Dim iPageInUse As Integer = If(iPage <= 0, CInt(Math.Ceiling(tabResults.Rows.Count / 21)), iPage)
-        Dim iStartIndex As Integer = 21 * (iPageInUse - 1)
-        Dim iEndIndex As Integer = Math.Min(iStartIndex + 21, tabResults.Rows.Count) - 1
+        Dim iPageInUse As Integer = If(iPage <= 0, CInt(Math.Ceiling(tabResults.Rows.Count / RESULTS_PER_PAGE)), iPage)
+        Dim iStartIndex As Integer = RESULTS_PER_PAGE * (iPageInUse - 1)
+        Dim iEndIndex As Integer = Math.Min(iStartIndex + RESULTS_PER_PAGE, tabResults.Rows.Count) - 1
 
         For iRowIndex As Integer = iStartIndex To iEndIndex
             GenerateSearchPageResultItem(cParentTag, cEngine, tabResults.Rows(iRowIndex))
@@ -265,11 +265,11 @@ Public Class clSearchEngineManager
 
         If tabResults.Rows.Count <= 0 Then Exit Sub
 
-        Dim iPageInUse As Integer = If(iPage <= 0, Math.Ceiling(tabResults.Rows.Count / 21), iPage)
+        Dim iPageInUse As Integer = If(iPage <= 0, Math.Ceiling(tabResults.Rows.Count / RESULTS_PER_PAGE), iPage)
         ' Page n covers row indexes 21*(n-1) to 21*(n-1)+20, so page 2 covers indexes 21 to 41.
-        ' The 21 here has to agree with the one in GenerateSearchPageCounter.
-        Dim iStartIndex As Integer = 21 * (iPageInUse - 1)
-        Dim iEndIndex As Integer = iStartIndex + 21 - 1
+        ' GenerateSearchPageCounter pages by the same RESULTS_PER_PAGE.
+        Dim iStartIndex As Integer = RESULTS_PER_PAGE * (iPageInUse - 1)
+        Dim iEndIndex As Integer = iStartIndex + RESULTS_PER_PAGE - 1
         Dim iCardInRow As Integer = 3
 
         ' The loop makes seven passes of three cards each. Every pass writes a card-deck div
