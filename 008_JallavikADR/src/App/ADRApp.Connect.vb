@@ -1,4 +1,4 @@
-' The two ways ADRApp.proConnect opens the main database, which the first commit calls and does not hold: on SQLite
+' The two ways ADRApp.proConnect opens the main database: on SQLite
 ' (the stored connection string, else the default local file "adrman" in the program's Resources folder) and on a
 ' database server (the stored connection string, else the connection window). boSave is set when the string that
 ' works is not the stored one, so that proConnect stores it.

@@ -1,4 +1,4 @@
-' The start of ADR, which the first commit lacks: it creates the program's own ADRApp (BaseApp.Current) and sets it
+' The start of ADR: it creates the program's own ADRApp (BaseApp.Current) and sets it
 ' going. A first argument -c or -C (/c, /C), BaseConsole's console switch, runs the console commands (ADRConsole);
 ' any other start opens the main window (splash, connection, licence check, mdiMain).
 Imports Jallavik.Framework.App

@@ -1,6 +1,6 @@
-' Missing type of the first commit, written from its caller (mdiMain.OnExecuteFileCommand): the range of an archive
-' panel's VisibleState (DockPanelSuite's DockState) in which the panel is placed on the main window and may be
-' activated, from the first placed state (Float) to the last docked one (DockRight); Unknown and Hidden lie outside.
+' The range of an archive panel's VisibleState (DockPanelSuite's DockState) in which the panel is placed on the
+' main window and may be activated, from the first placed state (Float) to the last docked one (DockRight); Unknown
+' and Hidden lie outside.
 Namespace App
 
     Public Enum VisualGroupState

@@ -1,4 +1,4 @@
-' Members of the main window that its files use and the first commit does not hold: the fields behind its delegate
+' Members of the main window that its files use: the fields behind its delegate
 ' properties, the callbacks of the backup and restore wizards, the general filter of the add-item window and the
 ' query that the archive manager opens on.
 Imports Jallavik.Framework.App

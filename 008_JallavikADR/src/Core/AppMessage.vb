@@ -1,6 +1,6 @@
-' Missing type of the first commit, written from its caller (ADR's procedure document window, which asks
-' Jallavik.ADR.Core.AppMessage before it deletes a report blob). The message texts stand in the program's
-' message table (the EventType rows of the locale data set); the number is one that no other event of ADR uses.
+' ADR's procedure document window asks Jallavik.ADR.Core.AppMessage before it deletes a report blob. The message
+' texts stand in the program's message table (the EventType rows of the locale data set); the number is one that no
+' other event of ADR uses.
 Namespace Core
 
     ''' <summary>IDs of ADR's messages that the windows raise through BaseApp.Current.EventMan.Generate.</summary>

@@ -1,6 +1,5 @@
-' Missing type of the first commit, written from its caller (mdiMain.Login): the window that picks the working
-' company. It lists the companies of the main database that are not deleted; OK on a company sets ButtonClicked,
-' AziendaGUID and AziendaCI (its name).
+' The window that picks the working company. It lists the companies of the main database that are not deleted; OK
+' on a company sets ButtonClicked, AziendaGUID and AziendaCI (its name).
 Imports Jallavik.Framework.App
 
 Namespace Core

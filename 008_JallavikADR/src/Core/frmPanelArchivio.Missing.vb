@@ -1,4 +1,4 @@
-' Members of the archive panel that frmPanelArchivio.ContextAndFolders.vb calls and the first commit does not hold: the documents of
+' Members of the archive panel that frmPanelArchivio.ContextAndFolders.vb calls: the documents of
 ' one kind and the transports of a company, which the Documenti and Eventi archives list under a company's folders.
 ' Deleted items (state "DEL") are left out, as the panel does for the companies. The transports are read untracked:
 ' they are change-tracking proxies, which Delete (Edit > Elimina) attaches to a context of its own to mark them deleted.

@@ -21,7 +21,7 @@ Partial Public Class frmPanelArchivio
     Inherits DockContent
     Implements ISupportContextMenuClick, ISupportsEdit
 
-    ' The tree model of the panel, built by InitializeModel (missing in the first commit: written from its users).
+    ' The tree model of the panel, built by InitializeModel.
     Protected model As BaseTreeModelEntityBase(Of adrman) = Nothing
 
     Private Sub model_DataSyncing(ByVal sender As Aga.Controls.Tree.ITreeModel, ByVal e As BaseTreeModelDataSyncingCancelEventArgs(Of adrman))

@@ -1,4 +1,4 @@
-' A member of the notice panel that its constructor calls and the first commit does not hold: the control that shows
+' A member of the notice panel that its constructor calls: the control that shows
 ' the notices, an HTML panel for the "Indicate.HTML" area (HelpHTMLText) and a rich text box for the others
 ' (HelpRTFText), filling the panel.
 Namespace Core

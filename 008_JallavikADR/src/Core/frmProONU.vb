@@ -1,5 +1,5 @@
-' Missing type of the first commit, written from its caller (frmManONU.Proprieta): the properties window of the
-' ONU table's current row. It shows the row's fields in a property grid; OK keeps the edit, Cancel drops it.
+' The properties window of the ONU table's current row (frmManONU.Proprieta). It shows the row's fields in a
+' property grid; OK keeps the edit, Cancel drops it.
 Imports Jallavik.Framework.App
 
 Namespace Core

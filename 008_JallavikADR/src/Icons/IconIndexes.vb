@@ -1,6 +1,5 @@
-' Missing types of the first commit, written from their callers (the archive nodes, which import this namespace):
-' the indexes of ADR's icons in the icon manager's library. The library's pictures are missing art, so only the
-' names that the nodes read are listed, in their own order.
+' The indexes of ADR's icons in the icon manager's library, for the archive nodes, which import this namespace. The
+' library's pictures are missing art, so only the names that the nodes read are listed, in their own order.
 Namespace Icons
 
     Public Enum eIconSet

@@ -1,7 +1,7 @@
-' Missing type of the first commit, written from its callers (ADRApp.proInit installs it as the icon manager; the
-' archive nodes import its namespace): ADR's icon manager, on the framework's absIconManager. Its pictures are read
-' from this assembly's resource sets named after RessFile (none in the first commit: missing art, so the splash and
-' icons come back empty). A row's icon is the library icon keyed by its table name and state.
+' ADR's icon manager, on the framework's absIconManager (ADRApp.proInit installs it as the icon manager; the archive
+' nodes import its namespace). Its pictures are read from this assembly's resource sets named after RessFile (none:
+' missing art, so the splash and icons come back empty). A row's icon is the library icon keyed by its table name and
+' state.
 Imports Jallavik.Framework.UI.Icons
 
 Namespace Icons

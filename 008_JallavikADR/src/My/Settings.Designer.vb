@@ -1,6 +1,5 @@
-' ADR's user settings (My.Settings), which the first commit uses and does not hold: written from their callers
-' (ADRApp, mdiMain: the bars shown, the home window, the working company, the database label, the saved internal
-' revision).
+' ADR's user settings (My.Settings), used by ADRApp and mdiMain: the bars shown, the home window, the
+' working company, the database label, the saved internal revision.
 Option Strict On
 Option Explicit On
 

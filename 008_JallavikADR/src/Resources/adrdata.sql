@@ -1,6 +1,6 @@
 -- The data database of ADR (Resources/adrdata.sqlite): the tables that the adrdata TableAdapters of
 -- JallavikADRDatasets read and write, with their columns; the ONU table's columns stand in the order of the
--- ONU grid (enONUColIndex). The first commit holds no ONU or CALVIVAN data: the rows at the end are a handful of entries of
+-- ONU grid (enONUColIndex). The rows at the end are a handful of entries of
 -- the public ADR list (Table A of ADR 2023, chapter 3.2), with the rows of the look-up tables that they name.
 -- ADR's start creates the file from this script when it is missing.
 CREATE TABLE IF NOT EXISTS [adrCERONU] (

@@ -1,4 +1,4 @@
-' Missing type of the first commit, written from its caller: the arguments of ucDatiScheda.eShowClass.
+' The arguments of ucDatiScheda.eShowClass.
 Namespace Core.UI
 
     Public Class ShowClassEventArgs

@@ -1,5 +1,4 @@
-' Missing type of the first commit, written from its callers (mdiMain's InitializeComponent, Load and navigation
-' handlers): the archive bar on the left of the main window. Its tree holds the nodes that
+' The archive bar on the left of the main window. Its tree holds the nodes that
 ' mdiMain.NaviBar_NodeMouseClick reads: the archive filters (named by their enFilterMode value) and the window
 ' commands (named like the tool bar buttons); below it, the help text of the current notice. The header button
 ' collapses and expands the bar.

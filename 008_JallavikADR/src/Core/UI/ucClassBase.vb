@@ -1,5 +1,5 @@
-' Missing type of the first commit, written from its caller (ADR's classification wizard frmCALVIVANClass, which
-' reaches it by its full name Jallavik.ADR.Core.UI.ucClassBase): the classification panel of the wizard's first page.
+' The classification panel of the first page of ADR's classification wizard frmCALVIVANClass, which reaches it by
+' its full name Jallavik.ADR.Core.UI.ucClassBase.
 ' It classifies on the grids of the advanced panel (ucClassAva: waste code, then substance) and reports each step
 ' reached: eAggiornaRiepilogo after a waste code, a physical state or a hazard property (what is chosen so far) and
 ' after a substance (the classification is complete). eRequestAva asks the wizard for the advanced panel.

@@ -165,7 +165,7 @@ Public Class ucIndirizzi(Of TEntityParent As EntityBase)
 		End Get
 	End Property
 
-	' The binder of the addresses' fields (missing in the first commit: the member its interface asks for).
+	' The binder of the addresses' fields (the member its interface asks for).
 	Public Overridable Property Binder As Framework.UI.Data.clVerySimpleBinder Implements IVerySimpleBinderSource.Binder
 
 	''' <summary>

@@ -1,6 +1,5 @@
-' Missing type of the first commit, written from its callers (ucGrdONU, ucGrdCALVIVAN): the page cache of the
-' grids in virtual mode. It keeps two pages of rows from an IDataPageRetriever and reads a new page when a row
-' outside them is asked for.
+' The page cache of the grids in virtual mode (ucGrdONU, ucGrdCALVIVAN). It keeps two pages of rows from an
+' IDataPageRetriever and reads a new page when a row outside them is asked for.
 Imports Jallavik.Framework.Data
 
 Namespace Core.UI.Grid

@@ -1021,7 +1021,7 @@ Namespace Core.UI.Tree
       MyBase.New(rdr)
     End Sub
 
-    ' The node of an entity, which the typed nodes build from (missing in the first commit: written from them).
+    ' The node of an entity, which the typed nodes build from.
     Public Sub New(cCurrentNEW As TEntityBase)
       MyBase.New()
       Me.Sync(cCurrentNEW)

@@ -1,5 +1,4 @@
-' Missing types of the first commit, written from their caller (ucBaseDocPageTreeView.ClickAgainSelectedNode):
-' a press or release of a mouse button where the cursor stands, given to the control under the cursor.
+' A press or release of a mouse button where the cursor stands, given to the control under the cursor.
 Imports System.Reflection
 Imports System.Windows.Forms
 
