@@ -1,5 +1,3 @@
-' Missing type of the first commit, written from its callers (clVerySimpleBinder and the windows
-' that bind their controls through it).
 Namespace Data
 
     ''' <summary>

@@ -1,4 +1,4 @@
-' Missing types of the first commit: the docking names that the forms use under
+' The docking names that the forms use under
 ' Jallavik.Framework.UI.DockingSuite.Docking, joined to DockPanelSuite 3.1.1 (WeifenLuo.WinFormsUI.Docking),
 ' the served package that does the docking.
 Namespace DockingSuite.Docking

@@ -1,7 +1,6 @@
-' Missing type of the first commit, written from its callers (the check boxes of 008's trees, whose
-' BaseTreeModelDataCheckStateCancelEventArgs reads a state of zero or above as set by the user and a
-' state below zero as locked, given by the parent node; and the check boxes of 005's trees, whose
-' NodeEnableDisableCheckBox draws checked, unchecked and indeterminate, each enabled or disabled).
+' The check states of the trees' check boxes: 008's BaseTreeModelDataCheckStateCancelEventArgs reads a
+' state of zero or above as set by the user and a state below zero as locked, given by the parent node;
+' 005's NodeEnableDisableCheckBox draws checked, unchecked and indeterminate, each enabled or disabled.
 Namespace Enums
 
     ''' <summary>The check state of a node of a tree: set by the user (0 and above) or locked (below 0).</summary>

@@ -1,6 +1,5 @@
-' Missing class of the first commit: the manager of the dockable windows, written from its callers
-' (the programs' WinManager, mdiMain, the document, property and tool forms) and from SesMan and
-' frmAddItem beside it.
+' The manager of the dockable windows (the programs' WinManager, mdiMain, the document, property and
+' tool forms open theirs through it).
 Imports System.ComponentModel
 Imports Jallavik.Framework.App
 Imports Jallavik.Framework.Core.Log

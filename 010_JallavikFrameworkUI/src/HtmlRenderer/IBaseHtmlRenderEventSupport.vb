@@ -1,5 +1,3 @@
-' Missing type of the first commit, written from its implementer (BaseHtmlRenderingHelper) and the
-' HTML controls whose events it handles.
 Imports Jallavik.Framework.UI.HtmlRenderer.Core.Entities
 
 Namespace HtmlRenderer

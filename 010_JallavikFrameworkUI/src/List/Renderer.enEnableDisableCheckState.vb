@@ -1,4 +1,3 @@
-' Missing type of the first commit, written from its caller (EnableDisableCheckboxCellRenderer).
 Namespace List.Renderer
 
     ''' <summary>

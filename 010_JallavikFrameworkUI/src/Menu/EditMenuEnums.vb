@@ -1,6 +1,6 @@
-' Missing types of the first commit, written from their callers (clEditMenuManager and the windows
-' that tell it their edit state). The values are those of the same enumerations inside the other
-' version of clEditMenuManager (017's Jallavik.Framework.UI.clEditMenuManager, where they are private).
+' The enumerations of clEditMenuManager and of the windows that tell it their edit state. The values are
+' those of the same enumerations inside the other version of clEditMenuManager (017's
+' Jallavik.Framework.UI.clEditMenuManager, where they are private).
 Namespace Menu
 
     ''' <summary>

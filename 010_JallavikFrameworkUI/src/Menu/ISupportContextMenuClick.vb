@@ -1,5 +1,3 @@
-' Missing types of the first commit, written from their callers (the windows that raise their
-' menu and toolbar commands, and the menu managers that run them).
 Namespace Menu
 
     ''' <summary>

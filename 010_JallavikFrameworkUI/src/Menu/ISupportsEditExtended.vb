@@ -1,5 +1,3 @@
-' Missing type of the first commit, written from its callers (clEditMenuManager and the windows
-' that adjust the Edit menu's state themselves).
 Imports Jallavik.Framework
 
 Namespace Menu

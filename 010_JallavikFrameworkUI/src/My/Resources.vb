@@ -1,5 +1,5 @@
 ' The project's own resources: the images that its windows and lists read from My.Resources.
-' The first commit ships no resource file for them, so each is a blank placeholder of the size its
+' The project has no resource file for them, so each is a blank placeholder of the size its
 ' name gives (s16, s24, s32, s48; a banner is 497x60), made once and kept.
 Namespace My.Resources
 

@@ -1,5 +1,4 @@
-' Missing members of the first commit's clNavajoFakeWebServer, written from their callers (the home
-' pages of 002 and 021): Library keeps the tags a page builds once (the side bar, the top bar, the
+' Members of clNavajoFakeWebServer that the home pages of 002 and 021 use: Library keeps the tags a page builds once (the side bar, the top bar, the
 ' brand link) under a key, and CreateTag makes the tag class that carries that key in its NAVPage
 ' attribute (e.g. "/*/*.*:AsideSidebar"), from the loaded assemblies.
 Imports System.Reflection

@@ -1,4 +1,4 @@
-' Missing members of the first commit's clNavajoFakeWebServer, written from their callers: the
+' Members of clNavajoFakeWebServer and how the programs use them: the
 ' browser windows of the programs (frmNavajoBrowser of 005 and 008) hand every address to Navigate,
 ' show what the Navigating event gives them (a page's HTML, or with no sender an address that
 ' leaves the program), handle RefreshingNode, EvokingScript and AuthenticatingUser, write pages

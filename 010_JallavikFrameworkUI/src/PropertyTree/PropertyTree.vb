@@ -1,6 +1,5 @@
-' Missing types of the first commit, written from their callers (005's Form1 and 015's
-' frmToolVREditing lay their options out in one): a control that shows one of several panes,
-' chosen from a tree of their captions, as the pages of an options window.
+' A control that shows one of several panes, chosen from a tree of their captions, as the pages of an
+' options window (005's Form1 and 015's frmToolVREditing lay their options out in one).
 Imports System.ComponentModel
 
 Namespace PropertyTree

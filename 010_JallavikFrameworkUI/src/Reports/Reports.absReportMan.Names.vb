@@ -1,4 +1,4 @@
-' Missing members of the first commit's absReportMan, written from their callers: 005's frmDoc sets
+' Members of absReportMan that 005's frmDoc uses: it sets
 ' the report to show and its data on the manager itself (ReportName, DataSetSource) before
 ' PrintPreview(Me), which reads them from Parameters.
 Namespace Reports

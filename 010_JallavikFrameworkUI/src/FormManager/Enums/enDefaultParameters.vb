@@ -1,4 +1,4 @@
-' Missing type of the first commit: the keys of OpenFormEventArgs.Parameters that the windows and
+' The keys of OpenFormEventArgs.Parameters that the windows and
 ' their callers use, as they name them.
 Namespace FormManager.Enums
 

@@ -1,5 +1,3 @@
-' Missing types of the first commit, written from their callers (FormManager, the document,
-' property and tool windows).
 Namespace FormManager.Interfaces
 
     ''' <summary>

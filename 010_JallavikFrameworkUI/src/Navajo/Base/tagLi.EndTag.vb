@@ -1,5 +1,5 @@
-' Missing members of the first commit's list item, written from their caller (016's tagBsLiTab):
-' whether the item writes its end tag, which HTML lets a list item leave out.
+' Members of the list item that 016's tagBsLiTab uses: whether the item writes its end tag, which HTML
+' lets a list item leave out.
 Namespace Navajo.Base
 
     Partial Public Class tagLi

@@ -1,5 +1,5 @@
-' Missing constructors of the first commit's list item and script tags, written from their callers
-' (the pages' menus and the script lists of their head and body).
+' Constructors of the list item and script tags, for the pages' menus and the script lists of their
+' head and body.
 Imports Jallavik.Framework.UI.Navajo.Core
 Imports Jallavik.Framework.UI.Navajo.Core.Interfaces
 

@@ -1,4 +1,4 @@
-' Missing constructor of the first commit's tagLink, written from its callers: the pages of 016,
+' Constructor of tagLink: the pages of 016,
 ' 002 and 008 link their style sheets in the head with New tagLink(head, enLinkRel.stylesheet, path).
 Namespace Navajo.Base
 

@@ -1,6 +1,6 @@
-' Missing constructors of the first commit's anchor, div, span, paragraph, list and heading tags,
-' written from their callers (021's pages and bars): a tag made without a parent, with its class
-' (and attributes), placed later through the Tags of another tag.
+' Constructors of the anchor, div, span, paragraph, list and heading tags for 021's pages and bars: a
+' tag made without a parent, with its class (and attributes), placed later through the Tags of another
+' tag.
 Imports Jallavik.Framework.UI.Navajo.Core
 
 Namespace Navajo.Base

@@ -1,5 +1,5 @@
-' Missing constructor of the first commit's absPage, written from its caller (absPage.New, which
-' gives every page its html element's attributes).
+' Constructor of absPage, called by absPage.New, which gives every page its html element's
+' attributes.
 Namespace Navajo.Pages
 
     Partial Public MustInherit Class absPage

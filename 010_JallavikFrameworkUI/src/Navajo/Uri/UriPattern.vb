@@ -1,4 +1,4 @@
-' Missing type of the first commit, written from its callers: 008's ucClassRiepilogoHtml and 005's
+' A link pattern: 008's ucClassRiepilogoHtml and 005's
 ' home page generator describe their links as patterns ("http://object.adr/{Finestra}?Guid={Guid}"),
 ' fill them with UriTemplate through ToString and read the values back from a followed link with Parse.
 Imports System.Text.RegularExpressions

@@ -1,5 +1,5 @@
-' Missing type of the first commit, written from its callers (the fake web server builds its links
-' with UriTemplate.Expand): fills the "{key}" places of a pattern with URL-encoded values.
+' Fills the "{key}" places of a pattern with URL-encoded values (the fake web server builds its links
+' with UriTemplate.Expand).
 Imports System.Text.RegularExpressions
 
 Namespace Navajo.Uri

@@ -1,4 +1,4 @@
-' Missing types of the first commit: the keys of the report parameters (used with ToString as the
+' The keys of the report parameters (used with ToString as the
 ' names in the report manager's and report classes' parameter dictionaries), as their callers name
 ' them, and the report's own parameter names.
 Namespace Reports.Enums

@@ -1,6 +1,3 @@
-' Missing types of the first commit, written from their callers (the document windows and pages
-' that print, preview, export and share their report, and the browser and print engine that ask
-' them to).
 Namespace Reports.Interfaces
 
     ''' <summary>

@@ -1,4 +1,4 @@
-' Missing types of the first commit: the flags of the Windows taskbar interface ITaskbarList3, with
+' The flags of the Windows taskbar interface ITaskbarList3, with
 ' the values Windows gives them.
 Namespace Win32.Enums
 

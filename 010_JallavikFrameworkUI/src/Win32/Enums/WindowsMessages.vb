@@ -1,5 +1,5 @@
-' Missing type of the first commit, written from its callers (005's floating document windows, 015's
-' documents): the Win32 window messages they name, with their Win32 values.
+' The Win32 window messages that 005's floating document windows and 015's documents name, with their
+' Win32 values.
 Namespace Win32.Enums
 
     ''' <summary>Win32 window messages (WM_*).</summary>

@@ -1,4 +1,4 @@
-' Missing type of the first commit: the Windows share interface (IDataTransferManagerInterop) that
+' The Windows share interface (IDataTransferManagerInterop) that
 ' DataTransferManagerHelper asks the Windows Runtime for. There is none under Mono, where the
 ' helper's Init reports sharing as unsupported.
 Imports System.Runtime.InteropServices

@@ -1,4 +1,4 @@
-' Missing type of the first commit: the Windows RECT structure that PAINTSTRUCT and ITaskbarList3
+' The Windows RECT structure that PAINTSTRUCT and ITaskbarList3
 ' pass to Windows.
 Imports System.Runtime.InteropServices
 

@@ -1,5 +1,5 @@
-' Missing type of the first commit, written from its caller (005's absPreviewHTML, which opens a
-' tbody in a table): a table element (thead, tbody, tr) named by enTElement.
+' A table element (thead, tbody, tr) named by enTElement; 005's absPreviewHTML opens a tbody in a table
+' with it.
 Imports Jallavik.Framework.UI.Navajo.Core.Enums
 Imports Jallavik.Framework.UI.Navajo.Core.Interfaces
 

@@ -1,6 +1,5 @@
-' Missing constructors of the first commit's table tags (tagTr, tagTd, tagTh), written from their
-' callers (the pages build rows and cells with these forms) and from the constructor family of
-' absTagGlobalAttributes that every other tag repeats.
+' Constructors of the table tags (tagTr, tagTd, tagTh): the forms the pages build rows and cells with,
+' in the constructor family of absTagGlobalAttributes that every other tag repeats.
 Imports Jallavik.Framework.UI.Navajo.Core
 Imports Jallavik.Framework.UI.Navajo.Core.Interfaces
 

@@ -1,4 +1,3 @@
-' Missing types of the first commit, written from their callers (the Navajo tags and pages).
 Namespace Navajo.Core.Enums
 
     ''' <summary>

@@ -1,5 +1,3 @@
-' Missing types of the first commit, written from their implementers (absTag, clNavajoTagContainer,
-' the tag collections, absPage and pageError) and their callers (the pages of the programs).
 Imports System.Text
 Imports Jallavik.Framework.UI.Navajo.Core.Enums
 
