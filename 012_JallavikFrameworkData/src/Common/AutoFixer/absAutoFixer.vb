@@ -1,4 +1,4 @@
-' Missing type of the first commit, written from its callers: the autofixer base that this part's
+' The autofixer base that this part's
 ' clAutoFixer and clAutoFixerEF, 010's frmFixProgress and IAutoFixerProgress name. The work stands
 ' in 017's Jallavik.Framework.AutoUpdater.Core.absAutoFixer; this is the same base under the
 ' namespace of this part.

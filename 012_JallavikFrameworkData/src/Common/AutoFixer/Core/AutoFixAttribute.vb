@@ -1,4 +1,4 @@
-' Missing type of the first commit, written from its callers: the attribute that 014's and 003's
+' The attribute that 014's and 003's
 ' patches carry (Framework.Data.Common.AutoFixer.Core.AutoFix). It is 017's
 ' Jallavik.Framework.AutoUpdater.Core.AutoFixAttribute, which the autofixers read, plus whether the
 ' patch changes the structure of the database (clAutoFixer applies those first).

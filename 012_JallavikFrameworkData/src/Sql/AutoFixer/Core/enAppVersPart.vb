@@ -1,5 +1,5 @@
-' Missing type of the first commit, written from its callers (clAutoFixer, clAutoFixerEF): the index
-' of a part of a patch's Version (1 major, 2 minor, 3 release, as the patches number them).
+' The index of a part of a patch's Version (1 major, 2 minor, 3 release, as the patches number them),
+' as clAutoFixer and clAutoFixerEF read it.
 Namespace Sql.AutoFixer.Core
 
     Public Enum enAppVersPart As Byte

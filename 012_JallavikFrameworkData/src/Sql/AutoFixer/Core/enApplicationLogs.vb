@@ -1,5 +1,5 @@
-' Missing type of the first commit, written from its callers (clAutoFixer, clAutoFixerEF): the log
-' areas they write to, as the text the global logger files the entries under.
+' The log areas that clAutoFixer and clAutoFixerEF write to, as the text the global logger files the
+' entries under.
 Namespace Sql.AutoFixer.Core
 
     Public NotInheritable Class enApplicationLogs
