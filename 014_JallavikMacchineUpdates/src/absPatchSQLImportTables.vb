@@ -1,4 +1,4 @@
-' Missing class of the first commit, written from its users: patches 54 to 61 of this part name
+' Patches 54 to 61 of this part name
 ' the package, its tables and the user code, and fill and save each destination table themselves.
 ' The import itself is the one that patches 38, 41 and 42 carry in their own RunFix.
 Imports Jallavik.Framework.App
