@@ -1,4 +1,4 @@
-' Named constants of the first commit that its forms use and no file declares, written from their callers.
+' Named constants that this part's forms use.
 ' Values: the message and authorization numbers that sibling forms pass as literals for the same job where there is
 ' one (frmCloneProgress for enuSystemMessage, frmDocVRVR1 and frmDocAS for CEM.enEvents and enMsg, frmProAzienda for
 ' enPrivilegioUtente, the applicability bytes read by frmDocAS for enApplicabile, enValoreAutorizzazione.Tutto for

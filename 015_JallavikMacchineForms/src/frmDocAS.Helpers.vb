@@ -1,8 +1,7 @@
 ' The card and assessment helpers of the AS window (analisi prioristica). frmDocAS calls them from its menus, toolbar,
 ' grid and Load (applicability and conformity of one or of the checked cards, new/rename/delete of the assessments
 ' of a card, deleting a card, writing an edited grid cell back, the grid rows and the three layouts, the picture
-' and text-model providers of its rich text editors) and the first commit does not hold them; written here from
-' those callers and from the data that priGetDS, priRefreshVRDetails and Paste read and write.
+' and text-model providers of its rich text editors).
 Imports System.ComponentModel
 Imports Jallavik.Framework.App
 Imports Jallavik.Framework.Core

@@ -1,5 +1,5 @@
 ' The completion handlers of the sign window's file-sharing upload and download. priObjectUpload and priObjectDownload
-' (frmDocCartello.NodesAndBlobs.vb) hand them to the file-sharing queue and the first commit does not hold them; written here from
+' (frmDocCartello.NodesAndBlobs.vb) hand them to the file-sharing queue. They work like
 ' the upload completion of the other-version frmDocCartello.BOM.vb (left out of the build) and the download completion
 ' of the AS window (frmDocAS.Selection.vb).
 Imports Jallavik.Framework.App

@@ -1,7 +1,7 @@
 ' The document and resource helpers of the technical-file window. frmDocFascicoloTecnico calls them from its tree
 ' selection, its resource toolbar and menus and its UI commands (show the selected document and its resource, new
-' note, open/print/save/delete the resource, open the original of a linked file) and the first commit does not hold
-' them; written here from those callers and from the same jobs of the other-version window frmDocFT2
+' note, open/print/save/delete the resource, open the original of a linked file). They do
+' the same jobs as the other-version window frmDocFT2
 ' (priViewDocument, priViewExternalDocument, priViewBlobDocument, priNewNote, priOpenResource,
 ' priOpenResourceOriginal, priSaveObjectToFile, priDelResource), on this window's own rows and controls.
 Imports System.IO

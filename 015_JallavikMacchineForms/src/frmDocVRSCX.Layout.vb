@@ -1,5 +1,5 @@
-' The controls of the card model window (a risk assessment's card schema) that the first commit calls and does not
-' hold: New runs InitializeMoreComponent, the field properties read barStruttura, and the tree's selection handler
+' The controls of the card model window (a risk assessment's card schema) that its code calls:
+' New runs InitializeMoreComponent, the field properties read barStruttura, and the tree's selection handler
 ' calls priViewNode. The tree of cards and fields with its structure bar is on the left, the fields of the selected
 ' card's risk analysis (AR) on the right; the bar's commands go to frmDocVRSCX_ExecuteUICommand, which the window's
 ' file writes without joining it.

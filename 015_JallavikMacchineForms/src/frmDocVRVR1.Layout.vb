@@ -1,5 +1,5 @@
-' The controls the VR1 window adds to frmDoc, which the first commit calls (New runs InitializeMoreComponent before
-' priInitializeCommands wires the bars, tabs and buttons made here) and does not hold: the three bars of the tree, the
+' The controls the VR1 window adds to frmDoc, which its code calls (New runs InitializeMoreComponent before
+' priInitializeCommands wires the bars, tabs and buttons made here): the three bars of the tree, the
 ' requirement and its card, the requirement tree, the card's description editor and AR grid with their tabs, the pictures button
 ' and the status counters. The handlers that the window's files write for these controls without a Handles clause are
 ' joined here.

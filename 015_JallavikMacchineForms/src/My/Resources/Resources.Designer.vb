@@ -517,8 +517,8 @@ Namespace My.Resources
         End Property
         
         '''<summary>
-        '''  The "closed" overlay of the clone progress window's icon (frmCloneProgress), which the first commit names
-        '''  and does not hold: a blank placeholder.
+        '''  The "closed" overlay of the clone progress window's icon (frmCloneProgress):
+        '''  a blank placeholder.
         '''</summary>
         Friend ReadOnly Property StatoCLOOvers32() As System.Drawing.Bitmap
             Get

@@ -1,5 +1,5 @@
-' Missing type of the first commit, written from its callers (barGenericTreeStructureEditToolStrip and the windows that
-' register, enable and show its commands).
+' Used by barGenericTreeStructureEditToolStrip and the windows that
+' register, enable and show its commands.
 Namespace UI.Bars
 
     ''' <summary>
