@@ -1,4 +1,4 @@
-' Missing type of the first commit: the machinery program's pages name it in this part's namespace;
+' The machinery program's pages name it in this part's namespace;
 ' the same class as 001's tagBsDivContainer (the ADR pages' Bootstrap library).
 Imports Enums = Jallavik.Macchine.Web.Core.Bootstrap.Core.Enums
 Imports Jallavik.Framework.UI.Navajo

@@ -1,4 +1,4 @@
-' Missing type of the first commit: the machinery program's pages name it in this part's namespace;
+' The machinery program's pages name it in this part's namespace;
 ' the same class as 001's tagBsDivRow (the ADR pages' Bootstrap library).
 Imports Jallavik.Framework.UI.Navajo
 Imports Jallavik.Framework.UI.Navajo.Base

@@ -1,5 +1,5 @@
-' Missing type of the first commit, written from its callers (the machinery program's modal
-' dialogs, which put one in their header).
+' Used by the machinery program's modal
+' dialogs, which put one in their header.
 Imports Jallavik.Framework.UI.Navajo.Base
 Imports Jallavik.Framework.UI.Navajo.Core
 Imports Jallavik.Framework.UI.Navajo.Core.Enums

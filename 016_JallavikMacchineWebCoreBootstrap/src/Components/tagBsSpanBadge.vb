@@ -1,5 +1,5 @@
-' Missing type of the first commit, written from its callers (the machinery program's top
-' navigation bar, side menu and search engine manager, whose badges show counts).
+' Used by the machinery program's top
+' navigation bar, side menu and search engine manager, whose badges show counts.
 Imports System.Text
 Imports Jallavik.Framework
 Imports Jallavik.Framework.UI.Navajo.Base

@@ -1,5 +1,5 @@
-' Missing type of the first commit, written from its callers (the machinery program's top
-' navigation bar, whose news and user menus are filled when they render).
+' Used by the machinery program's top
+' navigation bar, whose news and user menus are filled when they render.
 Imports System.Text
 Imports Jallavik.Framework
 Imports Jallavik.Framework.UI.Navajo.Base

@@ -1,5 +1,5 @@
-' Missing type of the first commit, written from its callers (tagBsLiTab, whose tabs stand only in
-' this list, and the machinery program's panels).
+' Used by tagBsLiTab, whose tabs stand only in
+' this list, and by the machinery program's panels.
 Imports Jallavik.Framework.UI.Navajo.Base
 Imports Jallavik.Framework.UI.Navajo.Core
 Imports Jallavik.Framework.UI.Navajo.Core.Interfaces

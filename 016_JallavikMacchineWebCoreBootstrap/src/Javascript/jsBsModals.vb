@@ -1,5 +1,5 @@
-' Missing type of the first commit, written from its callers (tagBsDivModal and the machinery
-' program's pages, which open and close Bootstrap modal dialogs).
+' Used by tagBsDivModal and the machinery
+' program's pages, which open and close Bootstrap modal dialogs.
 Imports Jallavik.Framework.UI.Navajo.Core
 
 Namespace Javascript

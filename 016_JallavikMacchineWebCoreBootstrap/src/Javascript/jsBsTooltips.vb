@@ -1,5 +1,5 @@
-' Missing type of the first commit, written from its callers (the machinery program's pages, whose
-' toolbar links show Bootstrap tooltips).
+' Used by the machinery program's pages, whose
+' toolbar links show Bootstrap tooltips.
 Imports Jallavik.Framework.UI.Navajo.Core
 Imports Jallavik.Macchine.Web.Core.Bootstrap.Core.Enums
 

@@ -1,6 +1,6 @@
-' Missing type of the first commit, written from its callers (the machinery program's pages,
+' Used by the machinery program's pages,
 ' whose pageHomeEmpty inherits it, reads ResourcesRoot and writes jQuery before calling
-' proAppendBodyScript).
+' proAppendBodyScript.
 Imports System.IO
 Imports Jallavik.Framework
 Imports Jallavik.Framework.UI.Navajo.Base

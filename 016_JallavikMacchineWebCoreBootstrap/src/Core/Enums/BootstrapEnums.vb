@@ -1,5 +1,5 @@
-' Missing types of the first commit, written from their callers (the Bootstrap tags of this part
-' and the machinery program's pages). Where a tag writes a member's name as a CSS class,
+' Used by the Bootstrap tags of this part
+' and the machinery program's pages. Where a tag writes a member's name as a CSS class,
 ' underscores become hyphens.
 Namespace Core.Enums
 
