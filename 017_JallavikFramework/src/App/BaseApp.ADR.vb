@@ -1,4 +1,4 @@
-' Members that ADR's grids, main window and updates ask of the framework, written from their callers.
+' Members that ADR's grids, main window and updates ask of the framework.
 Imports System.Threading.Tasks
 Imports System.Windows.Forms
 Imports Jallavik.Framework.UI.Icons

@@ -1,5 +1,5 @@
-' Missing type of the first commit, written from its callers (ADR's main window: backup, restore, export and import
-' of the data). Each code is the ID of an event that BaseApp.EventMan.Generate looks up in the program's event table
+' Used by ADR's main window for backup, restore, export and import
+' of the data. Each code is the ID of an event that BaseApp.EventMan.Generate looks up in the program's event table
 ' (the local data set); an ID the table doesn't hold generates no event and Generate returns False.
 Namespace Jallavik.Framework.App
 

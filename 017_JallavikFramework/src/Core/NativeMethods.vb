@@ -1,4 +1,4 @@
-' Missing type of the first commit, written from its callers in this part: the Win32 declarations
+' The Win32 declarations
 ' that the controls, the theme manager and the progress form call. Under Mono these Windows entry
 ' points are missing; each caller already guards or catches the call. TaskbarListClass is the
 ' Windows taskbar progress object: there is no COM here, so it keeps the state it is given.

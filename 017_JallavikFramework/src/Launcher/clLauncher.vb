@@ -1,4 +1,4 @@
-' Missing type of the first commit, written from its callers in this part (the auto-updaters):
+' Used by the auto-updaters of this part:
 ' it starts the update files that the auto-updater downloaded.
 Imports System.IO
 

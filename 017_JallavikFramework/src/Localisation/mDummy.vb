@@ -1,5 +1,5 @@
-' Missing type of the first commit, written from its caller (the report type form's designer names
-' its texts here): the localised texts the designers refer to.
+' The localised texts the designers refer to (the report type form's designer names
+' its texts here).
 Namespace Jallavik.Framework.Localisation
 
     Public Module mDummy

@@ -1,5 +1,5 @@
-' The framework's own user settings (My.Settings), which the first commit uses and does not hold:
-' written from their callers (auto-updater, proxy, theme manager, Wasabi licence).
+' The framework's own user settings (My.Settings), used by the
+' auto-updater, proxy, theme manager and Wasabi licence.
 Option Strict On
 Option Explicit On
 

@@ -1,6 +1,5 @@
-' Missing types of the first commit, written from their callers in this part (BaseApp builds the
-' checker, rtfEditor and rtfDataGridView run it): a spell checker that reads word lists from the
-' dictionary folder and reports each doubled or unknown word through its events.
+' A spell checker that reads word lists from the dictionary folder and reports each doubled or
+' unknown word through its events. BaseApp builds the checker, rtfEditor and rtfDataGridView run it.
 Imports System.IO
 Imports System.Text.RegularExpressions
 

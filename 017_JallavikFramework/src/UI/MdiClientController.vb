@@ -1,5 +1,5 @@
-' Missing type of the first commit, written from its callers (008's main window keeps one, sets its
-' BorderStyle, Image and ParentForm): a component that looks after the MDI client area of a form.
+' A component that looks after the MDI client area of a form (008's main window keeps one, sets its
+' BorderStyle, Image and ParentForm).
 Imports System.ComponentModel
 
 Namespace Jallavik.Framework.UI

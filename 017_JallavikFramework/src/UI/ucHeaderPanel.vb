@@ -1,5 +1,5 @@
-' Missing types of the first commit, written from their callers (the theme manager here colours it;
-' the document and property forms of 010 put one at their top): a panel with a caption bar.
+' A panel with a caption bar: the theme manager here colours it;
+' the document and property forms of 010 put one at their top.
 Imports System.ComponentModel
 Imports System.Drawing.Drawing2D
 

@@ -1,5 +1,5 @@
-' Missing type of the first commit, written from its caller (008's home window keeps one over its
-' background): a panel that lets what lies behind it show through.
+' A panel that lets what lies behind it show through (008's home window keeps one over its
+' background).
 Namespace Jallavik.Framework.UI
 
     ''' <summary>A panel with a transparent background.</summary>

@@ -1,4 +1,3 @@
-' Missing type of the first commit, written from its callers in this part.
 Namespace Jallavik.Framework.Users
 
     ''' <summary>
@@ -214,7 +213,7 @@ Namespace Jallavik.Framework.Users
     ''' Numbers (IDs in the authorization library of clUtente) of the machinery program's authorizations that 015's
     ''' declaration of conformity names. Viewing and editing follow the numbers the other technical-file documents
     ''' ask for (12354 restricted users' view, 12374 their edit, 12305 the technical file); the print, publish and
-    ''' translation numbers are written from the report pairs of the program (11134 preview, 11135 print).
+    ''' translation numbers follow the report pairs of the program (11134 preview, 11135 print).
     ''' </summary>
     Public Enum enAutUtenteMacchina As Integer
         Fascicolo_Tecnico_Visualizza = 12305

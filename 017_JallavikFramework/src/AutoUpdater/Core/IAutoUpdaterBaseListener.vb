@@ -1,4 +1,4 @@
-' Missing type of the first commit, written from its callers in this part and its implementers
+' Called from this part and implemented by its listeners
 ' (the main windows of 005 and 008, frmUpdateProgress).
 Imports Jallavik.Framework.AutoUpdater.Core.Enums
 Imports Jallavik.Framework.AutoUpdater.Core.Events

@@ -1,4 +1,4 @@
-' Missing type of the first commit, written from its callers: the autofixers of this part
+' Used by the autofixers of this part
 ' (clAutoFixer, clAutoFixerEF) and the database patches of the update parts that inherit it.
 Imports System.Data.Common
 Imports System.IO

@@ -1,6 +1,5 @@
-' Missing types of the first commit, written from their callers in this part (ThemeManager reads
-' and writes the themes through them, IniFileWriter writes their elements): an INI document kept
-' as its lines, so comments and blank lines survive a load and save.
+' An INI document kept as its lines, so comments and blank lines survive a load and save.
+' ThemeManager reads and writes the themes through these types; IniFileWriter writes their elements.
 Imports System.IO
 Imports System.Text
 

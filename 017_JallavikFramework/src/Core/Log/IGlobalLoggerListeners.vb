@@ -1,5 +1,4 @@
-' Missing types of the first commit, written from their callers in this part: the listener
-' interfaces that clGlobalLogger serves and the forms, updaters and loggers implement.
+' The listener interfaces that clGlobalLogger serves and the forms, updaters and loggers implement.
 Namespace Jallavik.Framework.Core.Log
 
     ''' <summary>Receives the notice that the log of an area was cleared.</summary>

@@ -1,5 +1,5 @@
-' Missing type of the first commit, written from its callers (the autofixers and patches name their
-' log area through it; clAutoFixer writes the same area as "Autofix").
+' The autofixers and patches name their
+' log area through it; clAutoFixer writes the same area as "Autofix".
 Namespace Jallavik.Framework.Core.Log
 
     ''' <summary>Names of log areas shared by several classes.</summary>

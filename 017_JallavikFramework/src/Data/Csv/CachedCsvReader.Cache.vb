@@ -1,4 +1,4 @@
-' The rest of CachedCsvReader, which the first commit holds only in part (its binding list): the
+' The rest of CachedCsvReader, besides its binding list: the
 ' records read so far are kept, so the reader can go back to the start and bind to a grid.
 Imports System.ComponentModel
 Imports System.IO

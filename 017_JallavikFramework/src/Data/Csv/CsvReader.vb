@@ -1,6 +1,5 @@
-' Missing types of the first commit, written from their callers (frmEditorRisorse here, the data
-' patches of 003 read tab-separated files through it, CachedCsvReader builds on it): a forward-only
-' reader of delimited text with an optional header line.
+' A forward-only reader of delimited text with an optional header line. frmEditorRisorse here and the data
+' patches of 003 read tab-separated files through it; CachedCsvReader builds on it.
 Imports System.IO
 Imports System.Text
 

@@ -1,5 +1,5 @@
-' Missing types of the first commit, written from their callers in this part (the licence windows
-' and engine send and read JSON through JSON.Instance): a small JSON writer and reader.
+' A small JSON writer and reader. The licence windows
+' and engine of this part send and read JSON through JSON.Instance.
 Imports System.Globalization
 Imports System.Text
 

@@ -1,4 +1,4 @@
-' Missing type of the first commit, written from its callers (DataSetLinqOperators.CopyToDataTable):
+' Used by DataSetLinqOperators.CopyToDataTable:
 ' fills a DataTable from a sequence of objects, one column for each public field and property.
 Imports System.Reflection
 

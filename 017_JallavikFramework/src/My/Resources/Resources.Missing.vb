@@ -1,4 +1,4 @@
-' Resources that the first commit's code reads and its resource list lacks (the report previews
+' Resources that the code reads beyond those of the resource list (the report previews
 ' without data and the restore wizard's icons); they are read like the others.
 Option Strict On
 Option Explicit On

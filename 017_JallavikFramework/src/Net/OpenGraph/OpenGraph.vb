@@ -1,5 +1,5 @@
-' Missing type of the first commit, written from its callers (the RSS channel here, the news bars
-' of the web pages read Title and Image): the Open Graph data (og: meta tags) of a web page.
+' The Open Graph data (og: meta tags) of a web page. The RSS channel here and the news bars
+' of the web pages read Title and Image.
 Imports System.IO
 Imports System.Net
 Imports System.Text.RegularExpressions

@@ -1,4 +1,4 @@
-' Missing type of the first commit, written from its caller (frmAnimatedForm): the control that
+' Used by frmAnimatedForm: the control that
 ' turns its form into a shaped, per-pixel transparent window showing a picture. Windows does that
 ' with a layered window, which is not to be had here: this stand-in shows the picture on the form,
 ' makes the picture's fully transparent pixels see-through (TransparencyKey) and applies the

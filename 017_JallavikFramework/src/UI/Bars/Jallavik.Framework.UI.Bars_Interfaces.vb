@@ -1,4 +1,3 @@
-' Missing type of the first commit, written from its callers in this part.
 Namespace Jallavik.Framework.UI.Bars
 
     ''' <summary>

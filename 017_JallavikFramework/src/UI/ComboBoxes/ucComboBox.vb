@@ -1,5 +1,5 @@
-' Missing types of the first commit, written from their callers in this part (ucLocalListComboBox,
-' ucAutorizzazioni, clVerySimpleBinder): a combo box that shows an image beside each item.
+' A combo box that shows an image beside each item, used by ucLocalListComboBox,
+' ucAutorizzazioni and clVerySimpleBinder.
 Imports System.ComponentModel
 
 Namespace Jallavik.Framework.UI.ComboBoxes

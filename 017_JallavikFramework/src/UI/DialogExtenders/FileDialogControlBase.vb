@@ -1,6 +1,6 @@
-' Missing types of the first commit, written from their callers (the ShowDialog extension here; the
-' "open as link" panel of 015 inherits FileDialogControlBase): a panel of extra options shown with
-' a file dialog. Windows embeds such a panel into the dialog window through its hooks, which are not
+' A panel of extra options shown with a file dialog (the ShowDialog extension here shows it; the
+' "open as link" panel of 015 inherits FileDialogControlBase). Windows embeds such a panel into
+' the dialog window through its hooks, which are not
 ' to be had here; this stand-in shows the panel in a small window beside the dialog while it is open.
 Namespace Jallavik.Framework.UI.DialogExtenders
 

@@ -1,5 +1,5 @@
-' Missing types of the first commit, named by the explorer bar's delegates and item interfaces in
-' this part (the bar control itself is not in the first commit).
+' Named by the explorer bar's delegates and item interfaces in
+' this part (the bar control itself is not part of this code).
 Namespace Jallavik.Framework.UI.ExplorerBar
 
     ''' <summary>A click on the bar: the mouse button and where it was pressed.</summary>

@@ -1,4 +1,4 @@
-' Missing types of the first commit, written from their caller (ucGrid's selection column): a grid
+' Used by ucGrid's selection column: a grid
 ' column whose cells show their items as radio buttons; clicking one makes it the cell's value.
 Imports System.Windows.Forms.VisualStyles
 

@@ -1,5 +1,5 @@
-' Missing types of the first commit, written from their callers in this part (the theme editor and
-' the resource editor): a property grid that can show a list of custom properties, each read from
+' Used by the theme editor and
+' the resource editor: a property grid that can show a list of custom properties, each read from
 ' and written to a property of another object.
 Imports System.ComponentModel
 Imports System.Reflection

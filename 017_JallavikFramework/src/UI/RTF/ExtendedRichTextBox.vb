@@ -1,5 +1,5 @@
-' Missing types of the first commit, written from their callers (rtfEditor and DataGridViewGeneralCell
-' here; 005 and 008 show help text in it): a rich text box with justified alignment, numbered
+' Used by rtfEditor and DataGridViewGeneralCell
+' here (005 and 008 show help text in it): a rich text box with justified alignment, numbered
 ' bullets, coloured wavy underlines, RTF insertion and printing. The paragraph formats that only
 ' the Windows control draws (justify, numbering, underline colour) are kept as values and written
 ' as far as the managed RichTextBox allows.

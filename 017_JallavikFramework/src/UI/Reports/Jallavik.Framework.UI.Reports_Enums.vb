@@ -1,6 +1,6 @@
-' Missing types of the first commit, written from their callers (absReportMan and frmTipoReport in
-' this part, the report manager events of 010 name them Reports.Enums.*; the report classes of 009
-' and 013 implement Reports.Interfaces.IReportWithExtendedFunctions and name its Enums flags).
+' Used by absReportMan and frmTipoReport in
+' this part; the report manager events of 010 name them Reports.Enums.*; the report classes of 009
+' and 013 implement Reports.Interfaces.IReportWithExtendedFunctions and name its Enums flags.
 Namespace Jallavik.Framework.UI.Reports.Enums
 
     ''' <summary>State of the report engine on this machine.</summary>

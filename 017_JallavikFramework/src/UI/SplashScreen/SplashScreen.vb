@@ -1,5 +1,5 @@
-' Missing type of the first commit, written from its callers (the event manager here closes it;
-' the programs' start shows it and reports their steps): the start-up splash window. It lives on the
+' The start-up splash window: the event manager here closes it;
+' the programs' start shows it and reports their steps. It lives on the
 ' thread that shows it, as the callers' Application.DoEvents after ShowSplashScreen expects: a
 ' second window thread raced the main window's for the X display under Mono and hung the start.
 Imports System.Threading

@@ -1,5 +1,5 @@
-' Missing type of the first commit, written from its callers (clSplitterPanelExtender here; the
-' document forms of 007 and 015 create it on their split containers and use MainPanel and DetailPanel).
+' Used by clSplitterPanelExtender here; the
+' document forms of 007 and 015 create it on their split containers and use MainPanel and DetailPanel.
 Namespace Jallavik.Framework.UI.SplitContainerExtender
 
     ''' <summary>

@@ -1,5 +1,5 @@
-' Missing types of the first commit, written from their callers in this part (the translator form
-' and the authorization control): a tool strip whose buttons act as tabs, one selected at a time.
+' Used by the translator form
+' and the authorization control: a tool strip whose buttons act as tabs, one selected at a time.
 Imports System.ComponentModel
 
 Namespace Jallavik.Framework.UI.Tabs

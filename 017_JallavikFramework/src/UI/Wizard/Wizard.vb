@@ -1,5 +1,5 @@
-' Missing types of the first commit, written from their callers in this part (the backup, restore
-' and registration wizards): a wizard control with Back, Next, Finish, Cancel and Help buttons.
+' Used by the backup, restore
+' and registration wizards: a wizard control with Back, Next, Finish, Cancel and Help buttons.
 Imports System.ComponentModel
 
 Namespace Jallavik.Framework.UI.Wizard

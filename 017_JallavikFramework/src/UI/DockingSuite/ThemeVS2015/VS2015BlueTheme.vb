@@ -1,4 +1,4 @@
-' Missing type of the first commit: the programs' main windows set
+' The programs' main windows set
 ' "cDockPanel.Theme = New Jallavik.Framework.UI.DockingSuite.ThemeVS2015.VS2015BlueTheme()".
 ' The served DockPanelSuite 3.1.1 package (WeifenLuo.WinFormsUI.Docking) does the docking but ships
 ' no theme (the VS2015 themes are a separate package that is not served here), and a DockPanel
