@@ -62,7 +62,7 @@ Namespace Jallavik.Tests
                         Case 0
                             iStep = 1
                             Assert.True(Global.Jallavik.Macchine.App.DataObjectFactoryAssistant.Instance("cemfu.sqlclient").GenerateDefaultFT(ds, gMacchina))
-                            lisErrors = New clGlobalLoggerDisposableSimplyListener(Global.Jallavik.Framework.App.BaseApp.Current.GlobalLogger, enGlobalLoggerSeverity.Error, "Clone")
+                            lisErrors = New clGlobalLoggerDisposableSimplyListener(Global.Jallavik.Framework.App.BaseApp.Current.GlobalLogger, enGlobalLoggerSeverity.Critical, "Clone")
                             ' The archive's machine node selected (the company and project nodes opened), then Copia.
                             Dim tree As Object = frmArc.Controls.Find("tvStruttura", True).First()
                             Dim lisNodes As New List(Of Object) From {tree.Root}

@@ -125,7 +125,7 @@ Public Class patchDB_017_523
                 ' Whatever RunScript returns becomes the result of the patch.
                 bRes = Me.RunScript("UPD000017.SQL")
             Else
-                BaseApp.Current.GlobalLogger.AppendLine("Autofix", Core.Log.enGlobalLoggerSeverity.Information, "Lo schema della tabella 'ONU' risulta essere aggiornato")
+                BaseApp.Current.GlobalLogger.AppendLine("Autofix", Core.Log.enGlobalLoggerSeverity.Info, "Lo schema della tabella 'ONU' risulta essere aggiornato")
                 ' An already-updated schema counts as success, so running the patch again is
                 ' not reported as a failure.
                 bRes = True

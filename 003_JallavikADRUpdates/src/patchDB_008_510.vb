@@ -104,7 +104,7 @@ Public Class patchDB_008_510
 
 		Catch ex As global.System.Exception
 			' An exception leaves any flag not yet set at False, so the patch reports failure.
-			BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+			BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
 		End Try
 
 		' This is True only when both tables were updated or were already current.

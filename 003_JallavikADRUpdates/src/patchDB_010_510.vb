@@ -82,7 +82,7 @@ Public Class patchDB_010_510
 			End If
 
 		Catch ex As global.System.Exception
-			BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+			BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
 			bResult = False
 		End Try
 

@@ -100,7 +100,7 @@ Public Class patchDB_011_510
 			End Using
 
 		Catch ex As global.System.Exception
-			BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+			BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
 			bResult = False
 		End Try
 		Return bResult
@@ -155,7 +155,7 @@ Public Class patchDB_011_510
 
 		Catch ex As global.System.Exception
 			bResult = False
-			BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+			BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
 		End Try
 		Return bResult
 	End Function

@@ -162,7 +162,7 @@ Public Class patchDB_015_521
             bResult = (ItemCurrent = ItemCount)
 
         Catch ex As Global.System.Exception
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
             bResult = False
         End Try
         Return bResult

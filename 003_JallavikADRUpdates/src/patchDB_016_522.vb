@@ -123,9 +123,9 @@ Public Class patchDB_016_522
                     ' written as one semicolon-separated string, as in "274;614" below.
                     drONU.DisposizioniSpeciali = "274"
                     drONU.IDRevisione = iIDHotFix
-                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Information, "Corretta materia ONU {0} (ID: {1})", drONU.ONU, drONU.ID.ToString)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Info, "Corretta materia ONU {0} (ID: {1})", drONU.ONU, drONU.ID.ToString)
                 Else
-                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Information, "La materia ONU {0} (ID: {1}) risulta essere già corretta", drONU.ONU, drONU.ID.ToString)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Info, "La materia ONU {0} (ID: {1}) risulta essere già corretta", drONU.ONU, drONU.ID.ToString)
                 End If
                 ' Counted both when corrected and when already correct, so a second run still
                 ' reaches eleven.
@@ -140,9 +140,9 @@ Public Class patchDB_016_522
                 If drONU.IDRevisione < iIDHotFix Then
                     drONU.CodiceRestrizioneGalleria = "C/D"
                     drONU.IDRevisione = iIDHotFix
-                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Information, "Corretta materia ONU {0} (ID: {1})", drONU.ONU, drONU.ID.ToString)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Info, "Corretta materia ONU {0} (ID: {1})", drONU.ONU, drONU.ID.ToString)
                 Else
-                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Information, "La materia ONU {0} (ID: {1}) risulta essere già corretta", drONU.ONU, drONU.ID.ToString)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Info, "La materia ONU {0} (ID: {1}) risulta essere già corretta", drONU.ONU, drONU.ID.ToString)
                 End If
                 Me.ItemCurrent += 1
             Else
@@ -155,9 +155,9 @@ Public Class patchDB_016_522
                 If drONU.IDRevisione < iIDHotFix Then
                     drONU.QTAEsenti = "E0"
                     drONU.IDRevisione = iIDHotFix
-                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Information, "Corretta materia ONU {0} (ID: {1})", drONU.ONU, drONU.ID.ToString)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Info, "Corretta materia ONU {0} (ID: {1})", drONU.ONU, drONU.ID.ToString)
                 Else
-                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Information, "La materia ONU {0} (ID: {1}) risulta essere già corretta", drONU.ONU, drONU.ID.ToString)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Info, "La materia ONU {0} (ID: {1}) risulta essere già corretta", drONU.ONU, drONU.ID.ToString)
                 End If
                 Me.ItemCurrent += 1
             Else
@@ -170,9 +170,9 @@ Public Class patchDB_016_522
                 If drONU.IDRevisione < iIDHotFix Then
                     drONU.DisposizioniSpeciali = "274;614"
                     drONU.IDRevisione = iIDHotFix
-                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Information, "Corretta materia ONU {0} (ID: {1})", drONU.ONU, drONU.ID.ToString)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Info, "Corretta materia ONU {0} (ID: {1})", drONU.ONU, drONU.ID.ToString)
                 Else
-                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Information, "La materia ONU {0} (ID: {1}) risulta essere già corretta", drONU.ONU, drONU.ID.ToString)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Info, "La materia ONU {0} (ID: {1}) risulta essere già corretta", drONU.ONU, drONU.ID.ToString)
                 End If
                 Me.ItemCurrent += 1
             Else
@@ -185,9 +185,9 @@ Public Class patchDB_016_522
                 If drONU.IDRevisione < iIDHotFix Then
                     drONU.DisposizioniSpeciali = "274;315;614"
                     drONU.IDRevisione = iIDHotFix
-                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Information, "Corretta materia ONU {0} (ID: {1})", drONU.ONU, drONU.ID.ToString)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Info, "Corretta materia ONU {0} (ID: {1})", drONU.ONU, drONU.ID.ToString)
                 Else
-                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Information, "La materia ONU {0} (ID: {1}) risulta essere già corretta", drONU.ONU, drONU.ID.ToString)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Info, "La materia ONU {0} (ID: {1}) risulta essere già corretta", drONU.ONU, drONU.ID.ToString)
                 End If
                 Me.ItemCurrent += 1
             Else
@@ -200,9 +200,9 @@ Public Class patchDB_016_522
                 If drONU.IDRevisione < iIDHotFix Then
                     drONU.CodiceRestrizioneGalleria = "D/E"
                     drONU.IDRevisione = iIDHotFix
-                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Information, "Corretta materia ONU {0} (ID: {1})", drONU.ONU, drONU.ID.ToString)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Info, "Corretta materia ONU {0} (ID: {1})", drONU.ONU, drONU.ID.ToString)
                 Else
-                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Information, "La materia ONU {0} (ID: {1}) risulta essere già corretta", drONU.ONU, drONU.ID.ToString)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Info, "La materia ONU {0} (ID: {1}) risulta essere già corretta", drONU.ONU, drONU.ID.ToString)
                 End If
                 Me.ItemCurrent += 1
             Else
@@ -215,9 +215,9 @@ Public Class patchDB_016_522
                 If drONU.IDRevisione < iIDHotFix Then
                     drONU.CodiceRestrizioneGalleria = "E"
                     drONU.IDRevisione = iIDHotFix
-                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Information, "Corretta materia ONU {0} (ID: {1})", drONU.ONU, drONU.ID.ToString)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Info, "Corretta materia ONU {0} (ID: {1})", drONU.ONU, drONU.ID.ToString)
                 Else
-                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Information, "La materia ONU {0} (ID: {1}) risulta essere già corretta", drONU.ONU, drONU.ID.ToString)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Info, "La materia ONU {0} (ID: {1}) risulta essere già corretta", drONU.ONU, drONU.ID.ToString)
                 End If
                 Me.ItemCurrent += 1
             Else
@@ -230,9 +230,9 @@ Public Class patchDB_016_522
                 If drONU.IDRevisione < iIDHotFix Then
                     drONU.CodiceRestrizioneGalleria = "C/E"
                     drONU.IDRevisione = iIDHotFix
-                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Information, "Corretta materia ONU {0} (ID: {1})", drONU.ONU, drONU.ID.ToString)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Info, "Corretta materia ONU {0} (ID: {1})", drONU.ONU, drONU.ID.ToString)
                 Else
-                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Information, "La materia ONU {0} (ID: {1}) risulta essere già corretta", drONU.ONU, drONU.ID.ToString)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Info, "La materia ONU {0} (ID: {1}) risulta essere già corretta", drONU.ONU, drONU.ID.ToString)
                 End If
                 Me.ItemCurrent += 1
             Else
@@ -245,9 +245,9 @@ Public Class patchDB_016_522
                 If drONU.IDRevisione < iIDHotFix Then
                     drONU.CodiceRestrizioneGalleria = "B/E"
                     drONU.IDRevisione = iIDHotFix
-                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Information, "Corretta materia ONU {0} (ID: {1})", drONU.ONU, drONU.ID.ToString)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Info, "Corretta materia ONU {0} (ID: {1})", drONU.ONU, drONU.ID.ToString)
                 Else
-                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Information, "La materia ONU {0} (ID: {1}) risulta essere già corretta", drONU.ONU, drONU.ID.ToString)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Info, "La materia ONU {0} (ID: {1}) risulta essere già corretta", drONU.ONU, drONU.ID.ToString)
                 End If
                 Me.ItemCurrent += 1
             Else
@@ -260,9 +260,9 @@ Public Class patchDB_016_522
                 If drONU.IDRevisione < iIDHotFix Then
                     drONU.CodiceRestrizioneGalleria = "B/E"
                     drONU.IDRevisione = iIDHotFix
-                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Information, "Corretta materia ONU {0} (ID: {1})", drONU.ONU, drONU.ID.ToString)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Info, "Corretta materia ONU {0} (ID: {1})", drONU.ONU, drONU.ID.ToString)
                 Else
-                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Information, "La materia ONU {0} (ID: {1}) risulta essere già corretta", drONU.ONU, drONU.ID.ToString)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Info, "La materia ONU {0} (ID: {1}) risulta essere già corretta", drONU.ONU, drONU.ID.ToString)
                 End If
                 Me.ItemCurrent += 1
             Else
@@ -275,9 +275,9 @@ Public Class patchDB_016_522
                 If drONU.IDRevisione < iIDHotFix Then
                     drONU.CodiceRestrizioneGalleria = "B/E"
                     drONU.IDRevisione = iIDHotFix
-                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Information, "Corretta materia ONU {0} (ID: {1})", drONU.ONU, drONU.ID.ToString)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Info, "Corretta materia ONU {0} (ID: {1})", drONU.ONU, drONU.ID.ToString)
                 Else
-                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Information, "La materia ONU {0} (ID: {1}) risulta essere già corretta", drONU.ONU, drONU.ID.ToString)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Core.Log.enGlobalLoggerSeverity.Info, "La materia ONU {0} (ID: {1}) risulta essere già corretta", drONU.ONU, drONU.ID.ToString)
                 End If
                 Me.ItemCurrent += 1
             Else

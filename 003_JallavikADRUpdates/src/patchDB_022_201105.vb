@@ -122,7 +122,7 @@ Public Class patchDB_022_201105
             ' which is True.
             bTest = (iCorretti = iSalvati)
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
             bTest = False
         End Try
 

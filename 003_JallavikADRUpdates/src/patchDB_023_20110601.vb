@@ -155,7 +155,7 @@ Public Class patchDB_023_20110601
             ' affect the result.
             bTest = (ItemCurrent = ItemCount)
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
             bTest = False
         End Try
 

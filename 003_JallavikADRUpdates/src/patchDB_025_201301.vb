@@ -94,7 +94,7 @@ Public Class patchDB_025_201301
             Else
                 ' Logged as an error, whereas the other patches log a missing row as a
                 ' warning.
-                BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Error, "Impossibile trovare l'etichetta 7D")
+                BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Critical, "Impossibile trovare l'etichetta 7D")
             End If
 
             Using TA As New adrfuDataSetTableAdapters.EtichettaTableAdapter
@@ -106,7 +106,7 @@ Public Class patchDB_025_201301
             bTest = (ItemCurrent = ItemCount)
 
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
             bTest = False
         End Try
 

@@ -200,7 +200,7 @@ Public Class patchDB_028_201301
             ' Verifica se le operazioni sono tutte avvenute
             bTest = (ItemCurrent = ItemCount)
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
             bTest = False
         End Try
 

@@ -143,9 +143,9 @@ Public Class patchDB_029_201301
                                                 If .RowState = DataRowState.Detached Then
                                                     oDS.ONU.AddONURow(oRows)
 
-                                                    Jallavik.Framework.App.BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Informazione, "Aggiunta nuova materia ONU '{0}'", oRows.ONU)
+                                                    Jallavik.Framework.App.BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Aggiunta nuova materia ONU '{0}'", oRows.ONU)
                                                 Else
-                                                    Jallavik.Framework.App.BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Informazione, "Effettuate {0} modifiche alla materia ONU '{1}' (ID: '{2}')", iCount, oRows.ONU, oRows.ID)
+                                                    Jallavik.Framework.App.BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Effettuate {0} modifiche alla materia ONU '{1}' (ID: '{2}')", iCount, oRows.ONU, oRows.ID)
                                                 End If
 
                                                 ' Each row is saved on its own, so rows written
@@ -160,16 +160,16 @@ Public Class patchDB_029_201301
                             End Using
                         End With
                     Else
-                        Jallavik.Framework.App.BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Errore, "I primi campi del file CSV di aggiornamento non corrispondono a quelli richiesti")
+                        Jallavik.Framework.App.BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Critical, "I primi campi del file CSV di aggiornamento non corrispondono a quelli richiesti")
                     End If
                 Else
-                    Jallavik.Framework.App.BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Errore, "Il file CSV di aggiornamento non contiene nessun campo")
+                    Jallavik.Framework.App.BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Critical, "Il file CSV di aggiornamento non contiene nessun campo")
                 End If
             End Using
 
             boRes = (Me.ItemCount = Me.ItemCurrent)
         Catch ex As Exception
-            Jallavik.Framework.App.BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Errore, ex)
+            Jallavik.Framework.App.BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
 
             boRes = False
         End Try

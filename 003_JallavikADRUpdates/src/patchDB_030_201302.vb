@@ -94,7 +94,7 @@ Public Class patchDB_030_201302
                         ' A UN number mismatch leaves the row untouched and does not advance
                         ' ItemCurrent, so the patch returns False.
                         If oONU.ONU <> item.ONU Then
-                            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Avviso, "Errore: all'ID {0} non corrisponde il numero ONU {1} ma il numero ONU {2}", item.ID, item.ONU, oONU.ONU)
+                            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Warning, "Errore: all'ID {0} non corrisponde il numero ONU {1} ma il numero ONU {2}", item.ID, item.ONU, oONU.ONU)
                         Else
                             oONU(item.Field) = item.Value
 
@@ -106,12 +106,12 @@ Public Class patchDB_030_201302
 
                             Me.ItemCurrent += 1
 
-                            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Informazione, "Modificato il campo '{0}' per la materia ONU '{1}' (ID: '{2}')", item.Field, item.ONU, item.ID)
+                            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Modificato il campo '{0}' per la materia ONU '{1}' (ID: '{2}')", item.Field, item.ONU, item.ID)
                         End If
                     Else
                         ' A missing row only produces a warning and is still counted, so it does
                         ' not make the patch fail.
-                        BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Avviso, "Attenzione: impossibile trovare la materia ONU '{0}' (ID: '{1}'). ", item.ONU, item.ID)
+                        BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Warning, "Attenzione: impossibile trovare la materia ONU '{0}' (ID: '{1}'). ", item.ONU, item.ID)
 
                         Me.ItemCurrent += 1
                     End If
@@ -120,7 +120,7 @@ Public Class patchDB_030_201302
 
             boRes = (Me.ItemCurrent = Me.ItemCount)
         Catch ex As Exception
-            Jallavik.Framework.App.BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Errore, ex)
+            Jallavik.Framework.App.BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
 
             boRes = False
         End Try

@@ -65,11 +65,11 @@ Public Class patchDB_031_201303
             If iColumnsTot < 7 Then
                 boRes = Me.RunScript("UPD000031.SQL")
             Else
-                BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Informazione, "Lo schema della tabella 'Etichetta' risulta essere aggiornato")
+                BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Info, "Lo schema della tabella 'Etichetta' risulta essere aggiornato")
                 boRes = True
             End If
         Catch ex As Exception
-            Jallavik.Framework.App.BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Errore, ex)
+            Jallavik.Framework.App.BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
 
             boRes = False
         End Try

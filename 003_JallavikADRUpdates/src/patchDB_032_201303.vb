@@ -106,13 +106,13 @@ Public Class patchDB_032_201303
                 ' A missing label is only logged. It still counts as a step and does not fail the
                 ' patch.
                 If oRow Is Nothing Then
-                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Avviso, "Impossibile trovare l'etichetta con id {0}", iLabelID)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Warning, "Impossibile trovare l'etichetta con id {0}", iLabelID)
                 Else
                     ' This changes the row only in memory. Nothing is written until the Update at
                     ' the end.
                     oRow.Description = loLabels.Item(iLabelID)
 
-                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Informazione, "Aggiunta la descrizione in inglese per l'etichetta {0} (ID: {1})", oRow.CI, oRow.ID)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Aggiunta la descrizione in inglese per l'etichetta {0} (ID: {1})", oRow.CI, oRow.ID)
                 End If
 
                 Me.ItemCurrent += 1
@@ -147,7 +147,7 @@ Public Class patchDB_032_201303
                 boRes = (oTA.Update(oDS.Etichetta) > 0) AndAlso boRes
             End Using
         Catch ex As Exception
-            Jallavik.Framework.App.BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Errore, ex)
+            Jallavik.Framework.App.BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
 
             boRes = False
         End Try
@@ -209,7 +209,7 @@ Public Class patchDB_032_201303
         Catch ex As Exception
             boRes = False
 
-            Jallavik.Framework.App.BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Errore, ex)
+            Jallavik.Framework.App.BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
         End Try
 
         Return boRes

@@ -61,11 +61,11 @@ Public Class patchDB_033_201303
             If iColumnsTot < (31 + 8) Then
                 boRes = Me.RunScript("UPD000033.SQL")
             Else
-                BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Informazione, "Lo schema della tabella 'CALVIVAN' risulta essere aggiornato")
+                BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Info, "Lo schema della tabella 'CALVIVAN' risulta essere aggiornato")
                 boRes = True
             End If
         Catch ex As Exception
-            Jallavik.Framework.App.BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Errore, ex)
+            Jallavik.Framework.App.BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
 
             boRes = False
         End Try

@@ -93,7 +93,7 @@ Public Class patchDB_034_201303
                     Next
                 End Using
             Else
-                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Error, "Impossibile caricare il file {0}", sNomeFile)
+                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Critical, "Impossibile caricare il file {0}", sNomeFile)
             End If
 
             'Controllo se ho fatto tutte le modifiche
@@ -101,10 +101,10 @@ Public Class patchDB_034_201303
 
             ' The patch succeeds only if every row in the file was saved; one failure makes it
             ' fail while the other rows stay written.
-            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "Salvati {0} CALVIVAN su {1} totali previsti", iSalvati, Me.ItemCount)
+            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Salvati {0} CALVIVAN su {1} totali previsti", iSalvati, Me.ItemCount)
 
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
             bReturn = False
         End Try
 

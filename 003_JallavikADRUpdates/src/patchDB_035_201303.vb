@@ -87,7 +87,7 @@ Public Class patchDB_035_201303
                                                                               sONUNuovo, iID.ToString())
                             Else
                                 BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", _
-                                                                              enGlobalLoggerSeverity.Information, _
+                                                                              enGlobalLoggerSeverity.Info, _
                                                                               "Corretto il codice per la materia ONU '{0}' (ID: {1})", _
                                                                               sONUNuovo, iID.ToString())
                                 iSalvati += 1
@@ -151,7 +151,7 @@ Public Class patchDB_035_201303
                     End Using
 
                 Else
-                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Error, "Impossibile caricare il file {0}", sNomeFile)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Critical, "Impossibile caricare il file {0}", sNomeFile)
                 End If
             End Using
 
@@ -160,10 +160,10 @@ Public Class patchDB_035_201303
 
             ' Both phases add to iSalvati, so success needs 2895 saved CSV rows plus the 5
             ' corrections, 2900 in all.
-            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "Salvate {0} materie su {1} totali previsti", iSalvati, Me.ItemCount)
+            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Salvate {0} materie su {1} totali previsti", iSalvati, Me.ItemCount)
 
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
             bReturn = False
         End Try
 

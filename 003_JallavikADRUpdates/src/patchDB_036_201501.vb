@@ -72,12 +72,12 @@ Public Class patchDB_036_201501
             If bLividazioneVecchia Then
                 bReturn = MyBase.RunScript("UPD000036.SQL")
                 If bReturn Then
-                    BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Information, "Aggiornato lo schema della tabella 'ONU'")
+                    BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Info, "Aggiornato lo schema della tabella 'ONU'")
                 Else
-                    BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Information, "Impossibile aggiornare lo schema della tabella 'ONU': le materie non verranno modificate!")
+                    BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Info, "Impossibile aggiornare lo schema della tabella 'ONU': le materie non verranno modificate!")
                 End If
             Else
-                BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Information, "Lo schema della tabella 'ONU' risulta essere aggiornato")
+                BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Info, "Lo schema della tabella 'ONU' risulta essere aggiornato")
                 bReturn = True
             End If
 
@@ -174,7 +174,7 @@ Public Class patchDB_036_201501
                                                 ' that fails to save adds 0.
                                                 iSalvati += aONU.Update(rONU)
                                                 Me.ItemCurrent += 1
-                                                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "{0}) Effettuate {1} modifiche alla materia ONU '{2}' (ID: '{3}')", Me.ItemCurrent.ToString(), iCampi, rONU.ONU, rONU.ID)
+                                                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "{0}) Effettuate {1} modifiche alla materia ONU '{2}' (ID: '{3}')", Me.ItemCurrent.ToString(), iCampi, rONU.ONU, rONU.ID)
                                             End If
                                         Else
                                             'Categoria NON trovata
@@ -185,12 +185,12 @@ Public Class patchDB_036_201501
                             End Using
 
                             'Salva le variazioni
-                            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "Salvate {0} righe su {1} righe totali su {2} righe previste", iSalvati.ToString(), Me.ItemCurrent.ToString(), Me.ItemCount.ToString())
+                            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Salvate {0} righe su {1} righe totali su {2} righe previste", iSalvati.ToString(), Me.ItemCurrent.ToString(), Me.ItemCount.ToString())
                         Else
-                            BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Error, "I primi campi del file CSV di aggiornamento non corrispondono a quelli richiesti")
+                            BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Critical, "I primi campi del file CSV di aggiornamento non corrispondono a quelli richiesti")
                         End If
                     Else
-                        BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Error, "Il file CSV di aggiornamento non contiene nessun campo")
+                        BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Critical, "Il file CSV di aggiornamento non contiene nessun campo")
                     End If
                 End Using
 
@@ -200,7 +200,7 @@ Public Class patchDB_036_201501
 
 
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
             bReturn = False
         End Try
 

@@ -121,7 +121,7 @@ Public Class patchDB_037_201501
                                         If rONU.RowState = DataRowState.Detached Then
                                             dsadrfu.ONU.AddONURow(rONU)
                                             Me.ItemCurrent += 1
-                                            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "{0}) Aggiunta nuova materia ONU '{1}'", Me.ItemCurrent.ToString(), rONU.ONU)
+                                            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "{0}) Aggiunta nuova materia ONU '{1}'", Me.ItemCurrent.ToString(), rONU.ONU)
                                         End If
                                     End If
                                 End If
@@ -133,13 +133,13 @@ Public Class patchDB_037_201501
                             ' Rows are inserted only here, in one call; any exception while
                             ' reading the file leaves the database unchanged.
                             iSalvati = aONU.Update(dsadrfu.ONU)
-                            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "Salvate {0} righe su {1} righe totali su {2} righe previste", iSalvati.ToString(), Me.ItemCurrent.ToString(), Me.ItemCount.ToString())
+                            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Salvate {0} righe su {1} righe totali su {2} righe previste", iSalvati.ToString(), Me.ItemCurrent.ToString(), Me.ItemCount.ToString())
                         End Using
                     Else
-                        BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Error, "I primi campi del file CSV di aggiornamento non corrispondono a quelli richiesti")
+                        BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Critical, "I primi campi del file CSV di aggiornamento non corrispondono a quelli richiesti")
                     End If
                 Else
-                    BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Error, "Il file CSV di aggiornamento non contiene nessun campo")
+                    BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Critical, "Il file CSV di aggiornamento non contiene nessun campo")
                 End If
             End Using
 
@@ -147,7 +147,7 @@ Public Class patchDB_037_201501
             bReturn = (Me.ItemCount = Me.ItemCurrent) And (Me.ItemCurrent = iSalvati)
 
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
             bReturn = False
         End Try
 

@@ -83,7 +83,7 @@ Public Class patchDB_038_201501
 
     Catch ex As Exception
       BaseApp.Current.GlobalLogger.Append("Autofix",
-                                          Log.enGlobalLoggerSeverity.ApplError,
+                                          Log.enGlobalLoggerSeverity.Critical,
                                           ex)
       bReturn = False
     End Try
@@ -132,7 +132,7 @@ Public Class patchDB_038_201501
     Catch ex As Exception
       bReturn = False
       BaseApp.Current.GlobalLogger.Append("Autofix",
-                                          Log.enGlobalLoggerSeverity.ApplError,
+                                          Log.enGlobalLoggerSeverity.Critical,
                                           ex)
     End Try
 

@@ -93,11 +93,11 @@ Public Class patchDB_039_201501
 
         If bReturn Then
           BaseApp.Current.GlobalLogger.AppendLine("Autofix",
-                                                  Log.enGlobalLoggerSeverity.ActionOK,
+                                                  Log.enGlobalLoggerSeverity.Info,
                                                   "Associata materia ONU 3509 con rifiuto CALVIVAN 150110 (in H14)")
         Else
           BaseApp.Current.GlobalLogger.AppendLine("Autofix",
-                                                  Log.enGlobalLoggerSeverity.ActionOK,
+                                                  Log.enGlobalLoggerSeverity.Info,
                                                   "Il rifiuto 150110 non è stato modificato")
 
         End If
@@ -105,14 +105,14 @@ Public Class patchDB_039_201501
       Else
         ' A missing or recoded row is only logged; bReturn keeps its initial True.
         BaseApp.Current.GlobalLogger.AppendLine("Autofix",
-                                                Log.enGlobalLoggerSeverity.ActionOK,
+                                                Log.enGlobalLoggerSeverity.Info,
                                                 "CALVIVAN con codice 150110 non trovato!")
 
       End If
 
     Catch ex As Exception
       BaseApp.Current.GlobalLogger.Append("Autofix",
-                                          Log.enGlobalLoggerSeverity.ApplError,
+                                          Log.enGlobalLoggerSeverity.Critical,
                                           ex)
       bReturn = False
     End Try

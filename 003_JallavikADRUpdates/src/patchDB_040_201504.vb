@@ -135,13 +135,13 @@ Public Class patchDB_040_201504
             If rowCALVIVANPatch.RowState = DataRowState.Modified Then
               If ta.Update(rowCALVIVANPatch) <= 0 Then
                 BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix",
-                                                              Log.enGlobalLoggerSeverity.AppWarning,
+                                                              Log.enGlobalLoggerSeverity.Warning,
                                                               "Impossibile salvare la modifica per il CALVIVAN '{0}' (ID: {1})",
                                                               sCALVIVAN, iID.ToString)
 
               Else
                 BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix",
-                                                              Log.enGlobalLoggerSeverity.ActionOK,
+                                                              Log.enGlobalLoggerSeverity.Info,
                                                               "{0}) Effettuate {1} modifiche per il CALVIVAN '{2}' (ID: {3})",
                                                               ItemCurrent.ToString, iRowsChanged.ToString, sCALVIVAN, iID.ToString)
                 iRowsOK += 1
@@ -152,13 +152,13 @@ Public Class patchDB_040_201504
               dsPatch.CALVIVAN.AddCALVIVANRow(rowCALVIVANPatch)
               If ta.Update(rowCALVIVANPatch) <= 0 Then
                 BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix",
-                                                              Log.enGlobalLoggerSeverity.AppWarning,
+                                                              Log.enGlobalLoggerSeverity.Warning,
                                                               "Impossibile salvare il nuovo CALVIVAN '{0}'",
                                                               sCALVIVAN)
 
               Else
                 BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix",
-                                                              Log.enGlobalLoggerSeverity.ActionOK,
+                                                              Log.enGlobalLoggerSeverity.Info,
                                                               "{0}) Effettuate {1} modifiche per il nuovo CALVIVAN '{2}'",
                                                               ItemCurrent.ToString, iRowsChanged.ToString, sCALVIVAN)
                 iRowsOK += 1
@@ -174,7 +174,7 @@ Public Class patchDB_040_201504
 
       Else
         BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix",
-                                                      Log.enGlobalLoggerSeverity.ApplError,
+                                                      Log.enGlobalLoggerSeverity.Critical,
                                                       "Impossibile caricare il file {0}",
                                                       sNomeFile)
       End If
@@ -183,13 +183,13 @@ Public Class patchDB_040_201504
       ' with one failed save gives 313 of 314 and false.
       bReturn = (iRowsOK > 0) AndAlso (iRowsOK = ItemCount)
       BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix",
-                                                    Log.enGlobalLoggerSeverity.ActionOK,
+                                                    Log.enGlobalLoggerSeverity.Info,
                                                     "Salvati {0} CALVIVAN su {1} totali previsti",
                                                     iRowsOK, ItemCount)
 
     Catch ex As Exception
       BaseApp.Current.GlobalLogger.Append("Autofix",
-                                          Log.enGlobalLoggerSeverity.ApplError,
+                                          Log.enGlobalLoggerSeverity.Critical,
                                           ex)
       bReturn = False
     End Try

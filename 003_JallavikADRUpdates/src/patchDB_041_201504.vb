@@ -96,13 +96,13 @@ Public Class patchDB_041_201504
         ' logged as success with 0 labels.
         If iRowsAffected = Me.ItemCurrent Then
           BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix",
-                                                        Log.enGlobalLoggerSeverity.ActionOK,
+                                                        Log.enGlobalLoggerSeverity.Info,
                                                         "Aggiunte correttamente {0} etichette", iRowsAffected.ToString)
           bReturn = True
 
         Else
           BaseApp.Current.GlobalLogger.AppendLine("Autofix",
-                                                  Log.enGlobalLoggerSeverity.ApplError,
+                                                  Log.enGlobalLoggerSeverity.Critical,
                                                   "Errore durante il salvataggio delle etichette!")
           bReturn = False
 
@@ -111,7 +111,7 @@ Public Class patchDB_041_201504
 
     Catch ex As Exception
       BaseApp.Current.GlobalLogger.Append("Autofix",
-                                          Log.enGlobalLoggerSeverity.ApplError,
+                                          Log.enGlobalLoggerSeverity.Critical,
                                           ex)
       bReturn = False
     End Try
@@ -154,7 +154,7 @@ Public Class patchDB_041_201504
     Catch ex As Exception
       bReturn = False
       BaseApp.Current.GlobalLogger.Append("Autofix",
-                                          Log.enGlobalLoggerSeverity.ApplError,
+                                          Log.enGlobalLoggerSeverity.Critical,
                                           ex)
     End Try
 

@@ -58,17 +58,17 @@ Public Class patchDB_042_201505
 
         If bReturn Then
           BaseApp.Current.GlobalLogger.AppendLine("Autofix",
-                                                  Log.enGlobalLoggerSeverity.ActionOK,
+                                                  Log.enGlobalLoggerSeverity.Info,
                                                   "Aggiornato lo schema della tabella 'docScheda'")
         Else
           BaseApp.Current.GlobalLogger.AppendLine("Autofix",
-                                                  Log.enGlobalLoggerSeverity.AppCriticalError,
+                                                  Log.enGlobalLoggerSeverity.Critical,
                                                   "Impossibile aggiornare lo schema della tabella 'docScheda'!")
         End If
 
       Else
         BaseApp.Current.GlobalLogger.AppendLine("Autofix",
-                                                Log.enGlobalLoggerSeverity.ActionOK,
+                                                Log.enGlobalLoggerSeverity.Info,
                                                 "Lo schema della tabella 'docScheda' risulta essere aggiornato")
         bReturn = True
       End If
@@ -79,7 +79,7 @@ Public Class patchDB_042_201505
 
     Catch ex As Exception
       BaseApp.Current.GlobalLogger.Append("Autofix",
-                                          Log.enGlobalLoggerSeverity.ApplError,
+                                          Log.enGlobalLoggerSeverity.Critical,
                                           ex)
       bReturn = False
     End Try

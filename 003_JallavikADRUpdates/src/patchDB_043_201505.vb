@@ -138,7 +138,7 @@ Imports System.IO
                                             ' of rows affected, normally 1 per row.
                                             numSaved += adpt.Update(rig)
                                             ItemCurrent += 1
-                                            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Notice, "{0}) Effettuate {1} modifiche alla materia ONU '{2}' (ID: '{3}')", ItemCurrent.ToString(), numFields, rig.ONU, rig.ID)
+                                            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "{0}) Effettuate {1} modifiche alla materia ONU '{2}' (ID: '{3}')", ItemCurrent.ToString(), numFields, rig.ONU, rig.ID)
                                         End If
                                     Else
                                         BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Warning, "Impossibile trovare la materia ONU '{0}' (ID: '{1}')", nome, idONU.ToString)
@@ -146,12 +146,12 @@ Imports System.IO
                                 End If
                             Loop
                         End Using
-                        BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Notice, "Salvate {0} righe su {1} righe totali su {2} righe previste", numSaved.ToString, ItemCurrent.ToString, ItemCount.ToString)
+                        BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Salvate {0} righe su {1} righe totali su {2} righe previste", numSaved.ToString, ItemCurrent.ToString, ItemCount.ToString)
                     Else
-                        BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Error, "I primi campi del file CSV di aggiornamento non corrispondono a quelli richiesti")
+                        BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Critical, "I primi campi del file CSV di aggiornamento non corrispondono a quelli richiesti")
                     End If
                 Else
-                    BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Error, "Il file CSV di aggiornamento non contiene nessun campo")
+                    BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Critical, "Il file CSV di aggiornamento non contiene nessun campo")
                 End If
             End Using
 
@@ -180,12 +180,12 @@ Imports System.IO
                     ' Update returns 1 when the insert succeeds. Either outcome is only logged
                     ' and does not change the patch result.
                     If adpt.Update(rowSafety) = 1 Then
-                        BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Notice, "Aggiunte informazioni Safety per la materia ONU '3509' (ID: '{0}')", idSafety.ToString)
+                        BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Aggiunte informazioni Safety per la materia ONU '3509' (ID: '{0}')", idSafety.ToString)
                     Else
                         BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Warning, "Impossibile salvare le informazioni Safety per la materia ONU '3509' (ID: '{0}')!", idSafety.ToString)
                     End If
                 Else
-                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Notice, "Informazioni Safety per la materia ONU '3509' (ID: '{0}') già presenti", idSafety.ToString)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Informazioni Safety per la materia ONU '3509' (ID: '{0}') già presenti", idSafety.ToString)
                 End If
             End Using
 
@@ -195,7 +195,7 @@ Imports System.IO
             ' in the result.
             fResult = (ItemCount = ItemCurrent) And (ItemCurrent = numSaved)
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
             fResult = False
         End Try
         Return fResult

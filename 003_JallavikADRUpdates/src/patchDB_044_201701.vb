@@ -107,7 +107,7 @@ Public Class patchDB_044_201701
             End Using
 
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
             fResult = False
         End Try
 
@@ -156,7 +156,7 @@ Public Class patchDB_044_201701
             Next
         Catch ex As Exception
             bResult = False
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
         End Try
 
 

@@ -116,7 +116,7 @@ Imports System.IO
                                     If numFields > 0 AndAlso rig.RowState = DataRowState.Detached Then
                                         dsADR.ONU.AddONURow(rig)
                                         ItemCurrent += 1
-                                        BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Notice, "{0}) Aggiunta nuova materia ONU '{1}'", ItemCurrent.ToString, rig.ONU)
+                                        BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "{0}) Aggiunta nuova materia ONU '{1}'", ItemCurrent.ToString, rig.ONU)
                                     End If
                                 End If
                             End If
@@ -126,20 +126,20 @@ Imports System.IO
                             ' One call inserts every added row and returns how many were
                             ' inserted.
                             numSaved = adpt.Update(dsADR.ONU)
-                            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Notice, "Salvate {0} righe su {1} righe totali su {2} righe previste", numSaved.ToString, ItemCurrent.ToString, ItemCount.ToString)
+                            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Salvate {0} righe su {1} righe totali su {2} righe previste", numSaved.ToString, ItemCurrent.ToString, ItemCount.ToString)
                         End Using
                     Else
-                        BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Error, "I primi campi del file CSV di aggiornamento non corrispondono a quelli richiesti")
+                        BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Critical, "I primi campi del file CSV di aggiornamento non corrispondono a quelli richiesti")
                     End If
                 Else
-                    BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Error, "Il file CSV di aggiornamento non contiene nessun campo")
+                    BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Critical, "Il file CSV di aggiornamento non contiene nessun campo")
                 End If
             End Using
             ' Exactly 13 records must be added and all 13 inserted. For example, 13 added but
             ' 12 saved gives False.
             fResult = (ItemCount = ItemCurrent) And (ItemCurrent = numSaved)
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
             fResult = False
         End Try
         Return fResult

@@ -122,7 +122,7 @@ Imports System.IO
                                         If numFields > 0 Then
                                             numSaved += adpt.Update(rig)
                                             ItemCurrent += 1
-                                            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Notice, "{0}) Effettuate {1} modifiche alla materia ONU '{2}' (ID: '{3}')", ItemCurrent.ToString(), numFields, rig.ONU, rig.ID)
+                                            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "{0}) Effettuate {1} modifiche alla materia ONU '{2}' (ID: '{3}')", ItemCurrent.ToString(), numFields, rig.ONU, rig.ID)
                                         End If
                                     Else
                                         BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Warning, "Impossibile trovare la materia ONU '{0}' (ID: '{1}')", nome, idONU.ToString)
@@ -130,19 +130,19 @@ Imports System.IO
                                 End If
                             Loop
                         End Using
-                        BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Notice, "Salvate {0} righe su {1} righe totali su {2} righe previste", numSaved.ToString, ItemCurrent.ToString, ItemCount.ToString)
+                        BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Salvate {0} righe su {1} righe totali su {2} righe previste", numSaved.ToString, ItemCurrent.ToString, ItemCount.ToString)
                     Else
-                        BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Error, "I primi campi del file CSV di aggiornamento non corrispondono a quelli richiesti")
+                        BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Critical, "I primi campi del file CSV di aggiornamento non corrispondono a quelli richiesti")
                     End If
                 Else
-                    BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Error, "Il file CSV di aggiornamento non contiene nessun campo")
+                    BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Critical, "Il file CSV di aggiornamento non contiene nessun campo")
                 End If
             End Using
             ' This check accepts more than 234 applied records. For example, 240 updated and
             ' saved gives True, while 233 gives False.
             fResult = (ItemCurrent >= ItemCount) And (ItemCurrent = numSaved)
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
             fResult = False
         End Try
         Return fResult

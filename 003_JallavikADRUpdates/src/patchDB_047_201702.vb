@@ -155,7 +155,7 @@ Public Class patchDB_047_201702
                                                                                         CStr(drONU.ID))
                                         End If
                                     Else
-                                        BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Warn, _
+                                        BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Warning, _
                                                                                       "Impossibile trovare la materia ONU '{0}' (ID: '{1}')", _
                                                                                       sDescrizioneONU, _
                                                                                       iIDONU.ToString)
@@ -171,12 +171,12 @@ Public Class patchDB_047_201702
                                                                       ItemCount.ToString)
 
                     Else
-                        BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Err, _
+                        BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Critical, _
                                                                 "I primi campi del file CSV di aggiornamento non corrispondono a quelli richiesti")
                     End If
 
                 Else
-                    BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Err, _
+                    BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Critical, _
                                                             "Il file CSV di aggiornamento non contiene nessun campo")
                 End If
             End Using
@@ -186,7 +186,7 @@ Public Class patchDB_047_201702
             ' fails, ItemCurrent stays 0 and the result is also False.
             bFixOK = ItemCount = ItemCurrent And ItemCurrent = iNumTot
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Err, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
             bFixOK = False
         End Try
 

@@ -108,7 +108,7 @@ Public NotInheritable Class Bridge
             Dim GUI = CType(BaseApp.Current.TasteSpicy, Nduja.Core.absBaseSpicyGUI)
 
             ' The severity is set on the GUI before CheckUpdates runs.
-            GUI.DisplaySeverity = Framework.Core.Log.enGlobalLoggerSeverity.Success
+            GUI.DisplaySeverity = Framework.Core.Log.enGlobalLoggerSeverity.Info
             GUI.CheckUpdates(Nothing)
         Catch ex As Exception
             BaseApp.Current.GlobalLogger.Append(ex)

@@ -364,7 +364,7 @@ Public Class frmHomeSearch
             Sub()
                 Dim tms As Stopwatch = Stopwatch.StartNew
                 Try
-                    BaseApp.Current.GlobalLogger.AppendFormatLine("Search", enGlobalLoggerSeverity.important, "{0} thread started", sThreadName)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine("Search", enGlobalLoggerSeverity.Warning, "{0} thread started", sThreadName)
                     AddHandler cEngine.RunningStateChanged, AddressOf cEngine_RunningStateChanged
                     ' A new search starts only if none is running or aborting. Otherwise the
                     ' thread just logs and exits.
@@ -374,9 +374,9 @@ Public Class frmHomeSearch
                         cEngine.Search()
                     End If
                 Catch ex As Exception
-                    BaseApp.Current.GlobalLogger.Append("Search", enGlobalLoggerSeverity.exception, ex)
+                    BaseApp.Current.GlobalLogger.Append("Search", enGlobalLoggerSeverity.Critical, ex)
                 Finally
-                    BaseApp.Current.GlobalLogger.AppendFormatLine("Search", enGlobalLoggerSeverity.important, "{0} thread ended. Elapsed time: {1}.", sThreadName, tms.Elapsed.ToString)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine("Search", enGlobalLoggerSeverity.Warning, "{0} thread ended. Elapsed time: {1}.", sThreadName, tms.Elapsed.ToString)
                     ' The engine's state changes are forwarded only while this thread runs,
                     ' because the handler is removed here in Finally.
                     RemoveHandler cEngine.RunningStateChanged, AddressOf cEngine_RunningStateChanged

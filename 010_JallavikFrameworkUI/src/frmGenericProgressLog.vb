@@ -772,7 +772,7 @@ Partial Public Class frmGenericProgressLog
         Catch ex As Exception
             ' A failed save is logged and the link stays visible, so the user can try again.
             bResult = False
-            BaseApp.Current.GlobalLogger.Append(sTargetArea, enGlobalLoggerSeverity.Exception, ex)
+            BaseApp.Current.GlobalLogger.Append(sTargetArea, enGlobalLoggerSeverity.Critical, ex)
         Finally
             If bResult Then
                 labLink01.Visible = False 'Una volta salvato il log, il controllo va nascosto

@@ -166,7 +166,7 @@ Public Class patchDB_003_406
             ' does not stop the following ones, and rows already saved stay saved.
             blnRet = lCorrettoTabelle = 4
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Exception, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
         End Try
         Return blnRet
     End Function
@@ -222,7 +222,7 @@ Public Class patchDB_003_406
             ' value does not make this False.
             blnCorretto = True
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Exception, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
         End Try
         Return blnCorretto
     End Function
@@ -483,7 +483,7 @@ Public Class patchDB_005_408
                 End Using
             End If
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Exception, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
         End Try
         Return blnRet
     End Function

@@ -87,7 +87,7 @@ Public MustInherit Class absPatchSQLImportTables
                 End If
             End If
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
         End Try
         Return bReturn
     End Function
@@ -145,7 +145,7 @@ Public MustInherit Class absPatchSQLImportTables
             BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, " ... importati {0} campi su {1}", iFields, rowSource.Table.Columns.Count)
             bReturn = True
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
         End Try
         Return bReturn
     End Function

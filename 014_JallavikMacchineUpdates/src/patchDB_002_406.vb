@@ -99,7 +99,7 @@ Public Class patchDB_002_406
 
             ' Any failure is logged and RunFix returns False; bFix is set only after Update
             ' returns.
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.CriticalError, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
 
         End Try
 

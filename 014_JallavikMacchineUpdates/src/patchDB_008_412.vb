@@ -100,7 +100,7 @@ Public Class patchDB_008_412
       Dim ds As DataSet = proLoadDataSet("UPD000008.ZIP")
       If (ds IsNot Nothing) Then
 
-        BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.enIMG_INFO, _
+        BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Info, _
                                                 "File di importazione dir. 2006/42/CE aperto con successo")
 
         'Apro il dataset di destinazione 
@@ -112,7 +112,7 @@ Public Class patchDB_008_412
             ' With no rows loaded, every lookup below would find nothing and every source row
             ' would count as new. So the patch stops here and returns False.
             If dsXML.Requisito.Rows.Count = 0 Then
-              BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.enSev_Error, _
+              BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Critical, _
                                                       "Impossibile aprire la direttiva!")
             Else
               ' Counts changes, not rows. Each imported requirement adds one, and each changed
@@ -132,7 +132,7 @@ Public Class patchDB_008_412
                 ' Rows below that bound are neither imported nor repositioned. Progress runs
                 ' from 0 to rMOD.Length.
                 ItemCount = rMOD.Length
-                BaseApp.Current.GlobalLogger.AppendFormatLine(("Autofix"), enGlobalLoggerSeverity.enIMG_INFO, "Trovati {0} requisiti da esaminare", ItemCount.ToString)
+                BaseApp.Current.GlobalLogger.AppendFormatLine(("Autofix"), enGlobalLoggerSeverity.Info, "Trovati {0} requisiti da esaminare", ItemCount.ToString)
                 ItemCurrent = 0
 
                 For Each r As DataRow In rMOD 'Per ogni requisito nel file di esrtazione...
@@ -152,7 +152,7 @@ Public Class patchDB_008_412
                   ' FindByGUID searches only the requirements loaded above for this directive.
                   If reqAT Is Nothing Then
                     'Non esiste, dunque devo aggiungerlo al database...
-                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.enIMG_INFO, "Requisito '{0}' non trovato! Lo importo sul database... ", sCI)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Requisito '{0}' non trovato! Lo importo sul database... ", sCI)
 
                     'Creo la riga sul database
                     reqAT = dsXML.Requisito.NewRequisitoRow
@@ -164,9 +164,9 @@ Public Class patchDB_008_412
                       If Not r.IsNull(c) Then
                         If dsXML.Requisito.Columns.Contains(c.ColumnName) Then
                           reqAT(c.ColumnName) = r(c)
-                          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.enIMG_INFO, " ... campo '{0}' importato", c.ColumnName)
+                          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, " ... campo '{0}' importato", c.ColumnName)
                         Else
-                          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.enIMG_INFO, " ... campo '{0}' non presente sul database", c.ColumnName)
+                          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, " ... campo '{0}' non presente sul database", c.ColumnName)
                         End If
                       End If
                     Next
@@ -190,7 +190,7 @@ Public Class patchDB_008_412
 
                     'E infine lo aggiungo alla collezione...
                     dsXML.Requisito.AddRequisitoRow(reqAT)
-                    BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.enIMG_INFO, _
+                    BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Info, _
                                                                "Lettura dei campi del nuovo requisito completata")
 
                     ' An import counts once, whatever the number of fields copied.
@@ -201,7 +201,7 @@ Public Class patchDB_008_412
                     'Requisito gia' esistente (caso del punto 4.1.3 preso e importato dal manuale utente
                     'Aggiornamento requisiti: 3.2.1, 3.4.2, 3.4.3, 3.4.4, 3.4.5, 3.4.6
                     '------------------------------------------------------------------------------------
-                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.enIMG_INFO, "Requisito '{0}' da aggiornare... ", sCI)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Requisito '{0}' da aggiornare... ", sCI)
 
                     'Correzione della posizione del requisito...
                     If (Not r.IsNull("NodoSX")) And (Not reqAT.IsNodoSXNull) Then
@@ -243,7 +243,7 @@ Public Class patchDB_008_412
                 Next
 
                 'Ho finito l'aggiornamento dei dati
-                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.enIMG_INFO, _
+                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, _
                                                               "Effettuate {0} sostituzioni", i.ToString)
 
               End Using
@@ -258,14 +258,14 @@ Public Class patchDB_008_412
                   ' describe.
                   i = stTA.Update(dsXML.Statistiche)
                 End Using
-                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.enIMG_INFO, _
+                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, _
                                                               "Salvati {0} record sulla tabella 'Statistiche'", i.ToString)
 
                 'Aggiornamento requisiti...
                 i = ta.Update(dsXML.Requisito.Select(String.Empty, String.Empty, _
                                                      DataViewRowState.Added Or _
                                                      DataViewRowState.ModifiedCurrent))
-                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.enIMG_INFO, _
+                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, _
                                                               "Salvati {0} record sulla tabella 'Requisito'", i.ToString)
                 ' Only Added and ModifiedCurrent requirement rows are sent. Success depends on
                 ' that count alone; the statistics count is logged but ignored.
@@ -284,7 +284,7 @@ Public Class patchDB_008_412
     Catch ex As Exception
       ' Any exception is logged and reported as False. A save that already completed is not
       ' undone here.
-      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.enSev_Exception, ex)
+      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
     End Try
     Return bResult
   End Function

@@ -138,7 +138,7 @@ Public Class patchDB_012_419
     Catch ex As Exception
       ' Logged and reported as False. If the exception came before the update call, no row was
       ' written.
-      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.enSev_Exception, ex)
+      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
     End Try
 
     Return bResult

@@ -209,7 +209,7 @@ Public Class patchDB_013_430
 
         Catch ex As Exception
 
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.CriticalError, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
 
         Finally
 

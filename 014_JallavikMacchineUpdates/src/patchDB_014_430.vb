@@ -100,7 +100,7 @@ Public Class patchDB_014_430
       ds = proLoadDataSet("UPD000014.ZIP")
       If (ds IsNot Nothing) Then
 
-        BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.enIMG_INFO, _
+        BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Info, _
                                                 "File di importazione dir. 2006/42/EC aperto con successo")
 
         'Controllo quali tab sono presenti....
@@ -169,7 +169,7 @@ Public Class patchDB_014_430
               ' statistics rows added and rows reused by priImportRow.
               i = ast.Update(dsXML.Statistiche)
             End Using
-            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.enIMG_INFO, _
+            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, _
                                                           "Salvati {0} record sulla tabella 'Statistiche'", i.ToString)
 
             'Salvo le norme
@@ -182,7 +182,7 @@ Public Class patchDB_014_430
                                                 DataViewRowState.Added Or _
                                                 DataViewRowState.ModifiedCurrent))
             End Using
-            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.enIMG_INFO, _
+            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, _
                                                           "Salvati {0} record sulla tabella 'Norma'", i)
 
             'Salvo in via temporanea i requisiti...
@@ -192,7 +192,7 @@ Public Class patchDB_014_430
                                                   DataViewRowState.ModifiedCurrent))
             ' After this log line the run counts as successful, even when nothing was imported
             ' or saved.
-            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.enIMG_INFO, _
+            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, _
                                                           "Salvati {0} record sulla tabella 'Requisito'", i)
 
             'Completato...
@@ -206,7 +206,7 @@ Public Class patchDB_014_430
 
     Catch ex As Exception
       ' Logged and reported as False. Saves already completed above are not undone here.
-      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.enSev_Exception, ex)
+      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
     End Try
 
     Return bResult
@@ -257,7 +257,7 @@ Public Class patchDB_014_430
         'Controllo che la riga sia presente o meno...
         If rowCEM Is Nothing Then
           'La riga non esiste sul database, dunque la devo importare....
-          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.enIMG_INFO, _
+          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, _
                                                         "Elemento '{0} {1}' non trovato! Lo importo sul database... ", _
                                                         tableCEM.TableName, sCI)
           ' Reaching here means Rows.Find, which relies on the GUID primary key of tableCEM,
@@ -311,13 +311,13 @@ Public Class patchDB_014_430
           tableCEM.Rows.Add(rowCEM)
 
           ' Example: 12 of 15 means 3 source columns were null or missing from tableCEM.
-          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.enIMG_INFO, _
+          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, _
                                                         " ... importati {0} campi su {1}", iFLD, rowEXT.Table.Columns.Count)
           bResult = True
 
         Else
           'Il record e' presente, devo saltarlo...
-          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.enIMG_INFO, _
+          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, _
                                                         "Elemento '{0} {1}' gia' presente, non lo importo sul database... ", _
                                                         tableCEM.TableName, sCI)
         End If 'rowCEM is Nothing
@@ -326,7 +326,7 @@ Public Class patchDB_014_430
 
     Catch ex As Exception
       ' The error is logged, and RunFix moves on to the next row without advancing ItemCurrent.
-      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.enSev_Exception, ex)
+      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
       bResult = False
     End Try
 

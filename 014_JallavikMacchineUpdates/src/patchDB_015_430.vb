@@ -151,7 +151,7 @@ Public Class patchDB_015_430
 
         Catch ex As Exception
 
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.CriticalError, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
         End Try
 
         Return bFix
@@ -263,7 +263,7 @@ Public Class patchDB_015_430
 
         Catch ex As Exception
 
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.CriticalError, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
             bImport = False
 
         End Try

@@ -67,7 +67,7 @@ Public Class patchDB_016_433
       '-----------------------------------------------------------------------------------------
       Dim dsLoad As DataSet = proLoadDataSet("UPD000016.ZIP")
       If (Not dsLoad Is Nothing) Then
-        BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.lgInfo, "File di importazione sezioni aperto con successo")
+        BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Info, "File di importazione sezioni aperto con successo")
 
         '-----------------------------------------------------------------------------------------
         ' Importo le Sezioni in Lingua Inglese
@@ -104,7 +104,7 @@ Public Class patchDB_016_433
               ' below throws, these rows stay saved and RunFix returns False.
               intSavedRows = taStatistiche.Update(oDataSetCEM.Statistiche)
             End Using
-            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.lgInfo, "Salvati {0} record sulla tabella 'Statistiche'", intSavedRows.ToString)
+            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Salvati {0} record sulla tabella 'Statistiche'", intSavedRows.ToString)
 
             ' Salvo il Fascicolo Tecnico
             Using oTAFascicoloTecnico As New FascicoloTecnicoTableAdapter
@@ -112,7 +112,7 @@ Public Class patchDB_016_433
               ' loaded above are not written back.
               intSavedRows = oTAFascicoloTecnico.Update(oDataSetCEM.FascicoloTecnico.Select(" Localizzazione = 'EN' ", String.Empty, DataViewRowState.Added Or DataViewRowState.ModifiedCurrent))
             End Using
-            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.lgInfo, "Salvati {0} record sulla tabella 'FascicoloTecnico'", intSavedRows)
+            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Salvati {0} record sulla tabella 'FascicoloTecnico'", intSavedRows)
 
             boReturn = True
           End Using
@@ -120,7 +120,7 @@ Public Class patchDB_016_433
       End If
 
     Catch ex As Exception
-      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.lgError, ex)
+      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
     End Try
 
     Return boReturn
@@ -149,7 +149,7 @@ Public Class patchDB_016_433
         ' cerco il record esistente
         rowCEM = tableCEM.Rows.Find(uiGUID)
         If rowCEM Is Nothing Then
-          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.lgInfo, "Elemento '{0} {1}' non trovato! Lo importo sul database... ", tableCEM.TableName, strCI)
+          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Elemento '{0} {1}' non trovato! Lo importo sul database... ", tableCEM.TableName, strCI)
 
           cols = 0
           rowCEM = tableCEM.NewRow
@@ -192,16 +192,16 @@ Public Class patchDB_016_433
 
           tableCEM.Rows.Add(rowCEM)
 
-          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.lgInfo, " ... importati {0} campi su {1}", cols, rowEXT.Table.Columns.Count)
+          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, " ... importati {0} campi su {1}", cols, rowEXT.Table.Columns.Count)
           boReturn = True
         Else
-          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.lgInfo, "Elemento '{0} {1}' gia' presente, non lo importo sul database... ", tableCEM.TableName, strCI)
+          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Elemento '{0} {1}' gia' presente, non lo importo sul database... ", tableCEM.TableName, strCI)
         End If
 
       End If
 
     Catch ex As Exception
-      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.lgError, ex)
+      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
       boReturn = False
     End Try
 

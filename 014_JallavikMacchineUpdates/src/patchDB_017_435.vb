@@ -79,7 +79,7 @@ Public Class patchDB_017_435
         boReturn = RunScript("UPD000017.SQL")
         If boReturn Then intScript += 1
       Else
-        BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.lgInfo, "La tabella 'docFTASScheda' risulta gia' essere aggiornata")
+        BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Info, "La tabella 'docFTASScheda' risulta gia' essere aggiornata")
         intScript += 1
       End If
 
@@ -103,7 +103,7 @@ Public Class patchDB_017_435
           ' progress.
           ItemCount = cmd.ExecuteScalar()
         End Using
-        BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.lgInfo, "Trovati {0} requisiti con possibili norme di riferimento da copiare", ItemCount)
+        BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Trovati {0} requisiti con possibili norme di riferimento da copiare", ItemCount)
 
         ' Aggiorno i requisiti con le norme di riferimento aggiornando anche tutti gli ASS a cui risulta collegato. 
         Using cmd As New SqlCommand(strSQLReq, cn)
@@ -149,7 +149,7 @@ Public Class patchDB_017_435
                       End If
                     Next
 
-                    If intColumnsNow > 0 Then BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.lgInfo, "Modificate '{0}' schede per il requisito '{1}'", intColumnsNow, strCI)
+                    If intColumnsNow > 0 Then BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Modificate '{0}' schede per il requisito '{1}'", intColumnsNow, strCI)
 
                   End If
                 End If
@@ -171,7 +171,7 @@ Public Class patchDB_017_435
 
 
     Catch ex As Exception
-      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.lgError, ex)
+      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
     Finally
       ' Any exception leaves intScript below 2, so the result is False.
       boReturn = (intScript = 2)

@@ -102,7 +102,7 @@ Public Class patchDB_021_438
 
       boReturn = True
     Catch ex As Exception
-      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.lgError, ex)
+      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
     End Try
 
     Return boReturn

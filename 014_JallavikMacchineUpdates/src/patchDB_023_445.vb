@@ -71,7 +71,7 @@ Public Class patchDB_023_445
       ItemCurrent = 1
 
     Catch ex As Exception
-      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.lgError, ex)
+      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
     Finally
       ' intScript is raised only after a successful script, so this decides the result whichever
       ' path ran.

@@ -149,7 +149,7 @@ Public Class patchDB_024_446
             End If
         Catch ex As Exception
             ' Errors are logged and not rethrown, so the caller sees only the False result.
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Errore, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
         End Try
 
         Return blnFatto
@@ -246,7 +246,7 @@ Public Class patchDB_024_446
                 blnFatto = True
             End If
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Errore, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
             blnFatto = False
         End Try
 

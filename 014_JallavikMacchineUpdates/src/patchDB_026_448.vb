@@ -65,7 +65,7 @@ Public Class patchDB_026_448
             ' Progress is marked complete even when the script reports failure.
             ItemCurrent = 1
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Errore, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
         Finally
             ' The result is rebuilt from the counter here. It is True only when the script ran
             ' and reported success; an exception leaves the counter at 0 and the result False.

@@ -70,7 +70,7 @@ Public Class patchDB_028_460
                 End Using
                 If ds.Tables.Count > 0 Then Numero = ds.Tables(0).Columns.Count
             Catch ex As Exception
-                BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Exception, ex)
+                BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
             End Try
             ' The column count stands in for a check on the Stato column: the table is taken to
             ' have it from 20 columns on. Any other column added or dropped shifts this test. If
@@ -80,7 +80,7 @@ Public Class patchDB_028_460
                 RetValue = RunScript("UPD000028.SQL")
             Else
                 'La colonna e' gia' presente nella tabella
-                BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Information, "La colonna 'Stato' nella tabella 'norCartello' risulta essere gia' presente nel database")
+                BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Info, "La colonna 'Stato' nella tabella 'norCartello' risulta essere gia' presente nel database")
                 RetValue = True
             End If
             '------------------------------------------------------------------------------------------------------------
@@ -97,19 +97,19 @@ Public Class patchDB_028_460
             '------------------------------------------------------------------------------------------------------------
             'Tutti i cartelli inseriti
             count = RunCommand("UPDATE norCartello SET Stato = 'CRE' WHERE Stato is null")
-            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "{0} cartelli impostati come 'In vigore'", count)
+            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "{0} cartelli impostati come 'In vigore'", count)
             '------------------------------------------------------------------------------------------------------------
             'Cartelli in lingua italiana o in qualsiasi lingua che non sia inglese
             count = RunCommand("UPDATE norCartello SET GruppoTematico = '" + GruppoTematico_IT + "' WHERE GruppoTematico is null AND (Localizzazione is null OR Localizzazione = 'IT') ")
-            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "{0} cartelli spostati dentro la raccolta '{1}'", count, GruppoTematico_IT)
+            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "{0} cartelli spostati dentro la raccolta '{1}'", count, GruppoTematico_IT)
             '------------------------------------------------------------------------------------------------------------
             'Cartelli in lingua inglese
             count = RunCommand("UPDATE norCartello SET GruppoTematico = '" + GruppoTematico_EN + "' WHERE GruppoTematico is null AND Localizzazione = 'EN' ")
-            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "{0} cartelli spostati dentro la raccolta '{1}'", count, GruppoTematico_EN)
+            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "{0} cartelli spostati dentro la raccolta '{1}'", count, GruppoTematico_EN)
         Catch ex As Exception
             ' An exception here is logged and the patch reports failure, so a failed update is
             ' run again on the next attempt.
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Exception, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
             RetValue = False
         End Try
         Return RetValue

@@ -83,7 +83,7 @@ Public Class patchDB_029_464
                 If RetValue Then Completato += 1
             Else
                 'La colonna e' gia' presente nella tabella
-                BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Information, "La colonna 'NormeCENELEC' nella tabella 'docFTASScheda' risulta essere gia' presente nel database")
+                BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Info, "La colonna 'NormeCENELEC' nella tabella 'docFTASScheda' risulta essere gia' presente nel database")
                 Completato += 1
             End If
             ItemCurrent = 1
@@ -107,13 +107,13 @@ Public Class patchDB_029_464
                 If RetValue Then Completato += 1
             Else
                 'Le colonne sono gia' presenti nella tabella
-                BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Information, "Le colonne 'NormeA', 'NormeC', 'NormeCENELEC' nella tabella 'Requisito' risultano essere gia' presenti nel database")
+                BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Info, "Le colonne 'NormeA', 'NormeC', 'NormeCENELEC' nella tabella 'Requisito' risultano essere gia' presenti nel database")
                 Completato += 1
             End If
             ItemCurrent = 3
             '------------------------------------------------------------------------------------------------------------
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Exception, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
         Finally
             ' Finally runs after an exception too and overwrites RetValue. If one step fails,
             ' Completato is 1 and the result is False, whatever the last RunScript returned.

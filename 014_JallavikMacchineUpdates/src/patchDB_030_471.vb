@@ -76,7 +76,7 @@ Public Class patchDB_030_471
                 End Using
                 If ds.Tables.Count > 0 Then Numero = ds.Tables(0).Columns.Count
             Catch ex As Exception
-                BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Exception, ex)
+                BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
             End Try
             ' Patch 28 counts Stato as present from 20 columns. This test expects one more,
             ' GUIDP_norCartelloMaster, so 21. A failed schema read leaves Numero at 0 and the
@@ -95,7 +95,7 @@ Public Class patchDB_030_471
                         ItemCurrent = 0
                         ' With no rows the loop is skipped, and 0 >= 0 makes the result True.
                         ItemCount = norCartelloTable.Rows.Count
-                        BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "Trovati {0} cartelli da convertire", ItemCount)
+                        BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Trovati {0} cartelli da convertire", ItemCount)
                         Using StatisticheTA As New StatisticheTableAdapter
                             Dim StatisticheDT As New StatisticheDataTable
                             ' Each row becomes the shadow of a new master that copies its data.
@@ -183,7 +183,7 @@ Public Class patchDB_030_471
                                             ' done. The warnings below show the count before this
                                             ' row.
                                             ItemCurrent += 1
-                                            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "{0}/{1} - Conversione shadow/master per il cartello '{2}' (GUID SHADOW: {3}; GUID MASTER: {4}) riuscita!", ItemCurrent, ItemCount, ShadowCI, ShadowGUID.ToString, MasterGUID.ToString)
+                                            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "{0}/{1} - Conversione shadow/master per il cartello '{2}' (GUID SHADOW: {3}; GUID MASTER: {4}) riuscita!", ItemCurrent, ItemCount, ShadowCI, ShadowGUID.ToString, MasterGUID.ToString)
                                         Else 'SHADOW
                                             BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Warning, "{0}/{1} - Impossibile aggiornare il record per il cartello shadow '{2}' (GUID SHADOW: {3}; GUID MASTER: {4})", ItemCurrent, ItemCount, ShadowCI, ShadowGUID.ToString, MasterGUID.ToString)
                                         End If 'SHADOW
@@ -202,16 +202,16 @@ Public Class patchDB_030_471
                 End If
             Else
                 'La colonna e' gia' presente nella tabella
-                BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Information, "La colonna 'GUIDP_norCartelloMaster' nella tabella 'norCartello' risulta essere gia' presente nel database")
+                BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Info, "La colonna 'GUIDP_norCartelloMaster' nella tabella 'norCartello' risulta essere gia' presente nel database")
                 RetValue = True
             End If
             '-------------------------------------------------------------------------------------
             Dim C As Integer = RunCommand("UPDATE norCartello SET SYS = 0 WHERE SYS = 1")
-            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "Rimosso il flag 'Di sistema' per {0} cartelli", C)
+            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Rimosso il flag 'Di sistema' per {0} cartelli", C)
         Catch ex As Exception
             ' An exception is logged and the method returns RetValue as it stood, so a failure in
             ' the SYS update after a full migration still returns True.
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Exception, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
         End Try
         Return RetValue
     End Function

@@ -113,7 +113,7 @@ Public Class patchDB_031_472
 
             Catch pippo As Exception
 
-                BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Task, pippo)
+                BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Info, pippo)
 
             End Try
 
@@ -125,7 +125,7 @@ Public Class patchDB_031_472
                 ret = RunScript("UPD000031.SQL")
             Else
 
-                BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Information, "La colonna 'Stato' nella tabella 'norCartello' risulta essere gia' presente nel database")
+                BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Info, "La colonna 'Stato' nella tabella 'norCartello' risulta essere gia' presente nel database")
 
                 ret = True
 
@@ -160,20 +160,20 @@ Public Class patchDB_031_472
                 ' Only null Stato values are filled, so a status set earlier is never
                 ' overwritten. The count logged is the number of rows changed.
                 Dim count As Integer = RunCommand("UPDATE norPericolo SET Stato = 'CRE' WHERE Stato is null")
-                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "{0} pericoli impostati come 'In vigore'", count)
+                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "{0} pericoli impostati come 'In vigore'", count)
 
                 ' A null Localizzazione is treated as Italian and goes into 'Generale'. Rows
                 ' in other languages keep a null GruppoTematico. Only rows with no group yet
                 ' are touched, so groups already set survive a rerun.
                 count = RunCommand($"UPDATE norPericolo SET GruppoTematico = '{raccoltaGenerale}' WHERE GruppoTematico is null AND (Localizzazione is null OR Localizzazione = 'IT') ")
-                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "{0} pericoli spostati dentro la raccolta '{1}'", count, raccoltaGenerale)
+                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "{0} pericoli spostati dentro la raccolta '{1}'", count, raccoltaGenerale)
 
                 Me.ItemCurrent = 2
 
                 ' Its condition does not overlap the Italian step above, so the two collection
                 ' assignments can run in either order.
                 count = RunCommand($"UPDATE norPericolo SET GruppoTematico = '{generalCollection}' WHERE GruppoTematico is null AND Localizzazione = 'EN' ")
-                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "{0} pericoli spostati dentro la raccolta '{1}'", count, generalCollection)
+                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "{0} pericoli spostati dentro la raccolta '{1}'", count, generalCollection)
 
                 Me.ItemCurrent = 3
 
@@ -181,25 +181,25 @@ Public Class patchDB_031_472
                 ' again for 'PEV' keeps whichever runs first, so the order of these four calls
                 ' matters.
                 count = RunCommand(commandsQuery, "@tipoParam", "PES", "@List", guidItPesList, "@Separator", ";")
-                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "{0} pericoli localizzati in italiano contrassegnati come 'Situazioni pericolose'", count)
+                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "{0} pericoli localizzati in italiano contrassegnati come 'Situazioni pericolose'", count)
                 Me.ItemCurrent = 4
 
                 count = RunCommand(commandsQuery, "@tipoParam", "PES", "@List", guidEnPesList, "@Separator", ";")
-                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "{0} pericoli localizzati in inglese contrassegnati come 'Situazioni pericolose'", count)
+                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "{0} pericoli localizzati in inglese contrassegnati come 'Situazioni pericolose'", count)
                 Me.ItemCurrent = 5
 
                 count = RunCommand(commandsQuery, "@tipoParam", "PEV", "@List", guidItEvList, "@Separator", ";")
-                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "{0} pericoli localizzati in italiano contrassegnati come 'Eventi'", count)
+                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "{0} pericoli localizzati in italiano contrassegnati come 'Eventi'", count)
                 Me.ItemCurrent = 6
 
                 count = RunCommand(commandsQuery, "@tipoParam", "PEV", "@List", guidEnEVList, "@Separator", ";")
-                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "{0} pericoli localizzati in inglese contrassegnati come 'Eventi'", count)
+                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "{0} pericoli localizzati in inglese contrassegnati come 'Eventi'", count)
                 Me.ItemCurrent = 7
 
                 ' The flag is cleared on every hazard, not only on the reclassified ones.
                 ' Filtering on SYS = 1 makes the logged count equal the rows actually changed.
                 count = RunCommand("UPDATE norPericolo SET SYS = 0 WHERE SYS = 1")
-                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "{0} pericoli a cui e' stato rimosso il flag 'Di sistema'", count)
+                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "{0} pericoli a cui e' stato rimosso il flag 'Di sistema'", count)
 
                 Me.ItemCurrent = 8
 
@@ -211,7 +211,7 @@ Public Class patchDB_031_472
 
             ret = False
 
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Task, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Info, ex)
 
         Finally
         End Try

@@ -109,7 +109,7 @@ Public Class patchDB_032_472
                 ' the success count checked at the end.
                 Me.ItemCurrent = 0
                 Me.ItemCount = dt.Rows.Count
-                App.BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Debug, "Trovati {0} pericoli da convertire", Me.ItemCount)
+                App.BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.DBGDebug, "Trovati {0} pericoli da convertire", Me.ItemCount)
 
                 Using taStatistiche As New cemfuDataSetTableAdapters.StatisticheTableAdapter
                     Dim dtStatistiche As New cemfuDataSet.StatisticheDataTable
@@ -202,7 +202,7 @@ Public Class patchDB_032_472
                                     Me.ItemCurrent += 1
                                     ' In the log the original GUID is labelled SHADOW and the new
                                     ' one MASTER.
-                                    App.BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Debug, "{0}/{1} - Conversione shadow/master per il pericolo '{2}' (GUID SHADOW: {3}; GUID MASTER: {4}) riuscita!", Me.ItemCurrent, Me.ItemCount, nomePericolo, gdPericolo.ToString(), newGuid.ToString())
+                                    App.BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.DBGDebug, "{0}/{1} - Conversione shadow/master per il pericolo '{2}' (GUID SHADOW: {3}; GUID MASTER: {4}) riuscita!", Me.ItemCurrent, Me.ItemCount, nomePericolo, gdPericolo.ToString(), newGuid.ToString())
                                 Else
                                     App.BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Warning, "{0}/{1} - Impossibile aggiornare il record per il pericolo shadow '{2}' (GUID SHADOW: {3}; GUID MASTER: {4})", Me.ItemCurrent, Me.ItemCount, nomePericolo, gdPericolo.ToString(), newGuid.ToString())
                                 End If

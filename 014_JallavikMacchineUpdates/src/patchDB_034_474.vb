@@ -135,10 +135,10 @@ Public Class patchDB_034_474
 
                 If bolReturn Then
                     nFixCorrects += 1
-                    App.BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Debug, "Aumentata la dimensione della colonna 'CAP' nella tabella 'Azienda' da 5 a 10 caratteri.")
+                    App.BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.DBGDebug, "Aumentata la dimensione della colonna 'CAP' nella tabella 'Azienda' da 5 a 10 caratteri.")
                 End If
             Else
-                App.BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Debug, "La colonna 'CAP' nella tabella 'Azienda' risulta gia' della dimensione corretta.")
+                App.BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.DBGDebug, "La colonna 'CAP' nella tabella 'Azienda' risulta gia' della dimensione corretta.")
                 nFixCorrects += 1 ' Conteggiamo anche se la colonna ha già la dimensione corretta
             End If
             Me.ItemCurrent = 1
@@ -170,10 +170,10 @@ Public Class patchDB_034_474
                 bolReturn = MyBase.RunScript("UPD000034s.SQL")
                 If bolReturn Then
                     nFixCorrects += 1
-                    App.BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Debug, "Aumentata la dimensione della colonna 'CAP' nella tabella 'Societa' da 5 a 10 caratteri.")
+                    App.BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.DBGDebug, "Aumentata la dimensione della colonna 'CAP' nella tabella 'Societa' da 5 a 10 caratteri.")
                 End If
             Else
-                App.BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Debug, "La colonna 'CAP' nella tabella 'Societa' risulta gia' della dimensione corretta.")
+                App.BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.DBGDebug, "La colonna 'CAP' nella tabella 'Societa' risulta gia' della dimensione corretta.")
                 nFixCorrects += 1 ' Conteggiamo anche se la colonna ha già la dimensione corretta
             End If
             Me.ItemCurrent = 2
@@ -204,10 +204,10 @@ Public Class patchDB_034_474
                 bolReturn = MyBase.RunScript("UPD000034u.SQL")
                 If bolReturn Then
                     nFixCorrects += 1
-                    App.BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Debug, "Aumentata la dimensione della colonna 'CAP' nella tabella 'Utente' da 5 a 10 caratteri.")
+                    App.BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.DBGDebug, "Aumentata la dimensione della colonna 'CAP' nella tabella 'Utente' da 5 a 10 caratteri.")
                 End If
             Else
-                App.BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Debug, "La colonna 'CAP' nella tabella 'Utente' risulta gia' della dimensione corretta.")
+                App.BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.DBGDebug, "La colonna 'CAP' nella tabella 'Utente' risulta gia' della dimensione corretta.")
                 nFixCorrects += 1 ' Conteggiamo anche se la colonna ha già la dimensione corretta
             End If
             Me.ItemCurrent = 3
@@ -239,10 +239,10 @@ Public Class patchDB_034_474
                 bolReturn = MyBase.RunScript("UPD000034dc.SQL")
                 If bolReturn Then
                     nFixCorrects += 1
-                    App.BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Debug, "Aumentata la dimensione della colonna 'UteCAP' nella tabella 'docFTDC' da 5 a 10 caratteri.")
+                    App.BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.DBGDebug, "Aumentata la dimensione della colonna 'UteCAP' nella tabella 'docFTDC' da 5 a 10 caratteri.")
                 End If
             Else
-                App.BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Debug, "La colonna 'UteCAP' nella tabella 'docFTDC' risulta gia' della dimensione corretta.")
+                App.BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.DBGDebug, "La colonna 'UteCAP' nella tabella 'docFTDC' risulta gia' della dimensione corretta.")
                 nFixCorrects += 1 ' Conteggiamo anche se la colonna ha già la dimensione corretta
             End If
             Me.ItemCurrent = 4
@@ -272,10 +272,10 @@ Public Class patchDB_034_474
                 bolReturn = MyBase.RunScript("UPD000034df.SQL")
                 If bolReturn Then
                     nFixCorrects += 1
-                    App.BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Debug, "Aumentata la dimensione della colonna 'UteCAP' nella tabella 'docFTDF' da 5 a 10 caratteri.")
+                    App.BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.DBGDebug, "Aumentata la dimensione della colonna 'UteCAP' nella tabella 'docFTDF' da 5 a 10 caratteri.")
                 End If
             Else
-                App.BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Debug, "La colonna 'UteCAP' nella tabella 'docFTDF' risulta gia' della dimensione corretta.")
+                App.BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.DBGDebug, "La colonna 'UteCAP' nella tabella 'docFTDF' risulta gia' della dimensione corretta.")
                 nFixCorrects += 1 ' Conteggiamo anche se la colonna ha già la dimensione corretta
             End If
 

@@ -203,12 +203,12 @@ Public Class patchDB_035_474
                         ' Index 10 is Macchina, an existing table that only gains a column, so the
                         ' log says "modificata" instead of "aggiunta".
                         Dim actionTaken As String = If(n = 10, "modificata", "aggiunta")
-                        App.BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Debug, "La tabella '{0}' e' stata {1} correttamente.", sCurrentTable, actionTaken)
+                        App.BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.DBGDebug, "La tabella '{0}' e' stata {1} correttamente.", sCurrentTable, actionTaken)
                     Else
                         App.BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Warning, "Errore in fase di modifica struttura per la tabella '{0}'!", sCurrentTable)
                     End If
                 Else
-                    App.BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Debug, "La tabella '{0}' risulta gia' della dimensione prevista ({1} colonne o superiore).", sCurrentTable, CurrentColumns.ToString)
+                    App.BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.DBGDebug, "La tabella '{0}' risulta gia' della dimensione prevista ({1} colonne o superiore).", sCurrentTable, CurrentColumns.ToString)
                     nFixCorrects += 1
                 End If
                 Me.ItemCurrent += 1
@@ -234,13 +234,13 @@ Public Class patchDB_035_474
                     If bolReturn Then
                         '--- Relazioni create correttamente 
                         nFixCorrects += 1
-                        App.BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Debug, "Le relazioni per la tabella '{0}' sono state create correttamente.", sCurrentTable)
+                        App.BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.DBGDebug, "Le relazioni per la tabella '{0}' sono state create correttamente.", sCurrentTable)
                     Else
                         App.BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Warning, "Errore in fase di modifica relazioni per la tabella '{0}'!", sCurrentTable)
                     End If
                 Else
                     '--- Le relazioni sono gia' esistenti.
-                    App.BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Debug, "La tabella '{0}' possiede gia' delle relazioni con altre tabelle.", sCurrentTable)
+                    App.BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.DBGDebug, "La tabella '{0}' possiede gia' delle relazioni con altre tabelle.", sCurrentTable)
                     nFixCorrects += 1
                 End If
                 Me.ItemCurrent += 1
@@ -260,7 +260,7 @@ Public Class patchDB_035_474
             ' The index script runs every time with no prior check. It counts toward the 22
             ' whether or not it succeeds, so a failure shows only as a warning in the log.
             If MyBase.RunScript(FullSQLFile) Then
-                App.BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Debug, "Gli indici sono stati creati correttamente.")
+                App.BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.DBGDebug, "Gli indici sono stati creati correttamente.")
             Else
                 App.BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Warning, "Errore in fase di creazione degli indici!")
             End If

@@ -61,7 +61,7 @@ Public Class patchDB_037_476
 
             ItemCurrent = 1
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append(Name, enGlobalLoggerSeverity.Error, ex)
+            BaseApp.Current.GlobalLogger.Append(Name, enGlobalLoggerSeverity.Critical, ex)
         End Try
 
         Return bReturn

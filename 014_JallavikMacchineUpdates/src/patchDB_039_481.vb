@@ -260,7 +260,7 @@ Public Class patchDB_039_481
         Catch ex As Exception
             ' Any exception leaves bOK False. Records saved by earlier Update calls are not rolled
             ' back here.
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
         End Try
 
         Return bOK
@@ -363,7 +363,7 @@ Public Class patchDB_039_481
                 bOK = True
             End If
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
             ' Any exception makes the row count as not imported, so the caller saves nothing for
             ' it.
             bOK = False

@@ -231,7 +231,7 @@ Public Class patchDB_040_484
                 End Using
             End If
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
             bOK = False
         End Try
 

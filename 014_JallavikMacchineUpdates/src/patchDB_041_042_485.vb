@@ -200,7 +200,7 @@ Public Class patchDB_041_485
                 End If
             End If
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
         End Try
         Return blnEsito
     End Function
@@ -291,7 +291,7 @@ Public Class patchDB_041_485
                 blnEsito = True
             End If
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
             blnEsito = False
         End Try
         Return blnEsito
@@ -478,7 +478,7 @@ Public Class patchDB_042_485
                 End If
             End If
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
         End Try
         Return blnEsito
     End Function
@@ -564,7 +564,7 @@ Public Class patchDB_042_485
                 blnEsito = True
             End If
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
             blnEsito = False
         End Try
         Return blnEsito

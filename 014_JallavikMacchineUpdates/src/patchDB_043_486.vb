@@ -140,7 +140,7 @@ Public Class patchDB_043_486
       End If
 
       ' Ora controllo il file
-      BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "File di importazione {0} aperto con successo", stpFATTORE)
+      BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "File di importazione {0} aperto con successo", stpFATTORE)
       ' Controllo tabella presente
       If Not result.Tables.Contains("Statistiche") Then
         ' The Statistiche table must be present in the file even though its rows are not
@@ -165,7 +165,7 @@ Public Class patchDB_043_486
         ' Salvataggio
         Dim intSal As Integer = 0
         If result.Tables.Contains(TAB) Then
-          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "Importazione dalla tabella '{0}'", TAB)
+          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Importazione dalla tabella '{0}'", TAB)
           Dim tblEXT As DataTable = result.Tables(TAB)
           Dim tblCEM As DataTable = dstCEM.Tables(TAB)
           ' Ciclo le righe
@@ -243,12 +243,12 @@ Public Class patchDB_043_486
             intSal += intMod
           Next
         End If
-        BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "Salvati {0} record sulla tabella '{1}'", CStr(intSal), TAB)
+        BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Salvati {0} record sulla tabella '{1}'", CStr(intSal), TAB)
       Next
       ' Success means the loop finished without an exception, not that any record was saved.
       blnAns = True
     Catch ex As Exception
-      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Exception, ex)
+      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
     End Try
     Return blnAns
   End Function
@@ -287,9 +287,9 @@ Public Class patchDB_043_486
           ' A new row stays detached until all columns and statistics are set, so a failure in
           ' between leaves no partial row in the table.
           rowCEM = tableCEM.NewRow
-          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "Elemento '{0} {1}' non trovato! Lo importo sul database... ", tableCEM.TableName, strCI_)
+          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Elemento '{0} {1}' non trovato! Lo importo sul database... ", tableCEM.TableName, strCI_)
         Else
-          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "Elemento '{0} {1}' trovato, aggiorno il database... ", tableCEM.TableName, strCI_)
+          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Elemento '{0} {1}' trovato, aggiorno il database... ", tableCEM.TableName, strCI_)
         End If
 
         ' * Copio accoppiando le colonne delle tabelle
@@ -342,11 +342,11 @@ Public Class patchDB_043_486
         End If
 
         ' * Fine!
-        BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, " ... importati {0} campi su {1}", CStr(intMod), CStr(rowEXT.Table.Columns.Count))
+        BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, " ... importati {0} campi su {1}", CStr(intMod), CStr(rowEXT.Table.Columns.Count))
         blnAns = True
       End If
     Catch ex As Exception
-      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Exception, ex)
+      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
       ' Errors are logged and reported as False, so the caller saves nothing for this row and
       ' continues with the next.
       blnAns = False

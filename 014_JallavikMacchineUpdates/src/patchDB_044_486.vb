@@ -141,7 +141,7 @@ Public Class patchDB_044_486
       End If
 
       ' Ora controllo il file
-      BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "File di importazione '{0}' aperto con successo", stpFATTORE)
+      BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "File di importazione '{0}' aperto con successo", stpFATTORE)
       ' Controllo tabella presente
       If Not result.Tables.Contains(strTABELLA) Then
         Exit Try
@@ -157,7 +157,7 @@ Public Class patchDB_044_486
 
       Dim cemDstRe As New cemfuDataSet
       Dim intSal As Integer = 0
-      BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "Importazione dalla tabella '{0}'", strTABELLA)
+      BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Importazione dalla tabella '{0}'", strTABELLA)
       Dim tblCem As cemfuDataSet.RequisitoDataTable = DirectCast(cemDstRe.Tables(strTABELLA), cemfuDataSet.RequisitoDataTable)
       Using cemTARe As New cemfuDataSetTableAdapters.RequisitoTableAdapter
         ' Fills add to the same table instead of clearing it, so after each fill the row for the
@@ -179,7 +179,7 @@ Public Class patchDB_044_486
             Dim strNormeRiferimento As String = If(RowEXT.IsNull("NormeRiferimento"), String.Empty, RowEXT("NormeRiferimento").ToString.Trim)
             Dim strNormeA As String = If(RowEXT.IsNull("NormeA"), String.Empty, RowEXT("NormeA").ToString.Trim)
             Dim strNormeCENELEC As String = If(RowEXT.IsNull("NormeCENELEC"), String.Empty, RowEXT("NormeCENELEC").ToString.Trim)
-            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "Requisito '{0} - {1}' (GUID: '{2}') trovato, aggiorno il database... ", strCI_, strTitolo, guidREQ.ToString)
+            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Requisito '{0} - {1}' (GUID: '{2}') trovato, aggiorno il database... ", strCI_, strTitolo, guidREQ.ToString)
             ' Campi
             If Not String.IsNullOrEmpty(strNormeRiferimento) Then
               RowCEM.NormeRiferimento = strNormeRiferimento
@@ -204,17 +204,17 @@ Public Class patchDB_044_486
           Else
             ' Requirements missing from the database are logged and skipped. This fix only
             ' updates and never inserts.
-            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "Requisito '{0} - {1}' (GUID: '{2}') non trovato! ", strCI_, strTitolo, guidREQ.ToString)
+            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Requisito '{0} - {1}' (GUID: '{2}') non trovato! ", strCI_, strTitolo, guidREQ.ToString)
           End If
         Next
       End Using
-      BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "Salvati {0}/{1} record sulla tabella '{2}'", CStr(intSal), CStr(ItemCount), strTABELLA)
+      BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Salvati {0}/{1} record sulla tabella '{2}'", CStr(intSal), CStr(ItemCount), strTABELLA)
       ' True only if at least one requirement was saved; a missing file, a missing table, an
       ' empty table or no matches all give False. For example, 3 of 5 rows found logs "Salvati
       ' 3/5" and returns True.
       blnAns = (intSal > 0)
     Catch ex As Exception
-      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Exception, ex)
+      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
     End Try
     Return blnAns
   End Function

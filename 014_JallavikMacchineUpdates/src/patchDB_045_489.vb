@@ -177,9 +177,9 @@ Public Class patchDB_045_489
       ' the first UPDATE throws, this one and the log line are both skipped.
       intAff = Me.RunCommand("UPDATE norPericolo SET Titolo = 'Radiation 2' WHERE GUID = 'e675f0f1-8000-432f-9e44-15f450296b63' ") + intAff
       ' Log
-      BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "Modificato titolo per {0} pericoli della raccolta 'General'", CStr(intAff))
+      BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Modificato titolo per {0} pericoli della raccolta 'General'", CStr(intAff))
     Catch ex As Exception
-      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Exception, ex)
+      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
     Finally
       ' The base fix runs in Finally, so it runs even when the title updates throw. Its result
       ' alone becomes the return value, and the outcome of the title updates never changes it.

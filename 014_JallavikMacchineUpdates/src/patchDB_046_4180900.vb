@@ -67,7 +67,7 @@ Public Class patchDB_046_4180900
       If PatchData Is Nothing = False Then
 
         'File di importazione aperto correttamente
-        BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "File di importazione {0} aperto con successo", strPatchDataFile)
+        BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "File di importazione {0} aperto con successo", strPatchDataFile)
 
         ' Without a Statistiche table in the file nothing is imported and RunFix returns False,
         ' even if the data tables are present.
@@ -94,7 +94,7 @@ Public Class patchDB_046_4180900
 
               If PatchData.Tables.Contains(TableName) Then
 
-                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "Importazione dalla tabella '{0}'", TableName)
+                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Importazione dalla tabella '{0}'", TableName)
 
                 Dim TableEXT As DataTable = PatchData.Tables(TableName)
                 Dim TableCEM As DataTable = CEMDT.Tables(TableName)
@@ -201,7 +201,7 @@ Public Class patchDB_046_4180900
 
               ' This is logged for every table in the order, with 0 for tables absent from the
               ' file.
-              BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "Salvati {0} record sulla tabella '{1}'", CountRowsImportedTable, TableName)
+              BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Salvati {0} record sulla tabella '{1}'", CountRowsImportedTable, TableName)
 
             Next
 
@@ -219,7 +219,7 @@ Public Class patchDB_046_4180900
     Catch ex As Exception
       ' Any exception ends the import and returns False. Rows already written by earlier Update
       ' calls are not undone by this method.
-      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Exception, ex)
+      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
     End Try
 
     Return boReturn
@@ -256,9 +256,9 @@ Public Class patchDB_046_4180900
         ' returns False.
         If rowCEM Is Nothing = True Then
           rowCEM = tableCEM.NewRow()
-          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "Elemento '{0} {1}' non trovato! Lo importo sul database... ", tableCEM.TableName, strCI)
+          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Elemento '{0} {1}' non trovato! Lo importo sul database... ", tableCEM.TableName, strCI)
         Else
-          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "Elemento '{0} {1}' trovato, aggiorno il database... ", tableCEM.TableName, strCI)
+          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Elemento '{0} {1}' trovato, aggiorno il database... ", tableCEM.TableName, strCI)
         End If
 
         ' procedo con l'update delle variabili
@@ -316,12 +316,12 @@ Public Class patchDB_046_4180900
           tableCEM.Rows.Add(rowCEM)
         End If
 
-        BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, " ... importati {0} campi su {1}", intColumnsUpdated, rowEXT.Table.Columns.Count)
+        BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, " ... importati {0} campi su {1}", intColumnsUpdated, rowEXT.Table.Columns.Count)
         boReturn = True
 
       End If
     Catch ex As Exception
-      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Exception, ex)
+      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
       boReturn = False
     End Try
 

@@ -124,7 +124,7 @@ Public Class patchDB_047_4191100
       ' On error, FirstTimePatched keeps whatever value it had before this call.
       boReturn = False
 
-      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Exception, ex)
+      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
     End Try
 
     Return boReturn
@@ -144,7 +144,7 @@ Public Class patchDB_047_4191100
       If PatchData Is Nothing = False Then
 
         'File di importazione aperto correttamente
-        BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "File di importazione {0} aperto con successo", strPatchDataFile)
+        BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "File di importazione {0} aperto con successo", strPatchDataFile)
 
         ' Statistiche must be in the file. Otherwise nothing is imported and RunFix returns
         ' False.
@@ -170,7 +170,7 @@ Public Class patchDB_047_4191100
 
               If PatchData.Tables.Contains(TableName) Then
 
-                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "Importazione dalla tabella '{0}'", TableName)
+                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Importazione dalla tabella '{0}'", TableName)
 
                 Dim TableEXT As DataTable = PatchData.Tables(TableName)
                 Dim TableCEM As DataTable = CEMDT.Tables(TableName)
@@ -275,7 +275,7 @@ Public Class patchDB_047_4191100
               End If
 
               ' Also logged, with 0, for tables absent from the file.
-              BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "Salvati {0} record sulla tabella '{1}'", CountRowsImportedTable, TableName)
+              BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Salvati {0} record sulla tabella '{1}'", CountRowsImportedTable, TableName)
 
             Next
 
@@ -291,7 +291,7 @@ Public Class patchDB_047_4191100
 
     Catch ex As Exception
       ' An exception ends the import with False. Earlier Update calls are not undone here.
-      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Exception, ex)
+      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
     End Try
 
     Return boReturn
@@ -327,9 +327,9 @@ Public Class patchDB_047_4191100
         ' False.
         If rowCEM Is Nothing = True Then
           rowCEM = tableCEM.NewRow()
-          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "Elemento '{0} {1}' non trovato! Lo importo sul database... ", tableCEM.TableName, strCI)
+          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Elemento '{0} {1}' non trovato! Lo importo sul database... ", tableCEM.TableName, strCI)
         Else
-          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "Elemento '{0} {1}' trovato, aggiorno il database... ", tableCEM.TableName, strCI)
+          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Elemento '{0} {1}' trovato, aggiorno il database... ", tableCEM.TableName, strCI)
         End If
 
         ' procedo con l'update delle variabili
@@ -384,12 +384,12 @@ Public Class patchDB_047_4191100
           tableCEM.Rows.Add(rowCEM)
         End If
 
-        BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, " ... importati {0} campi su {1}", intColumnsUpdated, rowEXT.Table.Columns.Count)
+        BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, " ... importati {0} campi su {1}", intColumnsUpdated, rowEXT.Table.Columns.Count)
         boReturn = True
 
       End If
     Catch ex As Exception
-      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Exception, ex)
+      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
       boReturn = False
     End Try
 

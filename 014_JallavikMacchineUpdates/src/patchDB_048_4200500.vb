@@ -153,7 +153,7 @@ Public Class patchDB_048_4200500
 
       ' Verifica che il DataSet sia caricato correttamente.
       If Not dsAPP Is Nothing Then
-        App.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, _
+        App.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, _
                    "File di importazione {0} aperto con successo", sFileImport)
 
         ' Verifica la presenza delle tabelle necessarie all'importazione
@@ -186,7 +186,7 @@ Public Class patchDB_048_4200500
               ' A table missing from the package is skipped but still logged with 0 saved
               ' records.
               If dsAPP.Tables.Contains(sTable) Then
-                App.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, _
+                App.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, _
                            "Importazione dalla tabella '{0}'", sTable)
 
                 Dim tableAPP As DataTable = dsAPP.Tables(sTable)
@@ -282,7 +282,7 @@ Public Class patchDB_048_4200500
                   End If
                 Next
               End If
-              App.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, _
+              App.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, _
                          "Salvati {0} record sulla tabella '{1}'", _
                          CStr(iRelRecordSaved), sTable)
 
@@ -301,7 +301,7 @@ Public Class patchDB_048_4200500
 #End Region ' Tabelle
 
     Catch ex As Exception
-      App.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Unexpected, ex)
+      App.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
     End Try
 
     ' #######################################################
@@ -336,12 +336,12 @@ Public Class patchDB_048_4200500
           rowCEM = dsCEM.relARCampoNorma.NewrelARCampoNormaRow()
           rowCEM.GUIDP_ARCampo = guidCampo
           rowCEM.GUID_Norma = guidNorma
-          App.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, _
+          App.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, _
                                                     "Relazione '{0} {1}' non trovata! La importo sul database... ", _
                                                     dsCEM.relARCampoNorma.TableName, _
                                                     guidCampo.ToString)
         Else
-          App.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, _
+          App.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, _
                                                     "Relazione '{0} {1}' trovata, aggiorno il database... ", _
                                                     dsCEM.relARCampoNorma.TableName, _
                                                     guidCampo.ToString)
@@ -362,7 +362,7 @@ Public Class patchDB_048_4200500
         ret = True
       End If
     Catch ex As Exception
-      App.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Unexpected, ex)
+      App.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
       ret = False
     End Try
     Return ret
@@ -397,12 +397,12 @@ Public Class patchDB_048_4200500
         Dim row As DataRow = tableCEM.Rows.Find(guidRow)
         If row Is Nothing Then
           row = tableCEM.NewRow
-          Framework.App.BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, _
+          Framework.App.BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, _
                                                                        "Elemento '{0} {1}' non trovato! Lo importo sul database... ", _
                                                                        tableCEM.TableName, sCI)
 
         Else
-          Framework.App.BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, _
+          Framework.App.BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, _
                                                                       "Elemento '{0} {1}' trovato, aggiorno il database... ", _
                                                                        tableCEM.TableName, sCI)
         End If
@@ -458,13 +458,13 @@ Public Class patchDB_048_4200500
           tableCEM.Rows.Add(row)
         End If
 
-        Framework.App.BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, _
+        Framework.App.BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, _
                    " ... importati {0} campi su {1}", _
                    CStr(iCols), CStr(rowEXT.Table.Columns.Count))
         ret = True
       End If
     Catch ex As Exception
-      App.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Unexpected, ex)
+      App.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
       ret = False
     End Try
     Return ret

@@ -174,16 +174,16 @@ Public Class patchDB_049_4210600
           ' already satisfied.
           iRecordSaved += 1
 
-          App.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, _
+          App.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, _
                                                     "La tabella '{0}' e' stata modificata correttamente.", _
                                                     sTable)
         Else
-          App.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Error, _
+          App.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Critical, _
                                                     "Errore in fase di modifica struttura per la tabella '{0}'!", _
                                                     sTable)
         End If
       Else
-        App.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, _
+        App.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, _
                                                   "La tabella '{0}' risulta gia' della dimensione prevista ({1} colonne o superiore).", _
                                                   sTable, (10).ToString())
         iRecordSaved += 1
@@ -204,16 +204,16 @@ Public Class patchDB_049_4210600
         If bReturn Then
           iRecordSaved += 1
 
-          App.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, _
+          App.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, _
                                                     "Le relazioni per la tabella '{0}' sono state create correttamente.", _
                                                     sTable)
         Else
-          App.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Error, _
+          App.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Critical, _
                                                     "Errore in fase di modifica relazioni per la tabella '{0}'!", _
                                                     sTable)
         End If
       Else
-        App.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, _
+        App.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, _
                                                   "La tabella '{0}' possiede gia' delle relazioni con altre tabelle.", _
                                                   sTable)
         iRecordSaved += 1
@@ -226,7 +226,7 @@ Public Class patchDB_049_4210600
 #End Region ' Tabelle
 
     Catch ex As Exception
-      App.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Unexpected, ex)
+      App.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
     Finally
       bReturn = (iRecordSaved = 2)
     End Try
@@ -281,7 +281,7 @@ Public Class patchDB_049_4210600
       ret = False
 
       App.Current.GlobalLogger.Append("Autofix", _
-                                      enGlobalLoggerSeverity.Error, _
+                                      enGlobalLoggerSeverity.Critical, _
                                       ex)
     End Try
     Return ret

@@ -205,8 +205,8 @@ Public Class patchDB_050_4230500
                         ' 60 × 60 = 3600 seconds, one hour for each step.
                         cmdCommand.CommandTimeout = 60 * 60
 
-                        BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Information)
-                        BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Information, strDescrizione)
+                        BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Info)
+                        BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Info, strDescrizione)
 
                         If strName.Contains("select") Then
 
@@ -216,7 +216,7 @@ Public Class patchDB_050_4230500
                             ' The result of the select is only written to the log.
                             Using datReader As DbDataReader = cmdCommand.ExecuteReader
 
-                                BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Information, datReader)
+                                BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Info, datReader)
                                 datReader.Close()
 
                             End Using
@@ -256,7 +256,7 @@ Public Class patchDB_050_4230500
 
                             End If
 
-                            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Information, strDescrizione)
+                            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Info, strDescrizione)
 
                         End If
 
@@ -272,7 +272,7 @@ Public Class patchDB_050_4230500
                     If bolRequired Then
                         Throw ex
                     Else
-                        BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Errore, ex)
+                        BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
                     End If
 
                 End Try
@@ -336,7 +336,7 @@ Public Class patchDB_050_4230500
             ' CurrentCommand still holds the SQL that failed.
             If (intCount >= 0) Then
 
-                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "Sono state trovate {0} valutazioni legacy da convertire", intCount)
+                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Sono state trovate {0} valutazioni legacy da convertire", intCount)
                 Me.CurrentCommand = String.Empty
 
             End If

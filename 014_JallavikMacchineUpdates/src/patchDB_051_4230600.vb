@@ -90,7 +90,7 @@ Public Class patchDB_051_4230600
 
             If (datsImport IsNot Nothing) Then
 
-                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "File di importazione {0} aperto con successo", strFileNameImport)
+                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "File di importazione {0} aperto con successo", strFileNameImport)
 
                 If (datsImport.Tables.Contains("Statistiche")) Then
 
@@ -119,7 +119,7 @@ Public Class patchDB_051_4230600
                             If (datsImport.Tables.Contains(strTabella)) Then
 
                                 'Log
-                                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "Importazione dalla tabella '{0}'", strTabella)
+                                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Importazione dalla tabella '{0}'", strTabella)
 
                                 'Imposto le tabelle per il salvataggio della valutazione
                                 Dim datTableEXT As DataTable = datsImport.Tables(strTabella)
@@ -260,7 +260,7 @@ Public Class patchDB_051_4230600
                             End If
 
                             'Log
-                            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "Salvati {0} record sulla tabella '{1}'", lngCounter, strTabella)
+                            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Salvati {0} record sulla tabella '{1}'", lngCounter, strTabella)
 
                         Next
 
@@ -313,10 +313,10 @@ Public Class patchDB_051_4230600
                 If (rowCEM Is Nothing) Then
                     rowCEM = tableCEM.NewRow
                     'Log
-                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "Elemento '{0} {1}' non trovato! Lo importo sul database... ", tableCEM.TableName, strID)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Elemento '{0} {1}' non trovato! Lo importo sul database... ", tableCEM.TableName, strID)
                 Else
                     'Log
-                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "Elemento '{0} {1}' trovato, aggiorno il database... ", tableCEM.TableName, strID)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Elemento '{0} {1}' trovato, aggiorno il database... ", tableCEM.TableName, strID)
 
                 End If
 
@@ -387,7 +387,7 @@ Public Class patchDB_051_4230600
                 End If
 
                 'Log
-                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, " ... importati {0} campi su {1}", intFields, rowEXT.Table.Columns.Count)
+                BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, " ... importati {0} campi su {1}", intFields, rowEXT.Table.Columns.Count)
 
                 bolRet = True
 

@@ -55,7 +55,7 @@ Public Class patchDB_052_4230700
       End If
     Catch ex As Exception
       iReturn = Int32.MinValue
-      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+      BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
     End Try
 
     Return iReturn
@@ -205,16 +205,16 @@ Public Class patchDB_052_4230700
             ' Index 0 is Raccolta, the table this patch creates; the other tables only gain
             ' columns.
             ptrTableName = (If(t = 0, "aggiunta", "modificata"))
-            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Success, _
+            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, _
                                                           "La tabella '{0}' e' stata {1} correttamente.", sTableName, ptrTableName)
           Else
-            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Error, _
+            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Critical, _
                                                           "Errore in fase di modifica struttura per la tabella '{0}'!", sTableName)
           End If
 
         Else
           'PATCH giagìà aggiornata
-          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Success, _
+          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, _
                                                         "La tabella '{0}' risulta gia' della dimensione prevista ({1} colonne o superiore).", _
                                                         sTableName, iExpectedColumns.ToString)
           iAttesi += 1
@@ -245,15 +245,15 @@ Public Class patchDB_052_4230700
 
           If bTrovati Then
             iAttesi += 1
-            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Success, _
+            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, _
                                                           "Le relazioni per la tabella '{0}' sono state create correttamente.", sTableName)
           Else
-            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Error, _
+            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Critical, _
                                                           "Errore in fase di modifica relazioni per la tabella '{0}'!", sTableName)
           End If
         Else
           'PATCH giagìà aggiornata
-          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Success, _
+          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, _
                                                         "La tabella '{0}' possiede gia' {1} relazioni su {2} relazioni previste con altre tabelle.", sTableName, iCurRelation, iMinRelation)
           iAttesi += 1
         End If

@@ -157,15 +157,15 @@ Public Class patchDB_053_4230700
           ' 3600 seconds, which allows each command up to one hour.
           com.CommandTimeout = 3600
 
-          BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Success)
-          BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Success, sFullRow)
+          BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Info)
+          BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Info, sFullRow)
           ' Select commands only write their result to the log; they change no rows and add to
           ' no total.
           If sCommand.Contains("select") Then
             'select
             BaseApp.Current.GlobalLogger.AppendLine("Autofix")
             Using reader As DbDataReader = com.ExecuteReader
-              BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Success, reader)
+              BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Info, reader)
               reader.Close()
             End Using
           Else
@@ -181,7 +181,7 @@ Public Class patchDB_053_4230700
             Else
               sFullRow = String.Format("{0} righe coinvolte{1}", iLines.ToString.PadLeft(iNumLen), Environment.NewLine)
             End If
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Success, sFullRow)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Info, sFullRow)
 
           End If
 
@@ -194,7 +194,7 @@ Public Class patchDB_053_4230700
           ' Rethrowing leaves the loop, so later commands in the dictionary are not attempted.
           Throw ex
         Else
-          BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+          BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
         End If
       End Try
 

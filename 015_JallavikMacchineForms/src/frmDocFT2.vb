@@ -466,7 +466,7 @@ Public Class frmDocFT2
     Public Sub Copy() Implements ISupportsEdit.Copy
 
         Dim sUserMessage As String = String.Empty
-        Dim eSeverity As enGlobalLoggerSeverity = enGlobalLoggerSeverity.Unknown
+        Dim eSeverity As enGlobalLoggerSeverity = enGlobalLoggerSeverity.None
 
         Try
 
@@ -499,7 +499,7 @@ Public Class frmDocFT2
         Catch ex As Exception
 
             BaseApp.Current.GlobalLogger.Append(ex)
-            eSeverity = enGlobalLoggerSeverity.Exception
+            eSeverity = enGlobalLoggerSeverity.Critical
             sUserMessage = BaseApp.GetString("Non è stato possibile copiare l'elemento negli appunti di Windows")
 
         Finally
@@ -588,7 +588,7 @@ Public Class frmDocFT2
     Public Sub Paste() Implements ISupportsEdit.Paste
 
         Dim sUserMessage As String = String.Empty
-        Dim eSeverity As enGlobalLoggerSeverity = enGlobalLoggerSeverity.Unknown
+        Dim eSeverity As enGlobalLoggerSeverity = enGlobalLoggerSeverity.None
 
         Try
             If Me.CanPaste Then
@@ -658,7 +658,7 @@ Public Class frmDocFT2
 
         Catch ex As Exception
             BaseApp.Current.GlobalLogger.Append(ex)
-            eSeverity = enGlobalLoggerSeverity.Exception
+            eSeverity = enGlobalLoggerSeverity.Critical
             sUserMessage = BaseApp.GetString("Non è stato possibile incollare l'elemento dagli appunti di Windows")
 
         Finally

@@ -437,13 +437,13 @@ Public Class frmManGenerics
         Try
             'SCHEMATURA AUTORIZZAZIONI
             If AutorizzazioneUtente Is Nothing Then
-                BaseApp.Current.GlobalLogger.AppendLine("Authorizations", enGlobalLoggerSeverity.Log, "The user has no authorizations")
+                BaseApp.Current.GlobalLogger.AppendLine("Authorizations", enGlobalLoggerSeverity.DBGInfo, "The user has no authorizations")
                 ' Access depends on the enum order. Only RowAuthorization or higher lets the
                 ' caller proceed.
                 cRis = GeneraMostraErrore() >= enAutorizzazioneElevata.RowAuthorization
 
             Else
-                BaseApp.Current.GlobalLogger.AppendFormatLine("Authorizations", enGlobalLoggerSeverity.Log, "The user provided authorization {0}", AutorizzazioneUtente.ToString())
+                BaseApp.Current.GlobalLogger.AppendFormatLine("Authorizations", enGlobalLoggerSeverity.DBGInfo, "The user provided authorization {0}", AutorizzazioneUtente.ToString())
                 ' The comparison uses the ordering operator of clAutorizzazioneUtente. At or above
                 ' the minimum, no error path runs.
                 If AutorizzazioneUtente < AutorizzazioneMinimaRichiesta Then

@@ -310,10 +310,10 @@ Public Class comAllegatiCompanion
         ' also on any error, including a Nothing obj.
         Dim bRet As Boolean = False
         Try
-            If (Framework.App.BaseApp.Current.GlobalLogger.MinimalSeverity <= enGlobalLoggerSeverity.Debug) Then
+            If (Framework.App.BaseApp.Current.GlobalLogger.MinimalSeverity <= enGlobalLoggerSeverity.DBGDebug) Then
                 ' MASK_LOG pads the method name left-aligned to 13 characters, so "AfterFill"
                 ' is followed by four spaces.
-                bRet = Framework.App.BaseApp.Current.GlobalLogger.AppendFormatLine(obj.GetType().Name, enGlobalLoggerSeverity.Debug, MASK_LOG, sMethod, sText)
+                bRet = Framework.App.BaseApp.Current.GlobalLogger.AppendFormatLine(obj.GetType().Name, enGlobalLoggerSeverity.DBGDebug, MASK_LOG, sMethod, sText)
             End If
         Catch ex As Exception
             bRet = False

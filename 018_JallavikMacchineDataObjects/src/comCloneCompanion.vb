@@ -185,7 +185,7 @@ Public Class comCloneCompanion
                                 Catch ex As Exception
                                     ' A failure on one table is logged and the remaining tables
                                     ' are still saved.
-                                    BaseApp.Current.GlobalLogger.Append("Clone", Log.enGlobalLoggerSeverity.Error, String.Format("AfterClone: cannot create istance for '{0}'", sName), ex)
+                                    BaseApp.Current.GlobalLogger.Append("Clone", Log.enGlobalLoggerSeverity.Critical, String.Format("AfterClone: cannot create istance for '{0}'", sName), ex)
                                 End Try
 
                             Next

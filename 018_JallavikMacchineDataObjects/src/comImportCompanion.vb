@@ -105,12 +105,12 @@ Public Class comImportCompanion
                     If cImporter.IsSimulation OrElse e.Command.Canceled Then trn.Rollback() Else trn.Commit()
                 End Using
             End Using
-            BaseApp.Current.GlobalLogger.AppendFormatLine("Import", enGlobalLoggerSeverity.Debug, "{0}: {1} rows of {2} written.", e.Command.Name, iWritten, lisRows.Count)
+            BaseApp.Current.GlobalLogger.AppendFormatLine("Import", enGlobalLoggerSeverity.DBGDebug, "{0}: {1} rows of {2} written.", e.Command.Name, iWritten, lisRows.Count)
             If Not e.Command.Canceled Then cImporter.OperationState = enImpExpOperationState.Completed
 
         Catch ex As Exception
             e.Command.LastException = ex
-            BaseApp.Current.GlobalLogger.Append("Import", enGlobalLoggerSeverity.Error, ex)
+            BaseApp.Current.GlobalLogger.Append("Import", enGlobalLoggerSeverity.Critical, ex)
             cImporter.OperationState = enImpExpOperationState.Aborted
         End Try
     End Sub

@@ -385,8 +385,8 @@ Public Class comDocFTDataObjectCompanion
     Protected Overridable Function proLog(ByVal sMethod As String, ByVal obj As IDataObject, ByVal sText As String) As Boolean
         proLog = False
         Try
-            If Framework.App.BaseApp.Current.GlobalLogger.MinimalSeverity <= Log.enGlobalLoggerSeverity.Debug Then
-                Return Framework.App.BaseApp.Current.GlobalLogger.AppendFormatLine(obj.GetType.Name, Log.enGlobalLoggerSeverity.Debug, sMask, sMethod, sText)
+            If Framework.App.BaseApp.Current.GlobalLogger.MinimalSeverity <= Log.enGlobalLoggerSeverity.DBGDebug Then
+                Return Framework.App.BaseApp.Current.GlobalLogger.AppendFormatLine(obj.GetType.Name, Log.enGlobalLoggerSeverity.DBGDebug, sMask, sMethod, sText)
             End If
         Catch excp As Exception
             Return False

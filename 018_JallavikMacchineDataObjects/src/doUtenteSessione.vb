@@ -354,7 +354,7 @@ Public Class Tracer
         Get
             ' A handler is returned only when the logger accepts Debug severity. Otherwise the
             ' getter returns Nothing.
-            If command IsNot Nothing AndAlso BaseApp.Current.GlobalLogger.MinimalSeverity <= enGlobalLoggerSeverity.Debug Then
+            If command IsNot Nothing AndAlso BaseApp.Current.GlobalLogger.MinimalSeverity <= enGlobalLoggerSeverity.DBGDebug Then
                 Return AddressOf BeforeFill
             End If
             Return Nothing
@@ -363,7 +363,7 @@ Public Class Tracer
 
     Public ReadOnly Property BeforeUpdateDelegate(ByVal command As DataObjectCommand) As Events.DataObjectEventHandler(Of Events.DataObjectEventArgs) Implements Interfaces.IDataObjectCompanion.BeforeUpdateDelegate
         Get
-            If command IsNot Nothing AndAlso BaseApp.Current.GlobalLogger.MinimalSeverity <= enGlobalLoggerSeverity.Debug Then
+            If command IsNot Nothing AndAlso BaseApp.Current.GlobalLogger.MinimalSeverity <= enGlobalLoggerSeverity.DBGDebug Then
                 Return AddressOf BeforeUpdate
             End If
             Return Nothing
@@ -372,7 +372,7 @@ Public Class Tracer
 
     Public ReadOnly Property BeforeExecuteDelegate(ByVal command As DataObjectCommand) As Events.DataObjectEventHandler(Of Events.DataObjectEventArgs) Implements Interfaces.IDataObjectCompanion.BeforeExecuteDelegate
         Get
-            If command IsNot Nothing AndAlso BaseApp.Current.GlobalLogger.MinimalSeverity <= enGlobalLoggerSeverity.Debug Then
+            If command IsNot Nothing AndAlso BaseApp.Current.GlobalLogger.MinimalSeverity <= enGlobalLoggerSeverity.DBGDebug Then
                 Return AddressOf BeforeExecute
             End If
             Return Nothing
@@ -381,7 +381,7 @@ Public Class Tracer
 
     Public ReadOnly Property AfterFillDelegate(ByVal command As DataObjectCommand) As Events.DataObjectEventHandler(Of Events.DataObjectEventArgs) Implements Interfaces.IDataObjectCompanion.AfterFillDelegate
         Get
-            If command IsNot Nothing AndAlso BaseApp.Current.GlobalLogger.MinimalSeverity <= enGlobalLoggerSeverity.Debug Then
+            If command IsNot Nothing AndAlso BaseApp.Current.GlobalLogger.MinimalSeverity <= enGlobalLoggerSeverity.DBGDebug Then
                 Return AddressOf AfterFill
             End If
             Return Nothing
@@ -390,7 +390,7 @@ Public Class Tracer
 
     Public ReadOnly Property AfterUpdateDelegate(ByVal command As DataObjectCommand) As Events.DataObjectEventHandler(Of Events.DataObjectEventArgs) Implements Interfaces.IDataObjectCompanion.AfterUpdateDelegate
         Get
-            If command IsNot Nothing AndAlso BaseApp.Current.GlobalLogger.MinimalSeverity <= enGlobalLoggerSeverity.Debug Then
+            If command IsNot Nothing AndAlso BaseApp.Current.GlobalLogger.MinimalSeverity <= enGlobalLoggerSeverity.DBGDebug Then
                 Return AddressOf AfterUpdate
             End If
             Return Nothing
@@ -399,7 +399,7 @@ Public Class Tracer
 
     Public ReadOnly Property AfterExecuteDelegate(ByVal command As DataObjectCommand) As Events.DataObjectEventHandler(Of Events.DataObjectEventArgs) Implements Interfaces.IDataObjectCompanion.AfterExecuteDelegate
         Get
-            If command IsNot Nothing AndAlso BaseApp.Current.GlobalLogger.MinimalSeverity <= enGlobalLoggerSeverity.Debug Then
+            If command IsNot Nothing AndAlso BaseApp.Current.GlobalLogger.MinimalSeverity <= enGlobalLoggerSeverity.DBGDebug Then
                 Return AddressOf AfterExecute
             End If
             Return Nothing
@@ -448,8 +448,8 @@ Public Class Tracer
     Protected Overridable Function proLog(ByVal sMethod As String, ByVal obj As Interfaces.IDataObject, ByVal ds As DataSet, ByVal command As DataObjectCommand) As Boolean
         Dim bRet As Boolean = False
         Try
-            If BaseApp.Current.GlobalLogger.MinimalSeverity <= enGlobalLoggerSeverity.Debug Then
-                bRet = BaseApp.Current.GlobalLogger.AppendFormatLine(obj.GetType().Name, enGlobalLoggerSeverity.Debug, sMaskCommand, sMethod, command.ToString())
+            If BaseApp.Current.GlobalLogger.MinimalSeverity <= enGlobalLoggerSeverity.DBGDebug Then
+                bRet = BaseApp.Current.GlobalLogger.AppendFormatLine(obj.GetType().Name, enGlobalLoggerSeverity.DBGDebug, sMaskCommand, sMethod, command.ToString())
             End If
         Catch ex As Exception
             bRet = False

@@ -363,7 +363,7 @@ Public Class patch_202207060816025_3216_Seed
                 Else
 
                     ' Log
-                    App.BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Framework.Core.Log.enGlobalLoggerSeverity.Error, "Non è stato possibile aggiungere il tipo contenitore '{0}'", CStr(drRecord("DS")))
+                    App.BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Framework.Core.Log.enGlobalLoggerSeverity.Critical, "Non è stato possibile aggiungere il tipo contenitore '{0}'", CStr(drRecord("DS")))
 
                 End If
 
@@ -384,7 +384,7 @@ Public Class patch_202207060816025_3216_Seed
                 Else
 
                     ' Log
-                    App.BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Framework.Core.Log.enGlobalLoggerSeverity.Error, "Non è stato possibile aggiungere il tipo veicolo '{0}'", CStr(drRecord("DS")))
+                    App.BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Framework.Core.Log.enGlobalLoggerSeverity.Critical, "Non è stato possibile aggiungere il tipo veicolo '{0}'", CStr(drRecord("DS")))
 
                 End If
 

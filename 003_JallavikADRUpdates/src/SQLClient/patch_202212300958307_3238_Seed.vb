@@ -354,7 +354,7 @@ Public Class patch_202212300958307_3238_Seed
                 Else
 
                     ' Log
-                    App.BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Framework.Core.Log.enGlobalLoggerSeverity.Error, "Non è stato possibile aggiungere il tipo contenitore '{0}'", CStr(drRecord("DS")))
+                    App.BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", Framework.Core.Log.enGlobalLoggerSeverity.Critical, "Non è stato possibile aggiungere il tipo contenitore '{0}'", CStr(drRecord("DS")))
 
                 End If
 

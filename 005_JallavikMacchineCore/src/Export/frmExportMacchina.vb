@@ -69,7 +69,7 @@ Namespace Export
             Dim cellCommand As ICommandImporter = CType(sender, ICommandExporter) '=> anche per ICommandExporter
             Select Case cellCommand.OperationState
                 Case enImpExpOperationState.Aborted
-                    BaseApp.Current.GlobalLogger.AppendLine("Export", enGlobalLoggerSeverity.Error, BaseApp.GetString("Operazione di esportazione annullata."))
+                    BaseApp.Current.GlobalLogger.AppendLine("Export", enGlobalLoggerSeverity.Critical, BaseApp.GetString("Operazione di esportazione annullata."))
                     ' The message is displayed only when Generate returns True.
                     If BaseApp.Current.EventMan.Generate(2604) Then
                         BaseApp.Current.EventMan.Display()
@@ -394,7 +394,7 @@ Namespace Export
                 Next
 
             Catch ex As Exception
-                BaseApp.Current.GlobalLogger.Append("Export", enGlobalLoggerSeverity.Error, ex)
+                BaseApp.Current.GlobalLogger.Append("Export", enGlobalLoggerSeverity.Critical, ex)
 
                 cellReturn = Nothing
             End Try
@@ -454,7 +454,7 @@ Namespace Export
                 End If
 
             Catch ex As Exception
-                BaseApp.Current.GlobalLogger.Append("Export", enGlobalLoggerSeverity.Error, ex)
+                BaseApp.Current.GlobalLogger.Append("Export", enGlobalLoggerSeverity.Critical, ex)
                 If cell IsNot Nothing Then CType(CType(cell, Global.Jallavik.DataObjects.Library.Interfaces.ICommandExporter), ICommandTransfer).OperationState = enImpExpOperationState.Aborted
 
             Finally
@@ -828,7 +828,7 @@ Namespace Export
             Me.DumpContent &= e.Text
 
             ' Only messages of at least Verbose severity update the labels and pump messages.
-            If e.Severity >= enGlobalLoggerSeverity.Verbose Then
+            If e.Severity >= enGlobalLoggerSeverity.DBGDebug Then
                 Application.DoEvents()
 
                 ' The text is split into lines, so the labels show its first non-empty line. Empty

@@ -109,7 +109,7 @@ Partial Public Class frmExportNorma
         Windows.Forms.Application.DoEvents()
         Select Case DirectCast(sender, ICommandExporter).OperationState
             Case enImpExpOperationState.Aborted
-                BaseApp.Current.GlobalLogger.AppendLine("Export", enGlobalLoggerSeverity.Important, BaseApp.GetString("Operazione di esportazione annullata."))
+                BaseApp.Current.GlobalLogger.AppendLine("Export", enGlobalLoggerSeverity.Warning, BaseApp.GetString("Operazione di esportazione annullata."))
                 If BaseApp.Current.EventMan.Generate(2604) Then BaseApp.Current.EventMan.Display()
             Case enImpExpOperationState.CheckFile
                 BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.Info, BaseApp.GetStringFormat("Controllo validità del file {0}...", txtFileName.Text))
@@ -652,7 +652,7 @@ Partial Public Class frmExportNorma
         DumpContent &= e.Text
 
         ' Labels are updated only for Verbose severity and above.
-        If e.Severity >= enGlobalLoggerSeverity.Verbose Then
+        If e.Severity >= enGlobalLoggerSeverity.DBGDebug Then
 
             Windows.Forms.Application.DoEvents()
 

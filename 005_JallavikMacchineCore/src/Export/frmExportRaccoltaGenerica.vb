@@ -63,18 +63,18 @@ Public Class frmExportRaccoltaGenerica
           Framework.App.BaseApp.Current.EventMan.Display()
         End If
       Case enImpExpOperationState.ProcessingFile
-        Framework.App.BaseApp.Current.GlobalLogger.AppendLine("CheckFile", Framework.Core.Log.enGlobalLoggerSeverity.SUCCESS, Framework.App.BaseApp.GetStringFormat("Controllo validità del file {0}...", txtFileName.Text))
+        Framework.App.BaseApp.Current.GlobalLogger.AppendLine("CheckFile", Framework.Core.Log.enGlobalLoggerSeverity.Info, Framework.App.BaseApp.GetStringFormat("Controllo validità del file {0}...", txtFileName.Text))
       Case enImpExpOperationState.Completed
-        Framework.App.BaseApp.Current.GlobalLogger.AppendLine("Export", Framework.Core.Log.enGlobalLoggerSeverity.SUCCESS, Framework.App.BaseApp.GetString("Esportazione effettuata con successo."))
+        Framework.App.BaseApp.Current.GlobalLogger.AppendLine("Export", Framework.Core.Log.enGlobalLoggerSeverity.Info, Framework.App.BaseApp.GetString("Esportazione effettuata con successo."))
       Case enImpExpOperationState.UpdatingDatabase, enImpExpOperationState.ProcessingData
-        Framework.App.BaseApp.Current.GlobalLogger.AppendLine("Export", Framework.Core.Log.enGlobalLoggerSeverity.SUCCESS, Framework.App.BaseApp.GetString("Esportazione elementi in corso..."))
+        Framework.App.BaseApp.Current.GlobalLogger.AppendLine("Export", Framework.Core.Log.enGlobalLoggerSeverity.Info, Framework.App.BaseApp.GetString("Esportazione elementi in corso..."))
       Case enImpExpOperationState.Completed
-        Framework.App.BaseApp.Current.GlobalLogger.AppendLine("Export", Framework.Core.Log.enGlobalLoggerSeverity.SUCCESS, Framework.App.BaseApp.GetString("Salvataggio del file..."))
+        Framework.App.BaseApp.Current.GlobalLogger.AppendLine("Export", Framework.Core.Log.enGlobalLoggerSeverity.Info, Framework.App.BaseApp.GetString("Salvataggio del file..."))
       ' IDLE restores the initial prompts and the success icon.
       Case enImpExpOperationState.SubNew
         labProgresso.Text = Framework.App.BaseApp.GetString("Scegli una raccolta da esportare.")
         labFileError.Text = Framework.App.BaseApp.GetString("Nessun file selezionato.")
-        picFileError.Image = Framework.Core.Log.clGlobalLogger.SeverityPictureSize16(Framework.Core.Log.enGlobalLoggerSeverity.SUCCESS)
+        picFileError.Image = Framework.Core.Log.clGlobalLogger.SeverityPictureSize16(Framework.Core.Log.enGlobalLoggerSeverity.Info)
     End Select
     Application.DoEvents()
   End Sub
@@ -195,7 +195,7 @@ Public Class frmExportRaccoltaGenerica
       diaSave.AddExtension = True
       diaSave.FilterIndex = 1
       diaSave.FileName = Framework.App.TempFiles.GetDefaultFileName(Framework.App.BaseApp.GetString("Raccolte"), String.Empty)
-      picFileError.Image = Framework.Core.Log.clGlobalLogger.SeverityPictureSize16(Framework.Core.Log.enGlobalLoggerSeverity.SUCCESS)
+      picFileError.Image = Framework.Core.Log.clGlobalLogger.SeverityPictureSize16(Framework.Core.Log.enGlobalLoggerSeverity.Info)
 
       ' The factory is created only at run time; in design mode it stays Nothing.
       If factory Is Nothing Then

@@ -47,24 +47,24 @@ Namespace Import
                     BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.critical, BaseApp.GetString("Operazione di importazione annullata."))
                     If BaseApp.Current.EventMan.Generate(2704) Then BaseApp.Current.EventMan.Display()
                 Case enImpExpOperationState.CheckFile
-                    BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.result, BaseApp.GetStringFormat("Controllo validità del file {0}...", cmdImportCommand.FileName))
+                    BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.Info, BaseApp.GetStringFormat("Controllo validità del file {0}...", cmdImportCommand.FileName))
                 Case enImpExpOperationState.Completed
                     If Not cmdImportCommand.IsSimulation Then
-                        BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.result, BaseApp.GetString("Importazione effettuata con successo."))
+                        BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.Info, BaseApp.GetString("Importazione effettuata con successo."))
                     Else
-                        BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.result, BaseApp.GetString("La simulazione dell'importazione è stata completata con successo."))
+                        BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.Info, BaseApp.GetString("La simulazione dell'importazione è stata completata con successo."))
                     End If
                 Case enImpExpOperationState.ProcessingData
-                    BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.result, BaseApp.GetString("Importazione elementi in corso..."))
+                    BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.Info, BaseApp.GetString("Importazione elementi in corso..."))
                 Case enImpExpOperationState.UpdatingDatabase
-                    BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.result, BaseApp.GetString("Salvataggio elementi in corso..."))
+                    BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.Info, BaseApp.GetString("Salvataggio elementi in corso..."))
                 Case enImpExpOperationState.ProcessingFile
-                    BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.result, BaseApp.GetStringFormat("Caricamento del file {0}...", cmdImportCommand.FileName))
+                    BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.Info, BaseApp.GetStringFormat("Caricamento del file {0}...", cmdImportCommand.FileName))
                 ' The idle state: prompts for a file and clears the error icon to the neutral one.
                 Case enImpExpOperationState.SubNew
                     labProgresso.Text = BaseApp.GetString("Scegli un file per iniziare l'importazione.")
                     labFileError.Text = BaseApp.GetString("Nessun file selezionato.")
-                    picFileError.Image = clGlobalLogger.SeverityPictureSize16(enGlobalLoggerSeverity.result)
+                    picFileError.Image = clGlobalLogger.SeverityPictureSize16(enGlobalLoggerSeverity.Info)
             End Select
 
             Application.DoEvents()
@@ -404,7 +404,7 @@ Namespace Import
             diaOpen.AddExtension = True
             diaOpen.FileName = String.Empty
 
-            picFileError.Image = clGlobalLogger.SeverityPictureSize16(enGlobalLoggerSeverity.result)
+            picFileError.Image = clGlobalLogger.SeverityPictureSize16(enGlobalLoggerSeverity.Info)
 
         End Sub
 
@@ -563,7 +563,7 @@ Namespace Import
                             labPreview.Text = String.Format(BaseApp.GetString("Scegliere le macchine da importare. In totale il file contiene {0} elementi."), cmdImportCommand.Progress.ItemCount)
 
                             If enCheckVersionResult = enCheckFileVersion.SameVersion Then
-                                BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.result, BaseApp.GetString("Il file è valido."))
+                                BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.Info, BaseApp.GetString("Il file è valido."))
                             ElseIf enCheckVersionResult = enCheckFileVersion.NextVersion Then
                                 BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.warning, BaseApp.GetString("Il file è valido, ma è stato generato da una vecchia versione."))
                             ElseIf enCheckVersionResult = enCheckFileVersion.PreviousVersion Then
@@ -951,7 +951,7 @@ Namespace Import
 
             Try
 
-                If BaseApp.Current.GlobalLogger.MinimalSeverity <= enGlobalLoggerSeverity.debug_info Then
+                If BaseApp.Current.GlobalLogger.MinimalSeverity <= enGlobalLoggerSeverity.DBGInfo Then
 
                     Dim sText As String = String.Format(
                     "{0} '{1}' ---> {2} '{3}' : {4}",
@@ -962,7 +962,7 @@ Namespace Import
                     e.UserFeedBack.ToString
                     )
 
-                    BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.debug_info, sText)
+                    BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.DBGInfo, sText)
 
                 End If
 

@@ -151,7 +151,7 @@ Public Class frmImportMessage
 		BaseApp.FixDefaultFont(Me.Controls)
         If (BaseApp.Current.ThemeMan IsNot Nothing) Then BaseApp.Current.ThemeMan.ApplyApplicationStyle(Me)
 
-		Me.picIco.BackgroundImage = clGlobalLogger.SeverityPictureSize32(enGlobalLoggerSeverity.NotificationAlert)
+		Me.picIco.BackgroundImage = clGlobalLogger.SeverityPictureSize32(enGlobalLoggerSeverity.Warning)
 
 		If (il48 Is Nothing) Then
 			il48 = absIconManager.Current.Library(enIconSize.Size48)

@@ -65,7 +65,7 @@ Namespace Import
                 Case enImpExpOperationState.Aborted
 
                     ' Event 2704 is displayed only if Generate returns True.
-                    BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.Error, BaseApp.GetString("Operazione di importazione annullata."))
+                    BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.Critical, BaseApp.GetString("Operazione di importazione annullata."))
                     If BaseApp.Current.EventMan.Generate(2704) Then BaseApp.Current.EventMan.Display()
 
                 Case enImpExpOperationState.CheckFile
@@ -298,7 +298,7 @@ Namespace Import
 
                         Else
                             'Se non ci sono norme esci con un avviso
-                            BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.Error, BaseApp.GetString("Questo file non contiene alcuna norma."))
+                            BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.Critical, BaseApp.GetString("Questo file non contiene alcuna norma."))
                             labProgresso.Text = BaseApp.GetString("Scegli un file per iniziare l'importazione.")
                         End If
 
@@ -306,13 +306,13 @@ Namespace Import
                         priShowMessage("CEM464.import:config.CheckVersion.Message")
 
                     Else ' Wrong version
-                        BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.Error, BaseApp.GetString("Il formato o la versione del file non è valido."))
+                        BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.Critical, BaseApp.GetString("Il formato o la versione del file non è valido."))
                     End If
 
                 Else 'Non è riuscito a caricare il file
 
                     'Set status
-                    BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.Error, BaseApp.GetString("Non è stato possibile caricare il file."))
+                    BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.Critical, BaseApp.GetString("Non è stato possibile caricare il file."))
 
                 End If
 
@@ -320,7 +320,7 @@ Namespace Import
                 proProgresso.Value = 0
 
             Catch ex As Exception
-                BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.Error, BaseApp.GetString("Si è verificata un'eccezione non prevista."))
+                BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.Critical, BaseApp.GetString("Si è verificata un'eccezione non prevista."))
                 BaseApp.Current.GlobalLogger.Append(ex)
             End Try
 
@@ -478,12 +478,12 @@ Namespace Import
 
                 ' The string is built only when the logger keeps Debug messages. This assumes
                 ' lower severities are more verbose.
-                If BaseApp.Current.GlobalLogger.MinimalSeverity <= enGlobalLoggerSeverity.Debug Then
+                If BaseApp.Current.GlobalLogger.MinimalSeverity <= enGlobalLoggerSeverity.DBGDebug Then
                     ' ExternalData and DatabaseData are read as dictionaries with "Table" and "CI"
                     ' keys. Any other shape throws and is swallowed below, so logging never
                     ' interrupts the conflict flow.
                     strText = String.Format("{0} '{1}' ---> {2} '{3}' : {4}", CType(e.ExternalData, Dictionary(Of String, Object))("Table").ToString, CType(e.ExternalData, Dictionary(Of String, Object))("CI").ToString, CType(e.DatabaseData, Dictionary(Of String, Object))("Table").ToString, CType(e.DatabaseData, Dictionary(Of String, Object))("CI").ToString, e.UserFeedBack.ToString)
-                    BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.Debug, strText)
+                    BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.DBGDebug, strText)
                 End If
 
             Catch ex As Exception
@@ -763,7 +763,7 @@ Namespace Import
             DumpContent = DumpContent & e.Text
 
             ' Every message is added to the dump, but only Notice or higher updates the labels.
-            If e.Severity >= enGlobalLoggerSeverity.Notice Then
+            If e.Severity >= enGlobalLoggerSeverity.Info Then
 
                 'Force the refresh in order to display correctly the output, but only if in the right tab page
                 Windows.Forms.Application.DoEvents()

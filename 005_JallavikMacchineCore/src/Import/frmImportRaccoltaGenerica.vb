@@ -54,7 +54,7 @@ Public Class frmImportRaccoltaGenerica
         Select Case InternalCommand.OperationState
             Case enImpExpOperationState.Aborted
                 ' In questo caso l'importazione è stata annullata dall'utente
-                BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.Exception, BaseApp.GetString("Operazione di importazione annullata."))
+                BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.Critical, BaseApp.GetString("Operazione di importazione annullata."))
                 If BaseApp.Current.EventMan.Generate(2704) Then
                     BaseApp.Current.EventMan.Display()
                 End If
@@ -309,7 +309,7 @@ Public Class frmImportRaccoltaGenerica
 
                         labProgresso.Text = BaseApp.GetString("Scegliere una raccolta dall'elenco per iniziare l'importazione.")
                     else
-                        BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.Exception, BaseApp.GetString("Questo file non contiene alcuna raccolta."))
+                        BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.Critical, BaseApp.GetString("Questo file non contiene alcuna raccolta."))
                         labProgresso.Text = BaseApp.GetString("Scegli un file per iniziare l'importazione.")
                     End If
 
@@ -317,16 +317,16 @@ Public Class frmImportRaccoltaGenerica
                     ' version check.
                     priShowMessage("CEM464.import:config.CheckVersion.Message")
                 Else
-                    BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.Exception, BaseApp.GetString("Il formato o la versione del file non è valido."))
+                    BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.Critical, BaseApp.GetString("Il formato o la versione del file non è valido."))
                 End If
             Else
-                BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.Exception, BaseApp.GetString("Non è stato possibile caricare il file."))
+                BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.Critical, BaseApp.GetString("Non è stato possibile caricare il file."))
             ENd If
 
             proProgresso.Value = 0
 
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.Exception, BaseApp.GetString("Si è verificata un'eccezione non prevista."))
+            BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.Critical, BaseApp.GetString("Si è verificata un'eccezione non prevista."))
             BaseApp.Current.GlobalLogger.Append(ex)
         End Try
     End Sub
@@ -450,9 +450,9 @@ Public Class frmImportRaccoltaGenerica
         Try
             ' The detail text is built only when the logger keeps Detail entries. Any failure
             ' while building it is ignored so logging never breaks the import.
-            If BaseApp.Current.GlobalLogger.MinimalSeverity <= enGlobalLoggerSeverity.Detail Then
+            If BaseApp.Current.GlobalLogger.MinimalSeverity <= enGlobalLoggerSeverity.DBGInfo Then
                 Dim sText As String = String.Format("{0} '{1}' ---> {2} '{3}' : {4}", e.ExternalData("Table").ToString, e.ExternalData("CI").ToString, e.DatabaseData("Table").ToString, e.DatabaseData("CI").ToString, e.UserFeedBack.ToString)
-                BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.Detail, sText)
+                BaseApp.Current.GlobalLogger.AppendLine("Import", enGlobalLoggerSeverity.DBGInfo, sText)
             End If
         Catch Ex As Exception
         End Try
@@ -844,7 +844,7 @@ Public Class frmImportRaccoltaGenerica
         DumpContent &= e.Text
 
         ' Only Notice or higher updates the labels. Lower entries reach only the dump.
-        If e.Severity >= enGlobalLoggerSeverity.Notice Then
+        If e.Severity >= enGlobalLoggerSeverity.Info Then
             Application.DoEvents()
             Dim sLinee As String() = e.Text.Split(New String() {Environment.NewLine}, StringSplitOptions.RemoveEmptyEntries)
 

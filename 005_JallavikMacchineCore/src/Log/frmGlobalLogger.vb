@@ -101,17 +101,17 @@ Public Class frmGlobalLogger
             txtLogSession.Tag = Me
             ' Each item reads as the hexadecimal byte value and the name; a value of 10 would show
             ' as "A - " followed by the name.
-            comSeverity.Items.Add(String.Format(sIntByteFormat, CByte(enGlobalLoggerSeverity.Standard), enGlobalLoggerSeverity.Standard))
-            comSeverity.Items.Add(String.Format(sIntByteFormat, CByte(enGlobalLoggerSeverity.JustHere), enGlobalLoggerSeverity.JustHere))
             comSeverity.Items.Add(String.Format(sIntByteFormat, CByte(enGlobalLoggerSeverity.Info), enGlobalLoggerSeverity.Info))
-            comSeverity.Items.Add(String.Format(sIntByteFormat, CByte(enGlobalLoggerSeverity.Notice), enGlobalLoggerSeverity.Notice))
+            comSeverity.Items.Add(String.Format(sIntByteFormat, CByte(enGlobalLoggerSeverity.DBGInfo), enGlobalLoggerSeverity.DBGInfo))
+            comSeverity.Items.Add(String.Format(sIntByteFormat, CByte(enGlobalLoggerSeverity.Info), enGlobalLoggerSeverity.Info))
+            comSeverity.Items.Add(String.Format(sIntByteFormat, CByte(enGlobalLoggerSeverity.Info), enGlobalLoggerSeverity.Info))
             comSeverity.Items.Add(String.Format(sIntByteFormat, CByte(enGlobalLoggerSeverity.Warning), enGlobalLoggerSeverity.Warning))
-            comSeverity.Items.Add(String.Format(sIntByteFormat, CByte(enGlobalLoggerSeverity.Error), enGlobalLoggerSeverity.Error))
+            comSeverity.Items.Add(String.Format(sIntByteFormat, CByte(enGlobalLoggerSeverity.Critical), enGlobalLoggerSeverity.Critical))
             comSeverity.Items.Add(String.Format(sIntByteFormat, CByte(enGlobalLoggerSeverity.Fatal), enGlobalLoggerSeverity.Fatal))
             comSeverity.Items.Add(String.Format(sIntByteFormat, CByte(enGlobalLoggerSeverity.Critical), enGlobalLoggerSeverity.Critical))
-            comSeverity.Items.Add(String.Format(sIntByteFormat, CByte(enGlobalLoggerSeverity.Alert), enGlobalLoggerSeverity.Alert))
-            comSeverity.Items.Add(String.Format(sIntByteFormat, CByte(enGlobalLoggerSeverity.Emergency), enGlobalLoggerSeverity.Emergency))
-            comSeverity.Items.Add(String.Format(sIntByteFormat, CByte(enGlobalLoggerSeverity.System), enGlobalLoggerSeverity.System))
+            comSeverity.Items.Add(String.Format(sIntByteFormat, CByte(enGlobalLoggerSeverity.Critical), enGlobalLoggerSeverity.Critical))
+            comSeverity.Items.Add(String.Format(sIntByteFormat, CByte(enGlobalLoggerSeverity.Fatal), enGlobalLoggerSeverity.Fatal))
+            comSeverity.Items.Add(String.Format(sIntByteFormat, CByte(enGlobalLoggerSeverity.User), enGlobalLoggerSeverity.User))
             ' The handler is attached only after this initial selection, so setting the index here
             ' does not run the MinimalSeverity setter, which needs cGlobalLoggerSaver and that
             ' object does not exist yet.

@@ -334,25 +334,25 @@ Public Class frmGlobalLoggerSettings : Implements IAppWinStyle
             comMinimalSeverity.Items.Add(String.Format(strSeverityHint, _
                 CByte(enGlobalLoggerSeverity.None), enGlobalLoggerSeverity.None))
             comMinimalSeverity.Items.Add(String.Format(strSeverityHint, _
-                CByte(enGlobalLoggerSeverity.CriticalError), enGlobalLoggerSeverity.CriticalError))
+                CByte(enGlobalLoggerSeverity.Critical), enGlobalLoggerSeverity.Critical))
             comMinimalSeverity.Items.Add(String.Format(strSeverityHint, _
-                CByte(enGlobalLoggerSeverity.NonCriticalError), enGlobalLoggerSeverity.NonCriticalError))
+                CByte(enGlobalLoggerSeverity.Warning), enGlobalLoggerSeverity.Warning))
             comMinimalSeverity.Items.Add(String.Format(strSeverityHint, _
-                CByte(enGlobalLoggerSeverity.Minor), enGlobalLoggerSeverity.Minor))
+                CByte(enGlobalLoggerSeverity.Warning), enGlobalLoggerSeverity.Warning))
             comMinimalSeverity.Items.Add(String.Format(strSeverityHint, _
-                CByte(enGlobalLoggerSeverity.[Public]), enGlobalLoggerSeverity.[Public]))
+                CByte(enGlobalLoggerSeverity.Info), enGlobalLoggerSeverity.Info))
             comMinimalSeverity.Items.Add(String.Format(strSeverityHint, _
-                CByte(enGlobalLoggerSeverity.Hidden), enGlobalLoggerSeverity.Hidden))
+                CByte(enGlobalLoggerSeverity.DBGInfo), enGlobalLoggerSeverity.DBGInfo))
             comMinimalSeverity.Items.Add(String.Format(strSeverityHint, _
-                CByte(enGlobalLoggerSeverity.Usage), enGlobalLoggerSeverity.Usage))
+                CByte(enGlobalLoggerSeverity.Info), enGlobalLoggerSeverity.Info))
             comMinimalSeverity.Items.Add(String.Format(strSeverityHint, _
-                CByte(enGlobalLoggerSeverity.Information), enGlobalLoggerSeverity.Information))
+                CByte(enGlobalLoggerSeverity.Info), enGlobalLoggerSeverity.Info))
             comMinimalSeverity.Items.Add(String.Format(strSeverityHint, _
-                CByte(enGlobalLoggerSeverity.Debug), enGlobalLoggerSeverity.Debug))
+                CByte(enGlobalLoggerSeverity.DBGDebug), enGlobalLoggerSeverity.DBGDebug))
             comMinimalSeverity.Items.Add(String.Format(strSeverityHint, _
-                CByte(enGlobalLoggerSeverity.DebugExtended), enGlobalLoggerSeverity.DebugExtended))
+                CByte(enGlobalLoggerSeverity.DBGInfo), enGlobalLoggerSeverity.DBGInfo))
             comMinimalSeverity.Items.Add(String.Format(strSeverityHint, _
-                CByte(enGlobalLoggerSeverity.DebugExtreme), enGlobalLoggerSeverity.DebugExtreme))
+                CByte(enGlobalLoggerSeverity.DBGDebug), enGlobalLoggerSeverity.DBGDebug))
             ' The current severity is selected before the handler is attached, so no hint refresh
             ' runs during construction.
             comMinimalSeverity.SelectedIndex = BaseApp.Current.GlobalLogger.MinimalSeverity

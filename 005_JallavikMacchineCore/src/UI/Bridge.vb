@@ -119,7 +119,7 @@ Namespace UI
 					' Only successful summons are logged; a failure is swallowed and shows only in
 					' the False result.
 					BaseApp.Current.GlobalLogger.AppendFormatLine("about:pigs",
-																  enGlobalLoggerSeverity.Regular,
+																  enGlobalLoggerSeverity.Info,
 																  "Summoned a pig at location {0},{1} with speed {2},{3}!",
 																  {CStr(ptLocation.X),
 																   CStr(ptLocation.Y),

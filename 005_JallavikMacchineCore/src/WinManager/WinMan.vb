@@ -1311,7 +1311,7 @@ Namespace WinManager
 
                                                                       Catch ex As Exception
                                                                           'Log the error, using the default thread
-                                                                          BaseApp.Current.GlobalLogger.Append("Delete", enGlobalLoggerSeverity.Error, ex)
+                                                                          BaseApp.Current.GlobalLogger.Append("Delete", enGlobalLoggerSeverity.Critical, ex)
                                                                       Finally
                                                                           'Get rid of and cleanup pending threads
                                                                           oTimer.Stop()
@@ -1434,7 +1434,7 @@ Namespace WinManager
                 'Default: failure
                 boSuccess = False
                 'Hide this kind of errors for any reason!
-                BaseApp.Current.GlobalLogger.Append("Delete", enGlobalLoggerSeverity.Error, ex)
+                BaseApp.Current.GlobalLogger.Append("Delete", enGlobalLoggerSeverity.Critical, ex)
             End Try
 
             'Return
@@ -1565,7 +1565,7 @@ Namespace WinManager
 
                                                                      Catch ex As Exception
                                                                          'Log the error, using the default thread
-                                                                         BaseApp.Current.GlobalLogger.Append("Clone", enGlobalLoggerSeverity.Error, ex)
+                                                                         BaseApp.Current.GlobalLogger.Append("Clone", enGlobalLoggerSeverity.Critical, ex)
                                                                      Finally
                                                                          'Get rid of and cleanup pending threads
                                                                          oTimer.Stop()
@@ -1672,7 +1672,7 @@ Namespace WinManager
                 'Default: failure
                 boSuccess = False
                 'Hide this kind of errors for any reason!
-                BaseApp.Current.GlobalLogger.Append("Clone", enGlobalLoggerSeverity.Error, ex)
+                BaseApp.Current.GlobalLogger.Append("Clone", enGlobalLoggerSeverity.Critical, ex)
             End Try
 
             'Return

@@ -1040,18 +1040,18 @@ Namespace WinManager
                                                                       Dim gGUIDLog As Guid = Guid.Empty
                                                                       Dim stwEsecuzione As Stopwatch = Stopwatch.StartNew
                                                                       Try
-                                                                          BaseApp.Current.GlobalLogger.AppendFormatLine("Delete", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Debug, "{0} thread started", sCmdName)
+                                                                          BaseApp.Current.GlobalLogger.AppendFormatLine("Delete", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.DBGDebug, "{0} thread started", sCmdName)
 
                                                                           gGUIDLog = BaseApp.Current.GlobalLogger.PushProgressBar("Delete", 255)
 
                                                                           dataobj.Execute(cConsumer.ConsumerDataSource, cmdDelete)
 
                                                                       Catch ex As Exception
-                                                                          BaseApp.Current.GlobalLogger.Append("Delete", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Error, ex)
+                                                                          BaseApp.Current.GlobalLogger.Append("Delete", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Critical, ex)
                                                                       Finally
                                                                           stwEsecuzione.Stop()
 
-                                                                          BaseApp.Current.GlobalLogger.AppendFormatLine("Delete", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Debug, "{0} thread ended. Elapsed time: {1}.", sCmdName, stwEsecuzione.Elapsed.ToString)
+                                                                          BaseApp.Current.GlobalLogger.AppendFormatLine("Delete", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.DBGDebug, "{0} thread ended. Elapsed time: {1}.", sCmdName, stwEsecuzione.Elapsed.ToString)
 
                                                                           stwEsecuzione = Nothing
                                                                           ' The pop sits in Finally, so every pushed progress
@@ -1168,7 +1168,7 @@ Namespace WinManager
                 End If
             Catch ex As Exception
                 boOpenned = False
-                BaseApp.Current.GlobalLogger.Append("Delete", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Error, ex)
+                BaseApp.Current.GlobalLogger.Append("Delete", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Critical, ex)
             End Try
 
             Return boOpenned
@@ -1349,18 +1349,18 @@ Namespace WinManager
                                                                       Dim gGUIDLog As Guid = Guid.Empty
                                                                       Dim stwEsecuzione As Stopwatch = Stopwatch.StartNew
                                                                       Try
-                                                                          BaseApp.Current.GlobalLogger.AppendFormatLine("Clone", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Debug, "{0} thread started", cmdClone.Name)
+                                                                          BaseApp.Current.GlobalLogger.AppendFormatLine("Clone", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.DBGDebug, "{0} thread started", cmdClone.Name)
 
                                                                           gGUIDLog = BaseApp.Current.GlobalLogger.PushProgressBar("Clone", 255)
 
                                                                           dataobj.Execute(args.ParentConsumer.ConsumerDataSource, cmdClone)
 
                                                                       Catch ex As Exception
-                                                                          BaseApp.Current.GlobalLogger.Append("Clone", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Error, ex)
+                                                                          BaseApp.Current.GlobalLogger.Append("Clone", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Critical, ex)
                                                                       Finally
                                                                           stwEsecuzione.Stop()
 
-                                                                          BaseApp.Current.GlobalLogger.AppendFormatLine("Clone", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Debug, "{0} thread ended. Elapsed time: {1}.", cmdClone.Name, stwEsecuzione.Elapsed.ToString)
+                                                                          BaseApp.Current.GlobalLogger.AppendFormatLine("Clone", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.DBGDebug, "{0} thread ended. Elapsed time: {1}.", cmdClone.Name, stwEsecuzione.Elapsed.ToString)
 
                                                                           stwEsecuzione = Nothing
                                                                           BaseApp.Current.GlobalLogger.PopProgressBar(gGUIDLog)
@@ -1468,7 +1468,7 @@ Namespace WinManager
                 End If
             Catch ex As Exception
                 boOpenned = False
-                BaseApp.Current.GlobalLogger.Append("Clone", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Error, ex)
+                BaseApp.Current.GlobalLogger.Append("Clone", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Critical, ex)
             End Try
 
             Return boOpenned
@@ -1605,7 +1605,7 @@ Namespace WinManager
                                                                       Dim requestUserFeedBackHandler As EventHandler(Of Global.Jallavik.DataObjects.Library.Events.RequestUserFeedBackEventArgs) = Nothing
                                                                       Dim operationStateChangedHandler As EventHandler(Of EventArgs) = Nothing
                                                                       Try
-                                                                          BaseApp.Current.GlobalLogger.AppendFormatLine("Import", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Debug, "{0} thread started", cmdImport.Name)
+                                                                          BaseApp.Current.GlobalLogger.AppendFormatLine("Import", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.DBGDebug, "{0} thread started", cmdImport.Name)
                                                                           gGUIDLog = BaseApp.Current.GlobalLogger.PushProgressBar("Import", iTotLevelCount)
 
                                                                           'Finestra di richiesta dati all'utente
@@ -1723,7 +1723,7 @@ Namespace WinManager
                                                                           End If
 
                                                                       Catch ex As Exception
-                                                                          BaseApp.Current.GlobalLogger.Append("Import", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Error, ex)
+                                                                          BaseApp.Current.GlobalLogger.Append("Import", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Critical, ex)
                                                                       Finally
 
                                                                           ' Handlers are detached before the final pop, so no
@@ -1732,7 +1732,7 @@ Namespace WinManager
                                                                           RemoveHandler cImporter.OperationStateChanged, operationStateChangedHandler
 
                                                                           stwEsecuzione.Stop()
-                                                                          BaseApp.Current.GlobalLogger.AppendFormatLine("Import", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Debug, "{0} thread ended. Elapsed time: {1}.", cmdImport.Name, stwEsecuzione.Elapsed.ToString)
+                                                                          BaseApp.Current.GlobalLogger.AppendFormatLine("Import", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.DBGDebug, "{0} thread ended. Elapsed time: {1}.", cmdImport.Name, stwEsecuzione.Elapsed.ToString)
 
                                                                           stwEsecuzione = Nothing
                                                                           BaseApp.Current.GlobalLogger.PopProgressBar(gGUIDLog)
@@ -1849,7 +1849,7 @@ Namespace WinManager
 
             Catch ex As Exception
                 boOpenned = False
-                BaseApp.Current.GlobalLogger.Append("Import", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Error, ex)
+                BaseApp.Current.GlobalLogger.Append("Import", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Critical, ex)
             End Try
 
             Return boOpenned
@@ -2021,7 +2021,7 @@ Namespace WinManager
 
                                                                   Try
 
-                                                                      BaseApp.Current.GlobalLogger.AppendFormatLine("Export", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Debug, "{0} thread started", cmdExport.Name)
+                                                                      BaseApp.Current.GlobalLogger.AppendFormatLine("Export", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.DBGDebug, "{0} thread started", cmdExport.Name)
 
                                                                       gGUIDLog = BaseApp.Current.GlobalLogger.PushProgressBar("Export", SelectedKeys.Count)
 
@@ -2037,12 +2037,12 @@ Namespace WinManager
                                                                       Next
 
                                                                   Catch ex As Exception
-                                                                      BaseApp.Current.GlobalLogger.Append("Export", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Error, ex)
+                                                                      BaseApp.Current.GlobalLogger.Append("Export", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Critical, ex)
                                                                   Finally
                                                                       RemoveHandler cTransfer.OperationStateChanged, operationStateChangedHandler
                                                                       stwEsecuzione.Stop()
 
-                                                                      BaseApp.Current.GlobalLogger.AppendFormatLine("Export", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Debug, "{0} thread ended. Elapsed time: {1}.", cmdExport.Name, stwEsecuzione.Elapsed.ToString)
+                                                                      BaseApp.Current.GlobalLogger.AppendFormatLine("Export", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.DBGDebug, "{0} thread ended. Elapsed time: {1}.", cmdExport.Name, stwEsecuzione.Elapsed.ToString)
 
                                                                       stwEsecuzione = Nothing
                                                                       BaseApp.Current.GlobalLogger.PopProgressBar(gGUIDLog)
@@ -2156,7 +2156,7 @@ Namespace WinManager
 
             Catch ex As Exception
                 boOpenned = False
-                BaseApp.Current.GlobalLogger.Append("Export", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Error, ex)
+                BaseApp.Current.GlobalLogger.Append("Export", Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Critical, ex)
             End Try
 
             Return boOpenned

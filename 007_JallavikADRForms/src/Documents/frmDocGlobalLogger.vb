@@ -491,17 +491,17 @@ Public Class frmDocGlobalLogger
         uHeaderPage.BorderStyle = BorderStyles.Flat
         uHeaderPage.CaptionText = String.Empty
 
-        comSeverity.Items.Add(String.Format(csFormat, CType(enGlobalLoggerSeverity.Trace, Byte), enGlobalLoggerSeverity.Trace))
-        comSeverity.Items.Add(String.Format(csFormat, CType(enGlobalLoggerSeverity.Debug, Byte), enGlobalLoggerSeverity.Debug))
-        comSeverity.Items.Add(String.Format(csFormat, CType(enGlobalLoggerSeverity.Information, Byte), enGlobalLoggerSeverity.Information))
-        comSeverity.Items.Add(String.Format(csFormat, CType(enGlobalLoggerSeverity.Request, Byte), enGlobalLoggerSeverity.Request))
-        comSeverity.Items.Add(String.Format(csFormat, CType(enGlobalLoggerSeverity.Query, Byte), enGlobalLoggerSeverity.Query))
+        comSeverity.Items.Add(String.Format(csFormat, CType(enGlobalLoggerSeverity.DBGDebug, Byte), enGlobalLoggerSeverity.DBGDebug))
+        comSeverity.Items.Add(String.Format(csFormat, CType(enGlobalLoggerSeverity.DBGDebug, Byte), enGlobalLoggerSeverity.DBGDebug))
+        comSeverity.Items.Add(String.Format(csFormat, CType(enGlobalLoggerSeverity.Info, Byte), enGlobalLoggerSeverity.Info))
+        comSeverity.Items.Add(String.Format(csFormat, CType(enGlobalLoggerSeverity.Info, Byte), enGlobalLoggerSeverity.Info))
+        comSeverity.Items.Add(String.Format(csFormat, CType(enGlobalLoggerSeverity.Info, Byte), enGlobalLoggerSeverity.Info))
         comSeverity.Items.Add(String.Format(csFormat, CType(enGlobalLoggerSeverity.Warning, Byte), enGlobalLoggerSeverity.Warning))
-        comSeverity.Items.Add(String.Format(csFormat, CType(enGlobalLoggerSeverity.Error, Byte), enGlobalLoggerSeverity.Error))
-        comSeverity.Items.Add(String.Format(csFormat, CType(enGlobalLoggerSeverity.Exception, Byte), enGlobalLoggerSeverity.Exception))
-        comSeverity.Items.Add(String.Format(csFormat, CType(enGlobalLoggerSeverity.Transaction, Byte), enGlobalLoggerSeverity.Transaction))
-        comSeverity.Items.Add(String.Format(csFormat, CType(enGlobalLoggerSeverity.Fault, Byte), enGlobalLoggerSeverity.Fault))
-        comSeverity.Items.Add(String.Format(csFormat, CType(enGlobalLoggerSeverity.Panic, Byte), enGlobalLoggerSeverity.Panic))
+        comSeverity.Items.Add(String.Format(csFormat, CType(enGlobalLoggerSeverity.Critical, Byte), enGlobalLoggerSeverity.Critical))
+        comSeverity.Items.Add(String.Format(csFormat, CType(enGlobalLoggerSeverity.Critical, Byte), enGlobalLoggerSeverity.Critical))
+        comSeverity.Items.Add(String.Format(csFormat, CType(enGlobalLoggerSeverity.Info, Byte), enGlobalLoggerSeverity.Info))
+        comSeverity.Items.Add(String.Format(csFormat, CType(enGlobalLoggerSeverity.Critical, Byte), enGlobalLoggerSeverity.Critical))
+        comSeverity.Items.Add(String.Format(csFormat, CType(enGlobalLoggerSeverity.Fatal, Byte), enGlobalLoggerSeverity.Fatal))
         ' The item position is used as the severity value here and in
         ' comSeverity_SelectedIndexChanged, so the items above must stay in the order of the
         ' enumeration's numeric values.

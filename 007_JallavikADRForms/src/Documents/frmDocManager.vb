@@ -597,12 +597,12 @@ Partial Public Class frmDocManager
                 Clipboard.SetDataObject(objPackage)
 
                 If Me.CurrentList.Count = 1 Then
-                    BaseApp.Current.GlobalLogger.AppendLine("Indicate." & enMenuIndex.CopySelect.ToString, enGlobalLoggerSeverity.Information,
+                    BaseApp.Current.GlobalLogger.AppendLine("Indicate." & enMenuIndex.CopySelect.ToString, enGlobalLoggerSeverity.Info,
                                                                  BaseApp.GetStringFormat("1 elemento copiato negli appunti di Windows ({0})",
                                                                  Me.Current.DSComplete))
 
                 Else
-                    BaseApp.Current.GlobalLogger.AppendLine("Indicate." & enMenuIndex.CopySelect.ToString, enGlobalLoggerSeverity.Information,
+                    BaseApp.Current.GlobalLogger.AppendLine("Indicate." & enMenuIndex.CopySelect.ToString, enGlobalLoggerSeverity.Info,
                                                                  BaseApp.GetStringFormat("{0} elementi copiati negli appunti di Windows",
                                                                     Me.CurrentList.Count))
 
@@ -638,12 +638,12 @@ Partial Public Class frmDocManager
                 Clipboard.SetDataObject(objPackage)
 
                 If Me.CurrentList.Count = 1 Then
-                    BaseApp.Current.GlobalLogger.AppendLine("Indicate." & enMenuIndex.CutSelect.ToString, enGlobalLoggerSeverity.Information,
+                    BaseApp.Current.GlobalLogger.AppendLine("Indicate." & enMenuIndex.CutSelect.ToString, enGlobalLoggerSeverity.Info,
                                                             BaseApp.GetStringFormat("1 elemento tagliato negli appunti di Windows ({0})",
                                                             Me.Current.DSComplete))
 
                 Else
-                    BaseApp.Current.GlobalLogger.AppendLine("Indicate." & enMenuIndex.CutSelect.ToString, enGlobalLoggerSeverity.Information,
+                    BaseApp.Current.GlobalLogger.AppendLine("Indicate." & enMenuIndex.CutSelect.ToString, enGlobalLoggerSeverity.Info,
                                                             BaseApp.GetStringFormat("{0} elementi tagliato negli appunti di Windows",
                                                             Me.CurrentList.Count))
 

@@ -506,7 +506,7 @@ Partial Public Class ADRApp
         End Function
 
         Public Sub Indicate(sKey As String)
-            Me.Indicate(sKey, enGlobalLoggerSeverity.Informational)
+            Me.Indicate(sKey, enGlobalLoggerSeverity.Info)
         End Sub
 
         Public Sub Indicate(sKey As String, bySeverity As enGlobalLoggerSeverity)
@@ -664,7 +664,7 @@ Partial Public Class ADRApp
                         Me.GlobalLogger.Append(ex)
                     End Try
                 End If
-                Me.GlobalLogger.AppendFormatLine(ProductInternalCode, enGlobalLoggerSeverity.Notice, "Current localisation set to: '{0}'", Me.Localisation)
+                Me.GlobalLogger.AppendFormatLine(ProductInternalCode, enGlobalLoggerSeverity.Info, "Current localisation set to: '{0}'", Me.Localisation)
                 Me.LocaleDataSet = Me.GetResource(Of DataSet)("LocalDataSet")
 
                 If (ShowSplashScreen) Then
@@ -747,7 +747,7 @@ Partial Public Class ADRApp
                 ' like an unreachable file. The Integer.MaxValue bound rejects only that single
                 ' value.
                 If (iTestRecordCountReturned > 0 AndAlso iTestRecordCountReturned < iTestRecordCountMinimum) Then
-                    Me.GlobalLogger.AppendLine(ADRApp.DATA_DB_KEY, enGlobalLoggerSeverity.Notice, "Connected to ADR database")
+                    Me.GlobalLogger.AppendLine(ADRApp.DATA_DB_KEY, enGlobalLoggerSeverity.Info, "Connected to ADR database")
                     boConnected = True
                 Else
                     ' The default local file is tried next. It is saved to the registry only if it
@@ -757,7 +757,7 @@ Partial Public Class ADRApp
                     cnnData.MyConnection.ConnectionString = cnnData.DefaultLocalConnection.ConnectionString
                     iTestRecordCountReturned = cnnData.TestConnectionWithQuery(cnnData.MyConnection, sConnectionQuery)
                     If (iTestRecordCountReturned > 0 AndAlso iTestRecordCountReturned < iTestRecordCountMinimum) Then
-                        Me.GlobalLogger.AppendLine(ADRApp.DATA_DB_KEY, enGlobalLoggerSeverity.Notice, "Connected to ADR database")
+                        Me.GlobalLogger.AppendLine(ADRApp.DATA_DB_KEY, enGlobalLoggerSeverity.Info, "Connected to ADR database")
                         boRes = True
                         boConnected = True
                     Else

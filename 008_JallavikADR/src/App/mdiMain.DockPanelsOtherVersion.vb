@@ -32,7 +32,7 @@ Partial Public Class mdiMain
     ''' </summary>
     Public ReadOnly Property MinimalSeverity As enGlobalLoggerSeverity Implements IGlobalLoggerExtendedListener.MinimalSeverity
         Get
-            Return enGlobalLoggerSeverity.Information
+            Return enGlobalLoggerSeverity.Info
         End Get
     End Property
 

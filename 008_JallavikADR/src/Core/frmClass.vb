@@ -47,7 +47,7 @@ Partial Public Class frmClass
             boRet = True
 
         Catch ex As Exception
-            BaseApp.Current.GlobalLogger.AppendLine("Indicate", enGlobalLoggerSeverity.Err, ex.Message)
+            BaseApp.Current.GlobalLogger.AppendLine("Indicate", enGlobalLoggerSeverity.Critical, ex.Message)
             BaseApp.Current.GlobalLogger.Append(ex)
 
             boRet = False

@@ -368,7 +368,7 @@ Partial Public Class frmPanelArchivio
                 ' Without the copy flag, the data leaves the Windows clipboard when the
                 ' application exits.
                 Clipboard.SetDataObject(dataObject)
-                BaseApp.Current.GlobalLogger.AppendLine($"Indicate.{enMenuIndex.Copy.ToString}", enGlobalLoggerSeverity.Information, BaseApp.GetStringFormat("1 elemento copiato negli appunti di Windows ({0})", New Object() {entity.DSComplete}))
+                BaseApp.Current.GlobalLogger.AppendLine($"Indicate.{enMenuIndex.Copy.ToString}", enGlobalLoggerSeverity.Info, BaseApp.GetStringFormat("1 elemento copiato negli appunti di Windows ({0})", New Object() {entity.DSComplete}))
             Catch ex As Exception
                 BaseApp.Current.GlobalLogger.Append(ex)
             End Try
@@ -389,7 +389,7 @@ Partial Public Class frmPanelArchivio
                 ' clipboard under the cut format.
                 dataObject.SetData(proGetClipFormat(enMenuIndex.Cut, SelectedNode.Parent), False, strData)
                 Clipboard.SetDataObject(dataObject)
-                BaseApp.Current.GlobalLogger.AppendLine($"Indicate.{enMenuIndex.Cut.ToString}", enGlobalLoggerSeverity.Information, BaseApp.GetStringFormat("1 elemento tagliato negli appunti di Windows ({0})", New Object() {entity.DSComplete}))
+                BaseApp.Current.GlobalLogger.AppendLine($"Indicate.{enMenuIndex.Cut.ToString}", enGlobalLoggerSeverity.Info, BaseApp.GetStringFormat("1 elemento tagliato negli appunti di Windows ({0})", New Object() {entity.DSComplete}))
             Catch ex As Exception
                 BaseApp.Current.GlobalLogger.Append(ex)
             End Try

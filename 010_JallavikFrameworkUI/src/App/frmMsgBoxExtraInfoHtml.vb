@@ -53,7 +53,7 @@ Public Class frmMsgBoxExtraInfoHtml
 
         If (Not BaseApp.DesignMode) Then
             'Set the default icon
-            Icon = clGlobalLogger.SeverityIcon(enGlobalLoggerSeverity.Information)
+            Icon = clGlobalLogger.SeverityIcon(enGlobalLoggerSeverity.Info)
             'Link image events
             AddHandler labInfo.ImageLoad, AddressOf BaseHtmlRenderingHelper.Current.OnImageLoad
 

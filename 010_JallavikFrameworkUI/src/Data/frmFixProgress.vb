@@ -151,7 +151,7 @@ Namespace Data
             Catch ex As Exception
                 bOk = False
 
-                BaseApp.Current.GlobalLogger.Append(TargetArea, enGlobalLoggerSeverity.Denied, ex)
+                BaseApp.Current.GlobalLogger.Append(TargetArea, enGlobalLoggerSeverity.Critical, ex)
             Finally
                 ' The link is hidden and the file opened only after a successful write. After a
                 ' failure the link stays, so the user can retry.

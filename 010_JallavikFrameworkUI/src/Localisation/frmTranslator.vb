@@ -209,7 +209,7 @@ Public Class frmTranslator
                         Me.Translator.Translate(Me.LocaleIN, Me.LocaleOUT)
 
                     Catch ex As Exception
-                        BaseApp.Current.GlobalLogger.Append("Translator", enGlobalLoggerSeverity.Err, ex)
+                        BaseApp.Current.GlobalLogger.Append("Translator", enGlobalLoggerSeverity.Critical, ex)
 
                     Finally
 
@@ -345,7 +345,7 @@ Public Class frmTranslator
             ' The error is queued with EventMan here and displayed by buOk_Click, which checks
             ' this False result.
             bResult = False
-            BaseApp.Current.GlobalLogger.Append("Translator", enGlobalLoggerSeverity.Err, ex)
+            BaseApp.Current.GlobalLogger.Append("Translator", enGlobalLoggerSeverity.Critical, ex)
             BaseApp.Current.EventMan.Generate(ex)
 
         End Try

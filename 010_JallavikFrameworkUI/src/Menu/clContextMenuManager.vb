@@ -621,7 +621,7 @@ Namespace Menu
 						' With an explicit tooltip, hovering also pushes the text to the logger's
 						' "Indicate" channel, and leaving clears it.
 						AddHandler objItem.MouseEnter, Sub(sender As Object, e As EventArgs)
-														   Jallavik.Framework.App.BaseApp.Current.GlobalLogger.AppendLine("Indicate", enGlobalLoggerSeverity.Indicate, objItem.ToolTipText)
+														   Jallavik.Framework.App.BaseApp.Current.GlobalLogger.AppendLine("Indicate", enGlobalLoggerSeverity.Info, objItem.ToolTipText)
 													   End Sub
 						AddHandler objItem.MouseLeave, Sub(sender As Object, e As EventArgs)
 														   Jallavik.Framework.App.BaseApp.Current.GlobalLogger.Clear("Indicate")

@@ -901,7 +901,7 @@ Namespace Menu
       If String.IsNullOrEmpty(strText) Then
         BaseApp.Current.GlobalLogger.Clear("Indicate")
       Else
-        BaseApp.Current.GlobalLogger.AppendLine("Indicate", enGlobalLoggerSeverity.Indicate, strText)
+        BaseApp.Current.GlobalLogger.AppendLine("Indicate", enGlobalLoggerSeverity.Info, strText)
       End If
     End Sub
     ''' <summary>

@@ -1637,7 +1637,7 @@ Namespace Reports
             ' earlier scans remain, and because AddReportType never replaces an existing key, the
             ' type found first for a class name is kept.
             Me.ReportTypesOverride.Clear()
-            BaseApp.Current.GlobalLogger.AppendFormatLine(AREA, enGlobalLoggerSeverity.Information, _
+            BaseApp.Current.GlobalLogger.AppendFormatLine(AREA, enGlobalLoggerSeverity.Info, _
                                                           "Searching path '{0}' for reports (filter: '{1}'; localisation: '{2}')...", _
                                                           sFolderPath, Me.FilterTypes, Me.DefaultLocalisation)
 
@@ -1658,7 +1658,7 @@ Namespace Reports
                 boDone = True
             End If
 
-            BaseApp.Current.GlobalLogger.AppendFormatLine(AREA, enGlobalLoggerSeverity.Information, _
+            BaseApp.Current.GlobalLogger.AppendFormatLine(AREA, enGlobalLoggerSeverity.Info, _
                                                           "Found {0} report(s) for path {1}", _
                                                           Me.TipoReport.Tables(TABLE_NAME).Rows.Count, _
                                                           sFolderPath)
@@ -1679,7 +1679,7 @@ Namespace Reports
 
             Try
 
-                BaseApp.Current.GlobalLogger.AppendFormatLine(AREA, enGlobalLoggerSeverity.Information, _
+                BaseApp.Current.GlobalLogger.AppendFormatLine(AREA, enGlobalLoggerSeverity.Info, _
                                                               "Searching assembly '{0}' for reports...", _
                                                               sASMFile)
 
@@ -1702,7 +1702,7 @@ Namespace Reports
 
             Finally
 
-                If boDone = False Then BaseApp.Current.GlobalLogger.AppendFormatLine(AREA, enGlobalLoggerSeverity.Information, _
+                If boDone = False Then BaseApp.Current.GlobalLogger.AppendFormatLine(AREA, enGlobalLoggerSeverity.Info, _
                                                                                      "No report found for assembly '{0}'.", _
                                                                                      sASMFile)
 
@@ -2374,7 +2374,7 @@ Namespace Reports
                                         ' The value's text is the method name. A False result is
                                         ' only logged and does not stop the remaining methods.
                                         If Not cReport.EvokeCustomMethod(objReportMethodValue.ToString) Then
-                                            BaseApp.Current.GlobalLogger.AppendFormatLine(AREA, enGlobalLoggerSeverity.Information, "Custom method {0} for class report {1} returned False", objReportMethodValue.ToString, cReport.ToString)
+                                            BaseApp.Current.GlobalLogger.AppendFormatLine(AREA, enGlobalLoggerSeverity.Info, "Custom method {0} for class report {1} returned False", objReportMethodValue.ToString, cReport.ToString)
                                         End If
                                     End If
                                 End If

@@ -151,14 +151,14 @@ Namespace Reports
                         ' the default.
                         sValue = If(table.IsNull("Value"), String.Empty, table("Value").ToString())
 
-                        Framework.App.BaseApp.Current.GlobalLogger.AppendFormatLine("ReportClassHelper", Framework.Core.Log.enGlobalLoggerSeverity.Informational,
+                        Framework.App.BaseApp.Current.GlobalLogger.AppendFormatLine("ReportClassHelper", Framework.Core.Log.enGlobalLoggerSeverity.Info,
                                                                                     "Found translatation ({0}) for {1} = '{2}' --> '{3}'",
                                                                                     Me.LocaleDestination,
                                                                                     sName,
                                                                                     sDefaultValue,
                                                                                     sValue)
                     Else
-                        Framework.App.BaseApp.Current.GlobalLogger.AppendFormatLine("ReportClassHelper", Framework.Core.Log.enGlobalLoggerSeverity.Informational,
+                        Framework.App.BaseApp.Current.GlobalLogger.AppendFormatLine("ReportClassHelper", Framework.Core.Log.enGlobalLoggerSeverity.Info,
                                                                                     "Not found translatation ({0}) for {1} = '{2}' <-- '{3}'",
                                                                                     Me.LocaleDestination,
                                                                                     sName,

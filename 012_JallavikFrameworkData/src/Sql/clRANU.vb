@@ -764,7 +764,7 @@ Namespace Sql
             End With
             smoServer.KillAllProcesses(sDbAlias)
           Catch x As Exception
-            BaseApp.Current.GlobalLogger.Append(AREA_BAK, enGlobalLoggerSeverity.Error, x)
+            BaseApp.Current.GlobalLogger.Append(AREA_BAK, enGlobalLoggerSeverity.Critical, x)
           End Try
 
           'apre il backup defive
@@ -941,7 +941,7 @@ Namespace Sql
             oConn.ChangeDatabase("master")
             smoServer.KillAllProcesses(sDbAlias)
           Catch x As Exception
-            BaseApp.Current.GlobalLogger.Append(AREA_RES, enGlobalLoggerSeverity.Error, x)
+            BaseApp.Current.GlobalLogger.Append(AREA_RES, enGlobalLoggerSeverity.Critical, x)
           End Try
 
           'crea il device
@@ -975,12 +975,12 @@ Namespace Sql
                 BaseApp.Current.GlobalLogger.AppendLine(AREA_RES)
               End If
             Catch x As Exception
-              BaseApp.Current.GlobalLogger.Append(AREA_RES, enGlobalLoggerSeverity.Error, x)
+              BaseApp.Current.GlobalLogger.Append(AREA_RES, enGlobalLoggerSeverity.Critical, x)
             Finally
               ' If the header could not be read or had no rows, set 1 is used.
               If iSetNumber <= 0 Then
                 iSetNumber = 1
-                BaseApp.Current.GlobalLogger.AppendLine(AREA_RES, enGlobalLoggerSeverity.Error, "Warning! Set number is now 1 by default!")
+                BaseApp.Current.GlobalLogger.AppendLine(AREA_RES, enGlobalLoggerSeverity.Critical, "Warning! Set number is now 1 by default!")
               End If
             End Try
           End If
@@ -1044,11 +1044,11 @@ Namespace Sql
                 BaseApp.Current.GlobalLogger.AppendLine(AREA_RES)
               End If
             Catch x As Exception
-              BaseApp.Current.GlobalLogger.Append(AREA_RES, enGlobalLoggerSeverity.Error, x)
+              BaseApp.Current.GlobalLogger.Append(AREA_RES, enGlobalLoggerSeverity.Critical, x)
             Finally
               If iSetNumber <= 0 Then
                 iSetNumber = 1
-                BaseApp.Current.GlobalLogger.AppendLine(AREA_RES, enGlobalLoggerSeverity.Error, "Warning! Set number is now 1 by default!")
+                BaseApp.Current.GlobalLogger.AppendLine(AREA_RES, enGlobalLoggerSeverity.Critical, "Warning! Set number is now 1 by default!")
               End If
             End Try
           End If
@@ -1076,7 +1076,7 @@ Namespace Sql
             ' that case. A failed OFFLINE is logged and the restore is still attempted.
             sSqlPostRestore = String.Format("ALTER DATABASE [{0}] SET ONLINE;", sDbAlias.Replace("]", "]]"))
           Catch ex As Exception
-            BaseApp.Current.GlobalLogger.Append(AREA_RES, enGlobalLoggerSeverity.Error, ex)
+            BaseApp.Current.GlobalLogger.Append(AREA_RES, enGlobalLoggerSeverity.Critical, ex)
           End Try
 
           Try
@@ -1184,8 +1184,8 @@ Namespace Sql
         }
 
         'Log di errore
-        BaseApp.Current.GlobalLogger.AppendLine(AREA, enGlobalLoggerSeverity.Error, "_____ Error _____")
-        BaseApp.Current.GlobalLogger.Append(AREA, enGlobalLoggerSeverity.Error, Info)
+        BaseApp.Current.GlobalLogger.AppendLine(AREA, enGlobalLoggerSeverity.Critical, "_____ Error _____")
+        BaseApp.Current.GlobalLogger.Append(AREA, enGlobalLoggerSeverity.Critical, Info)
         BaseApp.Current.GlobalLogger.AppendLine(AREA)
       End If
     End Sub

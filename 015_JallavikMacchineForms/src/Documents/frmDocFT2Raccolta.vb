@@ -1050,7 +1050,7 @@ Partial Public Class frmDocFT2Raccolta
    Public Sub Paste() Implements ISupportsEdit.Paste
 
       Dim sMessage As String = String.Empty
-      Dim iSeverity As enGlobalLoggerSeverity = enGlobalLoggerSeverity.Information
+      Dim iSeverity As enGlobalLoggerSeverity = enGlobalLoggerSeverity.Info
 
       Try
 
@@ -1065,7 +1065,7 @@ Partial Public Class frmDocFT2Raccolta
       Catch ex As Exception
 
          BaseApp.Current.GlobalLogger.Append(ex)
-         iSeverity = enGlobalLoggerSeverity.Error
+         iSeverity = enGlobalLoggerSeverity.Critical
          sMessage = BaseApp.GetString("Non è stato possibile incollare l'elemento dagli appunti di Windows")
 
       Finally

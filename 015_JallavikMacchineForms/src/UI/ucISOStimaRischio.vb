@@ -196,7 +196,7 @@ Public Class ucISOStimaRischio
         End If
     End Sub
     Private Sub priTST(ByVal sender As Object, ByVal e As System.EventArgs)
-        BaseApp.Current.GlobalLogger.AppendLine("ucISOStimaRischio", enGlobalLoggerSeverity.Unknown, sender.ToString)
+        BaseApp.Current.GlobalLogger.AppendLine("ucISOStimaRischio", enGlobalLoggerSeverity.None, sender.ToString)
     End Sub
     ''' <summary>
     ''' Choosing a severity resets every later step, so a stale frequency, probability or avoidance

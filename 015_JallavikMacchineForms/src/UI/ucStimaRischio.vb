@@ -494,7 +494,7 @@ Public Class ucStimaRischio
     End Sub
 
     Private Sub priTST(ByVal sender As Object, ByVal e As System.EventArgs)
-        Framework.App.BaseApp.Current.GlobalLogger.AppendLine("ucStimaRischio", Log.enGlobalLoggerSeverity.OperationNote, sender.ToString)
+        Framework.App.BaseApp.Current.GlobalLogger.AppendLine("ucStimaRischio", Log.enGlobalLoggerSeverity.Info, sender.ToString)
     End Sub
 
     ''' <summary>

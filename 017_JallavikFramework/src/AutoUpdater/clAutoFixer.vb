@@ -28,7 +28,7 @@ Public Class clAutoFixer
             End Using
         Catch ex As Exception
             iReturn = 0
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
         End Try
 
         Return iReturn
@@ -81,7 +81,7 @@ Public Class clAutoFixer
                                     BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Warning, BaseApp.GetString("Questa patch richiede la versione {0} o superiore"), strMinVersion)
                                 End If
                             Else
-                                BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Error, BaseApp.GetString("Errore: impossibile aggiornare la tabella delle patch"))
+                                BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Critical, BaseApp.GetString("Errore: impossibile aggiornare la tabella delle patch"))
                                 boReturn = False
                             End If
                         Else
@@ -105,7 +105,7 @@ Public Class clAutoFixer
 
         Catch ex As Exception
             boReturn = False
-            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+            BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
         Finally
             Me.Fixed = True
         End Try

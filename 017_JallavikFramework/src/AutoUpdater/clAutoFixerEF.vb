@@ -34,7 +34,7 @@ Namespace Jallavik.Framework.AutoUpdater
             Catch ex As Exception
                 ' The error is logged before the create is tried, so a first run on an empty
                 ' database always writes one error entry.
-                BaseApp.Current.GlobalLogger.Append(enGlobalLoggerSubject.Autofix, enGlobalLoggerSeverity.Error, ex)
+                BaseApp.Current.GlobalLogger.Append(enGlobalLoggerSubject.Autofix, enGlobalLoggerSeverity.Critical, ex)
 
                 'Database non allineato, provo ad aggiornarlo
                 iVersioneDB = proCreateMigrationHistoryTable()
@@ -82,7 +82,7 @@ Namespace Jallavik.Framework.AutoUpdater
             Catch ex As Exception
                 result = Integer.MinValue
 
-                BaseApp.Current.GlobalLogger.Append(enGlobalLoggerSubject.Autofix, enGlobalLoggerSeverity.Error, ex)
+                BaseApp.Current.GlobalLogger.Append(enGlobalLoggerSubject.Autofix, enGlobalLoggerSeverity.Critical, ex)
             End Try
 
             Return result
@@ -184,7 +184,7 @@ Namespace Jallavik.Framework.AutoUpdater
                 End If
             Catch ex As Exception
                 result = False
-                BaseApp.Current.GlobalLogger.Append(enGlobalLoggerSubject.Autofix, enGlobalLoggerSeverity.Error, ex)
+                BaseApp.Current.GlobalLogger.Append(enGlobalLoggerSubject.Autofix, enGlobalLoggerSeverity.Critical, ex)
             Finally
                 ' Fixed is set whatever the outcome, including after an exception.
                 Fixed = True

@@ -308,7 +308,7 @@ namespace Jallavik.Framework.AutoUpdater
                                 }
                                 else
                                 {
-                                    BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Error, BaseApp.GetString("Errore: impossibile aggiornare la tabella delle patch"));
+                                    BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Critical, BaseApp.GetString("Errore: impossibile aggiornare la tabella delle patch"));
                                     boOutput = false;
                                 }
                             }

@@ -104,7 +104,7 @@ Namespace Jallavik.Framework.Data
                             Dim sLibFilePath As String = IO.Path.Combine(sDirectory, sLibFileName)
                             Dim asm As Reflection.Assembly = Reflection.Assembly.LoadFile(sLibFilePath)
                             dicTypes = proGetDefaultTypes(iDBMSType)
-                            App.BaseApp.Current.GlobalLogger.AppendFormatLine(AREA, enGlobalLoggerSeverity.Info2, "Loading data assembly {0} for DBMS type {1} (architecture: {2})", {sLibFilePath, iDBMSType.ToString(), asm.GetName().ProcessorArchitecture.ToString()})
+                            App.BaseApp.Current.GlobalLogger.AppendFormatLine(AREA, enGlobalLoggerSeverity.DBGInfo, "Loading data assembly {0} for DBMS type {1} (architecture: {2})", {sLibFilePath, iDBMSType.ToString(), asm.GetName().ProcessorArchitecture.ToString()})
                             For Each t As Type In asm.GetTypes()
                                 If (Not t Is Nothing) AndAlso (Not t.BaseType Is Nothing) AndAlso dicTypes.ContainsKey(t.BaseType) Then
                                     App.BaseApp.Current.GlobalLogger.AppendFormatLine(AREA, enGlobalLoggerSeverity.DBGInfo, "Found type {0} inherited from {1}", {t.ToString(), t.BaseType.ToString()})

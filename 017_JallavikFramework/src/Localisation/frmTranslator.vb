@@ -262,7 +262,7 @@ Public Class frmTranslator
         Catch ex As Exception
             _vRet = False
             ' On False, buOk_Click displays the event generated here.
-            BaseApp.Current.GlobalLogger.Append("Translator", enGlobalLoggerSeverity.Critic, ex)
+            BaseApp.Current.GlobalLogger.Append("Translator", enGlobalLoggerSeverity.Critical, ex)
             BaseApp.Current.EventMan.Generate(ex)
         End Try
 
@@ -341,7 +341,7 @@ Public Class frmTranslator
                 Me.m_ACFrm.Translator.Translate(Me.m_ACFrm.LocaleIN, Me.m_ACFrm.LocaleOUT)
 
             Catch ex As Exception
-                BaseApp.Current.GlobalLogger.Append("Translator", enGlobalLoggerSeverity.Critic, ex)
+                BaseApp.Current.GlobalLogger.Append("Translator", enGlobalLoggerSeverity.Critical, ex)
             Finally
                 ' Kill du Thread
                 _ViWatch.Stop()

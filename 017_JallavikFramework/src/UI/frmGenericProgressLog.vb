@@ -435,7 +435,7 @@ Namespace Jallavik.Framework.UI
                 ' Text is logged only when it differs from the last logged text, which is kept in
                 ' labText.Tag. Repeated increments with the same text therefore add no log lines.
                 ' The area used is the first one a caller supplied, else TargetArea.
-                BaseApp.Current.GlobalLogger.AppendLine(If(String.IsNullOrEmpty(Me.sFirstTargetArea), Me.TargetArea, Me.sFirstTargetArea), enGlobalLoggerSeverity.LevelDButile, sText)
+                BaseApp.Current.GlobalLogger.AppendLine(If(String.IsNullOrEmpty(Me.sFirstTargetArea), Me.TargetArea, Me.sFirstTargetArea), enGlobalLoggerSeverity.DBGInfo, sText)
                 Me.labText.Tag = sText
             End If
 
@@ -483,7 +483,7 @@ Namespace Jallavik.Framework.UI
 
                 'setta el testo array
                 If (Not String.IsNullOrEmpty(sText)) AndAlso (sCurrentTag <> sText) Then
-                    BaseApp.Current.GlobalLogger.AppendLine(If(rowBar.IsNull("TargetArea"), Me.TargetArea, rowBar.Item("TargetArea").ToString), enGlobalLoggerSeverity.LevelDButile, sText)
+                    BaseApp.Current.GlobalLogger.AppendLine(If(rowBar.IsNull("TargetArea"), Me.TargetArea, rowBar.Item("TargetArea").ToString), enGlobalLoggerSeverity.DBGInfo, sText)
                     rowBar.Item("Tag") = sText
                 End If
 
@@ -584,7 +584,7 @@ Namespace Jallavik.Framework.UI
                 Dim sMsg02 As String = String.Concat(BaseApp.GetString("Si prega di inviarlo all'assistenza Jallavik. Grazie"), ". ", Environment.NewLine)
                 Dim sTmp As String = My.Computer.FileSystem.SpecialDirectories.Desktop & "\" & sFile01
 
-                BaseApp.Current.GlobalLogger.InsertLine(Me.sTargetArea, enGlobalLoggerSeverity.LevelDButile, sMsg01 & sMsg02)
+                BaseApp.Current.GlobalLogger.InsertLine(Me.sTargetArea, enGlobalLoggerSeverity.DBGInfo, sMsg01 & sMsg02)
                 Using prova As System.IO.StreamWriter = New System.IO.StreamWriter(sTmp, False, System.Text.Encoding.Default)
                     prova.Write(Me.txtLog.Text)
                 End Using
@@ -596,7 +596,7 @@ Namespace Jallavik.Framework.UI
                 End If
 
             Catch ex As Exception
-                BaseApp.Current.GlobalLogger.Append(Me.sTargetArea, enGlobalLoggerSeverity.LevelBUctrlrun, ex)
+                BaseApp.Current.GlobalLogger.Append(Me.sTargetArea, enGlobalLoggerSeverity.DBGInfo, ex)
             Finally
                 ' The link is hidden only after a successful save and open, so after an error the
                 ' user can try again.

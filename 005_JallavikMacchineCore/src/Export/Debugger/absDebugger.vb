@@ -99,13 +99,13 @@ Namespace Export.Debugger
                 Select Case (bySeverity)
                     Case enGlobalLoggerSeverity.DBGFatal, enGlobalLoggerSeverity.Fatal
                         Return 260
-                    Case enGlobalLoggerSeverity.DBGCritical, enGlobalLoggerSeverity.Error
+                    Case enGlobalLoggerSeverity.DBGCritical, enGlobalLoggerSeverity.Critical
                         Return 269
                     Case enGlobalLoggerSeverity.DBGWarning, enGlobalLoggerSeverity.Warning
                         Return 268
                     Case enGlobalLoggerSeverity.Question
                         Return 0
-                    Case enGlobalLoggerSeverity.ProgramBug
+                    Case enGlobalLoggerSeverity.Fatal
                         Return 0
                     Case Else
                         Return 0
@@ -149,7 +149,7 @@ Namespace Export.Debugger
 
             Try
                 ' Initialization.
-                Dim bySeverity As enGlobalLoggerSeverity = enGlobalLoggerSeverity.ProgramBug
+                Dim bySeverity As enGlobalLoggerSeverity = enGlobalLoggerSeverity.Fatal
 
                 '
                 ' DEBUG.
@@ -160,7 +160,7 @@ Namespace Export.Debugger
                         bySeverity = enGlobalLoggerSeverity.Fatal
                     ElseIf (proDebugCritical() IsNot Nothing) Then
                         ' Documenti incompleti.
-                        bySeverity = enGlobalLoggerSeverity.Error
+                        bySeverity = enGlobalLoggerSeverity.Critical
                     ElseIf (proDebugWarning() IsNot Nothing) Then
                         ' Documenti riserva.
                         bySeverity = enGlobalLoggerSeverity.Warning
@@ -199,7 +199,7 @@ Namespace Export.Debugger
 
             Try
                 ' Initialization.
-                Dim bySeverity As enGlobalLoggerSeverity = enGlobalLoggerSeverity.ProgramBug
+                Dim bySeverity As enGlobalLoggerSeverity = enGlobalLoggerSeverity.Fatal
                 Dim lstResults As New List(Of DataRow)(10)
 
                 ' Clear.
@@ -238,7 +238,7 @@ Namespace Export.Debugger
                             ' Fatal is set outright, while the other levels replace only a lower
                             ' numeric severity, so enGlobalLoggerSeverity's value order decides
                             ' which wins.
-                            If (bySeverity < enGlobalLoggerSeverity.Error) Then bySeverity = enGlobalLoggerSeverity.Error
+                            If (bySeverity < enGlobalLoggerSeverity.Critical) Then bySeverity = enGlobalLoggerSeverity.Critical
                             lstResults.AddRange(rows)
                         End If
 
@@ -252,7 +252,7 @@ Namespace Export.Debugger
                         ' C4. Info.
                         rows = proDebugInfo(rowSource)
                         If (rows IsNot Nothing AndAlso rows.Length <> 0) Then
-                            If (bySeverity < enGlobalLoggerSeverity.Information) Then bySeverity = enGlobalLoggerSeverity.Information
+                            If (bySeverity < enGlobalLoggerSeverity.Info) Then bySeverity = enGlobalLoggerSeverity.Info
                             lstResults.AddRange(rows)
                         End If
 

@@ -35,13 +35,13 @@ Namespace Export.Debugger
 				' Severities are paired onto three base codes. All and any other value return
 				' Nothing, which is 0 for an Integer.
 				Select Case bySeverity
-					Case enGlobalLoggerSeverity.Fatal, enGlobalLoggerSeverity.Debug
+					Case enGlobalLoggerSeverity.Fatal, enGlobalLoggerSeverity.DBGDebug
 						Return 14060 + iErrorCodeIncrement
 
 					Case enGlobalLoggerSeverity.Warning, enGlobalLoggerSeverity.Info
 						Return 14068 + iErrorCodeIncrement
 
-					Case enGlobalLoggerSeverity.Error, enGlobalLoggerSeverity.Audit
+					Case enGlobalLoggerSeverity.Critical, enGlobalLoggerSeverity.Info
 						Return 14069 + iErrorCodeIncrement
 
 					Case enGlobalLoggerSeverity.All

@@ -274,7 +274,7 @@ Namespace Export.ePUB
                 imaPicture.Save(sCoverFileName)
 
             Catch ex As Exception
-                Framework.App.BaseApp.Current.GlobalLogger.Append("Export", Framework.Core.Log.enGlobalLoggerSeverity.Error, ex)
+                Framework.App.BaseApp.Current.GlobalLogger.Append("Export", Framework.Core.Log.enGlobalLoggerSeverity.Critical, ex)
             Finally
                 If fTitle IsNot Nothing Then fTitle.Dispose()
                 If fDescription IsNot Nothing Then fDescription.Dispose()
@@ -334,7 +334,7 @@ Namespace Export.ePUB
                 ' A read failure is logged and returns an empty string, the same result as an
                 ' empty file.
                 sFileContents = String.Empty
-                Framework.App.BaseApp.Current.GlobalLogger.Append("Export", Framework.Core.Log.enGlobalLoggerSeverity.Error, ex)
+                Framework.App.BaseApp.Current.GlobalLogger.Append("Export", Framework.Core.Log.enGlobalLoggerSeverity.Critical, ex)
             End Try
 
             Return sFileContents
@@ -361,7 +361,7 @@ Namespace Export.ePUB
 
             Catch ex As Exception
                 bReturn = False
-                Framework.App.BaseApp.Current.GlobalLogger.Append("Export", Framework.Core.Log.enGlobalLoggerSeverity.Error, ex)
+                Framework.App.BaseApp.Current.GlobalLogger.Append("Export", Framework.Core.Log.enGlobalLoggerSeverity.Critical, ex)
             End Try
 
             Return bReturn
@@ -463,7 +463,7 @@ Namespace Export.ePUB
                 sHTMLcode = New RtfHtmlConverter(Doc, htmlConvertSettings).Convert()
 
             Catch ex As Exception
-                Framework.App.BaseApp.Current.GlobalLogger.Append("Export", Framework.Core.Log.enGlobalLoggerSeverity.Error, ex)
+                Framework.App.BaseApp.Current.GlobalLogger.Append("Export", Framework.Core.Log.enGlobalLoggerSeverity.Critical, ex)
             End Try
 
             Return sHTMLcode
@@ -541,7 +541,7 @@ Namespace Export.ePUB
                 If isEmptyP Then SimpleHtml.Append("</p>")
 
             Catch ex As Exception
-                Framework.App.BaseApp.Current.GlobalLogger.Append("Export", Framework.Core.Log.enGlobalLoggerSeverity.Error, ex)
+                Framework.App.BaseApp.Current.GlobalLogger.Append("Export", Framework.Core.Log.enGlobalLoggerSeverity.Critical, ex)
             Finally
                 ' Only text or a saved image counts as content. An empty document, or one that
                 ' failed before any content was written, returns an empty string rather than bare
@@ -623,7 +623,7 @@ Namespace Export.ePUB
 
             Catch ex As Exception
                 HtmlString = String.Empty
-                Framework.App.BaseApp.Current.GlobalLogger.Append("Export", Framework.Core.Log.enGlobalLoggerSeverity.Error, ex)
+                Framework.App.BaseApp.Current.GlobalLogger.Append("Export", Framework.Core.Log.enGlobalLoggerSeverity.Critical, ex)
             Finally
                 If imaPicture IsNot Nothing Then imaPicture.Dispose()
             End Try
@@ -646,7 +646,7 @@ Namespace Export.ePUB
 
             Catch ex As Exception
                 sPlaneTExt = String.Empty
-                Framework.App.BaseApp.Current.GlobalLogger.Append("Export", Framework.Core.Log.enGlobalLoggerSeverity.Error, ex)
+                Framework.App.BaseApp.Current.GlobalLogger.Append("Export", Framework.Core.Log.enGlobalLoggerSeverity.Critical, ex)
             End Try
 
             Return sPlaneTExt

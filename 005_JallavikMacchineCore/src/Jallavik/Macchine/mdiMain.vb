@@ -92,7 +92,7 @@ Partial Public Class mdiMain
         ' status.
         e.Value.LastTriggerException = Nothing
         e.Value.LastTriggerStatusMessage = sStatusMessage
-        BaseApp.Current.GlobalLogger.AppendLine("Indicate", enGlobalLoggerSeverity.Information, sStatusMessage)
+        BaseApp.Current.GlobalLogger.AppendLine("Indicate", enGlobalLoggerSeverity.Info, sStatusMessage)
         ' Cancel = False lets the scheduler go ahead with the task.
         e.Cancel = False 'Ok
 

@@ -108,7 +108,7 @@ Namespace Time.Scheduler
 								Dim sMessage As String = BaseApp.GetStringFormat("Download automatico di {0} notizie", {iNewsCount.ToString()})
 								e2.Value.LastTriggerException = Nothing
 								e2.Value.LastTriggerStatusMessage = sMessage
-								BaseApp.Current.GlobalLogger.AppendLine("Indicate", enGlobalLoggerSeverity.Trace, sMessage)
+								BaseApp.Current.GlobalLogger.AppendLine("Indicate", enGlobalLoggerSeverity.DBGDebug, sMessage)
 								e2.Cancel = False
 							End Sub
 				End If

@@ -379,7 +379,7 @@ Public Partial Class ucDatiScheda
             ' and the indicator is cleared instead. For txtCI the key is
             ' "HTML_ucDatiScheda_txtCI_GotFocus".
             If sText <> sTextKey Then
-                BaseApp.Current.GlobalLogger.AppendLine("Indicate.HTML", Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Information, sText)
+                BaseApp.Current.GlobalLogger.AppendLine("Indicate.HTML", Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Info, sText)
             Else
                 BaseApp.Current.GlobalLogger.Clear("Indicate.HTML")
             End If

@@ -278,7 +278,7 @@ Public Class WinManager
 
 								oErrex = ex
 
-								Framework.App.BaseApp.Current.GlobalLogger.Append(ciThreadProcessName, enGlobalLoggerSeverity.Major, ex)
+								Framework.App.BaseApp.Current.GlobalLogger.Append(ciThreadProcessName, enGlobalLoggerSeverity.Critical, ex)
 
 							Finally
 
@@ -619,7 +619,7 @@ Public Class WinManager
 
 								oErrex = ex
 
-								Framework.App.BaseApp.Current.GlobalLogger.Append(ciThreadProcessName, enGlobalLoggerSeverity.Major, ex)
+								Framework.App.BaseApp.Current.GlobalLogger.Append(ciThreadProcessName, enGlobalLoggerSeverity.Critical, ex)
 
 							Finally
 

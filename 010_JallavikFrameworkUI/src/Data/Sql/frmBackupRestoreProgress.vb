@@ -126,7 +126,7 @@ Public Class frmBackupRestoreProgress
             bDone = True
         Catch ex As Exception
             bDone = False
-            BaseApp.Current.GlobalLogger.Append(TargetArea, enGlobalLoggerSeverity.Error, ex)
+            BaseApp.Current.GlobalLogger.Append(TargetArea, enGlobalLoggerSeverity.Critical, ex)
         Finally
             ' The link is hidden and the file opened only when it was written completely.
             If bDone Then

@@ -329,7 +329,7 @@ Public Class frmWizardRestoreDB
             sContent.Append(ex.ToString())
         Finally
             sRequirements = sContent.ToString()
-            BaseApp.Current.GlobalLogger.AppendLine("Restore", enGlobalLoggerSeverity.Debug, sRequirements)
+            BaseApp.Current.GlobalLogger.AppendLine("Restore", enGlobalLoggerSeverity.DBGDebug, sRequirements)
         End Try
 
         Return sRequirements

@@ -111,7 +111,7 @@ Namespace Win32.Classes
       Protected Set(value As Boolean)
         Me.boIsOperatingSystemSupported = value
         If (Me.boIsOperatingSystemSupported) Then
-          BaseApp.Current.GlobalLogger.AppendLine(AREA, Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Debug, "The operating system seems to support the native share function")
+          BaseApp.Current.GlobalLogger.AppendLine(AREA, Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.DBGDebug, "The operating system seems to support the native share function")
         Else
           BaseApp.Current.GlobalLogger.AppendLine(AREA, Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Warning, "The operating system DOES NOT support the native share function")
         End If
@@ -345,9 +345,9 @@ Namespace Win32.Classes
         If (results.Errors.HasErrors) Then
 
 
-          BaseApp.Current.GlobalLogger.AppendFormatLine(AREA, Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Error, "Generated {0} error(s) when building the code snippet:", results.Errors.Count)
+          BaseApp.Current.GlobalLogger.AppendFormatLine(AREA, Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Critical, "Generated {0} error(s) when building the code snippet:", results.Errors.Count)
           For Each e As CodeDom.Compiler.CompilerError In results.Errors
-            BaseApp.Current.GlobalLogger.AppendFormatLine(AREA, Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Error, "  {0}", e.ToString)
+            BaseApp.Current.GlobalLogger.AppendFormatLine(AREA, Global.Jallavik.Framework.Core.Log.enGlobalLoggerSeverity.Critical, "  {0}", e.ToString)
           Next
 
         Else

@@ -47,7 +47,7 @@ Namespace Entities.AutoFixer
                 ' Connection errors also land here, not only a missing table. The create attempt
                 ' then fails as well and returns Integer.MinValue.
                 BaseApp.Current.GlobalLogger.Append(enApplicationLogs.Autofix,
-                                                                enGlobalLoggerSeverity.Error,
+                                                                enGlobalLoggerSeverity.Critical,
                                                                 ex)
 
                 'Se siamo arrivati a questo punto presumibilmente la tabella non esiste ed è da creare
@@ -175,7 +175,7 @@ Namespace Entities.AutoFixer
 
             Catch ex As Exception
                 bRes = False
-                BaseApp.Current.GlobalLogger.Append(enApplicationLogs.Autofix, enGlobalLoggerSeverity.Error, ex)
+                BaseApp.Current.GlobalLogger.Append(enApplicationLogs.Autofix, enGlobalLoggerSeverity.Critical, ex)
             Finally
                 ' Fixed is set even after an exception, so it marks that a run happened, not that
                 ' it succeeded.
@@ -234,7 +234,7 @@ Namespace Entities.AutoFixer
             Catch ex As Exception
                 iRes = Integer.MinValue
                 BaseApp.Current.GlobalLogger.Append(enApplicationLogs.Autofix,
-                                                                enGlobalLoggerSeverity.Error,
+                                                                enGlobalLoggerSeverity.Critical,
                                                                 ex)
             End Try
 

@@ -61,7 +61,7 @@ Namespace Sql.AutoFixer
                 ' Connection and query errors are logged with high severity and reported as 0
                 ' instead of being thrown.
                 iResult = 0
-                BaseApp.Current.GlobalLogger.Append(AREA, enGlobalLoggerSeverity.GravityAlta, ex)
+                BaseApp.Current.GlobalLogger.Append(AREA, enGlobalLoggerSeverity.Critical, ex)
             End Try
 
 
@@ -79,14 +79,14 @@ Namespace Sql.AutoFixer
                 Try
 
                     With cSaver
-                        .SetMinimalSeverity = enGlobalLoggerSeverity.GravityInformationale
+                        .SetMinimalSeverity = enGlobalLoggerSeverity.Info
                         .SetTargetArea = String.Empty
                         .SaverMode = enGlobalLoggerSaverMode.SaverCurrentSessionMode
                         .SaverDestination = "DB"
                         .SessionDate = Now
                     End With
 
-                    BaseApp.Current.GlobalLogger.AppendLine(AREA, enGlobalLoggerSeverity.GravityMedia, BaseApp.GetString("Lettura delle librerie di patch..."))
+                    BaseApp.Current.GlobalLogger.AppendLine(AREA, enGlobalLoggerSeverity.Warning, BaseApp.GetString("Lettura delle librerie di patch..."))
 
                     ' Patch types are loaded from the application directory only when none are
                     ' registered yet.
@@ -94,7 +94,7 @@ Namespace Sql.AutoFixer
 
                     Me.ItemCount = Me.PatchTypes.Count
 
-                    BaseApp.Current.GlobalLogger.AppendFormatLine(AREA, enGlobalLoggerSeverity.GravityMedia, BaseApp.GetString("Trovate {0} patch!"), Me.ItemCount)
+                    BaseApp.Current.GlobalLogger.AppendFormatLine(AREA, enGlobalLoggerSeverity.Warning, BaseApp.GetString("Trovate {0} patch!"), Me.ItemCount)
 
                     BaseApp.Current.GlobalLogger.AppendLine(AREA)
 
@@ -155,7 +155,7 @@ Namespace Sql.AutoFixer
 
                     Else
 
-                        BaseApp.Current.GlobalLogger.AppendLine(AREA, enGlobalLoggerSeverity.GravityMedia, BaseApp.GetString("Non sono state trovate patch installabili."))
+                        BaseApp.Current.GlobalLogger.AppendLine(AREA, enGlobalLoggerSeverity.Warning, BaseApp.GetString("Non sono state trovate patch installabili."))
 
                         ' Finding no patches counts as a failure.
                         bReturnValue = False
@@ -163,7 +163,7 @@ Namespace Sql.AutoFixer
 
                 Catch ex As Exception
                     bReturnValue = False
-                    BaseApp.Current.GlobalLogger.Append(AREA, enGlobalLoggerSeverity.GravityAlta, ex)
+                    BaseApp.Current.GlobalLogger.Append(AREA, enGlobalLoggerSeverity.Critical, ex)
                 Finally
                     cSaver.Save()
                     ' Fixed is set even when the run fails or throws, so success must be read from

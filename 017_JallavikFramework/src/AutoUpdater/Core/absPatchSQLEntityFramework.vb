@@ -35,7 +35,7 @@ Namespace Jallavik.Framework.AutoUpdater.Core
 
             Catch ex As Exception
                 ris = False
-                BaseApp.Current.GlobalLogger.Append(enGlobalLoggerSubject.Autofix, enGlobalLoggerSeverity.Error, ex)
+                BaseApp.Current.GlobalLogger.Append(enGlobalLoggerSubject.Autofix, enGlobalLoggerSeverity.Critical, ex)
             End Try
 
             Return ris
@@ -74,7 +74,7 @@ Namespace Jallavik.Framework.AutoUpdater.Core
 
             Catch ex As Exception
                 result = False
-                BaseApp.Current.GlobalLogger.Append(enGlobalLoggerSubject.Autofix, enGlobalLoggerSeverity.Error, ex)
+                BaseApp.Current.GlobalLogger.Append(enGlobalLoggerSubject.Autofix, enGlobalLoggerSeverity.Critical, ex)
             End Try
 
             Return result

@@ -66,7 +66,7 @@ Namespace Jallavik.Framework.AutoUpdater.Core
             Catch ex As Exception
                 ' Exceptions are logged but not rethrown. The caller receives the value bFixato
                 ' held when the exception occurred.
-                BaseApp.Current.GlobalLogger.Append(enGlobalLoggerSubject.Autofix, enGlobalLoggerSeverity.Error, ex)
+                BaseApp.Current.GlobalLogger.Append(enGlobalLoggerSubject.Autofix, enGlobalLoggerSeverity.Critical, ex)
             End Try
 
             Return bFixato

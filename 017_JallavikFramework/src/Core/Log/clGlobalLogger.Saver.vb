@@ -882,7 +882,7 @@ Namespace Jallavik.Framework.Core.Log
         Public Sub New()
             ' The default text is a line break, and Integer.MinValue is the position every
             ' overload without an index passes.
-            Me.New(Now, String.Empty, enGlobalLoggerSeverity.Default, Environment.NewLine, Environment.NewLine, Integer.MinValue)
+            Me.New(Now, String.Empty, enGlobalLoggerSeverity.None, Environment.NewLine, Environment.NewLine, Integer.MinValue)
         End Sub
 
         ''' <summary>
@@ -892,7 +892,7 @@ Namespace Jallavik.Framework.Core.Log
         Public Sub New(ByVal sTextNew As String)
             ' Overloads that take a single text use it for both Text and FormattedText; only the
             ' overloads with a separate sFormattedTextNew set them apart.
-            Me.New(Now, String.Empty, enGlobalLoggerSeverity.Default, sTextNew, sTextNew, Integer.MinValue)
+            Me.New(Now, String.Empty, enGlobalLoggerSeverity.None, sTextNew, sTextNew, Integer.MinValue)
         End Sub
 
         ''' <summary>
@@ -901,7 +901,7 @@ Namespace Jallavik.Framework.Core.Log
         ''' <param name="sTextNew">The log text</param>
         ''' <param name="iIndexPositionNew">The internal position in the log buffer</param>
         Public Sub New(ByVal sTextNew As String, ByVal iIndexPositionNew As Integer)
-            Me.New(Now, String.Empty, enGlobalLoggerSeverity.Default, sTextNew, sTextNew, iIndexPositionNew)
+            Me.New(Now, String.Empty, enGlobalLoggerSeverity.None, sTextNew, sTextNew, iIndexPositionNew)
         End Sub
 
         ''' <summary>
@@ -910,7 +910,7 @@ Namespace Jallavik.Framework.Core.Log
         ''' <param name="sTargetAreaNew">The log target area</param>
         ''' <param name="sTextNew">The log text</param>
         Public Sub New(ByVal sTargetAreaNew As String, ByVal sTextNew As String)
-            Me.New(Now, sTargetAreaNew, enGlobalLoggerSeverity.Default, sTextNew, sTextNew, Integer.MinValue)
+            Me.New(Now, sTargetAreaNew, enGlobalLoggerSeverity.None, sTextNew, sTextNew, Integer.MinValue)
         End Sub
 
         ''' <summary>
@@ -920,7 +920,7 @@ Namespace Jallavik.Framework.Core.Log
         ''' <param name="sTextNew">The log text</param>
         ''' <param name="iIndexPositionNew">The internal position in the log buffer</param>
         Public Sub New(ByVal sTargetAreaNew As String, ByVal sTextNew As String, ByVal iIndexPositionNew As Integer)
-            Me.New(Now, sTargetAreaNew, enGlobalLoggerSeverity.Default, sTextNew, sTextNew, iIndexPositionNew)
+            Me.New(Now, sTargetAreaNew, enGlobalLoggerSeverity.None, sTextNew, sTextNew, iIndexPositionNew)
         End Sub
 
         ''' <summary>

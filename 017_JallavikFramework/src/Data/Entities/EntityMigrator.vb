@@ -359,7 +359,7 @@ Namespace Jallavik.Framework.Data.Entities
           ' it back and discards the batches already saved.
           If Not Me.NeedCancel AndAlso dsRitorno IsNot Nothing Then dbTransaction.Commit()
 
-          If dsRitorno IsNot Nothing Then App.BaseApp.Current.GlobalLogger.Append(MIGRATOR_DATASET_NAME, Core.Log.enGlobalLoggerSeverity.Summary, dsRitorno.Tables(MIGRATOR_DATATABLE_RESULTS))
+          If dsRitorno IsNot Nothing Then App.BaseApp.Current.GlobalLogger.Append(MIGRATOR_DATASET_NAME, Core.Log.enGlobalLoggerSeverity.Info, dsRitorno.Tables(MIGRATOR_DATATABLE_RESULTS))
 
         End Try
 
@@ -509,7 +509,7 @@ Namespace Jallavik.Framework.Data.Entities
 
           If Not Me.NeedCancel AndAlso dsRitorno IsNot Nothing Then dbTransaction.Commit()
 
-          If dsRitorno IsNot Nothing Then App.BaseApp.Current.GlobalLogger.Append(MIGRATOR_DATASET_NAME, Core.Log.enGlobalLoggerSeverity.Summary, dsRitorno.Tables(MIGRATOR_DATATABLE_RESULTS))
+          If dsRitorno IsNot Nothing Then App.BaseApp.Current.GlobalLogger.Append(MIGRATOR_DATASET_NAME, Core.Log.enGlobalLoggerSeverity.Info, dsRitorno.Tables(MIGRATOR_DATATABLE_RESULTS))
 
         End Try
 
@@ -717,7 +717,7 @@ Namespace Jallavik.Framework.Data.Entities
 
           If Not Me.NeedCancel AndAlso dsRitorno IsNot Nothing Then dbTransaction.Commit()
 
-          If dsRitorno IsNot Nothing Then App.BaseApp.Current.GlobalLogger.Append(MIGRATOR_DATASET_NAME, Core.Log.enGlobalLoggerSeverity.Summary, dsRitorno.Tables(MIGRATOR_DATATABLE_RESULTS))
+          If dsRitorno IsNot Nothing Then App.BaseApp.Current.GlobalLogger.Append(MIGRATOR_DATASET_NAME, Core.Log.enGlobalLoggerSeverity.Info, dsRitorno.Tables(MIGRATOR_DATATABLE_RESULTS))
 
         End Try
 

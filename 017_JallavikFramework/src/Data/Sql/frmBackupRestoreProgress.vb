@@ -116,7 +116,7 @@ Public Class frmBackupRestoreProgress
       Dim sMsg02 = BaseApp.GetString("Si prega di inviarlo all'assistenza Jallavik. Grazie") + ". " + Environment.NewLine
       Dim sFinalFile As String = My.Computer.FileSystem.SpecialDirectories.Desktop + "\" + sFName
 
-      BaseApp.Current.GlobalLogger.InsertLine(sTargetArea, enGlobalLoggerSeverity.Ok, sMsg01 + sMsg02)
+      BaseApp.Current.GlobalLogger.InsertLine(sTargetArea, enGlobalLoggerSeverity.Info, sMsg01 + sMsg02)
 
       ' False overwrites any earlier file of the same name; Encoding.Default is the system ANSI
       ' code page.
@@ -130,7 +130,7 @@ Public Class frmBackupRestoreProgress
         Process.Start(sFinalFile)
       End If
     Catch ex As Exception
-      BaseApp.Current.GlobalLogger.Append(sTargetArea, enGlobalLoggerSeverity.ErrorWarning, ex)
+      BaseApp.Current.GlobalLogger.Append(sTargetArea, enGlobalLoggerSeverity.Warning, ex)
     Finally
       ' The link stays visible after a failed save so the user can try again.
       If bAllOk Then labLink01.Visible = False

@@ -377,7 +377,7 @@ Namespace Jallavik.Framework.Data.Sql
                 ' Runs on success and on failure, so the log always gets the exact text the user
                 ' sees.
                 sTmpResult = sbResult.ToString
-                BaseApp.Current.GlobalLogger.AppendLine("Restore", enGlobalLoggerSeverity.Medium, sTmpResult)
+                BaseApp.Current.GlobalLogger.AppendLine("Restore", enGlobalLoggerSeverity.Warning, sTmpResult)
             End Try
 
             Return sTmpResult

@@ -285,14 +285,14 @@ Namespace Jallavik.Framework.Net.RSS
             ' Display the response cStream.
             Dim encUTF8 As System.Text.Encoding = System.Text.Encoding.GetEncoding("utf-8")
             Dim reader As New IO.StreamReader(stmData, encUTF8)
-            BaseApp.Current.GlobalLogger.AppendLine(NameOf(clRSSChannel), enGlobalLoggerSeverity.Debug, "Response stream received")
+            BaseApp.Current.GlobalLogger.AppendLine(NameOf(clRSSChannel), enGlobalLoggerSeverity.DBGDebug, "Response stream received")
             Dim chrBuffer(256) As Char
             ' Read blocks of 256 characters until the end of the stream is reached.
             Dim count As Integer = reader.Read(chrBuffer, 0, 256)
-            BaseApp.Current.GlobalLogger.AppendLine(NameOf(clRSSChannel), enGlobalLoggerSeverity.Debug, "HTML ...")
+            BaseApp.Current.GlobalLogger.AppendLine(NameOf(clRSSChannel), enGlobalLoggerSeverity.DBGDebug, "HTML ...")
             While count > 0
                 Dim buf As New String(chrBuffer, 0, count)
-                BaseApp.Current.GlobalLogger.Append(NameOf(clRSSChannel), enGlobalLoggerSeverity.Debug, buf)
+                BaseApp.Current.GlobalLogger.Append(NameOf(clRSSChannel), enGlobalLoggerSeverity.DBGDebug, buf)
                 count = reader.Read(chrBuffer, 0, 256)
             End While
             BaseApp.Current.GlobalLogger.AppendLine(NameOf(clRSSChannel))

@@ -1121,11 +1121,11 @@ Namespace Global.Jallavik.Macchine.App
 				If Not Me.ConnectionMan.LoadFromRegistry() Then
 
 					Me.ConnectionMan.DatabaseType = enDBMSTypes.SQLClient
-					Me.GlobalLogger.AppendLine(Me.ProductInternalCode, enGlobalLoggerSeverity.Warn, "Cannot read database connection string from Windows registry")
+					Me.GlobalLogger.AppendLine(Me.ProductInternalCode, enGlobalLoggerSeverity.Warning, "Cannot read database connection string from Windows registry")
 
 					' Without the default file, the remote default is used.
 					If Not Me.ConnectionMan.CheckDatabaseFile() Then
-						Me.GlobalLogger.AppendFormatLine(Me.ProductInternalCode, enGlobalLoggerSeverity.Warn, "Default database file '{0}' not found!", Me.ConnectionMan.DefaultDatabaseName)
+						Me.GlobalLogger.AppendFormatLine(Me.ProductInternalCode, enGlobalLoggerSeverity.Warning, "Default database file '{0}' not found!", Me.ConnectionMan.DefaultDatabaseName)
 						Me.ConnectionMan.MyConnection.ConnectionString = Me.ConnectionMan.DefaultRemoteConnection.ConnectionString
 
 					Else
@@ -1148,7 +1148,7 @@ Namespace Global.Jallavik.Macchine.App
 										boDefaultLocalDBConnectionStringFound = True
 										Exit For
 									Else
-										Me.GlobalLogger.AppendFormatLine(Me.ProductInternalCode, enGlobalLoggerSeverity.Warn, "Default {0} connection string not working: '{1}'", diKeyValuePair.Key.ToString, priHideConnectionPassword(LocalDBConnection.ConnectionString))
+										Me.GlobalLogger.AppendFormatLine(Me.ProductInternalCode, enGlobalLoggerSeverity.Warning, "Default {0} connection string not working: '{1}'", diKeyValuePair.Key.ToString, priHideConnectionPassword(LocalDBConnection.ConnectionString))
 									End If
 								End If
 							Next
@@ -1166,7 +1166,7 @@ Namespace Global.Jallavik.Macchine.App
 
 				If Not Me.ConnectionMan.TestConnection(Me.ConnectionMan.MyConnection, True) Then
 					If Me.ConnectionMan.MyConnection IsNot Nothing Then
-						Me.GlobalLogger.AppendFormatLine(Me.ProductInternalCode, enGlobalLoggerSeverity.Warn, "Current connection string not working: '{0}'", priHideConnectionPassword(Me.ConnectionMan.MyConnection.ConnectionString))
+						Me.GlobalLogger.AppendFormatLine(Me.ProductInternalCode, enGlobalLoggerSeverity.Warning, "Current connection string not working: '{0}'", priHideConnectionPassword(Me.ConnectionMan.MyConnection.ConnectionString))
 					End If
 					If Me.ConnectionMan.LoadFromWindow(frmConnect.GetDelegateFactory()) = DialogResult.OK Then
 						boRetVal = True

@@ -55,7 +55,7 @@ Namespace Global.Jallavik.Macchine.App
                 End If
 
                 ' Logged after the fallback. An empty value here means ChangeUICulture failed.
-                BaseApp.Current.GlobalLogger.AppendFormatLine(BaseApp.Current.ProductInternalCode, enGlobalLoggerSeverity.Status, "Current localisation set to: '{0}'", BaseApp.Localisation)
+                BaseApp.Current.GlobalLogger.AppendFormatLine(BaseApp.Current.ProductInternalCode, enGlobalLoggerSeverity.Info, "Current localisation set to: '{0}'", BaseApp.Localisation)
 
                 '' cerco il fileset della localizzazione "LocalDataSet"
                 BaseApp.Current.LocaleDataSet = BaseApp.GetResource(Of System.Data.DataSet)("LocalDataSet")
@@ -71,7 +71,7 @@ Namespace Global.Jallavik.Macchine.App
                     str.Close()
                 End Using
                 If Not o Then Return False
-                BaseApp.Current.GlobalLogger.AppendFormatLine(BaseApp.Current.ProductInternalCode, enGlobalLoggerSeverity.Status, "Authorization library loaded from file: {0}", aut_path)
+                BaseApp.Current.GlobalLogger.AppendFormatLine(BaseApp.Current.ProductInternalCode, enGlobalLoggerSeverity.Info, "Authorization library loaded from file: {0}", aut_path)
 
                 '' alla fine carico le impostazioni utente di sistema
                 Try
@@ -83,7 +83,7 @@ Namespace Global.Jallavik.Macchine.App
                             clUtente.SystemUser.LoadAutorizzazioni(ppp)
                             ppp.Close()
                         End Using
-                        BaseApp.Current.GlobalLogger.AppendFormatLine(BaseApp.Current.ProductInternalCode, enGlobalLoggerSeverity.Status, "System users authorizations loaded from file: {0}", f)
+                        BaseApp.Current.GlobalLogger.AppendFormatLine(BaseApp.Current.ProductInternalCode, enGlobalLoggerSeverity.Info, "System users authorizations loaded from file: {0}", f)
                     Else
                         clUtente.SystemUser.SetAuthorizationDefault()
                     End If
@@ -124,13 +124,13 @@ Namespace Global.Jallavik.Macchine.App
                         ' A False or Nothing return value counts as failure.
                         If Not CBool(oCmd.ReturnValue) Then
                             iRet = 4
-                            WriteError(enGlobalLoggerSeverity.Message, "An unexpected error occurred when trying to save the configuration.")
+                            WriteError(enGlobalLoggerSeverity.Info, "An unexpected error occurred when trying to save the configuration.")
                             ' Returning here still disposes the command, because the Return is
                             ' inside the Using block.
                             Return iRet
                         End If
 
-                        WriteError(enGlobalLoggerSeverity.Information, "The Demo period has been reset successfully.")
+                        WriteError(enGlobalLoggerSeverity.Info, "The Demo period has been reset successfully.")
                     End Using
 
                 Else
@@ -138,7 +138,7 @@ Namespace Global.Jallavik.Macchine.App
                     iRet = 3
                     ' A placeholder keeps the message readable when no profile key is set.
                     If String.IsNullOrEmpty(sConnectionKey) Then sConnectionKey = "<empty>"
-                    WriteError(enGlobalLoggerSeverity.Message, String.Format("Database connection error.{0}The connection string for profile '{1}' is missing or not valid.", Environment.NewLine, sConnectionKey))
+                    WriteError(enGlobalLoggerSeverity.Info, String.Format("Database connection error.{0}The connection string for profile '{1}' is missing or not valid.", Environment.NewLine, sConnectionKey))
 
                 End If
 
@@ -175,9 +175,9 @@ Namespace Global.Jallavik.Macchine.App
                 ResetColor()
 
                 If udtStatus = enRANUActionStatus.OK Then
-                    WriteError(enGlobalLoggerSeverity.Information, "Backup successfully completed.")
+                    WriteError(enGlobalLoggerSeverity.Info, "Backup successfully completed.")
                 Else
-                    WriteError(enGlobalLoggerSeverity.Message, "An error occurred while trying to backup the database.")
+                    WriteError(enGlobalLoggerSeverity.Info, "An error occurred while trying to backup the database.")
                     ' Any status other than OK maps to return code 3.
                     iRet = 3
                 End If

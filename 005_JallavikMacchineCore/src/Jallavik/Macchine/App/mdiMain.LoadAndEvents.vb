@@ -419,7 +419,7 @@ Namespace Global.Jallavik.Macchine.App
                     Try
                         ' A Form sender gets Debug severity, any other sender gets Information.
                         ' Errors are shown in a message box only at Information.
-                        .DisplaySeverity = If(TypeOf sender Is Form, enGlobalLoggerSeverity.Debug, enGlobalLoggerSeverity.Information)
+                        .DisplaySeverity = If(TypeOf sender Is Form, enGlobalLoggerSeverity.DBGDebug, enGlobalLoggerSeverity.Info)
                         Dim sta As enNdujaKeyStatus = Await OnNdujaCheckStatusAsync()
                         If .AutoUpdater IsNot Nothing AndAlso Not BaseApp.Current.AutoUpdateServiceBlocked Then
                             BaseApp.Current.AutoUpdateServiceBlockedReason = sUpdPrompt
@@ -432,7 +432,7 @@ Namespace Global.Jallavik.Macchine.App
                         .RefreshToolStripItem(buBuy)
                     Catch ex As Exception
                         Call BaseApp.Current.EventMan.Generate(322, ex)
-                        If .DisplaySeverity = enGlobalLoggerSeverity.Information Then Call BaseApp.Current.EventMan.Display()
+                        If .DisplaySeverity = enGlobalLoggerSeverity.Info Then Call BaseApp.Current.EventMan.Display()
                     Finally
                         ' The reason is cleared only if it still holds this prompt, so a different
                         ' reason set by other code during the awaits is kept.

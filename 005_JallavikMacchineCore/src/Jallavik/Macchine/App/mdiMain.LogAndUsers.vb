@@ -77,7 +77,7 @@ Namespace Global.Jallavik.Macchine.App
 
         Public ReadOnly Property MinimalSeverity As enGlobalLoggerSeverity Implements IGlobalLoggerBaseListener.MinimalSeverity
             Get
-                Return enGlobalLoggerSeverity.Information
+                Return enGlobalLoggerSeverity.Info
             End Get
         End Property
 

@@ -246,7 +246,7 @@ Namespace Global.Jallavik.Macchine.App
                 Dim lSpicy As absBaseSpicyGUI
                 lSpicy = DirectCast(Framework.App.BaseApp.Current.TasteSpicy, absBaseSpicyGUI)
                 ' Settiamo il DEBUG
-                lSpicy.DisplaySeverity = enGlobalLoggerSeverity.Debug
+                lSpicy.DisplaySeverity = enGlobalLoggerSeverity.DBGDebug
                 ' Trattiamoo qua la versione Demo
                 If (lSpicy.IsDemo) Then
                     Dim lstrDemoStart As String

@@ -1302,7 +1302,7 @@ Public Class ucGrdDocRelazionePage(Of TEntityParent As {EntityBase, IDocumentEnt
 
 		'Log di Debug
 		BaseApp.Current.GlobalLogger.AppendLine("Indicate", _
-												enGlobalLoggerSeverity.Debug, _
+												enGlobalLoggerSeverity.DBGDebug, _
 												e.Column.ToolTipText)
 
 		Select Case sColumnName

@@ -882,7 +882,7 @@ Namespace Core.UI.Grid
             Dim sColumn As String = e.Column.AspectName
 
             ' Logs the column's tooltip text at Information level each time editing starts.
-            Framework.App.BaseApp.Current.GlobalLogger.AppendLine("Indicate", enGlobalLoggerSeverity.Information, e.Column.ToolTipText)
+            Framework.App.BaseApp.Current.GlobalLogger.AppendLine("Indicate", enGlobalLoggerSeverity.Info, e.Column.ToolTipText)
 
             Select Case sColumn
                 Case "StatoFisico"

@@ -991,7 +991,7 @@ Namespace Core.UI.Grid
             ' Each edit start logs the column's tooltip as an information entry.
             BaseApp.Current.GlobalLogger.AppendLine( _
                 "Indicate", _
-                 Framework.Core.Log.enGlobalLoggerSeverity.Information, _
+                 Framework.Core.Log.enGlobalLoggerSeverity.Info, _
                 e.Column.ToolTipText)
 
             Select Case cColName

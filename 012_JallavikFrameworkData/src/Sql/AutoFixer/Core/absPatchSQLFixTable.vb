@@ -49,17 +49,17 @@ Namespace Sql.AutoFixer.Core
           boolSuccess = RunScript(SQLFileName)
           If boolSuccess Then
             iSuccessCount += 1
-            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "La struttura della tabella '{0}' e' stata modificata correttamente.", TableName)
+            BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "La struttura della tabella '{0}' e' stata modificata correttamente.", TableName)
           Else
             BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Warning, "Errore in fase di modifica struttura per la tabella '{0}'!", TableName)
           End If
         Else
           iSuccessCount += 1
-          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "La tabella '{0}' risulta gia' della dimensione prevista ({1} colonne o superiore).", TableName, ExpectedColumns)
+          BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "La tabella '{0}' risulta gia' della dimensione prevista ({1} colonne o superiore).", TableName, ExpectedColumns)
         End If
         ItemCurrent += 1
       Catch ex As Exception
-        BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+        BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
       Finally
         ' The result comes from the counter, not boolSuccess. An exception before the increment
         ' yields False, and one after it yields True.

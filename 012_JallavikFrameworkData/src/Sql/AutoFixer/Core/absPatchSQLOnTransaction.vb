@@ -75,31 +75,31 @@ Namespace Sql.AutoFixer.Core
           cn.Open()
           Using cmBegin As DbTransaction = cn.BeginTransaction()
             Try
-              BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "Iniziata transazione con livello di isolamento {0}", cmBegin.IsolationLevel.ToString())
+              BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "Iniziata transazione con livello di isolamento {0}", cmBegin.IsolationLevel.ToString())
               ' The error logs below print CurrentCommand, ItemCurrent and ItemCount. The override
               ' should update them before each command so a failure names the command that ran.
               boolReturn = proRunFixOnTransaction(cmBegin, factory)
             Catch sqlex As SqlClient.SqlException
               boolReturn = False
               BaseApp.Current.GlobalLogger.AppendLine("Autofix")
-              BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Error, "Il comando {0}/{1} ha sollevato un'eccezione SQL: ", ItemCurrent, ItemCount)
-              BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, CurrentCommand & Environment.NewLine)
-              BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Error, "Numero eccezione: {0}", sqlex.Number.ToString())
-              BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, sqlex)
+              BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Critical, "Il comando {0}/{1} ha sollevato un'eccezione SQL: ", ItemCurrent, ItemCount)
+              BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, CurrentCommand & Environment.NewLine)
+              BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Critical, "Numero eccezione: {0}", sqlex.Number.ToString())
+              BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, sqlex)
             Catch ex As DbException
               boolReturn = False
               BaseApp.Current.GlobalLogger.AppendLine("Autofix")
-              BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Error, "Il comando {0}/{1} ha sollevato un'eccezione DB: ", ItemCurrent, ItemCount)
-              BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, CurrentCommand & Environment.NewLine)
-              BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Error, "Numero eccezione: {0}", ex.ErrorCode.ToString())
-              BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+              BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Critical, "Il comando {0}/{1} ha sollevato un'eccezione DB: ", ItemCurrent, ItemCount)
+              BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, CurrentCommand & Environment.NewLine)
+              BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Critical, "Numero eccezione: {0}", ex.ErrorCode.ToString())
+              BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
             Catch ex As Exception
               boolReturn = False
               BaseApp.Current.GlobalLogger.AppendLine("Autofix")
-              BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Error, "Si è verificato un errore non previsto")
-              BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Error, "Il comando {0}/{1} probabilmente non è stato eseguito: ", ItemCurrent, ItemCount)
-              BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, CurrentCommand & Environment.NewLine)
-              BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+              BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Critical, "Si è verificato un errore non previsto")
+              BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Critical, "Il comando {0}/{1} probabilmente non è stato eseguito: ", ItemCurrent, ItemCount)
+              BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, CurrentCommand & Environment.NewLine)
+              BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
             Finally
               ' Ending the transaction here covers normal return and all caught exceptions before
               ' Using disposes it. An exception from Commit or Rollback goes to the outer
@@ -108,9 +108,9 @@ Namespace Sql.AutoFixer.Core
                 If boolReturn Then
                   cmBegin.Commit()
                   BaseApp.Current.GlobalLogger.AppendLine("Autofix")
-                  BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Information, "Eseguita commit della transazione")
+                  BaseApp.Current.GlobalLogger.AppendLine("Autofix", enGlobalLoggerSeverity.Info, "Eseguita commit della transazione")
                   ' These totals are zero unless the override sets them.
-                  BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Information, "In totale aggiunte {0} righe, modificate {1} righe, eliminate {2} righe", TotInsert, TotUpdate, TotDelete)
+                  BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Info, "In totale aggiunte {0} righe, modificate {1} righe, eliminate {2} righe", TotInsert, TotUpdate, TotDelete)
                 Else
                   cmBegin.Rollback()
                   BaseApp.Current.GlobalLogger.AppendLine("Autofix")
@@ -125,15 +125,15 @@ Namespace Sql.AutoFixer.Core
         End Using
       Catch sqlex As SqlClient.SqlException
         boolReturn = False
-        BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Error, "Numero eccezione: {0}", sqlex.Number.ToString())
-        BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, sqlex)
+        BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Critical, "Numero eccezione: {0}", sqlex.Number.ToString())
+        BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, sqlex)
       Catch ex As DbException
         boolReturn = False
-        BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Error, "Numero eccezione: {0}", ex.ErrorCode.ToString())
-        BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+        BaseApp.Current.GlobalLogger.AppendFormatLine("Autofix", enGlobalLoggerSeverity.Critical, "Numero eccezione: {0}", ex.ErrorCode.ToString())
+        BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
       Catch ex As Exception
         boolReturn = False
-        BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Error, ex)
+        BaseApp.Current.GlobalLogger.Append("Autofix", enGlobalLoggerSeverity.Critical, ex)
       End Try
       RunFix = boolReturn
     End Function

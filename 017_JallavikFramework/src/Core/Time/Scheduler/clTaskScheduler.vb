@@ -1630,7 +1630,7 @@ Namespace Jallavik.Framework.Core.Time.Scheduler
 
                                 If delEvent IsNot Nothing Then
                                     App.BaseApp.Current.GlobalLogger.AppendFormatLine(TABLE_NAME, _
-                                                                                enGlobalLoggerSeverity.Information, _
+                                                                                enGlobalLoggerSeverity.Info, _
                                                                                 "Initializing task ({0} - {1})", _
                                                                                 {cTask.Name, cTask.TaskGUID.ToString})
                                     delEvent.Invoke(Me, objEventArgs)
@@ -1663,7 +1663,7 @@ Namespace Jallavik.Framework.Core.Time.Scheduler
 
                                             If boInvokeRequired Then
                                                 App.BaseApp.Current.GlobalLogger.AppendFormatLine(TABLE_NAME, _
-                                                                                            enGlobalLoggerSeverity.Information, _
+                                                                                            enGlobalLoggerSeverity.Info, _
                                                                                             "Executing task in main thread ({0} - {1})", _
                                                                                             {cTask.Name, cTask.TaskGUID.ToString})
                                                 ' Invoking on main thread: executing the Execute method 
@@ -1672,12 +1672,12 @@ Namespace Jallavik.Framework.Core.Time.Scheduler
 
                                                 If cTask.InBackground Then
                                                     App.BaseApp.Current.GlobalLogger.AppendFormatLine(TABLE_NAME, _
-                                                                                            enGlobalLoggerSeverity.Information, _
+                                                                                            enGlobalLoggerSeverity.Info, _
                                                                                             "Executing task in background ({0} - {1})", _
                                                                                             {cTask.Name, cTask.TaskGUID.ToString})
                                                 Else
                                                     App.BaseApp.Current.GlobalLogger.AppendFormatLine(TABLE_NAME, _
-                                                                                            enGlobalLoggerSeverity.Information, _
+                                                                                            enGlobalLoggerSeverity.Info, _
                                                                                             "Executing task in main thread ({0} - {1})", _
                                                                                             {cTask.Name, cTask.TaskGUID.ToString})
 
@@ -1703,7 +1703,7 @@ Namespace Jallavik.Framework.Core.Time.Scheduler
                                                     ' method, so with several targets it accumulates
                                                     ' across them.
                                                     App.BaseApp.Current.GlobalLogger.AppendFormatLine(TABLE_NAME, _
-                                                                                                            enGlobalLoggerSeverity.Information, _
+                                                                                                            enGlobalLoggerSeverity.Info, _
                                                                                                             "Terminating task ({0} - {1}). Elapsed time: {2}.", _
                                                                                                             {cTask.Name, cTask.TaskGUID.ToString, swTimer.Elapsed.ToString})
                                                     delEvent.Invoke(Me, objEventArgs)
@@ -2099,7 +2099,7 @@ Namespace Jallavik.Framework.Core.Time.Scheduler
                     ' Initializing a 60 secs timer
                     objInternalTimer = Me.InternalTimer(60)
                     App.BaseApp.Current.GlobalLogger.AppendLine(TABLE_NAME, _
-                                                    enGlobalLoggerSeverity.Information, _
+                                                    enGlobalLoggerSeverity.Info, _
                                                     "Created new timer with 60 seconds interval")
                 End If
 
@@ -2252,7 +2252,7 @@ Namespace Jallavik.Framework.Core.Time.Scheduler
                     Me.lisIdleTaskRows.Count > 0 Then
 
                     App.BaseApp.Current.GlobalLogger.AppendFormatLine(TABLE_NAME, _
-                                                                      enGlobalLoggerSeverity.Information, _
+                                                                      enGlobalLoggerSeverity.Info, _
                                                                       "Application is idle: found {0} task(s)", _
                                                                       {Me.lisIdleTaskRows.Count.ToString})
 
