@@ -95,7 +95,7 @@ Namespace Jallavik.Tests
             Dim cSettings = BaseApp.Current.GlobalLogger.Settings
             Dim oDestination As Object = cSettings("SaverDestination"), oMode As Object = cSettings("SaverMode")
             cSettings("SaverDestination") = "FILE"
-            cSettings("SaverMode") = CByte(Framework.Core.Log.enGlobalLoggerSaverMode.FileFull)
+            cSettings("SaverMode") = CByte(Framework.Core.Log.enGlobalLoggerSaverMode.OnBufferFull)
             Try
                 Using frm As New Jallavik.Macchine.Core.Log.frmGlobalLoggerSettings()
                     frm.Show()

@@ -120,7 +120,7 @@ Public Class frmGlobalLogger
 
             ' Inizializza la variabile pubblica e fai partire il salvataggio
             cGlobalLoggerSaver = New clGlobalLoggerSaverExtended(BaseApp.Current.GlobalLogger)
-            cGlobalLoggerSaver.SaverMode = enGlobalLoggerSaverMode.WithBuffer
+            cGlobalLoggerSaver.SaverMode = enGlobalLoggerSaverMode.OnBufferFull
             ' Every line the saver accepts is routed through this delegate into the console box.
             cGlobalLoggerSaver.SetCustomLogEventTriggeredDelegate = New LogEventTriggeredEventHandler(Of EventArgs(Of String))(AddressOf cGlobalLoggerSaver_CustomLogEventTriggered)
             ' This stamp also builds the default file name offered by SaveToFile.

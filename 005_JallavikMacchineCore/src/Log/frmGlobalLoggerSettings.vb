@@ -52,10 +52,10 @@ Public Class frmGlobalLoggerSettings : Implements IAppWinStyle
                 ' Only File, FileFull, 17 and 18 are recognised, and 17 and 18 also tick the idle
                 ' box. A non-numeric mode is read as 0. Any unrecognised value clears the
                 ' destination, so no saving is shown.
-                If intMode = enGlobalLoggerSaverMode.File Then
+                If intMode = enGlobalLoggerSaverMode.OnNewEntries Then
                     opiSaveModeOnNewEntries.Checked = True
                     cheSaveModeIdle.Checked = False
-                ElseIf intMode = enGlobalLoggerSaverMode.FileFull Then
+                ElseIf intMode = enGlobalLoggerSaverMode.OnBufferFull Then
                     opiSaveModeOnBufferFull.Checked = True
                     cheSaveModeIdle.Checked = False
                 ElseIf intMode = 17 Then
@@ -120,14 +120,14 @@ Public Class frmGlobalLoggerSettings : Implements IAppWinStyle
                 Dim intMode As enGlobalLoggerSaverMode
 
                 If opiSaveModeOnBufferFull.Checked Then
-                    intMode = enGlobalLoggerSaverMode.FileFull
+                    intMode = enGlobalLoggerSaverMode.OnBufferFull
                 Else
-                    intMode = enGlobalLoggerSaverMode.File
+                    intMode = enGlobalLoggerSaverMode.OnNewEntries
                 End If
 
                 If cheSaveModeIdle.Checked Then
                     ' FlushOnIdle is combined with the base trigger by Or.
-                    intMode = intMode Or enGlobalLoggerSaverMode.FlushOnIdle
+                    intMode = intMode Or enGlobalLoggerSaverMode.Idle
                 End If
 
                 objParams(1) = intMode

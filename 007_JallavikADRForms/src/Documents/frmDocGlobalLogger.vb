@@ -195,7 +195,7 @@ Public Class frmDocGlobalLogger
       ' The FormClosed handler is attached before the saver is created. If creation fails, the
       ' Catch detaches it so closing never calls Dispose on Nothing.
       cGlobalLoggerSaver = New clGlobalLoggerSaverExtended(BaseApp.Current.GlobalLogger)
-      cGlobalLoggerSaver.SaverMode = enGlobalLoggerSaverMode.NewStream
+      cGlobalLoggerSaver.SaverMode = enGlobalLoggerSaverMode.OnNewEntries
       ' The delegate is set before the welcome message, so those lines already reach txtLog.
       cGlobalLoggerSaver.SetCustomLogEventTriggeredDelegate = AddressOf cGlobalLoggerSaver_CustomLogEventTriggered
       cGlobalLoggerSaver.SessionDate = Now

@@ -597,7 +597,7 @@ Partial Public Class mdiMain
             ' Only the extended saver is switched to file-based mode; any other saver keeps its
             ' current mode.
             If cGlobalLoggerSaver IsNot Nothing AndAlso TypeOf cGlobalLoggerSaver Is clGlobalLoggerSaverExtended Then
-                cGlobalLoggerSaver.SaverMode = enGlobalLoggerSaverMode.FileBased
+                cGlobalLoggerSaver.SaverMode = enGlobalLoggerSaverMode.OnNewEntries
             End If
             ' This closes and clears the archive and info panels through the eResetDockPanel
             ' handlers before the database is replaced.

@@ -599,7 +599,7 @@ Partial Public Class mdiMain
 		If Not e.Cancel Then
 			Dim saver As clGlobalLoggerSaver = CType(BaseApp.Current, ADRApp).GlobalLoggerSaver
 			If saver IsNot Nothing AndAlso TypeOf saver Is clGlobalLoggerSaverExtended Then
-				saver.SaverMode = enGlobalLoggerSaverMode.Store
+				saver.SaverMode = enGlobalLoggerSaverMode.SaverCurrentSessionMode
 			End If
 
 			' Rimuovo informazioni

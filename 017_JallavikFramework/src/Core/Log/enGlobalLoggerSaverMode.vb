@@ -32,16 +32,6 @@ Namespace Jallavik.Framework.Core.Log
         ''' a particular event
         ''' </summary>
         Idle = 16
-        ' Other names 005's logger windows use (its settings read 17 and 18 as a mode with Idle)
-        File = OnNewEntries
-        FileFull = OnBufferFull
-        WithBuffer = OnBufferFull
-        FlushOnIdle = Idle
-        ' Other names ADR's main window uses
-        FileBased = OnNewEntries
-        Store = SaverCurrentSessionMode
-        ' Other name ADR's log window uses: a new stream written as entries come
-        NewStream = OnNewEntries
     End Enum
 
 End Namespace
