@@ -39,7 +39,7 @@ Namespace Jallavik.Tests
                 End If
             Next
             For Each sField In {"TIPO", "STATO"}
-                Dim sKey = String.Format("FASCICOLOTECNICO.{0}.{1}", sField, CStr(enFieldErrorType.Empty))
+                Dim sKey = String.Format("FASCICOLOTECNICO.{0}.{1}", sField, CStr(enFieldErrorType.NullValue))
                 If tMessages.Rows.Find(sKey) Is Nothing Then tMessages.Rows.Add(sKey, sField & " required")
             Next
 

@@ -56,9 +56,9 @@ Namespace Jallavik.Tests
                     Assert.Equal("Backup non riuscito", ev.LastError.TitlePrompt)
                     Assert.StartsWith("Non è stato possibile eseguire il backup del database.", ev.LastError.DisplayedPrompt)
 
-                    Dim sRequired As String = ev.ValidateField(True, "Azienda", "RagioneSociale", enFieldErrorType.Required)
+                    Dim sRequired As String = ev.ValidateField(True, "Azienda", "RagioneSociale", enFieldErrorType.NullValue)
                     Assert.Equal("Indicare la ragione sociale dell'azienda.", sRequired)
-                    Assert.Equal(String.Empty, ev.ValidateField(False, "Azienda", "RagioneSociale", enFieldErrorType.Required))
+                    Assert.Equal(String.Empty, ev.ValidateField(False, "Azienda", "RagioneSociale", enFieldErrorType.NullValue))
 
                     Assert.True(ev.Generate(11060, sRequired))
                     Assert.Equal("Dati non validi", ev.LastError.TitlePrompt)

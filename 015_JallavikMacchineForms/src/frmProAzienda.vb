@@ -828,7 +828,7 @@ Public Class frmProAzienda
                     ' The names are compared in upper case against the control Tags
                     ' "RagioneSociale" and "Stato". Nothing or whitespace only is a Required
                     ' error.
-                    e.ErrorMessage = .ValidateField(e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim), Me.DataMemberTable, e.Field, Log.enFieldErrorType.Required)
+                    e.ErrorMessage = .ValidateField(e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim), Me.DataMemberTable, e.Field, Log.enFieldErrorType.NullValue)
             End Select
         End With
     End Sub

@@ -2068,27 +2068,27 @@ Imports System.ComponentModel
                 If Me.Tipo = "LM2" Then
                 Else
                     e.ErrorMessage = _
-                    BaseApp.Current.EventMan.ValidateField(((e.Value Is Nothing) OrElse (String.IsNullOrEmpty(e.Value.ToString.Trim) = True)), Me.DataMemberTable, e.Field, enFieldErrorType.Empty)
+                    BaseApp.Current.EventMan.ValidateField(((e.Value Is Nothing) OrElse (String.IsNullOrEmpty(e.Value.ToString.Trim) = True)), Me.DataMemberTable, e.Field, enFieldErrorType.NullValue)
                 End If
 
 
             Case "TITOLO"
                 If Me.Tipo = "LM2" Then
                     e.ErrorMessage = _
-                    BaseApp.Current.EventMan.ValidateField(((e.Value Is Nothing) OrElse (String.IsNullOrEmpty(e.Value.ToString.Trim) = True)), Me.DataMemberTable, e.Field, enFieldErrorType.Empty)
+                    BaseApp.Current.EventMan.ValidateField(((e.Value Is Nothing) OrElse (String.IsNullOrEmpty(e.Value.ToString.Trim) = True)), Me.DataMemberTable, e.Field, enFieldErrorType.NullValue)
                 Else
                 End If
 
 
             Case "STATO", "TIPO", "GUIDP_MACCHINA", "GUID_NORMA"
                 e.ErrorMessage = _
-                BaseApp.Current.EventMan.ValidateField(((e.Value Is Nothing) OrElse (String.IsNullOrEmpty(e.Value.ToString.Trim) = True)), Me.DataMemberTable, e.Field, enFieldErrorType.Empty)
+                BaseApp.Current.EventMan.ValidateField(((e.Value Is Nothing) OrElse (String.IsNullOrEmpty(e.Value.ToString.Trim) = True)), Me.DataMemberTable, e.Field, enFieldErrorType.NullValue)
 
             Case "GUID_SCHEMAVR"
                 'Controllo di avvenuta impostazione del schema della macchina
                 If (Me.Tipo.StartsWith("VR") Or Me.Tipo.StartsWith("VX") Or Me.Tipo = "CK1") AndAlso Me.isNew Then
                     e.ErrorMessage = _
-                    BaseApp.Current.EventMan.ValidateField(((e.Value Is Nothing) OrElse (String.IsNullOrEmpty(e.Value.ToString.Trim) = True)), Me.DataMemberTable, e.Field, enFieldErrorType.Empty)
+                    BaseApp.Current.EventMan.ValidateField(((e.Value Is Nothing) OrElse (String.IsNullOrEmpty(e.Value.ToString.Trim) = True)), Me.DataMemberTable, e.Field, enFieldErrorType.NullValue)
                 Else
                     e.ErrorMessage = String.Empty
                 End If

@@ -1598,10 +1598,10 @@ Partial Public Class frmProMacchina
             ' Name, state, type and project are mandatory. The schema is mandatory only for new
             ' items.
             Case "CI", "STATO", "TIPO", "GUIDP_PROGETTO"
-                e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim), DataMemberTable, e.Field, enFieldErrorType.Mandatory)
+                e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim), DataMemberTable, e.Field, enFieldErrorType.NullValue)
             Case "GUID_SCHEMAVR"
                 If Me.isNew Then
-                    e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim), DataMemberTable, e.Field, enFieldErrorType.Mandatory)
+                    e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim), DataMemberTable, e.Field, enFieldErrorType.NullValue)
                 Else
                     e.ErrorMessage = String.Empty
                 End If

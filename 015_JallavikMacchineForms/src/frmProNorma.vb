@@ -265,7 +265,7 @@ Imports Jallavik.Macchine.Datasets
                 Case "CI", "TIPO", "AREA"
                     ' A value that is Nothing, empty or only whitespace counts as missing for
                     ' CI, Tipo and Area.
-                    e.ErrorMessage = .ValidateField((e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim)), Me.DataMemberTable, e.Field, enFieldErrorType.MissingInputData)
+                    e.ErrorMessage = .ValidateField((e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim)), Me.DataMemberTable, e.Field, enFieldErrorType.NullValue)
             End Select
         End With
 

@@ -643,7 +643,7 @@ Public Class frmProProgetto : Inherits frmPro
                 ' Blank or whitespace-only values count as missing.
                 Case ("CI"), ("STATO"), ("GUIDP_AZIENDA")
                     e.ErrorMessage = .ValidateField((e.Value Is Nothing) OrElse (String.IsNullOrEmpty(e.Value.ToString.Trim)), _
-                                                    DataMemberTable, e.Field, enFieldErrorType.ValueRequired)
+                                                    DataMemberTable, e.Field, enFieldErrorType.NullValue)
 
             End Select
 

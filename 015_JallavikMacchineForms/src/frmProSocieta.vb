@@ -612,7 +612,7 @@ Partial Public Class frmProSocieta
                 ' These fields are required. Text made only of blanks counts as empty.
                 Case "RAGIONESOCIALE", "STATO", "GUIDDIRETTIVA"
                     e.ErrorMessage = .ValidateField((e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString().Trim())) _
-                                                    , Me.DataMemberTable, e.Field, enFieldErrorType.Required)
+                                                    , Me.DataMemberTable, e.Field, enFieldErrorType.NullValue)
 
             End Select
 

@@ -478,7 +478,7 @@ Public Class frmProUtente
                 Case "CI", "STATO"
                     ' CI and Stato are required. Whitespace-only input counts as empty, and field
                     ' names are compared in upper case.
-                    e.ErrorMessage = .ValidateField((e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim)), DataMemberTable, e.Field, enFieldErrorType.Required)
+                    e.ErrorMessage = .ValidateField((e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim)), DataMemberTable, e.Field, enFieldErrorType.NullValue)
             End Select
         End With
     End Sub

@@ -479,9 +479,9 @@ Public Class frmProVRSCX
         Select Case e.Field.ToUpperInvariant
             Case "TITOLO", "STATO", "TIPO"
                 ' Nothing, empty and whitespace-only values all fail as required.
-                e.ErrorMessage = objEventMan.ValidateField((e.Value Is Nothing) OrElse String.IsNullOrEmpty(e.Value.ToString.Trim), Me.DataMemberTable, e.Field, enFieldErrorType.Required)
+                e.ErrorMessage = objEventMan.ValidateField((e.Value Is Nothing) OrElse String.IsNullOrEmpty(e.Value.ToString.Trim), Me.DataMemberTable, e.Field, enFieldErrorType.NullValue)
             Case "GUID_NORMA"
-                e.ErrorMessage = objEventMan.ValidateField((e.Value Is Nothing) OrElse String.IsNullOrEmpty(e.Value.ToString.Trim), Me.DataMemberTable, e.Field, enFieldErrorType.Required)
+                e.ErrorMessage = objEventMan.ValidateField((e.Value Is Nothing) OrElse String.IsNullOrEmpty(e.Value.ToString.Trim), Me.DataMemberTable, e.Field, enFieldErrorType.NullValue)
             Case Else
                 '
         End Select

@@ -1685,7 +1685,7 @@ Namespace WinManager
 				'
 				'default => gestione tramite standard error manager
 				'
-				sError = BaseApp.Current.EventMan.ValidateField(True, Me.DataMemberTable, sCampo, enFieldErrorType.None)
+				sError = BaseApp.Current.EventMan.ValidateField(True, Me.DataMemberTable, sCampo, enFieldErrorType.NullValue)
 			End If
 			'
 			Return sError

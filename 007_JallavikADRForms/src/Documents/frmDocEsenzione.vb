@@ -658,12 +658,12 @@ Public Class frmDocEsenzione
             Case "DOC.CI"
 
                 ' Text made only of spaces counts as missing.
-                e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim), "DOCESENZIONE", e.Field, enFieldErrorType.Required)
+                e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim), "DOCESENZIONE", e.Field, enFieldErrorType.NullValue)
 
             Case "DOC.GUIDP_AZIENDA"
 
                 ' Guid.Empty counts as no company selected.
-                e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse CType(e.Value, Guid) = Guid.Empty, "DOCESENZIONE", e.Field, enFieldErrorType.Required)
+                e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse CType(e.Value, Guid) = Guid.Empty, "DOCESENZIONE", e.Field, enFieldErrorType.NullValue)
 
         End Select
 

@@ -720,11 +720,11 @@ Partial Public Class frmDocProcedura
             ' A value of only whitespace counts as missing. Field names are compared in upper case
             ' against the binder tags "Doc.CI" and "Titolo".
             Case "DOC.CI",
-                 "TITOLO" : e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim), "DOCPROCEDURA", e.Field, Framework.Core.Log.enFieldErrorType.Required)
+                 "TITOLO" : e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim), "DOCPROCEDURA", e.Field, Framework.Core.Log.enFieldErrorType.NullValue)
             ' The value must be a boxed Guid; any other type makes DirectCast throw. Guid.Empty
             ' counts as not selected.
-            Case "DOC.GUIDP_AZIENDA" : e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse DirectCast(e.Value, Guid) = Guid.Empty, "DOCPROCEDURA", e.Field, Framework.Core.Log.enFieldErrorType.Required)
-            Case "DOC.GUIDP_CONSULENTE" : e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse DirectCast(e.Value, Guid) = Guid.Empty, "DOCPROCEDURA", e.Field, Framework.Core.Log.enFieldErrorType.Required)
+            Case "DOC.GUIDP_AZIENDA" : e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse DirectCast(e.Value, Guid) = Guid.Empty, "DOCPROCEDURA", e.Field, Framework.Core.Log.enFieldErrorType.NullValue)
+            Case "DOC.GUIDP_CONSULENTE" : e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse DirectCast(e.Value, Guid) = Guid.Empty, "DOCPROCEDURA", e.Field, Framework.Core.Log.enFieldErrorType.NullValue)
         End Select
     End Sub
 

@@ -390,9 +390,9 @@ Partial Public Class frmDocRicerca
     Private Sub binder_eValidateFieldValue(sender As Object, e As FieldValueCancelEventArgs)
         Select Case e.Field.ToUpperInvariant
             Case "DOC.CI"
-                e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim), "DOCRICERCA", e.Field, enFieldErrorType.Required)
+                e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim), "DOCRICERCA", e.Field, enFieldErrorType.NullValue)
             Case "DOC.GUIDP_AZIENDA"
-                e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse CType(e.Value, Guid) = Guid.Empty, "DOCRICERCA", e.Field, enFieldErrorType.Required)
+                e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse CType(e.Value, Guid) = Guid.Empty, "DOCRICERCA", e.Field, enFieldErrorType.NullValue)
         End Select
     End Sub
     ''' <summary>

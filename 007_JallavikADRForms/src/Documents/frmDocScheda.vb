@@ -485,10 +485,10 @@ Public Class frmDocScheda
         Select Case e.Field.ToUpperInvariant()
             Case "DOC.CI"
                 ' Doc.CI is mandatory. Nothing, empty and whitespace-only values all fail.
-                e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString().Trim), "DOCSCHEDA", e.Field, enFieldErrorType.Mandatory)
+                e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString().Trim), "DOCSCHEDA", e.Field, enFieldErrorType.NullValue)
             Case "DOC.GUIDP_AZIENDA"
                 ' Nothing and Guid.Empty both count as no company selected.
-                e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse DirectCast(e.Value, Guid) = Guid.Empty, "DOCSCHEDA", e.Field, enFieldErrorType.Mandatory)
+                e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse DirectCast(e.Value, Guid) = Guid.Empty, "DOCSCHEDA", e.Field, enFieldErrorType.NullValue)
         End Select
     End Sub
 

@@ -386,16 +386,16 @@ Partial Public Class frmDocTrasporto
             Case "CI", "TIPO"
                 ' The reference and type are required, and a value of only spaces counts as
                 ' missing.
-                e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim), "Trasporto", e.Field, enFieldErrorType.Required)
+                e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim), "Trasporto", e.Field, enFieldErrorType.NullValue)
             Case "GUIDP_AZIENDA"
                 ' Guid.Empty counts as no company selected.
-                e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse CType(e.Value, Guid) = Guid.Empty, "Trasporto", e.Field, enFieldErrorType.Required)
+                e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse CType(e.Value, Guid) = Guid.Empty, "Trasporto", e.Field, enFieldErrorType.NullValue)
             Case "DTINIZIO"
 
                 ' The start date is checked only when both dates are set, and it is flagged when
                 ' it falls after dtFine.
                 If e.Value IsNot Nothing AndAlso Current.dtFine.HasValue Then
-                    e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value > Current.dtFine, "Trasporto", e.Field, enFieldErrorType.Required)
+                    e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value > Current.dtFine, "Trasporto", e.Field, enFieldErrorType.NullValue)
                 End If
         End Select
 

@@ -692,12 +692,12 @@ Public Class frmProTrasporto
             Case "CI", "TIPO"
                 ' The first argument is the error condition: a missing or blank value is invalid.
                 e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim), _
-                    "Trasporto", e.Field, enFieldErrorType.Generic)
+                    "Trasporto", e.Field, enFieldErrorType.NullValue)
 
             Case "GUIDP_AZIENDA"
                 ' Guid.Empty counts as no company selected.
                 e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse CType(e.Value, Guid) = Guid.Empty, _
-                    "Trasporto", e.Field, enFieldErrorType.Generic)
+                    "Trasporto", e.Field, enFieldErrorType.NullValue)
 
             Case "DTINIZIO"
                 ' The start date is checked only when both dates are set. It must not be later
@@ -706,7 +706,7 @@ Public Class frmProTrasporto
 
                     If Current.dtFine IsNot Nothing Then
                         e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value > Current.dtFine, _
-                        "Trasporto", e.Field, enFieldErrorType.Generic)
+                        "Trasporto", e.Field, enFieldErrorType.NullValue)
                     End If
 
                 End If

@@ -133,7 +133,7 @@ Partial Public Class frmProAzienda
     Private Sub binder_eValidateFieldValue(sender As Object, e As FieldValueCancelEventArgs)
         Select Case e.Field.ToUpperInvariant
             Case "NOMEIMPRESA"
-                e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim), "Azienda", e.Field, enFieldErrorType.Generic)
+                e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim), "Azienda", e.Field, enFieldErrorType.NullValue)
         End Select
     End Sub
 

@@ -301,13 +301,13 @@ Public Class frmProConsulente
         Select Case e.Field.ToUpperInvariant
             Case "COGNOME", "NOME"
                 ' Nothing, empty or whitespace-only values are errors.
-                e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim), "Consulente", e.Field, enFieldErrorType.Generic)
+                e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim), "Consulente", e.Field, enFieldErrorType.NullValue)
             Case "DTINIZIO"
                 ' The check runs only when both dates are set. Equal dates pass; a start date
                 ' after the expiry date fails.
                 If e.Value IsNot Nothing Then
                     If Current.dtScadenza IsNot Nothing Then
-                        e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value > Current.dtScadenza, "Consulente", e.Field, enFieldErrorType.Generic)
+                        e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value > Current.dtScadenza, "Consulente", e.Field, enFieldErrorType.NullValue)
                     End If
                 End If
         End Select

@@ -263,13 +263,13 @@ Partial Public Class frmProContenitore
     Private Sub binder_eValidateFieldValue(ByVal sender As Object, ByVal e As Jallavik.Framework.UI.Data.FieldValueCancelEventArgs)
         Select Case e.Field.ToUpperInvariant()
             Case "CI"
-                e.ErrorMessage = Framework.App.BaseApp.Current.EventMan.ValidateField((e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim)), "Contenitore", e.Field, Jallavik.Framework.Core.Log.enFieldErrorType.Standard)
+                e.ErrorMessage = Framework.App.BaseApp.Current.EventMan.ValidateField((e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim)), "Contenitore", e.Field, Jallavik.Framework.Core.Log.enFieldErrorType.NullValue)
             Case "GUIDP_AZIENDA", "GUID_TIPOCONTENITORE", "GUID_TIPOUM"
-                e.ErrorMessage = Framework.App.BaseApp.Current.EventMan.ValidateField((e.Value Is Nothing OrElse CType(e.Value, Guid) = Guid.Empty), "Contenitore", e.Field, Jallavik.Framework.Core.Log.enFieldErrorType.Standard)
+                e.ErrorMessage = Framework.App.BaseApp.Current.EventMan.ValidateField((e.Value Is Nothing OrElse CType(e.Value, Guid) = Guid.Empty), "Contenitore", e.Field, Jallavik.Framework.Core.Log.enFieldErrorType.NullValue)
             Case "DTCREAZIONE"
-                If e.Value IsNot Nothing AndAlso Me.Current.dtFine.HasValue Then e.ErrorMessage = Framework.App.BaseApp.Current.EventMan.ValidateField(e.Value > Me.Current.dtFine, "Contenitore", e.Field, Jallavik.Framework.Core.Log.enFieldErrorType.Standard)
+                If e.Value IsNot Nothing AndAlso Me.Current.dtFine.HasValue Then e.ErrorMessage = Framework.App.BaseApp.Current.EventMan.ValidateField(e.Value > Me.Current.dtFine, "Contenitore", e.Field, Jallavik.Framework.Core.Log.enFieldErrorType.NullValue)
             Case "DTINIZIO"
-                If e.Value IsNot Nothing AndAlso Me.Current.dtFine.HasValue Then e.ErrorMessage = Framework.App.BaseApp.Current.EventMan.ValidateField(e.Value > Me.Current.dtFine, "Contenitore", e.Field, Jallavik.Framework.Core.Log.enFieldErrorType.Standard)
+                If e.Value IsNot Nothing AndAlso Me.Current.dtFine.HasValue Then e.ErrorMessage = Framework.App.BaseApp.Current.EventMan.ValidateField(e.Value > Me.Current.dtFine, "Contenitore", e.Field, Jallavik.Framework.Core.Log.enFieldErrorType.NullValue)
         End Select
     End Sub
 

@@ -281,14 +281,14 @@ Public Class frmProControlloInterno
                 e.ErrorMessage = BaseApp.Current.EventMan.ValidateField((e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim)),
                                                                          "ControlloInterno",
                                                                          e.Field,
-                                                                         Framework.Core.Log.enFieldErrorType.Empty_Value)
+                                                                         Framework.Core.Log.enFieldErrorType.NullValue)
 
             Case "GUIDP_AZIENDA"
                 ' Guid.Empty counts as no company chosen.
                 e.ErrorMessage = BaseApp.Current.EventMan.ValidateField((e.Value Is Nothing OrElse DirectCast(e.Value, Guid) = Guid.Empty),
                                                                          "ControlloInterno",
                                                                          e.Field,
-                                                                         Framework.Core.Log.enFieldErrorType.Empty_Value)
+                                                                         Framework.Core.Log.enFieldErrorType.NullValue)
         End Select
 
     End Sub

@@ -673,7 +673,7 @@ Partial Public Class frmProDipendente
                 e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim), _
                                                                          "Dipendente", _
                                                                          e.Field, _
-                                                                         enFieldErrorType.Blank)
+                                                                         enFieldErrorType.NullValue)
 
         End Select
     End Sub

@@ -275,14 +275,14 @@ Namespace Properties
                 Case "GUIDP_AZIENDA"
 
                     ' Both Nothing and Guid.Empty count as a missing value.
-                    e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse CType(e.Value, Guid) = Guid.Empty, "DipendenteFormazione", e.Field, enFieldErrorType.NotNull)
+                    e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse CType(e.Value, Guid) = Guid.Empty, "DipendenteFormazione", e.Field, enFieldErrorType.NullValue)
 
                 Case "DTINIZIO"
                     If e.Value Is Nothing Then Exit Select
                     If Current.dtFine.HasValue Then
                         ' An error is raised only when both dates are set and the start is after
                         ' the end. An empty start date is never checked.
-                        e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value > Current.dtFine, "DipendenteFormazione", e.Field, enFieldErrorType.NotNull)
+                        e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value > Current.dtFine, "DipendenteFormazione", e.Field, enFieldErrorType.NullValue)
                     End If
 
             End Select

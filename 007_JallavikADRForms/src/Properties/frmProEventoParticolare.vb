@@ -373,10 +373,10 @@ Namespace Properties
 
                 Case "LUOGO", "DTINIZIO"
                     ' Null, empty or whitespace-only values count as missing.
-                    e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim), "EventoParticolare", e.Field, enFieldErrorType.Required)
+                    e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim), "EventoParticolare", e.Field, enFieldErrorType.NullValue)
                 Case "GUIDP_AZIENDA", "GUID_TIPOEVENTOPARTICOLARE"
                     ' Null or Guid.Empty counts as missing.
-                    e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse CType(e.Value, Guid) = Guid.Empty, "EventoParticolare", e.Field, enFieldErrorType.Required)
+                    e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse CType(e.Value, Guid) = Guid.Empty, "EventoParticolare", e.Field, enFieldErrorType.NullValue)
 
             End Select
         End Sub

@@ -309,24 +309,24 @@ Namespace Properties
             Select Case e.Field.ToUpperInvariant
                 Case "DS"
                     ' A description that is missing, empty or only whitespace is rejected.
-                    e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim()), "MisuraSicurezza", e.Field, enFieldErrorType.Generic)
+                    e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim()), "MisuraSicurezza", e.Field, enFieldErrorType.NullValue)
                 Case "GUIDP_AZIENDA"
                     ' A missing value or Guid.Empty counts as no company. A new record created
                     ' without a parent company fails here until one is picked in the grid.
-                    e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse CType(e.Value, Guid) = Guid.Empty, "MisuraSicurezza", e.Field, enFieldErrorType.Generic)
+                    e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse CType(e.Value, Guid) = Guid.Empty, "MisuraSicurezza", e.Field, enFieldErrorType.NullValue)
                 Case "DTINIZIO"
                     ' The proposal date is checked only when both dates are set. It fails only if
                     ' it is strictly later than dtFine: a proposal on 10 March with an
                     ' implementation date of 5 March is rejected, and equal dates pass.
                     If e.Value IsNot Nothing AndAlso Current.dtFine.HasValue Then
-                        e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value > Current.dtFine, "MisuraSicurezza", e.Field, enFieldErrorType.Generic)
+                        e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value > Current.dtFine, "MisuraSicurezza", e.Field, enFieldErrorType.NullValue)
                     End If
                 Case "DTFINE"
                     ' The implementation date is compared with the stored check date. It fails
                     ' only if it is strictly later, and only when a check date exists.
                     If e.Value IsNot Nothing Then
                         If Current.dtControllo.HasValue Then
-                            e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value > Current.dtControllo, "MisuraSicurezza", e.Field, enFieldErrorType.Generic)
+                            e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value > Current.dtControllo, "MisuraSicurezza", e.Field, enFieldErrorType.NullValue)
                         End If
                     End If
             End Select

@@ -152,24 +152,24 @@ Public Class frmProVeicolo
             Case "TARGA"
                 ' Plate is required; null or whitespace-only text is an error.
                 e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse String.IsNullOrEmpty(e.Value.ToString.Trim), _
-                        "Veicolo", e.Field, enFieldErrorType.Generic)
+                        "Veicolo", e.Field, enFieldErrorType.NullValue)
             Case "GUIDP_AZIENDA", "GUID_TIPOVEICOLO"
                 ' Guid.Empty counts as missing, the same as null.
                 e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value Is Nothing OrElse CType(e.Value, System.Guid) = Guid.Empty, _
-                        "Veicolo", e.Field, enFieldErrorType.Generic)
+                        "Veicolo", e.Field, enFieldErrorType.NullValue)
             Case "DTCREAZIONE"
                 ' Checked only when both dates exist: a registration date later than the disposal
                 ' date is an error. A missing disposal date skips the check.
                 If e.Value IsNot Nothing AndAlso Me.Current.dtFine.HasValue Then
                     e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value > Me.Current.dtFine, _
-                                                                            "Veicolo", e.Field, enFieldErrorType.Generic)
+                                                                            "Veicolo", e.Field, enFieldErrorType.NullValue)
                 End If
 
             Case "DTINIZIO"
                 If e.Value IsNot Nothing Then
                     If Me.Current.dtFine.HasValue Then
                         e.ErrorMessage = BaseApp.Current.EventMan.ValidateField(e.Value > Me.Current.dtFine, _
-                                                                   "Veicolo", e.Field, enFieldErrorType.Generic)
+                                                                   "Veicolo", e.Field, enFieldErrorType.NullValue)
                     End If
 
                 End If

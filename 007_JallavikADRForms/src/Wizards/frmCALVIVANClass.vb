@@ -1444,7 +1444,7 @@ Public Class frmCALVIVANClass
             Case "GUIDP_AZIENDA" 'NOTE: Validazione speciale del campo azienda
                 ' Both Nothing and Guid.Empty count as no company selected. Any other value must
                 ' be a boxed Guid.
-                e.ErrorMessage = BaseApp.Current.EventMan.ValidateField((e.Value Is Nothing OrElse CType(e.Value, Guid) = Guid.Empty), "DOCSCHEDA.DOC", e.Field, enFieldErrorType.EmptyOnNull)
+                e.ErrorMessage = BaseApp.Current.EventMan.ValidateField((e.Value Is Nothing OrElse CType(e.Value, Guid) = Guid.Empty), "DOCSCHEDA.DOC", e.Field, enFieldErrorType.NullValue)
         End Select
     End Sub
     Private Sub binder_eValidationCompleted(ByVal sender As Object, ByVal e As EventArgs(Of String))

@@ -638,7 +638,7 @@ Partial Public Class frmONUSearch
 
                 ' Only the company is required. A missing value or Guid.Empty both count as empty,
                 ' and the consultant is not checked here.
-                e.ErrorMessage = BaseApp.Current.EventMan.ValidateField((e.Value Is Nothing OrElse CType(e.Value, Guid) = Guid.Empty), "DOCSCHEDA.DOC", e.Field, enFieldErrorType.Empty)
+                e.ErrorMessage = BaseApp.Current.EventMan.ValidateField((e.Value Is Nothing OrElse CType(e.Value, Guid) = Guid.Empty), "DOCSCHEDA.DOC", e.Field, enFieldErrorType.NullValue)
 
         End Select
 

@@ -2029,7 +2029,7 @@ Namespace WinManager.Forms
             Else
                 ' Fields with no live binding or control are handed to the event manager's field
                 ' validation instead.
-                sRet = BaseApp.Current.EventMan.ValidateField(True, Me.DataMemberTable, sCampo, Framework.Core.Log.enFieldErrorType.None)
+                sRet = BaseApp.Current.EventMan.ValidateField(True, Me.DataMemberTable, sCampo, Framework.Core.Log.enFieldErrorType.NullValue)
             End If
             Return sRet
         End Function

@@ -1586,7 +1586,7 @@ Namespace WinManager.Forms
 
             Else
                 'Errore di campo nullo
-                sErrore = BaseApp.Current.EventMan.ValidateField(True, Me.DataMemberTable, sCampo, enFieldErrorType.Nessuno)
+                sErrore = BaseApp.Current.EventMan.ValidateField(True, Me.DataMemberTable, sCampo, enFieldErrorType.NullValue)
             End If
 
             Return sErrore

@@ -29,22 +29,6 @@ Namespace Jallavik.Framework.Core.Log
         ''' but is over the span of values allowed
         ''' </summary>
         WrongRangeValue = 2
-        ' Other names 005 uses
-        None = NullValue
-        Nessuno = NullValue
-        ' Other names 015 uses: a required field left empty
-        Empty = NullValue
-        Mandatory = NullValue
-        MissingInputData = NullValue
-        Required = NullValue
-        ValueRequired = NullValue
-        ' Other names ADR's property windows use: a required field left empty
-        Generic = NullValue
-        Standard = NullValue
-        NotNull = NullValue
-        Empty_Value = NullValue
-        EmptyOnNull = NullValue
-        Blank = NullValue
     End Enum
 
 End Namespace
