@@ -379,7 +379,7 @@ Public Class frmClone
         ' confirmation closes the dialog with OK and an empty Parameters.
         If (Me.EventCode <> 0) Then
             If (Framework.App.BaseApp.Current.EventMan.Generate(Me.EventCode)) Then
-                boOk = (Framework.App.BaseApp.Current.EventMan.Display = Framework.Core.Log.enMsgBoxResult.mbrYes)
+                boOk = (Framework.App.BaseApp.Current.EventMan.Display = Framework.Core.Log.enMsgBoxResult.Yes)
             End If
         End If
         If boOk Then proCreateParameters()

@@ -257,7 +257,7 @@ Partial Public Class frmDocAS
    If IsDel Then
     'Qua domanda tipo "Vuoi stampare le schede x-esime ?"
     If BaseApp.Current.EventMan.Generate(205, e.ReportTitle, CI) Then
-     If BaseApp.Current.EventMan.Display(ReportManager.Parameters.ButtonToPress) = enMsgBoxResult.vbCancel Then
+     If BaseApp.Current.EventMan.Display(ReportManager.Parameters.ButtonToPress) = enMsgBoxResult.Cancel Then
       e.Cancel = True
      Else
       'aggiornamento
@@ -354,7 +354,7 @@ Partial Public Class frmDocAS
        Next
       End If
 
-      If BaseApp.Current.EventMan.Display(ReportManager.Parameters.ButtonToPress) = enMsgBoxResult.vbCancel Then e.Cancel = True
+      If BaseApp.Current.EventMan.Display(ReportManager.Parameters.ButtonToPress) = enMsgBoxResult.Cancel Then e.Cancel = True
      End If
     End If
    End If
@@ -440,12 +440,12 @@ Partial Public Class frmDocAS
   End If
 
   'Richiede conferma
-  Dim btn As enMsgBoxResult = enMsgBoxResult.vbNo
+  Dim btn As enMsgBoxResult = enMsgBoxResult.No
   If BaseApp.Current.EventMan.Generate(13112, stato) Then
    btn = BaseApp.Current.EventMan.Display()
   End If
 
-  If btn = enMsgBoxResult.vbYes Then
+  If btn = enMsgBoxResult.Yes Then
 
    Dim schedeChanged As Integer = priMultiSetAppCon(val, String.Empty)
 
@@ -486,12 +486,12 @@ Partial Public Class frmDocAS
   End If
 
   'Richiede conferma
-  Dim btn As enMsgBoxResult = enMsgBoxResult.vbNo
+  Dim btn As enMsgBoxResult = enMsgBoxResult.No
   If BaseApp.Current.EventMan.Generate(13122, stato) Then
    btn = BaseApp.Current.EventMan.Display()
   End If
 
-  If btn = enMsgBoxResult.vbYes Then
+  If btn = enMsgBoxResult.Yes Then
 
    Dim schedeChanged As Integer = priMultiSetAppCon(String.Empty, val)
 
@@ -695,7 +695,7 @@ Partial Public Class frmDocAS
    If bu.Visible AndAlso bu.Tag IsNot Nothing AndAlso TypeOf bu.Tag Is cemfuDataSet.docFTASSchedaVRRow Then
 
     BaseApp.Current.EventMan.Generate(13270, tabVR.SelectedTab.Text)
-    If BaseApp.Current.EventMan.Display() = enMsgBoxResult.vbYes Then
+    If BaseApp.Current.EventMan.Display() = enMsgBoxResult.Yes Then
      Dim vr As cemfuDataSet.docFTASSchedaVRRow = CType(bu.Tag, cemfuDataSet.docFTASSchedaVRRow)
      ' A failed delete shows the event manager's current message. The VR list is refreshed either
      ' way.

@@ -309,7 +309,7 @@ Partial Public Class frmDocAS
             ' node text and the user answers Yes. A card without CI shows the placeholder
             ' name.
             If BaseApp.Current.EventMan.Generate(13273, New String() {sSchedaCI, SelectedNode.Scheda, SelectedNode.Text}) Then
-                If BaseApp.Current.EventMan.Display = enMsgBoxResult.mbYes Then
+                If BaseApp.Current.EventMan.Display = enMsgBoxResult.Yes Then
                     ' Copy must run before priDeleteVR. Copy skips a row whose state is
                     ' Deleted, so the reverse order would put no entry data on the clipboard.
                     Copy()

@@ -156,9 +156,9 @@ Partial Class frmDocCartello
             Exit Sub
         End If
 
-        Dim nResponse As Framework.Core.Log.enMsgBoxResult = Framework.Core.Log.enMsgBoxResult.eNo
+        Dim nResponse As Framework.Core.Log.enMsgBoxResult = Framework.Core.Log.enMsgBoxResult.No
         If Framework.App.BaseApp.Current.EventMan.Generate(12912, sDS) Then nResponse = Framework.App.BaseApp.Current.EventMan.Display
-        If nResponse <> Framework.Core.Log.enMsgBoxResult.eYes Then Exit Sub
+        If nResponse <> Framework.Core.Log.enMsgBoxResult.Yes Then Exit Sub
 
         Dim nChangedCount As Integer = priMultiSetFormatoStatoRaccolta(sCI, String.Empty, String.Empty)
 
@@ -182,9 +182,9 @@ Partial Class frmDocCartello
             Exit Sub
         End If
 
-        Dim nResponse As Framework.Core.Log.enMsgBoxResult = Framework.Core.Log.enMsgBoxResult.eNo
+        Dim nResponse As Framework.Core.Log.enMsgBoxResult = Framework.Core.Log.enMsgBoxResult.No
         If Framework.App.BaseApp.Current.EventMan.Generate(12913, sDS) Then nResponse = Framework.App.BaseApp.Current.EventMan.Display
-        If nResponse <> Framework.Core.Log.enMsgBoxResult.eYes Then Exit Sub
+        If nResponse <> Framework.Core.Log.enMsgBoxResult.Yes Then Exit Sub
 
         Dim nChangedCount As Integer = priMultiSetFormatoStatoRaccolta(String.Empty, sCI, String.Empty)
 
@@ -226,7 +226,7 @@ Partial Class frmDocCartello
 
         Dim nMenuItem As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
         Dim sCIRaccolta As String = If(nMenuItem.Tag Is Nothing, String.Empty, nMenuItem.Tag.ToString)
-        Dim nResponse As Framework.Core.Log.enMsgBoxResult = Framework.Core.Log.enMsgBoxResult.eNo
+        Dim nResponse As Framework.Core.Log.enMsgBoxResult = Framework.Core.Log.enMsgBoxResult.No
 
         If String.IsNullOrEmpty(sCIRaccolta) Then
             If Framework.App.BaseApp.Current.EventMan.Generate(12923) Then nResponse = Framework.App.BaseApp.Current.EventMan.Display
@@ -234,7 +234,7 @@ Partial Class frmDocCartello
             If Framework.App.BaseApp.Current.EventMan.Generate(12922, sCIRaccolta) Then nResponse = Framework.App.BaseApp.Current.EventMan.Display
         End If
 
-        If nResponse <> Framework.Core.Log.enMsgBoxResult.eYes Then Exit Sub
+        If nResponse <> Framework.Core.Log.enMsgBoxResult.Yes Then Exit Sub
 
         If String.IsNullOrEmpty(sCIRaccolta) Then
             'RAC: Vuoi creare un nuova raccolta? OK
@@ -594,12 +594,12 @@ Partial Class frmDocCartello
             Exit Sub
         End If
 
-        Dim nResponse As Framework.Core.Log.enMsgBoxResult = Framework.Core.Log.enMsgBoxResult.eNo
+        Dim nResponse As Framework.Core.Log.enMsgBoxResult = Framework.Core.Log.enMsgBoxResult.No
         Dim nEventID As Integer = 12970
 
         If Me.tvStruttura.Nodes.Count = 1 AndAlso Me.tvStruttura.Nodes(0) Is Me.SelectedNode Then nEventID = 12971
         If Framework.App.BaseApp.Current.EventMan.Generate(nEventID, Me.SelectedNode.Text) Then nResponse = Framework.App.BaseApp.Current.EventMan.Display
-        If nResponse = Framework.Core.Log.enMsgBoxResult.eYes Then
+        If nResponse = Framework.Core.Log.enMsgBoxResult.Yes Then
             Me.priDelNodeDS(Me.SelectedNode)
             Me.SelectedNode.Remove()
             Me.SelectedNode = Me.tvStruttura.SelectedNode

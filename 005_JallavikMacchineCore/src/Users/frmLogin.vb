@@ -392,7 +392,7 @@ Public Class frmLogin
             ' When EventMan.Generate returns True the operator must confirm, and any answer other
             ' than yOk drops the autologin choice.
             If IsDefaultUser AndAlso BaseApp.Current.EventMan.Generate(9611, New String() {UserSelected.CI}) Then
-                IsDefaultUser = (BaseApp.Current.EventMan.Display() = enMsgBoxResult.yOk)
+                IsDefaultUser = (BaseApp.Current.EventMan.Display() = enMsgBoxResult.Ok)
             End If
             ' Dialog result OK
             buOk.DialogResult = DialogResult.OK

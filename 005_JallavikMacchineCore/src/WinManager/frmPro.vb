@@ -1766,7 +1766,7 @@ Public Class frmPro
         If isModi Then
             If proERRUnsaved() Then
                 Select Case BaseApp.Current.EventMan.Display()
-                    Case enMsgBoxResult.mbrYes
+                    Case enMsgBoxResult.Yes
                         'Save
                         If UpdateItem() Then
                             e.Cancel = False

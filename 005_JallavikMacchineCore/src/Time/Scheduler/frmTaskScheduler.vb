@@ -274,7 +274,7 @@ Public Class frmTaskScheduler
 
             ' The task is saved only if the user confirms and DeleteTask succeeds. Any other path
             ' leaves blnSuccess False, and pending events are then displayed.
-            If BaseApp.Current.EventMan.Display() = Framework.Core.Log.enMsgBoxResult.mbrYes AndAlso Scheduler.DeleteTask(tw) = True Then
+            If BaseApp.Current.EventMan.Display() = Framework.Core.Log.enMsgBoxResult.Yes AndAlso Scheduler.DeleteTask(tw) = True Then
                 blnSuccess = Scheduler.Save(tw)
             End If
         Catch ex As Exception

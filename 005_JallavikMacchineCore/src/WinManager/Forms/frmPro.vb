@@ -1993,7 +1993,7 @@ Namespace WinManager.Forms
             If Me.isModi = True AndAlso Me.proERRUnsaved = True Then
                 Dim ris As enMsgBoxResult = BaseApp.Current.EventMan.Display
                 Select Case ris
-                    Case enMsgBoxResult.btnYes
+                    Case enMsgBoxResult.Yes
                         Dim boRes As Boolean = False
                         Using New clWaitCursor()
                             boRes = Me.UpdateItem()
@@ -2004,9 +2004,9 @@ Namespace WinManager.Forms
                             BaseApp.Current.EventMan.Display()
                             e.Cancel = True
                         End If
-                    Case enMsgBoxResult.btnNo
+                    Case enMsgBoxResult.No
                         e.Cancel = False
-                    Case enMsgBoxResult.btnCancel
+                    Case enMsgBoxResult.Cancel
                         e.Cancel = True
                 End Select
             End If

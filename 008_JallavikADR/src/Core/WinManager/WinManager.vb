@@ -155,7 +155,7 @@ Public Class WinManager
 									AndAlso CType(frm.CurrentSelection, Dictionary(Of Guid, Object)).Count > 0 _
 									AndAlso Framework.App.BaseApp.Current.EventMan.Generate(2810, New String() {oArchiveTyp.ToString, iArchiveTypeDefault.ToString}) Then
 
-									If Framework.App.BaseApp.Current.EventMan.Display() = enMsgBoxResult.btnYes Then
+									If Framework.App.BaseApp.Current.EventMan.Display() = enMsgBoxResult.Yes Then
 										frm.CurrentSelection = Nothing
 									Else
 										e.Cancel = True
@@ -335,7 +335,7 @@ Public Class WinManager
 								' error, +3 confirm stop, +4 cancelled.
 								Framework.App.BaseApp.Current.EventMan.Generate(iMigrationType + 3, New String() {})
 
-								If Framework.App.BaseApp.Current.EventMan.Display = enMsgBoxResult.btnYes Then
+								If Framework.App.BaseApp.Current.EventMan.Display = enMsgBoxResult.Yes Then
 
 									e.Cancel = True
 
@@ -666,7 +666,7 @@ Public Class WinManager
 
 								Framework.App.BaseApp.Current.EventMan.Generate(2503, New String() {})
 
-								If Framework.App.BaseApp.Current.EventMan.Display = enMsgBoxResult.btnYes Then
+								If Framework.App.BaseApp.Current.EventMan.Display = enMsgBoxResult.Yes Then
 
 									e.Cancel = True
 

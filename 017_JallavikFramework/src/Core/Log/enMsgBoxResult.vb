@@ -15,23 +15,10 @@ Namespace Jallavik.Framework.Core.Log
         Ok = 1
         Retry = 4
         Yes = 6
-        VBCancel = Cancel
         ''' <summary>The answer that applies what is offered (an update, a patch)</summary>
         Apply = Yes
         ''' <summary>The answer that runs the second action a message offers</summary>
         [Do] = 8
-        ' Other names 005 uses for the same answers
-        mbrYes = Yes
-        btnYes = Yes
-        btnNo = No
-        btnCancel = Cancel
-        yOk = Ok
-        ' Other names 015 uses for the same answers
-        eYes = Yes
-        mbYes = Yes
-        vbYes = Yes
-        eNo = No
-        vbNo = No
     End Enum
 
 End Namespace
