@@ -189,7 +189,7 @@ ORDER BY  [dbo].[Azienda].[RagioneSociale];"
                                             For Each oKVP As KeyValuePair(Of Guid, enValoreAutorizzazione) In oList
                                                 ' Only read-write grants are counted; any other
                                                 ' authorization value is skipped.
-                                                If oKVP.Value = enValoreAutorizzazione.LetturaScrittura Then
+                                                If oKVP.Value = enValoreAutorizzazione.Consenti Then
                                                     If sbProgetti Is Nothing Then
                                                         sbProgetti = New Text.StringBuilder(String.Format("'{0}'", oKVP.Key.ToString))
                                                     Else

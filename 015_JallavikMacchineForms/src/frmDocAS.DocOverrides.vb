@@ -219,9 +219,9 @@ Partial Public Class frmDocAS
                     cAutMin = Framework.Users.clUtente.LibreriaAutorizzazioni(12354)
 
                     If cAutMin IsNot Nothing AndAlso Framework.Users.clUtente.CurrentUser.Ruolo = Framework.Users.enRuoliUtente.SoloAzienda Then
-                        cAutMin.ValorePerGUID(Me.GUIDP_Azienda) = Framework.Users.enValoreAutorizzazione.FullControl
+                        cAutMin.ValorePerGUID(Me.GUIDP_Azienda) = Framework.Users.enValoreAutorizzazione.Tutto
                     ElseIf cAutMin IsNot Nothing Then
-                        cAutMin.ValorePerGUID(Me.GUIDP_Progetto) = Framework.Users.enValoreAutorizzazione.FullControl
+                        cAutMin.ValorePerGUID(Me.GUIDP_Progetto) = Framework.Users.enValoreAutorizzazione.Tutto
                     End If
 
                 Else
@@ -245,13 +245,13 @@ Partial Public Class frmDocAS
         Set(ByVal value As Framework.Users.clAutorizzazioneUtente)
             'Imposto l'autorizzazione top del documento sia quella GUID dell'impianto oppure quella generica
             If (Framework.Users.clUtente.CurrentUser.Ruolo = Framework.Users.enRuoliUtente.AziendaEProgetto Or Framework.Users.clUtente.CurrentUser.Ruolo = Framework.Users.enRuoliUtente.SoloAzienda) AndAlso (value.ID = 12354 Or value.ID = 12374) _
-            AndAlso value.ValorePerGUID(Me.Parameters.ObjectGUID) = Framework.Users.enValoreAutorizzazione.NoAccess Then
+            AndAlso value.ValorePerGUID(Me.Parameters.ObjectGUID) = Framework.Users.enValoreAutorizzazione.Nega Then
 
                 ' Imposto il valore in funzione della GUID
                 Me.proLoadRelazioni()
                 If value.ValorePerGUID(Me.GUIDP_Azienda) = 255 Or value.ValorePerGUID(Me.GUIDP_Progetto) = 255 Then
                     If Not Me.Parameters.ObjectGUID = Guid.Empty Then
-                        value.ValorePerGUID(Me.Parameters.ObjectGUID) = Framework.Users.enValoreAutorizzazione.FullControl
+                        value.ValorePerGUID(Me.Parameters.ObjectGUID) = Framework.Users.enValoreAutorizzazione.Tutto
                     End If
                 End If
             End If

@@ -279,7 +279,7 @@ Partial Class frmDocDC
             If (Framework.Users.clUtente.CurrentUser.Ruolo = Framework.Users.enRuoliUtente.Utente1 Or
                 Framework.Users.clUtente.CurrentUser.Ruolo = Framework.Users.enRuoliUtente.Admin) AndAlso
                 (value.ID = Framework.Users.enAutUtenteMacchina.Documento_DC_Visualizza Or value.ID = Framework.Users.enAutUtenteMacchina.Documento_DC_Modifica) AndAlso
-                value.ValorePerGUID(Me.Parameters.ObjectGUID) = Framework.Users.enValoreAutorizzazione.Nessuno Then
+                value.ValorePerGUID(Me.Parameters.ObjectGUID) = Framework.Users.enValoreAutorizzazione.NonApplicato Then
                 'precedentemente andava colllocato prima di assegnare il valore al parametro minimo richiesto in quanto la ricerca veniva svolta
                 'sulle impostazioni a livello di progetto
                 proLoadRelazioni()

@@ -824,9 +824,9 @@ Partial Public Class frmDocDF
                     cAutMin = clUtente.LibreriaAutorizzazioni(CEMUtente.enAutorizzazioni.UdATitolaritaCI)
 
                     If cAutMin IsNot Nothing AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.Admin Then
-                        cAutMin.ValorePerGUID(Me.GUIDP_Azienda) = enValoreAutorizzazione.AllowAll
+                        cAutMin.ValorePerGUID(Me.GUIDP_Azienda) = enValoreAutorizzazione.Tutto
                     ElseIf cAutMin IsNot Nothing Then
-                        cAutMin.ValorePerGUID(Me.GUIDP_Progetto) = enValoreAutorizzazione.AllowAll
+                        cAutMin.ValorePerGUID(Me.GUIDP_Progetto) = enValoreAutorizzazione.Tutto
                     End If
                 Else
                     cAutMin = clUtente.LibreriaAutorizzazioni(CEMUtente.enAutorizzazioni.UdACreazioneModificaStampa)
@@ -849,14 +849,14 @@ Partial Public Class frmDocDF
             ' except for new documents. The passed object itself is modified.
             If clUtente.CurrentUser.Ruolo = enRuoliUtente.Admin Or clUtente.CurrentUser.Ruolo = enRuoliUtente.Manager Then
                 If (value.ID = CEMUtente.enAutorizzazioni.UdATitolaritaCI Or value.ID = CEMUtente.enAutorizzazioni.UdAPersonalizzazione) _
-                 AndAlso value.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.Deny Then
+                 AndAlso value.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.Nega Then
                     Me.proLoadRelazioni()
 
                     'Se l'utente Manager è abilitato alla gestione dell'azienda ho già l'accesso a questo tipo di documento. 
                     'Controllo che la registrazione implicita non abbia già escalato l'autorizzazione sul progetto, nel caso forzo la registrazione dello GUIDP del documento.
-                    If (value.ValorePerGUID(Me.GUIDP_Azienda) = enValoreAutorizzazione.AllowAll Or value.ValorePerGUID(Me.GUIDP_Progetto) = enValoreAutorizzazione.AllowAll) _
+                    If (value.ValorePerGUID(Me.GUIDP_Azienda) = enValoreAutorizzazione.Tutto Or value.ValorePerGUID(Me.GUIDP_Progetto) = enValoreAutorizzazione.Tutto) _
                      AndAlso Parameters.ObjectGUID <> Guid.Empty Then
-                        value.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.AllowAll
+                        value.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.Tutto
                     End If
                 End If
             End If

@@ -256,9 +256,9 @@ Public Class frmDocFT2
                     ' Data entry users get read-write on the company, administrators on the
                     ' project.
                     If cAutMin IsNot Nothing AndAlso (clUtente.CurrentUser.Ruolo = enRuoliUtente.DataEntry) Then
-                        cAutMin.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.ScritturaLettura
+                        cAutMin.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Consenti
                     ElseIf cAutMin IsNot Nothing Then
-                        cAutMin.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.ScritturaLettura
+                        cAutMin.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Consenti
                     End If
                 Else
                     cAutMin = clUtente.LibreriaAutorizzazioni(12305)
@@ -288,7 +288,7 @@ Public Class frmDocFT2
                     MyBase.proLoadRelazioni()
                     If (value.ValorePerGUID(GUIDP_Azienda) = 255 Or _
                         value.ValorePerGUID(GUIDP_Progetto) = 255) AndAlso (Parameters.ObjectGUID <> Guid.Empty) Then
-                        value.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.ScritturaLettura
+                        value.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.Consenti
                     End If
                 End If
             End If

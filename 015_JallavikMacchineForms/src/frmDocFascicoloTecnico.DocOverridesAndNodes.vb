@@ -196,9 +196,9 @@ Partial Public Class frmDocFascicoloTecnico
                     cAutMin = clUtente.LibreriaAutorizzazioni(12374)
                     If cAutMin IsNot Nothing AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.Cliente Then
                         'Il progetto è dell'azienda
-                        cAutMin.ValorePerGUID(Me.GUIDP_Azienda) = enValoreAutorizzazione.Modifica
+                        cAutMin.ValorePerGUID(Me.GUIDP_Azienda) = enValoreAutorizzazione.Consenti
                     ElseIf cAutMin IsNot Nothing Then
-                        cAutMin.ValorePerGUID(Me.GUIDP_Progetto) = enValoreAutorizzazione.Modifica
+                        cAutMin.ValorePerGUID(Me.GUIDP_Progetto) = enValoreAutorizzazione.Consenti
                     End If
                 Else
                     cAutMin = clUtente.LibreriaAutorizzazioni(12305)
@@ -220,10 +220,10 @@ Partial Public Class frmDocFascicoloTecnico
             ' changed before it reaches the base.
             If clUtente.CurrentUser.Ruolo = enRuoliUtente.TecnicoCerto Or clUtente.CurrentUser.Ruolo = enRuoliUtente.Cliente Then
                 If value.ID = 12374 Then
-                    If value.ValorePerGUID(Me.Parameters.ObjectGUID) = enValoreAutorizzazione.Lettura Then
+                    If value.ValorePerGUID(Me.Parameters.ObjectGUID) = enValoreAutorizzazione.Consenti Then
                         Me.proLoadRelazioni()
-                        If ((value.ValorePerGUID(Me.GUIDP_Azienda) = enValoreAutorizzazione.Modifica) Or (value.ValorePerGUID(Me.GUIDP_Progetto) = enValoreAutorizzazione.Modifica)) AndAlso Me.Parameters.ObjectGUID <> Guid.Empty Then
-                            value.ValorePerGUID(Me.Parameters.ObjectGUID) = enValoreAutorizzazione.Modifica
+                        If ((value.ValorePerGUID(Me.GUIDP_Azienda) = enValoreAutorizzazione.Consenti) Or (value.ValorePerGUID(Me.GUIDP_Progetto) = enValoreAutorizzazione.Consenti)) AndAlso Me.Parameters.ObjectGUID <> Guid.Empty Then
+                            value.ValorePerGUID(Me.Parameters.ObjectGUID) = enValoreAutorizzazione.Consenti
                         End If
                     End If
                 End If
@@ -251,7 +251,7 @@ Partial Public Class frmDocFascicoloTecnico
         If cAut.ID = 12374 Then
             ' Editing is enabled when any of company, project or this object holds Modifica. Other
             ' authorizations fall back to the base rules.
-            If cAut.ValorePerGUID(Me.GUIDP_Azienda) = enValoreAutorizzazione.Modifica Or cAut.ValorePerGUID(Me.GUIDP_Progetto) = enValoreAutorizzazione.Modifica Or cAut.ValorePerGUID(Me.Parameters.ObjectGUID) = enValoreAutorizzazione.Modifica Then
+            If cAut.ValorePerGUID(Me.GUIDP_Azienda) = enValoreAutorizzazione.Consenti Or cAut.ValorePerGUID(Me.GUIDP_Progetto) = enValoreAutorizzazione.Consenti Or cAut.ValorePerGUID(Me.Parameters.ObjectGUID) = enValoreAutorizzazione.Consenti Then
                 Me.EnableControls = True
             Else
                 Me.EnableControls = False

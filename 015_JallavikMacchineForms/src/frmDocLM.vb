@@ -92,9 +92,9 @@ Partial Public Class frmDocLM
                     If cAutMin IsNot Nothing AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.Amministratori Then
                         ' Administrators get the extended value on the company GUID, DBOwner on
                         ' the project GUID; the setter and AbilitaControlli accept either one.
-                        cAutMin.ValorePerGUID(Me.GUIDP_Azienda) = enValoreAutorizzazione.Estesa
+                        cAutMin.ValorePerGUID(Me.GUIDP_Azienda) = enValoreAutorizzazione.Tutto
                     ElseIf cAutMin IsNot Nothing Then
-                        cAutMin.ValorePerGUID(Me.GUIDP_Progetto) = enValoreAutorizzazione.Estesa
+                        cAutMin.ValorePerGUID(Me.GUIDP_Progetto) = enValoreAutorizzazione.Tutto
                     End If
 
                 Else
@@ -123,17 +123,17 @@ Partial Public Class frmDocLM
                    clUtente.CurrentUser.Ruolo = enRuoliUtente.DBOwner Then
 
                 'Autorizzazioni Leggi LM che Modifica LM
-                If (value.ID = 12354 Or value.ID = 12374) AndAlso value.ValorePerGUID(Me.Parameters.ObjectGUID) = enValoreAutorizzazione.Nessuna Then
+                If (value.ID = 12354 Or value.ID = 12374) AndAlso value.ValorePerGUID(Me.Parameters.ObjectGUID) = enValoreAutorizzazione.NonApplicato Then
                     'Carica le relazioni una tantum
                     Me.proLoadRelazioni()
 
                     ' Extended rights on the company or project are copied onto this LM's GUID; an
                     ' empty ObjectGUID is skipped so no right is attached to Guid.Empty.
-                    If (value.ValorePerGUID(Me.GUIDP_Azienda) = enValoreAutorizzazione.Estesa Or _
-                    value.ValorePerGUID(Me.GUIDP_Progetto) = enValoreAutorizzazione.Estesa) _
+                    If (value.ValorePerGUID(Me.GUIDP_Azienda) = enValoreAutorizzazione.Tutto Or _
+                    value.ValorePerGUID(Me.GUIDP_Progetto) = enValoreAutorizzazione.Tutto) _
                     AndAlso Not Me.Parameters.ObjectGUID = Guid.Empty Then
                         'Ottiene l'autorizzazione su questa LM
-                        value.ValorePerGUID(Me.Parameters.ObjectGUID) = enValoreAutorizzazione.Estesa
+                        value.ValorePerGUID(Me.Parameters.ObjectGUID) = enValoreAutorizzazione.Tutto
                     End If
                 End If
             End If
@@ -152,9 +152,9 @@ Partial Public Class frmDocLM
         If myAut.ID = 12354 Or myAut.ID = 12374 Then
             ' For 12354 and 12374, any one of the three GUIDs holding the extended value makes the
             ' editors writable; every other ID goes through the base class rules.
-            If myAut.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Estesa Or _
-            myAut.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Estesa Or _
-            myAut.ValorePerGUID(Me.Parameters.ObjectGUID) = enValoreAutorizzazione.Estesa Then
+            If myAut.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Tutto Or _
+            myAut.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Tutto Or _
+            myAut.ValorePerGUID(Me.Parameters.ObjectGUID) = enValoreAutorizzazione.Tutto Then
                 'Attiva i controlli grazie all'autorizzazione su elenco docMLM che ha precedenza
                 Me.EnableControls = True
             Else

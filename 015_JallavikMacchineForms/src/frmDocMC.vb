@@ -222,9 +222,9 @@ Partial Public Class frmDocMC
                     MyBase.proLoadRelazioni()
                     cAutMin = clUtente.LibreriaAutorizzazioni(12354)
                     If cAutMin IsNot Nothing AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.Azienda Then
-                        cAutMin.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Admin
+                        cAutMin.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Tutto
                     ElseIf cAutMin IsNot Nothing Then
-                        cAutMin.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Admin
+                        cAutMin.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Tutto
                     End If
                 Else
                     cAutMin = clUtente.LibreriaAutorizzazioni(12305)
@@ -248,14 +248,14 @@ Partial Public Class frmDocMC
             If (clUtente.CurrentUser.Ruolo = enRuoliUtente.Progetto Or _
                 clUtente.CurrentUser.Ruolo = enRuoliUtente.Azienda) _
                     AndAlso (value.ID = 12354 Or value.ID = 12374) _
-                    AndAlso value.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.Read Then
+                    AndAlso value.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.Consenti Then
                 proLoadRelazioni()
                 'Se l'autorizzazione ha GUID di Azienda e/o di Progetto pari a 255
                 'assegno l'autorizzazione anche al GUID dell'oggetto
-                If (value.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Admin Or _
-                    value.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Admin) _
+                If (value.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Tutto Or _
+                    value.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Tutto) _
                         AndAlso Not Parameters.ObjectGUID = Guid.Empty Then
-                    value.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.Admin
+                    value.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.Tutto
                 End If
             End If
             MyBase.AutorizzazioneUtente = value
@@ -284,9 +284,9 @@ Partial Public Class frmDocMC
         ' Admin on any of the three GUIDs is enough to enable editing. Any other authorization ID
         ' uses the base rules.
         If aut.ID = 12354 Or aut.ID = 12374 Then 'lettura (12354) / lettura e modifica (12374)
-            If aut.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Admin Or _
-                aut.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Admin Or _
-                aut.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.Admin Then
+            If aut.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Tutto Or _
+                aut.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Tutto Or _
+                aut.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.Tutto Then
                 Me.EnableControls = True
             Else
                 Me.EnableControls = False

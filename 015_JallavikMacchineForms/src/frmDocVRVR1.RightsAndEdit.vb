@@ -128,9 +128,9 @@ Partial Public Class frmDocVRVR1
       Dim cAut As clAutorizzazioneUtente = AutorizzazioneUtente
 
       If (cAut.ID = 12354) Or (cAut.ID = 12374) Then 'autorizzaziona assegnazione documenti schede tecniche
-         If (cAut.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Massima) _
-         Or (cAut.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Massima) _
-         Or (cAut.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.Massima) Then
+         If (cAut.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Tutto) _
+         Or (cAut.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Tutto) _
+         Or (cAut.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.Tutto) Then
             Me.EnableControls = True
          Else
             Me.EnableControls = False
@@ -169,9 +169,9 @@ Partial Public Class frmDocVRVR1
                cAutMin = CurrentUser.LibreriaAutorizzazioni(12354)
                If cAutMin Is Nothing Then
                ElseIf CurrentUser.Ruolo = enRuoliUtente.Manager Then
-                  cAutMin.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Massima
+                  cAutMin.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Tutto
                Else
-                  cAutMin.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Massima
+                  cAutMin.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Tutto
                End If
             Else
                cAutMin = CurrentUser.LibreriaAutorizzazioni(12305)
@@ -198,14 +198,14 @@ Partial Public Class frmDocVRVR1
          ' the per-object checks in AbilitaControlli also pass. The copy is skipped when
          ' ObjectGUID is empty.
          If ((CurrentUser.Ruolo = enRuoliUtente.Progettista) Or (CurrentUser.Ruolo = enRuoliUtente.Manager)) _
-            AndAlso ((value.ID = 12354) Or (value.ID = 12374)) AndAlso (value.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.Nullo) Then
+            AndAlso ((value.ID = 12354) Or (value.ID = 12374)) AndAlso (value.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.NonApplicato) Then
             ' proLoadRelazioni runs before GUIDP_Azienda and GUIDP_Progetto are read, both here
             ' and in AutorizzazioneMinimaRichiesta.
             proLoadRelazioni()
-            If (value.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Massima) _
-               Or (value.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Massima) Then
+            If (value.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Tutto) _
+               Or (value.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Tutto) Then
                If (Parameters.ObjectGUID <> Nothing) Then
-                  value.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.Massima
+                  value.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.Tutto
                End If
             End If
          End If

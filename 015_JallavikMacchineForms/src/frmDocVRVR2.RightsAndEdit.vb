@@ -222,9 +222,9 @@ Partial Public Class frmDocVRVR2
                     'qui le proprietà gestite vengono settate in accesso totale
 
                     If cAutMin IsNot Nothing AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.Progettista Then
-                        cAutMin.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Totale
+                        cAutMin.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Tutto
                     ElseIf cAutMin IsNot Nothing Then
-                        cAutMin.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Totale
+                        cAutMin.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Tutto
                     End If
                 Else
                     Me.cAutMin = clUtente.LibreriaAutorizzazioni(12305)
@@ -258,13 +258,13 @@ Partial Public Class frmDocVRVR2
             ' Azienda or Progetto GUID is copied onto this document's GUID when that GUID has no
             ' access yet. AbilitaControlli can then enable editing.
             If clUtente.CurrentUser.Ruolo = enRuoliUtente.Redattore Or clUtente.CurrentUser.Ruolo = enRuoliUtente.Progettista Then
-                If (Value.Id = 12354 Or Value.Id = 12374) AndAlso Value.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.Nessuna Then
+                If (Value.Id = 12354 Or Value.Id = 12374) AndAlso Value.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.NonApplicato Then
                     proLoadRelazioni()
-                    If Value.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Totale Or Value.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Totale Then
+                    If Value.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Tutto Or Value.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Tutto Then
                         ' An empty ObjectGUID gets no entry of its own.
                         If Not Parameters.ObjectGUID = Guid.Empty Then
                             'nella maniera in cui è stata fatta la superUser ti rovinava l'autorizzazione di uno specifico progetto
-                            Value.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.Totale
+                            Value.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.Tutto
                         End If
                     End If
                 End If
@@ -300,9 +300,9 @@ Partial Public Class frmDocVRVR2
 
 
         If cAutUtente.ID = 12354 Or cAutUtente.ID = 12374 Then
-            If cAutUtente.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Totale _
-               Or cAutUtente.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Totale _
-               Or cAutUtente.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.Totale Then
+            If cAutUtente.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Tutto _
+               Or cAutUtente.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Tutto _
+               Or cAutUtente.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.Tutto Then
                 EnableControls = True
             Else
                 EnableControls = False

@@ -344,7 +344,7 @@ Public Class frmProAzienda
                             If Not c_Aut Is Nothing Then
                                 Dim cAutUte As clAutorizzazioneUtente = e.Value.GetAuthorization(c_Aut.ID)
 
-                                If Not cAutUte Is Nothing AndAlso cAutUte.Valore = enValoreAutorizzazione.SiConDelega Then
+                                If Not cAutUte Is Nothing AndAlso cAutUte.Valore = enValoreAutorizzazione.Consenti Then
                                     e.Cancel = False
                                     Return
                                 End If
@@ -436,10 +436,10 @@ Public Class frmProAzienda
                                 Dim cAutUte As clAutorizzazioneUtente = cUser.GetAuthorization(c_Aut.ID)
 
                                 If Not cAutUte Is Nothing Then
-                                    If cAutUte.Valore = enValoreAutorizzazione.SiConDelega Then
+                                    If cAutUte.Valore = enValoreAutorizzazione.Consenti Then
 
                                         'Imposta il valore dell'autorizzazione speciale
-                                        cAutUte.ValorePerGUID(Me.GUID) = enValoreAutorizzazione.SiConDelega
+                                        cAutUte.ValorePerGUID(Me.GUID) = enValoreAutorizzazione.Consenti
 
                                         boResult = True
 
@@ -507,10 +507,10 @@ Public Class frmProAzienda
                                 Dim cAutUte As clAutorizzazioneUtente = cUser.GetAuthorization(c_Aut.ID)
 
                                 If Not cAutUte Is Nothing Then
-                                    If cAutUte.Valore = enValoreAutorizzazione.SiConDelega Then
+                                    If cAutUte.Valore = enValoreAutorizzazione.Consenti Then
 
                                         'Imposta il valore dell'autorizzazione speciale
-                                        cAutUte.ValorePerGUID(Me.GUID) = enValoreAutorizzazione.NoConDelega
+                                        cAutUte.ValorePerGUID(Me.GUID) = enValoreAutorizzazione.Nega
 
                                         Me.boIsAutModi = True
 
@@ -854,8 +854,8 @@ Public Class frmProAzienda
                                 ' A row is checked only when the user delegates globally and also
                                 ' for this company. Users missing from dicUtenti, or stored as
                                 ' Nothing, keep the incoming CheckValue.
-                                If cAutUte.Valore = enValoreAutorizzazione.SiConDelega _
-                                    AndAlso cAutUte.ValorePerGUID(Me.GUID) = enValoreAutorizzazione.SiConDelega Then
+                                If cAutUte.Valore = enValoreAutorizzazione.Consenti _
+                                    AndAlso cAutUte.ValorePerGUID(Me.GUID) = enValoreAutorizzazione.Consenti Then
 
                                     e.CheckValue = CheckState.Checked
                                     Exit For

@@ -417,10 +417,10 @@ Imports System.ComponentModel
 
                         If Me.cAutMin IsNot Nothing AndAlso (clUtente.CurrentUser.Ruolo = enRuoliUtente.Azienda) Then
                             Me.cAutMin.ValorePerGUID(Me.GUIDP_Azienda) = _
-                            enValoreAutorizzazione.Lettura_Scrittura_Eliminazione
+                            enValoreAutorizzazione.Tutto
                         ElseIf Me.cAutMin IsNot Nothing Then
                             Me.cAutMin.ValorePerGUID(Me.GUIDP_Progetto) = _
-                            enValoreAutorizzazione.Lettura_Scrittura_Eliminazione
+                            enValoreAutorizzazione.Tutto
                         End If
 
                     ElseIf Not (Me.isNew) Then
@@ -470,8 +470,8 @@ Imports System.ComponentModel
                     gGUIDP = Me.GUIDP_Azienda
                 End If
 
-                If Not (cAutorizzazione.ValorePerGUID(gGUIDP) = enValoreAutorizzazione.Lettura_Scrittura_Eliminazione) _
-                Or cAutorizzazione.ValorePerGUID(Me.GUID) = enValoreAutorizzazione.Lettura Then
+                If Not (cAutorizzazione.ValorePerGUID(gGUIDP) = enValoreAutorizzazione.Tutto) _
+                Or cAutorizzazione.ValorePerGUID(Me.GUID) = enValoreAutorizzazione.Consenti Then
                     cReturn = Nothing
                 Else
                     cReturn = cAutorizzazione
@@ -489,13 +489,13 @@ Imports System.ComponentModel
             ' rights on it when they have full rights on its azienda or progetto.
             If (clUtente.CurrentUser.Ruolo = enRuoliUtente.Progetto Or clUtente.CurrentUser.Ruolo = enRuoliUtente.Azienda) _
             AndAlso (value.ID = 12354 Or value.ID = 12374) _
-            AndAlso value.ValorePerGUID(Me.GUID) = enValoreAutorizzazione.Nessuna Then
+            AndAlso value.ValorePerGUID(Me.GUID) = enValoreAutorizzazione.NonApplicato Then
                 Me.proLoadRelazioni()
 
-                If (value.ValorePerGUID(Me.GUIDP_Azienda) = enValoreAutorizzazione.Lettura_Scrittura_Eliminazione _
-                Or value.ValorePerGUID(Me.GUIDP_Progetto) = enValoreAutorizzazione.Lettura_Scrittura_Eliminazione) _
+                If (value.ValorePerGUID(Me.GUIDP_Azienda) = enValoreAutorizzazione.Tutto _
+                Or value.ValorePerGUID(Me.GUIDP_Progetto) = enValoreAutorizzazione.Tutto) _
                 AndAlso Not Me.isNew Then
-                    value.ValorePerGUID(Me.GUID) = enValoreAutorizzazione.Lettura_Scrittura_Eliminazione
+                    value.ValorePerGUID(Me.GUID) = enValoreAutorizzazione.Tutto
                 End If
             End If
 
@@ -515,9 +515,9 @@ Imports System.ComponentModel
             Me.EnableControls = False
 
         ElseIf (cAutorizzazione.ID = 12354 Or cAutorizzazione.ID = 12374) Then
-            If (cAutorizzazione.ValorePerGUID(Me.GUIDP_Azienda) = enValoreAutorizzazione.Lettura_Scrittura_Eliminazione _
-            Or cAutorizzazione.ValorePerGUID(Me.GUIDP_Progetto) = enValoreAutorizzazione.Lettura_Scrittura_Eliminazione _
-            Or cAutorizzazione.ValorePerGUID(Me.GUID) = enValoreAutorizzazione.Lettura_Scrittura_Eliminazione) Then
+            If (cAutorizzazione.ValorePerGUID(Me.GUIDP_Azienda) = enValoreAutorizzazione.Tutto _
+            Or cAutorizzazione.ValorePerGUID(Me.GUIDP_Progetto) = enValoreAutorizzazione.Tutto _
+            Or cAutorizzazione.ValorePerGUID(Me.GUID) = enValoreAutorizzazione.Tutto) Then
                 Me.EnableControls = True
                 Me.grdMacchina.Enabled = False
             Else
@@ -2049,7 +2049,7 @@ Imports System.ComponentModel
             ' remoti sull'azienda che viene creata appositamente per l'utente
             ' remoto stesso
             Me.AutorizzazioneUtente.ValorePerGUID(Me.GUID) = _
-            enValoreAutorizzazione.Lettura_Scrittura_Eliminazione
+            enValoreAutorizzazione.Tutto
 
         End If
 

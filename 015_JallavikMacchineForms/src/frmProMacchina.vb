@@ -327,9 +327,9 @@ Partial Public Class frmProMacchina
                     ElseIf GUIDP_Progetto <> Guid.Empty Then
                         MyBase.proLoadRelazioni()
                         cAutMin = clUtente.LibreriaAutorizzazioni(11154)
-                        If cAutMin IsNot Nothing Then cAutMin.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Totale
+                        If cAutMin IsNot Nothing Then cAutMin.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Tutto
                         If cAutMin IsNot Nothing AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.CompanyManager Then
-                            cAutMin.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Totale
+                            cAutMin.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Tutto
                         End If
                     ElseIf Not isNew Then
                         cAutMin = clUtente.LibreriaAutorizzazioni(11105)
@@ -371,7 +371,7 @@ Partial Public Class frmProMacchina
                 ElseIf clUtente.CurrentUser.Ruolo = enRuoliUtente.CompanyManager Then
                     gID = GUIDP_Azienda
                 End If
-                If autMin.ValorePerGUID(gID) <> enValoreAutorizzazione.Totale Or autMin.ValorePerGUID(GUID) = enValoreAutorizzazione.SoloLettura Then
+                If autMin.ValorePerGUID(gID) <> enValoreAutorizzazione.Tutto Or autMin.ValorePerGUID(GUID) = enValoreAutorizzazione.Consenti Then
                     Return Nothing
                 End If
             End If
@@ -379,11 +379,11 @@ Partial Public Class frmProMacchina
         End Get
         Set(ByVal value As clAutorizzazioneUtente)
             'Apporta l'eventuale correzione su isnew
-            If (clUtente.CurrentUser.Ruolo = enRuoliUtente.ProjectManager Or clUtente.CurrentUser.Ruolo = enRuoliUtente.CompanyManager) AndAlso (value.ID = 11154 Or value.ID = 11174) AndAlso value.ValorePerGUID(GUID) = enValoreAutorizzazione.AvvisoConEccezioni Then
+            If (clUtente.CurrentUser.Ruolo = enRuoliUtente.ProjectManager Or clUtente.CurrentUser.Ruolo = enRuoliUtente.CompanyManager) AndAlso (value.ID = 11154 Or value.ID = 11174) AndAlso value.ValorePerGUID(GUID) = enValoreAutorizzazione.FX Then
                 proLoadRelazioni()
-                If value.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Totale Or value.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Totale Then
+                If value.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Tutto Or value.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Tutto Then
                     If Not isNew Then
-                        value.ValorePerGUID(GUID) = enValoreAutorizzazione.Totale
+                        value.ValorePerGUID(GUID) = enValoreAutorizzazione.Tutto
                     End If
                 End If
             End If
@@ -402,7 +402,7 @@ Partial Public Class frmProMacchina
         If autU Is Nothing Then
             EnableControls = False
         ElseIf autU.ID = 11154 Or autU.ID = 11174 Then
-            If autU.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Totale Or autU.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Totale Or autU.ValorePerGUID(GUID) = enValoreAutorizzazione.Totale Then
+            If autU.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Tutto Or autU.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Tutto Or autU.ValorePerGUID(GUID) = enValoreAutorizzazione.Tutto Then
                 EnableControls = True
                 'Impedisce la modifica del parent.
                 grdProgetto.Enabled = False
@@ -1587,7 +1587,7 @@ Partial Public Class frmProMacchina
         ' Managers receive full rights on the machine just saved.
         If clUtente.CurrentUser.Ruolo = enRuoliUtente.CompanyManager Or clUtente.CurrentUser.Ruolo = enRuoliUtente.ProjectManager Then
             If AutorizzazioneUtente IsNot Nothing Then
-                AutorizzazioneUtente.ValorePerGUID(Me.GUID) = enValoreAutorizzazione.Totale
+                AutorizzazioneUtente.ValorePerGUID(Me.GUID) = enValoreAutorizzazione.Tutto
             End If
         End If
         If Me.iNewTot > 0 Then BaseApp.Current.GlobalObject("CountMacchina") = Me.iNewTot

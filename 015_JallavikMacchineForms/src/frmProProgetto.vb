@@ -151,7 +151,7 @@ Public Class frmProProgetto : Inherits frmPro
                         cAutMin = clUtente.LibreriaAutorizzazioni(enAutorizzazioneUtente.SelectProgettoGlobale)
                     ElseIf (GUIDP_Azienda <> Guid.Empty) Then
                         cAutMin = clUtente.LibreriaAutorizzazioni(enAutorizzazioneUtente.SelectProgettoAzienda)
-                        If cAutMin IsNot Nothing Then cAutMin.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Abilitato
+                        If cAutMin IsNot Nothing Then cAutMin.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Consenti
                     ElseIf Not (isNew) Then
                         cAutMin = clUtente.LibreriaAutorizzazioni(enAutorizzazioneUtente.SelectProgetto)
                     End If
@@ -181,8 +181,8 @@ Public Class frmProProgetto : Inherits frmPro
     ''' </summary>
     Public Overrides Property AutorizzazioneUtente() As Framework.Users.clAutorizzazioneUtente
         Get
-            If (MyBase.AutorizzazioneUtente.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Disabilitato) _
-            Or (MyBase.AutorizzazioneUtente.ValorePerGUID(GUID) = enValoreAutorizzazione.Disabilitato) Then
+            If (MyBase.AutorizzazioneUtente.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Nega) _
+            Or (MyBase.AutorizzazioneUtente.ValorePerGUID(GUID) = enValoreAutorizzazione.Nega) Then
                 Return Nothing
             Else
                 Return MyBase.AutorizzazioneUtente
@@ -195,10 +195,10 @@ Public Class frmProProgetto : Inherits frmPro
                 ' project, the right is granted on an existing project when the company itself is
                 ' enabled.
                 If ((value.ID = enAutorizzazioneUtente.SelectProgettoAzienda) Or (value.ID = enAutorizzazioneUtente.UpdateProgettoAzienda)) _
-                AndAlso (value.ValorePerGUID(GUID) = enValoreAutorizzazione.NonDefinito) Then
+                AndAlso (value.ValorePerGUID(GUID) = enValoreAutorizzazione.NonApplicato) Then
                     proLoadRelazioni()
-                    If (CInt(value.ValorePerGUID(GUIDP_Azienda)) = enValoreAutorizzazione.Abilitato) AndAlso (Not isNew) Then
-                        value.ValorePerGUID(GUID) = enValoreAutorizzazione.Abilitato
+                    If (CInt(value.ValorePerGUID(GUIDP_Azienda)) = enValoreAutorizzazione.Consenti) AndAlso (Not isNew) Then
+                        value.ValorePerGUID(GUID) = enValoreAutorizzazione.Consenti
                     End If
                 End If
             End If
@@ -218,8 +218,8 @@ Public Class frmProProgetto : Inherits frmPro
             If (AutorizzazioneUtente Is Nothing) Then
                 EnableControls = False
             ElseIf (.ID = enAutorizzazioneUtente.SelectProgettoAzienda) Or (.ID = enAutorizzazioneUtente.UpdateProgettoAzienda) Then
-                If (CInt(.ValorePerGUID(GUIDP_Azienda)) = enValoreAutorizzazione.Abilitato) _
-                Or (CInt(.ValorePerGUID(GUID)) = enValoreAutorizzazione.Abilitato) Then
+                If (CInt(.ValorePerGUID(GUIDP_Azienda)) = enValoreAutorizzazione.Consenti) _
+                Or (CInt(.ValorePerGUID(GUID)) = enValoreAutorizzazione.Consenti) Then
                     EnableControls = True
                     grdAzienda.Enabled = False
                 Else
@@ -343,7 +343,7 @@ Public Class frmProProgetto : Inherits frmPro
                                                                                                           If Not (clAut Is Nothing) Then
                                                                                                               Dim clAutL As clAutorizzazioneUtente = e.Value.GetAuthorization(clAut.ID)
                                                                                                               If Not (clAutL Is Nothing) Then
-                                                                                                                  If (clAutL.Valore = enValoreAutorizzazione.Abilitato) Then
+                                                                                                                  If (clAutL.Valore = enValoreAutorizzazione.Consenti) Then
                                                                                                                       e.Cancel = False
                                                                                                                       Return
                                                                                                                   End If
@@ -428,8 +428,8 @@ Public Class frmProProgetto : Inherits frmPro
                                 Dim clAutL As clAutorizzazioneUtente = clUte.GetAuthorization(clAut.ID)
 
                                 If Not (clAutL Is Nothing) Then
-                                    If (clAutL.Valore = enValoreAutorizzazione.Abilitato) Then
-                                        clAutL.ValorePerGUID(GUID) = enValoreAutorizzazione.Abilitato
+                                    If (clAutL.Valore = enValoreAutorizzazione.Consenti) Then
+                                        clAutL.ValorePerGUID(GUID) = enValoreAutorizzazione.Consenti
                                         boRet = True
                                         ' This flag makes eBeforeUpdate run SaveAut and makes
                                         ' eUpdate add UtenteAutorizzazione to the child tables.
@@ -494,8 +494,8 @@ Public Class frmProProgetto : Inherits frmPro
                                 Dim clAutL As clAutorizzazioneUtente = clUte.GetAuthorization(clAut.ID)
 
                                 If Not (clAutL Is Nothing) Then
-                                    If (clAutL.Valore = enValoreAutorizzazione.Abilitato) Then
-                                        clAutL.ValorePerGUID(GUID) = enValoreAutorizzazione.Disabilitato
+                                    If (clAutL.Valore = enValoreAutorizzazione.Consenti) Then
+                                        clAutL.ValorePerGUID(GUID) = enValoreAutorizzazione.Nega
                                         boIsAutModi = True
 
                                         sLastParseField = GetType(clUtente).Name
@@ -597,7 +597,7 @@ Public Class frmProProgetto : Inherits frmPro
         ' nuova autorizzazione per il supervisor
         If (clUtente.CurrentUser.Ruolo = enRuoliUtente.Supervisore) Then
             If AutorizzazioneUtente IsNot Nothing Then
-                AutorizzazioneUtente.ValorePerGUID(GUID) = enValoreAutorizzazione.Abilitato
+                AutorizzazioneUtente.ValorePerGUID(GUID) = enValoreAutorizzazione.Consenti
             End If
         End If
 
@@ -679,8 +679,8 @@ Public Class frmProProgetto : Inherits frmPro
                                 If Not (clAut Is Nothing) Then
                                     Dim clAutL As clAutorizzazioneUtente = clUte.GetAuthorization(clAut.ID)
                                     If Not (clAutL Is Nothing) Then
-                                        If (clAutL.Valore = enValoreAutorizzazione.Abilitato) Then
-                                            If (CInt(clAutL.ValorePerGUID(GUID)) = enValoreAutorizzazione.Abilitato) Then
+                                        If (clAutL.Valore = enValoreAutorizzazione.Consenti) Then
+                                            If (CInt(clAutL.ValorePerGUID(GUID)) = enValoreAutorizzazione.Consenti) Then
                                                 e.CheckValue = CheckState.Checked
                                                 Exit For
                                             End If

@@ -572,8 +572,8 @@ Public Class frmProUtente
             ' Utenti sprovvisti della unlock password
             Dim cAut As clAutorizzazioneUtente = clUtente.CurrentUser.Autorizzazioni(9665)
             If Not cAut Is Nothing Then
-                If cAut.Valore = enValoreAutorizzazione.Elevata Then bAbi = True
-                If cAut.Valore = enValoreAutorizzazione.Limitata Then
+                If cAut.Valore = enValoreAutorizzazione.Tutto Then bAbi = True
+                If cAut.Valore = enValoreAutorizzazione.FX Then
                     If clUtente.CurrentUser.UserGUID = BaseApp.Current.GlobalGUID("Admin") Then bAbi = True
                 End If
             End If
@@ -599,8 +599,8 @@ Public Class frmProUtente
         If Not bAbi Then ' Utenti sprovvisti della unlock password
             Dim cAUt As clAutorizzazioneUtente = clUtente.CurrentUser.Autorizzazioni(9669)
             If Not cAUt Is Nothing Then
-                If cAUt.Valore = enValoreAutorizzazione.Elevata Then bAbi = True
-                If cAUt.Valore = enValoreAutorizzazione.Limitata Then
+                If cAUt.Valore = enValoreAutorizzazione.Tutto Then bAbi = True
+                If cAUt.Valore = enValoreAutorizzazione.FX Then
                     If clUtente.CurrentUser.UserGUID = BaseApp.Current.GlobalGUID("Admin") Then bAbi = True
                 End If
             End If
@@ -671,7 +671,7 @@ Public Class frmProUtente
         Dim sPassword1 As String = String.Empty, sPassword2 As String = String.Empty
         Dim cAutSystem = clUtente.SystemUser.Autorizzazioni(9679)
         ' An empty password is accepted only when the system user's 9679 authorization is Elevata.
-        Dim bAbilitaPwd0 As Boolean = (cAutSystem.Valore = enValoreAutorizzazione.Elevata)
+        Dim bAbilitaPwd0 As Boolean = (cAutSystem.Valore = enValoreAutorizzazione.Tutto)
         myfrmGenericCredentials.Prompt = BaseApp.GetString("Inserisci la nuova password da assegnare all'utente")
         myfrmGenericCredentials.UserNameReadOnly = True
         myfrmGenericCredentials.UserName = CI

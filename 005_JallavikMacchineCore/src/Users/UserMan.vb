@@ -1063,7 +1063,7 @@ Namespace Users
             ' event 9679. If the event returns True, the profile cannot be taken.
             If (String.IsNullOrEmpty(sPasswordSelected)) Then
                 If (clUtente.SystemUser.Autorizzazioni(9679) IsNot Nothing) AndAlso _
-                    (clUtente.SystemUser.Autorizzazioni(9679).Valore = Framework.Users.enValoreAutorizzazione.Concedi) Then
+                    (clUtente.SystemUser.Autorizzazioni(9679).Valore = Framework.Users.enValoreAutorizzazione.Consenti) Then
                     Me.LastError = 9679
                     If BaseApp.Current.EventMan.Generate(Me.LastError, clUtente.SystemUser.Autorizzazioni(9679)) Then boAllowTakeProfile = False
                 End If

@@ -335,12 +335,12 @@ Namespace WinManager
 					'i tasto di creazione/modifica
 					If cAutorizzazioneMinimaRichiesta Is Nothing Then
 						cAutorizzazioneMinimaRichiesta = New clAutorizzazioneUtente(DataMemberTable, enTipoAccesso.Read, enRuoliUtente.None)
-						cAutorizzazioneMinimaRichiesta.Valore = enValoreAutorizzazione.FULLCONTROL
+						cAutorizzazioneMinimaRichiesta.Valore = enValoreAutorizzazione.Tutto
 					End If
 				Else
 					If cAutorizzazioneMinimaRichiesta Is Nothing Then
 						cAutorizzazioneMinimaRichiesta = New clAutorizzazioneUtente(DataMemberTable, enTipoAccesso.None, enRuoliUtente.None)
-						cAutorizzazioneMinimaRichiesta.Valore = enValoreAutorizzazione.FULLCONTROL
+						cAutorizzazioneMinimaRichiesta.Valore = enValoreAutorizzazione.Tutto
 					End If
 				End If
 				Return cAutorizzazioneMinimaRichiesta
@@ -374,7 +374,7 @@ Namespace WinManager
 			'
 			If AutorizzazioneUtente IsNot Nothing Then
 				'
-				boEnableEdit = AutorizzazioneUtente.TipoAccesso <> enTipoAccesso.None And AutorizzazioneUtente.Valore = enValoreAutorizzazione.FULLCONTROL
+				boEnableEdit = AutorizzazioneUtente.TipoAccesso <> enTipoAccesso.None And AutorizzazioneUtente.Valore = enValoreAutorizzazione.Tutto
 			End If
 			'
 			EnableControls = boEnableEdit

@@ -1009,7 +1009,7 @@ Public Class frmPro
         If Not AutorizzazioneUtente Is Nothing Then
             boValido = (Not AutorizzazioneUtente.TipoAccesso = 0) And _
                 (AutorizzazioneUtente.Valore = enValoreAutorizzazione.Scrittura + _
-                                                enValoreAutorizzazione.Lettura)
+                                                enValoreAutorizzazione.Consenti)
         End If
         EnableControls = boValido
 
@@ -1030,7 +1030,7 @@ Public Class frmPro
                         0 _
                     )
                     cAutorizzazioneMinimaRichiesta.Valore = enValoreAutorizzazione.Scrittura + _
-                                                enValoreAutorizzazione.Lettura
+                                                enValoreAutorizzazione.Consenti
                 End If
             Else
                 If cAutorizzazioneMinimaRichiesta Is Nothing Then
@@ -1040,7 +1040,7 @@ Public Class frmPro
                         0 _
                     )
                     cAutorizzazioneMinimaRichiesta.Valore = enValoreAutorizzazione.Scrittura + _
-                                                enValoreAutorizzazione.Lettura
+                                                enValoreAutorizzazione.Consenti
                 End If
             End If
             Return cAutorizzazioneMinimaRichiesta

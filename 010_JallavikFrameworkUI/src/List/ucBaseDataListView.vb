@@ -722,7 +722,7 @@ Public Class ucBaseDataListView : Inherits BrightIdeasSoftware.DataListView
                         Case 6 ' Valore Autorizzazione
                            ' The array alternates key and image: each authorisation value is
                            ' followed by the icon shown for it.
-                           colLayout.Renderer = New MappedImageRenderer({Framework.Users.enValoreAutorizzazione.Nessuno, My.Resources.aut000s16, Framework.Users.enValoreAutorizzazione.Lettura, My.Resources.aut001s16, Framework.Users.enValoreAutorizzazione.Tutto, My.Resources.aut255s16})
+                           colLayout.Renderer = New MappedImageRenderer({Framework.Users.enValoreAutorizzazione.NonApplicato, My.Resources.aut000s16, Framework.Users.enValoreAutorizzazione.Consenti, My.Resources.aut001s16, Framework.Users.enValoreAutorizzazione.Tutto, My.Resources.aut255s16})
                            Me.OwnerDraw = True
 
                         Case 7 ' ?

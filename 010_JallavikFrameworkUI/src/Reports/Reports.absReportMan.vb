@@ -273,13 +273,13 @@ Namespace Reports
                 ' lookup can still grant access.
                 If cAutorizzazioneUtente IsNot Nothing Then
 
-                    If cAutorizzazioneUtente.Valore = enValoreAutorizzazione.Superuser Then
+                    If cAutorizzazioneUtente.Valore = enValoreAutorizzazione.Tutto Then
 
                         'Autorizzazione massima: accesso garantito
                         'indipendantemente dalla autorizzazione jallavik.
                         boToReturn = True
 
-                    ElseIf cAutorizzazioneUtente.Valore = enValoreAutorizzazione.Neutral Then
+                    ElseIf cAutorizzazioneUtente.Valore = enValoreAutorizzazione.NonApplicato Then
 
                         'Se l'utente possiede attribuita una SuperAutorizzazione
                         'valore 'D' e quindi ha l'accessibilità garantita 
@@ -287,7 +287,7 @@ Namespace Reports
                         'C'è da verificare se l'accessibilità sia limitata.
 
                         If Me.AutorizzazioneUtente IsNot Nothing AndAlso _
-                           Me.AutorizzazioneUtente.Valore = enValoreAutorizzazione.Superuser Then
+                           Me.AutorizzazioneUtente.Valore = enValoreAutorizzazione.Tutto Then
 
                             ' A Neutral entry grants nothing by itself. It is enough only when the
                             ' report-level AutorizzazioneUtente is Superuser and its access type
@@ -352,7 +352,7 @@ Namespace Reports
 
                     ' Preview entry values other than Superuser or Neutral skip both the print
                     ' check and the delegated lookup, and end in the denial event below.
-                    If cUserAutRepAnteprima.Valore = enValoreAutorizzazione.Superuser Or cUserAutRepAnteprima.Valore = enValoreAutorizzazione.Neutral Then
+                    If cUserAutRepAnteprima.Valore = enValoreAutorizzazione.Tutto Or cUserAutRepAnteprima.Valore = enValoreAutorizzazione.NonApplicato Then
 
                         Dim cUserAutStampa As clAutorizzazioneUtente = _
                             clUtente.CurrentUser.Autorizzazioni(cAutRepStampa.ID)
@@ -361,13 +361,13 @@ Namespace Reports
                         ' delegated lookup below.
                         If cUserAutStampa IsNot Nothing Then
 
-                            If cUserAutStampa.Valore = enValoreAutorizzazione.Superuser Then
+                            If cUserAutStampa.Valore = enValoreAutorizzazione.Tutto Then
 
                                 'Autorizzazione massima: accesso garantito
                                 'indipendantemente dalla autorizzazione jallavik.
                                 boToReturn = True
 
-                            ElseIf cUserAutStampa.Valore = enValoreAutorizzazione.Neutral Then
+                            ElseIf cUserAutStampa.Valore = enValoreAutorizzazione.NonApplicato Then
 
                                 'Se l'utente possiede attribuita una SuperAutorizzazione
                                 'valore 'D' e quindi ha l'accessibilità garantita 
@@ -375,7 +375,7 @@ Namespace Reports
                                 'C'è da verificare se l'accessibilità sia limitata.
 
                                 If Me.AutorizzazioneUtente IsNot Nothing AndAlso _
-                                   Me.AutorizzazioneUtente.Valore = enValoreAutorizzazione.Superuser Then
+                                   Me.AutorizzazioneUtente.Valore = enValoreAutorizzazione.Tutto Then
 
                                     ' Same Neutral rule as in CanPrintPreview, applied to the
                                     ' print entry.

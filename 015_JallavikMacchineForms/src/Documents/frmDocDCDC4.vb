@@ -253,9 +253,9 @@ Public Class frmDocDCDC4
                     If cAutMin IsNot Nothing AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.Utilizzatore Then
                         ' Utilizzatore gets full rights on its company, Consulente on its project.
                         ' The result is cached in cAutMin for the life of the form.
-                        cAutMin.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.RWCD
+                        cAutMin.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Tutto
                     ElseIf cAutMin IsNot Nothing Then
-                        cAutMin.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.RWCD
+                        cAutMin.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Tutto
                     End If
                 Else
                     cAutMin = clUtente.LibreriaAutorizzazioni(enObjectItem.DocFascicoloTecnico_Win)
@@ -276,13 +276,13 @@ Public Class frmDocDCDC4
             ' The document inherits RWCD from its company or project only when its own value is
             ' Indefinito. An explicit value on the document is left as it is.
             If (clUtente.CurrentUser.Ruolo = enRuoliUtente.Consulente Or clUtente.CurrentUser.Ruolo = enRuoliUtente.Utilizzatore) AndAlso
-                (value.ID = enObjectItem.DocFTDCDC_Win Or value.ID = enObjectItem.DocCompilatoDC_Win) AndAlso value.ValorePerGUID(Me.Parameters.ObjectGUID) = enValoreAutorizzazione.Indefinito Then  ' Rinominato 'Dichiarazione di Conformità'
+                (value.ID = enObjectItem.DocFTDCDC_Win Or value.ID = enObjectItem.DocCompilatoDC_Win) AndAlso value.ValorePerGUID(Me.Parameters.ObjectGUID) = enValoreAutorizzazione.NonApplicato Then  ' Rinominato 'Dichiarazione di Conformità'
 
                 Me.proLoadRelazioni()
 
                 ' A new document (empty ObjectGUID) gets no per-document entry.
-                If (value.ValorePerGUID(Me.GUIDP_Azienda) = enValoreAutorizzazione.RWCD Or value.ValorePerGUID(Me.GUIDP_Progetto) = enValoreAutorizzazione.RWCD) AndAlso Not Me.Parameters.ObjectGUID = Guid.Empty Then
-                    value.ValorePerGUID(Me.Parameters.ObjectGUID) = enValoreAutorizzazione.RWCD
+                If (value.ValorePerGUID(Me.GUIDP_Azienda) = enValoreAutorizzazione.Tutto Or value.ValorePerGUID(Me.GUIDP_Progetto) = enValoreAutorizzazione.Tutto) AndAlso Not Me.Parameters.ObjectGUID = Guid.Empty Then
+                    value.ValorePerGUID(Me.Parameters.ObjectGUID) = enValoreAutorizzazione.Tutto
                 End If
             End If
             MyBase.AutorizzazioneUtente = value
@@ -335,9 +335,9 @@ Public Class frmDocDCDC4
         If Autorizzazioni.ID = enObjectItem.DocFTDCDC_Win Or
             Autorizzazioni.ID = enObjectItem.DocCompilatoDC_Win Then ' Rinominato 'Dichiarazione di Conformità'
             ' RWCD on any one of company, project or document is enough to enable editing.
-            If Autorizzazioni.ValorePerGUID(Me.GUIDP_Azienda) = enValoreAutorizzazione.RWCD Or
-                Autorizzazioni.ValorePerGUID(Me.GUIDP_Progetto) = enValoreAutorizzazione.RWCD Or
-                Autorizzazioni.ValorePerGUID(Me.Parameters.ObjectGUID) = enValoreAutorizzazione.RWCD Then
+            If Autorizzazioni.ValorePerGUID(Me.GUIDP_Azienda) = enValoreAutorizzazione.Tutto Or
+                Autorizzazioni.ValorePerGUID(Me.GUIDP_Progetto) = enValoreAutorizzazione.Tutto Or
+                Autorizzazioni.ValorePerGUID(Me.Parameters.ObjectGUID) = enValoreAutorizzazione.Tutto Then
                 Me.EnableControls = True
             Else
                 Me.EnableControls = False

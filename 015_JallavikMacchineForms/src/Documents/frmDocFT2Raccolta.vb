@@ -609,9 +609,9 @@ Partial Public Class frmDocFT2Raccolta
                MyBase.proLoadRelazioni()
                cAutMin = clUtente.LibreriaAutorizzazioni(12374)
                If cAutMin IsNot Nothing AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.ResponsabileAzienda Then
-                  cAutMin.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Completa
+                  cAutMin.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Tutto
                ElseIf cAutMin IsNot Nothing Then
-                  cAutMin.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Completa
+                  cAutMin.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Tutto
                End If
             Else
                cAutMin = clUtente.LibreriaAutorizzazioni(12305)
@@ -630,10 +630,10 @@ Partial Public Class frmDocFT2Raccolta
       Set(value As clAutorizzazioneUtente)
          ' For the two manager roles, full rights on the company or the project grant full rights
          ' on the opened object when it has none of its own. An empty ObjectGUID is never granted.
-         If (clUtente.CurrentUser.Ruolo = enRuoliUtente.ResponsabileProgetto Or clUtente.CurrentUser.Ruolo = enRuoliUtente.ResponsabileAzienda) AndAlso value.ID = 12374 AndAlso value.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.Nessuna Then
+         If (clUtente.CurrentUser.Ruolo = enRuoliUtente.ResponsabileProgetto Or clUtente.CurrentUser.Ruolo = enRuoliUtente.ResponsabileAzienda) AndAlso value.ID = 12374 AndAlso value.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.NonApplicato Then
             proLoadRelazioni()
-            If (value.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Completa Or value.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Completa) AndAlso Parameters.ObjectGUID <> Guid.Empty Then
-               value.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.Completa
+            If (value.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Tutto Or value.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Tutto) AndAlso Parameters.ObjectGUID <> Guid.Empty Then
+               value.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.Tutto
             End If
          End If
          MyBase.AutorizzazioneUtente = value
@@ -826,7 +826,7 @@ Partial Public Class frmDocFT2Raccolta
       ' For this authorisation, full rights on the company, the project or the object itself are
       ' enough to enable editing.
       If cAut.ID = 12374 Then
-         If cAut.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Completa Or cAut.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Completa Or cAut.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.Completa Then
+         If cAut.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Tutto Or cAut.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Tutto Or cAut.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.Tutto Then
             EnableControls = True
          Else
             EnableControls = False

@@ -8,51 +8,9 @@ Namespace Jallavik.Framework.Users
         NonApplicato = 0
         Consenti = 1
         Nega = 2
-        ' Other names 010's lists and report manager use: the highest value grants everything
-        Nessuno = NonApplicato
-        Neutral = NonApplicato
-        Lettura = Consenti
         Tutto = 255
-        Superuser = Tutto
-        ' Other names 005 uses for the same values
-        Nessuna = NonApplicato
-        Concedi = Consenti
-        LetturaScrittura = Consenti
-        Negato = Nega
-        Vietata = Nega
-        Tutte = Tutto
-        Totale = Tutto
-        All = Tutto
-        COMPLETA = Tutto
         ''' <summary>Granted with restrictions (CEMApp gives it to the temporary user for one authorization).</summary>
         FX = 3
-        ' Other names 015's documents use for the same values
-        Indefinito = NonApplicato
-        NonDefinito = NonApplicato
-        Nullo = NonApplicato
-        Abilitato = Consenti
-        Read = Consenti
-        SoloLettura = Consenti
-        ScritturaLettura = Consenti
-        Modifica = Consenti
-        SiConDelega = Consenti
-        Deny = Nega
-        Disabilitato = Nega
-        NoAccess = Nega
-        NoConDelega = Nega
-        Limitata = FX
-        ' Other names 002's machinery list uses: no authorization, and the value its siblings read as LetturaScrittura
-        Assente = NonApplicato
-        TuttePrivateECondivise = Consenti
-        AvvisoConEccezioni = FX
-        Admin = Tutto
-        AllowAll = Tutto
-        Elevata = Tutto
-        Estesa = Tutto
-        FullControl = Tutto
-        Lettura_Scrittura_Eliminazione = Tutto
-        Massima = Tutto
-        RWCD = Tutto
     End Enum
 
     ''' <summary>

@@ -609,13 +609,13 @@ Namespace Home.Manager
 
             Dim cAuth As clAutorizzazioneUtente = clUtente.CurrentUser.GetAuthorization(iAutID)
 
-            If (cAuth IsNot Nothing) AndAlso (cAuth.Valore <> enValoreAutorizzazione.Nessuno) Then
+            If (cAuth IsNot Nothing) AndAlso (cAuth.Valore <> enValoreAutorizzazione.NonApplicato) Then
                 Dim oValoriAuth As Dictionary(Of Guid, enValoreAutorizzazione) = cAuth.GetGUIDDictionary
 
                 If (oValoriAuth IsNot Nothing) AndAlso (oValoriAuth.Count > 0) Then
 
                     For Each oCouple As KeyValuePair(Of Guid, enValoreAutorizzazione) In oValoriAuth
-                        If (oCouple.Value = enValoreAutorizzazione.LetturaScrittura) Then
+                        If (oCouple.Value = enValoreAutorizzazione.Consenti) Then
 
                             If (sbReturn Is Nothing) Then
                                 sbReturn = New StringBuilder(String.Format("'{0}'", oCouple.Key.ToString))

@@ -289,12 +289,12 @@ Namespace Home.Manager
             proMakeList = Nothing
 
             Dim objAut As clAutorizzazioneUtente = clUtente.CurrentUser.GetAuthorization(iAutID)
-            If (objAut IsNot Nothing) AndAlso (objAut.Valore <> enValoreAutorizzazione.Assente) Then
+            If (objAut IsNot Nothing) AndAlso (objAut.Valore <> enValoreAutorizzazione.NonApplicato) Then
                 Dim dicAz As Dictionary(Of Guid, enValoreAutorizzazione) = objAut.GetGUIDDictionary()
                 If (dicAz IsNot Nothing) AndAlso (dicAz.Count > 0) Then
                     For Each sp As KeyValuePair(Of Guid, enValoreAutorizzazione) In dicAz
                         ' Entries with any other value are left out of the list.
-                        If (sp.Value = enValoreAutorizzazione.TuttePrivateECondivise) Then
+                        If (sp.Value = enValoreAutorizzazione.Consenti) Then
                             If (proMakeList Is Nothing) Then
                                 proMakeList = New StringBuilder($"'{sp.Key.ToString}'")
                             Else

@@ -275,11 +275,11 @@ Namespace Home.Manager
       Dim sbRes As System.Text.StringBuilder = Nothing
       Dim clAutorizzazione As clAutorizzazioneUtente = clUtente.CurrentUser.GetAuthorization(iAutID)
       Dim dAut As Dictionary(Of Guid, enValoreAutorizzazione)
-      If (clAutorizzazione IsNot Nothing AndAlso clAutorizzazione.Valore <> enValoreAutorizzazione.Nessuno) Then
+      If (clAutorizzazione IsNot Nothing AndAlso clAutorizzazione.Valore <> enValoreAutorizzazione.NonApplicato) Then
         dAut = clAutorizzazione.GetGUIDDictionary()
         If (dAut IsNot Nothing AndAlso dAut.Count > 0) Then
           For Each cValue In dAut
-            If (cValue.Value = enValoreAutorizzazione.LetturaScrittura) Then
+            If (cValue.Value = enValoreAutorizzazione.Consenti) Then
               If (sbRes Is Nothing) Then
                 sbRes = New System.Text.StringBuilder(String.Format("'{0}'", cValue.Key.ToString()))
               Else

@@ -76,11 +76,11 @@ Public Class wdgTileDocumentsCount
     Protected Overridable Function proMakeList(ByVal iAutID As Integer) As StringBuilder
         Dim sb As StringBuilder = Nothing
         Dim cAut = clUtente.CurrentUser.GetAuthorization(iAutID)
-        If cAut IsNot Nothing AndAlso cAut.Valore <> enValoreAutorizzazione.Negato Then
+        If cAut IsNot Nothing AndAlso cAut.Valore <> enValoreAutorizzazione.Nega Then
             Dim cScopes = cAut.GetGUIDDictionary
             If cScopes IsNot Nothing AndAlso cScopes.Count > 0 Then
                 For Each itm In cScopes
-                    If itm.Value = enValoreAutorizzazione.LetturaScrittura Then
+                    If itm.Value = enValoreAutorizzazione.Consenti Then
                         If sb Is Nothing Then
                             sb = New StringBuilder(String.Format("'{0}'", itm.Key.ToString))
                         Else

@@ -107,7 +107,7 @@ Namespace UI.Widgets
             Dim strResult As System.Text.StringBuilder = Nothing
 
             Dim oAutor As Users.clAutorizzazioneUtente = Users.clUtente.CurrentUser.GetAuthorization(iAutID)
-            If (oAutor IsNot Nothing) AndAlso (oAutor.Valore <> Users.enValoreAutorizzazione.Nessuno) Then
+            If (oAutor IsNot Nothing) AndAlso (oAutor.Valore <> Users.enValoreAutorizzazione.NonApplicato) Then
 
                 Dim dctAutores As Dictionary(Of System.Guid, Users.enValoreAutorizzazione) = oAutor.GetGUIDDictionary
                 If dctAutores IsNot Nothing Then
@@ -117,7 +117,7 @@ Namespace UI.Widgets
 
                         For Each kvpAutor As KeyValuePair(Of System.Guid, Users.enValoreAutorizzazione) In dctAutores
 
-                            If kvpAutor.Value = Users.enValoreAutorizzazione.LetturaScrittura Then
+                            If kvpAutor.Value = Users.enValoreAutorizzazione.Consenti Then
                                 ' The first GUID starts the builder with no separator, and each
                                 ' later one is prefixed with ", ".
                                 If strResult Is Nothing Then

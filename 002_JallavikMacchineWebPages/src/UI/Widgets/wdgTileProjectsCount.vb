@@ -101,7 +101,7 @@ Namespace UI.Widgets
             Dim strResult As System.Text.StringBuilder = Nothing
 
             Dim oAutor As Users.clAutorizzazioneUtente = Users.clUtente.CurrentUser.GetAuthorization(iAutID)
-            If (oAutor IsNot Nothing) AndAlso (oAutor.Valore <> Users.enValoreAutorizzazione.Nessuno) Then
+            If (oAutor IsNot Nothing) AndAlso (oAutor.Valore <> Users.enValoreAutorizzazione.NonApplicato) Then
 
                 Dim dctAutores As Dictionary(Of System.Guid, Users.enValoreAutorizzazione) = oAutor.GetGUIDDictionary
                 If dctAutores IsNot Nothing Then
@@ -111,7 +111,7 @@ Namespace UI.Widgets
 
                         For Each kvpAutor As KeyValuePair(Of System.Guid, Users.enValoreAutorizzazione) In dctAutores
 
-                            If kvpAutor.Value = Users.enValoreAutorizzazione.LetturaScrittura Then
+                            If kvpAutor.Value = Users.enValoreAutorizzazione.Consenti Then
                                 ' A Nothing builder marks the first match, which avoids a leading
                                 ' separator.
                                 If strResult Is Nothing Then

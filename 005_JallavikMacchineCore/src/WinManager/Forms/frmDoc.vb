@@ -1119,13 +1119,13 @@ Namespace WinManager.Forms
                 If Parameters.ObjectGUID = Guid.Empty Then
                     If Me.cAutorizzazioneMinimaRichiesta Is Nothing Then
                         Me.cAutorizzazioneMinimaRichiesta = New clAutorizzazioneUtente(Me.DataMemberTable, enTipoAccesso.[New], enRuoliUtente.Nessuno)
-                        Me.cAutorizzazioneMinimaRichiesta.Valore = enValoreAutorizzazione.All
+                        Me.cAutorizzazioneMinimaRichiesta.Valore = enValoreAutorizzazione.Tutto
                     End If
                 Else
                     'vista
                     If Me.cAutorizzazioneMinimaRichiesta Is Nothing Then
                         Me.cAutorizzazioneMinimaRichiesta = New clAutorizzazioneUtente(Me.DataMemberTable, enTipoAccesso.Read, enRuoliUtente.Nessuno)
-                        Me.cAutorizzazioneMinimaRichiesta.Valore = enValoreAutorizzazione.All
+                        Me.cAutorizzazioneMinimaRichiesta.Valore = enValoreAutorizzazione.Tutto
                     End If
                 End If
                 Return Me.cAutorizzazioneMinimaRichiesta
@@ -1164,7 +1164,7 @@ Namespace WinManager.Forms
             If Not Me.AutorizzazioneUtente Is Nothing Then
                 ' Editing is allowed only when the access type is not Read and the authorisation
                 ' value is All. With no user authorisation, controls stay disabled.
-                boEnable = Me.AutorizzazioneUtente.TipoAccesso <> enTipoAccesso.Read And Me.AutorizzazioneUtente.Valore = enValoreAutorizzazione.All
+                boEnable = Me.AutorizzazioneUtente.TipoAccesso <> enTipoAccesso.Read And Me.AutorizzazioneUtente.Valore = enValoreAutorizzazione.Tutto
             End If
             Me.EnableControls = boEnable
         End Sub

@@ -1117,7 +1117,7 @@ Namespace WinManager.Forms
             Dim boA As Boolean = False
             ' Editing is allowed only when some access is granted and its value is Totale. With no
             ' authorization assigned, controls are disabled.
-            If Me.AutorizzazioneUtente IsNot Nothing Then boA = (Me.AutorizzazioneUtente.TipoAccesso <> enTipoAccesso.Nessuno And Me.AutorizzazioneUtente.Valore = enValoreAutorizzazione.Totale)
+            If Me.AutorizzazioneUtente IsNot Nothing Then boA = (Me.AutorizzazioneUtente.TipoAccesso <> enTipoAccesso.Nessuno And Me.AutorizzazioneUtente.Valore = enValoreAutorizzazione.Tutto)
             Me.EnableControls = boA
         End Sub
 
@@ -1133,12 +1133,12 @@ Namespace WinManager.Forms
                 If Me.isNew Then
                     If Me.cAutorizzazioneMinimaRichiesta Is Nothing Then
                         Me.cAutorizzazioneMinimaRichiesta = New clAutorizzazioneUtente(Me.DataMemberTable, enTipoAccesso.Delete, Global.Jallavik.Framework.Users.enRuoliUtente.Nessuno)
-                        Me.cAutorizzazioneMinimaRichiesta.Valore = enValoreAutorizzazione.Totale
+                        Me.cAutorizzazioneMinimaRichiesta.Valore = enValoreAutorizzazione.Tutto
                     End If
                 Else
                     If Me.cAutorizzazioneMinimaRichiesta Is Nothing Then
                         Me.cAutorizzazioneMinimaRichiesta = New clAutorizzazioneUtente(Me.DataMemberTable, enTipoAccesso.Nessuno, Global.Jallavik.Framework.Users.enRuoliUtente.Nessuno)
-                        Me.cAutorizzazioneMinimaRichiesta.Valore = enValoreAutorizzazione.Totale
+                        Me.cAutorizzazioneMinimaRichiesta.Valore = enValoreAutorizzazione.Tutto
                     End If
                 End If
                 Return Me.cAutorizzazioneMinimaRichiesta

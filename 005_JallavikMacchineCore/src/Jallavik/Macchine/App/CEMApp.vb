@@ -790,7 +790,7 @@ Namespace Global.Jallavik.Macchine.App
 							' LDAP profiles together with a current LDAP profile.
 							If bTempInitLogin Then
 								' Check the system authorization and set auto-login false
-								If clUtente.SystemUser.Autorizzazioni(11698) IsNot Nothing AndAlso clUtente.SystemUser.Autorizzazioni(11698).Valore = enValoreAutorizzazione.COMPLETA Then
+								If clUtente.SystemUser.Autorizzazioni(11698) IsNot Nothing AndAlso clUtente.SystemUser.Autorizzazioni(11698).Valore = enValoreAutorizzazione.Tutto Then
 									bTempInitLogin = False
 								End If
 
@@ -1361,8 +1361,8 @@ Namespace Global.Jallavik.Macchine.App
 				cTempUtente.Campi("CI") = GetString("Sola lettura")
 				cTempUtente.SetAuthorizationDefault()
 				cTempUtente.GetAuthorization(145).Valore = enValoreAutorizzazione.FX
-				cTempUtente.GetAuthorization(9617).Valore = enValoreAutorizzazione.COMPLETA
-				cTempUtente.GetAuthorization(9654).Valore = enValoreAutorizzazione.COMPLETA
+				cTempUtente.GetAuthorization(9617).Valore = enValoreAutorizzazione.Tutto
+				cTempUtente.GetAuthorization(9654).Valore = enValoreAutorizzazione.Tutto
 				cTempUtente.IsSync = True
 				cTempUtente.Login()
 				cTempUtente.CanAskElevation = False

@@ -225,10 +225,10 @@ Namespace Global.Jallavik.Macchine.App
             If Not bRet Then
                 Dim clAutUtente As clAutorizzazioneUtente = clUtente.CurrentUser.Autorizzazioni(iIDAuthorization)
                 If clAutUtente IsNot Nothing Then
-                    If clAutUtente.Valore = enValoreAutorizzazione.Tutte Then
+                    If clAutUtente.Valore = enValoreAutorizzazione.Tutto Then
                         ' L'utente corrente ha tutte le autorizzazioni
                         bRet = True
-                    ElseIf (clAutUtente.Valore = enValoreAutorizzazione.Nessuna) AndAlso (clUtente.CurrentUser.UserGUID = BaseApp.Current.GlobalGUID("Admin")) Then
+                    ElseIf (clAutUtente.Valore = enValoreAutorizzazione.NonApplicato) AndAlso (clUtente.CurrentUser.UserGUID = BaseApp.Current.GlobalGUID("Admin")) Then
                         bRet = True
                     End If
                 End If

@@ -122,7 +122,7 @@ Namespace UI.Tree.Nodes
                             ' Otherwise access is granted only when the value for this company's
                             ' GUID is 255.
                             Dim clAuth As clAutorizzazioneUtente = clUtente.CurrentUser.GetAuthorization(11274)
-                            If clAuth.Valore = enValoreAutorizzazione.Negato Then
+                            If clAuth.Valore = enValoreAutorizzazione.Nega Then
                                 Me.UserAllowedOperation = UserAllowedOperationEnum.Deny
                             ElseIf clAuth.ValorePerGUID(GUID) = 255 Then
                                 Me.UserAllowedOperation = UserAllowedOperationEnum.Allowed

@@ -161,7 +161,7 @@ Namespace UI.Tree.Nodes
                 If clUtente.CurrentUser.IsLogged AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.Utente Then
                     Dim objAutorizzazione As clAutorizzazioneUtente = clUtente.CurrentUser.GetAuthorization(enOggettoAutorizzazione.IsReadOnlyAziende)
 
-                    If objAutorizzazione.Valore = enValoreAutorizzazione.Vietata Then
+                    If objAutorizzazione.Valore = enValoreAutorizzazione.Nega Then
                         MyBase.UserAllowedOperation = UserAllowedOperationEnum.Deny
                     Else
                         ' GUID must already be set. The row and reader constructors run Sync
