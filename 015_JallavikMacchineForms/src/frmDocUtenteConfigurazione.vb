@@ -140,7 +140,7 @@ Imports System.Text
   End Property
 
   Public Overrides Function GeneraMostraErrore() As Users.enAutorizzazioneElevata
-    Dim intAutRet As Users.enAutorizzazioneElevata = Users.enAutorizzazioneElevata.Negato
+    Dim intAutRet As Users.enAutorizzazioneElevata = Users.enAutorizzazioneElevata.Nega
     Dim intIDEv As Integer = Me.AutorizzazioneMinimaRichiesta.ID
 
     ' Only requirement 9775 is checked against another user's authorisation. A fallback

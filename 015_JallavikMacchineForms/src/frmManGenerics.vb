@@ -415,10 +415,10 @@ Public Class frmManGenerics
                 Case Else
                     'Utente {0} non ha le autorizzazioni necessarie per aprire la maschera, autorizzazioni necessarie: {1}
                     If BaseApp.Current.EventMan.Generate(206, cAutMin, clUtente.CurrentUser.ToString) Then BaseApp.Current.EventMan.Display()
-                    eRis = enAutorizzazioneElevata.RowAuthorization
+                    eRis = enAutorizzazioneElevata.Consenti
             End Select
         Else
-            eRis = enAutorizzazioneElevata.NoAuthorization
+            eRis = enAutorizzazioneElevata.NonApplicato
         End If
 
         Return eRis
@@ -440,14 +440,14 @@ Public Class frmManGenerics
                 BaseApp.Current.GlobalLogger.AppendLine("Authorizations", enGlobalLoggerSeverity.DBGInfo, "The user has no authorizations")
                 ' Access depends on the enum order. Only RowAuthorization or higher lets the
                 ' caller proceed.
-                cRis = GeneraMostraErrore() >= enAutorizzazioneElevata.RowAuthorization
+                cRis = GeneraMostraErrore() >= enAutorizzazioneElevata.Consenti
 
             Else
                 BaseApp.Current.GlobalLogger.AppendFormatLine("Authorizations", enGlobalLoggerSeverity.DBGInfo, "The user provided authorization {0}", AutorizzazioneUtente.ToString())
                 ' The comparison uses the ordering operator of clAutorizzazioneUtente. At or above
                 ' the minimum, no error path runs.
                 If AutorizzazioneUtente < AutorizzazioneMinimaRichiesta Then
-                    cRis = GeneraMostraErrore() >= enAutorizzazioneElevata.RowAuthorization
+                    cRis = GeneraMostraErrore() >= enAutorizzazioneElevata.Consenti
                 Else
                     AbilitaControlli()
                 End If

@@ -585,7 +585,7 @@ Public Class frmProUtente
         Else
             Dim cIndAut As enAutorizzazioneElevata = clUtente.CurrentUser.GetAuthorizationFromAnotherUser(9665, cAutRich, clUtente.CurrentUser.ToString)
             ' Any result ranked at or above PWD in enAutorizzazioneElevata counts as granted.
-            If cIndAut >= enAutorizzazioneElevata.PWD Then ' Ottenuta Unlock password
+            If cIndAut >= enAutorizzazioneElevata.Consenti Then ' Ottenuta Unlock password
                 grdAut.ReadOnlyTable = Not grdAut.ReadOnlyTable
             End If
         End If
@@ -607,7 +607,7 @@ Public Class frmProUtente
         End If
         If Not bAbi Then
             Dim cIndAut As enAutorizzazioneElevata = clUtente.CurrentUser.GetAuthorizationFromAnotherUser(9669, cAutRich, clUtente.CurrentUser.ToString)
-            bAbi = (cIndAut >= enAutorizzazioneElevata.PWD)
+            bAbi = (cIndAut >= enAutorizzazioneElevata.Consenti)
         End If
         If bAbi Then
             Using myfrmAutSistema As New frmAutSistema()

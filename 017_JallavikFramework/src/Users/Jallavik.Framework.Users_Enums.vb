@@ -15,7 +15,7 @@ Namespace Jallavik.Framework.Users
 
     ''' <summary>
     ''' The answer to a request for an elevated (another user's) authorization. The callers compare
-    ''' with &gt;= (mdiMain: granted is &gt;= Concessa), so the grants stand above the refusal.
+    ''' with &gt;= (mdiMain: granted is &gt;= Consenti), so the grants stand above the refusal.
     ''' </summary>
     Public Enum enAutorizzazioneElevata As Byte
         NonApplicato = 0
@@ -23,19 +23,6 @@ Namespace Jallavik.Framework.Users
         Consenti = 2
         ConsentiQuestaSessione = 3
         ConsentiUnaVolta = 4
-        ' Other names 005 uses for the same answers
-        Annullato = NonApplicato
-        Nessuna = NonApplicato
-        Negata = Nega
-        RichiestaNegata = Nega
-        Utente = Nega
-        Concessa = Consenti
-        ConcessaPerUnaSola = ConsentiUnaVolta
-        ' Other names 015's documents use for the same answers
-        NoAuthorization = NonApplicato
-        Negato = Nega
-        PWD = Consenti
-        RowAuthorization = Consenti
     End Enum
 
     ''' <summary>

@@ -371,7 +371,7 @@ Public Class frmTaskScheduler
                     AutorizzazioneMinimaRichiesta,
                     clUtente.CurrentUser.ToString)
             Case Else
-                Return enAutorizzazioneElevata.Utente
+                Return enAutorizzazioneElevata.Nega
         End Select
     End Function
 

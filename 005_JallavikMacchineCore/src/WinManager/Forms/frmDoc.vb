@@ -1157,7 +1157,7 @@ Namespace WinManager.Forms
             If BaseApp.Current.EventMan.Generate(206, Me.AutorizzazioneMinimaRichiesta, New String() {clUtente.CurrentUser.ToString}) Then
                 BaseApp.Current.EventMan.Display()
             End If
-            Return enAutorizzazioneElevata.RichiestaNegata
+            Return enAutorizzazioneElevata.Nega
         End Function
         Public Overridable Sub AbilitaControlli() Implements IUserSupportInterface.AbilitaControlli
             Dim boEnable As Boolean = False

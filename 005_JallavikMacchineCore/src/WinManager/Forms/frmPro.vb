@@ -1162,7 +1162,7 @@ Namespace WinManager.Forms
             ' Event 206 reports the missing authorization with the current user. The result is
             ' always Nessuna, so no elevation is ever granted here.
             If BaseApp.Current.EventMan.Generate(206, Me.AutorizzazioneMinimaRichiesta, clUtente.CurrentUser.ToString) Then BaseApp.Current.EventMan.Display()
-            Return enAutorizzazioneElevata.Nessuna
+            Return enAutorizzazioneElevata.NonApplicato
         End Function
 
         Public Overridable Function ControllaCondizioni() As Boolean Implements IUserSupportInterface.ControllaCondizioni

@@ -237,7 +237,7 @@ Namespace Global.Jallavik.Macchine.App
                 ' At this point clAut is never Nothing, because a missing library entry has
                 ' already returned True. Granting relies on the enum order, where any value at or
                 ' above Concessa counts as granted.
-                bRet = clUtente.CurrentUser.GetAuthorizationFromAnotherUser(iIDAuthorization, clAut, clUtente.CurrentUser.ToString()) >= enAutorizzazioneElevata.Concessa
+                bRet = clUtente.CurrentUser.GetAuthorizationFromAnotherUser(iIDAuthorization, clAut, clUtente.CurrentUser.ToString()) >= enAutorizzazioneElevata.Consenti
             End If
             Return bRet
         End Function
@@ -273,11 +273,11 @@ Namespace Global.Jallavik.Macchine.App
                             ' step.
                             Select Case res
                                 Case enMsgBoxResult.Abort
-                                    e.UserFeedBack = enAutorizzazioneElevata.Annullato
+                                    e.UserFeedBack = enAutorizzazioneElevata.NonApplicato
                                 Case enMsgBoxResult.Retry
-                                    e.UserFeedBack = enAutorizzazioneElevata.ConcessaPerUnaSola
+                                    e.UserFeedBack = enAutorizzazioneElevata.ConsentiUnaVolta
                                 Case enMsgBoxResult.Ignore
-                                    e.UserFeedBack = enAutorizzazioneElevata.Concessa
+                                    e.UserFeedBack = enAutorizzazioneElevata.Consenti
                                 Case Else
                                     e.Cancel = True
                             End Select
@@ -300,7 +300,7 @@ Namespace Global.Jallavik.Macchine.App
                 ' Every cancellation, including one from an exception, ends as Negata. The caller
                 ' therefore never reads feedback left from a partial run.
                 If e.Cancel Then
-                    e.UserFeedBack = enAutorizzazioneElevata.Negata
+                    e.UserFeedBack = enAutorizzazioneElevata.Nega
                 End If
             End Try
         End Sub
@@ -359,11 +359,11 @@ Namespace Global.Jallavik.Macchine.App
                                     Dim res As enMsgBoxResult = BaseApp.Current.EventMan.Display()
                                     Select Case res
                                         Case enMsgBoxResult.Abort
-                                            e.UserFeedBack = enAutorizzazioneElevata.Annullato
+                                            e.UserFeedBack = enAutorizzazioneElevata.NonApplicato
                                         Case enMsgBoxResult.Retry
-                                            e.UserFeedBack = enAutorizzazioneElevata.ConcessaPerUnaSola
+                                            e.UserFeedBack = enAutorizzazioneElevata.ConsentiUnaVolta
                                         Case enMsgBoxResult.Ignore
-                                            e.UserFeedBack = enAutorizzazioneElevata.Concessa
+                                            e.UserFeedBack = enAutorizzazioneElevata.Consenti
                                         Case Else
                                             e.Cancel = True
                                     End Select
@@ -398,7 +398,7 @@ Namespace Global.Jallavik.Macchine.App
                 ' On cancellation the authorizing user is cleared too, so the caller cannot act on
                 ' a half-completed authorization.
                 If e.Cancel Then
-                    e.UserFeedBack = enAutorizzazioneElevata.Negata
+                    e.UserFeedBack = enAutorizzazioneElevata.Nega
                     e.UserAuthorizing = Nothing
                 End If
             End Try
