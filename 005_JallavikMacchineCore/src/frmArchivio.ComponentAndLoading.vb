@@ -180,7 +180,7 @@ ORDER BY  [dbo].[Azienda].[RagioneSociale];"
                             Select Case clUtente.CurrentUser.Ruolo
                                 Case enRuoliUtente.Utente
                                     strProgettiPermessi = "0 AS [TotaleProgettiPermessi]"
-                                Case enRuoliUtente.Cliente
+                                Case enRuoliUtente.Ospite
                                     Dim sbProgetti As Text.StringBuilder = Nothing
                                     Dim gdVisibleProj As clAutorizzazioneUtente = clUtente.CurrentUser.GetAuthorization(enTabelle.Progetto)
                                     If Not gdVisibleProj Is Nothing Then
@@ -209,9 +209,9 @@ ORDER BY  [dbo].[Azienda].[RagioneSociale];"
                                         ' TotaleProgetti.
                                         strProgettiPermessi = String.Format("(SELECT COUNT([dbo].[Progetto].[GUID]) FROM [dbo].[Progetto] WHERE [dbo].[Progetto].[GUIDP_Azienda] = [dbo].[Azienda].[GUID] AND [dbo].[Progetto].[GUID] IN ({0})) AS [TotaleProgettiPermessi]", sbProgetti.ToString)
                                     End If
-                                Case enRuoliUtente.Operatore
+                                Case enRuoliUtente.Utente
                                     strProgettiPermessi = "-1 AS [TotaleProgettiPermessi]"
-                                Case enRuoliUtente.Amministratore, enRuoliUtente.SuperVisor
+                                Case enRuoliUtente.Amministratore, enRuoliUtente.Configuratore
                                     strProgettiPermessi = "-1 AS [TotaleProgettiPermessi]"
                             End Select
                         Else

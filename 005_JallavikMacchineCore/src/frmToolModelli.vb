@@ -184,7 +184,7 @@ Public Class frmToolModelli
             Dim doCEM As Interfaces.IDataObject(Of DataSet) = factory.Create(Of DataSet)("UtenteConfigurazione")
             ' A SuperUser saves with Guid.Empty. Any other user saves under their own GUID, the
             ' same one used for loading.
-            Using Cmd As New DataObjectCommand("SetModelli", If(clUtente.CurrentUser.Ruolo <> enRuoliUtente.SuperUser, clUtente.CurrentUser.UserGUID, Guid.Empty), "UtenteConfigurazione")
+            Using Cmd As New DataObjectCommand("SetModelli", If(clUtente.CurrentUser.Ruolo <> enRuoliUtente.Sistema, clUtente.CurrentUser.UserGUID, Guid.Empty), "UtenteConfigurazione")
                 Cmd.ReturnValue = dsModelli
                 doCEM.Execute(dsCEM, Cmd)
                 If Cmd.LastException IsNot Nothing Then Throw Cmd.LastException
@@ -348,7 +348,7 @@ Public Class frmToolModelli
     Private Sub frmToolModelli_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
             ' Only a SuperUser may add, copy or delete templates.
-            Me.buAdd.Enabled = clUtente.CurrentUser.Ruolo = enRuoliUtente.SuperUser
+            Me.buAdd.Enabled = clUtente.CurrentUser.Ruolo = enRuoliUtente.Sistema
             buDel.Enabled = buAdd.Enabled
             buCopy.Enabled = buAdd.Enabled
             If BaseApp.Current.LocaleDataSet.Tables.Count > 0 Then

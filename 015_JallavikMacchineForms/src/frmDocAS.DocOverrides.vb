@@ -212,13 +212,13 @@ Partial Public Class frmDocAS
             ' GUIDP_Azienda and GUIDP_Progetto are filled before FullControl is granted on one of
             ' them.
             If cAutMin Is Nothing Then
-                If Framework.Users.clUtente.CurrentUser.Ruolo = Framework.Users.enRuoliUtente.SoloAzienda Or Framework.Users.clUtente.CurrentUser.Ruolo = Framework.Users.enRuoliUtente.AziendaEProgetto Then
+                If Framework.Users.clUtente.CurrentUser.Ruolo = Framework.Users.enRuoliUtente.Config_2 Or Framework.Users.clUtente.CurrentUser.Ruolo = Framework.Users.enRuoliUtente.Config_1 Then
                     MyBase.proLoadRelazioni()
 
 
                     cAutMin = Framework.Users.clUtente.LibreriaAutorizzazioni(12354)
 
-                    If cAutMin IsNot Nothing AndAlso Framework.Users.clUtente.CurrentUser.Ruolo = Framework.Users.enRuoliUtente.SoloAzienda Then
+                    If cAutMin IsNot Nothing AndAlso Framework.Users.clUtente.CurrentUser.Ruolo = Framework.Users.enRuoliUtente.Config_2 Then
                         cAutMin.ValorePerGUID(Me.GUIDP_Azienda) = Framework.Users.enValoreAutorizzazione.Tutto
                     ElseIf cAutMin IsNot Nothing Then
                         cAutMin.ValorePerGUID(Me.GUIDP_Progetto) = Framework.Users.enValoreAutorizzazione.Tutto
@@ -244,7 +244,7 @@ Partial Public Class frmDocAS
 
         Set(ByVal value As Framework.Users.clAutorizzazioneUtente)
             'Imposto l'autorizzazione top del documento sia quella GUID dell'impianto oppure quella generica
-            If (Framework.Users.clUtente.CurrentUser.Ruolo = Framework.Users.enRuoliUtente.AziendaEProgetto Or Framework.Users.clUtente.CurrentUser.Ruolo = Framework.Users.enRuoliUtente.SoloAzienda) AndAlso (value.ID = 12354 Or value.ID = 12374) _
+            If (Framework.Users.clUtente.CurrentUser.Ruolo = Framework.Users.enRuoliUtente.Config_1 Or Framework.Users.clUtente.CurrentUser.Ruolo = Framework.Users.enRuoliUtente.Config_2) AndAlso (value.ID = 12354 Or value.ID = 12374) _
             AndAlso value.ValorePerGUID(Me.Parameters.ObjectGUID) = Framework.Users.enValoreAutorizzazione.Nega Then
 
                 ' Imposto il valore in funzione della GUID

@@ -238,7 +238,7 @@ Partial Class frmDocDC
             ' The result is cached after the first call, so role changes made while the form is
             ' open are not picked up.
             If cAutMin Is Nothing Then
-                If Framework.Users.clUtente.CurrentUser.Ruolo = Framework.Users.enRuoliUtente.Admin Or Framework.Users.clUtente.CurrentUser.Ruolo = Framework.Users.enRuoliUtente.Utente1 Then
+                If Framework.Users.clUtente.CurrentUser.Ruolo = Framework.Users.enRuoliUtente.Amministratore Or Framework.Users.clUtente.CurrentUser.Ruolo = Framework.Users.enRuoliUtente.Utente Then
                     ' This runs before GUIDP_Azienda and GUIDP_Progetto are read below, where
                     ' Tutto is granted on one of them.
                     Me.proLoadRelazioni()
@@ -251,7 +251,7 @@ Partial Class frmDocDC
                     ' -   admin       -> "tutto (255)" per la GUID specifica
                     ' -   utente1     -> "tutto (255)" per il GUID del progetto corrente
 
-                    If cAutMin IsNot Nothing AndAlso Framework.Users.clUtente.CurrentUser.Ruolo = Framework.Users.enRuoliUtente.Admin Then
+                    If cAutMin IsNot Nothing AndAlso Framework.Users.clUtente.CurrentUser.Ruolo = Framework.Users.enRuoliUtente.Amministratore Then
                         ' Admin gets Tutto on the company GUID, while Utente1 gets it on the
                         ' project GUID only.
                         cAutMin.ValorePerGUID(Me.GUIDP_Azienda) = Framework.Users.enValoreAutorizzazione.Tutto
@@ -276,8 +276,8 @@ Partial Class frmDocDC
         End Get
         Set(ByVal value As Framework.Users.clAutorizzazioneUtente)
             'se l'utente e' admin e il form e' associato ad un progetto allora imposta "tutto (255)" per il GUID specifico
-            If (Framework.Users.clUtente.CurrentUser.Ruolo = Framework.Users.enRuoliUtente.Utente1 Or
-                Framework.Users.clUtente.CurrentUser.Ruolo = Framework.Users.enRuoliUtente.Admin) AndAlso
+            If (Framework.Users.clUtente.CurrentUser.Ruolo = Framework.Users.enRuoliUtente.Utente Or
+                Framework.Users.clUtente.CurrentUser.Ruolo = Framework.Users.enRuoliUtente.Amministratore) AndAlso
                 (value.ID = Framework.Users.enAutUtenteMacchina.Documento_DC_Visualizza Or value.ID = Framework.Users.enAutUtenteMacchina.Documento_DC_Modifica) AndAlso
                 value.ValorePerGUID(Me.Parameters.ObjectGUID) = Framework.Users.enValoreAutorizzazione.NonApplicato Then
                 'precedentemente andava colllocato prima di assegnare il valore al parametro minimo richiesto in quanto la ricerca veniva svolta

@@ -817,13 +817,13 @@ Partial Public Class frmDocDF
     Public Overrides ReadOnly Property AutorizzazioneMinimaRichiesta() As clAutorizzazioneUtente
         Get
             If Me.cAutMin Is Nothing Then
-                If clUtente.CurrentUser.Ruolo = enRuoliUtente.Admin Or clUtente.CurrentUser.Ruolo = enRuoliUtente.Manager Then
+                If clUtente.CurrentUser.Ruolo = enRuoliUtente.Amministratore Or clUtente.CurrentUser.Ruolo = enRuoliUtente.Configuratore Then
                     ' Runs before GUIDP_Azienda and GUIDP_Progetto are read below.
                     MyBase.proLoadRelazioni()
 
                     cAutMin = clUtente.LibreriaAutorizzazioni(CEMUtente.enAutorizzazioni.UdATitolaritaCI)
 
-                    If cAutMin IsNot Nothing AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.Admin Then
+                    If cAutMin IsNot Nothing AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.Amministratore Then
                         cAutMin.ValorePerGUID(Me.GUIDP_Azienda) = enValoreAutorizzazione.Tutto
                     ElseIf cAutMin IsNot Nothing Then
                         cAutMin.ValorePerGUID(Me.GUIDP_Progetto) = enValoreAutorizzazione.Tutto
@@ -847,7 +847,7 @@ Partial Public Class frmDocDF
             ' Only Admin and Manager roles, with an authorisation that denies this document, are
             ' considered. AllowAll on the company or project is copied onto the document GUID,
             ' except for new documents. The passed object itself is modified.
-            If clUtente.CurrentUser.Ruolo = enRuoliUtente.Admin Or clUtente.CurrentUser.Ruolo = enRuoliUtente.Manager Then
+            If clUtente.CurrentUser.Ruolo = enRuoliUtente.Amministratore Or clUtente.CurrentUser.Ruolo = enRuoliUtente.Configuratore Then
                 If (value.ID = CEMUtente.enAutorizzazioni.UdATitolaritaCI Or value.ID = CEMUtente.enAutorizzazioni.UdAPersonalizzazione) _
                  AndAlso value.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.Nega Then
                     Me.proLoadRelazioni()

@@ -247,15 +247,15 @@ Public Class frmDocFT2
             ' it so that it is rebuilt.
             If (cAutMin Is Nothing) Then
                 'Se utente data entry o administrator allora lo accontentiamo con else
-                If (clUtente.CurrentUser.Ruolo = enRuoliUtente.DataEntry Or _
-                    clUtente.CurrentUser.Ruolo = enRuoliUtente.Administrator) Then
+                If (clUtente.CurrentUser.Ruolo = enRuoliUtente.Utente Or _
+                    clUtente.CurrentUser.Ruolo = enRuoliUtente.Amministratore) Then
                     ' Relations are loaded before GUIDP_Azienda and GUIDP_Progetto are read as
                     ' keys below.
                     MyBase.proLoadRelazioni()
                     cAutMin = clUtente.LibreriaAutorizzazioni(12374)
                     ' Data entry users get read-write on the company, administrators on the
                     ' project.
-                    If cAutMin IsNot Nothing AndAlso (clUtente.CurrentUser.Ruolo = enRuoliUtente.DataEntry) Then
+                    If cAutMin IsNot Nothing AndAlso (clUtente.CurrentUser.Ruolo = enRuoliUtente.Utente) Then
                         cAutMin.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Consenti
                     ElseIf cAutMin IsNot Nothing Then
                         cAutMin.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Consenti
@@ -281,8 +281,8 @@ Public Class frmDocFT2
             Return MyBase.AutorizzazioneUtente
         End Get
         Set(ByVal value As clAutorizzazioneUtente)
-            If (clUtente.CurrentUser.Ruolo = enRuoliUtente.Administrator Or _
-                clUtente.CurrentUser.Ruolo = enRuoliUtente.DataEntry) Then
+            If (clUtente.CurrentUser.Ruolo = enRuoliUtente.Amministratore Or _
+                clUtente.CurrentUser.Ruolo = enRuoliUtente.Utente) Then
                 ' questo codice serve a gestire i casi particolari dell'utente data entry che deve avere la gestione di azienda in lettura/scrittura
                 If (value.ID = 12374 AndAlso value.ValorePerGUID(Parameters.ObjectGUID) = 0) Then
                     MyBase.proLoadRelazioni()

@@ -191,10 +191,10 @@ Partial Public Class frmDocFascicoloTecnico
             If cAutMin Is Nothing Then
                 ' The result is computed once and cached in cAutMin. Clients get Modifica on the
                 ' company GUID, and TecnicoCerto users get it on the project GUID.
-                If clUtente.CurrentUser.Ruolo = enRuoliUtente.Cliente Or clUtente.CurrentUser.Ruolo = enRuoliUtente.TecnicoCerto Then
+                If clUtente.CurrentUser.Ruolo = enRuoliUtente.Ospite Or clUtente.CurrentUser.Ruolo = enRuoliUtente.Tecnico Then
                     MyBase.proLoadRelazioni()
                     cAutMin = clUtente.LibreriaAutorizzazioni(12374)
-                    If cAutMin IsNot Nothing AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.Cliente Then
+                    If cAutMin IsNot Nothing AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.Ospite Then
                         'Il progetto è dell'azienda
                         cAutMin.ValorePerGUID(Me.GUIDP_Azienda) = enValoreAutorizzazione.Consenti
                     ElseIf cAutMin IsNot Nothing Then
@@ -218,7 +218,7 @@ Partial Public Class frmDocFascicoloTecnico
             ' For these roles, read-only access to this dossier is raised to Modifica when the
             ' company or project grants Modifica and a machine is set. The passed object is
             ' changed before it reaches the base.
-            If clUtente.CurrentUser.Ruolo = enRuoliUtente.TecnicoCerto Or clUtente.CurrentUser.Ruolo = enRuoliUtente.Cliente Then
+            If clUtente.CurrentUser.Ruolo = enRuoliUtente.Tecnico Or clUtente.CurrentUser.Ruolo = enRuoliUtente.Ospite Then
                 If value.ID = 12374 Then
                     If value.ValorePerGUID(Me.Parameters.ObjectGUID) = enValoreAutorizzazione.Consenti Then
                         Me.proLoadRelazioni()

@@ -81,15 +81,15 @@ Partial Public Class frmDocLM
             ' The result is cached in cAutMin until InitializeMultiUser clears it, so a role
             ' change takes effect only after that reset.
             If cAutMin Is Nothing Then
-                If clUtente.CurrentUser.Ruolo = enRuoliUtente.Amministratori Or _
-                   clUtente.CurrentUser.Ruolo = enRuoliUtente.DBOwner Then
+                If clUtente.CurrentUser.Ruolo = enRuoliUtente.Amministratore Or _
+                   clUtente.CurrentUser.Ruolo = enRuoliUtente.Sistema Then
 
                     'Carica le relazioni una tantum
                     MyBase.proLoadRelazioni()
 
                     cAutMin = clUtente.LibreriaAutorizzazioni(12354)
 
-                    If cAutMin IsNot Nothing AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.Amministratori Then
+                    If cAutMin IsNot Nothing AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.Amministratore Then
                         ' Administrators get the extended value on the company GUID, DBOwner on
                         ' the project GUID; the setter and AbilitaControlli accept either one.
                         cAutMin.ValorePerGUID(Me.GUIDP_Azienda) = enValoreAutorizzazione.Tutto
@@ -119,8 +119,8 @@ Partial Public Class frmDocLM
             Return MyBase.AutorizzazioneUtente
         End Get
         Set(ByVal value As clAutorizzazioneUtente)
-            If clUtente.CurrentUser.Ruolo = enRuoliUtente.Amministratori Or _
-                   clUtente.CurrentUser.Ruolo = enRuoliUtente.DBOwner Then
+            If clUtente.CurrentUser.Ruolo = enRuoliUtente.Amministratore Or _
+                   clUtente.CurrentUser.Ruolo = enRuoliUtente.Sistema Then
 
                 'Autorizzazioni Leggi LM che Modifica LM
                 If (value.ID = 12354 Or value.ID = 12374) AndAlso value.ValorePerGUID(Me.Parameters.ObjectGUID) = enValoreAutorizzazione.NonApplicato Then

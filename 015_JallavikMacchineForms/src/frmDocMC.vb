@@ -216,12 +216,12 @@ Partial Public Class frmDocMC
     Public Overrides ReadOnly Property AutorizzazioneMinimaRichiesta() As clAutorizzazioneUtente
         Get
             If cAutMin Is Nothing Then
-                If clUtente.CurrentUser.Ruolo = enRuoliUtente.Azienda Or clUtente.CurrentUser.Ruolo = enRuoliUtente.Progetto Then
+                If clUtente.CurrentUser.Ruolo = enRuoliUtente.Config_2 Or clUtente.CurrentUser.Ruolo = enRuoliUtente.Config_1 Then
                     ' proLoadRelazioni runs before GUIDP_Azienda or GUIDP_Progetto is read below.
                     ' The result is cached in cAutMin, so this branch runs once per form.
                     MyBase.proLoadRelazioni()
                     cAutMin = clUtente.LibreriaAutorizzazioni(12354)
-                    If cAutMin IsNot Nothing AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.Azienda Then
+                    If cAutMin IsNot Nothing AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.Config_2 Then
                         cAutMin.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Tutto
                     ElseIf cAutMin IsNot Nothing Then
                         cAutMin.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Tutto
@@ -245,8 +245,8 @@ Partial Public Class frmDocMC
             ' Read on this object. If the same authorization grants Admin on the parent company or
             ' project, this object is promoted to Admin. The object passed in is changed before
             ' the base stores it. A new document (empty GUID) is never promoted.
-            If (clUtente.CurrentUser.Ruolo = enRuoliUtente.Progetto Or _
-                clUtente.CurrentUser.Ruolo = enRuoliUtente.Azienda) _
+            If (clUtente.CurrentUser.Ruolo = enRuoliUtente.Config_1 Or _
+                clUtente.CurrentUser.Ruolo = enRuoliUtente.Config_2) _
                     AndAlso (value.ID = 12354 Or value.ID = 12374) _
                     AndAlso value.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.Consenti Then
                 proLoadRelazioni()

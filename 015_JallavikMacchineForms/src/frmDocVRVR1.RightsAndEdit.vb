@@ -164,11 +164,11 @@ Partial Public Class frmDocVRVR1
    Public Overrides ReadOnly Property AutorizzazioneMinimaRichiesta() As clAutorizzazioneUtente
       Get
          If cAutMin Is Nothing Then
-            If (CurrentUser.Ruolo = enRuoliUtente.Progettista) Or (CurrentUser.Ruolo = enRuoliUtente.Manager) Then
+            If (CurrentUser.Ruolo = enRuoliUtente.Progettista) Or (CurrentUser.Ruolo = enRuoliUtente.Configuratore) Then
                proLoadRelazioni()
                cAutMin = CurrentUser.LibreriaAutorizzazioni(12354)
                If cAutMin Is Nothing Then
-               ElseIf CurrentUser.Ruolo = enRuoliUtente.Manager Then
+               ElseIf CurrentUser.Ruolo = enRuoliUtente.Configuratore Then
                   cAutMin.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Tutto
                Else
                   cAutMin.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Tutto
@@ -197,7 +197,7 @@ Partial Public Class frmDocVRVR1
          ' object, a Massima value at company or project level is copied onto the object GUID, so
          ' the per-object checks in AbilitaControlli also pass. The copy is skipped when
          ' ObjectGUID is empty.
-         If ((CurrentUser.Ruolo = enRuoliUtente.Progettista) Or (CurrentUser.Ruolo = enRuoliUtente.Manager)) _
+         If ((CurrentUser.Ruolo = enRuoliUtente.Progettista) Or (CurrentUser.Ruolo = enRuoliUtente.Configuratore)) _
             AndAlso ((value.ID = 12354) Or (value.ID = 12374)) AndAlso (value.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.NonApplicato) Then
             ' proLoadRelazioni runs before GUIDP_Azienda and GUIDP_Progetto are read, both here
             ' and in AutorizzazioneMinimaRichiesta.

@@ -214,7 +214,7 @@ Partial Public Class frmDocVRVR2
                 ' Progettista and Redattore get library entry 12354 with full access on one scope:
                 ' the Azienda GUID for Progettista, the Progetto GUID for Redattore. All other
                 ' roles get entry 12305.
-                If clUtente.CurrentUser.Ruolo = enRuoliUtente.Progettista Or clUtente.CurrentUser.Ruolo = enRuoliUtente.Redattore Then
+                If clUtente.CurrentUser.Ruolo = enRuoliUtente.Progettista Or clUtente.CurrentUser.Ruolo = enRuoliUtente.Tecnico Then
                     proLoadRelazioni()
                     Me.cAutMin = clUtente.LibreriaAutorizzazioni(12354)
 
@@ -257,7 +257,7 @@ Partial Public Class frmDocVRVR2
             ' For Redattore and Progettista with entries 12354 or 12374, full access on the
             ' Azienda or Progetto GUID is copied onto this document's GUID when that GUID has no
             ' access yet. AbilitaControlli can then enable editing.
-            If clUtente.CurrentUser.Ruolo = enRuoliUtente.Redattore Or clUtente.CurrentUser.Ruolo = enRuoliUtente.Progettista Then
+            If clUtente.CurrentUser.Ruolo = enRuoliUtente.Tecnico Or clUtente.CurrentUser.Ruolo = enRuoliUtente.Progettista Then
                 If (Value.Id = 12354 Or Value.Id = 12374) AndAlso Value.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.NonApplicato Then
                     proLoadRelazioni()
                     If Value.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Tutto Or Value.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Tutto Then

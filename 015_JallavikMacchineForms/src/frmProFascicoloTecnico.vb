@@ -406,7 +406,7 @@ Imports System.ComponentModel
                 ' Azienda and Progetto users get authorisation 12355 for new documents without a
                 ' machine. For documents with a machine they get 12354, with full rights on their
                 ' own azienda or progetto. Existing documents without a machine get 12305.
-                If (clUtente.CurrentUser.Ruolo = enRuoliUtente.Azienda Or clUtente.CurrentUser.Ruolo = enRuoliUtente.Progetto) Then
+                If (clUtente.CurrentUser.Ruolo = enRuoliUtente.Config_2 Or clUtente.CurrentUser.Ruolo = enRuoliUtente.Config_1) Then
                     If (Me.isNew And Me.GUIDP_Macchina = Guid.Empty) Then
                         Me.cAutMin = clUtente.LibreriaAutorizzazioni(12355)
 
@@ -415,7 +415,7 @@ Imports System.ComponentModel
                         MyBase.proLoadRelazioni()
                         Me.cAutMin = clUtente.LibreriaAutorizzazioni(12354)
 
-                        If Me.cAutMin IsNot Nothing AndAlso (clUtente.CurrentUser.Ruolo = enRuoliUtente.Azienda) Then
+                        If Me.cAutMin IsNot Nothing AndAlso (clUtente.CurrentUser.Ruolo = enRuoliUtente.Config_2) Then
                             Me.cAutMin.ValorePerGUID(Me.GUIDP_Azienda) = _
                             enValoreAutorizzazione.Tutto
                         ElseIf Me.cAutMin IsNot Nothing Then
@@ -464,9 +464,9 @@ Imports System.ComponentModel
 
                 Dim gGUIDP As Guid = Guid.Empty
                 ' Roles other than Progetto and Azienda leave gGUIDP empty.
-                If (clUtente.CurrentUser.Ruolo = enRuoliUtente.Progetto) Then
+                If (clUtente.CurrentUser.Ruolo = enRuoliUtente.Config_1) Then
                     gGUIDP = Me.GUIDP_Progetto
-                ElseIf (clUtente.CurrentUser.Ruolo = enRuoliUtente.Azienda) Then
+                ElseIf (clUtente.CurrentUser.Ruolo = enRuoliUtente.Config_2) Then
                     gGUIDP = Me.GUIDP_Azienda
                 End If
 
@@ -487,7 +487,7 @@ Imports System.ComponentModel
         Set(ByVal value As clAutorizzazioneUtente)
             ' Azienda and Progetto users with no rights on an existing document receive full
             ' rights on it when they have full rights on its azienda or progetto.
-            If (clUtente.CurrentUser.Ruolo = enRuoliUtente.Progetto Or clUtente.CurrentUser.Ruolo = enRuoliUtente.Azienda) _
+            If (clUtente.CurrentUser.Ruolo = enRuoliUtente.Config_1 Or clUtente.CurrentUser.Ruolo = enRuoliUtente.Config_2) _
             AndAlso (value.ID = 12354 Or value.ID = 12374) _
             AndAlso value.ValorePerGUID(Me.GUID) = enValoreAutorizzazione.NonApplicato Then
                 Me.proLoadRelazioni()
@@ -2042,8 +2042,8 @@ Imports System.ComponentModel
         Me.priAfterUpdateFT(Me.SelectedDocument)
 
         ' Inizializzazione dell'InitDataSource
-        If ((clUtente.CurrentUser.Ruolo = enRuoliUtente.Azienda _
-        Or (clUtente.CurrentUser.Ruolo = enRuoliUtente.Progetto)) _
+        If ((clUtente.CurrentUser.Ruolo = enRuoliUtente.Config_2 _
+        Or (clUtente.CurrentUser.Ruolo = enRuoliUtente.Config_1)) _
         AndAlso (Not Me.AutorizzazioneUtente Is Nothing)) Then
             ' @ Questa procedura imposta l'autorizzazione per gli utenti
             ' remoti sull'azienda che viene creata appositamente per l'utente

@@ -318,7 +318,7 @@ Partial Public Class frmProMacchina
             ' The result is cached on first read and never recomputed. GUIDP and GUIDP_AZIENDA
             ' must therefore be set through ExtraParameters before anything reads this property.
             If cAutMin Is Nothing Then
-                If clUtente.CurrentUser.Ruolo = enRuoliUtente.CompanyManager Or clUtente.CurrentUser.Ruolo = enRuoliUtente.ProjectManager Then
+                If clUtente.CurrentUser.Ruolo = enRuoliUtente.Config_2 Or clUtente.CurrentUser.Ruolo = enRuoliUtente.Config_1 Then
                     ' For managers, a new item without a project uses 11155. An item tied to a
                     ' project uses 11154, with full rights granted on the project, and on the
                     ' company for company managers. An existing item without a project uses 11105.
@@ -328,7 +328,7 @@ Partial Public Class frmProMacchina
                         MyBase.proLoadRelazioni()
                         cAutMin = clUtente.LibreriaAutorizzazioni(11154)
                         If cAutMin IsNot Nothing Then cAutMin.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Tutto
-                        If cAutMin IsNot Nothing AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.CompanyManager Then
+                        If cAutMin IsNot Nothing AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.Config_2 Then
                             cAutMin.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Tutto
                         End If
                     ElseIf Not isNew Then
@@ -366,9 +366,9 @@ Partial Public Class frmProMacchina
             If (autMin.ID = 11154 Or autMin.ID = 11174) And isNew Then
                 proLoadRelazioni()
                 Dim gID As Guid = Guid.Empty
-                If clUtente.CurrentUser.Ruolo = enRuoliUtente.ProjectManager Then
+                If clUtente.CurrentUser.Ruolo = enRuoliUtente.Config_1 Then
                     gID = GUIDP_Progetto
-                ElseIf clUtente.CurrentUser.Ruolo = enRuoliUtente.CompanyManager Then
+                ElseIf clUtente.CurrentUser.Ruolo = enRuoliUtente.Config_2 Then
                     gID = GUIDP_Azienda
                 End If
                 If autMin.ValorePerGUID(gID) <> enValoreAutorizzazione.Tutto Or autMin.ValorePerGUID(GUID) = enValoreAutorizzazione.Consenti Then
@@ -379,7 +379,7 @@ Partial Public Class frmProMacchina
         End Get
         Set(ByVal value As clAutorizzazioneUtente)
             'Apporta l'eventuale correzione su isnew
-            If (clUtente.CurrentUser.Ruolo = enRuoliUtente.ProjectManager Or clUtente.CurrentUser.Ruolo = enRuoliUtente.CompanyManager) AndAlso (value.ID = 11154 Or value.ID = 11174) AndAlso value.ValorePerGUID(GUID) = enValoreAutorizzazione.FX Then
+            If (clUtente.CurrentUser.Ruolo = enRuoliUtente.Config_1 Or clUtente.CurrentUser.Ruolo = enRuoliUtente.Config_2) AndAlso (value.ID = 11154 Or value.ID = 11174) AndAlso value.ValorePerGUID(GUID) = enValoreAutorizzazione.FX Then
                 proLoadRelazioni()
                 If value.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Tutto Or value.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Tutto Then
                     If Not isNew Then
@@ -1585,7 +1585,7 @@ Partial Public Class frmProMacchina
         End If
 
         ' Managers receive full rights on the machine just saved.
-        If clUtente.CurrentUser.Ruolo = enRuoliUtente.CompanyManager Or clUtente.CurrentUser.Ruolo = enRuoliUtente.ProjectManager Then
+        If clUtente.CurrentUser.Ruolo = enRuoliUtente.Config_2 Or clUtente.CurrentUser.Ruolo = enRuoliUtente.Config_1 Then
             If AutorizzazioneUtente IsNot Nothing Then
                 AutorizzazioneUtente.ValorePerGUID(Me.GUID) = enValoreAutorizzazione.Tutto
             End If

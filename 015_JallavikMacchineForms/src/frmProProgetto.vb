@@ -145,7 +145,7 @@ Public Class frmProProgetto : Inherits frmPro
         Get
             If (cAutMin Is Nothing) Then
 
-                If (clUtente.CurrentUser.Ruolo = enRuoliUtente.Supervisore) Then
+                If (clUtente.CurrentUser.Ruolo = enRuoliUtente.Configuratore) Then
 
                     If (isNew) And (GUIDP_Azienda = Guid.Empty) Then
                         cAutMin = clUtente.LibreriaAutorizzazioni(enAutorizzazioneUtente.SelectProgettoGlobale)
@@ -190,7 +190,7 @@ Public Class frmProProgetto : Inherits frmPro
         End Get
         Set(ByVal value As clAutorizzazioneUtente)
 
-            If (clUtente.CurrentUser.Ruolo = enRuoliUtente.Supervisore) Then
+            If (clUtente.CurrentUser.Ruolo = enRuoliUtente.Configuratore) Then
                 ' For a supervisor holding a company-scoped right that is still undefined for this
                 ' project, the right is granted on an existing project when the company itself is
                 ' enabled.
@@ -595,7 +595,7 @@ Public Class frmProProgetto : Inherits frmPro
     Private Sub frmProProgetto_eAfterUpdate(ByVal sender As Object, ByVal e As Jallavik.DataObjects.Library.Events.FactoryConsumerCancelEventArgs) Handles MyBase.eAfterUpdate
 
         ' nuova autorizzazione per il supervisor
-        If (clUtente.CurrentUser.Ruolo = enRuoliUtente.Supervisore) Then
+        If (clUtente.CurrentUser.Ruolo = enRuoliUtente.Configuratore) Then
             If AutorizzazioneUtente IsNot Nothing Then
                 AutorizzazioneUtente.ValorePerGUID(GUID) = enValoreAutorizzazione.Consenti
             End If

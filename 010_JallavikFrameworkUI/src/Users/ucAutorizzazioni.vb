@@ -196,7 +196,7 @@ Public Class ucAutorizzazioni
 
 
         If pg Is P2 Then
-            strFilter = " Ruolo = " & CType(enRuoliUtente.Operatore, enRuoliUtente).ToString
+            strFilter = " Ruolo = " & CType(enRuoliUtente.Utente, enRuoliUtente).ToString
         ElseIf pg Is P3 Then
             strFilter = " Ruolo = " & CType(enRuoliUtente.Config_1, enRuoliUtente).ToString
         ElseIf pg Is P4 Then

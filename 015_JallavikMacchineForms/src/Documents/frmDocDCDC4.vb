@@ -244,13 +244,13 @@ Public Class frmDocDCDC4
     Public Overrides ReadOnly Property AutorizzazioneMinimaRichiesta() As clAutorizzazioneUtente
         Get
             If cAutMin Is Nothing Then
-                If clUtente.CurrentUser.Ruolo = enRuoliUtente.Utilizzatore Or clUtente.CurrentUser.Ruolo = enRuoliUtente.Consulente Then
+                If clUtente.CurrentUser.Ruolo = enRuoliUtente.Utente Or clUtente.CurrentUser.Ruolo = enRuoliUtente.Tecnico Then
                     ' Relations are loaded first so that GUIDP_Azienda and GUIDP_Progetto are set
                     ' before they are used as authorisation keys.
                     MyBase.proLoadRelazioni()
 
                     cAutMin = clUtente.LibreriaAutorizzazioni(enObjectItem.DocFTDCDC_Win)
-                    If cAutMin IsNot Nothing AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.Utilizzatore Then
+                    If cAutMin IsNot Nothing AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.Utente Then
                         ' Utilizzatore gets full rights on its company, Consulente on its project.
                         ' The result is cached in cAutMin for the life of the form.
                         cAutMin.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Tutto
@@ -275,7 +275,7 @@ Public Class frmDocDCDC4
         Set(ByVal value As clAutorizzazioneUtente)
             ' The document inherits RWCD from its company or project only when its own value is
             ' Indefinito. An explicit value on the document is left as it is.
-            If (clUtente.CurrentUser.Ruolo = enRuoliUtente.Consulente Or clUtente.CurrentUser.Ruolo = enRuoliUtente.Utilizzatore) AndAlso
+            If (clUtente.CurrentUser.Ruolo = enRuoliUtente.Tecnico Or clUtente.CurrentUser.Ruolo = enRuoliUtente.Utente) AndAlso
                 (value.ID = enObjectItem.DocFTDCDC_Win Or value.ID = enObjectItem.DocCompilatoDC_Win) AndAlso value.ValorePerGUID(Me.Parameters.ObjectGUID) = enValoreAutorizzazione.NonApplicato Then  ' Rinominato 'Dichiarazione di Conformità'
 
                 Me.proLoadRelazioni()

@@ -604,11 +604,11 @@ Partial Public Class frmDocFT2Raccolta
       Get
          ' Computed once and cached. InitializeMultiUser clears the cache so it is rebuilt.
          If cAutMin Is Nothing Then
-            If clUtente.CurrentUser.Ruolo = enRuoliUtente.ResponsabileAzienda Or clUtente.CurrentUser.Ruolo = enRuoliUtente.ResponsabileProgetto Then
+            If clUtente.CurrentUser.Ruolo = enRuoliUtente.Config_2 Or clUtente.CurrentUser.Ruolo = enRuoliUtente.Config_1 Then
                ' proLoadRelazioni runs before GUIDP_Azienda or GUIDP_Progetto is used as a key.
                MyBase.proLoadRelazioni()
                cAutMin = clUtente.LibreriaAutorizzazioni(12374)
-               If cAutMin IsNot Nothing AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.ResponsabileAzienda Then
+               If cAutMin IsNot Nothing AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.Config_2 Then
                   cAutMin.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Tutto
                ElseIf cAutMin IsNot Nothing Then
                   cAutMin.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Tutto
@@ -630,7 +630,7 @@ Partial Public Class frmDocFT2Raccolta
       Set(value As clAutorizzazioneUtente)
          ' For the two manager roles, full rights on the company or the project grant full rights
          ' on the opened object when it has none of its own. An empty ObjectGUID is never granted.
-         If (clUtente.CurrentUser.Ruolo = enRuoliUtente.ResponsabileProgetto Or clUtente.CurrentUser.Ruolo = enRuoliUtente.ResponsabileAzienda) AndAlso value.ID = 12374 AndAlso value.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.NonApplicato Then
+         If (clUtente.CurrentUser.Ruolo = enRuoliUtente.Config_1 Or clUtente.CurrentUser.Ruolo = enRuoliUtente.Config_2) AndAlso value.ID = 12374 AndAlso value.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.NonApplicato Then
             proLoadRelazioni()
             If (value.ValorePerGUID(GUIDP_Azienda) = enValoreAutorizzazione.Tutto Or value.ValorePerGUID(GUIDP_Progetto) = enValoreAutorizzazione.Tutto) AndAlso Parameters.ObjectGUID <> Guid.Empty Then
                value.ValorePerGUID(Parameters.ObjectGUID) = enValoreAutorizzazione.Tutto

@@ -38,38 +38,6 @@ Namespace Jallavik.Framework.Users
         Configuratore = 6
         Amministratore = 10
         Sistema = 255
-        Operatore = Utente
-        ' Other names 005 uses for the same roles
-        Nessuno = Ospite
-        Guest = Ospite
-        Cliente = Ospite
-        Consulente = Tecnico
-        TESTER = Tecnico
-        Developer = Progettista
-        SuperVisor = Configuratore
-        Administrative = Amministratore
-        SuperUser = Sistema
-        SuperAdministrator = Sistema
-        ' Other names 015's documents use: a project's and a company's restricted users (Config_1, Config_2), and the same roles
-        Utente1 = Utente
-        Utilizzatore = Utente
-        DataEntry = Utente
-        Redattore = Tecnico
-        TecnicoCerto = Tecnico
-        Progetto = Config_1
-        ProjectManager = Config_1
-        ResponsabileProgetto = Config_1
-        AziendaEProgetto = Config_1
-        Azienda = Config_2
-        CompanyManager = Config_2
-        ResponsabileAzienda = Config_2
-        SoloAzienda = Config_2
-        Manager = Configuratore
-        Supervisore = Configuratore
-        Admin = Amministratore
-        Administrator = Amministratore
-        Amministratori = Amministratore
-        DBOwner = Sistema
     End Enum
 
     ''' <summary>

@@ -365,7 +365,7 @@ Namespace Home.Admin
                 Dim CU As clUtente = clUtente.CurrentUser
                 ' Users below Manager get a danger alert in the "admin" slot, but Init still
                 ' returns True and the page goes on rendering.
-                If CU.Ruolo < enRuoliUtente.Manager Then
+                If CU.Ruolo < enRuoliUtente.Configuratore Then
 
                     Dim bsAlert = New Bootstrap.Components.tagBsDivAlert(Bootstrap.Core.Enums.enBsAlertOptions.alert_danger)
 

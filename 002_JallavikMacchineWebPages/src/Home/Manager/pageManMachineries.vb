@@ -32,7 +32,7 @@ Namespace Home.Manager
                 QueryCount = MyBase.QueryCount
 
                 Select Case clUtente.CurrentUser.Ruolo
-                    Case enRuoliUtente.Cliente
+                    Case enRuoliUtente.Ospite
                         ' Clients are filtered by company, so Progetto must be joined to reach
                         ' GUIDP_Azienda.
                         Dim sbAziende As StringBuilder = proMakeList(enAutorizzazione.ClientiCaricareModuloMacchine)
@@ -40,7 +40,7 @@ Namespace Home.Manager
                             QueryCount = $"SELECT COUNT (Macchina.GUID) FROM Macchina INNER JOIN Progetto ON Macchina.GUIDP_Progetto = Progetto.GUID WHERE (Macchina.Stato = 'CRE' OR Macchina.Stato = 'INU') AND Progetto.GUIDP_Azienda IN ({sbAziende.ToString}) "
                         End If
 
-                    Case enRuoliUtente.Consulente
+                    Case enRuoliUtente.Tecnico
                         ' Consultants are filtered by project directly on Macchina, so no join is
                         ' needed.
                         Dim sbProgetti As StringBuilder = proMakeList(enAutorizzazione.ConsulentiModificareMacchinaDiRiferimento)
@@ -70,7 +70,7 @@ Namespace Home.Manager
                     "FROM Macchina INNER JOIN Statistiche ON Macchina.GUID = Statistiche.GUID INNER JOIN Progetto ON Macchina.GUIDP_Progetto = Progetto.GUID " &
                     "INNER JOIN Azienda ON Progetto.GUIDP_Azienda = Azienda.GUID "
                 Select Case clUtente.CurrentUser.Ruolo
-                    Case enRuoliUtente.Cliente
+                    Case enRuoliUtente.Ospite
                         ' "1 = 0" makes the query return no rows when the user has no authorised
                         ' company.
                         Dim strWhere As String = " 1 = 0 "
@@ -82,7 +82,7 @@ Namespace Home.Manager
                         ' where; their order must match its placeholders.
                         QueryItems = String.Format(MyBase.QueryItems, strSortBy, strFields, strWhere)
 
-                    Case enRuoliUtente.Consulente
+                    Case enRuoliUtente.Tecnico
                         ' No authorised project means no rows.
                         Dim strWhere As String = " 1 = 0 "
                         Dim sbProgetti As StringBuilder = proMakeList(enAutorizzazione.ConsulentiModificareMacchinaDiRiferimento)

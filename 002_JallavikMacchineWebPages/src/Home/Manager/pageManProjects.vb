@@ -41,7 +41,7 @@ Namespace Home.Manager
               sTemp = String.Format("SELECT COUNT (Progetto.GUID) FROM Progetto WHERE (Stato = 'CRE' OR Stato = 'INU') AND GUID IN ({0}) ", sbList.ToString())
             End If
 
-          Case enRuoliUtente.ResponsabileAzienda
+          Case enRuoliUtente.Config_2
             Dim sbList As System.Text.StringBuilder = proMakeList(11274)
             If (sbList IsNot Nothing) Then
               ' The granted GUIDs are matched against the owning company, so every CRE or INU
@@ -79,7 +79,7 @@ Namespace Home.Manager
               sWhere = String.Format(" (Progetto.Stato = 'CRE' OR Progetto.Stato = 'INU') AND Progetto.GUID IN ({0}) ", sbList.ToString())
             End If
 
-          Case enRuoliUtente.ResponsabileAzienda
+          Case enRuoliUtente.Config_2
             Dim sbList As System.Text.StringBuilder = proMakeList(11274)
             If (sbList IsNot Nothing) Then
               ' Here too the match is on GUIDP_Azienda, so the granted GUIDs list whole companies'

@@ -72,7 +72,7 @@ Namespace Home.Manager
                     Dim sWHERE As String = String.Empty
                     '***
                     Select Case clUtente.CurrentUser.Ruolo
-                        Case enRuoliUtente.ResponsabileProgetto
+                        Case enRuoliUtente.Config_1
                             ' The builder's text goes verbatim inside IN (...). When it is
                             ' Nothing, sWHERE stays empty and the count has no role condition.
                             Dim builder As StringBuilder = MyBase.proMakeList(11174)
@@ -170,7 +170,7 @@ SELECT  COUNT ([dbo].[FascicoloTecnico].[GUID])
                     Dim sWHERE As String = String.Empty
                     '***
                     Select Case clUtente.CurrentUser.Ruolo
-                        Case enRuoliUtente.ResponsabileProgetto
+                        Case enRuoliUtente.Config_1
                             Dim builder As StringBuilder = MyBase.proMakeList(11174)
 
                             If (builder IsNot Nothing) Then

@@ -24,13 +24,13 @@ Public Class wdgTileDocumentsCount
         Get
             Dim sQuery = MyBase.Query
             Select Case clUtente.CurrentUser.Ruolo
-                Case enRuoliUtente.Operatore
+                Case enRuoliUtente.Utente
                     Dim sList = Me.proMakeList(11174)
                     ' Counts documents in state CRE or INU that are attached to a machine,
                     ' excluding the listed Tipo codes. The same filter appears in all three
                     ' queries.
                     If sList IsNot Nothing Then sQuery = String.Format("SELECT COUNT (FascicoloTecnico.GUID) FROM FascicoloTecnico INNER JOIN Macchina ON FascicoloTecnico.GUIDP_Macchina = Macchina.GUID WHERE (FascicoloTecnico.Stato = 'CRE' OR FascicoloTecnico.Stato = 'INU') AND (FascicoloTecnico.Tipo NOT IN ('FT1', 'FT2', 'S10', 'S20', 'S30', 'S40', 'S50', 'S60', 'N01', 'N02', 'SC1', 'SC2', 'USR')) AND (FascicoloTecnico.GUIDP_Macchina IS NOT NULL) AND (Macchina.GUIDP_Progetto IN ({0})) ", sList.ToString)
-                Case enRuoliUtente.ResponsabileAzienda
+                Case enRuoliUtente.Config_2
                     Dim sList = Me.proMakeList(11274)
                     If sList IsNot Nothing Then sQuery = String.Format("SELECT COUNT (FascicoloTecnico.GUID) FROM FascicoloTecnico INNER JOIN Macchina ON FascicoloTecnico.GUIDP_Macchina = Macchina.GUID INNER JOIN Progetto ON Macchina.GUIDP_Progetto = Progetto.GUID WHERE (FascicoloTecnico.Stato = 'CRE' OR FascicoloTecnico.Stato = 'INU') AND (FascicoloTecnico.Tipo NOT IN ('FT1', 'FT2', 'S10', 'S20', 'S30', 'S40', 'S50', 'S60', 'N01', 'N02', 'SC1', 'SC2', 'USR')) AND (FascicoloTecnico.GUIDP_Macchina IS NOT NULL) AND (Progetto.GUIDP_Azienda IN ({0})) ", sList.ToString)
                 Case Else

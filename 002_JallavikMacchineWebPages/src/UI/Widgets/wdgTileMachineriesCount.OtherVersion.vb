@@ -25,7 +25,7 @@ Namespace UI.Widgets
                 Dim sReturn As String = MyBase.Query
 
                 Select Case clUtente.CurrentUser.Ruolo
-                    Case enRuoliUtente.MANAGER
+                    Case enRuoliUtente.Configuratore
 
                         ' Authorization 11174 supplies the GUIDs matched against GUIDP_Progetto.
                         Dim sb As System.Text.StringBuilder = proMakeList(11174)

@@ -24,7 +24,7 @@ Namespace UI.Widgets
 
                 Select Case Users.clUtente.CurrentUser.Ruolo
 
-                    Case Users.enRuoliUtente.ResponsabileAzienda
+                    Case Users.enRuoliUtente.Config_2
 
                         ' The company list comes from authorization 11274. Machines are matched to
                         ' companies through the join on their project, because Macchina is

@@ -23,7 +23,7 @@ Namespace UI.Widgets
 
                 Select Case Users.clUtente.CurrentUser.Ruolo
 
-                    Case Users.enRuoliUtente.ResponsabileAzienda
+                    Case Users.enRuoliUtente.Config_2
 
                         ' The GUIDs of authorization 11274 are matched against
                         ' Progetto.GUIDP_Azienda, counting projects of the listed companies.

@@ -328,7 +328,7 @@ Public Class frmToolProfile
     Public Sub AbilitaControlli() Implements Global.Jallavik.Framework.Users.IUserSupportInterface.AbilitaControlli
         ' Only the Developer role may add, delete, copy or edit profiles. The other buttons follow
         ' buAdd.
-        buAdd.Enabled = clUtente.CurrentUser.Ruolo = enRuoliUtente.Developer
+        buAdd.Enabled = clUtente.CurrentUser.Ruolo = enRuoliUtente.Progettista
         buDel.Enabled = buAdd.Enabled
         buCopy.Enabled = buAdd.Enabled
         buPro.Enabled = buAdd.Enabled

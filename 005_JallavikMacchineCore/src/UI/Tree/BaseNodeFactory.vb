@@ -75,10 +75,10 @@ Namespace UI.Tree
         Private Sub priCreateAuth(ByRef node As BaseNode)
             If clUtente.CurrentUser.IsLogged Then
                 Select Case clUtente.CurrentUser.Ruolo
-                    Case enRuoliUtente.TESTER
+                    Case enRuoliUtente.Tecnico
                         node.UserAllowedOperation = BaseNode.UserAllowedOperationEnum.Deny
 
-                    Case enRuoliUtente.SuperAdministrator
+                    Case enRuoliUtente.Sistema
                         node.UserAllowedOperation = BaseNode.UserAllowedOperationEnum.Allowed
 
                 End Select

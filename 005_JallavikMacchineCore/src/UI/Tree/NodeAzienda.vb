@@ -114,7 +114,7 @@ Namespace UI.Tree
                 ' built.
                 If Jallavik.Framework.Users.clUtente.CurrentUser.IsLogged Then
                     Select Case Jallavik.Framework.Users.clUtente.CurrentUser.Ruolo
-                        Case enRuoliUtente.Supervisor
+                        Case enRuoliUtente.Configuratore
                             Me.UserAllowedOperation = UserAllowedOperationEnum.Allowed
 
                         Case enRuoliUtente.Denied

@@ -172,7 +172,7 @@ Namespace UI.Tree
                 ' Only logged-in Cliente users are restricted. For them a global denial wins;
                 ' otherwise access is allowed only if explicitly granted for this project GUID.
                 ' Other users keep the default UserAllowedOperation.
-                If clUtente.CurrentUser.IsLogged AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.Cliente Then
+                If clUtente.CurrentUser.IsLogged AndAlso clUtente.CurrentUser.Ruolo = enRuoliUtente.Ospite Then
                     Dim AutoAz As clAutorizzazioneUtente = clUtente.CurrentUser.GetAuthorization(11174)
                     If AutoAz.Valore = enValoreAutorizzazione.Negata Then
                         Me.UserAllowedOperation = BaseNode.UserAllowedOperationEnum.Deny

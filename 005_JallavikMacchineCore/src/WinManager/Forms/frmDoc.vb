@@ -1118,13 +1118,13 @@ Namespace WinManager.Forms
                 ' Parameters do not change the cached value.
                 If Parameters.ObjectGUID = Guid.Empty Then
                     If Me.cAutorizzazioneMinimaRichiesta Is Nothing Then
-                        Me.cAutorizzazioneMinimaRichiesta = New clAutorizzazioneUtente(Me.DataMemberTable, enTipoAccesso.[New], enRuoliUtente.Nessuno)
+                        Me.cAutorizzazioneMinimaRichiesta = New clAutorizzazioneUtente(Me.DataMemberTable, enTipoAccesso.[New], enRuoliUtente.Ospite)
                         Me.cAutorizzazioneMinimaRichiesta.Valore = enValoreAutorizzazione.Tutto
                     End If
                 Else
                     'vista
                     If Me.cAutorizzazioneMinimaRichiesta Is Nothing Then
-                        Me.cAutorizzazioneMinimaRichiesta = New clAutorizzazioneUtente(Me.DataMemberTable, enTipoAccesso.Read, enRuoliUtente.Nessuno)
+                        Me.cAutorizzazioneMinimaRichiesta = New clAutorizzazioneUtente(Me.DataMemberTable, enTipoAccesso.Read, enRuoliUtente.Ospite)
                         Me.cAutorizzazioneMinimaRichiesta.Valore = enValoreAutorizzazione.Tutto
                     End If
                 End If

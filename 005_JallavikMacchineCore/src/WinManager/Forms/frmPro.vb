@@ -1132,12 +1132,12 @@ Namespace WinManager.Forms
                 ' new item, no access for an existing one.
                 If Me.isNew Then
                     If Me.cAutorizzazioneMinimaRichiesta Is Nothing Then
-                        Me.cAutorizzazioneMinimaRichiesta = New clAutorizzazioneUtente(Me.DataMemberTable, enTipoAccesso.Delete, Global.Jallavik.Framework.Users.enRuoliUtente.Nessuno)
+                        Me.cAutorizzazioneMinimaRichiesta = New clAutorizzazioneUtente(Me.DataMemberTable, enTipoAccesso.Delete, Global.Jallavik.Framework.Users.enRuoliUtente.Ospite)
                         Me.cAutorizzazioneMinimaRichiesta.Valore = enValoreAutorizzazione.Tutto
                     End If
                 Else
                     If Me.cAutorizzazioneMinimaRichiesta Is Nothing Then
-                        Me.cAutorizzazioneMinimaRichiesta = New clAutorizzazioneUtente(Me.DataMemberTable, enTipoAccesso.Nessuno, Global.Jallavik.Framework.Users.enRuoliUtente.Nessuno)
+                        Me.cAutorizzazioneMinimaRichiesta = New clAutorizzazioneUtente(Me.DataMemberTable, enTipoAccesso.Nessuno, Global.Jallavik.Framework.Users.enRuoliUtente.Ospite)
                         Me.cAutorizzazioneMinimaRichiesta.Valore = enValoreAutorizzazione.Tutto
                     End If
                 End If

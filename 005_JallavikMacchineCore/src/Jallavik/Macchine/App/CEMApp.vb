@@ -1354,7 +1354,7 @@ Namespace Global.Jallavik.Macchine.App
 				' Same value as GlobalGUID("Guest"), written literally because Login, which
 				' registers it, does not run in read-only mode.
 				cTempUtente.UserGUID = New Guid("00000000-0000-0000-0000-000000000090")
-				cTempUtente.Ruolo = enRuoliUtente.Guest
+				cTempUtente.Ruolo = enRuoliUtente.Ospite
 				cTempUtente.Campi("PasswordNULL") = "NULL"
 				cTempUtente.Campi("Password") = Nothing
 				cTempUtente.Campi("SYS") = "1"

@@ -676,7 +676,7 @@ Namespace Global.Jallavik.Macchine.App
             Try
 
                 ' AndAlso means event 9701 is generated only for administrative users.
-                If (clUtente.CurrentUser.Ruolo = enRuoliUtente.Administrative) AndAlso
+                If (clUtente.CurrentUser.Ruolo = enRuoliUtente.Amministratore) AndAlso
                    BaseApp.Current.EventMan.Generate(9701) Then
 
                     If (BaseApp.Current.EventMan.Display() = enMsgBoxResult.OK) Then

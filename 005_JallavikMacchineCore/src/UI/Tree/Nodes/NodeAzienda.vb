@@ -115,9 +115,9 @@ Namespace UI.Tree.Nodes
                 If clUtente.CurrentUser.IsLogged Then
                     Dim enRole As enRuoliUtente = clUtente.CurrentUser.Ruolo
                     Select Case enRole
-                        Case enRuoliUtente.Guest
+                        Case enRuoliUtente.Ospite
                             Me.UserAllowedOperation = UserAllowedOperationEnum.Deny
-                        Case enRuoliUtente.Consulente
+                        Case enRuoliUtente.Tecnico
                             ' A Consulente is denied outright when this authorization is Negato.
                             ' Otherwise access is granted only when the value for this company's
                             ' GUID is 255.
@@ -129,7 +129,7 @@ Namespace UI.Tree.Nodes
                             Else
                                 Me.UserAllowedOperation = UserAllowedOperationEnum.Deny
                             End If
-                        Case enRuoliUtente.Cliente
+                        Case enRuoliUtente.Ospite
                             ' A client with no permitted projects cannot use the company at all. A
                             ' client with at least one is only partially denied.
                             If Me.TotProgettiPermessi = 0 Then
