@@ -329,7 +329,7 @@ Partial Public Class frmDocVRVR2
             End If
             If tvStruttura IsNot Nothing Then
                 ' Write access follows the enabled state, and read-only is used otherwise.
-                tvStruttura.AccessType = If(boValue = True, enTipoAccesso.Scrittura, enTipoAccesso.Lettura)
+                tvStruttura.AccessType = If(boValue = True, enTipoAccesso.WriteOnlyAccess, enTipoAccesso.ReadOnlyAccess)
             End If
 
             If barTitolo IsNot Nothing Then barTitolo.ReadOnly = Not boValue

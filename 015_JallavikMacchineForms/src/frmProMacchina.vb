@@ -414,7 +414,7 @@ Partial Public Class frmProMacchina
         End If
         ' The risk-assessment schema can only be chosen while the item is new.
         Me.comGUID_SchemaVR.Enabled = EnableControls And isNew
-        uProcesso.AccessType = If(EnableControls, enTipoAccesso.All, enTipoAccesso.ReadOnly)
+        uProcesso.AccessType = If(EnableControls, enTipoAccesso.Admin, enTipoAccesso.ReadOnlyAccess)
         ' The tree reports changes only when editing is allowed, so a read-only form never marks
         ' itself modified from the tree.
         If EnableControls Then AddHandler uProcesso.NodesChanged, AddressOf uProcesso_NodesChanged

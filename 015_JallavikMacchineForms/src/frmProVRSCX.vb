@@ -156,7 +156,7 @@ Public Class frmProVRSCX
             '
             AddHandler uProcesso.ExecuteUICommand, AddressOf uProcesso_ExecuteUICommand
             AddHandler uProcesso.NodesChanged, AddressOf uProcesso_NodesChanged
-            uProcesso.AccessType = enTipoAccesso.Tutti
+            uProcesso.AccessType = enTipoAccesso.Admin
         Else
             '
             RemoveHandler uProcesso.ExecuteUICommand, AddressOf uProcesso_ExecuteUICommand

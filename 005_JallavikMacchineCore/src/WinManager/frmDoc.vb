@@ -334,7 +334,7 @@ Namespace WinManager
 					'il documento non è ancora salvato => deve essere possibile attivarne
 					'i tasto di creazione/modifica
 					If cAutorizzazioneMinimaRichiesta Is Nothing Then
-						cAutorizzazioneMinimaRichiesta = New clAutorizzazioneUtente(DataMemberTable, enTipoAccesso.Read, enRuoliUtente.None)
+						cAutorizzazioneMinimaRichiesta = New clAutorizzazioneUtente(DataMemberTable, enTipoAccesso.ReadOnlyAccess, enRuoliUtente.None)
 						cAutorizzazioneMinimaRichiesta.Valore = enValoreAutorizzazione.Tutto
 					End If
 				Else

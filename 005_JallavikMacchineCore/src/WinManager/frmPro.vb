@@ -1026,7 +1026,7 @@ Public Class frmPro
                 If cAutorizzazioneMinimaRichiesta Is Nothing Then
                     cAutorizzazioneMinimaRichiesta = New clAutorizzazioneUtente( _
                         DataMemberTable, _
-                        enTipoAccesso.Scrittura, _
+                        enTipoAccesso.WriteOnlyAccess, _
                         0 _
                     )
                     cAutorizzazioneMinimaRichiesta.Valore = enValoreAutorizzazione.Scrittura + _
@@ -1036,7 +1036,7 @@ Public Class frmPro
                 If cAutorizzazioneMinimaRichiesta Is Nothing Then
                     cAutorizzazioneMinimaRichiesta = New clAutorizzazioneUtente( _
                         DataMemberTable, _
-                        enTipoAccesso.SoloLettura, _
+                        enTipoAccesso.ReadOnlyAccess, _
                         0 _
                     )
                     cAutorizzazioneMinimaRichiesta.Valore = enValoreAutorizzazione.Scrittura + _

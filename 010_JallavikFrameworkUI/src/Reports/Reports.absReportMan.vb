@@ -292,7 +292,7 @@ Namespace Reports
                             ' A Neutral entry grants nothing by itself. It is enough only when the
                             ' report-level AutorizzazioneUtente is Superuser and its access type
                             ' is not ReadOnly.
-                            boToReturn = (Me.AutorizzazioneUtente.TipoAccesso <> enTipoAccessoAutorizzazione.[ReadOnly])
+                            boToReturn = (Me.AutorizzazioneUtente.TipoAccesso <> enTipoAccessoAutorizzazione.Sola_Lettura)
                         End If
 
                     End If
@@ -309,7 +309,7 @@ Namespace Reports
                 ' Access counts as granted at Read level or above in the
                 ' enTipoAccessoAutorizzazione ordering. The event ID is used when set, otherwise
                 ' the authorization's own ID.
-                boToReturn = clUtente.CurrentUser.GetAuthorizationFromAnotherUser(iIDCalvivanAutRicercato, cAutorizzazione, clUtente.CurrentUser.ToString) >= enTipoAccessoAutorizzazione.Read
+                boToReturn = clUtente.CurrentUser.GetAuthorizationFromAnotherUser(iIDCalvivanAutRicercato, cAutorizzazione, clUtente.CurrentUser.ToString) >= enTipoAccessoAutorizzazione.Sola_Lettura
             End If
 
             'Restituisce l'esito.
@@ -379,7 +379,7 @@ Namespace Reports
 
                                     ' Same Neutral rule as in CanPrintPreview, applied to the
                                     ' print entry.
-                                    boToReturn = (Me.AutorizzazioneUtente.TipoAccesso <> enTipoAccessoAutorizzazione.[ReadOnly])
+                                    boToReturn = (Me.AutorizzazioneUtente.TipoAccesso <> enTipoAccessoAutorizzazione.Sola_Lettura)
 
                                 End If
 
@@ -393,7 +393,7 @@ Namespace Reports
 
                             'Controllo autorizzazioni da evento jallavik
                             Dim iIDCalvivanAutRicercato As Integer = If(iAutorizzazioneMinimaRichiestaStampaIDEvento = 0, cAutRepStampa.ID, iAutorizzazioneMinimaRichiestaStampaIDEvento)
-                            boToReturn = clUtente.CurrentUser.GetAuthorizationFromAnotherUser(iIDCalvivanAutRicercato, cAutRepStampa, clUtente.CurrentUser.ToString) >= enTipoAccessoAutorizzazione.Read
+                            boToReturn = clUtente.CurrentUser.GetAuthorizationFromAnotherUser(iIDCalvivanAutRicercato, cAutRepStampa, clUtente.CurrentUser.ToString) >= enTipoAccessoAutorizzazione.Sola_Lettura
                             ' Once the delegated lookup has decided, no denial event is shown,
                             ' even if it returned False. The event below fires only for denials
                             ' decided by the preview entry.

@@ -279,13 +279,13 @@ Public Class ucAutorizzazioni
             If e.Column = "TipoAccesso" Then
                 If TypeOf e.Value Is enTipoAccesso Then
                     Select Case CType(e.Value, enTipoAccesso)
-                        Case enTipoAccesso.Lettura
+                        Case enTipoAccesso.ReadOnlyAccess
                             e.Format = BaseApp.GetString("Lettura")
-                        Case enTipoAccesso.Scrittura
+                        Case enTipoAccesso.WriteOnlyAccess
                             e.Format = BaseApp.GetString("Scrittura")
-                        Case enTipoAccesso.LettraScrit
+                        Case enTipoAccesso.ReadWriteAccess
                             e.Format = BaseApp.GetString("Lettura/scrittura")
-                        Case enTipoAccesso.Amministr
+                        Case enTipoAccesso.Admin
                             e.Format = BaseApp.GetString("Amministrazione")
                         Case Else
                             e.Format = e.Value.ToString

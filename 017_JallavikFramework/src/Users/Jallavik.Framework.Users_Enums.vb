@@ -48,27 +48,7 @@ Namespace Jallavik.Framework.Users
         WriteOnlyAccess = 2
         ReadWriteAccess = 3
         Admin = 4
-        Lettura = ReadOnlyAccess
-        Scrittura = WriteOnlyAccess
-        LettraScrit = ReadWriteAccess
-        Amministr = Admin
-        ' Other names 005's windows use: the access a window needs to read, to create or to delete
         Nessuno = 0
-        Read = ReadOnlyAccess
-        [New] = WriteOnlyAccess
-        Delete = Admin
-        ' Other names ADR's archive tree uses: no access, and full read and write access
-        [Nothing] = Nessuno
-        WriteReadComplete = ReadWriteAccess
-        ' Other names 015's documents use for the same access
-        NonSpecificato = Nessuno
-        SoloLettura = ReadOnlyAccess
-        [ReadOnly] = ReadOnlyAccess
-        Write = WriteOnlyAccess
-        SolaScrittura = WriteOnlyAccess
-        Full = ReadWriteAccess
-        All = Admin
-        Tutti = Admin
     End Enum
 
     ''' <summary>
@@ -108,8 +88,6 @@ Namespace Jallavik.Framework.Users
         Sola_Scrittura = 2
         Lettura_Scrittura = 3
         Amministrazione = 4
-        Read = Sola_Lettura
-        [ReadOnly] = Sola_Lettura
     End Enum
 
     ''' <summary>Numbers (IDs in the authorization library of clUtente) of the authorizations the framework asks for.</summary>

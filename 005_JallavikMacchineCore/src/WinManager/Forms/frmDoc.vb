@@ -1118,13 +1118,13 @@ Namespace WinManager.Forms
                 ' Parameters do not change the cached value.
                 If Parameters.ObjectGUID = Guid.Empty Then
                     If Me.cAutorizzazioneMinimaRichiesta Is Nothing Then
-                        Me.cAutorizzazioneMinimaRichiesta = New clAutorizzazioneUtente(Me.DataMemberTable, enTipoAccesso.[New], enRuoliUtente.Ospite)
+                        Me.cAutorizzazioneMinimaRichiesta = New clAutorizzazioneUtente(Me.DataMemberTable, enTipoAccesso.WriteOnlyAccess, enRuoliUtente.Ospite)
                         Me.cAutorizzazioneMinimaRichiesta.Valore = enValoreAutorizzazione.Tutto
                     End If
                 Else
                     'vista
                     If Me.cAutorizzazioneMinimaRichiesta Is Nothing Then
-                        Me.cAutorizzazioneMinimaRichiesta = New clAutorizzazioneUtente(Me.DataMemberTable, enTipoAccesso.Read, enRuoliUtente.Ospite)
+                        Me.cAutorizzazioneMinimaRichiesta = New clAutorizzazioneUtente(Me.DataMemberTable, enTipoAccesso.ReadOnlyAccess, enRuoliUtente.Ospite)
                         Me.cAutorizzazioneMinimaRichiesta.Valore = enValoreAutorizzazione.Tutto
                     End If
                 End If
@@ -1164,7 +1164,7 @@ Namespace WinManager.Forms
             If Not Me.AutorizzazioneUtente Is Nothing Then
                 ' Editing is allowed only when the access type is not Read and the authorisation
                 ' value is All. With no user authorisation, controls stay disabled.
-                boEnable = Me.AutorizzazioneUtente.TipoAccesso <> enTipoAccesso.Read And Me.AutorizzazioneUtente.Valore = enValoreAutorizzazione.Tutto
+                boEnable = Me.AutorizzazioneUtente.TipoAccesso <> enTipoAccesso.ReadOnlyAccess And Me.AutorizzazioneUtente.Valore = enValoreAutorizzazione.Tutto
             End If
             Me.EnableControls = boEnable
         End Sub

@@ -1132,7 +1132,7 @@ Namespace WinManager.Forms
                 ' new item, no access for an existing one.
                 If Me.isNew Then
                     If Me.cAutorizzazioneMinimaRichiesta Is Nothing Then
-                        Me.cAutorizzazioneMinimaRichiesta = New clAutorizzazioneUtente(Me.DataMemberTable, enTipoAccesso.Delete, Global.Jallavik.Framework.Users.enRuoliUtente.Ospite)
+                        Me.cAutorizzazioneMinimaRichiesta = New clAutorizzazioneUtente(Me.DataMemberTable, enTipoAccesso.Admin, Global.Jallavik.Framework.Users.enRuoliUtente.Ospite)
                         Me.cAutorizzazioneMinimaRichiesta.Valore = enValoreAutorizzazione.Tutto
                     End If
                 Else

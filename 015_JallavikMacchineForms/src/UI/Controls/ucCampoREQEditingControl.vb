@@ -703,7 +703,7 @@ Namespace UI.Controls
         Me.tvStruttura.colStateIco.DataPropertyName = "IconStateScheda"
         ' The tree starts writable, but check changes reach tvStruttura_CheckStatePutting only
         ' after OnEnableControl(True) attaches it.
-        Me.tvStruttura.AccessType = enTipoAccesso.SolaScrittura
+        Me.tvStruttura.AccessType = enTipoAccesso.WriteOnlyAccess
 
         ' Seleziona nodo del tree da visualizzare le proprietà
         AddHandler Me.tvStruttura.SelectionChanged, AddressOf Me.tvStruttura_SelectionChange
@@ -873,10 +873,10 @@ Namespace UI.Controls
       End If
 
       If boEnabled Then
-        Me.tvStruttura.AccessType = enTipoAccesso.SolaScrittura
+        Me.tvStruttura.AccessType = enTipoAccesso.WriteOnlyAccess
         AddHandler Me.tvStruttura.CheckStatePutting, AddressOf Me.tvStruttura_CheckStatePutting
       Else
-        Me.tvStruttura.AccessType = enTipoAccesso.SoloLettura
+        Me.tvStruttura.AccessType = enTipoAccesso.ReadOnlyAccess
       End If
       Return boEnabled
     End Function

@@ -725,11 +725,11 @@ Partial Public Class ucBaseDocFTVRTreeView
             ' other value makes the tree read-only and shows it on the ButtonFace background.
             Me.byAccessType = value
             Select Case Me.byAccessType
-                Case enTipoAccesso.Write
+                Case enTipoAccesso.WriteOnlyAccess
                     Me.colCheck.EditEnabled = True
                     Me.colText.EditEnabled = False
                     Me.tvStruttura.BackColor = System.Drawing.SystemColors.Window
-                Case enTipoAccesso.Full
+                Case enTipoAccesso.ReadWriteAccess
                     Me.colCheck.EditEnabled = True
                     Me.colText.EditEnabled = True
                     Me.tvStruttura.BackColor = System.Drawing.SystemColors.Window

@@ -248,7 +248,7 @@ Partial Public Class ucProcessoMarcatura
     '''          A seconda della modalità, alcuni o tutti i comandi disponibili saranno
     '''          resi attivi/inattivi.
     ''' </remarks>
-    Private byAccessType As enTipoAccesso = enTipoAccesso.NonSpecificato
+    Private byAccessType As enTipoAccesso = enTipoAccesso.Nessuno
 
     ''' <summary>
     ''' Five pixels. Used both as the margin subtracted from the second column width and as the
@@ -370,7 +370,7 @@ Partial Public Class ucProcessoMarcatura
             Select Case Me.byAccessType
                 ' Read hides the toolbar and stops forwarding its commands, but the check column
                 ' stays editable; so does All, the access a machine's window gives it when editable.
-                Case enTipoAccesso.Read, enTipoAccesso.All
+                Case enTipoAccesso.ReadOnlyAccess, enTipoAccesso.Admin
                     ' Disabilito qualsiasi tipo di azione: è un browse.
                     Me.barStruttura.Visible = False
                     ' Cessione della responsabilità di gestioni dei comandi.
@@ -382,7 +382,7 @@ Partial Public Class ucProcessoMarcatura
                 ' Write is the only mode that shows the toolbar and routes its commands through
                 ' this control. Toolbar commands not marked Managed are re-raised as this
                 ' control's ExecuteUICommand; managed ones stop there.
-                Case enTipoAccesso.Write
+                Case enTipoAccesso.WriteOnlyAccess
                     ' Abilito qualsiasi tipo di azione: è una re-implementazione.
                     Me.barStruttura.Visible = True
                     Me.barStruttura.CommandVisible(enGenericTreeStructureEditCommandTypes.Tool) = True

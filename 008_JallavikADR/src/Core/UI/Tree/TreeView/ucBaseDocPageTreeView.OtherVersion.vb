@@ -41,7 +41,7 @@ Partial Public Class ucBaseDocPageTreeView(Of TEntityBase As {Jallavik.Framework
             ' Only ReadWrite turns on in-place text editing; ReadOnly, Forbidden and any other
             ' value turn it off.
             Select Case Me.byAccessType
-                Case Framework.Users.enTipoAccesso.ReadOnly
+                Case Framework.Users.enTipoAccesso.ReadOnlyAccess
                     Me.ncText.EditEnabled = False
                 Case Framework.Users.enTipoAccesso.ReadWrite
                     Me.ncText.EditEnabled = True

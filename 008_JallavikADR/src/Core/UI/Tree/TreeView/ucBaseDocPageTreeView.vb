@@ -29,7 +29,7 @@ Namespace Core.UI.Tree.TreeView
 
         Private tipProvider As clToolTipProvider = Nothing
         Private nRoot As BaseNode = Nothing
-        Private byAccessType As enTipoAccesso = enTipoAccesso.Nothing
+        Private byAccessType As enTipoAccesso = enTipoAccesso.Nessuno
         Private nSelectedNode As BaseNode = Nothing
         Private cModel As Aga.Controls.Tree.ITreeModel = Nothing
         Private sConnectionKey As String = String.Empty
@@ -385,10 +385,10 @@ Namespace Core.UI.Tree.TreeView
                 ' Only WriteReadComplete enables text editing. Read, Nothing and any other value
                 ' leave it off.
                 Select Case Me.byAccessType
-                    Case enTipoAccesso.Read
+                    Case enTipoAccesso.ReadOnlyAccess
                         Me.ncText.EditEnabled = False
 
-                    Case enTipoAccesso.WriteReadComplete
+                    Case enTipoAccesso.ReadWriteAccess
                         Me.ncText.EditEnabled = True
 
                     Case Else
@@ -516,8 +516,8 @@ Namespace Core.UI.Tree.TreeView
         End Sub
 
         Public Sub BeginEdit()
-            ' Only enTipoAccesso.Nothing stops here; Read access passes this check.
-            If Me.AccessType = enTipoAccesso.Nothing Then Exit Sub
+            ' Only enTipoAccesso.Nessuno stops here; Read access passes this check.
+            If Me.AccessType = enTipoAccesso.Nessuno Then Exit Sub
             If Me.SelectedNode Is Nothing Then Exit Sub
 
             If TypeOf Me.ncText Is EditableControl Then
