@@ -64,7 +64,7 @@ Namespace Jallavik.Tests
             t.Columns.Add("GUIDP_Macchina", GetType(Guid))
             Dim row As DataRow = t.Rows.Add("ABI", DBNull.Value, Guid.NewGuid())
             t.AcceptChanges()
-            Dim iExpected As Integer = icons.Library(Global.Jallavik.Framework.UI.Icons.enIconSize.Small).Images.IndexOfKey("Ma2ZZZ")
+            Dim iExpected As Integer = icons.Library(Global.Jallavik.Framework.UI.Icons.enIconSize.Size16x16).Images.IndexOfKey("Ma2ZZZ")
             Assert.True(iExpected >= 0)
             Assert.Equal(iExpected, icons.GetIconIndexFromLibraryForRow(row, DataRowState.Unchanged))
         End Sub

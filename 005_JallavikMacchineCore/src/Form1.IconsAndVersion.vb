@@ -96,7 +96,7 @@ Partial Public Class Form1
     Private Sub priGeneraIcone()
         ' This always sets the small list to the 16 px library. The large views set
         ' LargeImageList themselves before calling here.
-        lisIcone.SmallImageList = framework.UI.Icons.absIconManager.Current.Library(enIconSize.x16)
+        lisIcone.SmallImageList = framework.UI.Icons.absIconManager.Current.Library(enIconSize.Size16x16)
         Dim i As Integer = 0
         ' The item's image index is the key's position in the library. The same index is then
         ' read from whichever list the current view uses, so every size library must hold the
@@ -111,35 +111,35 @@ Partial Public Class Form1
         ' Items are cleared first because priGeneraIcone only adds; without this, each size
         ' switch would append a second full set.
         lisIcone.Items.Clear()
-        lisIcone.SmallImageList = framework.UI.Icons.absIconManager.Current.Library(enIconSize.x16)
+        lisIcone.SmallImageList = framework.UI.Icons.absIconManager.Current.Library(enIconSize.Size16x16)
         lisIcone.View = View.SmallIcon
         priGeneraIcone()
     End Sub
 
     Private Sub X24ToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles X24ToolStripMenuItem.Click
         lisIcone.Items.Clear()
-        lisIcone.LargeImageList = framework.UI.Icons.absIconManager.Current.Library(enIconSize.x24)
+        lisIcone.LargeImageList = framework.UI.Icons.absIconManager.Current.Library(enIconSize.Size24x24)
         lisIcone.View = View.LargeIcon
         priGeneraIcone()
     End Sub
 
     Private Sub X32ToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles X32ToolStripMenuItem.Click
         lisIcone.Items.Clear()
-        lisIcone.LargeImageList = framework.UI.Icons.absIconManager.Current.Library(enIconSize.x32)
+        lisIcone.LargeImageList = framework.UI.Icons.absIconManager.Current.Library(enIconSize.Size32x32)
         lisIcone.View = View.LargeIcon
         priGeneraIcone()
     End Sub
 
     Private Sub X48ToolStripMenuItem1_Click(sender As System.Object, e As System.EventArgs) Handles X48ToolStripMenuItem.Click
         lisIcone.Items.Clear()
-        lisIcone.LargeImageList = framework.UI.Icons.absIconManager.Current.Library(enIconSize.x48)
+        lisIcone.LargeImageList = framework.UI.Icons.absIconManager.Current.Library(enIconSize.Size48x48)
         lisIcone.View = View.LargeIcon
         priGeneraIcone()
     End Sub
 
     Private Sub X64ToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles X64ToolStripMenuItem.Click
         lisIcone.Items.Clear()
-        lisIcone.LargeImageList = framework.UI.Icons.absIconManager.Current.Library(enIconSize.x64)
+        lisIcone.LargeImageList = framework.UI.Icons.absIconManager.Current.Library(enIconSize.Size64x64)
         ' Tiles are 256 by 64 pixels. The height fits the 64 px icons and the remaining width
         ' holds the item text.
         lisIcone.TileSize = New Size(256, 64)

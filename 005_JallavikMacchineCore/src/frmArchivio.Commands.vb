@@ -34,7 +34,7 @@ Partial Public Class frmArchivio
                 If Me.ArchiveType = enArchiveType.Normativa Then
                     buManage.Text = Framework.App.BaseApp.GetString("Gestione norme")
                     buManage.ToolTipText = Framework.App.BaseApp.GetString("Apre la finestra di gestione di tutte le norme")
-                    buManage.Image = Framework.UI.Icons.absIconManager.Current.GetSingleResourceImage("tbrManage", Framework.UI.Icons.enIconSize.SmallIcon, False)
+                    buManage.Image = Framework.UI.Icons.absIconManager.Current.GetSingleResourceImage("tbrManage", Framework.UI.Icons.enIconSize.Size16x16, False)
                     Me.MenuLayoutManager = "ARC.MAN.NOR"
                 Else
                     buManage.Text = Framework.App.BaseApp.GetString("Gestione aziende")

@@ -337,7 +337,7 @@ Partial Public Class frmArchivio
         Get
             ' The library is read on first use and cached, so later changes in the icon manager
             ' are not picked up. The same holds for the large list.
-            If Me.il16 Is Nothing Then Me.il16 = absIconManager.Current.Library(enIconSize._16)
+            If Me.il16 Is Nothing Then Me.il16 = absIconManager.Current.Library(enIconSize.Size16x16)
             Return Me.il16
         End Get
     End Property
@@ -347,7 +347,7 @@ Partial Public Class frmArchivio
     <ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden)> _
     Protected Overridable ReadOnly Property LargeImageList() As ImageList
         Get
-            If Me.il32 Is Nothing Then Me.il32 = absIconManager.Current.Library(enIconSize._32)
+            If Me.il32 Is Nothing Then Me.il32 = absIconManager.Current.Library(enIconSize.Size32x32)
             Return Me.il32
         End Get
     End Property

@@ -253,7 +253,7 @@ Public Class frmCheckList
 
         parameters.Add("TitleWin", BaseApp.GetString("Gestione check list"))
         parameters.Add("TitleBig", BaseApp.GetString("Tutte le check list"))
-        parameters.Add("ICON32", Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.ICON32).Images("NorCKLZZZ"))
+        parameters.Add("ICON32", Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.Size32x32).Images("NorCKLZZZ"))
         parameters.Add("ORDER", " Tipo ASC, CI ASC ")
 
         WinMan.Current.OpenMAN("Norma", String.Empty, " Tipo = 'CKL' ", parameters)
@@ -275,7 +275,7 @@ Public Class frmCheckList
 
                 parameters.Add("TitleWin", String.Format(BaseApp.GetString("Gestione {0}"), tvCheckList.SelectedNode.Text))
                 parameters.Add("TitleBig", tvCheckList.SelectedNode.Text)
-                parameters.Add("ICON32", Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.ICON32).Images("NorCKLZZZ"))
+                parameters.Add("ICON32", Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.Size32x32).Images("NorCKLZZZ"))
                 parameters.Add("ORDER", " Tipo ASC, CI ASC ")
 
                 WinMan.Current.OpenMAN("Norma", String.Empty, filter, parameters)
@@ -356,13 +356,13 @@ Public Class frmCheckList
         If Not BaseApp.DesignMode Then
             BaseApp.FixDefaultFont(Me.Controls)
 
-            tvCheckList.ImageList = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.ICON16)
+            tvCheckList.ImageList = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.Size16x16)
 
             Try
                 ' IndexOfKey returns -1 when the key is missing, and the Catch block also falls
                 ' back to -1.
-                iFolderIcon = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.ICON16).Images.IndexOfKey("CapOPE")
-                iCheckListIcon = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.ICON16).Images.IndexOfKey("NorCKLZZZ")
+                iFolderIcon = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.Size16x16).Images.IndexOfKey("CapOPE")
+                iCheckListIcon = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.Size16x16).Images.IndexOfKey("NorCKLZZZ")
             Catch ex As Exception
                 iFolderIcon = -1
                 iCheckListIcon = -1

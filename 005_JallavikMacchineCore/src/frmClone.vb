@@ -283,7 +283,7 @@ Public Class frmClone
         Get
             ' The 32x32 library is fetched once and cached.
             If (il32 Is Nothing) Then
-                il32 = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.Large32x32)
+                il32 = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.Size32x32)
             End If
             Return il32
         End Get
@@ -407,7 +407,7 @@ Public Class frmClone
             End If
             Me.grdDestino.ColumnRadioVisible = True
             Me.grdDestino.ColumnIconVisible = True
-            Me.grdDestino.SmallImageList = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.Small16x16)
+            Me.grdDestino.SmallImageList = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.Size16x16)
 
             'Load Windows Setting
             Framework.App.BaseApp.Current.LoadWindowsPropertyValues("CloneString", " Filter = '*' ", " ID ASC ", Me.Controls)

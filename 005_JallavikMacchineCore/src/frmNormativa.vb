@@ -35,12 +35,12 @@ Public Class frmNormativa
             'set default font
             App.BaseApp.FixDefaultFont(Me.Controls)
 
-            tvNormativa.ImageList = absIconManager.Current.Library(enIconSize.Image16)
+            tvNormativa.ImageList = absIconManager.Current.Library(enIconSize.Size16x16)
 
             ' If the icon library throws, the error is logged and folders get no icon.
             Try
                 'Root-level nodes
-                iFolderIcon = absIconManager.Current.Library(enIconSize.Image16).Images.IndexOfKey("CapOPE")
+                iFolderIcon = absIconManager.Current.Library(enIconSize.Size16x16).Images.IndexOfKey("CapOPE")
             Catch ex As Exception
                 iFolderIcon = -1
                 App.BaseApp.Current.GlobalLogger.Append(ex)
@@ -240,8 +240,8 @@ Public Class frmNormativa
                 tsMnu.Name = "mnuNew" & strCI
                 tsMnu.Tag = strCI
 
-                If absIconManager.Current.Library(enIconSize.Image16).Images.ContainsKey(myIconKey) Then
-                    tsMnu.Image = absIconManager.Current.Library(enIconSize.Image16).Images.Item(myIconKey)
+                If absIconManager.Current.Library(enIconSize.Size16x16).Images.ContainsKey(myIconKey) Then
+                    tsMnu.Image = absIconManager.Current.Library(enIconSize.Size16x16).Images.Item(myIconKey)
                 End If
 
                 ' Uses the same handler as the split button itself. The handler tells them apart
@@ -377,7 +377,7 @@ Public Class frmNormativa
 
         doBagWin.Add("TitleWin", App.BaseApp.GetString("Gestione norme"))
         doBagWin.Add("TitleBig", App.BaseApp.GetString("Tutte le norme"))
-        doBagWin.Add("ICON32", absIconManager.Current.Library(enIconSize.Image32).Images("NorTEZZZZ"))
+        doBagWin.Add("ICON32", absIconManager.Current.Library(enIconSize.Size32x32).Images("NorTEZZZZ"))
         doBagWin.Add("ORDER", " Tipo ASC, CI ASC ")
 
         WinMan.Current.OpenMAN("Norma", String.Empty, " Tipo <> 'CKL' ", doBagWin)
@@ -402,7 +402,7 @@ Public Class frmNormativa
 
                 aBarWin.Add("TitleWin", String.Format(App.BaseApp.GetString("Gestione {0}"), tvNormativa.SelectedNode.Text))
                 aBarWin.Add("TitleBig", tvNormativa.SelectedNode.Text)
-                aBarWin.Add("ICON32", absIconManager.Current.Library(enIconSize.Image32).Images("Nor" & strKey & "ZZZ"))
+                aBarWin.Add("ICON32", absIconManager.Current.Library(enIconSize.Size32x32).Images("Nor" & strKey & "ZZZ"))
 
                 aBarWin.Add("ORDER", " Tipo ASC, CI ASC ")
 

@@ -426,7 +426,7 @@ Public Class frmToolNorme
                 BaseApp.Current.ThemeMan.ApplyApplicationStyle(Me)
             End If
             ' Imposta ImageList
-            grdNorme.SmallImageList = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.x16)
+            grdNorme.SmallImageList = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.Size16x16)
             grdNorme.AllowWordWrap = False
 
             BaseApp.FixDefaultFont(Me.Controls)

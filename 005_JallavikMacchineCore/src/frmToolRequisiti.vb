@@ -231,7 +231,7 @@ Public Class frmToolRequisiti
                 ' The icon key is "FTAS2" followed by the document state. A key missing from the
                 ' small library leaves the item without an image.
                 gImg = String.Format(GlifoName, doc.Stato.ToString)
-                img = If(absIconManager.Current.Library(enIconSize.Small).Images.ContainsKey(gImg), absIconManager.Current.Library(enIconSize.Small).Images.Item(gImg), Nothing)
+                img = If(absIconManager.Current.Library(enIconSize.Size16x16).Images.ContainsKey(gImg), absIconManager.Current.Library(enIconSize.Size16x16).Images.Item(gImg), Nothing)
                 ' The item's Name carries the document GUID, which docMenuItem_Click reads back as
                 ' a filter value.
                 docmenu = New ToolStripMenuItem(doc.CI, img, AddressOf Me.docMenuItem_Click, doc.GUIDP_DOC.ToString)

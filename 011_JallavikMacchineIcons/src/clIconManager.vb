@@ -141,7 +141,7 @@ Public Class clIconManager
 
 			' Keys must match the small library exactly. For example, an "azienda" row with a
 			' null Stato gives "AzZZZ".
-			If (Not String.IsNullOrEmpty(sKey) AndAlso absIconManager.Current.Library(enIconSize.Small).Images.ContainsKey(sKey)) Then iResult = absIconManager.Current.Library(enIconSize.Small).Images.IndexOfKey(sKey)
+			If (Not String.IsNullOrEmpty(sKey) AndAlso absIconManager.Current.Library(enIconSize.Size16x16).Images.ContainsKey(sKey)) Then iResult = absIconManager.Current.Library(enIconSize.Size16x16).Images.IndexOfKey(sKey)
 		Catch ex As Exception
 			iResult = -1
 			BaseApp.Current.GlobalLogger.Append(ex)

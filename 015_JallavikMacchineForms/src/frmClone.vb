@@ -111,7 +111,7 @@ Public Class frmClone
                 '...Abilito icone e radio
                 grdDestino.ColumnRadioVisible = True
                 grdDestino.ColumnIconVisible = True
-                grdDestino.SmallImageList = absIconManager.Current.Library(enIconSize.SmallIcon)
+                grdDestino.SmallImageList = absIconManager.Current.Library(enIconSize.Size16x16)
                 Dim sFilter As String = String.Empty
                 If DataMemberTable = String.Empty Then
                     ' With no table the filter compares against the literal text 'NULL'.

@@ -157,7 +157,7 @@ Public Class frmDocFT2
             Me.tvStruttura.HideSelection = False
             Me.tvStruttura.ItemHeight = 18
             Me.tvStruttura.Name = "tvStruttura"
-            Me.tvStruttura.ImageList = absIconManager.Current.Library(enIconSize.Icon16)
+            Me.tvStruttura.ImageList = absIconManager.Current.Library(enIconSize.Size16x16)
             AddHandler tvStruttura.AfterSelect, AddressOf tvStruttura_AfterSelect
             Me.barTitolo = New System.Windows.Forms.ToolStrip
             Me.barTitolo.LayoutStyle = System.Windows.Forms.ToolStripLayoutStyle.HorizontalStackWithOverflow
@@ -1449,11 +1449,11 @@ Public Class frmDocFT2
             If boCapitolo Then
                 fxNode.GroupName = "CAP"
                 fxNode.Title = BaseApp.GetString("Nuova sezione")
-                iImageIndex = absIconManager.Current.Library(enIconSize.Icon16).Images.IndexOfKey("FTCAPZZZ")
+                iImageIndex = absIconManager.Current.Library(enIconSize.Size16x16).Images.IndexOfKey("FTCAPZZZ")
             Else
                 fxNode.GroupName = "USR"
                 fxNode.Title = BaseApp.GetString("Nuovo documento")
-                iImageIndex = absIconManager.Current.Library(enIconSize.Icon16).Images.IndexOfKey("FTZZZZZZ")
+                iImageIndex = absIconManager.Current.Library(enIconSize.Size16x16).Images.IndexOfKey("FTZZZZZZ")
             End If
             fxNode.GUID = Guid.NewGuid
             ' The Name holds the GUID so that Nodes.Find can locate the node.
@@ -3126,7 +3126,7 @@ Public Class frmDocFT2
             If Me.EnableControls Then
                 Me.cMainSplitExtender.DetailPanel.EmptyMessage = BaseApp.GetString("Fai click per allegare una risorsa")
                 If Me.cMainSplitExtender.DetailPanel.EmptyMessagePicture Is Nothing Then
-                    Me.cMainSplitExtender.DetailPanel.EmptyMessagePicture = absIconManager.Current.GetSingleResourceImage("tbrNewResource", enIconSize.Width256 Or enIconSize.Heigth256)
+                    Me.cMainSplitExtender.DetailPanel.EmptyMessagePicture = absIconManager.Current.GetSingleResourceImage("tbrNewResource", enIconSize.Size256x256 Or enIconSize.Size256x256)
                 End If
                 Me.cMainSplitExtender.DetailPanel.EmptyMessagePictureClickEventHandler = Nothing
                 Me.cMainSplitExtender.DetailPanel.EmptyMessagePictureClickEventHandler = AddressOf cMainSplitExtender_EmptyMessagePictureClick
@@ -3609,7 +3609,7 @@ Public Class frmDocFT2
                     Dim imaPrev As New Bitmap(256, 256, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
                     ' Office and text types use their type icon, for example "FTDOCZZZ" for
                     ' DOC, drawn on white.
-                    Dim imaEMPTY As Image = absIconManager.Current.GetSingleResourceImage(String.Format("FT{0}ZZZ", sTipo), enIconSize.Width256 Or enIconSize.Heigth256)
+                    Dim imaEMPTY As Image = absIconManager.Current.GetSingleResourceImage(String.Format("FT{0}ZZZ", sTipo), enIconSize.Size256x256 Or enIconSize.Size256x256)
                     Using g As Graphics = Graphics.FromImage(imaPrev)
                         ' pulizia dello sfondo per evitare aloni
                         g.Clear(Color.White)

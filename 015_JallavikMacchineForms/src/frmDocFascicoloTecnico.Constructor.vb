@@ -125,7 +125,7 @@ Partial Public Class frmDocFascicoloTecnico
     DirectCast(Me.grdPro, System.ComponentModel.ISupportInitialize).EndInit()
 
     ' Image keys and indexes on tree nodes resolve against this shared 16-pixel library.
-    Me.tvStruttura.ImageList = absIconManager.Current.Library(enIconSize.x16)
+    Me.tvStruttura.ImageList = absIconManager.Current.Library(enIconSize.Size16x16)
 
     Me.barStatus.SuspendLayout()
 

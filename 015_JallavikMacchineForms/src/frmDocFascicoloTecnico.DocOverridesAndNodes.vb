@@ -426,11 +426,11 @@ Partial Public Class frmDocFascicoloTecnico
                 rNew.GroupName = "CAP"
                 rNew.Title = BaseApp.GetString("Nuova sezione")
                 ' IndexOfKey gives -1 when the key is not in the image list.
-                iIco = absIconManager.Current.Library(enIconSize.Small16).Images.IndexOfKey("FTCAPZZZ")
+                iIco = absIconManager.Current.Library(enIconSize.Size16x16).Images.IndexOfKey("FTCAPZZZ")
             Else
                 rNew.GroupName = "USR"
                 rNew.Title = BaseApp.GetString("Nuovo documento")
-                iIco = absIconManager.Current.Library(enIconSize.Small16).Images.IndexOfKey("FTZZZZZZ")
+                iIco = absIconManager.Current.Library(enIconSize.Size16x16).Images.IndexOfKey("FTZZZZZZ")
             End If
             rNew.GUID = Guid.NewGuid
             ' The node key is the GUID string, so Nodes.Find in GUIDSelected can locate it by

@@ -353,7 +353,7 @@ Partial Public Class frmDocFascicoloTecnico
             SelectedNode.GroupName = "CAP"
             ' The icon is looked up by key in the 16x16 library, and the selected image is kept
             ' equal to it.
-            SelectedNode.ImageIndex = absIconManager.Current.Library(enIconSize.i16x16).Images.IndexOfKey("FTCAPZZZ")
+            SelectedNode.ImageIndex = absIconManager.Current.Library(enIconSize.Size16x16).Images.IndexOfKey("FTCAPZZZ")
             SelectedNode.SelectedImageIndex = SelectedNode.ImageIndex
             IsTreeModi = True
         End If
@@ -364,7 +364,7 @@ Partial Public Class frmDocFascicoloTecnico
         'Da capitolo a requisito
         If Not SelectedNode Is Nothing Then
             SelectedNode.GroupName = "USR"
-            SelectedNode.ImageIndex = absIconManager.Current.Library(enIconSize.i16x16).Images.IndexOfKey("FTZZZZZZ")
+            SelectedNode.ImageIndex = absIconManager.Current.Library(enIconSize.Size16x16).Images.IndexOfKey("FTZZZZZZ")
             SelectedNode.SelectedImageIndex = SelectedNode.ImageIndex
             IsTreeModi = True
         End If

@@ -222,7 +222,7 @@ Partial Public Class frmDocLM
 
     Protected Overrides Sub proUpdateTitle()
         Dim sTitle As String = BaseApp.GetString("Limiti macchina") & " EN ISO 12100 p. 5.3"
-        Dim myImg As Image = absIconManager.Current.Library(enIconSize.Large).Images("Ma0ZZZ")
+        Dim myImg As Image = absIconManager.Current.Library(enIconSize.Size32x32).Images("Ma0ZZZ")
 
         Me.picIco.BackgroundImage = myImg
         Me.labJunk.Text = sTitle

@@ -62,11 +62,11 @@ Partial Public Class frmDocVRVR2
                 Me.barTitolo.Stato = BaseApp.GetString("Non esaminato")
 
                 If sTipoPer = "PEV" Then
-                    Me.uEditorPericoloDS.Icona = absIconManager.Current.GetSingleResourceImage("PevApp000", enIconSize.Bit48)
+                    Me.uEditorPericoloDS.Icona = absIconManager.Current.GetSingleResourceImage("PevApp000", enIconSize.Size48x48)
                 ElseIf sTipoPer = "PES" Then
-                    Me.uEditorPericoloDS.Icona = absIconManager.Current.GetSingleResourceImage("PesApp000", enIconSize.Bit48)
+                    Me.uEditorPericoloDS.Icona = absIconManager.Current.GetSingleResourceImage("PesApp000", enIconSize.Size48x48)
                 Else
-                    Me.uEditorPericoloDS.Icona = absIconManager.Current.GetSingleResourceImage("PerApp000", enIconSize.Bit48)
+                    Me.uEditorPericoloDS.Icona = absIconManager.Current.GetSingleResourceImage("PerApp000", enIconSize.Size48x48)
                 End If
 
                 'Collassa la scheda conformità
@@ -99,7 +99,7 @@ Partial Public Class frmDocVRVR2
                     Me.barTitolo.StatoImage = My.Resources.StatoDELs24
                     Me.barTitolo.Stato = BaseApp.GetString("Non presente")
 
-                    Me.uEditorPericoloDS.Icona = absIconManager.Current.GetSingleResourceImage("PerApp255", enIconSize.Bit48)
+                    Me.uEditorPericoloDS.Icona = absIconManager.Current.GetSingleResourceImage("PerApp255", enIconSize.Size48x48)
 
                 Else
 
@@ -121,19 +121,19 @@ Partial Public Class frmDocVRVR2
                         Me.barScheda.StatoImage = My.Resources.StatoTERs24
                         Me.barScheda.Stato = BaseApp.GetString("Conforme")
 
-                        Me.uEditorPericoloDS.Icona = absIconManager.Current.GetSingleResourceImage("PerCon001", enIconSize.Bit48)
+                        Me.uEditorPericoloDS.Icona = absIconManager.Current.GetSingleResourceImage("PerCon001", enIconSize.Size48x48)
 
                     ElseIf byCon = 255 Then
                         Me.barScheda.StatoImage = My.Resources.StatoCon255s24
                         Me.barScheda.Stato = BaseApp.GetString("Non conforme")
 
-                        Me.uEditorPericoloDS.Icona = absIconManager.Current.GetSingleResourceImage("PerCon255", enIconSize.Bit48)
+                        Me.uEditorPericoloDS.Icona = absIconManager.Current.GetSingleResourceImage("PerCon255", enIconSize.Size48x48)
 
                     Else
                         Me.barScheda.StatoImage = My.Resources.StatoZZZs24
                         Me.barScheda.Stato = BaseApp.GetString("Conformità non esaminata")
 
-                        Me.uEditorPericoloDS.Icona = absIconManager.Current.GetSingleResourceImage("PerCon000", enIconSize.Bit48)
+                        Me.uEditorPericoloDS.Icona = absIconManager.Current.GetSingleResourceImage("PerCon000", enIconSize.Size48x48)
 
                     End If
                 Else

@@ -289,7 +289,7 @@ Public Class frmManGenerics
                     htPar.Add(enDefaultParameters.GridTitle.ToString, BaseApp.GetStringFormat("Tutti i progetti dell'azienda {0}", String.Empty))
                     htPar.Add(enDefaultParameters.ParentToken.ToString, rAzienda.RagioneSociale)
                     htPar.Add("ORDER", " CI ASC ")
-                    htPar.Add("ICON32", Jallavik.Framework.UI.Icons.absIconManager.Current.Library(Jallavik.Framework.UI.Icons.enIconSize.Icon32).Images("PrZZZ"))
+                    htPar.Add("ICON32", Jallavik.Framework.UI.Icons.absIconManager.Current.Library(Jallavik.Framework.UI.Icons.enIconSize.Size32x32).Images("PrZZZ"))
 
                     frmEvent = New Global.Jallavik.Framework.UI.FormManager.Events.OpenManFormEventArgs("Azienda", "Progetto", htPar)
                     frmEvent.ExcludeParameter("ICON32") = True
@@ -304,7 +304,7 @@ Public Class frmManGenerics
                     htPar.Add(enDefaultParameters.GridTitle.ToString, BaseApp.GetStringFormat("Tutte le macchine del progetto {0}", String.Empty))
                     htPar.Add(enDefaultParameters.ParentToken.ToString, rProgetto.CI)
                     htPar.Add("ORDER", " CI ASC ")
-                    htPar.Add("ICON32", Jallavik.Framework.UI.Icons.absIconManager.Current.Library(Jallavik.Framework.UI.Icons.enIconSize.Icon32).Images("Ma0ZZZ"))
+                    htPar.Add("ICON32", Jallavik.Framework.UI.Icons.absIconManager.Current.Library(Jallavik.Framework.UI.Icons.enIconSize.Size32x32).Images("Ma0ZZZ"))
 
                     frmEvent = New Global.Jallavik.Framework.UI.FormManager.Events.OpenManFormEventArgs("Progetto", "Macchina", htPar)
                     frmEvent.ExcludeParameter("ICON32") = True

@@ -940,7 +940,7 @@ Public Class frmProAzienda
 
             ' Icons are looked up by "Az" plus the state value. If no image exists, the previous
             ' icon stays.
-            Dim imgIco As Image = absIconManager.Current.Library(enIconSize.Icon32).Images.Item(String.Concat("Az", strCI.ToString))
+            Dim imgIco As Image = absIconManager.Current.Library(enIconSize.Size32x32).Images.Item(String.Concat("Az", strCI.ToString))
 
             If Not imgIco Is Nothing Then
                 picIco.BackgroundImage = imgIco
@@ -1014,7 +1014,7 @@ Public Class frmProAzienda
                 'INCAPSULAZIONE DELLE ICONE
                 '---------------------------
                 'Icone per lo stato
-                Me.ilStato16 = absIconManager.Current.CreateImageList(Me.DataMemberTable, enIconState.Normal, enIconSize.Icon16)
+                Me.ilStato16 = absIconManager.Current.CreateImageList(Me.DataMemberTable, enIconState.Normal, enIconSize.Size16x16)
                 ' The image list is set before the data source, so icons are available when the
                 ' combo first draws.
                 Me.comStato.ImageList = Me.ilStato16

@@ -112,7 +112,7 @@ Imports System.ComponentModel
 
                 ' Icone
                 ilStato16 = _
-                absIconManager.Current.CreateImageList(DataMemberTable, enIconState.Normal, enIconSize.Image16)
+                absIconManager.Current.CreateImageList(DataMemberTable, enIconState.Normal, enIconSize.Size16x16)
 
                 ' Stato
                 Me.comStato.ImageList = ilStato16
@@ -126,7 +126,7 @@ Imports System.ComponentModel
 
                 ' Macchine
                 Me.grdMacchina.SmallImageList = _
-                absIconManager.Current.Library(enIconSize.Image16)
+                absIconManager.Current.Library(enIconSize.Size16x16)
 
                 ' Stato
                 Me.bsLocaleStato.DataSource = _
@@ -946,7 +946,7 @@ Imports System.ComponentModel
             " SYS DESC, Tipo ASC, CI ASC, Localizzazione ASC "
 
             Me.comDocNorma.LocaleImageList = _
-            absIconManager.Current.LibraryLocale(enIconSize.Image16)
+            absIconManager.Current.LibraryLocale(enIconSize.Size16x16)
 
             Me.comDocNorma.LocaleColumnName = "Localizzazione"
             Me.comDocNorma.LocaleCompatibility = "BaseApp"
@@ -1027,7 +1027,7 @@ Imports System.ComponentModel
                     Me.bsSchema.Sort = " Tipo ASC, CI ASC, Localizzazione ASC "
 
                     Me.comGUID_SchemaVR.LocaleImageList = _
-                    absIconManager.Current.LibraryLocale(enIconSize.Image16)
+                    absIconManager.Current.LibraryLocale(enIconSize.Size16x16)
 
                     Me.comGUID_SchemaVR.LocaleColumnName = "Localizzazione"
                     Me.comGUID_SchemaVR.LocaleCompatibility = "BaseApp"

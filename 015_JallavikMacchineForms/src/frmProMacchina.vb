@@ -118,11 +118,11 @@ Partial Public Class frmProMacchina
                 End If
 
                 'Icone.
-                Me.ilStato16 = absIconManager.Current.CreateImageList(Me.DataMemberTable, enIconState.Normal, enIconSize.Icon16)
+                Me.ilStato16 = absIconManager.Current.CreateImageList(Me.DataMemberTable, enIconState.Normal, enIconSize.Size16x16)
                 Me.comStato.ImageList = Me.ilStato16
                 Me.comGUIDDirettiva.SetIconLibrary(True)
                 Me.comGUID_SchemaVR.SetIconLibrary(True)
-                Me.grdProgetto.SmallImageList = absIconManager.Current.Library(enIconSize.Icon16)
+                Me.grdProgetto.SmallImageList = absIconManager.Current.Library(enIconSize.Size16x16)
 
                 'Stato della macchina.
                 Me.bsLocaleStato.DataSource = BaseApp.Current.LocaleDataSet
@@ -133,7 +133,7 @@ Partial Public Class frmProMacchina
                 Me.comStato.DataSource = Me.bsLocaleStato
 
                 'Processo di marcatura.
-                Me.uProcesso.EmptyMessagePicture = absIconManager.Current.Library(enIconSize.Icon64).Images(260)
+                Me.uProcesso.EmptyMessagePicture = absIconManager.Current.Library(enIconSize.Size64x64).Images(260)
                 Me.uProcesso.EmptyMessage = BaseApp.GetString("Nessun metodo selezionato")
 
                 'Stato del progetto.
@@ -902,7 +902,7 @@ Partial Public Class frmProMacchina
             ' SYS DESC puts system entries (True) before user entries in the directive list.
             Me.bsNorma.Sort = " SYS DESC, Tipo ASC, CI ASC, Localizzazione ASC "
 
-            Me.comGUIDDirettiva.LocaleImageList = absIconManager.Current.LibraryLocale(enIconSize.Icon16)
+            Me.comGUIDDirettiva.LocaleImageList = absIconManager.Current.LibraryLocale(enIconSize.Size16x16)
             Me.comGUIDDirettiva.LocaleColumnName = "Localizzazione"
             Me.comGUIDDirettiva.LocaleCompatibility = "BaseApp"
             Me.comGUIDDirettiva.DisplayMember = "CI"
@@ -944,7 +944,7 @@ Partial Public Class frmProMacchina
                     ' explicitly.
                     Me.bsSchema.Position = -1
                     'Aggiorna la lista di transcodifica.
-                    Me.comGUID_SchemaVR.LocaleImageList = absIconManager.Current.LibraryLocale(enIconSize.Icon16)
+                    Me.comGUID_SchemaVR.LocaleImageList = absIconManager.Current.LibraryLocale(enIconSize.Size16x16)
                     Me.comGUID_SchemaVR.LocaleColumnName = "Localizzazione"
                     Me.comGUID_SchemaVR.LocaleCompatibility = "BaseApp"
                     Me.comGUID_SchemaVR.DisplayMember = "CI"
@@ -1023,11 +1023,11 @@ Partial Public Class frmProMacchina
                 Case enTipologiaMacchina.Linea
                     ' The icon key is a type prefix plus the upper-cased state CI. For a line in
                     ' state "ab", the key is "Ma1AB". A missing image leaves the previous icon.
-                    iImg = absIconManager.Current.Library(enIconSize.Icon32).Images("Ma1" & sCI)
+                    iImg = absIconManager.Current.Library(enIconSize.Size32x32).Images("Ma1" & sCI)
                 Case enTipologiaMacchina.Componente
-                    iImg = absIconManager.Current.Library(enIconSize.Icon32).Images("Ma2" & sCI)
+                    iImg = absIconManager.Current.Library(enIconSize.Size32x32).Images("Ma2" & sCI)
                 Case Else
-                    iImg = absIconManager.Current.Library(enIconSize.Icon32).Images("Ma0" & sCI)
+                    iImg = absIconManager.Current.Library(enIconSize.Size32x32).Images("Ma0" & sCI)
             End Select
             If iImg IsNot Nothing Then Me.picIco.BackgroundImage = iImg
         End If
@@ -1146,7 +1146,7 @@ Partial Public Class frmProMacchina
                 ' message.
                 If Me.bsSchema.Count = 0 Then
                     Me.uProcesso.EmptyMessagePicture = _
-                        absIconManager.Current.GetSingleResourceImage("StatoDEL", enIconSize.Icon64)
+                        absIconManager.Current.GetSingleResourceImage("StatoDEL", enIconSize.Size64x64)
                     Me.uProcesso.EmptyMessage = BaseApp.GetString("Direttiva non supportata")
                     Me.labGUID_SchemaVR_isNew.Text = _
                         BaseApp.GetStringFormat("Seleziona una Direttiva Macchine supportata da questa versione di {0}", BaseApp.Current.PublicName)

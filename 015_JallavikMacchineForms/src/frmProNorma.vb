@@ -34,7 +34,7 @@ Imports Jallavik.Macchine.Datasets
 
             ' With no locale tables loaded, the type and icon combos stay unbound and empty.
             If BaseApp.Current.LocaleDataSet.Tables.Count > 0 Then
-                Me.comTipo.ImageList = absIconManager.Current.CreateImageList("NormaTipo", enIconState.Normal, enIconSize.Size16, True)
+                Me.comTipo.ImageList = absIconManager.Current.CreateImageList("NormaTipo", enIconState.Normal, enIconSize.Size16x16, True)
                 Me.bsLocaleTipo.DataSource = BaseApp.Current.LocaleDataSet
                 Me.bsLocaleTipo.DataMember = "NormaTipo"
                 Me.comTipo.DisplayMember = "DS"
@@ -50,7 +50,7 @@ Imports Jallavik.Macchine.Datasets
                     Next
                 End If
 
-                Me.comIcona.ImageList = absIconManager.Current.CreateImageList("NormaIcona", enIconState.Normal, enIconSize.Size16, True)
+                Me.comIcona.ImageList = absIconManager.Current.CreateImageList("NormaIcona", enIconState.Normal, enIconSize.Size16x16, True)
                 Me.bsLocaleIcona.DataSource = BaseApp.Current.LocaleDataSet
                 Me.bsLocaleIcona.DataMember = "NormaIcona"
                 Me.comIcona.DisplayMember = "DS"
@@ -481,7 +481,7 @@ Imports Jallavik.Macchine.Datasets
         ' For example, "DIR" gives "NorDIRZZZ", or "NorDIRSYS" when IsSys is set. A missing
         ' image keeps the previous one.
         sKey = "Nor" & Me.Tipologia & sSys
-        img = absIconManager.Current.Library(enIconSize.Size32).Images(sKey)
+        img = absIconManager.Current.Library(enIconSize.Size32x32).Images(sKey)
         If img IsNot Nothing Then
             Me.picIco.BackgroundImage = img
         End If

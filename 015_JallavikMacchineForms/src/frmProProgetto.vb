@@ -770,7 +770,7 @@ Public Class frmProProgetto : Inherits frmPro
             sValue = comStato.SelectedValue.ToString
             ' The icon key is "Pr" followed by the state CI. If no icon matches, the previous
             ' image stays.
-            Dim imgBack As System.Drawing.Image = absIconManager.Current.Library(enIconSize.Icon32).Images.Item("Pr" & sValue)
+            Dim imgBack As System.Drawing.Image = absIconManager.Current.Library(enIconSize.Size32x32).Images.Item("Pr" & sValue)
             If (imgBack IsNot Nothing) Then
                 Me.picIco.BackgroundImage = imgBack
             End If
@@ -822,11 +822,11 @@ Public Class frmProProgetto : Inherits frmPro
             If (BaseApp.Current.LocaleDataSet.Tables.Count > 0) Then
 
                 ' stato
-                il16 = absIconManager.Current.CreateImageList(DataMemberTable, enIconState.Enabled, enIconSize.Icon16)
+                il16 = absIconManager.Current.CreateImageList(DataMemberTable, enIconState.Enabled, enIconSize.Size16x16)
                 comStato.ImageList = il16
 
                 ' aziende
-                grdAzienda.SmallImageList = absIconManager.Current.Library(enIconSize.Icon16)
+                grdAzienda.SmallImageList = absIconManager.Current.Library(enIconSize.Size16x16)
 
                 ' Locale
                 bsLocaleStato.DataSource = BaseApp.Current.LocaleDataSet

@@ -686,9 +686,9 @@ Partial Public Class frmProSocieta
             Dim imgStato As Image = Nothing
 
             If Me.comStato.SelectedValue.ToString.ToUpperInvariant = "CRE" Then
-                imgStato = absIconManager.Current.Library(enIconSize.Large).Images("SoZZZ")
+                imgStato = absIconManager.Current.Library(enIconSize.Size32x32).Images("SoZZZ")
             Else
-                imgStato = absIconManager.Current.Library(enIconSize.Large).Images("SoTMP")
+                imgStato = absIconManager.Current.Library(enIconSize.Size32x32).Images("SoTMP")
             End If
 
             If Not imgStato Is Nothing Then
@@ -816,7 +816,7 @@ Partial Public Class frmProSocieta
                 Me.diaOpen.Filter = BaseApp.Current.GetDialogFilter("PIC")
                 Me.diaOpen.FilterIndex = 0
 
-                Me.ilStato16 = absIconManager.Current.CreateImageList(Me.DataMemberTable, enIconState.Tiny, enIconSize.Small)
+                Me.ilStato16 = absIconManager.Current.CreateImageList(Me.DataMemberTable, enIconState.Tiny, enIconSize.Size16x16)
                 Me.comStato.ImageList = Me.ilStato16
                 Me.bsLocaleStato.DataSource = BaseApp.Current.LocaleDataSet
                 Me.bsLocaleStato.DataMember = "StatoSocieta"

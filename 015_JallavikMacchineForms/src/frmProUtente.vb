@@ -279,7 +279,7 @@ Public Class frmProUtente
             Dim sRuolo As String = (CType(CurrentUser.Ruolo, Byte)).ToString("000")
             Dim sStato As String = If(IsSystem, "SYS", CurrentUser.Campi("Stato", "CRE"))
             Dim sResName As String = String.Concat("Up", sRuolo, sStato)
-            Dim imaUp As Image = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.Icon32).Images(sResName)
+            Dim imaUp As Image = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.Size32x32).Images(sResName)
             If Not imaUp Is Nothing Then picIco.BackgroundImage = imaUp
             ' Unknown role or state codes fall back to the "000" and "CRE" menu items. Those two
             ' items must exist in the drop-downs, because the indexer returns Nothing for a
@@ -818,7 +818,7 @@ Public Class frmProUtente
                     If Not String.IsNullOrEmpty(sDS) AndAlso Not String.IsNullOrEmpty(sCI) Then
                         ' State "CRE" uses the StatoTER icon. Every other state uses "Stato" plus
                         ' its CI.
-                        Dim imaIco As Image = Framework.UI.Icons.absIconManager.Current.GetSingleResourceImage(String.Format("Stato{0}", If(sCI = "CRE", "TER", CType(sCI, String))), Framework.UI.Icons.enIconSize.Icon24)
+                        Dim imaIco As Image = Framework.UI.Icons.absIconManager.Current.GetSingleResourceImage(String.Format("Stato{0}", If(sCI = "CRE", "TER", CType(sCI, String))), Framework.UI.Icons.enIconSize.Size24x24)
                         Dim mnuSta As New ToolStripMenuItem(sDS, imaIco, AddressOf mnuSetStatoTo_Click)
                         mnuSta.Name = String.Concat("mnuSetStatoTo", sCI)
                         mnuSta.Tag = sCI ' OK
@@ -836,7 +836,7 @@ Public Class frmProUtente
                     ' "Up{0}ZZZ".
                     Dim sRes As String = If(drPri.IsNull("ResourceName"), "Up{0}ZZZ", drPri("ResourceName").ToString)
                     If Not String.IsNullOrEmpty(sDS) AndAlso Not String.IsNullOrEmpty(sValue) Then
-                        Dim imaPri As Image = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.Icon24).Images(String.Format(sRes, sCI))
+                        Dim imaPri As Image = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.Size24x24).Images(String.Format(sRes, sCI))
                         Dim mnuPri As New ToolStripMenuItem(sDS, imaPri, AddressOf mnuSetPrivilegioTo_Click)
                         ' The menu name uses Value padded to three digits, so Value "2" gives
                         ' "mnuSetPrivilegioTo002". This must match the keys built in
@@ -848,7 +848,7 @@ Public Class frmProUtente
                         Continue For
                     End If
                 Next
-                grdAut.ImageList = Framework.UI.Icons.absIconManager.Current.CreateImageList("AutorizzazioneValore", Framework.UI.Icons.enIconState.Normal, Framework.UI.Icons.enIconSize.Icon16, True)
+                grdAut.ImageList = Framework.UI.Icons.absIconManager.Current.CreateImageList("AutorizzazioneValore", Framework.UI.Icons.enIconState.Normal, Framework.UI.Icons.enIconSize.Size16x16, True)
             End If
             P3.Controls.Add(grdStats)
             grdStats.Dock = DockStyle.Fill

@@ -27,8 +27,8 @@ Public Class frmProVRSCX
             BaseApp.FixDefaultFont(Controls)
             ' Without locale tables, the state and type combos get no image lists or data sources.
             If BaseApp.Current.LocaleDataSet.Tables.Count > 0 Then
-                ilStato16 = absIconManager.Current.CreateImageList("StatoSchema", enIconState.Active, enIconSize.small, True)
-                ilTipo16 = absIconManager.Current.CreateImageList("TipoSchema", enIconState.Normal, enIconSize.small, True)
+                ilStato16 = absIconManager.Current.CreateImageList("StatoSchema", enIconState.Active, enIconSize.Size16x16, True)
+                ilTipo16 = absIconManager.Current.CreateImageList("TipoSchema", enIconState.Normal, enIconSize.Size16x16, True)
                 comFTStato.ImageList = ilStato16
                 comFTTipo.ImageList = ilTipo16
                 comGUIDNorma.SetIconLibrary(True)
@@ -47,7 +47,7 @@ Public Class frmProVRSCX
                 comFTTipo.ValueMember = "CI"
                 comFTTipo.DataSource = bsLocaleTipo
                 '
-                uProcesso.EmptyMessagePicture = absIconManager.Current.Library(enIconSize.large).Images(260)
+                uProcesso.EmptyMessagePicture = absIconManager.Current.Library(enIconSize.Size32x32).Images(260)
                 uProcesso.EmptyMessage = BaseApp.GetString("Nessun Processo di Marcatura CE impostato")
                 '
                 P2.Controls.Add(grdStats)
@@ -349,7 +349,7 @@ Public Class frmProVRSCX
                 .Sort = " SYS DESC, Tipo ASC, CI ASC, Localizzazione ASC "
             End With
             ' Assegna la datasource della GUID della norma
-            comGUIDNorma.LocaleImageList = absIconManager.Current.LibraryLocale(enIconSize.small)
+            comGUIDNorma.LocaleImageList = absIconManager.Current.LibraryLocale(enIconSize.Size16x16)
             comGUIDNorma.LocaleColumnName = "Localizzazione"
             comGUIDNorma.LocaleCompatibility = "BaseApp"
             comGUIDNorma.DisplayMember = "CI"
@@ -391,7 +391,7 @@ Public Class frmProVRSCX
         Dim csIDStato As String = If(comFTStato.SelectedValue Is Nothing, "ZZZ", comFTStato.SelectedValue.ToString.ToUpperInvariant)
         Dim csIDTipo As String = If(comFTTipo.SelectedValue Is Nothing, "SC2", comFTTipo.SelectedValue.ToString.ToUpperInvariant)
         Dim key As String = String.Format("FTVR{0}{1}", csIDTipo, csIDStato)
-        Dim img As Image = absIconManager.Current.Library(enIconSize.medium).Images(key)
+        Dim img As Image = absIconManager.Current.Library(enIconSize.Size24x24).Images(key)
         ' The current icon is kept when the library has no image under that key.
         If img IsNot Nothing Then picIco.BackgroundImage = img
         '

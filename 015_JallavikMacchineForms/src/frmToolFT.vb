@@ -387,7 +387,7 @@ Public Class frmToolFT
 
         If Not Framework.App.BaseApp.DesignMode Then
             Framework.App.BaseApp.FixDefaultFont(Me.Controls)
-            Me.tvStruttura.ImageList = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.Icon16)
+            Me.tvStruttura.ImageList = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.Size16x16)
 
             Call Me.priInitializeCommands()
             'Scelta di default.

@@ -708,7 +708,7 @@ Partial Public Class frmToolVREditing
             Me.uISOSR1.Visible = True
             Me.uSR1.Visible = False
             Me.labSR1.Text = pISO.ActionRequiredDS
-            Me.picSR1.Image = pISO.ActionRequiredImage(enIconSize._24x24)
+            Me.picSR1.Image = pISO.ActionRequiredImage(enIconSize.Size24x24)
             Me.panSR1.Visible = True
 
         Else
@@ -716,7 +716,7 @@ Partial Public Class frmToolVREditing
             Me.uISOSR2.Visible = True
             Me.uSR2.Visible = False
             Me.labSR2.Text = pISO.ActionRequiredDS
-            Me.picSR2.Image = pISO.ActionRequiredImage(enIconSize._24x24)
+            Me.picSR2.Image = pISO.ActionRequiredImage(enIconSize.Size24x24)
             Me.panSR2.Visible = True
 
         End If

@@ -763,7 +763,7 @@ Namespace Export
 
                 End If
 
-                Me.grdPreview.SmallImageList = Global.Jallavik.Framework.UI.Icons.absIconManager.Current.Library(Global.Jallavik.Framework.UI.Icons.enIconSize.Small16)
+                Me.grdPreview.SmallImageList = Global.Jallavik.Framework.UI.Icons.absIconManager.Current.Library(Global.Jallavik.Framework.UI.Icons.enIconSize.Size16x16)
                 Me.grdPreview.AllowWordWrap = False
 
                 Me.hlpProv.HelpNamespace = BaseApp.HelpFile

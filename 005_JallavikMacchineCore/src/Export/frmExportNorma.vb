@@ -383,7 +383,7 @@ Partial Public Class frmExportNorma
                                                          clUtente.CurrentUser.Configurazione("CEM464.ExpImp.System.Config"),
                                                          clUtente.SystemUser.Configurazione("CEM464.ExpImp.System.Config"))
 
-        grdPreview.SmallImageList = absIconManager.Current.Library(enIconSize.Twins)
+        grdPreview.SmallImageList = absIconManager.Current.Library(enIconSize.Size16x16)
         grdPreview.AllowWordWrap = False
 
         hlpProv.HelpNamespace = BaseApp.HelpFile

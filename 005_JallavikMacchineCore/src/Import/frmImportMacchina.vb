@@ -395,7 +395,7 @@ Namespace Import
                 panProgresso.Visible = False
             End If
 
-            grdPreview.SmallImageList = absIconManager.Current.Library(enIconSize.x16)
+            grdPreview.SmallImageList = absIconManager.Current.Library(enIconSize.Size16x16)
 
             hlpProv.HelpNamespace = BaseApp.HelpFile
 

@@ -154,7 +154,7 @@ Public Class frmImportMessage
 		Me.picIco.BackgroundImage = clGlobalLogger.SeverityPictureSize32(enGlobalLoggerSeverity.Warning)
 
 		If (il48 Is Nothing) Then
-			il48 = absIconManager.Current.Library(enIconSize.Size48)
+			il48 = absIconManager.Current.Library(enIconSize.Size48x48)
 		End If
 	End Sub
 #End Region

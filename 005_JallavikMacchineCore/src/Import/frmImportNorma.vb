@@ -603,7 +603,7 @@ Namespace Import
                 InternalCommand.isCompress = True
 
                 'Inizializza la grid
-                grdPreview.SmallImageList = absIconManager.Current.Library(enIconSize.Small)
+                grdPreview.SmallImageList = absIconManager.Current.Library(enIconSize.Size16x16)
                 grdPreview.AllowWordWrap = False
 
                 'imposta l'help

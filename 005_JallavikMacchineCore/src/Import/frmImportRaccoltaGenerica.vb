@@ -741,10 +741,10 @@ Public Class frmImportRaccoltaGenerica
             il16.ColorDepth = ColorDepth.Depth32Bit
             ' The order these icons are added fixes the indexes used in grdPreview_ImageGetting: 0
             ' hazards, 1 signs, 2 SC1, 3 SC2.
-            ImagelistFixed.AddFromImage(absIconManager.Current.GetSingleResourceImage("Per", enIconSize.x16), il16)
-            ImagelistFixed.AddFromImage(absIconManager.Current.GetSingleResourceImage("Ca1", enIconSize.x16), il16)
-            ImagelistFixed.AddFromImage(absIconManager.Current.GetSingleResourceImage("FTVRSC1ZZZ", enIconSize.x16), il16)
-            ImagelistFixed.AddFromImage(absIconManager.Current.GetSingleResourceImage("FTVRSC2ZZZ", enIconSize.x16), il16)
+            ImagelistFixed.AddFromImage(absIconManager.Current.GetSingleResourceImage("Per", enIconSize.Size16x16), il16)
+            ImagelistFixed.AddFromImage(absIconManager.Current.GetSingleResourceImage("Ca1", enIconSize.Size16x16), il16)
+            ImagelistFixed.AddFromImage(absIconManager.Current.GetSingleResourceImage("FTVRSC1ZZZ", enIconSize.Size16x16), il16)
+            ImagelistFixed.AddFromImage(absIconManager.Current.GetSingleResourceImage("FTVRSC2ZZZ", enIconSize.Size16x16), il16)
             grdPreview.SmallImageList = il16
             grdPreview.AllowWordWrap = False
             hlpProv.HelpNamespace = BaseApp.HelpFile

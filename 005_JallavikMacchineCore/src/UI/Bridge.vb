@@ -88,8 +88,8 @@ Namespace UI
 			Dim bReturn As Boolean = True
 			Try
 				Dim lisFrames As New List(Of Image) From {
-					absIconManager.Current.GetSingleResourceImage("PigF001", enIconSize.i256),
-					absIconManager.Current.GetSingleResourceImage("PigF002", enIconSize.i256)}
+					absIconManager.Current.GetSingleResourceImage("PigF001", enIconSize.Size256x256),
+					absIconManager.Current.GetSingleResourceImage("PigF002", enIconSize.Size256x256)}
 				' RotateFlip changes the images in place. The frames are mirrored only for a
 				' rightward speed, so a zero X speed keeps them unflipped.
 				If (ptSpeedIncrement.X > 0) Then

@@ -623,7 +623,7 @@ Namespace UI
         Default Public ReadOnly Property ActionRequiredImage(ByVal iSize As Jallavik.Framework.UI.Icons.enIconSize) As System.Drawing.Image
             Get
                 Dim eResult As enISOActionRequired = ActionRequired(Me.CLValue, Me.SeValue)
-                If (iSize = Jallavik.Framework.UI.Icons.enIconSize.icoSmall16) Then
+                If (iSize = Jallavik.Framework.UI.Icons.enIconSize.Size16x16) Then
                     Select Case eResult
                         Case enISOActionRequired.OK
                             Return Global.Jallavik.Macchine.Core.Resources.Resources.StatoTERs16

@@ -308,7 +308,7 @@ Public Class clToolTipProvider : Implements IToolTipProviderExtended
             ' library icon rather than Nothing.
             If img Is Nothing Then
                 ' Use default image
-                img = absIconManager.Current.Library(enIconSize.Large).Images(0)
+                img = absIconManager.Current.Library(enIconSize.Size32x32).Images(0)
             End If
         End Try
         Return img

@@ -434,9 +434,9 @@ Public Class frmLogin
 
             ' il64 must exist before proLoadUsersAvatars runs, because the avatars are added into
             ' this list.
-            il64 = absIconManager.Current.CreateImageList("UtentePrivilegio", enIconState.Up, enIconSize.Variant64, True)
+            il64 = absIconManager.Current.CreateImageList("UtentePrivilegio", enIconState.Up, enIconSize.Size64x64, True)
 
-            il24 = absIconManager.Current.Library(enIconSize.Native24)
+            il24 = absIconManager.Current.Library(enIconSize.Size24x24)
             buCancel.Image = il24.Images("Up000ZZZ")
 
             grdUtenti.OwnerDraw = True
@@ -619,8 +619,8 @@ Public Class frmLogin
                                 Dim dnImage As Image = Nothing
                                 ' The privilege overlay is drawn only when the configuration row
                                 ' links to a user. Otherwise the bare resized photo is used.
-                                Dim utenteIcon As Image = If(String.IsNullOrEmpty(privilegio), Nothing, absIconManager.Current.GetSingleResourceImage("OverUp" & privilegio & "ZZZ", enIconSize.Variant64, False))
-                                Dim mask64Icon As Image = If(String.IsNullOrEmpty(privilegio), Nothing, absIconManager.Current.GetSingleResourceImage("OverMaskUpZZZZZZ", enIconSize.Variant64, False))
+                                Dim utenteIcon As Image = If(String.IsNullOrEmpty(privilegio), Nothing, absIconManager.Current.GetSingleResourceImage("OverUp" & privilegio & "ZZZ", enIconSize.Size64x64, False))
+                                Dim mask64Icon As Image = If(String.IsNullOrEmpty(privilegio), Nothing, absIconManager.Current.GetSingleResourceImage("OverMaskUpZZZZZZ", enIconSize.Size64x64, False))
                                 ' v. 4.26.11: gestire i blob con massima compatibilità
                                 Using MemoryStr = New System.IO.MemoryStream(Convert.FromBase64String(CustomPhoto), False)
                                     upImage = Image.FromStream(MemoryStr)

@@ -628,16 +628,16 @@ Partial Public Class frmMan
 
                 'Manage icons
                 If il16 Is Nothing Then
-                    il16 = absIconManager.Current.Library(enIconSize.Icon16)
+                    il16 = absIconManager.Current.Library(enIconSize.Size16x16)
                 End If
                 If il24 Is Nothing Then
-                    il24 = absIconManager.Current.Library(enIconSize.Icon24)
+                    il24 = absIconManager.Current.Library(enIconSize.Size24x24)
                 End If
                 If il32 Is Nothing Then
-                    il32 = absIconManager.Current.Library(enIconSize.Icon32)
+                    il32 = absIconManager.Current.Library(enIconSize.Size32x32)
                 End If
                 If il48 Is Nothing Then
-                    il48 = absIconManager.Current.Library(enIconSize.Icon48)
+                    il48 = absIconManager.Current.Library(enIconSize.Size48x48)
                 End If
                 ' The 24-pixel small images match the Details view the designer starts with. The
                 ' 48-pixel large images match the tile view.
@@ -1133,7 +1133,7 @@ Partial Public Class frmMan
                     ' A negative index means there is no row-specific icon, so the default open
                     ' icon stays.
                     If iIndex >= 0 Then
-                        icona = absIconManager.Current.Library(enIconSize.Icon24).Images(iIndex)
+                        icona = absIconManager.Current.Library(enIconSize.Size24x24).Images(iIndex)
                     End If
                     sAZ = BaseApp.GetStringFormat("Apri '{0}'", Me.grdMan.SelectedCI)
                 End If

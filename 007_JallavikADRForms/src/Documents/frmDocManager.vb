@@ -64,47 +64,47 @@ Partial Public Class frmDocManager
                 ' SmallImageList. The image list is set before View is switched.
                 Me.tbrView.Image =
                     absIconManager.Current.GetSingleResourceImage("tbrViewTiles",
-                                                                  enIconSize.Icon32, False)
+                                                                  enIconSize.Size32x32, False)
 
                 Me.grdManager.SuspendLayout()
                 Me.grdManager.LargeImageList =
                     absIconManager.Current.Library(
-                        enIconSize.Icon48)
+                        enIconSize.Size48x48)
                 Me.grdManager.View = View.Tile
                 Me.grdManager.ResumeLayout()
 
             ElseIf e.Name = "mnuViewIcons" Then
                 Me.tbrView.Image =
                     absIconManager.Current.GetSingleResourceImage("tbrViewIcons",
-                                                                  enIconSize.Icon32, False)
+                                                                  enIconSize.Size32x32, False)
                 Me.grdManager.SuspendLayout()
                 Me.grdManager.LargeImageList =
                     absIconManager.Current.Library(
-                        enIconSize.Icon32)
+                        enIconSize.Size32x32)
                 Me.grdManager.View = View.LargeIcon
                 Me.grdManager.ResumeLayout()
 
             ElseIf e.Name = "mnuViewList" Then
                 Me.tbrView.Image =
                     absIconManager.Current.GetSingleResourceImage("tbrViewList",
-                                                                  enIconSize.Icon32, False)
+                                                                  enIconSize.Size32x32, False)
                 Me.grdManager.SuspendLayout()
                 ' List and Details share SmallImageList, so switching between them replaces the 16
                 ' and 24 pixel libraries.
                 Me.grdManager.SmallImageList =
                     absIconManager.Current.Library(
-                        enIconSize.Icon16)
+                        enIconSize.Size16x16)
                 Me.grdManager.View = View.List
                 Me.grdManager.ResumeLayout()
 
             ElseIf e.Name = "mnuViewDetails" Then
                 Me.tbrView.Image =
                     absIconManager.Current.GetSingleResourceImage("tbrViewDetails",
-                                                                  enIconSize.Icon32, False)
+                                                                  enIconSize.Size32x32, False)
                 Me.grdManager.SuspendLayout()
                 Me.grdManager.SmallImageList =
                     absIconManager.Current.Library(
-                        enIconSize.Icon24)
+                        enIconSize.Size24x24)
                 Me.grdManager.View = View.Details
                 Me.grdManager.ResumeLayout()
 
@@ -1069,7 +1069,7 @@ Partial Public Class frmDocManager
 
                 imgAction =
                     absIconManager.Current.GetSingleResourceImage("tbrOpenFs",
-                                                              enIconSize.Icon32, False)
+                                                              enIconSize.Size32x32, False)
 
                 Me.tbrAction.Enabled = Me.CanShowAction
 
@@ -1079,7 +1079,7 @@ Partial Public Class frmDocManager
                     ' A negative index means the entity has no icon of its own, so the default
                     ' "tbrOpenFs" image stays.
                     If intIndex >= 0 Then
-                        imgAction = absIconManager.Current.Library(enIconSize.Icon32).Images(intIndex)
+                        imgAction = absIconManager.Current.Library(enIconSize.Size32x32).Images(intIndex)
                     End If
 
                 End If
@@ -1102,7 +1102,7 @@ Partial Public Class frmDocManager
 
                 imgAction =
                     absIconManager.Current.GetSingleResourceImage("tbrOpenFs",
-                                                              enIconSize.Icon16, False)
+                                                              enIconSize.Size16x16, False)
 
                 Me.mnuAction.Enabled = Me.CanShowAction
 
@@ -1110,7 +1110,7 @@ Partial Public Class frmDocManager
                     intIndex = Me.Current.GetIconIndex
 
                     If intIndex >= 0 Then
-                        imgAction = absIconManager.Current.Library(enIconSize.Icon16).Images(intIndex)
+                        imgAction = absIconManager.Current.Library(enIconSize.Size16x16).Images(intIndex)
                     End If
 
                 End If
@@ -1785,10 +1785,10 @@ Partial Public Class frmDocManager
 
             'Settings Icon Size
             Me.grdManager.SmallImageList =
-                    absIconManager.Current.Library(enIconSize.Icon24)
+                    absIconManager.Current.Library(enIconSize.Size24x24)
 
             Me.grdManager.LargeImageList =
-                    absIconManager.Current.Library(enIconSize.Icon48)
+                    absIconManager.Current.Library(enIconSize.Size48x48)
 
             'Gestione partenza Wizard
             AddHandler Me.grdManager.CellClick, AddressOf Me.grdManager_CellClick

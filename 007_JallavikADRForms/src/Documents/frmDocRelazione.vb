@@ -281,7 +281,7 @@ Namespace Documents
         uHeaderPage.CaptionFont = New Font(uHeaderPage.Font.FontFamily, 20, uHeaderPage.Font.Style)
         uHeaderPage.BorderStyle = UI.BorderStyles.MyStyle
         uHeaderPage.CaptionText = String.Empty
-        uHeaderPage.PanelIconImageList = UI.Icons.absIconManager.Current.Library(UI.Icons.enIconSize.Medium)
+        uHeaderPage.PanelIconImageList = UI.Icons.absIconManager.Current.Library(UI.Icons.enIconSize.Size24x24)
         uHeaderPage.Name = "uHeaderPage"
 
         cMainSplitExtender = New clSplitContainerExtender(Me.panMain)

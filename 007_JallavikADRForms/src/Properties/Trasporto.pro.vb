@@ -773,7 +773,7 @@ Public Class frmProTrasporto
                 panIndirizzi.Controls.Add(uIndirizzi)
 
                 'Imposta l'icona nel pannello del titolo
-                panTitolo.PanelIconImageList = Jallavik.Framework.UI.Icons.absIconManager.Current.Library(Jallavik.Framework.UI.Icons.enIconSize.I32x32)
+                panTitolo.PanelIconImageList = Jallavik.Framework.UI.Icons.absIconManager.Current.Library(Jallavik.Framework.UI.Icons.enIconSize.Size32x32)
                 ' Same icon index, 98, as in the window description attribute.
                 panTitolo.PanelIconIndex = Trasporto.BASE_ICONINDEX
 

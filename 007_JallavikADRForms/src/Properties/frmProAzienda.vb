@@ -156,7 +156,7 @@ Partial Public Class frmProAzienda
                 uIndirizzi.InitializeCommands()
                 panIndirizzi.Controls.Add(uIndirizzi)
 
-                panTitolo.PanelIconImageList = Jallavik.Framework.UI.Icons.absIconManager.Current.Library(Jallavik.Framework.UI.Icons.enIconSize.Size32)
+                panTitolo.PanelIconImageList = Jallavik.Framework.UI.Icons.absIconManager.Current.Library(Jallavik.Framework.UI.Icons.enIconSize.Size32x32)
                 panTitolo.PanelIconIndex = Azienda.BASE_ICONINDEX
             End If
             MyBase.proInitControls()

@@ -364,7 +364,7 @@ Public Class frmProConsulente
                 uIndirizzi.InitializeCommands()
                 panIndirizzi.Controls.Add(uIndirizzi)
 
-                panTitolo.PanelIconImageList = Jallavik.Framework.UI.Icons.absIconManager.Current.Library(Jallavik.Framework.UI.Icons.enIconSize.Size32)
+                panTitolo.PanelIconImageList = Jallavik.Framework.UI.Icons.absIconManager.Current.Library(Jallavik.Framework.UI.Icons.enIconSize.Size32x32)
                 panTitolo.PanelIconIndex = Consulente.BASE_ICONINDEX
             End If
             MyBase.proInitControls()

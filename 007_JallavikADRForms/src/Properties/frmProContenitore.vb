@@ -328,7 +328,7 @@ Partial Public Class frmProContenitore
                 cusdtCreazione.GetDateTimeValueFromDefaultProperty = False
             End If
             With Me.panTitolo
-                .PanelIconImageList = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.MediumIcon)
+                .PanelIconImageList = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.Size24x24)
                 .PanelIconIndex = Icons.enCalvivanIcons16.IcoContenitore
             End With
         End If

@@ -327,7 +327,7 @@ Public Class frmProControlloInterno
                 cusdtInizio.GetDateTimeValueFromDefaultProperty = False
             End If
 
-            panTitolo.PanelIconImageList = absIconManager.Current.Library(enIconSize.Medium)
+            panTitolo.PanelIconImageList = absIconManager.Current.Library(enIconSize.Size24x24)
             panTitolo.PanelIconIndex = enMediumIconType.ControlloInterno
 
         End If

@@ -713,7 +713,7 @@ Partial Public Class frmProDipendente
                 uIndirizzi.InitializeCommands()
                 panIndirizzi.Controls.Add(uIndirizzi)
 
-                panTitolo.PanelIconImageList = absIconManager.Current.Library(enIconSize.LargeIcon)
+                panTitolo.PanelIconImageList = absIconManager.Current.Library(enIconSize.Size32x32)
                 ' This is the same icon index as the one given in the form's window description
                 ' attribute.
                 panTitolo.PanelIconIndex = Dipendente.BASE_ICONINDEX

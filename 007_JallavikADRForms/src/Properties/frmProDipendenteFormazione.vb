@@ -341,7 +341,7 @@ Namespace Properties
             End If
 
             'ICONA per solo titolo form
-            panTitolo.PanelIconImageList = absIconManager.Current.Library(enIconSize.Width32Xp24)
+            panTitolo.PanelIconImageList = absIconManager.Current.Library(enIconSize.Size32x32)
             panTitolo.PanelIconIndex = DipendenteFormazione.BASE_ICONINDEX
 
         End Sub

@@ -657,7 +657,7 @@ Namespace Properties
                     cusdtDoc.GetDateTimeValueFromDefaultProperty = False
                 End If
 
-                panTitolo.PanelIconImageList = absIconManager.Current.Library(enIconSize.Medium)
+                panTitolo.PanelIconImageList = absIconManager.Current.Library(enIconSize.Size24x24)
                 panTitolo.PanelIconIndex = 0
             End If
         End Sub

@@ -423,7 +423,7 @@ Namespace Properties
                 End If
 
                 ' imposto l'icona del titolo del form
-                panTitolo.PanelIconImageList = Framework.UI.Icons.absIconManager.Current.Library(Jallavik.Framework.UI.Icons.enIconSize.Medium)
+                panTitolo.PanelIconImageList = Framework.UI.Icons.absIconManager.Current.Library(Jallavik.Framework.UI.Icons.enIconSize.Size24x24)
                 ' Matches iconIndex in the CALVIVANWindowDescription attribute.
                 panTitolo.PanelIconIndex = EventoParticolare.BASE_ICONINDEX
 

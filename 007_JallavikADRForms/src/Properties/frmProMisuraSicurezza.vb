@@ -389,7 +389,7 @@ Namespace Properties
                     cusdtControllo.GetDateTimeValueFromDefaultProperty = False
                 End If
 
-                panTitolo.PanelIconImageList = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.i32)
+                panTitolo.PanelIconImageList = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.Size32x32)
                 ' Icon index 93 is the same index given in the window description attribute.
                 panTitolo.PanelIconIndex = MisuraSicurezza.BASE_ICONINDEX
             End If

@@ -241,7 +241,7 @@ Public Class frmProVeicolo
                 cusdtCreazione.GetDateTimeValueFromDefaultProperty = False
             End If
 
-            Me.panTitolo.PanelIconImageList = absIconManager.Current.Library(enIconSize.MicroBig)
+            Me.panTitolo.PanelIconImageList = absIconManager.Current.Library(enIconSize.Size16x16)
             ' Same icon index as in the window description attribute.
             Me.panTitolo.PanelIconIndex = Veicolo.BASE_ICONINDEX
 

@@ -157,7 +157,7 @@ Partial Public Class mdiMain
                     Dim objErrorColor As System.Drawing.Color = If(iLeftDays > 7, System.Drawing.Color.Black, System.Drawing.Color.Red)
 
                     'Caricamento icona base
-                    Dim ieCalendarEmpty As System.Drawing.Image = absIconManager.Current.GetSingleResourceImage("tbrCalendarEmpty", enIconSize._32)
+                    Dim ieCalendarEmpty As System.Drawing.Image = absIconManager.Current.GetSingleResourceImage("tbrCalendarEmpty", enIconSize.Size32x32)
 
                     'Definizione rettangoli dove disegnare
                     'nel resto della funzione

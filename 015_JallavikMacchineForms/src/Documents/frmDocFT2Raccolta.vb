@@ -145,7 +145,7 @@ Partial Public Class frmDocFT2Raccolta
          tvStruttura.HideSelection = False
          tvStruttura.ItemHeight = 18
          tvStruttura.Name = "tvStruttura"
-         tvStruttura.ImageList = absIconManager.Current.Library(enIconSize.Small)
+         tvStruttura.ImageList = absIconManager.Current.Library(enIconSize.Size16x16)
          AddHandler tvStruttura.AfterSelect, AddressOf tvStruttura_AfterSelect
 
          ' | Bar del titolo
@@ -1638,11 +1638,11 @@ Partial Public Class frmDocFT2Raccolta
             If boCapitolo Then
                nodoNew.GroupName = "CAP"
                nodoNew.Title = BaseApp.GetString("Nuova sezione")
-               iTypeDefault = absIconManager.Current.Library(enIconSize.Small).Images.IndexOfKey("FTCAPZZZ")
+               iTypeDefault = absIconManager.Current.Library(enIconSize.Size16x16).Images.IndexOfKey("FTCAPZZZ")
             Else
                nodoNew.GroupName = "USR"
                nodoNew.Title = BaseApp.GetString("Nuovo documento")
-               iTypeDefault = absIconManager.Current.Library(enIconSize.Small).Images.IndexOfKey("FTZZZZZZ")
+               iTypeDefault = absIconManager.Current.Library(enIconSize.Size16x16).Images.IndexOfKey("FTZZZZZZ")
             End If
             nodoNew.GUID = Guid.NewGuid() 'GUid che identifica il nodo
             ' The node name is its GUID, so Nodes.Find and FindByGUID can both locate it. No row

@@ -32,9 +32,9 @@ Namespace UI
                 ' Runs only once. Later calls return True without rebinding to a new data source
                 ' or filter.
                 If Not boInit Then
-                    il24 = absIconManager.Current.Library(enIconSize.XS24)
-                    il32 = absIconManager.Current.Library(enIconSize.S32)
-                    il64 = absIconManager.Current.Library(enIconSize.M64)
+                    il24 = absIconManager.Current.Library(enIconSize.Size24x24)
+                    il32 = absIconManager.Current.Library(enIconSize.Size32x32)
+                    il64 = absIconManager.Current.Library(enIconSize.Size64x64)
 
                     Me.BaseSmallImageList = il24
                     Me.SmallImageList = il24

@@ -771,10 +771,10 @@ Namespace WinManager.Forms
                     End If
 
                     ' Images setup
-                    If il16 Is Nothing Then il16 = absIconManager.Current.Library(enIconSize.Small)
-                    If il24 Is Nothing Then il24 = absIconManager.Current.Library(enIconSize.Small24)
-                    If il32 Is Nothing Then il32 = absIconManager.Current.Library(enIconSize.Large)
-                    If il48 Is Nothing Then il48 = absIconManager.Current.Library(enIconSize.Large48)
+                    If il16 Is Nothing Then il16 = absIconManager.Current.Library(enIconSize.Size16x16)
+                    If il24 Is Nothing Then il24 = absIconManager.Current.Library(enIconSize.Size24x24)
+                    If il32 Is Nothing Then il32 = absIconManager.Current.Library(enIconSize.Size32x32)
+                    If il48 Is Nothing Then il48 = absIconManager.Current.Library(enIconSize.Size48x48)
                     ' Initial view is Details, so it starts with the 24-pixel small list and the
                     ' 48-pixel large list used by Tiles.
                     grdMan.SmallImageList = il24
@@ -1331,7 +1331,7 @@ Namespace WinManager.Forms
 
                     Dim i As Integer = absIconManager.Current.GetIconIndexFromLibraryForRow(row)
                     If i >= 0 Then
-                        img = absIconManager.Current.Library(enIconSize.Small24).Images(i)
+                        img = absIconManager.Current.Library(enIconSize.Size24x24).Images(i)
                     End If
                     sText = BaseApp.GetStringFormat("Apri '{0}'", grdMan.SelectedCI)
                 End If

@@ -2095,7 +2095,7 @@ Namespace WinManager.Forms
                 If pic.Tag IsNot Nothing AndAlso IsNumeric(pic.Tag) = True Then
                     Dim intIndex As Integer = CInt(pic.Tag)
                     If intIndex >= 0 Then
-                        Dim list As ImageList = absIconManager.Current.Library(enIconSize.Grande)
+                        Dim list As ImageList = absIconManager.Current.Library(enIconSize.Size32x32)
                         ' This centres the image in the control's client area. For example, a 45-pixel
                         ' box and a 32-pixel image give 6.5, which VB rounds half to even, so 6.
                         Dim intX As Integer = (pic.ClientSize.Width - list.ImageSize.Width) / 2

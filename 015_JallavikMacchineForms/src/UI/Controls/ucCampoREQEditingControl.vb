@@ -340,22 +340,22 @@ Namespace UI.Controls
           ' Conforme
           Select Case boConforme
             Case 1
-              Me.uEditorRequisitoDS.Icona = CType(absIconManager.Current.GetSingleResourceImage("ReqCon001", enIconSize.MediumIcon), Image)
+              Me.uEditorRequisitoDS.Icona = CType(absIconManager.Current.GetSingleResourceImage("ReqCon001", enIconSize.Size24x24), Image)
 
             Case 255
-              Me.uEditorRequisitoDS.Icona = CType(absIconManager.Current.GetSingleResourceImage("ReqCon255", enIconSize.MediumIcon), Image)
+              Me.uEditorRequisitoDS.Icona = CType(absIconManager.Current.GetSingleResourceImage("ReqCon255", enIconSize.Size24x24), Image)
 
             Case Else
-              Me.uEditorRequisitoDS.Icona = CType(absIconManager.Current.GetSingleResourceImage("ReqCon000", enIconSize.MediumIcon), Image)
+              Me.uEditorRequisitoDS.Icona = CType(absIconManager.Current.GetSingleResourceImage("ReqCon000", enIconSize.Size24x24), Image)
           End Select
 
         Case 255
           ' Sconosciuto
-          Me.uEditorRequisitoDS.Icona = CType(absIconManager.Current.GetSingleResourceImage("ReqApp255", enIconSize.MediumIcon), Image)
+          Me.uEditorRequisitoDS.Icona = CType(absIconManager.Current.GetSingleResourceImage("ReqApp255", enIconSize.Size24x24), Image)
 
         Case Else
           ' Non applicabile
-          Me.uEditorRequisitoDS.Icona = CType(absIconManager.Current.GetSingleResourceImage("ReqApp000", enIconSize.MediumIcon), Image)
+          Me.uEditorRequisitoDS.Icona = CType(absIconManager.Current.GetSingleResourceImage("ReqApp000", enIconSize.Size24x24), Image)
       End Select
     End Sub
     ''' <summary>

@@ -572,7 +572,7 @@ Namespace UI.Controls
             Me.SuspendLayout()
             Try
 
-                il16 = absIconManager.Current.CreateImageList("ValutazioneRischiISO", enIconState.Normal, enIconSize.Small, True)
+                il16 = absIconManager.Current.CreateImageList("ValutazioneRischiISO", enIconState.Normal, enIconSize.Size16x16, True)
 
                 buAssistant.DropDownDirection = ToolStripDropDownDirection.BelowRight
 
@@ -743,7 +743,7 @@ Namespace UI.Controls
                     picSelection.Image = Parser.DrawTable()
 
                     labRischioDS.Text = "       " & Parser.ActionRequiredDS
-                    labRischioDS.Image = Parser.ActionRequiredImage(enIconSize.Small)
+                    labRischioDS.Image = Parser.ActionRequiredImage(enIconSize.Size16x16)
                     txtPL.Text = String.Empty
                     chePL.Checked = False
                     ' Only a two-character code other than "00" is loaded, and its second

@@ -307,9 +307,9 @@ Public Class grdAllegatiDataListView
             ' Only the first call does any setup. Later calls return the stored state and ignore
             ' the new data source and filter.
             If Me.boInit = False Then
-                il24 = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize._24)
-                il32 = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize._32)
-                il64 = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize._64)
+                il24 = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.Size24x24)
+                il32 = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.Size32x32)
+                il64 = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.Size64x64)
                 Me.BaseSmallImageList = il24
                 Me.SmallImageList = il24
                 Me.LargeImageList = il32

@@ -30,9 +30,9 @@ Namespace UI.Grids
     Public Function Init(objDataSource As Object, sDataMember As String, sFilter As String) As Boolean
       Try
         If Not (boInit) Then
-          il24 = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.Size24)
-          il32 = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.Size32)
-          il64 = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.Size64)
+          il24 = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.Size24x24)
+          il32 = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.Size32x32)
+          il64 = Framework.UI.Icons.absIconManager.Current.Library(Framework.UI.Icons.enIconSize.Size64x64)
           Me.BaseSmallImageList = il24
           MyBase.SmallImageList = il24
           MyBase.LargeImageList = il32

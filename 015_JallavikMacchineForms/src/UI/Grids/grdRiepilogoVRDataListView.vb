@@ -87,9 +87,9 @@ Namespace UI.Grids
 
                     ' Se l'oggetto non e' ancora stato inizializzato...
                     ' ...carichiamo le icone per il grid...
-                    Me.il24 = absIconManager.Current.Library(enIconSize.i24x24)
-                    Me.il32 = absIconManager.Current.Library(enIconSize.i32x32)
-                    Me.il64 = absIconManager.Current.Library(enIconSize.i64x64)
+                    Me.il24 = absIconManager.Current.Library(enIconSize.Size24x24)
+                    Me.il32 = absIconManager.Current.Library(enIconSize.Size32x32)
+                    Me.il64 = absIconManager.Current.Library(enIconSize.Size64x64)
 
                     Me.BaseSmallImageList = il24
                     Me.SmallImageList = il24

@@ -1627,7 +1627,7 @@ Partial Public Class ucBaseDocFTVRTreeView
             AddHandler Me.tvStruttura.SelectionChanged, AddressOf Me.tvStruttura_SelectionChanged
 
             ' Setting icons.
-            Me.colStateIco.ImageList = absIconManager.Current.Library(enIconSize.Small)
+            Me.colStateIco.ImageList = absIconManager.Current.Library(enIconSize.Size16x16)
 
             Me.walker = New TreeViewAdvWalker(Me.tvStruttura)
 

@@ -997,7 +997,7 @@ Partial Public Class ucProcessoMarcatura
             ' its 100 minimum it stays at 100, and the columns then exceed the client width.
             AddHandler tvStruttura.Resize, AddressOf tvStruttura_Resize
             ' Assegnamento indice icone di stato.
-            Me.colStateIco.ImageList = absIconManager.Current.Library(enIconSize.Pixel16x16)
+            Me.colStateIco.ImageList = absIconManager.Current.Library(enIconSize.Size16x16)
         End If
     End Sub
 #End Region

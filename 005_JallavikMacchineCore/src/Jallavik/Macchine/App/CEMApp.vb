@@ -913,8 +913,8 @@ Namespace Global.Jallavik.Macchine.App
 			Try
 				Dim sTempLogo As String = e.Value.Configurazione("CEM419.Utente.Logo")
 
-				sender.AddCampoImage(e.Value, enIconSize.Large, sTempLogo)
-				sender.AddCampoImage(e.Value, enIconSize.Medium, sTempLogo)
+				sender.AddCampoImage(e.Value, enIconSize.Size32x32, sTempLogo)
+				sender.AddCampoImage(e.Value, enIconSize.Size24x24, sTempLogo)
 
 			Catch ex As Exception
 				Me.GlobalLogger.Append(ex)

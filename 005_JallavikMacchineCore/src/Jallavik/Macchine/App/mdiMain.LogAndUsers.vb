@@ -579,8 +579,8 @@ Namespace Global.Jallavik.Macchine.App
                     ' For example, Ruolo 3 gives the key "Up003ZZZ". If the key is missing, the
                     ' current image stays.
                     Dim sImgKey As String = String.Concat("Up", CInt(clUtente.CurrentUser.Ruolo).ToString("000"), "ZZZ")
-                    If (absIconManager.Current.Library(enIconSize.Small16x16).Images.ContainsKey(sImgKey)) Then
-                        Me.panUtente.Image = absIconManager.Current.Library(enIconSize.Small16x16).Images(sImgKey)
+                    If (absIconManager.Current.Library(enIconSize.Size16x16).Images.ContainsKey(sImgKey)) Then
+                        Me.panUtente.Image = absIconManager.Current.Library(enIconSize.Size16x16).Images(sImgKey)
                     End If
                 End If
             Catch ex As Exception

@@ -330,7 +330,7 @@ Partial Public Class mdiMain
             {enDefaultParameters.FORMTITLE.ToString, BaseApp.GetString("Gestione aziende")},
             {enDefaultParameters.TITLE.ToString, BaseApp.GetString("Tutte le aziende")},
             {"ORDER", " RagioneSociale ASC "},
-            {"ICON32", absIconManager.Current.Library(enIconSize.ICON32).Images.Item("AzZZZ")}
+            {"ICON32", absIconManager.Current.Library(enIconSize.Size32x32).Images.Item("AzZZZ")}
     }
         Dim curArgs As Framework.UI.FormManager.Events.OpenManFormEventArgs = New Framework.UI.FormManager.Events.OpenManFormEventArgs("Azienda", parList)
         FormManager.Current.Open(curArgs)

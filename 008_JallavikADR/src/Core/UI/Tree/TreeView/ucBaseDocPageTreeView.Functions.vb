@@ -318,7 +318,7 @@ Partial Public Class ucBaseDocPageTreeView(Of TEntityBase As {Jallavik.Framework
             ''-----------------------------------------------------------------------------
             Me.ncIconIndex.ImageList = Me.SmallImageList
             ' Taken directly from the icon manager and not cached the way SmallImageList is.
-            Me.ncIconIndex.LocaleImageList = absIconManager.Current.LibraryLocale(enIconSize.Small)
+            Me.ncIconIndex.LocaleImageList = absIconManager.Current.LibraryLocale(enIconSize.Size16x16)
             ''-----------------------------------------------------------------------------
         End If
         ''-----------------------------------------------------------------------------

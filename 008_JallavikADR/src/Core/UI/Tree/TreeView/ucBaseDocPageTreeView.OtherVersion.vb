@@ -597,7 +597,7 @@ Partial Public Class ucBaseDocPageTreeView(Of TEntityBase As {Jallavik.Framework
             ' Fetched once from the icon manager and cached in ilSmallImageList; subclasses can
             ' override the property.
             If Me.ilSmallImageList Is Nothing Then
-                Me.ilSmallImageList = absIconManager.Current.Library(enIconSize.Small)
+                Me.ilSmallImageList = absIconManager.Current.Library(enIconSize.Size16x16)
             End If
             Return Me.ilSmallImageList
         End Get
