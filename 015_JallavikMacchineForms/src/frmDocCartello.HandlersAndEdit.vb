@@ -54,8 +54,8 @@ Partial Class frmDocCartello
             ' DataBinding
             If Framework.App.BaseApp.Current.LocaleDataSet.Tables.Count > 0 Then
                 'Image List
-                comFormato.ImageList = Framework.UI.Icons.absIconManager.Current.CreateImageList("TipoNorCartello", Framework.UI.Icons.enIconState.eNormal, Framework.UI.Icons.enIconSize.Size16x16, True)
-                comStato.ImageList = Framework.UI.Icons.absIconManager.Current.CreateImageList("StatoNorCartello", Framework.UI.Icons.enIconState.eHover, Framework.UI.Icons.enIconSize.Size16x16, True)
+                comFormato.ImageList = Framework.UI.Icons.absIconManager.Current.CreateImageList("TipoNorCartello", Framework.UI.Icons.enIconState.IconOnly, Framework.UI.Icons.enIconSize.Size16x16, True)
+                comStato.ImageList = Framework.UI.Icons.absIconManager.Current.CreateImageList("StatoNorCartello", Framework.UI.Icons.enIconState.IconStateOver, Framework.UI.Icons.enIconSize.Size16x16, True)
                 tvStruttura.ImageList = comFormato.ImageList
 
                 ' Combo Raccolta

@@ -2062,7 +2062,7 @@ Partial Public Class frmDocPericolo : Inherits Jallavik.Macchine.Core.WinManager
         comTipo.DropDownStyle = ComboBoxStyle.DropDownList
         comTipo.FlatStyle = FlatStyle.Flat
         comTipo.FormattingEnabled = True
-        comTipo.ImageList = absIconManager.Current.CreateImageList("TipoNorPericolo", enIconState.Normal, enIconSize.Size16x16, True)
+        comTipo.ImageList = absIconManager.Current.CreateImageList("TipoNorPericolo", enIconState.IconOnly, enIconSize.Size16x16, True)
         comTipo.Indent = 0
         comTipo.Name = "comTipo"
         comTipo.DisplayMember = "DS"
@@ -2080,7 +2080,7 @@ Partial Public Class frmDocPericolo : Inherits Jallavik.Macchine.Core.WinManager
         comStato.DropDownStyle = ComboBoxStyle.DropDownList
         comStato.FlatStyle = FlatStyle.Flat
         comStato.FormattingEnabled = True
-        comStato.ImageList = absIconManager.Current.CreateImageList("StatoNorPericolo", enIconState.Warning, enIconSize.Size16x16, True)
+        comStato.ImageList = absIconManager.Current.CreateImageList("StatoNorPericolo", enIconState.IconStateOver, enIconSize.Size16x16, True)
         comStato.Indent = 0
         comStato.Name = "comTipo"
         comStato.DisplayMember = "DS"

@@ -1014,7 +1014,7 @@ Public Class frmProAzienda
                 'INCAPSULAZIONE DELLE ICONE
                 '---------------------------
                 'Icone per lo stato
-                Me.ilStato16 = absIconManager.Current.CreateImageList(Me.DataMemberTable, enIconState.Normal, enIconSize.Size16x16)
+                Me.ilStato16 = absIconManager.Current.CreateImageList(Me.DataMemberTable, enIconState.IconOnly, enIconSize.Size16x16)
                 ' The image list is set before the data source, so icons are available when the
                 ' combo first draws.
                 Me.comStato.ImageList = Me.ilStato16

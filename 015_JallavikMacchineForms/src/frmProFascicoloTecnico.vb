@@ -112,7 +112,7 @@ Imports System.ComponentModel
 
                 ' Icone
                 ilStato16 = _
-                absIconManager.Current.CreateImageList(DataMemberTable, enIconState.Normal, enIconSize.Size16x16)
+                absIconManager.Current.CreateImageList(DataMemberTable, enIconState.IconOnly, enIconSize.Size16x16)
 
                 ' Stato
                 Me.comStato.ImageList = ilStato16

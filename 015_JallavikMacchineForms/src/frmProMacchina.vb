@@ -118,7 +118,7 @@ Partial Public Class frmProMacchina
                 End If
 
                 'Icone.
-                Me.ilStato16 = absIconManager.Current.CreateImageList(Me.DataMemberTable, enIconState.Normal, enIconSize.Size16x16)
+                Me.ilStato16 = absIconManager.Current.CreateImageList(Me.DataMemberTable, enIconState.IconOnly, enIconSize.Size16x16)
                 Me.comStato.ImageList = Me.ilStato16
                 Me.comGUIDDirettiva.SetIconLibrary(True)
                 Me.comGUID_SchemaVR.SetIconLibrary(True)

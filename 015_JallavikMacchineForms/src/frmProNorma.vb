@@ -34,7 +34,7 @@ Imports Jallavik.Macchine.Datasets
 
             ' With no locale tables loaded, the type and icon combos stay unbound and empty.
             If BaseApp.Current.LocaleDataSet.Tables.Count > 0 Then
-                Me.comTipo.ImageList = absIconManager.Current.CreateImageList("NormaTipo", enIconState.Normal, enIconSize.Size16x16, True)
+                Me.comTipo.ImageList = absIconManager.Current.CreateImageList("NormaTipo", enIconState.IconOnly, enIconSize.Size16x16, True)
                 Me.bsLocaleTipo.DataSource = BaseApp.Current.LocaleDataSet
                 Me.bsLocaleTipo.DataMember = "NormaTipo"
                 Me.comTipo.DisplayMember = "DS"
@@ -50,7 +50,7 @@ Imports Jallavik.Macchine.Datasets
                     Next
                 End If
 
-                Me.comIcona.ImageList = absIconManager.Current.CreateImageList("NormaIcona", enIconState.Normal, enIconSize.Size16x16, True)
+                Me.comIcona.ImageList = absIconManager.Current.CreateImageList("NormaIcona", enIconState.IconOnly, enIconSize.Size16x16, True)
                 Me.bsLocaleIcona.DataSource = BaseApp.Current.LocaleDataSet
                 Me.bsLocaleIcona.DataMember = "NormaIcona"
                 Me.comIcona.DisplayMember = "DS"

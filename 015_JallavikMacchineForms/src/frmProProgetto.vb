@@ -822,7 +822,7 @@ Public Class frmProProgetto : Inherits frmPro
             If (BaseApp.Current.LocaleDataSet.Tables.Count > 0) Then
 
                 ' stato
-                il16 = absIconManager.Current.CreateImageList(DataMemberTable, enIconState.Enabled, enIconSize.Size16x16)
+                il16 = absIconManager.Current.CreateImageList(DataMemberTable, enIconState.IconOnly, enIconSize.Size16x16)
                 comStato.ImageList = il16
 
                 ' aziende

@@ -816,7 +816,7 @@ Partial Public Class frmProSocieta
                 Me.diaOpen.Filter = BaseApp.Current.GetDialogFilter("PIC")
                 Me.diaOpen.FilterIndex = 0
 
-                Me.ilStato16 = absIconManager.Current.CreateImageList(Me.DataMemberTable, enIconState.Tiny, enIconSize.Size16x16)
+                Me.ilStato16 = absIconManager.Current.CreateImageList(Me.DataMemberTable, enIconState.IconOnly, enIconSize.Size16x16)
                 Me.comStato.ImageList = Me.ilStato16
                 Me.bsLocaleStato.DataSource = BaseApp.Current.LocaleDataSet
                 Me.bsLocaleStato.DataMember = "StatoSocieta"

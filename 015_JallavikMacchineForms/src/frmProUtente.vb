@@ -848,7 +848,7 @@ Public Class frmProUtente
                         Continue For
                     End If
                 Next
-                grdAut.ImageList = Framework.UI.Icons.absIconManager.Current.CreateImageList("AutorizzazioneValore", Framework.UI.Icons.enIconState.Normal, Framework.UI.Icons.enIconSize.Size16x16, True)
+                grdAut.ImageList = Framework.UI.Icons.absIconManager.Current.CreateImageList("AutorizzazioneValore", Framework.UI.Icons.enIconState.IconOnly, Framework.UI.Icons.enIconSize.Size16x16, True)
             End If
             P3.Controls.Add(grdStats)
             grdStats.Dock = DockStyle.Fill

@@ -27,8 +27,8 @@ Public Class frmProVRSCX
             BaseApp.FixDefaultFont(Controls)
             ' Without locale tables, the state and type combos get no image lists or data sources.
             If BaseApp.Current.LocaleDataSet.Tables.Count > 0 Then
-                ilStato16 = absIconManager.Current.CreateImageList("StatoSchema", enIconState.Active, enIconSize.Size16x16, True)
-                ilTipo16 = absIconManager.Current.CreateImageList("TipoSchema", enIconState.Normal, enIconSize.Size16x16, True)
+                ilStato16 = absIconManager.Current.CreateImageList("StatoSchema", enIconState.IconStateOver, enIconSize.Size16x16, True)
+                ilTipo16 = absIconManager.Current.CreateImageList("TipoSchema", enIconState.IconOnly, enIconSize.Size16x16, True)
                 comFTStato.ImageList = ilStato16
                 comFTTipo.ImageList = ilTipo16
                 comGUIDNorma.SetIconLibrary(True)

@@ -934,14 +934,14 @@ Namespace Users
         'quella predefinita relativa al ruolo dell'utente
         Public Overloads Function AddCampoImage(ByRef cUserRef As Framework.Users.clUtente, _
                                                 ByVal shSize As enIconSize) As Boolean
-            Return AddCampoImage(cUserRef, shSize, DirectCast(Nothing, Image), enIconState.Base)
+            Return AddCampoImage(cUserRef, shSize, DirectCast(Nothing, Image), enIconState.IconOnly)
         End Function
         Public Overloads Function AddCampoImage(ByRef cUserRef As Framework.Users.clUtente, _
                                                 ByVal shSize As enIconSize, _
                                                 ByVal sBase64String As String) As Boolean
             ' Sizes strictly between 16 and 128 default to the Forbidden overlay. For example, 32
             ' and 64 get it, while 16 and 128 get the Base state.
-            Return AddCampoImage(cUserRef, shSize, sBase64String, If(((shSize > 16) AndAlso (shSize < 128)), enIconState.Forbidden, enIconState.Base))
+            Return AddCampoImage(cUserRef, shSize, sBase64String, If(((shSize > 16) AndAlso (shSize < 128)), enIconState.IconStateOver, enIconState.IconOnly))
         End Function
         Public Overloads Function AddCampoImage(ByRef cUserRef As Framework.Users.clUtente, _
                                                 ByVal shSize As enIconSize, _
@@ -979,7 +979,7 @@ Namespace Users
         Public Overloads Function AddCampoImage(ByRef cUserRef As Framework.Users.clUtente, _
                                                 ByVal shSize As enIconSize, _
                                                 ByVal imaSource As Image) As Boolean
-            Return AddCampoImage(cUserRef, shSize, imaSource, If(((shSize > 16) AndAlso (shSize < 128)), enIconState.Forbidden, enIconState.Base))
+            Return AddCampoImage(cUserRef, shSize, imaSource, If(((shSize > 16) AndAlso (shSize < 128)), enIconState.IconStateOver, enIconState.IconOnly))
         End Function
         Public Overloads Function AddCampoImage(ByRef cUserRef As Framework.Users.clUtente, _
                                                 ByVal shSize As enIconSize, _
@@ -1008,7 +1008,7 @@ Namespace Users
                     imaUpResage = imaSource
                 End If
 
-                If (imaUpResage IsNot Nothing) AndAlso (iState = enIconState.Forbidden) Then
+                If (imaUpResage IsNot Nothing) AndAlso (iState = enIconState.IconStateOver) Then
                     'Definiamo il Ruolo dell'utente, per la determinazione dell'Avatar
                     '"UP relative a quel Ruolo"
                     Dim sCategoryCode As String = CInt(cUserRef.Ruolo).ToString("000")

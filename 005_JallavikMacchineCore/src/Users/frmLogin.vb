@@ -434,7 +434,7 @@ Public Class frmLogin
 
             ' il64 must exist before proLoadUsersAvatars runs, because the avatars are added into
             ' this list.
-            il64 = absIconManager.Current.CreateImageList("UtentePrivilegio", enIconState.Up, enIconSize.Size64x64, True)
+            il64 = absIconManager.Current.CreateImageList("UtentePrivilegio", enIconState.StateOnly, enIconSize.Size64x64, True)
 
             il24 = absIconManager.Current.Library(enIconSize.Size24x24)
             buCancel.Image = il24.Images("Up000ZZZ")

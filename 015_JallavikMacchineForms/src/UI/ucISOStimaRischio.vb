@@ -657,7 +657,7 @@ Public Class ucISOStimaRischio
         ' Add any initialization after the InitializeComponent() call.
         If Not BaseApp.DesignMode Then
             ' In design mode no image list is created, and the labels keep their resource text.
-            il16 = absIconManager.Current.CreateImageList("ValutazioneRischiISO", enIconState.Enabled, enIconSize.Size16x16, True)
+            il16 = absIconManager.Current.CreateImageList("ValutazioneRischiISO", enIconState.IconOnly, enIconSize.Size16x16, True)
             buCalcolo.DropDownDirection = ToolStripDropDownDirection.AboveRight
 
             If Not RischioFinale Then

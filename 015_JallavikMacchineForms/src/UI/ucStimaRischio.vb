@@ -27,7 +27,7 @@ Public Class ucStimaRischio
         If Not Framework.App.BaseApp.DesignMode Then
 
             ' Card image lists
-            il16 = Framework.UI.Icons.absIconManager.Current.CreateImageList("ValutazioneRischi", Framework.UI.Icons.enIconState.Normal, Framework.UI.Icons.enIconSize.Size16x16, True)
+            il16 = Framework.UI.Icons.absIconManager.Current.CreateImageList("ValutazioneRischi", Framework.UI.Icons.enIconState.IconOnly, Framework.UI.Icons.enIconSize.Size16x16, True)
 
             ' Card formati
             buCalcolo.DropDownDirection = ToolStripDropDownDirection.AboveRight

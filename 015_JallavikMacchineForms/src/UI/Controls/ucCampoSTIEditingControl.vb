@@ -572,7 +572,7 @@ Namespace UI.Controls
             Me.SuspendLayout()
             Try
 
-                il16 = absIconManager.Current.CreateImageList("ValutazioneRischiISO", enIconState.Normal, enIconSize.Size16x16, True)
+                il16 = absIconManager.Current.CreateImageList("ValutazioneRischiISO", enIconState.IconOnly, enIconSize.Size16x16, True)
 
                 buAssistant.DropDownDirection = ToolStripDropDownDirection.BelowRight
 

@@ -23,19 +23,6 @@ Namespace Jallavik.Framework.UI.Icons
         IconStateOver = 1
         OverlayOnly = 2
         StateOnly = 3
-        ' Other names 005 uses
-        Base = IconOnly
-        Normale = IconOnly
-        Forbidden = IconStateOver
-        Up = StateOnly
-        ' Other names 015 uses
-        Normal = IconOnly
-        eNormal = IconOnly
-        Enabled = IconOnly
-        Tiny = IconOnly
-        Active = IconStateOver
-        eHover = IconStateOver
-        Warning = IconStateOver
     End Enum
 
 End Namespace
