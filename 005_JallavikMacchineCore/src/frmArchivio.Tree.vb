@@ -128,7 +128,7 @@ Partial Public Class frmArchivio
     Private brDrawSelection As SolidBrush = Nothing
     Private Function priDrawSelectionBrush() As SolidBrush
 
-        Dim clrTheme As Color = Framework.App.BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.SelectorBack)
+        Dim clrTheme As Color = Framework.App.BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.Selected)
         If Me.brDrawSelection Is Nothing OrElse Me.brDrawSelection.Color <> clrTheme Then
             If Me.brDrawSelection IsNot Nothing Then Me.brDrawSelection.Dispose()
             Me.brDrawSelection = New SolidBrush(clrTheme)
@@ -225,7 +225,7 @@ Partial Public Class frmArchivio
 
                 If e.Context.DrawSelection = Aga.Controls.Tree.DrawSelectionMode.Active Then
 
-                    Using x = New SolidBrush(Framework.App.BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.SelectorBack))
+                    Using x = New SolidBrush(Framework.App.BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.Selected))
 
                         e.Graphics.FillRectangle(x, nRec)
 
@@ -233,7 +233,7 @@ Partial Public Class frmArchivio
 
                 Else
 
-                    Using x = New SolidBrush(Framework.App.BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.SelectorBack))
+                    Using x = New SolidBrush(Framework.App.BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.Selected))
 
                         e.Graphics.FillRectangle(x, nRec)
 

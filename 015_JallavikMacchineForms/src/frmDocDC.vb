@@ -942,7 +942,7 @@ Partial Class frmDocDC
             Dim rowRigaSelezionata As Datasets.cemfuDataSet.docFTDCDatoViewRow = DirectCast(CType(e.Model, DataRowView).Row, Datasets.cemfuDataSet.docFTDCDatoViewRow)
             'imposta il colore della RIGA in funzione dell'esito
             If Not rowRigaSelezionata.IsdtFineNull Then
-                e.Item.ForeColor = Framework.App.BaseApp.Current.ThemeMan.ApplicationColor(Framework.UI.EasyRender.ApplicationUIElement.Data)
+                e.Item.ForeColor = Framework.App.BaseApp.Current.ThemeMan.ApplicationColor(Framework.UI.EasyRender.ApplicationUIElement.Control)
             End If
         End If
     End Sub

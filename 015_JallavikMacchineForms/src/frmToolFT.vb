@@ -433,7 +433,7 @@ Public Class frmToolFT
                     End If
                 Next
 
-                Me.barCollection.ImageScalingSize = Jallavik.Framework.UI.Menu.clContextMenuManager.DefaultImageScalingSize(Framework.App.BaseApp.Current.ThemeMan.PreferredImageSize(Framework.UI.EasyRender.ApplicationUIElement.ToolBarAndButtons))
+                Me.barCollection.ImageScalingSize = Jallavik.Framework.UI.Menu.clContextMenuManager.DefaultImageScalingSize(Framework.App.BaseApp.Current.ThemeMan.PreferredImageSize(Framework.UI.EasyRender.ApplicationUIElement.Bar))
                 Me.barCollection.Items.AddRange(listToolBtn)
             End If
 

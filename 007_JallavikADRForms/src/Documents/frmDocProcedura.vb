@@ -87,7 +87,7 @@ Partial Public Class frmDocProcedura
 
             cItems = UI.Menu.clContextMenuManager.CreateItems("PRX.BLO.BAR.TABLE", Nothing, Me)
             If Not cItems Is Nothing AndAlso cItems.Length > 0 Then
-                barBlobsMan.ImageScalingSize = UI.Menu.clContextMenuManager.DefaultImageScalingSize(BaseApp.Current.ThemeMan.PreferredImageSize(UI.EasyRender.ApplicationUIElement.ImageList))
+                barBlobsMan.ImageScalingSize = UI.Menu.clContextMenuManager.DefaultImageScalingSize(BaseApp.Current.ThemeMan.PreferredImageSize(UI.EasyRender.ApplicationUIElement.ToolStripIcon))
                 barBlobsMan.Items.AddRange(cItems)
                 barBlobsMan.Visible = True
             End If

@@ -224,7 +224,7 @@ Partial Public Class frmDocTrasporto
 
             If items IsNot Nothing AndAlso items.Length > 0 Then
 
-                barRows.ImageScalingSize = clContextMenuManager.DefaultImageScalingSize(BaseApp.Current.ThemeMan.PreferredImageSize(Framework.UI.EasyRender.ApplicationUIElement.ContextMenuStrip))
+                barRows.ImageScalingSize = clContextMenuManager.DefaultImageScalingSize(BaseApp.Current.ThemeMan.PreferredImageSize(Framework.UI.EasyRender.ApplicationUIElement.ContextMenu))
                 barRows.Items.AddRange(items)
 
                 barRows.Visible = True

@@ -256,7 +256,7 @@ Public Class frmProTrasporto
 
             ' Dimendione immagini
             barStatus.ImageScalingSize = Jallavik.Framework.UI.Menu.clContextMenuManager.DefaultImageScalingSize( _
-                        BaseApp.Current.ThemeMan.PreferredImageSize(Jallavik.Framework.UI.EasyRender.ApplicationUIElement.ToolStrip))
+                        BaseApp.Current.ThemeMan.PreferredImageSize(Jallavik.Framework.UI.EasyRender.ApplicationUIElement.ToolStripCommon))
 
             ' Bottone per la visualizzazione dello stato
             buStatus = proGetStatusButton("StatoTrasporto")

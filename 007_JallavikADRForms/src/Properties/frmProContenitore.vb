@@ -105,7 +105,7 @@ Partial Public Class frmProContenitore
         Try
             AddHandler Me.ExecuteUICommand, AddressOf frmProContenitore_ExecuteUICommand
             AddHandler Me.FormClosed, AddressOf frmProContenitore_FormClosed_Commands
-            Me.barStatus.ImageScalingSize = Jallavik.Framework.UI.Menu.clContextMenuManager.DefaultImageScalingSize(Jallavik.Framework.App.BaseApp.Current.ThemeMan.PreferredImageSize(Jallavik.Framework.UI.EasyRender.ApplicationUIElement.ToolBarMenuBar))
+            Me.barStatus.ImageScalingSize = Jallavik.Framework.UI.Menu.clContextMenuManager.DefaultImageScalingSize(Jallavik.Framework.App.BaseApp.Current.ThemeMan.PreferredImageSize(Jallavik.Framework.UI.EasyRender.ApplicationUIElement.MenuStripCommon))
             ' Without a status button the whole status strip is hidden.
             buStatus = Me.proGetStatusButton("StatoContenitore")
             If buStatus IsNot Nothing Then

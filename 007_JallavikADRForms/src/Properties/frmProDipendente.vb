@@ -231,7 +231,7 @@ Partial Public Class frmProDipendente
             AddHandler Me.FormClosed, AddressOf frmProDipendente_FormClosed_Commands
 
             'mi carico la toolstrip dello stato..
-            barStatus.ImageScalingSize = clContextMenuManager.DefaultImageScalingSize(BaseApp.Current.ThemeMan.PreferredImageSize(ApplicationUIElement.ToolStrip))
+            barStatus.ImageScalingSize = clContextMenuManager.DefaultImageScalingSize(BaseApp.Current.ThemeMan.PreferredImageSize(ApplicationUIElement.ToolStripCommon))
             ' Without a status button the bar is hidden instead of being left empty.
             buStatus = proGetStatusButton("StatoDipendente")
             If Not buStatus Is Nothing Then

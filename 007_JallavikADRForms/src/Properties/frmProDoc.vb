@@ -172,12 +172,12 @@ Namespace Properties
 
                 Dim cItems = clContextMenuManager.CreateItems("REV.DOC.BAR.TABLE", Nothing, Me)
                 If cItems IsNot Nothing AndAlso cItems.Length > 0 Then
-                    barRevisioni.ImageScalingSize = clContextMenuManager.DefaultImageScalingSize(BaseApp.Current.ThemeMan.PreferredImageSize(ApplicationUIElement.ToolStrip))
+                    barRevisioni.ImageScalingSize = clContextMenuManager.DefaultImageScalingSize(BaseApp.Current.ThemeMan.PreferredImageSize(ApplicationUIElement.ToolStripCommon))
                     barRevisioni.Items.AddRange(cItems)
                     barRevisioni.Visible = True
                 End If
 
-                barStatus.ImageScalingSize = clContextMenuManager.DefaultImageScalingSize(BaseApp.Current.ThemeMan.PreferredImageSize(ApplicationUIElement.ToolStrip))
+                barStatus.ImageScalingSize = clContextMenuManager.DefaultImageScalingSize(BaseApp.Current.ThemeMan.PreferredImageSize(ApplicationUIElement.ToolStripCommon))
                 ' When no status button is returned, the status bar is hidden and buStatus stays
                 ' Nothing.
                 buStatus = proGetStatusButton("StatoDoc")

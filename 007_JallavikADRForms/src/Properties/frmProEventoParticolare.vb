@@ -41,7 +41,7 @@ Namespace Properties
                 AddHandler Me.FormClosed, AddressOf Me.frmProEventoParticolare_FormClosed_Commands
 
                 ' visualizzazione della toolbar
-                barStatus.ImageScalingSize = clContextMenuManager.DefaultImageScalingSize(BaseApp.Current.ThemeMan.PreferredImageSize(ApplicationUIElement.ToolStrip))
+                barStatus.ImageScalingSize = clContextMenuManager.DefaultImageScalingSize(BaseApp.Current.ThemeMan.PreferredImageSize(ApplicationUIElement.ToolStripCommon))
                 Me.buStatus = proGetStatusButton("StatoEventoParticolare")
                 ' Without a status button the bar is hidden, and ExecuteUICommand ignores every
                 ' command.

@@ -128,7 +128,7 @@ Namespace Properties
                 AddHandler Me.ExecuteUICommand, AddressOf frmProMisuraSicurezza_ExecuteUICommand
                 AddHandler Me.FormClosed, AddressOf frmProMisuraSicurezza_FormClosed_Commands
 
-                barStatus.ImageScalingSize = clContextMenuManager.DefaultImageScalingSize(BaseApp.Current.ThemeMan.PreferredImageSize(Framework.UI.EasyRender.ApplicationUIElement.ToolStrip))
+                barStatus.ImageScalingSize = clContextMenuManager.DefaultImageScalingSize(BaseApp.Current.ThemeMan.PreferredImageSize(Framework.UI.EasyRender.ApplicationUIElement.ToolStripCommon))
 
                 buStatus = proGetStatusButton("StatoMisuraSicurezza")
 

@@ -491,7 +491,7 @@ Partial Public Class frmONUSearch
                 Me.sConnectionKey = BaseApp.Current.ConnectionKey
 
                 If BaseApp.Current.ThemeMan IsNot Nothing Then
-                    Me.Icon = BaseApp.Current.ThemeMan.ApplicationIcon(ApplicationUIElement.MainForm)
+                    Me.Icon = BaseApp.Current.ThemeMan.ApplicationIcon(ApplicationUIElement.MainWindow)
                     BaseApp.Current.ThemeMan.ApplyApplicationStyle(Me)
                 End If
 

@@ -30,7 +30,7 @@ Partial Public Class frmPanelArchivio
     Private brSelectionBrush As SolidBrush
 
     Private Function GetSelectionBrush() As SolidBrush
-        Dim cSelection As System.Drawing.Color = BaseApp.Current.ThemeMan.ApplicationColor(EasyRender.ApplicationUIElement.LineSelection)
+        Dim cSelection As System.Drawing.Color = BaseApp.Current.ThemeMan.ApplicationColor(EasyRender.ApplicationUIElement.Selected)
         If brSelectionBrush Is Nothing Then brSelectionBrush = New SolidBrush(cSelection) Else brSelectionBrush.Color = cSelection
         Return brSelectionBrush
     End Function
@@ -145,7 +145,7 @@ Partial Public Class frmPanelArchivio
 
             Me.tvStruttura.AllowDrop = True
 
-            Me.tvStruttura.DragDropMarkColor = BaseApp.Current.ThemeMan.ApplicationColor(EasyRender.ApplicationUIElement.LineSelection)
+            Me.tvStruttura.DragDropMarkColor = BaseApp.Current.ThemeMan.ApplicationColor(EasyRender.ApplicationUIElement.Selected)
             Me.tvStruttura.DragDropMarkWidth = 3
 
             boReturn = True
@@ -287,7 +287,7 @@ Partial Public Class frmPanelArchivio
 
                 If e.Context.DrawSelection = Aga.Controls.Tree.DrawSelectionMode.Active Then
 
-                    Using brush As New SolidBrush(BaseApp.Current.ThemeMan.ApplicationColor(EasyRender.ApplicationUIElement.LineSelection))
+                    Using brush As New SolidBrush(BaseApp.Current.ThemeMan.ApplicationColor(EasyRender.ApplicationUIElement.Selected))
                         e.Graphics.FillRectangle(brush, rect)
                     End Using
 
@@ -295,7 +295,7 @@ Partial Public Class frmPanelArchivio
 
                     ' questo tipo di selezione non funziona su tutte le colonne
 
-                    Using brush As New SolidBrush(BaseApp.Current.ThemeMan.ApplicationColor(EasyRender.ApplicationUIElement.LineSelection))
+                    Using brush As New SolidBrush(BaseApp.Current.ThemeMan.ApplicationColor(EasyRender.ApplicationUIElement.Selected))
                         e.Graphics.FillRectangle(brush, rect)
                     End Using
 
@@ -328,7 +328,7 @@ Partial Public Class frmPanelArchivio
     Private Sub colMoreData_DrawText(sender As Object, e As Aga.Controls.Tree.NodeControls.DrawEventArgs) Handles ncMoreData.DrawText
 
         ' Grey fallback used when no theme manager is present.
-        e.TextColor = If(BaseApp.Current.ThemeMan Is Nothing, System.Drawing.Color.FromArgb(160, 160, 160), BaseApp.Current.ThemeMan.ApplicationColor(EasyRender.ApplicationUIElement.GreyText))
+        e.TextColor = If(BaseApp.Current.ThemeMan Is Nothing, System.Drawing.Color.FromArgb(160, 160, 160), BaseApp.Current.ThemeMan.ApplicationColor(EasyRender.ApplicationUIElement.TextDisabled))
 
     End Sub
 

@@ -1476,7 +1476,7 @@ Partial Public Class ucBaseDocFTVRTreeView
     End Sub
 
     Private Function proDrawSelectionBrush() As SolidBrush
-        Dim clrTheme As System.Drawing.Color = BaseApp.Current.ThemeMan.ApplicationColor(EasyRender.ApplicationUIElement.Trees)
+        Dim clrTheme As System.Drawing.Color = BaseApp.Current.ThemeMan.ApplicationColor(EasyRender.ApplicationUIElement.BackGround)
         If (Me.brDrawSelection Is Nothing OrElse Me.brDrawSelection.Color <> clrTheme) Then
             If (Me.brDrawSelection IsNot Nothing) Then Me.brDrawSelection.Dispose()
             Me.brDrawSelection = New SolidBrush(clrTheme)
@@ -1535,11 +1535,11 @@ Partial Public Class ucBaseDocFTVRTreeView
             If (e.Context.DrawSelection = DrawSelectionMode.Active Or e.Context.DrawSelection = DrawSelectionMode.Inactive) Then
                 Dim rctDraw As New Rectangle(Me.tvStruttura.OffsetX, e.RowRect.Y, Me.tvStruttura.ClientRectangle.Width, e.RowRect.Height)
                 If (e.Context.DrawSelection = DrawSelectionMode.Active) Then
-                    Using brSelection As SolidBrush = New SolidBrush(BaseApp.Current.ThemeMan.ApplicationColor(EasyRender.ApplicationUIElement.Trees))
+                    Using brSelection As SolidBrush = New SolidBrush(BaseApp.Current.ThemeMan.ApplicationColor(EasyRender.ApplicationUIElement.BackGround))
                         e.Graphics.FillRectangle(brSelection, rctDraw)
                     End Using
                 Else
-                    Using brSelection As SolidBrush = New SolidBrush(BaseApp.Current.ThemeMan.ApplicationColor(EasyRender.ApplicationUIElement.Trees))
+                    Using brSelection As SolidBrush = New SolidBrush(BaseApp.Current.ThemeMan.ApplicationColor(EasyRender.ApplicationUIElement.BackGround))
                         e.Graphics.FillRectangle(brSelection, rctDraw)
                     End Using
                 End If

@@ -219,7 +219,7 @@ Partial Public Class ucProcessoMarcatura
     Private boNeedCustomDraw As Boolean = False
     Private sbrSelection As SolidBrush = Nothing
     Private Function getSelectionBrush() As SolidBrush
-        Dim clrSelection As Color = BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.Primary)
+        Dim clrSelection As Color = BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.Selected)
         If Me.sbrSelection Is Nothing OrElse Me.sbrSelection.Color <> clrSelection Then
             If Me.sbrSelection IsNot Nothing Then Me.sbrSelection.Dispose()
             Me.sbrSelection = New SolidBrush(clrSelection)
@@ -822,10 +822,10 @@ Partial Public Class ucProcessoMarcatura
                     ' Gestione colori da temi.
                     If BaseApp.Current.ThemeMan IsNot Nothing Then
                         ' Disegno con il tema attivo.
-                        grOutput.TextRenderingHint = BaseApp.Current.ThemeMan.PreferredTextRenderingHint(ApplicationUIElement.Primary)
+                        grOutput.TextRenderingHint = BaseApp.Current.ThemeMan.PreferredTextRenderingHint(ApplicationUIElement.Selected)
                         ' With a theme, the box uses the Secondary application colour and the
                         ' Primary text rendering hint.
-                        clrBackgroundColor = BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.Secondary)
+                        clrBackgroundColor = BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.BackGround)
                     Else
                         ' Disegno senza tema.
                         grOutput.TextRenderingHint = Drawing.Text.TextRenderingHint.SystemDefault
@@ -950,11 +950,11 @@ Partial Public Class ucProcessoMarcatura
                 ' The fill starts at OffsetX and spans the client width, so the highlight covers
                 ' every column of the row.
                 If e.Context.DrawSelection = Aga.Controls.Tree.DrawSelectionMode.Active Then
-                    Using sbrHot As New SolidBrush(BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.Primary))
+                    Using sbrHot As New SolidBrush(BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.Selected))
                         e.Graphics.FillRectangle(sbrHot, rectBack)
                     End Using
                 Else
-                    Using sbrHot As New SolidBrush(BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.Primary))
+                    Using sbrHot As New SolidBrush(BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.Selected))
                         e.Graphics.FillRectangle(sbrHot, rectBack)
                     End Using
                 End If

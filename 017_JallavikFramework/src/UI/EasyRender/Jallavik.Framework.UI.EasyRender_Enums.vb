@@ -34,15 +34,7 @@ Namespace Jallavik.Framework.UI.EasyRender
         MenuStripCommon
         ToolStripCommon
         imagenopreview
-        ' Elements that 005's theme manager, trees, lists and login ask the theme for; the check box
-        ' images of its trees are those of the lists' check boxes, under the trees' names
-        CheckBoxEnabledEnabled = CheckedNormal
-        CheckBoxEnabledDisabled = CheckedDisabled
-        CheckBoxDisabledEnabled = UncheckedNormal
-        CheckBoxDisabledDisabled = UncheckedDisabled
-        CheckBoxIndeterminateEnabled = MixedNormal
-        CheckBoxIndeterminateDisabled = MixedDisabled
-        SelectorBack = Selected
+        ' Elements that 005's theme manager, trees, lists and login ask the theme for
         ImageLoader01 = imagenopreview + 1
         Loader04
         ImageBackgroundWinTitle
@@ -58,9 +50,6 @@ Namespace Jallavik.Framework.UI.EasyRender
         TextDisabled
         BottoneMenuRibbonApplicazione_10_Evidenziato
         ' Elements that ADR's theme manager, main window, trees and tool bars ask the theme for
-        BaseText = TextBase
-        GreyText = TextDisabled
-        LineSelection = Selected
         Window = BottoneMenuRibbonApplicazione_10_Evidenziato + 1
         BackColor1
         BackColor2
@@ -84,18 +73,6 @@ Namespace Jallavik.Framework.UI.EasyRender
         SmallPictureSize
         StandardPictureSize
         XSPictureSize
-        ' Elements that 015's windows, trees and bars ask the theme for
-        Primary = Selected
-        Secondary = BackGround
-        Trees = BackGround
-        Data = Control
-        ToolBarAndButtons = Bar
-        ' Elements that ADR's document and property windows ask the theme for
-        ToolStrip = ToolStripCommon
-        ToolBarMenuBar = MenuStripCommon
-        ContextMenuStrip = ContextMenu
-        ImageList = ToolStripIcon
-        MainForm = MainWindow
         ' Elements whose date format the machinery program's pages (002) ask the theme for
         NavTopNewsPubbDate = MenuStripIcon + 100
         DataRecord

@@ -164,15 +164,12 @@ Public Class NodeEnableDisableCheckBox
 
             If Not BaseApp.Current.ThemeMan Is Nothing Then
 
-                ' In the theme element names, the first word is the check state (Enabled means
-                ' checked) and the second is whether the box is enabled. For example, Checked maps
-                ' to CheckBoxEnabledEnabled.
-                If eCheckState = enEnableDisableCheckState.IndeterminateDisabled Then img = BaseApp.Current.ThemeMan.ApplicationImage(ApplicationUIElement.CheckBoxIndeterminateDisabled)
-                If eCheckState = enEnableDisableCheckState.ChechedDisabled Then img = BaseApp.Current.ThemeMan.ApplicationImage(ApplicationUIElement.CheckBoxEnabledDisabled)
-                If eCheckState = enEnableDisableCheckState.UncheckedDisabled Then img = BaseApp.Current.ThemeMan.ApplicationImage(ApplicationUIElement.CheckBoxDisabledDisabled)
-                If eCheckState = enEnableDisableCheckState.Checked Then img = BaseApp.Current.ThemeMan.ApplicationImage(ApplicationUIElement.CheckBoxEnabledEnabled)
-                If eCheckState = enEnableDisableCheckState.Unchecked Then img = BaseApp.Current.ThemeMan.ApplicationImage(ApplicationUIElement.CheckBoxDisabledEnabled)
-                If eCheckState = enEnableDisableCheckState.Indeterminate Then img = BaseApp.Current.ThemeMan.ApplicationImage(ApplicationUIElement.CheckBoxIndeterminateEnabled)
+                If eCheckState = enEnableDisableCheckState.IndeterminateDisabled Then img = BaseApp.Current.ThemeMan.ApplicationImage(ApplicationUIElement.MixedDisabled)
+                If eCheckState = enEnableDisableCheckState.ChechedDisabled Then img = BaseApp.Current.ThemeMan.ApplicationImage(ApplicationUIElement.CheckedDisabled)
+                If eCheckState = enEnableDisableCheckState.UncheckedDisabled Then img = BaseApp.Current.ThemeMan.ApplicationImage(ApplicationUIElement.UncheckedDisabled)
+                If eCheckState = enEnableDisableCheckState.Checked Then img = BaseApp.Current.ThemeMan.ApplicationImage(ApplicationUIElement.CheckedNormal)
+                If eCheckState = enEnableDisableCheckState.Unchecked Then img = BaseApp.Current.ThemeMan.ApplicationImage(ApplicationUIElement.UncheckedNormal)
+                If eCheckState = enEnableDisableCheckState.Indeterminate Then img = BaseApp.Current.ThemeMan.ApplicationImage(ApplicationUIElement.MixedNormal)
             End If
             If Not img Is Nothing Then
                 Dim rectBounds As Rectangle = GetBounds(node, context)

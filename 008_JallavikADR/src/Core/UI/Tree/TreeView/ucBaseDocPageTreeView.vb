@@ -740,7 +740,7 @@ Namespace Core.UI.Tree.TreeView
         End Sub
 
         Private Function proDrawSelectionBrush() As SolidBrush
-            Dim clrTheme As Color = BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.BaseText)
+            Dim clrTheme As Color = BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.TextBase)
             If Me.brDrawSelection Is Nothing OrElse Me.brDrawSelection.Color <> clrTheme Then
                 If Me.brDrawSelection IsNot Nothing Then Me.brDrawSelection.Dispose()
                 Me.brDrawSelection = New SolidBrush(clrTheme)
@@ -792,11 +792,11 @@ Namespace Core.UI.Tree.TreeView
                 Dim rect As New Rectangle(Me.tvStruttura.OffsetX, e.RowRect.Y, Me.tvStruttura.ClientRectangle.Width, e.RowRect.Height)
 
                 If e.Context.DrawSelection = DrawSelectionMode.Active Then
-                    Using br As New SolidBrush(BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.BaseText))
+                    Using br As New SolidBrush(BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.TextBase))
                         e.Graphics.FillRectangle(br, rect)
                     End Using
                 Else
-                    Using br As New SolidBrush(BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.BaseText))
+                    Using br As New SolidBrush(BaseApp.Current.ThemeMan.ApplicationColor(ApplicationUIElement.TextBase))
                         e.Graphics.FillRectangle(br, rect)
                     End Using
                 End If
