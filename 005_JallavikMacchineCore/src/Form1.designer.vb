@@ -1943,7 +1943,7 @@ Partial Class Form1
         '
         Me.ppPane1.ActiveControl = Nothing
         Me.ppPane1.BorderColor = System.Drawing.SystemColors.ActiveCaption
-        Me.ppPane1.BorderStyle = Jallavik.Framework.UI.BorderStyles.Rectangle
+        Me.ppPane1.BorderStyle = Jallavik.Framework.UI.BorderStyles.SingleLine
         Me.ppPane1.CaptionBeginColor = System.Drawing.SystemColors.InactiveCaption
         Me.ppPane1.CaptionEndColor = System.Drawing.SystemColors.ActiveCaption
         Me.ppPane1.CaptionFont = New System.Drawing.Font("Trebuchet MS", 9.75!, System.Drawing.FontStyle.Bold)
@@ -1981,7 +1981,7 @@ Partial Class Form1
         '
         Me.ppPane2.ActiveControl = Nothing
         Me.ppPane2.BorderColor = System.Drawing.SystemColors.ActiveCaption
-        Me.ppPane2.BorderStyle = Jallavik.Framework.UI.BorderStyles.Rectangle
+        Me.ppPane2.BorderStyle = Jallavik.Framework.UI.BorderStyles.SingleLine
         Me.ppPane2.CaptionBeginColor = System.Drawing.SystemColors.InactiveCaption
         Me.ppPane2.CaptionEndColor = System.Drawing.SystemColors.ActiveCaption
         Me.ppPane2.CaptionFont = New System.Drawing.Font("Trebuchet MS", 9.75!, System.Drawing.FontStyle.Bold)
@@ -2016,7 +2016,7 @@ Partial Class Form1
         '
         Me.ppPane3.ActiveControl = Nothing
         Me.ppPane3.BorderColor = System.Drawing.SystemColors.ActiveCaption
-        Me.ppPane3.BorderStyle = Jallavik.Framework.UI.BorderStyles.Rectangle
+        Me.ppPane3.BorderStyle = Jallavik.Framework.UI.BorderStyles.SingleLine
         Me.ppPane3.CaptionBeginColor = System.Drawing.SystemColors.InactiveCaption
         Me.ppPane3.CaptionEndColor = System.Drawing.Color.Transparent
         Me.ppPane3.CaptionFont = New System.Drawing.Font("Trebuchet MS", 9.75!, System.Drawing.FontStyle.Bold)
@@ -2064,7 +2064,7 @@ Partial Class Form1
         'UcHeaderPanel1
         '
         Me.UcHeaderPanel1.BorderColor = System.Drawing.SystemColors.ActiveCaption
-        Me.UcHeaderPanel1.BorderStyle = Jallavik.Framework.UI.BorderStyles.Rectangle
+        Me.UcHeaderPanel1.BorderStyle = Jallavik.Framework.UI.BorderStyles.SingleLine
         Me.UcHeaderPanel1.CaptionBeginColor = System.Drawing.SystemColors.InactiveCaption
         Me.UcHeaderPanel1.CaptionEndColor = System.Drawing.SystemColors.ActiveCaption
         Me.UcHeaderPanel1.CaptionFont = New System.Drawing.Font("Trebuchet MS", 9.75!, System.Drawing.FontStyle.Bold)

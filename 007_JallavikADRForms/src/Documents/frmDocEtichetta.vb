@@ -235,7 +235,7 @@ Partial Public Class frmDocEtichetta
             Me.uHeaderPage.Size = New System.Drawing.Size(Me.uHeaderPage.Width, 48)
             Me.uHeaderPage.CaptionHeight = 46
             Me.uHeaderPage.CaptionFont = New Font(Me.uHeaderPage.Font.FontFamily, 20, Me.uHeaderPage.Font.Style)
-            Me.uHeaderPage.BorderStyle = BorderStyles.FlatBorder
+            Me.uHeaderPage.BorderStyle = BorderStyles.Flat
             Me.uHeaderPage.CaptionText = String.Empty
             ' Uses the same localised "DS" key as the description value added in OnSync.
             Me.colDS.DataPropertyName = BaseApp.GetString("DS")

@@ -57,7 +57,7 @@ Partial Class frmDocGlobalLogger
         'uHeaderPage
         '
         Me.uHeaderPage.BorderColor = System.Drawing.SystemColors.ActiveCaption
-        Me.uHeaderPage.BorderStyle = Jallavik.Framework.UI.BorderStyles.FlatThick
+        Me.uHeaderPage.BorderStyle = Jallavik.Framework.UI.BorderStyles.Flat
         Me.uHeaderPage.CaptionBeginColor = System.Drawing.SystemColors.InactiveCaption
         Me.uHeaderPage.CaptionEndColor = System.Drawing.SystemColors.ActiveCaption
         Me.uHeaderPage.CaptionFont = New System.Drawing.Font("Segoe UI", 9.0!)

@@ -1763,7 +1763,7 @@ Partial Public Class frmDocManager
             Me.uHeaderPage.CaptionHeight = 46
             Me.uHeaderPage.CaptionFont =
                   New Font(Me.uHeaderPage.Font.FontFamily, 20, Me.uHeaderPage.Font.Style)
-            Me.uHeaderPage.BorderStyle = BorderStyles.solid
+            Me.uHeaderPage.BorderStyle = BorderStyles.SingleLine
             Me.uHeaderPage.CaptionText = String.Empty
             Me.uHeaderPage.Dock = DockStyle.Top
             Me.uHeaderPage.Name = "uHeaderPage"

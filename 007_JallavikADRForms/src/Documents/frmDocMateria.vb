@@ -350,7 +350,7 @@ Namespace Documents
             Me.uHeaderPage.Size = New System.Drawing.Size(Me.uHeaderPage.Width, 48)
             Me.uHeaderPage.CaptionHeight = 46
             Me.uHeaderPage.CaptionFont = New System.Drawing.Font(Me.uHeaderPage.Font.FontFamily, 20, Me.uHeaderPage.Font.Style)
-            Me.uHeaderPage.BorderStyle = Framework.UI.BorderStyles.FixedSingle
+            Me.uHeaderPage.BorderStyle = Framework.UI.BorderStyles.SingleLine
             Me.uHeaderPage.CaptionText = String.Empty
 
             grdONU.Init()

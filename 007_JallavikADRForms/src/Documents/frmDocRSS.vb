@@ -157,7 +157,7 @@ Namespace Documents
                     ' Keeps the header font family and style but sets the size to 20, overriding
                     ' the designer's 9.
                     Me.uHeaderPage.CaptionFont = New Font(Me.uHeaderPage.Font.FontFamily, 20, Me.uHeaderPage.Font.Style)
-                    Me.uHeaderPage.BorderStyle = BorderStyles.Single
+                    Me.uHeaderPage.BorderStyle = BorderStyles.SingleLine
                     Me.uHeaderPage.CaptionText = BaseApp.GetString("Caricamento in corso...")
 
                 End If

@@ -473,7 +473,7 @@ Namespace Documents
         uHeaderPage.Size = New Size(100, 48)
         uHeaderPage.CaptionHeight = 46
         uHeaderPage.CaptionFont = New Font(uHeaderPage.Font.FontFamily, 20, uHeaderPage.Font.Style)
-        uHeaderPage.BorderStyle = UI.BorderStyles.MyStyle
+        uHeaderPage.BorderStyle = UI.BorderStyles.Flat
         uHeaderPage.CaptionText = String.Empty
         uHeaderPage.PanelIconImageList = UI.Icons.absIconManager.Current.Library(UI.Icons.enIconSize.Size24x24)
 

@@ -396,7 +396,7 @@ Partial Class frmCALVIVANClass
         'uHeaderPage
         '
         Me.uHeaderPage.BorderColor = System.Drawing.SystemColors.ActiveCaption
-        Me.uHeaderPage.BorderStyle = Jallavik.Framework.UI.BorderStyles.Simple
+        Me.uHeaderPage.BorderStyle = Jallavik.Framework.UI.BorderStyles.SingleLine
         Me.uHeaderPage.CaptionBeginColor = System.Drawing.SystemColors.InactiveCaption
         Me.uHeaderPage.CaptionEndColor = System.Drawing.SystemColors.ActiveCaption
         Me.uHeaderPage.CaptionFont = New System.Drawing.Font("Segoe UI", 9.0!)

@@ -1124,7 +1124,7 @@ Public Class frmCALVIVANClass
                 Me.uHeaderPage.Size = New Size(Me.uHeaderPage.Width, 48)
                 Me.uHeaderPage.CaptionHeight = 46
                 Me.uHeaderPage.CaptionFont = New Font(Me.uHeaderPage.Font.FontFamily, 20, Me.uHeaderPage.Font.Style)
-                Me.uHeaderPage.BorderStyle = BorderStyles.Simple
+                Me.uHeaderPage.BorderStyle = BorderStyles.SingleLine
 
                 'Form header
                 Me.uHeaderPage.CaptionText = BaseApp.GetString("Classificazione rifiuto")

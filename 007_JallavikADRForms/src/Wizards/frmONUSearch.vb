@@ -484,7 +484,7 @@ Partial Public Class frmONUSearch
                 Me.uHeaderPage.Size = New Size(Me.uHeaderPage.Width, 48)
                 Me.uHeaderPage.CaptionHeight = 46
                 Me.uHeaderPage.CaptionFont = New Font(Me.uHeaderPage.Font.FontFamily, 20, Me.uHeaderPage.Font.Style)
-                Me.uHeaderPage.BorderStyle = BorderStyles.FixedSingle
+                Me.uHeaderPage.BorderStyle = BorderStyles.SingleLine
                 Me.uHeaderPage.CaptionText = BaseApp.GetString("Ricerca materia")
                 ' The window title always mirrors the localised header caption.
                 Me.Text = Me.uHeaderPage.CaptionText

@@ -41,18 +41,6 @@ Namespace Jallavik.Framework.UI
         Bottom
 
         Flat
-
-        NoBorder = None
-        ' The name 005's panes use for a plain frame
-        Rectangle = SingleLine
-        ' Other names ADR's document windows use
-        FixedSingle = SingleLine
-        [Single] = SingleLine
-        Simple = SingleLine
-        solid = SingleLine
-        FlatBorder = Flat
-        FlatThick = Flat
-        MyStyle = Flat
     End Enum
 
 #End Region

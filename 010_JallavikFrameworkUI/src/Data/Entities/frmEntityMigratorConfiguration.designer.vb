@@ -514,7 +514,7 @@ Namespace Data.Entities
             '
             Me.panTitolo.BackColor = System.Drawing.Color.FromArgb(CType(CType(230, Byte), Integer), CType(CType(230, Byte), Integer), CType(CType(255, Byte), Integer))
             Me.panTitolo.BorderColor = System.Drawing.SystemColors.ActiveCaption
-            Me.panTitolo.BorderStyle = BorderStyles.NoBorder
+            Me.panTitolo.BorderStyle = BorderStyles.None
             Me.panTitolo.CaptionBeginColor = System.Drawing.SystemColors.InactiveCaption
             Me.panTitolo.CaptionEndColor = System.Drawing.SystemColors.ActiveCaption
             Me.panTitolo.CaptionFont = New System.Drawing.Font("Microsoft Sans Serif", 20.0!)

@@ -549,7 +549,7 @@ Namespace Data.Entities
                     panTitolo.Size = New Size(panTitolo.Width, 48)
                     panTitolo.CaptionHeight = 46
                     panTitolo.CaptionFont = New Font(panTitolo.Font.FontFamily, 20.0F, panTitolo.Font.Style)
-                    panTitolo.BorderStyle = BorderStyles.NoBorder
+                    panTitolo.BorderStyle = BorderStyles.None
                     panTitolo.CaptionText = BaseApp.GetString("Configura le opzioni per il trasferimento dei dati")
                     'cfg standard Griglia
                     grdSelection.ColumnCheckVisible = True
