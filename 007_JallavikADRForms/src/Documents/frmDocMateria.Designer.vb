@@ -74,7 +74,7 @@ Partial Class frmDocMateria
         Me.uHeaderPage.CaptionFont = New System.Drawing.Font("Segoe UI", 9.0!)
         Me.uHeaderPage.CaptionGradientDirection = System.Drawing.Drawing2D.LinearGradientMode.Vertical
         Me.uHeaderPage.CaptionHeight = 46
-        Me.uHeaderPage.CaptionPosition = Jallavik.Framework.UI.CaptionPositions.CenterFirstString
+        Me.uHeaderPage.CaptionPosition = Jallavik.Framework.UI.CaptionPositions.Top
         Me.uHeaderPage.CaptionText = "ucHeaderPanel"
         Me.uHeaderPage.CaptionVisible = True
         Me.uHeaderPage.Dock = System.Windows.Forms.DockStyle.Top

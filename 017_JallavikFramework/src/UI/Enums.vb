@@ -85,8 +85,6 @@ Namespace Jallavik.Framework.UI
         Right
         ''' <summary>No caption: the pane shows its body only (005's panes).</summary>
         _Off
-        ' The name ADR's material window uses for the caption at the top
-        CenterFirstString = Top
     End Enum
 
 #End Region
