@@ -98,7 +98,7 @@ Partial Public Class frmDocEtichetta
                     Dim rT As adrdataDataSet.EtichettaRow
                     For Each rT In Me.DataSource.Etichetta.Rows
                         Dim oImg As Image = Nothing
-                        If Not rT.IsNomeNull Then oImg = BaseApp(Of ADRApp).Current.GetLabel(rT.Nome, enLabelSize.S100)
+                        If Not rT.IsNomeNull Then oImg = BaseApp(Of ADRApp).Current.GetLabel(rT.Nome, enLabelSize.Normal)
                         ' The print filter reads the code from Cells(0), so the code must stay the
                         ' first value added here and colCI the first grid column.
                         grdEtichetta.Rows.Add(rT.CI, oImg, rT.Item(BaseApp.GetString("DS")))
@@ -106,7 +106,7 @@ Partial Public Class frmDocEtichetta
                         ' the DataSet, which becomes the report's data source, while the grid
                         ' shows the 100-size one.
                         If rT.IsImmagineNull AndAlso Not rT.IsNomeNull Then
-                            oImg = BaseApp(Of ADRApp).Current.GetLabel(rT.Nome, enLabelSize.S50)
+                            oImg = BaseApp(Of ADRApp).Current.GetLabel(rT.Nome, enLabelSize.Row)
                             If Not oImg Is Nothing Then
                                 rT.Immagine = Me.BlobManager.ConvertToByte(oImg)
                             End If

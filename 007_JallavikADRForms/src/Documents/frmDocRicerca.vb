@@ -221,7 +221,7 @@ Partial Public Class frmDocRicerca
                 If DataSource.Etichetta.Rows.Count > 0 Then
                     For Each e As adrdataDataSet.EtichettaRow In DataSource.Etichetta.Rows
                         If e.IsImmagineNull AndAlso Not e.IsNomeNull Then
-                            Dim img As Image = BaseApp(Of App.ADRApp).Current.GetLabel(e.Nome, App.enLabelSize.Medium)
+                            Dim img As Image = BaseApp(Of App.ADRApp).Current.GetLabel(e.Nome, App.enLabelSize.Normal)
                             If Not img Is Nothing Then
                                 e.Immagine = BlobManager.ConvertToByte(img)
                             End If

@@ -261,14 +261,14 @@ Public Class frmDocScheda
                     ' Rows with no stored image get their bytes from the ListItem-size label. The
                     ' grid below loads the larger List size separately.
                     If r.IsImmagineNull AndAlso Not r.IsNomeNull Then
-                        Dim img As Drawing.Image = BaseApp(Of ADRApp).Current.GetLabel(r.Nome, enLabelSize.ListItem)
+                        Dim img As Drawing.Image = BaseApp(Of ADRApp).Current.GetLabel(r.Nome, enLabelSize.Row)
                         If img IsNot Nothing Then
                             r.Immagine = BlobManager.ConvertToByte(img)
                         End If
                     End If
                 Next
             End If
-            picMarino.Image = BaseApp(Of ADRApp).Current.GetLabel("acquatico", enLabelSize.List)
+            picMarino.Image = BaseApp(Of ADRApp).Current.GetLabel("acquatico", enLabelSize.Row)
             colImmagine.DefaultCellStyle.NullValue = Nothing
             ' Rows are cleared first because cheMarino_Click calls this again after each change.
             grdEtichetta.Rows.Clear()
@@ -298,7 +298,7 @@ Public Class frmDocScheda
                             For Each r As adrdataDataSet.EtichettaRow In ra
                                 Dim img As Drawing.Image = Nothing
                                 If Not r.IsNomeNull Then
-                                    img = BaseApp(Of ADRApp).Current.GetLabel(r.Nome, enLabelSize.List)
+                                    img = BaseApp(Of ADRApp).Current.GetLabel(r.Nome, enLabelSize.Row)
                                 End If
                                 ' Only the "IT" localisation shows DS. Every other localisation
                                 ' shows Description.

@@ -20,11 +20,5 @@ Namespace App
     Row = 1
     NormalRetina = 2
     RowRetina = 3
-    ' Other names ADR's document windows use: S100/Medium the full label, S50/List/ListItem the row label
-    S100 = Normal
-    Medium = Normal
-    S50 = Row
-    List = Row
-    ListItem = Row
   End Enum
 End Namespace
