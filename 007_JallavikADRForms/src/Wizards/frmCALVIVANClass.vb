@@ -1296,7 +1296,7 @@ Public Class frmCALVIVANClass
 
         ' The secondary hazard step refreshes only its own field and leaves the rest of the
         ' summary untouched.
-        If byPasso = enStepType.CaraPericoloSec Then
+        If byPasso = enStepType.P10ScelteCPSecondarie Then
             If String.IsNullOrEmpty(Me.uClass.CaraPericoloSec) Then
                 Me.uInfo.CPSec = Me.uInfo.NullFieldText
             Else
@@ -1306,30 +1306,30 @@ Public Class frmCALVIVANClass
             ' This relies on the enStepType values being ordered by wizard step. Each field
             ' appears only once its step has been reached; later fields show NullFieldText, so
             ' going back clears them.
-            Me.uInfo.CALVIVAN = If(byPasso > enStepType.Root, Me.uClass.CALVIVAN, Me.uInfo.NullFieldText)
-            Me.uInfo.CERDS = If(byPasso > enStepType.Root, Me.uClass.CERDS, Me.uInfo.NullFieldText)
-            Me.uInfo.StatoFisico = If(byPasso >= enStepType.StatoFisico, Me.uClass.StatoFisico, Me.uInfo.NullFieldText)
-            Me.uInfo.CP = If(byPasso >= enStepType.CaraPericolo, Me.uClass.CaraPericolo, Me.uInfo.NullFieldText)
+            Me.uInfo.CALVIVAN = If(byPasso > enStepType.P1BisognaScegliereCALVIVAN, Me.uClass.CALVIVAN, Me.uInfo.NullFieldText)
+            Me.uInfo.CERDS = If(byPasso > enStepType.P1BisognaScegliereCALVIVAN, Me.uClass.CERDS, Me.uInfo.NullFieldText)
+            Me.uInfo.StatoFisico = If(byPasso >= enStepType.P3BisognaScegliereCP, Me.uClass.StatoFisico, Me.uInfo.NullFieldText)
+            Me.uInfo.CP = If(byPasso >= enStepType.P4BisognaScegliereClasse, Me.uClass.CaraPericolo, Me.uInfo.NullFieldText)
             If String.IsNullOrEmpty(Me.uClass.CaraPericoloSec) Then
                 Me.uInfo.CPSec = Me.uInfo.NullFieldText
             Else
                 Me.uInfo.CPSec = Me.uClass.CaraPericoloSec
             End If
-            Me.uInfo.Classe = If(byPasso >= enStepType.ONU, Me.uClass.Classe, Me.uInfo.NullFieldText)
-            Me.uInfo.ONU = If(byPasso >= enStepType.ONU, Me.uClass.ONU, Me.uInfo.NullFieldText)
-            Me.uInfo.ONUDS = If(byPasso >= enStepType.ONUDS, Me.uClass.ONUDS, Me.uInfo.NullFieldText)
-            Me.uInfo.Kemler = If(byPasso >= enStepType.ONUDS, Me.uClass.Kemler, Me.uInfo.NullFieldText)
-            Me.uInfo.GI = If(byPasso >= enStepType.ONUDS, Me.uClass.GI, Me.uInfo.NullFieldText)
-            Me.uInfo.CodiceRestrizioneGalleria = If(byPasso >= enStepType.ONUDS, Me.uClass.CodiceRestrizioneGalleria, Me.uInfo.NullFieldText)
-            Me.uInfo.CodiceClassificazione = If(byPasso >= enStepType.ONUDS, Me.uClass.CodiceClassificazione, Me.uInfo.NullFieldText)
-            Me.uInfo.DisposizioniSpeciali = If(byPasso >= enStepType.ONUDS, Me.uClass.DisposizioniSpeciali, Me.uInfo.NullFieldText)
-            Me.uInfo.QtaEsenti = If(byPasso >= enStepType.ONUDS, Me.uClass.QtaEsenti, Me.uInfo.NullFieldText)
-            Me.uInfo.QtaLimitate = If(byPasso >= enStepType.ONUDS, Me.uClass.QtaLimitate, Me.uInfo.NullFieldText)
+            Me.uInfo.Classe = If(byPasso >= enStepType.P5BisognaScegliereONU, Me.uClass.Classe, Me.uInfo.NullFieldText)
+            Me.uInfo.ONU = If(byPasso >= enStepType.P5BisognaScegliereONU, Me.uClass.ONU, Me.uInfo.NullFieldText)
+            Me.uInfo.ONUDS = If(byPasso >= enStepType.P6ClassificazioneFinita, Me.uClass.ONUDS, Me.uInfo.NullFieldText)
+            Me.uInfo.Kemler = If(byPasso >= enStepType.P6ClassificazioneFinita, Me.uClass.Kemler, Me.uInfo.NullFieldText)
+            Me.uInfo.GI = If(byPasso >= enStepType.P6ClassificazioneFinita, Me.uClass.GI, Me.uInfo.NullFieldText)
+            Me.uInfo.CodiceRestrizioneGalleria = If(byPasso >= enStepType.P6ClassificazioneFinita, Me.uClass.CodiceRestrizioneGalleria, Me.uInfo.NullFieldText)
+            Me.uInfo.CodiceClassificazione = If(byPasso >= enStepType.P6ClassificazioneFinita, Me.uClass.CodiceClassificazione, Me.uInfo.NullFieldText)
+            Me.uInfo.DisposizioniSpeciali = If(byPasso >= enStepType.P6ClassificazioneFinita, Me.uClass.DisposizioniSpeciali, Me.uInfo.NullFieldText)
+            Me.uInfo.QtaEsenti = If(byPasso >= enStepType.P6ClassificazioneFinita, Me.uClass.QtaEsenti, Me.uInfo.NullFieldText)
+            Me.uInfo.QtaLimitate = If(byPasso >= enStepType.P6ClassificazioneFinita, Me.uClass.QtaLimitate, Me.uInfo.NullFieldText)
         End If
 
         ' Both save buttons are enabled only at exactly the ONUDS step. Any earlier step disables
         ' them.
-        Me.buNewDocRifiuto.Enabled = (byPasso = enStepType.ONUDS)
+        Me.buNewDocRifiuto.Enabled = (byPasso = enStepType.P6ClassificazioneFinita)
         Me.buNewDocRicerca.Enabled = Me.buNewDocRifiuto.Enabled
         ' Updates to the summary are resumed only while its panel is visible. While the panel is
         ' collapsed they stay suspended.

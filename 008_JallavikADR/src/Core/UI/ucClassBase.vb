@@ -19,9 +19,9 @@ Namespace Core.UI
             If String.IsNullOrEmpty(StatoFisico) Then
                 RaiseEvent eAggiornaRiepilogo(enStepType.P2BisognaScegliereStatoFisico)
             ElseIf String.IsNullOrEmpty(CaraPericolo) Then
-                RaiseEvent eAggiornaRiepilogo(enStepType.StatoFisico)
+                RaiseEvent eAggiornaRiepilogo(enStepType.P3BisognaScegliereCP)
             Else
-                RaiseEvent eAggiornaRiepilogo(enStepType.CaraPericolo)
+                RaiseEvent eAggiornaRiepilogo(enStepType.P4BisognaScegliereClasse)
             End If
         End Sub
 

@@ -134,13 +134,6 @@ Namespace Core.UI.Enums
     ''' </summary>
     ''' <remarks></remarks>
     P10ScelteCPSecondarie = 10
-    ' The names ADR's classification wizard uses for the step reached, in the same order
-    Root = P1BisognaScegliereCALVIVAN
-    StatoFisico = P3BisognaScegliereCP
-    CaraPericolo = P4BisognaScegliereClasse
-    ONU = P5BisognaScegliereONU
-    ONUDS = P6ClassificazioneFinita
-    CaraPericoloSec = P10ScelteCPSecondarie
   End Enum
 
   Public Enum enTipVerbosity As Byte
