@@ -416,11 +416,11 @@ Partial Public Class mdiMain
 							panProText.Image = sender.StateImage(16)
 						Case enDownloaderState.Paused
 							panProText.Image = sender.StateImage(16)
-						Case enDownloaderState.WaitingToStart, enDownloaderState.Prepared, enDownloaderState.Running, enDownloaderState.WaitingToStop 'Updating
+						Case enDownloaderState.Preparing, enDownloaderState.Prepared, enDownloaderState.Working, enDownloaderState.Pausing 'Updating
 							panProText.Image = sender.StateImage(16)
-						Case enDownloaderState.Completed 'Updating
+						Case enDownloaderState.Ended 'Updating
 							panProText.Image = sender.StateImage(16)
-						Case enDownloaderState.Failed 'Failed to download update zip
+						Case enDownloaderState.EndedWithError 'Failed to download update zip
 							panProText.Image = sender.StateImage(16)
 						Case Else
 							panProText.Image = sender.StateImage(16)

@@ -371,18 +371,18 @@ Partial Public Class mdiMain
                 panProBar.Value = CInt(sender.Progress)
 
                 Select Case e.Value
-                    Case enDownloaderState.Completed
+                    Case enDownloaderState.Ended
                         panProText.Image = sender.StateImage(16)
                         ' Only Completed stops the refresh timer. Failed and Paused keep it
                         ' running.
                         timUpd.Enabled = False
-                    Case enDownloaderState.Failed
+                    Case enDownloaderState.EndedWithError
                         panProText.Image = sender.StateImage(16)
-                    Case enDownloaderState.Idle, enDownloaderState.Checking, enDownloaderState.Available, enDownloaderState.Starting
+                    Case enDownloaderState.NeedToPrepare, enDownloaderState.Checking, enDownloaderState.Available, enDownloaderState.Starting
                         panProText.Image = sender.StateImage(16)
                     Case enDownloaderState.Paused
                         panProText.Image = sender.StateImage(16)
-                    Case enDownloaderState.Downloading
+                    Case enDownloaderState.Working
                         panProText.Image = sender.StateImage(16)
                     Case Else
                         panProText.Image = sender.StateImage(16)

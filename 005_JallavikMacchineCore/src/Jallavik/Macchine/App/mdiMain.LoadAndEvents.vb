@@ -241,16 +241,16 @@ Namespace Global.Jallavik.Macchine.App
                         ' remaining status bar updates are skipped.
                         panProBar.Value = CInt(sender.Progress)
                         Select Case e.Value
-                            Case enDownloaderState.Complete
+                            Case enDownloaderState.Ended
                                 ' The poll timer stops once the download is complete.
                                 timUpd.Enabled = False
                             Case enDownloaderState.Extracting
                                 panProText.Image = sender.StateImage(16)
-                            Case enDownloaderState.Idle, enDownloaderState.Connecting, enDownloaderState.Connected, enDownloaderState.Downloading
+                            Case enDownloaderState.NeedToPrepare, enDownloaderState.Preparing, enDownloaderState.Prepared, enDownloaderState.Working
                                 panProText.Image = sender.StateImage(16)
-                            Case enDownloaderState.Error
+                            Case enDownloaderState.EndedWithError
                                 panProText.Image = sender.StateImage(16)
-                            Case enDownloaderState.PauseRequired
+                            Case enDownloaderState.Pausing
                                 panProText.Image = sender.StateImage(16)
                             Case Else
                                 panProText.Image = sender.StateImage(16)

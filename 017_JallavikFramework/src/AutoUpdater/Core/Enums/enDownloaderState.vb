@@ -53,21 +53,9 @@ Namespace Jallavik.Framework.AutoUpdater.Core.Enums
         ''' with failure
         ''' </summary>
         EndedWithError
-        ' Other names 005's main window uses (the states of the update download); Extracting: the download is unpacked
-        Idle = NeedToPrepare
-        Connecting = Preparing
-        Connected = Prepared
-        Downloading = Working
-        PauseRequired = Pausing
-        Complete = Ended
-        [Error] = EndedWithError
+        ' Extracting: the download is unpacked
         Extracting = 9
-        ' Other names ADR's main window uses for the states of the update download; Canceled: the download was stopped
-        WaitingToStart = Preparing
-        Running = Working
-        WaitingToStop = Pausing
-        Completed = Ended
-        Failed = EndedWithError
+        ' Canceled: the download was stopped
         Canceled = 10
     End Enum
 
