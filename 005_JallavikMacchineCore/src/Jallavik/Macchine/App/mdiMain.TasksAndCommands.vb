@@ -220,7 +220,7 @@ Partial Public Class mdiMain
                                                          BaseApp.Localisation, _
                                                          New Dictionary(Of String, Object) From { _
                                                              {"Scope", enTaskScope.Temporary}, _
-                                                            {"FirstTrigger", enTaskFirstTrigger.Enabled}, _
+                                                            {"FirstTrigger", enTaskFirstTrigger.ApplicationLaunch}, _
                                                             {"Interval", New TimeSpan(0, 5, 0)}, _
                                                             {"InBackground", False}, _
                                                             {"Verbosity", enTaskVerbosity.Status} _
@@ -228,7 +228,7 @@ Partial Public Class mdiMain
         cAutoSaveTaskAttribute = New TaskTargetAttribute("Autosave", _
                                            BaseApp.GetString("Salvataggio automatico finestre di documento"), _
                                                              BaseApp.Localisation, _
-                                           enTaskFirstTrigger.Disabled, _
+                                           enTaskFirstTrigger.None, _
                                            enTaskScope.Temporary)
 
         cAutoSaveTaskAttribute.ConfigurationDefaultValues = cAutoSaveTaskConfigurationDefaultValuesAttribute

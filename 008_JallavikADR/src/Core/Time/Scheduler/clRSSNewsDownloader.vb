@@ -10,8 +10,8 @@ Namespace Core.Time.Scheduler
     ''' </summary>
     ''' <remarks></remarks>
     <TaskTargetConfigurationDefaultValues("RSSNewsDownloader", "", "{""Scope"":2,""FirstTrigger"":21,""Interval"":36000000000,""InBackground"":true}", True)> _
-    <TaskTarget("RSSNewsDownloader", "Download automatico feed RSS delle notizie Jallavik", "it", Framework.Core.Time.Scheduler.enTaskFirstTrigger.OnBeforeMainFormShow, Framework.Core.Time.Scheduler.enTaskScope.AllApplication)> _
-    <TaskTarget("RSSNewsDownloader", "Automatic Download of RSS feed for Jallavik News", "en", Framework.Core.Time.Scheduler.enTaskFirstTrigger.OnBeforeMainFormShow, Framework.Core.Time.Scheduler.enTaskScope.AllApplication)> _
+    <TaskTarget("RSSNewsDownloader", "Download automatico feed RSS delle notizie Jallavik", "it", Framework.Core.Time.Scheduler.enTaskFirstTrigger.ApplicationLaunch, Framework.Core.Time.Scheduler.enTaskScope.AllApplication)> _
+    <TaskTarget("RSSNewsDownloader", "Automatic Download of RSS feed for Jallavik News", "en", Framework.Core.Time.Scheduler.enTaskFirstTrigger.ApplicationLaunch, Framework.Core.Time.Scheduler.enTaskScope.AllApplication)> _
     Public Class clRssNewsDownloader : Inherits clRSSChannel : Implements Framework.Core.Time.Scheduler.Interfaces.ITaskTarget
 
         ''' <summary>

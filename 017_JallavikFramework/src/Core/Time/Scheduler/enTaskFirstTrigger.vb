@@ -50,12 +50,6 @@ Namespace Jallavik.Framework.Core.Time.Scheduler
         ''' The task will be launced when the application is closing
         ''' </summary>
         ApplicationExit = 128
-
-        ' The name 008's task targets use: run when the program starts, before its main window shows
-        OnBeforeMainFormShow = ApplicationLaunch
-        ' Other names 005 uses: a task that never starts by itself, or one that starts with the program
-        Disabled = None
-        Enabled = ApplicationLaunch
     End Enum
 
 End Namespace
