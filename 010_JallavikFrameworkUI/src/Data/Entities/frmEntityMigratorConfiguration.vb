@@ -306,12 +306,12 @@ Namespace Data.Entities
                 ' mode.
                 barSelection.Enabled = Not MigrateAllContext
                 grdSelection.Enabled = Not MigrateAllContext
-                ' Export gets the export caption and InMemory gets the import caption. Any other
+                ' Export gets the export caption and Import gets the import caption. Any other
                 ' migration type gets the generic transfer caption.
                 If eMT = EntityMigrator.enMigrationType.Export Then
                     text = BaseApp.GetString("Opzioni esportazione dati")
                     desc = BaseApp.GetString("Configura le opzioni per l'esportazione dei dati")
-                ElseIf eMT = EntityMigrator.enMigrationType.InMemory Then
+                ElseIf eMT = EntityMigrator.enMigrationType.Import Then
                     text = BaseApp.GetString("Opzioni importazione dati")
                     desc = BaseApp.GetString("Configura le opzioni per l'importazione dei dati")
                 Else

@@ -164,7 +164,6 @@ Namespace Jallavik.Framework.Data.Entities
       Export = 2600
       Import = 2700
       Transfer = 2800
-      InMemory = Import
       ' ADR's migrator before it reads its arguments: no type given yet
       Unknown = 0
     End Enum
