@@ -26,7 +26,7 @@ Namespace SQLClient
 '''         </item>
 ''' 	</list>
 ''' </remarks>
-<AutoFixAttribute(1, "Creazione del database", False, "Jallavik.ADR.Entities.Migrations.Configuration", enDBMSTypes.SQLClient2005)>
+<AutoFixAttribute(1, "Creazione del database", False, "Jallavik.ADR.Entities.Migrations.Configuration", enDBMSTypes.SQLClient)>
 <AutoFixAttribute(1, "Creazione del database", False, "Jallavik.ADR.Entities.Migrations.Configuration", enDBMSTypes.SQLClient2008)>
 <AutoFixAttribute(1, "Creazione del database", False, "Jallavik.ADR.Entities.Migrations.Configuration", enDBMSTypes.SQLClient2017)>
 Public Class patch_201911291028500_InitialCreate

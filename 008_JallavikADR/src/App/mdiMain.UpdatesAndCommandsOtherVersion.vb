@@ -637,7 +637,7 @@ Partial Public Class mdiMain
                 ' wizard. Any other type does nothing and returns True.
                 If objConnection.DatabaseType = enDBMSTypes.SQLite Then
                     lhResult = ExportToSQLite()
-                ElseIf objConnection.DatabaseType >= enDBMSTypes.SQLServer Then
+                ElseIf objConnection.DatabaseType >= enDBMSTypes.SQLClient Then
                     lhResult = BackupDBWizard()
                 End If
                 If Not lhResult Then
@@ -648,7 +648,7 @@ Partial Public Class mdiMain
                 ' Unlike backup, a failed restore shows no pending event here.
                 If objConnection.DatabaseType = enDBMSTypes.SQLite Then
                     lhResult = ImportFromSQLite()
-                ElseIf objConnection.DatabaseType >= enDBMSTypes.SQLServer Then
+                ElseIf objConnection.DatabaseType >= enDBMSTypes.SQLClient Then
                     lhResult = RestoreDBWizard()
                 End If
             ElseIf e.Name = "mnuFileExport" Then

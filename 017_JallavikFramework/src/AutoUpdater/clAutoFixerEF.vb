@@ -58,12 +58,12 @@ Namespace Jallavik.Framework.AutoUpdater
 
                     Dim strSQL As String = String.Empty
 
-                    ' Only SQLite and types at or above SQLServer2005 get a CREATE statement. Both
+                    ' Only SQLite and types at or above SQLClient get a CREATE statement. Both
                     ' forms key the table on (MigrationId, ContextKey), so a migration can be
                     ' recorded only once per context.
                     If Parent.DatabaseType = Jallavik.Framework.Data.enDBMSTypes.SQLite Then
                         strSQL = "CREATE TABLE ""__MigrationHistory"" (""MigrationId"" TEXT NOT NULL, ""ContextKey"" TEXT NOT NULL, ""Model"" BLOB NOT NULL, ""ProductVersion"" TEXT NOT NULL, PRIMARY KEY(""MigrationId"",""ContextKey""));"
-                    ElseIf Parent.DatabaseType >= Data.enDBMSTypes.SQLServer2005 Then
+                    ElseIf Parent.DatabaseType >= Data.enDBMSTypes.SQLClient Then
                         strSQL = "CREATE TABLE [__MigrationHistory]([MigrationId] [nvarchar](150) NOT NULL, [ContextKey] [nvarchar](300) NOT NULL, [Model] [varbinary](max) NOT NULL, [ProductVersion] [nvarchar](32) NOT NULL, CONSTRAINT [PK_dbo.__MigrationHistory] PRIMARY KEY CLUSTERED ([MigrationId] ASC, [ContextKey] ASC) WITH (PAD_INDEX  = OFF, STATISTICS_NORECOMPUTE  = OFF, IGNORE_DUP_KEY = OFF, ALLOW_ROW_LOCKS = ON, ALLOW_PAGE_LOCKS = ON) ON [PRIMARY]) ON [PRIMARY] TEXTIMAGE_ON [PRIMARY]"
                     End If
 

@@ -34,17 +34,11 @@ Namespace Jallavik.Framework.Data
         ''' </summary>
         SQLClientLocalDB2014 = 1299
 
-        ' Other names the callers use: the SQL Server types run from SQLServer2000 to SQLServer2999.
-        SQLServer2000 = SQLClient
-        SQLServer2005 = SQLClient
+        ' The SQL Server types run from SQLClient to SQLServer2999.
         SQLServer2999 = 2999
         ' SQL Server by version, numbered as SQLClient (9.00, SQL Server 2005) and SQLClientLocalDB2012 (11.00)
-        SQLClient2005 = SQLClient
         SQLClient2008 = 1000
         SQLClient2017 = 1400
-        SQLServer = SQLClient
-        SQLLocalDB2012 = SQLClientLocalDB2012
-        SQLLocalDB2014 = SQLClientLocalDB2014
 
     End Enum
 

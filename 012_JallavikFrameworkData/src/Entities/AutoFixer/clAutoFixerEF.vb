@@ -213,7 +213,7 @@ Namespace Entities.AutoFixer
                         ' The primary key is MigrationId plus ContextKey, so several products can
                         ' share the table.
                         sSQL = "CREATE TABLE ""__MigrationHistory"" (""MigrationId"" TEXT NOT NULL, ""ContextKey"" TEXT NOT NULL, ""Model"" BLOB NOT NULL, ""ProductVersion"" TEXT NOT NULL, PRIMARY KEY(""MigrationId"",""ContextKey""));"
-                    ElseIf Me.Parent.DatabaseType >= enDBMSTypes.SQLServer2005 Then
+                    ElseIf Me.Parent.DatabaseType >= enDBMSTypes.SQLClient Then
                         sSQL = "CREATE TABLE [__MigrationHistory]([MigrationId] [nvarchar](150) NOT NULL, [ContextKey] [nvarchar](300) NOT NULL, [Model] [varbinary](max) NOT NULL, [ProductVersion] [nvarchar](32) NOT NULL, CONSTRAINT [PK_dbo.__MigrationHistory] PRIMARY KEY CLUSTERED ([MigrationId] ASC, [ContextKey] ASC) WITH (PAD_INDEX  = OFF, STATISTICS_NORECOMPUTE  = OFF, IGNORE_DUP_KEY = OFF, ALLOW_ROW_LOCKS = ON, ALLOW_PAGE_LOCKS = ON) ON [PRIMARY]) ON [PRIMARY] TEXTIMAGE_ON [PRIMARY]"
                     End If
 

@@ -811,9 +811,9 @@ Namespace Jallavik.Framework.Core.ConsoleSupport
 			Dim mngConnection As clConnectionManager = BaseApp.Current.ConnectionMan(sConnectionKey)
 			If mngConnection.LoadFromRegistry() Then
 				Dim enDBMS As enDBMSTypes = mngConnection.DatabaseType
-				' Only enDBMSTypes values from SQLServer2000 to SQLServer2999 inclusive are
+				' Only enDBMSTypes values from SQLClient to SQLServer2999 inclusive are
 				' accepted. Anything else returns 3.
-				If enDBMS >= enDBMSTypes.SQLServer2000 AndAlso enDBMS <= enDBMSTypes.SQLServer2999 Then
+				If enDBMS >= enDBMSTypes.SQLClient AndAlso enDBMS <= enDBMSTypes.SQLServer2999 Then
 					Dim sConnString As String = mngConnection.MyConnection.ConnectionString
 					' Local time formatted with the current culture is used to build the default
 					' name and description.

@@ -1135,8 +1135,8 @@ Namespace Global.Jallavik.Macchine.App
 						If System.Environment.OSVersion.Version.Major > 5 Then
 
 							Dim diTemp As New Dictionary(Of enDBMSTypes, System.Data.Common.DbConnectionStringBuilder) From {
-								{enDBMSTypes.SQLLocalDB2014, Me.ConnectionMan.DefaultLocalDB2014Connection},
-								{enDBMSTypes.SQLLocalDB2012, Me.ConnectionMan.DefaultLocalDB2012Connection}
+								{enDBMSTypes.SQLClientLocalDB2014, Me.ConnectionMan.DefaultLocalDB2014Connection},
+								{enDBMSTypes.SQLClientLocalDB2012, Me.ConnectionMan.DefaultLocalDB2012Connection}
 							}
 
 							For Each diKeyValuePair As KeyValuePair(Of enDBMSTypes, System.Data.Common.DbConnectionStringBuilder) In diTemp
