@@ -86,7 +86,7 @@ Public Class frmHomeSearch
                 e.Cancel = True
             End If
             If Not e.Cancel Then
-                cEngine.RunningState = enSearchEngineRunningState.abortEngine
+                cEngine.RunningState = enSearchEngineRunningState.Aborting
             End If
         End If
         ' Handlers are detached only when the close really happens. A cancelled close leaves the
@@ -191,7 +191,7 @@ Public Class frmHomeSearch
     ''' </summary>
     Private Sub htmGen_eAbortBackgroundThread(ByVal sender As Object, ByVal e As CancelEventArgs)
         Try
-            If cEngine.RunningState = enSearchEngineRunningState.runningEngine Then
+            If cEngine.RunningState = enSearchEngineRunningState.Running Then
                 If BaseApp.Current.EventMan.Generate(3007) Then
                     'se c'e' gia' una ricerca in esecuzione... se vuoi 
                     'la chiudi... lo dico io cosa vuol dire "abort"?!?!?
@@ -200,10 +200,10 @@ Public Class frmHomeSearch
                         e.Cancel = True
                     Else
                         'mo si che cominciamo a ragionare....
-                        cEngine.RunningState = enSearchEngineRunningState.abortEngine
+                        cEngine.RunningState = enSearchEngineRunningState.Aborting
                     End If
                 End If
-            ElseIf cEngine.RunningState = enSearchEngineRunningState.abortEngine Then
+            ElseIf cEngine.RunningState = enSearchEngineRunningState.Aborting Then
                 'Il motore della ricerca è già in fase di chiusura...
                 'Non lo posso chiudere più di quanto gia' non lo stiamo facendo no???? 
                 e.Cancel = True
@@ -319,7 +319,7 @@ Public Class frmHomeSearch
         If webHome.Document IsNot Nothing Then
             Dim sTitle As String = Me.PageTitle
             If Not String.IsNullOrEmpty(sTitle) Then
-                If cEngine.RunningState = enSearchEngineRunningState.runningEngine Then
+                If cEngine.RunningState = enSearchEngineRunningState.Running Then
                     ' The title reads, for example, "Title (in corso...)" while running, or "Title
                     ' (42)" with 42 result rows once done.
                     sTitle = String.Format("{0} ({1}...)", sTitle, BaseApp.GetString("in corso"))
@@ -345,7 +345,7 @@ Public Class frmHomeSearch
         RefreshPage()
         ' Every tick ends with a full RefreshPage. So the last tick after the search stops still
         ' draws the final results before the timer is disabled.
-        If cEngine.RunningState = enSearchEngineRunningState.runningEngine Then
+        If cEngine.RunningState = enSearchEngineRunningState.Running Then
             ' La ricerca è ancora in corso, aggiungo nuovamente l'handler.
             AddHandler timRefresh.Tick, AddressOf timRefresh_Tick
         Else
@@ -369,8 +369,8 @@ Public Class frmHomeSearch
                     ' A new search starts only if none is running or aborting. Otherwise the
                     ' thread just logs and exits.
                     If Not cEngine Is Nothing AndAlso
-                        (cEngine.RunningState <> enSearchEngineRunningState.runningEngine) AndAlso
-                        (cEngine.RunningState <> enSearchEngineRunningState.abortEngine) Then
+                        (cEngine.RunningState <> enSearchEngineRunningState.Running) AndAlso
+                        (cEngine.RunningState <> enSearchEngineRunningState.Aborting) Then
                         cEngine.Search()
                     End If
                 Catch ex As Exception

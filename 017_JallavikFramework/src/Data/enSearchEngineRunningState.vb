@@ -35,9 +35,7 @@ Namespace Jallavik.Framework.Data
         ''' due to an internal error
         ''' </summary>
         EndedWithExceptions = 255
-        ' Other names 005's search uses; Starting: the engine is set going and has not run yet
-        runningEngine = Running
-        abortEngine = Aborting
+        ' Starting: the engine is set going and has not run yet
         Starting = 3
     End Enum
 
