@@ -610,7 +610,7 @@ Partial Public Class mdiMain
         ' The UI is rebuilt only for a completed restore. FormManager is re-initialised on the
         ' existing dock panel and the dashboard is reopened only when RunUpdates returns True.
         ' Errors here are reported, and a failure leaves the panels reset.
-        If e.Value = enRANUActionStatus.Completed Then
+        If e.Value = enRANUActionStatus.OK Then
             Try
                 Dim cApp As ADRApp = CType(BaseApp.Current, ADRApp)
                 cApp.ShowSplashScreen = False

@@ -620,7 +620,7 @@ Partial Public Class mdiMain : Inherits System.Windows.Forms.Form : Implements I
     e As EventArgs(Of enRANUActionStatus) _
     )
 
-        If (e.Value = enRANUActionStatus.Completed) Then
+        If (e.Value = enRANUActionStatus.OK) Then
             Try
 
                 Dim appADR As ADRApp = _

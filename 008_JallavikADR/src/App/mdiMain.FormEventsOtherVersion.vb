@@ -547,7 +547,7 @@ Partial Public Class mdiMain
 
         ' Only the Completed status acts. A True result from RunUpdates rebuilds the dock panel
         ' and goes home without the splash screen, and exceptions are logged.
-        If e.Value = enRANUActionStatus.Completed Then
+        If e.Value = enRANUActionStatus.OK Then
             Try
                 Dim _aApp As ADRApp = DirectCast(BaseApp.Current, ADRApp)
                 _aApp.ShowSplashScreen = False

@@ -26,7 +26,7 @@ Public Class frmBackupRestoreProgress
     ''' <summary>
     ''' Vedi '<see cref="LastStatus"/>'.
     ''' </summary>
-    Private byLastStatus As enRANUActionStatus = enRANUActionStatus.Unknow
+    Private byLastStatus As enRANUActionStatus = enRANUActionStatus.Unknown
     ''' <summary>
     ''' Vedi '<see cref="TargetArea"/>'.
     ''' </summary>
@@ -46,29 +46,29 @@ Public Class frmBackupRestoreProgress
         Dim bReturn As Boolean = False
 
         If ActionDelegate IsNot Nothing Then
-            LastStatus = enRANUActionStatus.Unknow
+            LastStatus = enRANUActionStatus.Unknown
             buOk.Enabled = False
             buCancel.Enabled = False
             picBarberBar.Visible = True
             txtLog.Text = String.Empty
 
             Do
-                ' Each attempt gets fresh arguments set to Unknow. The delegate must set Status,
-                ' because any value other than OK or Abort runs the action again.
-                Dim oArgs As New BackupRestoreRANUActionEventArgs With {.Status = enRANUActionStatus.Unknow}
+                ' Each attempt gets fresh arguments set to Unknown. The delegate must set Status,
+                ' because any value other than OK or Aborted runs the action again.
+                Dim oArgs As New BackupRestoreRANUActionEventArgs With {.Status = enRANUActionStatus.Unknown}
                 ActionDelegate.Invoke(Me, oArgs)
                 LastStatus = oArgs.Status
                 '
-                If LastStatus = enRANUActionStatus.ErrorRetry Then
+                If LastStatus = enRANUActionStatus.AskUserAndRetry Then
                     ' Answering No stops retrying and raises the area's error code. Any other
                     ' answer repeats the action.
                     If BaseApp.Current.EventMan.Display() = Core.Log.enMsgBoxResult.No Then
                         BaseApp.Current.EventMan.Generate(iActionErrorCode)
-                        LastStatus = enRANUActionStatus.Abort
+                        LastStatus = enRANUActionStatus.Aborted
                     End If
                 End If
 #Disable Warning BC30716 ' Attenzione, mantengo l'operazione Bitwise Or.
-            Loop Until LastStatus = enRANUActionStatus.OK Or LastStatus = enRANUActionStatus.Abort Or ActionDelegate Is Nothing
+            Loop Until LastStatus = enRANUActionStatus.OK Or LastStatus = enRANUActionStatus.Aborted Or ActionDelegate Is Nothing
 #Enable Warning BC30716 ' Attenzione, mantengo l'operazione Bitwise Or.
 
             buOk.Text = BaseApp.GetString("&Chiudi")
@@ -79,7 +79,7 @@ Public Class frmBackupRestoreProgress
             If LastStatus = enRANUActionStatus.OK Then
                 bReturn = True
                 BaseApp.Current.EventMan.Display()
-            ElseIf LastStatus = enRANUActionStatus.Abort Then
+            ElseIf LastStatus = enRANUActionStatus.Aborted Then
                 ' The link that saves the log is offered only after an abort.
                 labLink01.Visible = True
                 BaseApp.Current.EventMan.Display()
@@ -143,8 +143,8 @@ Public Class frmBackupRestoreProgress
     End Sub
 
     Private Sub buCancel_Click(sender As Object, e As EventArgs) Handles buCancel.Click
-        ' Action returns Cancel. The button's DialogResult closes the dialog.
-        byLastStatus = enRANUActionStatus.Cancel
+        ' Action returns Aborted. The button's DialogResult closes the dialog.
+        byLastStatus = enRANUActionStatus.Aborted
     End Sub
 #End Region
 #Region "Constructors"
@@ -228,7 +228,7 @@ Public Class frmBackupRestoreProgress
     End Property
 
     Public Function Action() As enRANUActionStatus Implements IBackupRestoreProgress.Action
-        ' If the dialog is closed before the action runs, Action returns Unknow.
+        ' If the dialog is closed before the action runs, Action returns Unknown.
         Me.ShowDialog()
 
         Return Me.LastStatus

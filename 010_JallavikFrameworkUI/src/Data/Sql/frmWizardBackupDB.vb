@@ -33,7 +33,7 @@ Partial Public Class frmWizardBackupDB
    Private sSetDevice As String = String.Empty
    Private boNewFile As Boolean = False
 
-   Private byLastStatus As enRANUActionStatus = enRANUActionStatus.None
+   Private byLastStatus As enRANUActionStatus = enRANUActionStatus.Unknown
 
    ''' <summary>
    ''' Each of these holds a single handler assigned by the host; assigning replaces the previous
@@ -211,7 +211,7 @@ Partial Public Class frmWizardBackupDB
    Public Function BackupDatabase() As Boolean
       ' Reset first so that, if the engine throws, the status reads None rather than the previous
       ' attempt's status.
-      Me.LastStatus = enRANUActionStatus.None
+      Me.LastStatus = enRANUActionStatus.Unknown
       Dim boResult As Boolean = True
 
       Me.cEngine.SetName = Me.txtSetName.Text
@@ -229,7 +229,7 @@ Partial Public Class frmWizardBackupDB
       ' destination page and leaves the finish text unchanged.
       Me.LastStatus = Me.cEngine.BackupDatabase(New frmBackupRestoreProgress)
       Select Case Me.LastStatus
-         Case enRANUActionStatus.Completed
+         Case enRANUActionStatus.OK
             Me.infoFinish.PageTitle = BaseApp.GetString("Operazione conclusa con successo!")
             Me.infoFinish.PageText = BaseApp.GetStringFormat("L'operazione di backup è terminata senza problemi.{0}Il file si trova nella cartella specificata sul server oppure nel percorso predefinito.", Environment.NewLine)
 
@@ -501,7 +501,7 @@ Partial Public Class frmWizardBackupDB
    Private Sub pagMainFinish_ShowFromNext(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pagMainFinish.ShowFromNext
       ' Back stays enabled after a failure so the user can return and try another path, as the
       ' failure text suggests. Cancel is always disabled here.
-      If Me.LastStatus = enRANUActionStatus.Completed Then Me.wizMain.BackEnabled = False
+      If Me.LastStatus = enRANUActionStatus.OK Then Me.wizMain.BackEnabled = False
       Me.wizMain.CancelEnabled = False
       ' Listeners are told only after an attempt has reached this page, that is, after Completed
       ' or Failed.

@@ -173,7 +173,7 @@ Public Class frmWizardRestoreDB
 #Region "Private methods"
 
     ''' <summary>
-    ''' Returns True for Success and CriticalError, so both reach the finish page with their
+    ''' Returns True for OK and Failed, so both reach the finish page with their
     ''' message. Any other status returns False and the caller keeps the user on pagSource.
     ''' </summary>
     Public Function RestoreDatabase() As Boolean
@@ -193,10 +193,10 @@ Public Class frmWizardRestoreDB
         ' ci pensa lui a loggare eventuali errori e/o eccezioni.
 
         Select Case LastStatus
-            Case enRANUActionStatus.Success
+            Case enRANUActionStatus.OK
                 infoFinish.PageTitle = BaseApp.GetString("Operazione conclusa con successo!")
                 infoFinish.PageText = BaseApp.GetStringFormat("L'operazione di ripristino è terminata senza problemi.{0}Prima di accedere al database, sarà necessario eseguire nuovamente l'accesso col proprio utente.", Environment.NewLine)
-            Case enRANUActionStatus.CriticalError
+            Case enRANUActionStatus.Failed
                 infoFinish.PageTitle = BaseApp.GetString("Operazione fallita")
                 infoFinish.PageText = BaseApp.GetStringFormat("Si sono verificati uno o più errori che hanno impedito di effettuare il ripristino.{0}È possibile tornare indietro e riprovare con un altro percorso. Per maggiori informazioni sulla natura dell'errore, consulta il log generato dal software.", Environment.NewLine)
             Case Else
@@ -248,7 +248,7 @@ Public Class frmWizardRestoreDB
     Protected Sub OnAfterAction()
         If deleAfterAction IsNot Nothing Then
             Dim eArgs As New EventArgs(Of enRANUActionStatus)()
-            ' The delegate gets the status of the last restore, including CriticalError.
+            ' The delegate gets the status of the last restore, including Failed.
             eArgs.Value = LastStatus
             deleAfterAction(Me, eArgs)
         End If
@@ -487,7 +487,7 @@ Public Class frmWizardRestoreDB
 
         ' Back stays on after a failed restore, so the user can return to pagSource and try
         ' another path, as the failure message suggests. Cancel is always turned off.
-        If LastStatus = enRANUActionStatus.Success Then
+        If LastStatus = enRANUActionStatus.OK Then
             ' si disabilita il pulsante Indietro solo in caso di successo del ripristino.
             wizMain.BackEnabled = False
         End If

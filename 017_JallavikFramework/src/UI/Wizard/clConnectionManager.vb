@@ -35,17 +35,6 @@ Namespace Jallavik.Framework.Data.Sql
       AskUserAndRetry = 12
       Aborted = 254
       Failed = 255
-      ' Other names 010's backup and restore wizards use
-      None = Unknown
-      Completed = OK
-      Success = OK
-      CriticalError = Failed
-      Unknow = Unknown
-      ErrorRetry = AskUserAndRetry
-      Abort = Aborted
-      Cancel = Aborted
-       ' The name 005's main window uses
-       Complete = OK
    End Enum
 
 End Namespace

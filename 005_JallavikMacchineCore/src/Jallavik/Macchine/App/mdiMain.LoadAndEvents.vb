@@ -379,7 +379,7 @@ Namespace Global.Jallavik.Macchine.App
         End Sub
 
         Private Sub UpdateProgram(sender As Object, e As Framework.EventArgs(Of enRANUActionStatus))
-            If e.Value = enRANUActionStatus.Complete Then
+            If e.Value = enRANUActionStatus.OK Then
                 Try
                     Dim App As CEMApp = CType(BaseApp.Current, CEMApp)
                     Dim bLogin As Boolean = False

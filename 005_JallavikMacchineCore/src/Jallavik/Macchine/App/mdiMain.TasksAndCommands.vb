@@ -461,7 +461,7 @@ Partial Public Class mdiMain
                 End Sub
             Dim deleAfterAction As EventHandler(Of Jallavik.Framework.EventArgs(Of enRANUActionStatus)) =
                 Sub(sender As Object, e As Jallavik.Framework.EventArgs(Of enRANUActionStatus))
-                    If e.Value = enRANUActionStatus.Success Then
+                    If e.Value = enRANUActionStatus.OK Then
                         Try
                             Dim objApp As CEMApp = CType(BaseApp.Current, CEMApp)
                             Dim bLogin As Boolean = False
