@@ -387,14 +387,14 @@ Partial Public Class frmDocAS
     Private Sub command_SelectMasterCartello(sender As Object, e As CancelEventArgs(Of norCartelloRow))
         e.Cancel = Not proSelectAndUnSelectCartello(CType(sender, docFTASSchedaVRRow), e.Value, True)
         If Not e.Cancel Then
-            priRefreshVRDetails(enASFieldTypes.Cartelli)
+            priRefreshVRDetails(enASFieldTypes.Segnaletica)
         End If
     End Sub
 
     Private Sub command_UnSelectShadowCartello(sender As Object, e As CancelEventArgs(Of norCartelloRow))
         e.Cancel = Not proSelectAndUnSelectCartello(CType(sender, docFTASSchedaVRRow), e.Value, False)
         If Not e.Cancel Then
-            priRefreshVRDetails(enASFieldTypes.Cartelli)
+            priRefreshVRDetails(enASFieldTypes.Segnaletica)
         End If
     End Sub
 

@@ -239,15 +239,15 @@ Partial Public Class frmDocAS
         Dim col As DataColumn = Nothing
         Dim tab As docFTASSchedaVRDataTable = DirectCast(Me.SelectedRow.Table, docFTASSchedaVRDataTable)
         Select Case iCampo
-            Case enASFieldTypes.IndicazioniManuale
+            Case enASFieldTypes.Indicazioni
                 col = tab.IndicazioniManualeColumn
-            Case enASFieldTypes.LocalizzazionePericolo
+            Case enASFieldTypes.Localizzazione
                 col = tab.LocalizzazionePericoloColumn
             Case enASFieldTypes.Provvedimenti
                 col = tab.ProvvedimentiColumn
-            Case enASFieldTypes.ValutazioneRischioResiduo
+            Case enASFieldTypes.RischioResiduo
                 col = tab.RischioResiduoColumn
-            Case enASFieldTypes.NoteValutazioneRischioResiduo, enASFieldTypes.Annotazioni
+            Case enASFieldTypes.Note
                 col = tab.NoteColumn
         End Select
         If col Is Nothing Then Exit Sub
@@ -271,12 +271,12 @@ Partial Public Class frmDocAS
         Select Case iCampo
             Case enASFieldTypes.CondizioneOperativa : Return "Condizioni operative"
             Case enASFieldTypes.Pericoli : Return "Pericoli"
-            Case enASFieldTypes.LocalizzazionePericolo : Return "Localizzazione del pericolo"
-            Case enASFieldTypes.StimaRischioIniziale : Return "Stima del rischio iniziale"
+            Case enASFieldTypes.Localizzazione : Return "Localizzazione del pericolo"
+            Case enASFieldTypes.StimaRischio1 : Return "Stima del rischio iniziale"
             Case enASFieldTypes.Provvedimenti : Return "Provvedimenti"
-            Case enASFieldTypes.IndicazioniManuale : Return "Indicazioni per il manuale"
+            Case enASFieldTypes.Indicazioni : Return "Indicazioni per il manuale"
             Case enASFieldTypes.Segnaletica : Return "Segnaletica"
-            Case enASFieldTypes.StimaRischioFinale : Return "Stima del rischio finale"
+            Case enASFieldTypes.StimaRischio2 : Return "Stima del rischio finale"
             Case enASFieldTypes.RischioResiduo : Return "Rischio residuo"
             Case enASFieldTypes.Note : Return "Note"
             Case enASFieldTypes.Requisiti : Return "Requisiti"
@@ -296,7 +296,7 @@ Partial Public Class frmDocAS
             If iValue > 0 AndAlso iValue Mod 2 = 1 AndAlso Not lisCampi.Contains(iValue) AndAlso Not String.IsNullOrEmpty(priTitoloCampo(iValue)) Then lisCampi.Add(iValue)
         Next
         lisCampi.Sort()
-        Dim lisInCella As Integer() = {enASFieldTypes.LocalizzazionePericolo, enASFieldTypes.Provvedimenti, enASFieldTypes.IndicazioniManuale, enASFieldTypes.RischioResiduo, enASFieldTypes.Note}
+        Dim lisInCella As Integer() = {enASFieldTypes.Localizzazione, enASFieldTypes.Provvedimenti, enASFieldTypes.Indicazioni, enASFieldTypes.RischioResiduo, enASFieldTypes.Note}
 
         grdVR.SuspendLayout()
         Try

@@ -212,7 +212,7 @@ Partial Public Class frmDocAS
         Const strRTFAfter As String = "\par}"
         If Me.SelectedRow IsNot Nothing Then
             Select Case iCampo
-                Case enASFieldTypes.Condizioni
+                Case enASFieldTypes.CondizioneOperativa
                     If Not SelectedRow.IsflCondOp01Null AndAlso SelectedRow.flCondOp01 Then strValue = GetString("Normale")
                     ' The first term keeps its case, and later ones are lowercased and joined by
                     ' "; ". Example: flags 01 and 03 with Condizioni "Pulizia" give "Normale;
@@ -223,16 +223,16 @@ Partial Public Class frmDocAS
                     ' Plain text is wrapped in a minimal RTF document in Tahoma at 8 pt (\fs16 is
                     ' in half-points). An empty value stays empty.
                     If Not String.IsNullOrEmpty(strValue) Then strValue = strRTFBefore & strValue & strRTFAfter
-                Case enASFieldTypes.IndicazioniManuale
+                Case enASFieldTypes.Indicazioni
                     If Not SelectedRow.IsIndicazioniManualeNull Then
                         strValue = SelectedRow.IndicazioniManuale
                     End If
-                Case enASFieldTypes.LocalizzazionePericolo
+                Case enASFieldTypes.Localizzazione
                     If Not SelectedRow.IsLocalizzazionePericoloNull Then
                         strValue = SelectedRow.LocalizzazionePericolo
                     End If
                 ' Both fields show the row's Note.
-                Case enASFieldTypes.NoteValutazioneRischioResiduo, enASFieldTypes.Annotazioni
+                Case enASFieldTypes.Note
                     If Not SelectedRow.IsNoteNull Then
                         strValue = SelectedRow.Note
                     End If
@@ -242,7 +242,7 @@ Partial Public Class frmDocAS
                     If Not SelectedRow.IsProvvedimentiNull Then
                         strValue = SelectedRow.Provvedimenti
                     End If
-                Case enASFieldTypes.ValutazioneRischioResiduo
+                Case enASFieldTypes.RischioResiduo
                     If Not SelectedRow.IsRischioResiduoNull Then
                         strValue = SelectedRow.RischioResiduo
                     End If
@@ -253,17 +253,17 @@ Partial Public Class frmDocAS
                     ' empty.
                     RTFGenerator.GetVRFieldSegnaletica(SelectedRow, True, grdVR.Width - 32, System.Drawing.Color.FromArgb(0, 255, 255, 255), newImage)
                     grdVR.CellAlternativePicture(iCampo) = newImage
-                Case enASFieldTypes.ValutazioneRischioIniziale, enASFieldTypes.ValutazioneRischioFinale
+                Case enASFieldTypes.StimaRischio1, enASFieldTypes.StimaRischio2
                     Dim strStima As String = String.Empty
                     Dim strNote As String = String.Empty
-                    If iCampo = enASFieldTypes.ValutazioneRischioIniziale Then
+                    If iCampo = enASFieldTypes.StimaRischio1 Then
                         If Not SelectedRow.IsStimaRischioInizialeNull Then
                             strStima = SelectedRow.StimaRischioIniziale
                             If Not SelectedRow.IsNoteStimaRischioInizialeNull Then
                                 strNote = SelectedRow.NoteStimaRischioIniziale.Trim
                             End If
                         End If
-                    ElseIf iCampo = enASFieldTypes.ValutazioneRischioFinale Then
+                    ElseIf iCampo = enASFieldTypes.StimaRischio2 Then
                         If Not SelectedRow.IsStimaRischioFinaleNull Then
                             strStima = SelectedRow.StimaRischioFinale
                             If Not SelectedRow.IsNoteStimaRischioFinaleNull Then
@@ -314,31 +314,31 @@ Partial Public Class frmDocAS
     Private Sub priRefreshVRDetails()
 #Disable Warning BC42016
         If Me.SelectedRow IsNot Nothing Then
-            priRefreshVRDetails(enASFieldTypes.Condizioni)
-            priRefreshVRDetails(enASFieldTypes.IndicazioniManuale)
-            priRefreshVRDetails(enASFieldTypes.LocalizzazionePericolo)
-            priRefreshVRDetails(enASFieldTypes.NoteValutazioneRischioResiduo)
+            priRefreshVRDetails(enASFieldTypes.CondizioneOperativa)
+            priRefreshVRDetails(enASFieldTypes.Indicazioni)
+            priRefreshVRDetails(enASFieldTypes.Localizzazione)
+            priRefreshVRDetails(enASFieldTypes.Note)
             priRefreshVRDetails(enASFieldTypes.Pericoli)
             priRefreshVRDetails(enASFieldTypes.Provvedimenti)
-            priRefreshVRDetails(enASFieldTypes.ValutazioneRischioResiduo)
+            priRefreshVRDetails(enASFieldTypes.RischioResiduo)
             priRefreshVRDetails(enASFieldTypes.Segnaletica)
-            priRefreshVRDetails(enASFieldTypes.ValutazioneRischioIniziale)
-            priRefreshVRDetails(enASFieldTypes.ValutazioneRischioFinale)
+            priRefreshVRDetails(enASFieldTypes.StimaRischio1)
+            priRefreshVRDetails(enASFieldTypes.StimaRischio2)
             priRefreshVRDetails(enASFieldTypes.Requisiti)
-            priRefreshVRDetails(enASFieldTypes.Annotazioni)
+            priRefreshVRDetails(enASFieldTypes.Note)
         Else
-            grdVR.CellValue(enASFieldTypes.Condizioni) = String.Empty
-            grdVR.CellValue(enASFieldTypes.IndicazioniManuale) = String.Empty
-            grdVR.CellValue(enASFieldTypes.LocalizzazionePericolo) = String.Empty
-            grdVR.CellValue(enASFieldTypes.NoteValutazioneRischioResiduo) = String.Empty
+            grdVR.CellValue(enASFieldTypes.CondizioneOperativa) = String.Empty
+            grdVR.CellValue(enASFieldTypes.Indicazioni) = String.Empty
+            grdVR.CellValue(enASFieldTypes.Localizzazione) = String.Empty
+            grdVR.CellValue(enASFieldTypes.Note) = String.Empty
             grdVR.CellValue(enASFieldTypes.Pericoli) = String.Empty
             grdVR.CellValue(enASFieldTypes.Provvedimenti) = String.Empty
-            grdVR.CellValue(enASFieldTypes.ValutazioneRischioResiduo) = String.Empty
+            grdVR.CellValue(enASFieldTypes.RischioResiduo) = String.Empty
             grdVR.CellValue(enASFieldTypes.Segnaletica) = String.Empty
-            grdVR.CellValue(enASFieldTypes.ValutazioneRischioIniziale) = String.Empty
-            grdVR.CellValue(enASFieldTypes.ValutazioneRischioFinale) = String.Empty
+            grdVR.CellValue(enASFieldTypes.StimaRischio1) = String.Empty
+            grdVR.CellValue(enASFieldTypes.StimaRischio2) = String.Empty
             grdVR.CellValue(enASFieldTypes.Requisiti) = String.Empty
-            grdVR.CellValue(enASFieldTypes.Annotazioni) = String.Empty
+            grdVR.CellValue(enASFieldTypes.Note) = String.Empty
         End If
 #Enable Warning BC42016
     End Sub

@@ -756,7 +756,7 @@ Partial Public Class frmToolVREditing
                         ' Aggiorno il contenuto del risk iniziale
                         SelectedVR.StimaRischioIniziale = clISO.Source
                         ' Editing speciale
-                        OnSpecialEditing(enASFieldTypes.txtStimaRischioIniziale)
+                        OnSpecialEditing(enASFieldTypes.StimaRischio1)
                         ' Refresh necessario
                         boNeedRefresh = True
                     End If
@@ -786,7 +786,7 @@ Partial Public Class frmToolVREditing
                         ' Aggiorno il contenuto del risk finale
                         SelectedVR.StimaRischioFinale = clISO.Source
                         ' Editing speciale
-                        OnSpecialEditing(enASFieldTypes.txtStimaRischioFinale)
+                        OnSpecialEditing(enASFieldTypes.StimaRischio2)
                         ' Refresh necessario
                         boNeedRefresh = True
                     End If

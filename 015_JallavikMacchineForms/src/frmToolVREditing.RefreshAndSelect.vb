@@ -825,7 +825,7 @@ Partial Public Class frmToolVREditing
             End Select
 
             'Evidenzia il Cambiamento (se la il checkstate è diverso), fornendo il Tipo di Campo interessato
-            Me.OnSpecialEditing(enASFieldTypes.Condizioni)
+            Me.OnSpecialEditing(enASFieldTypes.CondizioneOperativa)
 
         End If
 
@@ -851,7 +851,7 @@ Partial Public Class frmToolVREditing
                     Me.priRefreshSR(1)
                 End If
 
-                Me.OnSpecialEditing(enASFieldTypes.StimaRischioIniziale)
+                Me.OnSpecialEditing(enASFieldTypes.StimaRischio1)
 
             ElseIf sender Is Me.uSR2 Then
 
@@ -863,7 +863,7 @@ Partial Public Class frmToolVREditing
                     Me.priRefreshSR(2)
                 End If
 
-                Me.OnSpecialEditing(enASFieldTypes.StimaRischioFinale)
+                Me.OnSpecialEditing(enASFieldTypes.StimaRischio2)
 
             End If
 
@@ -889,7 +889,7 @@ Partial Public Class frmToolVREditing
                     Me.priRefreshSR(1)
                 End If
 
-                Me.OnSpecialEditing(enASFieldTypes.StimaRischioIniziale)
+                Me.OnSpecialEditing(enASFieldTypes.StimaRischio1)
 
             ElseIf sender Is Me.uISOSR2 Then
 
@@ -901,7 +901,7 @@ Partial Public Class frmToolVREditing
                     Me.priRefreshSR(2)
                 End If
 
-                Me.OnSpecialEditing(enASFieldTypes.StimaRischioFinale)
+                Me.OnSpecialEditing(enASFieldTypes.StimaRischio2)
 
             End If
 
@@ -937,10 +937,10 @@ Partial Public Class frmToolVREditing
 
                     If (sender Is Me.uISOSR1) Then
                         'R1 changed
-                        Me.OnSpecialEditing(enASFieldTypes.StimaRischioIniziale)
+                        Me.OnSpecialEditing(enASFieldTypes.StimaRischio1)
                     Else
                         'R2 changed
-                        Me.OnSpecialEditing(enASFieldTypes.StimaRischioFinale)
+                        Me.OnSpecialEditing(enASFieldTypes.StimaRischio2)
                     End If
                 End If
             End If

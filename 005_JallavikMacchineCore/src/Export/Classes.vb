@@ -32,20 +32,6 @@ Namespace Export
         Note = 19
         Requisiti = 21
         Valutazione = 23
-        ' The names the risk-assessment windows give the same fields
-        Condizioni = CondizioneOperativa
-        LocalizzazionePericolo = Localizzazione
-        ValutazioneRischioIniziale = StimaRischio1
-        StimaRischioIniziale = StimaRischio1
-        txtStimaRischioIniziale = StimaRischio1
-        IndicazioniManuale = Indicazioni
-        Cartelli = Segnaletica
-        ValutazioneRischioFinale = StimaRischio2
-        StimaRischioFinale = StimaRischio2
-        txtStimaRischioFinale = StimaRischio2
-        ValutazioneRischioResiduo = RischioResiduo
-        NoteValutazioneRischioResiduo = Note
-        Annotazioni = Note
     End Enum 'Tipologie dei campi utilizzati per inserire valori nell'analisi prioristica
 
 #End Region
