@@ -61,8 +61,8 @@ Namespace Jallavik.Tests
         <Fact>
         Public Sub TheFiftyThirdLetteredItemIsNumberedAaa()
             Dim nNodo As New clNodoNorma()
-            Assert.Equal("az", nNodo.ConvertiAraboIn(52, Global.Jallavik.Macchine.Core.UI.enTipoNumerazione.lettere_minuscole_puntate))
-            Assert.Equal("aaa", nNodo.ConvertiAraboIn(53, Global.Jallavik.Macchine.Core.UI.enTipoNumerazione.lettere_minuscole_puntate))
+            Assert.Equal("az", nNodo.ConvertiAraboIn(52, Global.Jallavik.Macchine.Core.UI.enTipoNumerazione.AlfabetoMinuscolo))
+            Assert.Equal("aaa", nNodo.ConvertiAraboIn(53, Global.Jallavik.Macchine.Core.UI.enTipoNumerazione.AlfabetoMinuscolo))
         End Sub
 
         ''' <summary>

@@ -284,7 +284,7 @@ Public Class clNodoCartello
                 ' the Latin repeat form. E.g. under parent "1" with separator ".", index 3 and
                 ' copy 2 give "1.3 bis" when the numbering prints digits.
                 If (InnerIndexCopy) Then
-                    sRitorno &= " " & ConvertiAraboIn(InnerIndexCopy, enTipoNumerazione.romani_bis)
+                    sRitorno &= " " & ConvertiAraboIn(InnerIndexCopy, enTipoNumerazione.AvverbioNumeraleMinuscolo)
                 End If
 
                 Return sRitorno
@@ -355,20 +355,20 @@ Public Class clNodoCartello
         If (iNumeroArabo > 0) Then
             ' *** 20140718 ***
             Select Case iConversione
-                Case enTipoNumerazione.lettere_minuscole_puntate
+                Case enTipoNumerazione.AlfabetoMinuscolo
                     sRitorno = priConv123abc(iNumeroArabo)
-                Case enTipoNumerazione.romani_minuscolo
+                Case enTipoNumerazione.RomanoMinuscolo
                     sRitorno = priConv123iii(iNumeroArabo)
-                Case enTipoNumerazione.romani_bis
+                Case enTipoNumerazione.AvverbioNumeraleMinuscolo
                     sRitorno = priConv123bis(iNumeroArabo)
-                Case enTipoNumerazione.lettere_maiuscole_puntate
+                Case enTipoNumerazione.AlfabetoMaiuscolo
                     ' The upper-case types reuse the lower-case conversion, e.g. 4 gives "IV"
                     ' and 2 gives "BIS".
-                    sRitorno = ConvertiAraboIn(iNumeroArabo, enTipoNumerazione.lettere_minuscole_puntate).ToUpper
-                Case enTipoNumerazione.romani_maiuscolo
-                    sRitorno = ConvertiAraboIn(iNumeroArabo, enTipoNumerazione.romani_minuscolo).ToUpper
-                Case enTipoNumerazione.romani_bis_maiuscolo
-                    sRitorno = ConvertiAraboIn(iNumeroArabo, enTipoNumerazione.romani_bis).ToUpper
+                    sRitorno = ConvertiAraboIn(iNumeroArabo, enTipoNumerazione.AlfabetoMinuscolo).ToUpper
+                Case enTipoNumerazione.RomanoMaiuscolo
+                    sRitorno = ConvertiAraboIn(iNumeroArabo, enTipoNumerazione.RomanoMinuscolo).ToUpper
+                Case enTipoNumerazione.AvverbioNumeraleMaiuscolo
+                    sRitorno = ConvertiAraboIn(iNumeroArabo, enTipoNumerazione.AvverbioNumeraleMinuscolo).ToUpper
                 Case Else
                     ' Types not listed above return the plain digits, converted to String on
                     ' return.

@@ -149,7 +149,7 @@ Public Class clNodoNorma
                 ' A nonzero copy index appends its Latin repeat form, e.g. copy 3 adds " ter"
                 ' after the index.
                 If (InnerIndexCopy) Then
-                    sRitorno &= " " & ConvertiAraboIn(InnerIndexCopy, enTipoNumerazione.romani_bis)
+                    sRitorno &= " " & ConvertiAraboIn(InnerIndexCopy, enTipoNumerazione.AvverbioNumeraleMinuscolo)
                 End If
 
                 Return sRitorno
@@ -275,18 +275,18 @@ Public Class clNodoNorma
         If (iNumeroArabo > 0) Then
             ' *** 20140718 ***
             Select Case iConversione
-                Case enTipoNumerazione.lettere_minuscole_puntate
+                Case enTipoNumerazione.AlfabetoMinuscolo
                     sRitorno = priConv123abc(iNumeroArabo)
-                Case enTipoNumerazione.romani_minuscolo
+                Case enTipoNumerazione.RomanoMinuscolo
                     sRitorno = priConv123iii(iNumeroArabo)
-                Case enTipoNumerazione.romani_bis
+                Case enTipoNumerazione.AvverbioNumeraleMinuscolo
                     sRitorno = priConv123bis(iNumeroArabo)
-                Case enTipoNumerazione.lettere_maiuscole_puntate
-                    sRitorno = ConvertiAraboIn(iNumeroArabo, enTipoNumerazione.lettere_minuscole_puntate).ToUpper
-                Case enTipoNumerazione.romani_maiuscolo
-                    sRitorno = ConvertiAraboIn(iNumeroArabo, enTipoNumerazione.romani_minuscolo).ToUpper
-                Case enTipoNumerazione.romani_bis_maiuscolo
-                    sRitorno = ConvertiAraboIn(iNumeroArabo, enTipoNumerazione.romani_bis).ToUpper
+                Case enTipoNumerazione.AlfabetoMaiuscolo
+                    sRitorno = ConvertiAraboIn(iNumeroArabo, enTipoNumerazione.AlfabetoMinuscolo).ToUpper
+                Case enTipoNumerazione.RomanoMaiuscolo
+                    sRitorno = ConvertiAraboIn(iNumeroArabo, enTipoNumerazione.RomanoMinuscolo).ToUpper
+                Case enTipoNumerazione.AvverbioNumeraleMaiuscolo
+                    sRitorno = ConvertiAraboIn(iNumeroArabo, enTipoNumerazione.AvverbioNumeraleMinuscolo).ToUpper
                 Case Else
                     ' Types not listed above return the plain digits as a String.
                     Return iNumeroArabo

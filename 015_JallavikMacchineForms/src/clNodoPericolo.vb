@@ -188,17 +188,17 @@ Public Class clNodoPericolo
                     ' The parent's separator, not this node's, goes between the parent's index and
                     ' this node's own number. Each level formats its number with its own
                     ' TipoNumerazione. For example, a parent "2" with separator "." and a child
-                    ' with InnerIndex 3 and Ascii numbering gives "2.c".
+                    ' with InnerIndex 3 and AlfabetoMinuscolo numbering gives "2.c".
                     sParentCI = Parent.CompleteIndex & Parent.Separator & ConvertiAraboIn(InnerIndex)
                 Else
                     sParentCI = ConvertiAraboIn(InnerIndex)
                 End If
                 '
                 If InnerIndexCopy <> 0 Then
-                    ' The copy suffix is always lowercase Bis style, whatever TipoNumerazione
+                    ' The copy suffix is always AvverbioNumeraleMinuscolo style, whatever TipoNumerazione
                     ' says, and is joined with a space: "2.c" with InnerIndexCopy 2 gives "2.c
                     ' bis".
-                    sParentCI &= " " & ConvertiAraboIn(InnerIndexCopy, enTipoNumerazione.Bis)
+                    sParentCI &= " " & ConvertiAraboIn(InnerIndexCopy, enTipoNumerazione.AvverbioNumeraleMinuscolo)
                 End If
                 '
                 si = sParentCI
@@ -261,18 +261,18 @@ Public Class clNodoPericolo
 
             Select Case iConversione
 
-                Case Macchine.Core.UI.enTipoNumerazione.Ascii
+                Case Macchine.Core.UI.enTipoNumerazione.AlfabetoMinuscolo
                     sr = priConv123abc(iNumeroArabo)
-                Case Macchine.Core.UI.enTipoNumerazione.AsciiMaiuscolo
-                    sr = ConvertiAraboIn(iNumeroArabo, enTipoNumerazione.Ascii).ToUpper
-                Case Macchine.Core.UI.enTipoNumerazione.Romano
+                Case Macchine.Core.UI.enTipoNumerazione.AlfabetoMaiuscolo
+                    sr = ConvertiAraboIn(iNumeroArabo, enTipoNumerazione.AlfabetoMinuscolo).ToUpper
+                Case Macchine.Core.UI.enTipoNumerazione.RomanoMinuscolo
                     sr = priConv123iii(iNumeroArabo)
                 Case Macchine.Core.UI.enTipoNumerazione.RomanoMaiuscolo
-                    sr = ConvertiAraboIn(iNumeroArabo, enTipoNumerazione.Romano).ToUpper
-                Case Macchine.Core.UI.enTipoNumerazione.Bis
+                    sr = ConvertiAraboIn(iNumeroArabo, enTipoNumerazione.RomanoMinuscolo).ToUpper
+                Case Macchine.Core.UI.enTipoNumerazione.AvverbioNumeraleMinuscolo
                     sr = priConv123bis(iNumeroArabo)
-                Case Macchine.Core.UI.enTipoNumerazione.BisMaiuscolo
-                    sr = ConvertiAraboIn(iNumeroArabo, enTipoNumerazione.Bis).ToUpper
+                Case Macchine.Core.UI.enTipoNumerazione.AvverbioNumeraleMaiuscolo
+                    sr = ConvertiAraboIn(iNumeroArabo, enTipoNumerazione.AvverbioNumeraleMinuscolo).ToUpper
                 Case Else
                     ' Any other numbering type yields plain decimal digits.
                     sr = iNumeroArabo

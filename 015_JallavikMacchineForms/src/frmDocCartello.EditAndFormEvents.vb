@@ -752,22 +752,22 @@ Partial Public Class frmDocCartello
         End If
     End Sub
     Private Sub mnuNewCapitoloAfter_Click(sender As Object, e As EventArgs) Handles mnuNewCapitoloAfter.Click
-        AggiungiNodo(1, True, frmToolAggiungi.eOKClickedEventArgs.enPosizione.Dopo, enTipoNumerazione.Standard)
+        AggiungiNodo(1, True, frmToolAggiungi.eOKClickedEventArgs.enPosizione.Dopo, enTipoNumerazione.Automatica)
     End Sub
     Private Sub mnuNewCapitoloInto_Click(sender As Object, e As EventArgs) Handles mnuNewCapitoloInto.Click
-        AggiungiNodo(1, True, frmToolAggiungi.eOKClickedEventArgs.enPosizione.Dentro, enTipoNumerazione.Standard)
+        AggiungiNodo(1, True, frmToolAggiungi.eOKClickedEventArgs.enPosizione.Dentro, enTipoNumerazione.Automatica)
     End Sub
     Private Sub mnuNewCapitoloBefore_Click(sender As Object, e As EventArgs) Handles mnuNewCapitoloBefore.Click
-        AggiungiNodo(1, True, frmToolAggiungi.eOKClickedEventArgs.enPosizione.Prima, enTipoNumerazione.Standard)
+        AggiungiNodo(1, True, frmToolAggiungi.eOKClickedEventArgs.enPosizione.Prima, enTipoNumerazione.Automatica)
     End Sub
     Private Sub mnuNewPericoloAfter_Click(sender As Object, e As EventArgs) Handles mnuNewCartelloAfter.Click
-        AggiungiNodo(1, False, frmToolAggiungi.eOKClickedEventArgs.enPosizione.Dopo, enTipoNumerazione.Standard)
+        AggiungiNodo(1, False, frmToolAggiungi.eOKClickedEventArgs.enPosizione.Dopo, enTipoNumerazione.Automatica)
     End Sub
     Private Sub mnuNewPericoloInto_Click(sender As Object, e As EventArgs) Handles mnuNewCartelloInto.Click
-        AggiungiNodo(1, False, frmToolAggiungi.eOKClickedEventArgs.enPosizione.Dentro, enTipoNumerazione.Standard)
+        AggiungiNodo(1, False, frmToolAggiungi.eOKClickedEventArgs.enPosizione.Dentro, enTipoNumerazione.Automatica)
     End Sub
     Private Sub mnuNewPericoloBefore_Click(sender As Object, e As EventArgs) Handles mnuNewCartelloBefore.Click
-        AggiungiNodo(1, False, frmToolAggiungi.eOKClickedEventArgs.enPosizione.Prima, enTipoNumerazione.Standard)
+        AggiungiNodo(1, False, frmToolAggiungi.eOKClickedEventArgs.enPosizione.Prima, enTipoNumerazione.Automatica)
     End Sub
     Private Sub mnuNewRaccolta_Click(sender As Object, e As EventArgs) Handles mnuNewRaccolta.Click
         AggiungiRaccolta()

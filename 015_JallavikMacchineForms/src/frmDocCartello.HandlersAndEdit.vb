@@ -39,11 +39,11 @@ Partial Class frmDocCartello
         barStatus.PerformLayout()
 
         'Setta i tag al menu Numeri
-        mnuNumeri123.Tag = Core.UI.enTipoNumerazione.e123
-        mnuNumeriABCLower.Tag = Core.UI.enTipoNumerazione.eABC
-        mnuNumeriABCUpper.Tag = Core.UI.enTipoNumerazione.eABCUpper
-        mnuNumeriRomaLower.Tag = Core.UI.enTipoNumerazione.eRoma
-        mnuNumeriRomaUpper.Tag = Core.UI.enTipoNumerazione.eRomaUpper
+        mnuNumeri123.Tag = Core.UI.enTipoNumerazione.Automatica
+        mnuNumeriABCLower.Tag = Core.UI.enTipoNumerazione.AlfabetoMinuscolo
+        mnuNumeriABCUpper.Tag = Core.UI.enTipoNumerazione.AlfabetoMaiuscolo
+        mnuNumeriRomaLower.Tag = Core.UI.enTipoNumerazione.RomanoMinuscolo
+        mnuNumeriRomaUpper.Tag = Core.UI.enTipoNumerazione.RomanoMaiuscolo
 
         If Not Framework.App.BaseApp.DesignMode Then
             'Setta font

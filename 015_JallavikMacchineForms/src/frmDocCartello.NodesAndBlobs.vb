@@ -76,7 +76,7 @@ Partial Public Class frmDocCartello
                     Dim nuovoNodo As clNodoCartello = New clNodoCartello
 
                     nuovoNodo.GroupName = "CAP"
-                    nuovoNodo.TipoNumerazione = enTipoNumerazione.Numerico
+                    nuovoNodo.TipoNumerazione = enTipoNumerazione.Automatica
                     nuovoNodo.GUID = Guid.NewGuid()
                     nuovoNodo.ImageIndex = nuovoNodo.SuggestedIconIndex
                     nuovoNodo.SelectedImageIndex = nuovoNodo.ImageIndex
@@ -647,15 +647,15 @@ Partial Public Class frmDocCartello
                 'Aggiornamento 20100521
                 rNodo.InnerIndex = r.NumerazioneInterna
                 rNodo.InnerIndexCopy = r.NumerazioneInternaCopia
-                ' A missing or non-numeric TipoNumerazione falls back to Numerico.
+                ' A missing or non-numeric TipoNumerazione falls back to Automatica.
                 If Not r.IsTipoNumerazioneNull Then
                     If IsNumeric(r.TipoNumerazione) Then
                         rNodo.TipoNumerazione = CType(r.TipoNumerazione, enTipoNumerazione)
                     Else
-                        rNodo.TipoNumerazione = enTipoNumerazione.Numerico
+                        rNodo.TipoNumerazione = enTipoNumerazione.Automatica
                     End If
                 Else
-                    rNodo.TipoNumerazione = enTipoNumerazione.Numerico
+                    rNodo.TipoNumerazione = enTipoNumerazione.Automatica
                 End If
 
                 'Fine Aggiornamento 20100521

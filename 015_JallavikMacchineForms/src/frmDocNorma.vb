@@ -831,10 +831,10 @@ Partial Public Class frmDocNorma
                     If IsNumeric(rowRequisito.TipoNumerazione) Then
                         nNode.TipoNumerazione = CType(CByte(rowRequisito.TipoNumerazione), enTipoNumerazione)
                     Else
-                        nNode.TipoNumerazione = enTipoNumerazione.UNO_DUE_TRE
+                        nNode.TipoNumerazione = enTipoNumerazione.Automatica
                     End If
                 Else
-                    nNode.TipoNumerazione = enTipoNumerazione.UNO_DUE_TRE
+                    nNode.TipoNumerazione = enTipoNumerazione.Automatica
                 End If
 
                 nNode.Separator = If(rowRequisito.IsSeparatoreNull, ".", rowRequisito.Separatore)
@@ -1057,27 +1057,27 @@ Partial Public Class frmDocNorma
     End Sub
 
     Private Sub mnuNewCapitoloAfter_Click(sender As Object, e As System.EventArgs) Handles mnuNewCapitoloAfter.Click
-        AggiungiNodo(1, True, frmToolAggiungi.eOKClickedEventArgs.enPosizione.Dopo, enTipoNumerazione.UNO_DUE_TRE)
+        AggiungiNodo(1, True, frmToolAggiungi.eOKClickedEventArgs.enPosizione.Dopo, enTipoNumerazione.Automatica)
     End Sub
 
     Private Sub mnuNewCapitoloInto_Click(sender As System.Object, e As System.EventArgs) Handles mnuNewCapitoloInto.Click
-        AggiungiNodo(1, True, frmToolAggiungi.eOKClickedEventArgs.enPosizione.Dentro, enTipoNumerazione.UNO_DUE_TRE)
+        AggiungiNodo(1, True, frmToolAggiungi.eOKClickedEventArgs.enPosizione.Dentro, enTipoNumerazione.Automatica)
     End Sub
 
     Private Sub mnuNewCapitoloBefore_Click(sender As Object, e As System.EventArgs) Handles mnuNewCapitoloBefore.Click
-        AggiungiNodo(1, True, frmToolAggiungi.eOKClickedEventArgs.enPosizione.Prima, enTipoNumerazione.UNO_DUE_TRE)
+        AggiungiNodo(1, True, frmToolAggiungi.eOKClickedEventArgs.enPosizione.Prima, enTipoNumerazione.Automatica)
     End Sub
 
     Private Sub mnuNewRequisitoAfter_Click(sender As Object, e As System.EventArgs) Handles mnuNewRequisitoAfter.Click
-        AggiungiNodo(1, False, frmToolAggiungi.eOKClickedEventArgs.enPosizione.Dopo, enTipoNumerazione.UNO_DUE_TRE)
+        AggiungiNodo(1, False, frmToolAggiungi.eOKClickedEventArgs.enPosizione.Dopo, enTipoNumerazione.Automatica)
     End Sub
 
     Private Sub mnuNewRequisitoInto_Click(sender As System.Object, e As System.EventArgs) Handles mnuNewRequisitoInto.Click
-        AggiungiNodo(1, False, frmToolAggiungi.eOKClickedEventArgs.enPosizione.Dentro, enTipoNumerazione.UNO_DUE_TRE)
+        AggiungiNodo(1, False, frmToolAggiungi.eOKClickedEventArgs.enPosizione.Dentro, enTipoNumerazione.Automatica)
     End Sub
 
     Private Sub mnuNewRequisitoBefore_Click(sender As Object, e As System.EventArgs) Handles mnuNewRequisitoBefore.Click
-        AggiungiNodo(1, False, frmToolAggiungi.eOKClickedEventArgs.enPosizione.Prima, enTipoNumerazione.UNO_DUE_TRE)
+        AggiungiNodo(1, False, frmToolAggiungi.eOKClickedEventArgs.enPosizione.Prima, enTipoNumerazione.Automatica)
     End Sub
 
     Private Sub buTreeLeft_Click(sender As Object, e As System.EventArgs) Handles buTreeLeft.Click
@@ -1490,11 +1490,11 @@ Partial Public Class frmDocNorma
         Me.rtfEditorRequisito.VisibleInsertPictures = True
 
         ' These tags carry the numbering type that mnuNumeri_Click reads back.
-        Me.mnuNumeri123.Tag = enTipoNumerazione.UNO_DUE_TRE
-        Me.mnuNumeriABCLower.Tag = enTipoNumerazione.A_B_C_MINUS
-        Me.mnuNumeriABCUpper.Tag = enTipoNumerazione.A_B_C_MAIUS
-        Me.mnuNumeriRomaLower.Tag = enTipoNumerazione.I_II_III_MINUS
-        Me.mnuNumeriRomaUpper.Tag = enTipoNumerazione.I_II_III_MAIUS
+        Me.mnuNumeri123.Tag = enTipoNumerazione.Automatica
+        Me.mnuNumeriABCLower.Tag = enTipoNumerazione.AlfabetoMinuscolo
+        Me.mnuNumeriABCUpper.Tag = enTipoNumerazione.AlfabetoMaiuscolo
+        Me.mnuNumeriRomaLower.Tag = enTipoNumerazione.RomanoMinuscolo
+        Me.mnuNumeriRomaUpper.Tag = enTipoNumerazione.RomanoMaiuscolo
 
         'Carica Immagini nella Lista
         Narbware.ImagelistFixed.AddFromImage(My.Resources.Folder01s16, Me.il16)

@@ -2012,11 +2012,11 @@ Partial Public Class frmDocPericolo : Inherits Jallavik.Macchine.Core.WinManager
             Next
 
             ' numerazione
-            Me.mnuNumeri123.Tag = enTipoNumerazione.Numerico
-            Me.mnuNumeriABCLower.Tag = enTipoNumerazione.AlfanumericoLower
-            Me.mnuNumeriABCUpper.Tag = enTipoNumerazione.AlfanumericoUpper
-            Me.mnuNumeriRomaLower.Tag = enTipoNumerazione.RomanoLower
-            Me.mnuNumeriRomaUpper.Tag = enTipoNumerazione.RomanoUpper
+            Me.mnuNumeri123.Tag = enTipoNumerazione.Automatica
+            Me.mnuNumeriABCLower.Tag = enTipoNumerazione.AlfabetoMinuscolo
+            Me.mnuNumeriABCUpper.Tag = enTipoNumerazione.AlfabetoMaiuscolo
+            Me.mnuNumeriRomaLower.Tag = enTipoNumerazione.RomanoMinuscolo
+            Me.mnuNumeriRomaUpper.Tag = enTipoNumerazione.RomanoMaiuscolo
 
         End If
 

@@ -546,7 +546,7 @@ Partial Public Class frmDocVRVR2
                         iCINumber = String.Format("{0}{1}{2}", tmpCICompleto, tmpSeparatore, iCINumber)
                     End If
                     If (iNumerazioneInternaCopia > 0) Then
-                        iCINumber = String.Format("{0} {1}", iCINumber, NodeOrdered.ConvertiNumerazione(iNumerazioneInternaCopia, enTipoNumerazione.Alfabetica))
+                        iCINumber = String.Format("{0} {1}", iCINumber, NodeOrdered.ConvertiNumerazione(iNumerazioneInternaCopia, enTipoNumerazione.AlfabetoMinuscolo))
                     End If
                     ' Codes are cut to 20 characters, so an overlong code loses its tail, the
                     ' copy suffix first.

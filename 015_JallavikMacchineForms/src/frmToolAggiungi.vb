@@ -6,7 +6,7 @@ Public Class frmToolAggiungi
     ''' <summary>
     ''' This default must match mnuNumeri123, which the designer marks as checked.
     ''' </summary>
-    Public TipoNumerazione As enTipoNumerazione = enTipoNumerazione.NumeriInteri
+    Public TipoNumerazione As enTipoNumerazione = enTipoNumerazione.Automatica
 
     Private Sub frmToolAggiungi_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
@@ -69,11 +69,11 @@ Public Class frmToolAggiungi
         Me.txtQta.TextBox.MinimumSize = New Drawing.Size(CType(New System.ComponentModel.ComponentResourceManager(GetType(frmToolAggiungi)).GetObject("txtQta.Size"), Drawing.Size).Width, 0)
 
         'imposto i tag dei menù del tipo di numerazione
-        Me.mnuNumeri123.Tag = enTipoNumerazione.NumeriInteri
-        Me.mnuNumeriABCLower.Tag = enTipoNumerazione.LettereMinibuscole
-        Me.mnuNumeriABCUpper.Tag = enTipoNumerazione.LettereMaiuscole
-        Me.mnuNumeriRomaLower.Tag = enTipoNumerazione.NumeriRomaniMinuscoli
-        Me.mnuNumeriRomaUpper.Tag = enTipoNumerazione.NumeriRomaniMaiuscoli
+        Me.mnuNumeri123.Tag = enTipoNumerazione.Automatica
+        Me.mnuNumeriABCLower.Tag = enTipoNumerazione.AlfabetoMinuscolo
+        Me.mnuNumeriABCUpper.Tag = enTipoNumerazione.AlfabetoMaiuscolo
+        Me.mnuNumeriRomaLower.Tag = enTipoNumerazione.RomanoMinuscolo
+        Me.mnuNumeriRomaUpper.Tag = enTipoNumerazione.RomanoMaiuscolo
     End Sub
 
     ''' <summary>

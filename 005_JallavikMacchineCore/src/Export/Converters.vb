@@ -190,41 +190,6 @@ Namespace UI
         AvverbioNumeraleMinuscolo
         AvverbioNumeraleMaiuscolo
 
-        ' The names the document windows and trees give the same numberings
-        Numerico = Automatica
-        Standard = Automatica
-        NumeriInteri = Automatica
-        UNO_DUE_TRE = Automatica
-        e123 = Automatica
-        Ascii = AlfabetoMinuscolo
-        Alfabetica = AlfabetoMinuscolo
-        AlfanumericoLower = AlfabetoMinuscolo
-        A_B_C_MINUS = AlfabetoMinuscolo
-        eABC = AlfabetoMinuscolo
-        LettereMinibuscole = AlfabetoMinuscolo
-        lettere_minuscole_puntate = AlfabetoMinuscolo
-        AsciiMaiuscolo = AlfabetoMaiuscolo
-        AlfanumericoUpper = AlfabetoMaiuscolo
-        A_B_C_MAIUS = AlfabetoMaiuscolo
-        eABCUpper = AlfabetoMaiuscolo
-        LettereMaiuscole = AlfabetoMaiuscolo
-        lettere_maiuscole_puntate = AlfabetoMaiuscolo
-        Romano = RomanoMinuscolo
-        RomanoLower = RomanoMinuscolo
-        I_II_III_MINUS = RomanoMinuscolo
-        eRoma = RomanoMinuscolo
-        NumeriRomaniMinuscoli = RomanoMinuscolo
-        romani_minuscolo = RomanoMinuscolo
-        RomanoUpper = RomanoMaiuscolo
-        I_II_III_MAIUS = RomanoMaiuscolo
-        eRomaUpper = RomanoMaiuscolo
-        NumeriRomaniMaiuscoli = RomanoMaiuscolo
-        romani_maiuscolo = RomanoMaiuscolo
-        Bis = AvverbioNumeraleMinuscolo
-        romani_bis = AvverbioNumeraleMinuscolo
-        BisMaiuscolo = AvverbioNumeraleMaiuscolo
-        romani_bis_maiuscolo = AvverbioNumeraleMaiuscolo
-
     End Enum 'Tipi di numerazione automatica
 
 #End Region
