@@ -37,7 +37,7 @@ Public MustInherit Class absHomeGenerator
         LinkEsterni = 7
     End Enum
 
-    ''' <summary>The pages of a machine's home; FT and NORME are the names frmHomeMacchina uses.</summary>
+    ''' <summary>The pages of a machine's home.</summary>
     Public Enum enHomeMacchina As Integer
         Home = 0
         NormeApplicate = 1
@@ -46,8 +46,6 @@ Public MustInherit Class absHomeGenerator
         Manutenzione = 4
         StatoAvanzamento = 5
         LinkEsterni = 6
-        NORME = NormeApplicate
-        FT = FascicoloTecnico
     End Enum
 
 #End Region

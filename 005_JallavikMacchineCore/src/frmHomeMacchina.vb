@@ -354,7 +354,7 @@ Public Class frmHomeMacchina
                 ' Only a confirmed dialog reloads the machine data and returns to the standards
                 ' page.
                 htmGen.UpdateMacchine()
-                htmGen.GoToPage(absHomeGenerator.enHomeMacchina.NORME)
+                htmGen.GoToPage(absHomeGenerator.enHomeMacchina.NormeApplicate)
             End If
         End If
 
@@ -364,13 +364,13 @@ Public Class frmHomeMacchina
         webHome.Refresh()
         Dim boEnabled As Boolean = True
         Select Case iPageNumber
-            Case absHomeGenerator.enHomeMacchina.Home, absHomeGenerator.enHomeMacchina.FT
-                ' The array is indexed by page number, so Home, NORME and FT must keep the values
+            Case absHomeGenerator.enHomeMacchina.Home, absHomeGenerator.enHomeMacchina.FascicoloTecnico
+                ' The array is indexed by page number, so Home, NormeApplicate and FascicoloTecnico must keep the values
                 ' 0, 1 and 2, matching the order of the managers built in New. Any other value
                 ' would throw here.
                 rptManager = rptManList(iPageNumber)
                 boEnabled = True
-            Case absHomeGenerator.enHomeMacchina.NORME
+            Case absHomeGenerator.enHomeMacchina.NormeApplicate
                 If htmGen.DataSource.relMacchinaNorma.Rows.Count > 0 Then
                     rptManager = rptManList(iPageNumber)
                     boEnabled = True
