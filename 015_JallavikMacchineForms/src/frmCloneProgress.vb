@@ -60,23 +60,23 @@ Public Class frmCloneProgress : Implements IAppWinStyle
 
       Select Case command.OperationState
 
-         Case enCloneOperationState.LoadData
+         Case enCloneOperationState.LoadingDB
             Me.proSafeSetLabel(labMessage, BaseApp.GetString("Caricamento dati dal database..."))
             Me.proSafeSetLabel(labJunk, BaseApp.GetString("Caricamento dati dal database..."))
-         Case enCloneOperationState.SaveOnDB
+         Case enCloneOperationState.SavingDB
             Me.proSafeSetLabel(labMessage, BaseApp.GetString("Salvataggio dati sul database..."))
             Me.proSafeSetLabel(labJunk, BaseApp.GetString("Salvataggio dati sul database..."))
-         Case enCloneOperationState.SaveCopyAll
+         Case enCloneOperationState.ProcessingData
             Me.proSafeSetLabel(labMessage, BaseApp.GetString("Copia in corso..."))
             Me.proSafeSetLabel(labJunk, BaseApp.GetString("Copia elementi in corso..."))
-         Case enCloneOperationState.Canceled
+         Case enCloneOperationState.Aborted
             Me.proSafeSetLabel(labMessage, BaseApp.GetString("Operazione annullata"))
             Me.proSafeSetLabel(labJunk, BaseApp.GetString("Operazione annullata"))
             BaseApp.Current.EventMan.Generate(2504)
             BaseApp.Current.EventMan.Display()
             RaiseEvent eCancelled()
             Me.DialogResult = Windows.Forms.DialogResult.Cancel
-         Case enCloneOperationState.Finished
+         Case enCloneOperationState.Completed
             Me.proSafeSetLabel(labMessage, BaseApp.GetString("Operazione completata"))
             Me.proSafeSetLabel(labJunk, BaseApp.GetString("Operazione completata"))
             BaseApp.Current.EventMan.Generate(2501)
@@ -127,8 +127,8 @@ Public Class frmCloneProgress : Implements IAppWinStyle
    Private Sub frmCloneProgress_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
 
       If command Is Nothing Then Return
-      ' The Canceled and Finished states have already raised their event.
-      If command.OperationState = enCloneOperationState.Canceled OrElse command.OperationState = enCloneOperationState.Finished Then Return
+      ' The Aborted and Completed states have already raised their event.
+      If command.OperationState = enCloneOperationState.Aborted OrElse command.OperationState = enCloneOperationState.Completed Then Return
       If command.Canceled Then RaiseEvent eCancelled() Else RaiseEvent eFinished()
 
    End Sub

@@ -20,12 +20,6 @@ Namespace Enums
         SavingDB
         Aborted = 666
         Completed = 999
-        ' The names the clone progress window gives the same states
-        LoadData = LoadingDB
-        SaveCopyAll = ProcessingData
-        SaveOnDB = SavingDB
-        Canceled = Aborted
-        Finished = Completed
 
     End Enum
 
