@@ -81,7 +81,7 @@ Namespace Export
                 Case enImpExpOperationState.Completed 'Scrittura file effettuata con successo
                     BaseApp.Current.GlobalLogger.AppendLine("Export", enGlobalLoggerSeverity.Info, BaseApp.GetString("Esportazione effettuata con successo."))
 
-                Case enImpExpOperationState.ProcessingData, enImpExpOperationState.ProcessingData
+                Case enImpExpOperationState.ProcessingData
                     BaseApp.Current.GlobalLogger.AppendLine("Export", enGlobalLoggerSeverity.Info, BaseApp.GetString("Esportazione elementi in corso..."))
 
                 Case enImpExpOperationState.ProcessingFile

@@ -115,7 +115,7 @@ Partial Public Class frmExportNorma
                 BaseApp.Current.GlobalLogger.AppendLine("CheckFile", enGlobalLoggerSeverity.Info, BaseApp.GetStringFormat("Controllo validità del file {0}...", txtFileName.Text))
             Case enImpExpOperationState.Completed
                 BaseApp.Current.GlobalLogger.AppendLine("Export", enGlobalLoggerSeverity.Info, BaseApp.GetString("Esportazione effettuata con successo."))
-            Case enImpExpOperationState.ProcessingData, enImpExpOperationState.ProcessingData
+            Case enImpExpOperationState.ProcessingData
                 BaseApp.Current.GlobalLogger.AppendLine("Export", enGlobalLoggerSeverity.Info, BaseApp.GetString("Esportazione elementi in corso..."))
             Case enImpExpOperationState.ProcessingFile
                 BaseApp.Current.GlobalLogger.AppendLine("Export", enGlobalLoggerSeverity.Info, BaseApp.GetString("Salvataggio del file..."))

@@ -2186,7 +2186,7 @@ Namespace WinManager
                 Case Global.Jallavik.DataObjects.Library.Enums.enImpExpOperationState.Completed
                     Return BaseApp.GetString("Esportazione effettuata con successo.")
 
-                Case Global.Jallavik.DataObjects.Library.Enums.enImpExpOperationState.ProcessingData, Global.Jallavik.DataObjects.Library.Enums.enImpExpOperationState.ProcessingData
+                Case Global.Jallavik.DataObjects.Library.Enums.enImpExpOperationState.ProcessingData
                     Return BaseApp.GetString("Esportazione elementi in corso...")
 
                 Case Global.Jallavik.DataObjects.Library.Enums.enImpExpOperationState.ProcessingData
