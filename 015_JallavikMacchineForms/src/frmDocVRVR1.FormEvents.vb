@@ -323,15 +323,15 @@ Partial Public Class frmDocVRVR1
         If Not oNode Is Nothing Then
             If Me.lisNodeSelection IsNot Nothing AndAlso Me.lisNodeSelection.Count > 0 Then
                 If Me.lisNodeSelection.Contains(oNode.GUID) Then
-                    e.CheckStateEnableDisable = enEnableDisableCheckState.Checked
+                    e.CheckStateEnableDisable = enEnableDisableCheckState.CheckedExplicit
                 Else
-                    e.CheckStateEnableDisable = enEnableDisableCheckState.Unchecked
+                    e.CheckStateEnableDisable = enEnableDisableCheckState.UncheckedExplicit
                 End If
             Else
-                e.CheckStateEnableDisable = enEnableDisableCheckState.Unchecked
+                e.CheckStateEnableDisable = enEnableDisableCheckState.UncheckedExplicit
             End If
         Else
-            e.CheckStateEnableDisable = enEnableDisableCheckState.None
+            e.CheckStateEnableDisable = enEnableDisableCheckState.LockedUncheckedImplicitNoSelectable
         End If
     End Sub
 
@@ -352,7 +352,7 @@ Partial Public Class frmDocVRVR1
                 For Each oReq As cemfuDataSet.RequisitoRow In aNodes
                     ' Ticking adds each subtree GUID once, and unticking removes them, so a
                     ' re-tick never creates duplicates.
-                    If e.CheckStateEnableDisable = enEnableDisableCheckState.Checked Then
+                    If e.CheckStateEnableDisable = enEnableDisableCheckState.CheckedExplicit Then
                         If Me.lisNodeSelection Is Nothing Then
                             Me.lisNodeSelection = New List(Of Guid)
                             Me.lisNodeSelection.Add(oReq.GUID)

@@ -338,18 +338,18 @@ Partial Public Class frmDocVRVR2
         Dim nodeoOrd As BaseNode = e.Node
 
         If (nodeoOrd Is Nothing) Then
-            e.CheckStateEnableDisable = enEnableDisableCheckState.Disabled
+            e.CheckStateEnableDisable = enEnableDisableCheckState.UncheckedExplicit
         Else
             If (Not Me.lisNodeSelection Is Nothing) AndAlso
                (Me.lisNodeSelection.Count > 0) _
             Then
                 If (Me.lisNodeSelection.Contains(nodeoOrd.GUID)) Then
-                    e.CheckStateEnableDisable = enEnableDisableCheckState.Checked
+                    e.CheckStateEnableDisable = enEnableDisableCheckState.CheckedExplicit
                 Else
-                    e.CheckStateEnableDisable = enEnableDisableCheckState.Unchecked
+                    e.CheckStateEnableDisable = enEnableDisableCheckState.UncheckedExplicit
                 End If
             Else
-                e.CheckStateEnableDisable = enEnableDisableCheckState.Unchecked
+                e.CheckStateEnableDisable = enEnableDisableCheckState.UncheckedExplicit
             End If
         End If
 
@@ -382,7 +382,7 @@ Partial Public Class frmDocVRVR2
 
                     If (norPericoloRow.RowState <> DataRowState.Deleted) Then
 
-                        If (e.CheckStateEnableDisable = enEnableDisableCheckState.Checked) Then
+                        If (e.CheckStateEnableDisable = enEnableDisableCheckState.CheckedExplicit) Then
                             If (Me.lisNodeSelection Is Nothing) Then
                                 Me.lisNodeSelection = New List(Of Guid) From {norPericoloRow.GUID}
                             Else

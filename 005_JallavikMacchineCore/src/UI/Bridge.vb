@@ -530,9 +530,9 @@ Namespace UI.Tree.Events
 			Get
 				' Six combined states fold into the three CheckState values; the enabled and
 				' disabled variants of a state give the same value.
-				If (Me.CheckStateEnableDisable = enEnableDisableCheckState.DisableChecked) Or (Me.CheckStateEnableDisable = enEnableDisableCheckState.EnableChecked) Then
+				If (Me.CheckStateEnableDisable = enEnableDisableCheckState.LockedCheckedImplicit) Or (Me.CheckStateEnableDisable = enEnableDisableCheckState.CheckedExplicit) Then
 					Return System.Windows.Forms.CheckState.Checked
-				ElseIf (Me.CheckStateEnableDisable = enEnableDisableCheckState.DisableIndeterminate) Or (Me.CheckStateEnableDisable = enEnableDisableCheckState.EnableIndeterminate) Then
+				ElseIf (Me.CheckStateEnableDisable = enEnableDisableCheckState.IndeterminateDisabled) Or (Me.CheckStateEnableDisable = enEnableDisableCheckState.Indeterminate) Then
 					Return System.Windows.Forms.CheckState.Indeterminate
 				Else
 					Return System.Windows.Forms.CheckState.Unchecked
@@ -546,19 +546,19 @@ Namespace UI.Tree.Events
 				Dim enValue As enEnableDisableCheckState = enCurrent
 				If (enCurrent < 0) Then
 					If (value = CheckState.Checked) Then
-						enValue = enEnableDisableCheckState.DisableChecked
+						enValue = enEnableDisableCheckState.LockedCheckedImplicit
 					ElseIf (value = CheckState.Indeterminate) Then
-						enValue = enEnableDisableCheckState.DisableIndeterminate
+						enValue = enEnableDisableCheckState.IndeterminateDisabled
 					Else
-						enValue = enEnableDisableCheckState.DisableUnchecked
+						enValue = enEnableDisableCheckState.LockedUncheckedImplicit
 					End If
 				Else
 					If (value = CheckState.Checked) Then
-						enValue = enEnableDisableCheckState.EnableChecked
+						enValue = enEnableDisableCheckState.CheckedExplicit
 					ElseIf (value = CheckState.Indeterminate) Then
-						enValue = enEnableDisableCheckState.EnableIndeterminate
+						enValue = enEnableDisableCheckState.Indeterminate
 					Else
-						enValue = enEnableDisableCheckState.EnableUnchecked
+						enValue = enEnableDisableCheckState.UncheckedExplicit
 					End If
 				End If
 				If (Not enValue = enCurrent) Then Me.CheckStateEnableDisable = enValue
@@ -568,7 +568,7 @@ Namespace UI.Tree.Events
 		''' <summary>
 		''' New arguments start enabled and unchecked.
 		''' </summary>
-		Private iCheckStateEnableDisable As enEnableDisableCheckState = enEnableDisableCheckState.EnableUnchecked
+		Private iCheckStateEnableDisable As enEnableDisableCheckState = enEnableDisableCheckState.UncheckedExplicit
 		Public Overridable Property CheckStateEnableDisable As enEnableDisableCheckState
 			Get
 				Return Me.iCheckStateEnableDisable

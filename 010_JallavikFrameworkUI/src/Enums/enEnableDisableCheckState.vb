@@ -11,37 +11,16 @@ Namespace Enums
         LockedUncheckedImplicit = -1
         LockedCheckedImplicit = -2
         LockedUncheckedImplicitNoSelectable = -3
-        ' The names of 005's trees: the three states of a check box, enabled or disabled
-        Unchecked = UncheckedExplicit
-        Checked = CheckedExplicit
+        ' The third state of 005's check boxes, enabled or disabled
         Indeterminate = 3
-        UncheckedDisabled = LockedUncheckedImplicit
-        ChechedDisabled = LockedCheckedImplicit
         IndeterminateDisabled = -4
-        EnableUnchecked = Unchecked
-        EnableChecked = Checked
-        EnableIndeterminate = Indeterminate
-        DisableUnchecked = UncheckedDisabled
-        DisableChecked = ChechedDisabled
-        DisableIndeterminate = IndeterminateDisabled
-        ' A hazard of a requirement (NodeOrderedRequisito): applies, does not apply, not yet read from
-        ' the data, or changed and to be saved
-        Enabled = Checked
-        Disabled = Unchecked
+        ' A hazard of a requirement (NodeOrderedRequisito): not yet read from the data, or changed and to be saved
         EmptyNull = 4
         EmptyToSave = 5
-        ' The answer of a marking step (NodeProcessoMarcatura)
-        Yes = Checked
-        No = Unchecked
-        Undefined = Indeterminate
+        ' The answer of a marking step (NodeProcessoMarcatura), beside checked, unchecked and indeterminate
         YesWithPermission = 6
         YesWithWarning = 7
         YesWithError = 8
-        ' The names of 015's requirement fields: checked, unchecked, or no check box to set (no row to link)
-        Check = Checked
-        UnCheck = Unchecked
-        NotAvailable = LockedUncheckedImplicitNoSelectable
-        None = LockedUncheckedImplicitNoSelectable
     End Enum
 
 End Namespace

@@ -396,7 +396,7 @@ Namespace UI.Controls
 
     ''' <summary>
     ''' A box is checked exactly when a relARCampoRequisito row exists for the selected field and
-    ''' the node GUID. Without a field or a cemfuDataSet the check box is NotAvailable.
+    ''' the node GUID. Without a field or a cemfuDataSet the check box is LockedUncheckedImplicitNoSelectable.
     ''' </summary>
     Private Sub tvStruttura_CheckStateGetting(ByVal sender As Object, ByVal e As BaseTreeModelDataCheckStateCancelEventArgs)
       If Not Me.SelectedRow Is Nothing AndAlso _
@@ -404,10 +404,10 @@ Namespace UI.Controls
          TypeOf (Me.DataSourceReference) Is cemfuDataSet Then
         Dim rowExists As relARCampoRequisitoRow = CType(Me.DataSourceReference, cemfuDataSet).relARCampoRequisito.FindByGUIDP_ARCampoGUID_Requisito(Me.SelectedRow.GUID, e.Node.GUID)
 
-        e.CheckStateEnableDisable = If(rowExists Is Nothing, enEnableDisableCheckState.[UnCheck], enEnableDisableCheckState.[Check])
+        e.CheckStateEnableDisable = If(rowExists Is Nothing, enEnableDisableCheckState.UncheckedExplicit, enEnableDisableCheckState.CheckedExplicit)
 
       Else
-        e.CheckStateEnableDisable = enEnableDisableCheckState.NotAvailable
+        e.CheckStateEnableDisable = enEnableDisableCheckState.LockedUncheckedImplicitNoSelectable
 
       End If
     End Sub

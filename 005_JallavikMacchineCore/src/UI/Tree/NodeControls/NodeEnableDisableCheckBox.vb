@@ -165,10 +165,10 @@ Public Class NodeEnableDisableCheckBox
             If Not BaseApp.Current.ThemeMan Is Nothing Then
 
                 If eCheckState = enEnableDisableCheckState.IndeterminateDisabled Then img = BaseApp.Current.ThemeMan.ApplicationImage(ApplicationUIElement.MixedDisabled)
-                If eCheckState = enEnableDisableCheckState.ChechedDisabled Then img = BaseApp.Current.ThemeMan.ApplicationImage(ApplicationUIElement.CheckedDisabled)
-                If eCheckState = enEnableDisableCheckState.UncheckedDisabled Then img = BaseApp.Current.ThemeMan.ApplicationImage(ApplicationUIElement.UncheckedDisabled)
-                If eCheckState = enEnableDisableCheckState.Checked Then img = BaseApp.Current.ThemeMan.ApplicationImage(ApplicationUIElement.CheckedNormal)
-                If eCheckState = enEnableDisableCheckState.Unchecked Then img = BaseApp.Current.ThemeMan.ApplicationImage(ApplicationUIElement.UncheckedNormal)
+                If eCheckState = enEnableDisableCheckState.LockedCheckedImplicit Then img = BaseApp.Current.ThemeMan.ApplicationImage(ApplicationUIElement.CheckedDisabled)
+                If eCheckState = enEnableDisableCheckState.LockedUncheckedImplicit Then img = BaseApp.Current.ThemeMan.ApplicationImage(ApplicationUIElement.UncheckedDisabled)
+                If eCheckState = enEnableDisableCheckState.CheckedExplicit Then img = BaseApp.Current.ThemeMan.ApplicationImage(ApplicationUIElement.CheckedNormal)
+                If eCheckState = enEnableDisableCheckState.UncheckedExplicit Then img = BaseApp.Current.ThemeMan.ApplicationImage(ApplicationUIElement.UncheckedNormal)
                 If eCheckState = enEnableDisableCheckState.Indeterminate Then img = BaseApp.Current.ThemeMan.ApplicationImage(ApplicationUIElement.MixedNormal)
             End If
             If Not img Is Nothing Then
@@ -180,13 +180,13 @@ Public Class NodeEnableDisableCheckBox
             Dim renderer As VisualStyleRenderer = Nothing
             If eCheckState = enEnableDisableCheckState.IndeterminateDisabled Then
                 renderer = New VisualStyleRenderer(VisualStyleElement.Button.CheckBox.MixedDisabled)
-            ElseIf eCheckState = enEnableDisableCheckState.ChechedDisabled Then
+            ElseIf eCheckState = enEnableDisableCheckState.LockedCheckedImplicit Then
                 renderer = New VisualStyleRenderer(VisualStyleElement.Button.CheckBox.CheckedDisabled)
-            ElseIf eCheckState = enEnableDisableCheckState.UncheckedDisabled Then
+            ElseIf eCheckState = enEnableDisableCheckState.LockedUncheckedImplicit Then
                 renderer = New VisualStyleRenderer(VisualStyleElement.Button.CheckBox.UncheckedDisabled)
-            ElseIf eCheckState = enEnableDisableCheckState.Checked Then
+            ElseIf eCheckState = enEnableDisableCheckState.CheckedExplicit Then
                 renderer = New VisualStyleRenderer(VisualStyleElement.Button.CheckBox.CheckedNormal)
-            ElseIf eCheckState = enEnableDisableCheckState.Unchecked Then
+            ElseIf eCheckState = enEnableDisableCheckState.UncheckedExplicit Then
                 renderer = New VisualStyleRenderer(VisualStyleElement.Button.CheckBox.UncheckedNormal)
             ElseIf eCheckState = enEnableDisableCheckState.Indeterminate Then
                 renderer = New VisualStyleRenderer(VisualStyleElement.Button.CheckBox.MixedNormal)
@@ -290,23 +290,23 @@ Public Class NodeEnableDisableCheckBox
         Dim value As Object = GetValue(node)
 
         If value Is Nothing Then
-            result = enEnableDisableCheckState.Unchecked
+            result = enEnableDisableCheckState.UncheckedExplicit
         ElseIf TypeOf value Is enEnableDisableCheckState Then
             result = CType(value, enEnableDisableCheckState)
         Else
             If TypeOf value Is CheckState Then
                 Select Case CType(value, CheckState)
                     Case CheckState.Checked
-                        result = enEnableDisableCheckState.Checked
+                        result = enEnableDisableCheckState.CheckedExplicit
                     Case CheckState.Indeterminate
                         result = enEnableDisableCheckState.Indeterminate
                     Case Else
-                        result = enEnableDisableCheckState.Unchecked
+                        result = enEnableDisableCheckState.UncheckedExplicit
                 End Select
             ElseIf TypeOf value Is Boolean Then
-                result = If(CBool(value), enEnableDisableCheckState.Checked, enEnableDisableCheckState.Unchecked)
+                result = If(CBool(value), enEnableDisableCheckState.CheckedExplicit, enEnableDisableCheckState.UncheckedExplicit)
             Else
-                result = enEnableDisableCheckState.Unchecked
+                result = enEnableDisableCheckState.UncheckedExplicit
             End If
         End If
 
@@ -334,8 +334,8 @@ Public Class NodeEnableDisableCheckBox
                     Dim eValue As CheckState = CheckState.Unchecked
 
                     ' The disabled variants collapse onto their plain CheckState. For example,
-                    ' ChechedDisabled is stored as Checked.
-                    If newValue = enEnableDisableCheckState.ChechedDisabled Or newValue = enEnableDisableCheckState.Checked Then
+                    ' LockedCheckedImplicit is stored as Checked.
+                    If newValue = enEnableDisableCheckState.LockedCheckedImplicit Or newValue = enEnableDisableCheckState.CheckedExplicit Then
                         eValue = CheckState.Checked
                     ElseIf newValue = enEnableDisableCheckState.IndeterminateDisabled Or newValue = enEnableDisableCheckState.Indeterminate Then
                         eValue = CheckState.Indeterminate
@@ -346,9 +346,9 @@ Public Class NodeEnableDisableCheckBox
                     SetValue(node, CType(eValue, Object))
                     OnCheckStateChanged(node)
                 ElseIf propType Is GetType(Boolean) Then
-                    ' Only Checked and ChechedDisabled store True. Indeterminate is stored as
+                    ' Only CheckedExplicit and LockedCheckedImplicit store True. Indeterminate is stored as
                     ' False.
-                    SetValue(node, CType((newValue = enEnableDisableCheckState.Checked Or newValue = enEnableDisableCheckState.ChechedDisabled), Object))
+                    SetValue(node, CType((newValue = enEnableDisableCheckState.CheckedExplicit Or newValue = enEnableDisableCheckState.LockedCheckedImplicit), Object))
                     OnCheckStateChanged(node)
                 End If
 
@@ -363,11 +363,11 @@ Public Class NodeEnableDisableCheckBox
     ''' </summary>
     Protected Overridable Function proGetNewCheckState(ByVal oldValue As enEnableDisableCheckState) As enEnableDisableCheckState
         If oldValue = enEnableDisableCheckState.Indeterminate Then
-            Return enEnableDisableCheckState.Unchecked
-        ElseIf oldValue = enEnableDisableCheckState.Unchecked Then
-            Return enEnableDisableCheckState.Checked
-        ElseIf oldValue = enEnableDisableCheckState.Checked Then
-            Return If(ThreeState, enEnableDisableCheckState.Indeterminate, enEnableDisableCheckState.Unchecked)
+            Return enEnableDisableCheckState.UncheckedExplicit
+        ElseIf oldValue = enEnableDisableCheckState.UncheckedExplicit Then
+            Return enEnableDisableCheckState.CheckedExplicit
+        ElseIf oldValue = enEnableDisableCheckState.CheckedExplicit Then
+            Return If(ThreeState, enEnableDisableCheckState.Indeterminate, enEnableDisableCheckState.UncheckedExplicit)
         Else
             Return oldValue
         End If

@@ -521,7 +521,7 @@ Namespace UI.Tree.Nodes
 
 #Region "Private Members"
 
-        Private iEnableDisableCheckState As Framework.UI.Enums.enEnableDisableCheckState = Framework.UI.Enums.enEnableDisableCheckState.Unchecked
+        Private iEnableDisableCheckState As Framework.UI.Enums.enEnableDisableCheckState = Framework.UI.Enums.enEnableDisableCheckState.UncheckedExplicit
 
         Private iNodoSX As Integer
         Private iNodoDX As Integer

@@ -294,7 +294,7 @@ Namespace UI.Tree.Nodes
           Dim nState = CheckState.Unchecked
           ' This maps to the tree check box: Enabled and EmptyNull become Checked, Indeterminate
           ' and EmptyToSave become Indeterminate, and anything else becomes Unchecked.
-          If value = enEnableDisableCheckState.Enabled Or value = enEnableDisableCheckState.EmptyNull Then
+          If value = enEnableDisableCheckState.CheckedExplicit Or value = enEnableDisableCheckState.EmptyNull Then
             nState = CheckState.Checked
           ElseIf value = enEnableDisableCheckState.Indeterminate Or value = enEnableDisableCheckState.EmptyToSave Then
             nState = CheckState.Indeterminate
@@ -315,16 +315,16 @@ Namespace UI.Tree.Nodes
 
     Public Property HasPericoli As enEnableDisableCheckState
       Get
-        Dim nRet As enEnableDisableCheckState = enEnableDisableCheckState.Disabled
+        Dim nRet As enEnableDisableCheckState = enEnableDisableCheckState.UncheckedExplicit
         Try
           If CurrentRow IsNot Nothing Then
             If Not Me.IsCapitolo Then
               ' Enabled means at least one related hazard exists. Reading this may trigger the
               ' relations load.
               If Pericoli IsNot Nothing AndAlso Pericoli.Count > 0 Then
-                nRet = enEnableDisableCheckState.Enabled
+                nRet = enEnableDisableCheckState.CheckedExplicit
               Else
-                nRet = enEnableDisableCheckState.Disabled
+                nRet = enEnableDisableCheckState.UncheckedExplicit
               End If
             Else
               nRet = enEnableDisableCheckState.EmptyNull

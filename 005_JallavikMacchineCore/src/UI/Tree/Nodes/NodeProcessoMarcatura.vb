@@ -69,9 +69,9 @@ Namespace UI.Tree.Nodes
                 ' checked, Undefined and YesWithWarning show as indeterminate, and everything
                 ' else, including No, shows as unchecked.
                 Select Case Check
-                    Case enEnableDisableCheckState.Yes, enEnableDisableCheckState.YesWithPermission
+                    Case enEnableDisableCheckState.CheckedExplicit, enEnableDisableCheckState.YesWithPermission
                         Return CheckState.Checked
-                    Case enEnableDisableCheckState.Undefined, enEnableDisableCheckState.YesWithWarning
+                    Case enEnableDisableCheckState.Indeterminate, enEnableDisableCheckState.YesWithWarning
                         Return CheckState.Indeterminate
                     Case Else
                         Return CheckState.Unchecked
@@ -87,9 +87,9 @@ Namespace UI.Tree.Nodes
                     'lo stato attuale e' un errore, e quindi devono essere ripristinate le condizioni con valore negativo
                     Select Case value
                         Case CheckState.Checked
-                            enNuovoValore = enEnableDisableCheckState.Yes
+                            enNuovoValore = enEnableDisableCheckState.CheckedExplicit
                         Case CheckState.Indeterminate
-                            enNuovoValore = enEnableDisableCheckState.Undefined
+                            enNuovoValore = enEnableDisableCheckState.Indeterminate
                         Case Else
                             enNuovoValore = enEnableDisableCheckState.YesWithError
                     End Select
@@ -101,7 +101,7 @@ Namespace UI.Tree.Nodes
                         Case CheckState.Indeterminate
                             enNuovoValore = enEnableDisableCheckState.YesWithWarning
                         Case Else
-                            enNuovoValore = enEnableDisableCheckState.No
+                            enNuovoValore = enEnableDisableCheckState.UncheckedExplicit
                     End Select
                 End If
                 ' Going through Check only on a change means the row write-back and the
@@ -114,15 +114,15 @@ Namespace UI.Tree.Nodes
             Get
                 ' Only Yes and YesWithPermission count as checked, so warning and undefined values
                 ' read False even though CheckState shows them as indeterminate.
-                Return Check = enEnableDisableCheckState.YesWithPermission Or Check = enEnableDisableCheckState.Yes
+                Return Check = enEnableDisableCheckState.YesWithPermission Or Check = enEnableDisableCheckState.CheckedExplicit
             End Get
             Set(value As Boolean)
                 ' This uses the same split as CheckState: clearing from a negative value gives
                 ' YesWithError, and clearing from any other value gives No.
                 If Check < 0 Then
-                    Check = If(value, enEnableDisableCheckState.Yes, enEnableDisableCheckState.YesWithError)
+                    Check = If(value, enEnableDisableCheckState.CheckedExplicit, enEnableDisableCheckState.YesWithError)
                 Else
-                    Check = If(value, enEnableDisableCheckState.YesWithPermission, enEnableDisableCheckState.No)
+                    Check = If(value, enEnableDisableCheckState.YesWithPermission, enEnableDisableCheckState.UncheckedExplicit)
                 End If
             End Set
         End Property
@@ -199,7 +199,7 @@ Namespace UI.Tree.Nodes
                     ' to the current row and notified.
                     Check = CType(row("Check"), enEnableDisableCheckState)
                 Else
-                    Check = enEnableDisableCheckState.No
+                    Check = enEnableDisableCheckState.UncheckedExplicit
                 End If
                 If row.Table.Columns.Contains("CI") AndAlso Not row.IsNull("CI") Then
                     CI = row("CI").ToString
@@ -253,7 +253,7 @@ Namespace UI.Tree.Nodes
         Public Sub New()
             MyBase.New()
             iID = 0
-            iCheck = enEnableDisableCheckState.No
+            iCheck = enEnableDisableCheckState.UncheckedExplicit
             sCI = String.Empty
             sGroupName = String.Empty
         End Sub
