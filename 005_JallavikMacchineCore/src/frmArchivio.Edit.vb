@@ -141,7 +141,7 @@ Render:
         Get
             ' The node must list Copy among its edit operations and the user permission must be
             ' Allowed.
-            Return CType(nNode.SupportedEditOperations, enEditMenuState).HasFlag(enEditMenuState.Copy) AndAlso
+            Return CType(nNode.SupportedEditOperations, enEditMenuState).HasFlag(enEditMenuState.CopyEnabled) AndAlso
                    nNode.UserAllowedOperation = BaseNode.UserAllowedOperationEnum.Allowed
         End Get
     End Property
@@ -339,7 +339,7 @@ Render:
         Get
             ' The node must list Cut among its edit operations and the user permission must be
             ' Allowed.
-            Return CType(nNode.SupportedEditOperations, enEditMenuState).HasFlag(enEditMenuState.Cut) AndAlso
+            Return CType(nNode.SupportedEditOperations, enEditMenuState).HasFlag(enEditMenuState.CutEnabled) AndAlso
                    nNode.UserAllowedOperation = BaseNode.UserAllowedOperationEnum.Allowed
         End Get
     End Property
@@ -361,7 +361,7 @@ Render:
         Get
             ' The node must list Delete among its edit operations and the user permission must be
             ' Allowed.
-            Return CType(nNode.SupportedEditOperations, enEditMenuState).HasFlag(enEditMenuState.Delete) AndAlso
+            Return CType(nNode.SupportedEditOperations, enEditMenuState).HasFlag(enEditMenuState.DeleteEnabled) AndAlso
                    nNode.UserAllowedOperation = BaseNode.UserAllowedOperationEnum.Allowed
         End Get
     End Property
@@ -395,7 +395,7 @@ Render:
         Get
             ' The model root accepts any drop, whatever its edit flags say.
             If nNode Is Me.model.Root Then Return True
-            Return CType(nNode.SupportedEditOperations, enEditMenuState).HasFlag(enEditMenuState.Paste) AndAlso
+            Return CType(nNode.SupportedEditOperations, enEditMenuState).HasFlag(enEditMenuState.PasteEnabled) AndAlso
                    nNode.UserAllowedOperation = BaseNode.UserAllowedOperationEnum.Allowed
         End Get
     End Property
@@ -546,7 +546,7 @@ Render:
             ' This checks only the form-level flag and the ShowProperties bit. The user permission
             ' is not consulted here, unlike copy, cut and delete.
             Return If(Me.SelectedNode IsNot Nothing AndAlso Me.boCanShowProperties,
-                      CType(Me.SelectedNode.SupportedEditOperations, enEditMenuState).HasFlag(enEditMenuState.ShowProperties),
+                      CType(Me.SelectedNode.SupportedEditOperations, enEditMenuState).HasFlag(enEditMenuState.PropertiesEnabled),
                       False)
         End Get
         Protected Set(value As Boolean)
@@ -594,7 +594,7 @@ Render:
 
         ' A node that does not list Delete raises message 204 instead of 203. The Delete command
         ' never reaches this, because CanDelete already requires the Delete flag.
-        If Not CType(Me.SelectedNode.SupportedEditOperations, enEditMenuState).HasFlag(enEditMenuState.Delete) Then Return Me.proERRDeleteSYS
+        If Not CType(Me.SelectedNode.SupportedEditOperations, enEditMenuState).HasFlag(enEditMenuState.DeleteEnabled) Then Return Me.proERRDeleteSYS
 
         Return BaseApp.Current.EventMan.Generate(203, {Me.SelectedNode.Text})
     End Function

@@ -232,7 +232,7 @@ Partial Public Class frmPanelArchivio
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), EditorBrowsable(EditorBrowsableState.Never)>
     Public Overridable ReadOnly Property CanCopy(ByVal nNode As BaseNode) As Boolean
         Get
-            Return nNode.SupportedEditOperations.HasFlag(enEditMenuState.Copy)
+            Return nNode.SupportedEditOperations.HasFlag(enEditMenuState.CopyEnabled)
         End Get
     End Property
 
@@ -250,7 +250,7 @@ Partial Public Class frmPanelArchivio
     End Property
     Public Overridable ReadOnly Property CanCut(ByVal nNode As BaseNode) As Boolean
         Get
-            Return nNode.SupportedEditOperations.HasFlag(enEditMenuState.Cut)
+            Return nNode.SupportedEditOperations.HasFlag(enEditMenuState.CutEnabled)
         End Get
     End Property
 
@@ -268,7 +268,7 @@ Partial Public Class frmPanelArchivio
     End Property
     Public Overridable ReadOnly Property CanDelete(ByVal nNode As BaseNode) As Boolean
         Get
-            Return nNode.SupportedEditOperations.HasFlag(enEditMenuState.Delete)
+            Return nNode.SupportedEditOperations.HasFlag(enEditMenuState.DeleteEnabled)
         End Get
     End Property
 
@@ -286,7 +286,7 @@ Partial Public Class frmPanelArchivio
                 If nDestinationNode Is Me.model.Root Or nDestinationNode Is Nothing Then
                     boReturn = True
                 Else
-                    boReturn = nDestinationNode.SupportedEditOperations.HasFlag(enEditMenuState.Paste)
+                    boReturn = nDestinationNode.SupportedEditOperations.HasFlag(enEditMenuState.PasteEnabled)
                 End If
                 If boReturn = True Then
                     ' Reading the clipboard can throw, for example while another process holds it
@@ -326,7 +326,7 @@ Partial Public Class frmPanelArchivio
     Public Overridable Property CanShowProperties As Boolean Implements ISupportsEdit.CanShowProperties
         Get
             If (Me.SelectedNode IsNot Nothing AndAlso boCanShowProperties = True) Then
-                Return SelectedNode.SupportedEditOperations.HasFlag(enEditMenuState.Properties)
+                Return SelectedNode.SupportedEditOperations.HasFlag(enEditMenuState.PropertiesEnabled)
             Else
                 Return False
             End If

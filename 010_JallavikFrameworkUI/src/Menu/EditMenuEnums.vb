@@ -46,22 +46,9 @@ Namespace Menu
         RenameEnabled = &H200
         PropertiesEnabled = &H400
         ' The edit operations a node of 005's trees supports (SupportedEditOperations; NodeMacchina
-        ' gives 1840 = Cut, Copy, Delete, Rename and Properties): the same bits under the nodes' names,
-        ' and bits of their own for the operations the menu has no item for
-        Cut = CutEnabled
-        Copy = CopyEnabled
-        Paste = PasteEnabled
-        Delete = DeleteEnabled
-        Rename = RenameEnabled
-        ShowProperties = PropertiesEnabled
-        CanCopy = Copy
-        CanDelete = Delete
-        DeleteItem = Delete
-        Elimina = Delete
+        ' gives 1840 = Cut, Copy, Delete, Rename and Properties): the menu's bits above, and bits of their own
+        ' for the operations the menu has no item for
         EditItem = &H800
-        Modifica = EditItem
-        CanEdit = EditItem
-        CanUpdate = EditItem
         CanInsert = &H1000
         CanOpen = &H2000
         CanReadonly = &H4000
@@ -76,17 +63,9 @@ Namespace Menu
         ManageParameters = &H800000
         Tag = &H1000000
         Untag = &H2000000
-        ' The operations ADR's archive nodes name: the menu's own bits under their names, and bits of their own
+        ' The operations ADR's archive nodes name: the clipboard operations together, and bits of their own
         ' for harvesting a node, editing a document's revision and adding a file (BLOB) to a folder
-        ManageCut = Cut
-        ManageCopy = Copy
-        ManagePaste = Paste
-        ManageDelete = Delete
-        ManageUndo = UndoEnabled
-        ManageRedo = RedoEnabled
-        Remove = Delete
-        Properties = PropertiesEnabled
-        ClipOperations = Cut Or Copy Or Paste
+        ClipOperations = CutEnabled Or CopyEnabled Or PasteEnabled
         Havest = &H4000000
         EditDocRev = &H8000000
         CanAddFraBLOB = &H10000000

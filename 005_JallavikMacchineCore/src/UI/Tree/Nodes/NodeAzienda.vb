@@ -58,7 +58,7 @@ Namespace UI.Tree.Nodes
 
         Public Overrides ReadOnly Property SupportedEditOperations As enEditMenuState
             Get
-                Return enEditMenuState.Modifica Or enEditMenuState.ModificaAllegati Or enEditMenuState.Elimina Or enEditMenuState.EliminaSelezione Or enEditMenuState.TabellaOperazioni
+                Return enEditMenuState.EditItem Or enEditMenuState.ModificaAllegati Or enEditMenuState.DeleteEnabled Or enEditMenuState.EliminaSelezione Or enEditMenuState.TabellaOperazioni
             End Get
         End Property
 

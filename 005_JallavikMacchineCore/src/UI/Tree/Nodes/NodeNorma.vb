@@ -179,10 +179,10 @@ Namespace UI.Tree.Nodes
 		Public Overrides ReadOnly Property SupportedEditOperations() As enEditMenuState
 			Get
 				If Me.IsSistema Then
-					Return enEditMenuState.CanReadonly Or enEditMenuState.CanCopy Or enEditMenuState.CanOpen
+					Return enEditMenuState.CanReadonly Or enEditMenuState.CopyEnabled Or enEditMenuState.CanOpen
 				Else
-					Return enEditMenuState.CanReadonly Or enEditMenuState.CanCopy Or enEditMenuState.CanOpen Or _
-					enEditMenuState.CanInsert Or enEditMenuState.CanEdit Or enEditMenuState.CanDelete
+					Return enEditMenuState.CanReadonly Or enEditMenuState.CopyEnabled Or enEditMenuState.CanOpen Or _
+					enEditMenuState.CanInsert Or enEditMenuState.EditItem Or enEditMenuState.DeleteEnabled
 				End If
 			End Get
 		End Property

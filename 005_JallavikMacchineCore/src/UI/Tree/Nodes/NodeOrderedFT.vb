@@ -235,18 +235,18 @@ Namespace UI.Tree.Nodes
 
                     Case "VR1", "VR2", "VX1", "VX2", "CK1", "DC1", "DC2", "DC3", "DC4", "DF1", "DF2", _
                          "DI2", "DF3", "MC1", "MC2", "LM2"
-                        Return Framework.UI.Menu.enEditMenuState.EditItem Or Framework.UI.Menu.enEditMenuState.DeleteItem Or _
-                           Framework.UI.Menu.enEditMenuState.Rename Or Framework.UI.Menu.enEditMenuState.Tag Or _
+                        Return Framework.UI.Menu.enEditMenuState.EditItem Or Framework.UI.Menu.enEditMenuState.DeleteEnabled Or _
+                           Framework.UI.Menu.enEditMenuState.RenameEnabled Or Framework.UI.Menu.enEditMenuState.Tag Or _
                            Framework.UI.Menu.enEditMenuState.Untag
 
                     Case "SC1", "SC2"
-                        Return Framework.UI.Menu.enEditMenuState.DeleteItem Or _
-                           Framework.UI.Menu.enEditMenuState.Rename Or Framework.UI.Menu.enEditMenuState.Tag Or _
+                        Return Framework.UI.Menu.enEditMenuState.DeleteEnabled Or _
+                           Framework.UI.Menu.enEditMenuState.RenameEnabled Or Framework.UI.Menu.enEditMenuState.Tag Or _
                            Framework.UI.Menu.enEditMenuState.Untag
 
                     ' CR2 allows renaming only.
                     Case "CR2"
-                        Return Framework.UI.Menu.enEditMenuState.Rename
+                        Return Framework.UI.Menu.enEditMenuState.RenameEnabled
 
                     Case Else
                         Return MyBase.SupportedEditOperations

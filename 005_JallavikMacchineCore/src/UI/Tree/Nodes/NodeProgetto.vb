@@ -99,7 +99,7 @@ Namespace UI.Tree.Nodes
 
         Public Overrides ReadOnly Property SupportedEditOperations As enEditMenuState
             Get
-                Return enEditMenuState.CanUpdate Or enEditMenuState.CanDelete Or enEditMenuState.CanBloccaBlindato Or enEditMenuState.CanSbloccaBlindato Or enEditMenuState.CanCreaArticolato Or enEditMenuState.CanGestisciArticolato
+                Return enEditMenuState.EditItem Or enEditMenuState.DeleteEnabled Or enEditMenuState.CanBloccaBlindato Or enEditMenuState.CanSbloccaBlindato Or enEditMenuState.CanCreaArticolato Or enEditMenuState.CanGestisciArticolato
             End Get
         End Property
 

@@ -38,7 +38,7 @@ Namespace Core.UI.Tree.Nodes
     Public Overrides ReadOnly Property SupportedEditOperations As enEditMenuState
       Get
         ' All six edit operations are offered for a company node.
-        Return enEditMenuState.ManageCut Or enEditMenuState.ManageCopy Or enEditMenuState.ManagePaste Or enEditMenuState.ManageDelete Or enEditMenuState.ManageUndo Or enEditMenuState.ManageRedo
+        Return enEditMenuState.CutEnabled Or enEditMenuState.CopyEnabled Or enEditMenuState.PasteEnabled Or enEditMenuState.DeleteEnabled Or enEditMenuState.UndoEnabled Or enEditMenuState.RedoEnabled
       End Get
     End Property
     '--------------------------------------------------------------------------------------------------------------------------------------------

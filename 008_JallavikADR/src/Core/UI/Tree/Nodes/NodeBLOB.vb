@@ -45,7 +45,7 @@ Public Class NodeBLOB : Inherits BaseNode(Of fraBLOB)
             ' A missing entry or a null SYS counts as not system. System entries allow only Remove
             ' and Copy; all others get the clip operations.
             Dim sys = If(Current Is Nothing OrElse Not Current.SYS.HasValue, False, Current.SYS)
-            Return If(sys.Value, enEditMenuState.Remove Or enEditMenuState.Copy, enEditMenuState.ClipOperations)
+            Return If(sys.Value, enEditMenuState.DeleteEnabled Or enEditMenuState.CopyEnabled, enEditMenuState.ClipOperations)
         End Get
     End Property
 

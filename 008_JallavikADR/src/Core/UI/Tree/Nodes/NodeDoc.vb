@@ -29,7 +29,7 @@ Public Class NodeDoc : Inherits BaseNode(Of Doc)
     Public Overrides ReadOnly Property SupportedEditOperations As enEditMenuState
         Get
             ' Documents can only be removed or have their revision edited.
-            Return enEditMenuState.Remove Or enEditMenuState.EditDocRev
+            Return enEditMenuState.DeleteEnabled Or enEditMenuState.EditDocRev
         End Get
     End Property
 
