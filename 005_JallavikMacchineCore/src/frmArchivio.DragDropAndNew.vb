@@ -330,7 +330,7 @@ Partial Public Class frmArchivio
         Select Case sOggetto
             Case "Azienda"
                 Dim dicPara As New Dictionary(Of String, Object) From {
-                    {enDefaultParameters.ContainerDescription.ToString, Framework.App.BaseApp.GetString("Gestione aziende")},
+                    {enDefaultParameters.WinDocTitle.ToString, Framework.App.BaseApp.GetString("Gestione aziende")},
                     {enDefaultParameters.Description.ToString, Framework.App.BaseApp.GetString("Tutte le aziende")},
                     {"ORDER", " RagioneSociale ASC "},
                     {"ICON32", LargeImageList.Images("AzZZZ")}
@@ -339,7 +339,7 @@ Partial Public Class frmArchivio
                 objEvent.ExcludeParameter("ICON32") = True
             Case "Progetto"
                 Dim TransPar As New Dictionary(Of String, Object) From {
-                    {enDefaultParameters.ContainerDescription.ToString, Framework.App.BaseApp.GetString("Gestione progetti")},
+                    {enDefaultParameters.WinDocTitle.ToString, Framework.App.BaseApp.GetString("Gestione progetti")},
                     {enDefaultParameters.Description.ToString, Framework.App.BaseApp.GetString("Tutti i progetti")},
                     {"ORDER", " CI ASC "},
                     {"ICON32", LargeImageList.Images("PrZZZ")}
@@ -350,7 +350,7 @@ Partial Public Class frmArchivio
                 objEvent.ExcludeParameter("ICON32") = True
             Case "Macchina"
                 Dim TransPar As New Dictionary(Of String, Object) From {
-                    {enDefaultParameters.ContainerDescription.ToString, Framework.App.BaseApp.GetString("Gestione macchine")},
+                    {enDefaultParameters.WinDocTitle.ToString, Framework.App.BaseApp.GetString("Gestione macchine")},
                     {enDefaultParameters.Description.ToString, Framework.App.BaseApp.GetString("Tutte le macchine")},
                     {"ORDER", " CI ASC "},
                     {"ICON32", LargeImageList.Images("Ma0ZZZ")}
@@ -359,7 +359,7 @@ Partial Public Class frmArchivio
                 objEvent.ExcludeParameter("ICON32") = True
             Case "Norma"
                 Dim TransPar As New Dictionary(Of String, Object) From {
-                    {enDefaultParameters.ContainerDescription.ToString, Framework.App.BaseApp.GetString("Gestione norme")},
+                    {enDefaultParameters.WinDocTitle.ToString, Framework.App.BaseApp.GetString("Gestione norme")},
                     {enDefaultParameters.Description.ToString, Framework.App.BaseApp.GetString("Tutte le norme")},
                     {"ORDER", " CI ASC "},
                     {"ICON32", LargeImageList.Images("NorTEZZZZ")}

@@ -57,10 +57,10 @@ Partial Public Class frmArchivio
             If TypeOf nNode Is NodeAzienda Then
                 ' The ICON32 image travels with the arguments but is marked as excluded, like
                 ' every other ICON32 in this file.
-                ofeArgs = New OpenManFormEventArgs("Azienda", "Progetto", New Dictionary(Of String, Object) From {{"GUIDP", nNode.GUID}, {enDefaultParameters.MT.ToString(), Framework.App.BaseApp.GetStringFormat("Gestione progetti di {0}", nNode.Text)}, {enDefaultParameters.MC.ToString(), Framework.App.BaseApp.GetStringFormat("Tutti i progetti dell'azienda {0}", String.Empty)}, {enDefaultParameters.SE.ToString(), nNode.Text}, {"ORDER", " CI ASC "}, {"ICON32", LargeImageList.Images("PrZZZ")}})
+                ofeArgs = New OpenManFormEventArgs("Azienda", "Progetto", New Dictionary(Of String, Object) From {{"GUIDP", nNode.GUID}, {enDefaultParameters.WinDocTitle.ToString(), Framework.App.BaseApp.GetStringFormat("Gestione progetti di {0}", nNode.Text)}, {enDefaultParameters.MC.ToString(), Framework.App.BaseApp.GetStringFormat("Tutti i progetti dell'azienda {0}", String.Empty)}, {enDefaultParameters.SE.ToString(), nNode.Text}, {"ORDER", " CI ASC "}, {"ICON32", LargeImageList.Images("PrZZZ")}})
                 ofeArgs.ExcludeParameter("ICON32") = True
             ElseIf TypeOf nNode Is NodeProgetto Then
-                ofeArgs = New OpenManFormEventArgs("Progetto", "Macchina", New Dictionary(Of String, Object) From {{"GUIDP", nNode.GUID}, {enDefaultParameters.MT.ToString(), Framework.App.BaseApp.GetStringFormat("Gestione macchine in {0}", nNode.Text)}, {enDefaultParameters.MC.ToString(), Framework.App.BaseApp.GetStringFormat("Tutte le macchine del progetto {0}", String.Empty)}, {enDefaultParameters.SE.ToString(), nNode.Text}, {"ORDER", " CI ASC "}, {"ICON32", LargeImageList.Images("Ma0ZZZ")}})
+                ofeArgs = New OpenManFormEventArgs("Progetto", "Macchina", New Dictionary(Of String, Object) From {{"GUIDP", nNode.GUID}, {enDefaultParameters.WinDocTitle.ToString(), Framework.App.BaseApp.GetStringFormat("Gestione macchine in {0}", nNode.Text)}, {enDefaultParameters.MC.ToString(), Framework.App.BaseApp.GetStringFormat("Tutte le macchine del progetto {0}", String.Empty)}, {enDefaultParameters.SE.ToString(), nNode.Text}, {"ORDER", " CI ASC "}, {"ICON32", LargeImageList.Images("Ma0ZZZ")}})
                 ofeArgs.ExcludeParameter("ICON32") = True
             ElseIf TypeOf nNode Is NodeMacchina Then
                 ofeArgs = New OpenDocFormEventArgs("HOME2.MACCHINA.0", nNode.GUID)
@@ -71,7 +71,7 @@ Partial Public Class frmArchivio
                 ' The list opened is Progetto/Macchina again, with GUIDP set to the owning project
                 ' while the condition uses this node's GUID and keeps only rows whose flLinea is
                 ' False. The titles use the parent node's text.
-                ofeArgs = New OpenManFormEventArgs("Progetto", "Macchina", sCondition, New Dictionary(Of String, Object) From {{"GUIDP", nNodeComponenti.Progetto.GUID}, {enDefaultParameters.MT.ToString(), Framework.App.BaseApp.GetStringFormat("Gestione componenti linea {0}", nNodeComponenti.Parent.Text)}, {enDefaultParameters.MC.ToString(), Framework.App.BaseApp.GetStringFormat("Tutti i componenti della linea {0}", String.Empty)}, {enDefaultParameters.SE.ToString(), nNodeComponenti.Parent.Text}, {"ORDER", " CI ASC "}, {"ICON32", LargeImageList.Images("Ma2ZZZ")}})
+                ofeArgs = New OpenManFormEventArgs("Progetto", "Macchina", sCondition, New Dictionary(Of String, Object) From {{"GUIDP", nNodeComponenti.Progetto.GUID}, {enDefaultParameters.WinDocTitle.ToString(), Framework.App.BaseApp.GetStringFormat("Gestione componenti linea {0}", nNodeComponenti.Parent.Text)}, {enDefaultParameters.MC.ToString(), Framework.App.BaseApp.GetStringFormat("Tutti i componenti della linea {0}", String.Empty)}, {enDefaultParameters.SE.ToString(), nNodeComponenti.Parent.Text}, {"ORDER", " CI ASC "}, {"ICON32", LargeImageList.Images("Ma2ZZZ")}})
                 ofeArgs.ExcludeParameter("ICON32") = True
             ElseIf TypeOf nNode Is NodeOrderedFT Then
                 'FASCICOLO TECNICO
@@ -94,7 +94,7 @@ Partial Public Class frmArchivio
                 If nNode.GroupName = "CheckListGruppo" Then
                     Dim sCondition As String = If(String.IsNullOrEmpty(sCategoria), " Tipo = 'CKL' ", String.Format(" Tipo = 'CKL' AND TipoCheckList = '{0}' ", sCategoria))
 
-                    ofeArgs = New OpenManFormEventArgs("Norma", String.Empty, sCondition, New Dictionary(Of String, Object) From {{enDefaultParameters.MT.ToString(), Framework.App.BaseApp.GetStringFormat("Gestione {0}", nNode.Text)}, {enDefaultParameters.MC.ToString(), nNode.Text}, {"ORDER", " CI ASC "}, {"ICON32", LargeImageList.Images("NorCKLZZZ")}})
+                    ofeArgs = New OpenManFormEventArgs("Norma", String.Empty, sCondition, New Dictionary(Of String, Object) From {{enDefaultParameters.WinDocTitle.ToString(), Framework.App.BaseApp.GetStringFormat("Gestione {0}", nNode.Text)}, {enDefaultParameters.MC.ToString(), nNode.Text}, {"ORDER", " CI ASC "}, {"ICON32", LargeImageList.Images("NorCKLZZZ")}})
                     ofeArgs.ExcludeParameter("ICON32") = True
                 Else
                     Dim sCondition As String = If(String.IsNullOrEmpty(sCategoria), " (Tipo <> 'CKL') AND ((SYS IS null) OR (SYS = 0)) ", String.Format(" (Tipo = '{0}') AND ((SYS IS null) OR (SYS = 0)) ", sCategoria))
@@ -102,7 +102,7 @@ Partial Public Class frmArchivio
                     ' "NorABZZZ".
                     Dim sIconKey As String = If(String.IsNullOrEmpty(sCategoria), "NorTEZZZZ", String.Format("Nor{0}ZZZ", sCategoria))
 
-                    ofeArgs = New OpenManFormEventArgs("Norma", String.Empty, sCondition, New Dictionary(Of String, Object) From {{enDefaultParameters.MT.ToString(), Framework.App.BaseApp.GetStringFormat("Gestione {0}", nNode.Text)}, {enDefaultParameters.MC.ToString(), nNode.Text}, {"ORDER", " Tipo ASC, CI ASC "}, {"ICON32", LargeImageList.Images(sIconKey)}})
+                    ofeArgs = New OpenManFormEventArgs("Norma", String.Empty, sCondition, New Dictionary(Of String, Object) From {{enDefaultParameters.WinDocTitle.ToString(), Framework.App.BaseApp.GetStringFormat("Gestione {0}", nNode.Text)}, {enDefaultParameters.MC.ToString(), nNode.Text}, {"ORDER", " Tipo ASC, CI ASC "}, {"ICON32", LargeImageList.Images(sIconKey)}})
                     ofeArgs.ExcludeParameter("ICON32") = True
                 End If
             ElseIf TypeOf nNode Is NodeNorma Then
@@ -203,11 +203,11 @@ Partial Public Class frmArchivio
                     Dim sText As String = String.Format("{0} ({1})", nNodeFT.Text, nNodeRootMacchina.Text)
 
                     dctParameters.Add("GUIDP", nNodeRootMacchina.GUID)
-                    dctParameters.Add(enDefaultParameters.MT.ToString(), sText)
+                    dctParameters.Add(enDefaultParameters.WinDocTitle.ToString(), sText)
                     dctParameters.Add(enDefaultParameters.MC.ToString(), nNodeFT.Text)
                     dctParameters.Add(enDefaultParameters.SE.ToString(), nNodeRootMacchina.Text)
                     ' Dictionary.Add throws on a duplicate key, so the dictionaries built in the
-                    ' cases above must not already hold GUIDP, ORDER or the MT, MC and SE keys.
+                    ' cases above must not already hold GUIDP, ORDER or the WinDocTitle, MC and SE keys.
                     dctParameters.Add("ORDER", " NodoSX ASC, CI ASC ")
 
                     ofeArgs = New OpenManFormEventArgs("Macchina", "FascicoloTecnico", If(sbCondition Is Nothing, String.Empty, sbCondition.ToString()), dctParameters)

@@ -716,7 +716,7 @@ Public Class frmDocFT2
             ' Runs only after the data is loaded. Nodes are found at any depth by Name, which
             ' holds the GUID string; with several matches the last one stays selected.
             If isSync Then
-                If args.Parameters.TryGetValue(enDefaultParameters.EDP_OBJECTGUID.ToString, ObjKey) AndAlso _
+                If args.Parameters.TryGetValue(enDefaultParameters.SelectNode.ToString, ObjKey) AndAlso _
                         Not ObjKey Is Nothing AndAlso _
                         TypeOf ObjKey Is Guid Then
                     Dim gGUID As Guid = CType(ObjKey, Guid)
@@ -3798,7 +3798,7 @@ Public Class frmDocFT2
             ' in the parameters. With neither, no row is kept.
             If boCustomFT Then
                 Dim oObject As Object = Nothing
-                If Me.Parameters.Parameters.TryGetValue(enDefaultParameters.EDP_OBJECTGUID.ToString, oObject) _
+                If Me.Parameters.Parameters.TryGetValue(enDefaultParameters.SelectNode.ToString, oObject) _
                     AndAlso Not oObject Is Nothing AndAlso TypeOf oObject Is Guid Then
                     gGUIDSel = CType(oObject, Guid)
                 End If

@@ -283,7 +283,7 @@ Public Class frmManGenerics
                     Dim rAzienda As AziendaRow = DirectCast(oRig, AziendaRow)
                     Dim htPar As New Dictionary(Of String, Object)
                     htPar.Add("GUIDP", rAzienda.GUID)
-                    htPar.Add(enDefaultParameters.ManTitle.ToString, BaseApp.GetStringFormat("Gestione progetti di {0}", rAzienda.RagioneSociale))
+                    htPar.Add(enDefaultParameters.WinDocTitle.ToString, BaseApp.GetStringFormat("Gestione progetti di {0}", rAzienda.RagioneSociale))
                     ' The placeholder is filled with an empty string. The company name travels in
                     ' ParentToken instead.
                     htPar.Add(enDefaultParameters.GridTitle.ToString, BaseApp.GetStringFormat("Tutti i progetti dell'azienda {0}", String.Empty))
@@ -300,7 +300,7 @@ Public Class frmManGenerics
                     Dim rProgetto As ProgettoRow = DirectCast(oRig, ProgettoRow)
                     Dim htPar As New Dictionary(Of String, Object)
                     htPar.Add("GUIDP", rProgetto.GUID)
-                    htPar.Add(enDefaultParameters.ManTitle.ToString, BaseApp.GetStringFormat("Gestione macchine in {0}", rProgetto.CI))
+                    htPar.Add(enDefaultParameters.WinDocTitle.ToString, BaseApp.GetStringFormat("Gestione macchine in {0}", rProgetto.CI))
                     htPar.Add(enDefaultParameters.GridTitle.ToString, BaseApp.GetStringFormat("Tutte le macchine del progetto {0}", String.Empty))
                     htPar.Add(enDefaultParameters.ParentToken.ToString, rProgetto.CI)
                     htPar.Add("ORDER", " CI ASC ")

@@ -49,7 +49,10 @@ Namespace FormManager.Enums
         WinDocTitle
         guid
         subtitle
-        ' Other names the callers use: 015's (the technical file's node to select, which the archive hands on as SelectNode); the window caption under 005's names
+        ' Other names of SelectNode and of the window caption (WinDocTitle). The callers use SelectNode and
+        ' WinDocTitle, but these stay: a value's ToString is one of its names, chosen from among all the members,
+        ' and the machinery program stores the parameters of its open windows under that text (SesManPersistor)
+        ' and reads them back at its next start
         EDP_OBJECTGUID = SelectNode
         FORMTITLE = WinDocTitle
         ManTitle = WinDocTitle

@@ -58,10 +58,10 @@ Partial Public Class mdiMain
     Private Sub mnuToolManCheckList_Click(sender As Object, e As EventArgs) _
         Handles mnuToolManCheckList.Click
 
-        ' FORMTITLE sets the window caption and TITLE sets the list heading. Both pass through
+        ' WinDocTitle sets the window caption and TITLE sets the list heading. Both pass through
         ' GetString so they follow the current language.
         Dim parList As Dictionary(Of String, Object) = New Dictionary(Of String, Object) From {
-            {enDefaultParameters.FORMTITLE.ToString, BaseApp.GetString("Gestione check list")},
+            {enDefaultParameters.WinDocTitle.ToString, BaseApp.GetString("Gestione check list")},
         {enDefaultParameters.TITLE.ToString, BaseApp.GetString("Tutte le check list")}
     }
         ' The filter keeps only records of type CKL in the list, because check lists are stored as
@@ -99,7 +99,7 @@ Partial Public Class mdiMain
 
     Private Sub mnuToolManSchemi_Click(sender As Object, e As EventArgs) Handles mnuToolManSchemi.Click
         Dim parList As Dictionary(Of String, Object) = New Dictionary(Of String, Object) From {
-            {enDefaultParameters.FORMTITLE.ToString, BaseApp.GetString("Gestione schemi")},
+            {enDefaultParameters.WinDocTitle.ToString, BaseApp.GetString("Gestione schemi")},
             {enDefaultParameters.TITLE.ToString, BaseApp.GetString("Tutti gli schemi di valutazione")}
         }
         Dim curArgs As Framework.UI.FormManager.Events.OpenManFormEventArgs = New Framework.UI.FormManager.Events.OpenManFormEventArgs("docFTVR.SCX", parList)
@@ -110,7 +110,7 @@ Partial Public Class mdiMain
     Private Sub mnuToolManUtenti_Click(sender As Object, e As EventArgs) Handles mnuToolManUtenti.Click
 
         Dim parList As Dictionary(Of String, Object) = New Dictionary(Of String, Object) From {
-            {enDefaultParameters.FORMTITLE.ToString, BaseApp.GetString("Gestione utenti")},
+            {enDefaultParameters.WinDocTitle.ToString, BaseApp.GetString("Gestione utenti")},
             {enDefaultParameters.TITLE.ToString, BaseApp.GetString("Tutti gli utenti")}
         }
         Dim curArgs As Framework.UI.FormManager.Events.OpenManFormEventArgs = New Framework.UI.FormManager.Events.OpenManFormEventArgs("Utente", parList)
@@ -327,7 +327,7 @@ Partial Public Class mdiMain
         ' Companies are listed by RagioneSociale in ascending order. The 32-pixel icon is taken
         ' from the shared icon library by the key AzZZZ.
         Dim parList As Dictionary(Of String, Object) = New Dictionary(Of String, Object) From {
-            {enDefaultParameters.FORMTITLE.ToString, BaseApp.GetString("Gestione aziende")},
+            {enDefaultParameters.WinDocTitle.ToString, BaseApp.GetString("Gestione aziende")},
             {enDefaultParameters.TITLE.ToString, BaseApp.GetString("Tutte le aziende")},
             {"ORDER", " RagioneSociale ASC "},
             {"ICON32", absIconManager.Current.Library(enIconSize.Size32x32).Images.Item("AzZZZ")}

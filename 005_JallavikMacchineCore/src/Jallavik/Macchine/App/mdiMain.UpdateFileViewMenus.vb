@@ -823,7 +823,7 @@ Namespace Global.Jallavik.Macchine.App
             ' Prepariamo il form di manutenzione
             Dim lprmParameters As New Dictionary(Of String, Object) From
                 {
-                    {enDefaultParameters.ManutTitolo.ToString, Framework.App.BaseApp.GetString("Gestione norme")},
+                    {enDefaultParameters.WinDocTitle.ToString, Framework.App.BaseApp.GetString("Gestione norme")},
                     {enDefaultParameters.ManutFilterDesc.ToString, Framework.App.BaseApp.GetString("Tutte le norme")}
                 }
             ' The filter excludes type 'CKL' rows and rows with a non-zero SYS flag. A null SYS
