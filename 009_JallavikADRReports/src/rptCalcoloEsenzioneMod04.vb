@@ -45,7 +45,7 @@ Partial Public Class rptCalcoloEsenzioneMod04
 
             Dim dsSource As DataSet = Helper.DataSetSource
             ' The parameter is looked up by the enum member's name as a string.
-            Dim oReportParameter As Object = Helper.ReportParameter(enDefaultReportParameters.ADRManager.ToString)
+            Dim oReportParameter As Object = Helper.ReportParameter(enDefaultReportParameters.Context.ToString)
 
             ' If the ADR manager parameter is missing or of the wrong type, or the source is not
             ' an adrmanDataSet, Exit Try skips all loading.

@@ -152,7 +152,7 @@ Public Class rptCalcoloEsenzioneMod05
 
       oDS = Helper.DataSetSource
 
-      Dim oO = Helper.ReportParameter(Enums.enDefaultReportParameters.ReportParam1.ToString)
+      Dim oO = Helper.ReportParameter(Enums.enDefaultReportParameters.Context.ToString)
 
       If (oO IsNot Nothing) Then
         If (TypeOf oO Is adrman) Then

@@ -286,7 +286,7 @@ Public Class rptClassificazioneMod01
             Dim dsSource As System.Data.DataSet = Helper.DataSetSource
 
             ' Acquisisce le informazioni generali 
-            Dim oMasterEntity As Object = Helper.ReportParameter(enDefaultReportParameters.MasterEntity.ToString)
+            Dim oMasterEntity As Object = Helper.ReportParameter(enDefaultReportParameters.Context.ToString)
 
             ' Acquisisce il parametro del report 
             Dim dsParameter As System.Data.DataSet = CType(Me.Parameter("adrdata"), System.Data.DataSet)

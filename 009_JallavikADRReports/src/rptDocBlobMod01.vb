@@ -47,7 +47,7 @@ Partial Public Class rptDocBlobMod01
         Try
             Dim dsRep As DataSet = Helper.DataSetSource
             ' The parameter is looked up by the enum member's name as a string.
-            Dim objMain As Object = Helper.ReportParameter(enDefaultReportParameters.MainEntityForQuery.ToString)
+            Dim objMain As Object = Helper.ReportParameter(enDefaultReportParameters.Context.ToString)
             ' If the parameter is not an adrman or the dataset is not an adrmanDataSet,
             ' nothing is loaded and False is returned without an exception.
             If objMain IsNot Nothing AndAlso TypeOf objMain Is Entities.Main.adrman AndAlso

@@ -254,7 +254,7 @@ Public Class rptDocProceduraMod01
             ' The dataset comes from the helper; ExecuteQuery fills it but does not create it.
             Dim dsToFill As DataSet = Helper.DataSetSource
             ' Proviamo a recuperare dall'applicazione host il DbContext corrispondente al report
-            Dim oContext As Object = Me.Helper.ReportParameter(enDefaultReportParameters.ReportDbContext.ToString)
+            Dim oContext As Object = Me.Helper.ReportParameter(enDefaultReportParameters.Context.ToString)
             ' Una volta ottenuto il contesto, possiamo effettuare richiamare le operazioni di lettura dallo stesso
             If (Not oContext Is Nothing) AndAlso (TypeOf oContext Is adrman) AndAlso (Not dsToFill Is Nothing) AndAlso (TypeOf dsToFill Is adrmanDataSet) Then
                 ' Il contesto lo abbiamo ottenuto e siamo in grado di effettuare lo statement di lettura come segue

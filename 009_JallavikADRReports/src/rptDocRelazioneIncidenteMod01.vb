@@ -416,7 +416,7 @@ Public Class rptDocRelazioneIncidenteMod01
             Dim temp As Data.DataSet = Helper.DataSetSource
             ' The parameter is looked up by the enum member's name as a string. The caller must
             ' have stored the main entity under exactly that key.
-            Dim objParam As Object = Helper.ReportParameter(Jallavik.Framework.UI.Reports.Enums.enDefaultReportParameters.ParameterMainEntity.ToString)
+            Dim objParam As Object = Helper.ReportParameter(Jallavik.Framework.UI.Reports.Enums.enDefaultReportParameters.Context.ToString)
             ' Both preconditions are checked here. If the parameter is missing or not an adrman,
             ' or the dataset is missing or not an adrmanDataSet, the method returns False without
             ' logging anything.

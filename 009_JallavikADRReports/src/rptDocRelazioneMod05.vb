@@ -733,7 +733,7 @@ Public Class rptDocRelazioneMod05
 			Dim oDataSource As DataSet = Me.Helper.DataSetSource
 
 			'//--- Retrieve Parameters
-			Dim oParameter As Object = Me.Helper.ReportParameter(enDefaultReportParameters.MainEntityAccessor.ToString())
+			Dim oParameter As Object = Me.Helper.ReportParameter(enDefaultReportParameters.Context.ToString())
 
 			'//--- Check Data Set and fill it
 			If oParameter IsNot Nothing AndAlso TypeOf (oParameter) Is adrman AndAlso oDataSource IsNot Nothing AndAlso TypeOf (oDataSource) Is adrmanDataSet Then

@@ -90,7 +90,7 @@ Partial Public Class rptSchedaRifiuto2013
     Try
       ' Prendo dal report la collection
       Dim dsSource As DataSet = Me.Helper.DataSetSource
-      Dim dataSource = Me.Helper.ReportParameter(enDefaultReportParameters.DataSource.ToString)
+      Dim dataSource = Me.Helper.ReportParameter(enDefaultReportParameters.Context.ToString)
       ' Riporto il parametro Custom Data Source nel report
       Dim dsLocalSource As DataSet = Me.Parameter(enDefaultReportParameters.LocalReportDataSource.ToString)
       Dim dsAdrData As DataSet = Me.Parameter("adrdata")

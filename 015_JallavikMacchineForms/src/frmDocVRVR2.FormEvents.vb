@@ -82,7 +82,7 @@ Partial Public Class frmDocVRVR2
                 Dim docFTVRSchedaDebugger As IDocumentDebugger = Nothing
 
                 'Required for debug error tree
-                ReportManager.ReportParameter(enDefaultReportParameters.DataSource.ToString) = Nothing
+                ReportManager.ReportParameter(enDefaultReportParameters.Context.ToString) = Nothing
 
                 ' Report classes ending in "sel" print only the checked hazards' sheets. All
                 ' others validate only the selected VR2 row.
@@ -137,7 +137,7 @@ Partial Public Class frmDocVRVR2
                     If (Not docFTVRSchedaSorted Is Nothing) AndAlso
                        (docFTVRSchedaSorted.Length <> 0) _
                     Then
-                        ReportManager.ReportParameter(enDefaultReportParameters.DataSource.ToString) = docFTVRSchedaSorted
+                        ReportManager.ReportParameter(enDefaultReportParameters.Context.ToString) = docFTVRSchedaSorted
                     End If
 
                     docFTVRSchedaDebugger = New clVRSchedaDebugger(Of cemfuDataSet.docFTVRSchedaRow)(docFTVRSchedaSorted)

@@ -626,7 +626,7 @@ Public Class frmDocEsenzione
 
             ReportManager.Parameters.DataSetSource = LocalCache
 
-            ReportManager.ReportParameter(enDefaultReportParameters.PARAMID_CACHEDATA.ToString) = Context
+            ReportManager.ReportParameter(enDefaultReportParameters.Context.ToString) = Context
 
             ' Only English uses the local report data table and the LOCALISATION parameter. Every
             ' other language clears the table parameter.

@@ -493,7 +493,7 @@ Partial Public Class frmDocProcedura
     Private Sub priViewRelease()
         Try
             ' Loads the Doc's revisions into the context so they are tracked there. The report
-            ' receives this same context as DataContext.
+            ' receives this same context as its Context parameter.
             Dim nReleases = From rev In Me.Context.DocRevisione
                             Where rev.GUIDP_Doc = Me.Current.GUIDP_Doc
                             Select rev
@@ -618,7 +618,7 @@ Partial Public Class frmDocProcedura
             Me.ReportManager.ReportParameter(enDefaultReportParameters.FormulaTable.ToString) = BaseApp(Of Jallavik.ADR.App.ADRApp).Current.LocalReportDataSource.Tables("LocalReportFormula")
             ' The report formulas are filtered by the procedure's localisation.
             Me.ReportManager.ReportParameter(enDefaultReportParameters.FormulaFilter.ToString) = "{DocProcedura.Localizzazione}"
-            Me.ReportManager.ReportParameter(enDefaultReportParameters.DataContext.ToString) = Me.Context
+            Me.ReportManager.ReportParameter(enDefaultReportParameters.Context.ToString) = Me.Context
             sReportClassNameOld = e.ReportClassName
         End If
     End Sub

@@ -210,7 +210,7 @@ Namespace Documents
         Me.ReportManager.Parameters.DataSetSource = LocalCache
         Me.ReportManager.ReportParameter(Enums.enDefaultReportParameters.Formula.ToString) = Framework.App.BaseApp(Of ADRApp).Current.LocalReportDataSource.Tables("LocalReportFormula")
         Me.ReportManager.ReportParameter(Enums.enDefaultReportParameters.Title.ToString) = "{DocRelazione.Localizzazione}"
-        Me.ReportManager.ReportParameter(Enums.enDefaultReportParameters.CurrentParent.ToString) = Me.Context
+        Me.ReportManager.ReportParameter(Enums.enDefaultReportParameters.Context.ToString) = Me.Context
       End If
     End Sub
 

@@ -399,7 +399,7 @@ Namespace Documents
         Me.ReportManager.ReportParameter(Enums.enDefaultReportParameters.Formula.ToString) = Framework.App.BaseApp(Of ADRApp).Current.LocalReportDataSource.Tables("LocalReportFormula")
         ' The title is passed as a field expression in braces, not as the current value.
         Me.ReportManager.ReportParameter(Enums.enDefaultReportParameters.Title.ToString) = "{DocRelazioneIncidente.Localizzazione}"
-        Me.ReportManager.ReportParameter(Enums.enDefaultReportParameters.CurrentParent.ToString) = Me.Context
+        Me.ReportManager.ReportParameter(Enums.enDefaultReportParameters.Context.ToString) = Me.Context
       End If
     End Sub
 

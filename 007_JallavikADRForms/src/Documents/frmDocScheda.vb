@@ -454,7 +454,7 @@ Public Class frmDocScheda
     Private Sub ReportManager_ePreparingDataForReport(ByVal sender As Object, ByVal e As PrepareDataForReportCancelEventArgs)
         If sender Is ReportManager Then
             Me.ReportManager.Parameters.DataSetSource = LocalCache
-            Me.ReportManager.ReportParameter(enDefaultReportParameters.adrmanDoc.ToString()) = Context
+            Me.ReportManager.ReportParameter(enDefaultReportParameters.Context.ToString()) = Context
             Me.ReportManager.ReportParameter("LocalReportDataSource") = BaseApp(Of ADRApp).Current.LocalReportDataSource
             Me.ReportManager.ReportParameter("adrdata") = DataSource
         ElseIf sender Is ReportManagerEtichette Then

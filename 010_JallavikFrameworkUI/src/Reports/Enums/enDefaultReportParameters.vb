@@ -52,20 +52,6 @@ Namespace Reports.Enums
         CampoCultureInfo
         FormulaFields
         FormatFields
-        ' The data context (adrman) that a document hands to its report: the documents and the reports that read it
-        ' name it each in its own way, and all these names are that one parameter
-        PARAMID_CACHEDATA = Context
-        DataContext = Context
-        CurrentParent = Context
-        adrmanDoc = Context
-        DataSource = Context
-        ParameterMainEntity = Context
-        ReportDbContext = Context
-        MainEntityForQuery = Context
-        ReportParam1 = Context
-        MainEntityAccessor = Context
-        ADRManager = Context
-        MasterEntity = Context
     End Enum
 
     ''' <summary>
