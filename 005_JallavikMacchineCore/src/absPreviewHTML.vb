@@ -151,7 +151,7 @@ Namespace Export.HTML.Tips
                                     ' at two cells.
                                     If Not String.IsNullOrEmpty(sHeadText) Then
                                         Using H As New tagH(2, tdHD)
-                                            H.Tags.Append(sHeadText, enStringContent.[Default])
+                                            H.Tags.Append(sHeadText, enStringContent.Dirty)
                                         End Using
                                     End If
                                 End Using
@@ -180,7 +180,7 @@ Namespace Export.HTML.Tips
                                 Using tdD As New tagTd(hTr)
                                     If Not String.IsNullOrEmpty(sDetailText) Then
                                         Using H As New tagH(4, tdD)
-                                            H.Tags.Append(sDetailText, enStringContent.[Default])
+                                            H.Tags.Append(sDetailText, enStringContent.Dirty)
                                         End Using
                                     End If
                                 End Using
@@ -451,7 +451,7 @@ Namespace Export.HTML.Tips
                                 ' iColspan stays 1.
                                 Case Chr(32)
                                     Using th As New tagTh(iColspan, tr, "row")
-                                        th.Tags.Append(String.Format(sFormatKey, kv.Key), enStringContent.[Default])
+                                        th.Tags.Append(String.Format(sFormatKey, kv.Key), enStringContent.Dirty)
                                     End Using
                                 Case Else
                                     ' An empty value shows the key alone as a plain cell spanning
@@ -459,14 +459,14 @@ Namespace Export.HTML.Tips
                                     ' followed by the value.
                                     If Not String.IsNullOrEmpty(kv.Value) Then
                                         Using th As New tagTh(tr, "row")
-                                            th.Tags.Append(String.Format(sFormatKey, kv.Key), enStringContent.[Default])
+                                            th.Tags.Append(String.Format(sFormatKey, kv.Key), enStringContent.Dirty)
                                         End Using
                                         Using td As New tagTd(tr)
-                                            td.Tags.Append(kv.Value, enStringContent.[Default])
+                                            td.Tags.Append(kv.Value, enStringContent.Dirty)
                                         End Using
                                     Else
                                         Using td As New tagTd(iColspan, tr)
-                                            td.Tags.Append(kv.Key, enStringContent.[Default])
+                                            td.Tags.Append(kv.Key, enStringContent.Dirty)
                                         End Using
                                     End If
                             End Select

@@ -1101,7 +1101,7 @@ Namespace Core.UI
 
               Using bq1 As New tagBlockquote(body, "grayhole")
                 Using p As New tagP(bq1)
-                  p.Tags.Append(NullSelectionText, enStringContent.ContentTranslate)
+                  p.Tags.Append(NullSelectionText, enStringContent.Dirty)
                 End Using
               End Using
             Else
@@ -1248,7 +1248,7 @@ Namespace Core.UI
               End Using
 
               Using f As New tagF(enFStyle.Bold, wrt)
-                f.Tags.Append(sCaption, enStringContent.ContentTranslate)
+                f.Tags.Append(sCaption, enStringContent.Dirty)
               End Using
 
               If Not String.IsNullOrEmpty(sIcon) Then
@@ -1257,7 +1257,7 @@ Namespace Core.UI
               End If
 
               Using p As New tagP(wrt)
-                p.Tags.Append(sValue, enStringContent.ContentTranslate)
+                p.Tags.Append(sValue, enStringContent.Dirty)
               End Using
             End Using
 
@@ -1491,10 +1491,10 @@ Namespace Core.UI
                       ' A UrlPattern turns the value into a link by replacing {0} with the value.
                       ' E.g. a pattern ending in equals={0} and the value 3 give equals=3.
                       If String.IsNullOrEmpty(sUrlPattern) Then
-                        td.Tags.Append(sVal, enStringContent.ContentTranslate)
+                        td.Tags.Append(sVal, enStringContent.Dirty)
                       Else
                         Using anchor As New tagA(New Uri(String.Format(sUrlPattern, sVal)), td)
-                          anchor.Tags.Append(sVal, enStringContent.ContentTranslate)
+                          anchor.Tags.Append(sVal, enStringContent.Dirty)
                         End Using
                       End If
                     Else
@@ -1629,7 +1629,7 @@ Namespace Core.UI
                             End Using
 
                             Using td1 As New tagTd(tr1, "celld data")
-                              td1.Tags.Append(sText, enStringContent.ContentTranslate)
+                              td1.Tags.Append(sText, enStringContent.Dirty)
                             End Using
                           End Using
                         End Using
@@ -1674,10 +1674,10 @@ Namespace Core.UI
                         Dim sUrlPattern As String = If(rowCol.IsNull("UrlPattern"), String.Empty, rowCol("UrlPattern").ToString.Trim)
 
                         If String.IsNullOrEmpty(sUrlPattern) Then
-                          td.Tags.Append(sVal, enStringContent.ContentTranslate)
+                          td.Tags.Append(sVal, enStringContent.Dirty)
                         Else
                           Using anchor As New tagA(New Uri(String.Format(sUrlPattern, sVal)), td)
-                            anchor.Tags.Append(sVal, enStringContent.ContentTranslate)
+                            anchor.Tags.Append(sVal, enStringContent.Dirty)
                           End Using
                         End If
                       Else

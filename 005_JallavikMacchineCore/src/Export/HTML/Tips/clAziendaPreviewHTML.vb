@@ -93,28 +93,28 @@ Namespace Export.HTML.Tips
             Using tH2 As New tagH(2, container)
                 Using New tagImg(proGetIconPathIndex(rowSource), rowSource.Stato.ToUpperInvariant, tH2)
                 End Using
-                tH2.Tags.Append(rowSource.RagioneSociale, enStringContent.[Default])
+                tH2.Tags.Append(rowSource.RagioneSociale, enStringContent.Dirty)
             End Using
 
             ' The same cascade as proGetTipHeaderSubText, but the line break comes from
             ' Tags.AppendLine instead of a literal "<br>".
             If Not rowSource.IsIndirizzoNull AndAlso Not String.IsNullOrEmpty(rowSource.Indirizzo.Trim) Then
                 Using tH4 As New tagH(4, container)
-                    tH4.Tags.Append(rowSource.Indirizzo, enStringContent.[Default])
+                    tH4.Tags.Append(rowSource.Indirizzo, enStringContent.Dirty)
 
                     If Not rowSource.IsCittaNull AndAlso Not String.IsNullOrEmpty(rowSource.Citta.Trim) Then
 
                         tH4.Tags.AppendLine()
-                        tH4.Tags.Append(rowSource.Citta, enStringContent.[Default])
+                        tH4.Tags.Append(rowSource.Citta, enStringContent.Dirty)
 
                         If Not rowSource.IsProvinciaNull AndAlso Not String.IsNullOrEmpty(rowSource.Provincia.Trim) Then
-                            tH4.Tags.Append(String.Format(" ({0})", rowSource.Provincia), enStringContent.[Default])
+                            tH4.Tags.Append(String.Format(" ({0})", rowSource.Provincia), enStringContent.Dirty)
                         End If
                         If Not rowSource.IsCAPNull AndAlso Not String.IsNullOrEmpty(rowSource.CAP.Trim) Then
-                            tH4.Tags.Append(String.Format(" {0}", rowSource.CAP), enStringContent.[Default])
+                            tH4.Tags.Append(String.Format(" {0}", rowSource.CAP), enStringContent.Dirty)
                         End If
                         If Not rowSource.IsNazioneNull AndAlso Not String.IsNullOrEmpty(rowSource.Nazione.Trim) Then
-                            tH4.Tags.Append(String.Format(" {0}", rowSource.Nazione), enStringContent.[Default])
+                            tH4.Tags.Append(String.Format(" {0}", rowSource.Nazione), enStringContent.Dirty)
                         End If
                     End If
                 End Using

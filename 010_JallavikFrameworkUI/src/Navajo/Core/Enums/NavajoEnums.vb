@@ -42,22 +42,19 @@ Namespace Navajo.Core.Enums
     End Enum
 
     ''' <summary>
-    ''' How appended text is written: Clean is encoded as HTML text, Dirty is written as it is.
-    ''' </summary>
-    ''' <summary>
     ''' What a link element (tagLink) links to: its rel attribute.
     ''' </summary>
     Public Enum enLinkRel As Byte
         Stylesheet
     End Enum
 
+    ''' <summary>
+    ''' How appended text is written: Clean is written as it is (markup), Dirty is encoded as HTML
+    ''' text and its line breaks are written as &lt;br&gt;.
+    ''' </summary>
     Public Enum enStringContent
         Clean
         Dirty
-        ' 005's previews: text from the data, treated as Dirty (encoded)
-        [Default] = Dirty
-        ' ADR's summary pages: text from the data, treated as Dirty (encoded)
-        ContentTranslate = Dirty
     End Enum
 
     ''' <summary>

@@ -7,8 +7,6 @@ Namespace Jallavik.Framework.UI.Navajo.Core
   Public Enum enStringContent
     Clean
     Dirty
-    ' 005's previews: text from the data, treated as Dirty (encoded)
-    [Default] = Dirty
   End Enum
 
   ''' <summary>
