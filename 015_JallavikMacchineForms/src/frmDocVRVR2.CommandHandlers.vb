@@ -243,12 +243,12 @@ Partial Public Class frmDocVRVR2
                 Dim e As OpenToolFormEventArgs = New OpenToolFormEventArgs(Me)
                 ' A floating document docks the tool window to the left, taking a quarter of the
                 ' space. A docked document gets it snapped floating instead.
-                If Me.DockState = DockingSuite.Docking.DockState.Floating Then
+                If Me.DockState = DockingSuite.Docking.DockState.Float Then
                     e.OptionalDockState = DockingSuite.Docking.DockState.DockLeft
                     e.OptionalAlignmentProportion = 0.25
                     e.OptionalAlignment = DockingSuite.Docking.DockAlignment.Right
                 Else
-                    e.OptionalDockState = DockingSuite.Docking.DockState.FloatSnapped
+                    e.OptionalDockState = DockingSuite.Docking.DockState.Float
                 End If
                 e.Parameters("Factory") = Factory
                 ' The tool window receives this form's dataset instance, so both work on the same
@@ -301,7 +301,7 @@ Partial Public Class frmDocVRVR2
             ' When activating with the parameters returns False, the float window is brought
             ' forward first, then this form.
             If Me.ActivateWithParameters(Parameters) = False Then
-                If Me.DockState = DockingSuite.Docking.DockState.Floating AndAlso Me.FloatPane IsNot Nothing AndAlso Me.FloatPane.FloatWindow IsNot Nothing Then
+                If Me.DockState = DockingSuite.Docking.DockState.Float AndAlso Me.FloatPane IsNot Nothing AndAlso Me.FloatPane.FloatWindow IsNot Nothing Then
                     Me.FloatPane.FloatWindow.Activate()
                 End If
                 Me.Activate()

@@ -26,9 +26,6 @@ Namespace DockingSuite.Docking
         DockBottom = 9
         DockRight = 10
         Hidden = 11
-        ' Other names 015's documents use: a floating window
-        Floating = Float
-        FloatSnapped = Float
     End Enum
 
     ''' <summary>
