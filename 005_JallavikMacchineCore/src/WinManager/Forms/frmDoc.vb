@@ -1618,7 +1618,7 @@ Namespace WinManager.Forms
                 Try
                     'Carico la waitwin che coprira il tempo di generazione del file
                     Framework.App.frmLoadingWaitWin.ShowWaitWin()
-                    boRet = ReportManager.ExportReport(FilePDF, ExportFormatType.PortableDocumentFormat)
+                    boRet = ReportManager.ExportReport(FilePDF, ExportFormatType.PortableDocFormat)
                 Catch ex As Exception
                     boRet = False
                     BaseApp.Current.EventMan.Generate(ex)
@@ -1659,7 +1659,7 @@ Namespace WinManager.Forms
                 Try
                     'Carico la waitwin che coprira il tempo di generazione del file
                     Framework.App.frmLoadingWaitWin.ShowWaitWin()
-                    boRet = ReportManager.ExportReport(FilePDF, ExportFormatType.PortableDocumentFormat)
+                    boRet = ReportManager.ExportReport(FilePDF, ExportFormatType.PortableDocFormat)
                 Catch ex As Exception
                     boRet = False
                     BaseApp.Current.EventMan.Generate(ex)

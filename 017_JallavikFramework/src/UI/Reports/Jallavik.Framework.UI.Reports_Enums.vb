@@ -24,8 +24,6 @@ Namespace Jallavik.Framework.UI.Reports.Enums
         HTML32 = 6
         HTML40 = 7
         ExcelRecord = 8
-        ' The name 005's documents use
-        PortableDocumentFormat = PortableDocFormat
     End Enum
 
 End Namespace
