@@ -154,7 +154,7 @@ Partial Public Class rptCalcoloEsenzioneMod04
         Get
             ' Only translation and query support are declared, which matches AutoTranslate and
             ' ExecuteQuery.
-            Return enReportExtendedFunctionType.AutoTranslationCapability Or enReportExtendedFunctionType.QueryCapability
+            Return enReportExtendedFunctionType.AutoTranslate Or enReportExtendedFunctionType.QueryGenerator
         End Get
     End Property
 

@@ -269,7 +269,7 @@ Public Class rptCalcoloEsenzioneMod05
   ''' </summary>
   Public ReadOnly Property SupportedFunctions() As Enums.enReportExtendedFunctionType Implements Interfaces.IReportWithExtendedFunctions.SupportedFunctions
     Get
-      Return Enums.enReportExtendedFunctionType.Translation Or Enums.enReportExtendedFunctionType.QueryExecution Or Enums.enReportExtendedFunctionType.CustomMethodEvocation
+      Return Enums.enReportExtendedFunctionType.AutoTranslate Or Enums.enReportExtendedFunctionType.QueryGenerator Or Enums.enReportExtendedFunctionType.JallavikCustomMethods
     End Get
   End Property
 

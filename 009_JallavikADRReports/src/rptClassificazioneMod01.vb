@@ -486,8 +486,8 @@ Public Class rptClassificazioneMod01
             ' The flags are combined with Or. A capability missing from this set is treated by
             ' callers as unsupported.
             Return enReportExtendedFunctionType.AssignDefaultLayoutPage Or
-                   enReportExtendedFunctionType.ExecuteDefaultQuery Or
-                   enReportExtendedFunctionType.TranslateCaptions Or
+                   enReportExtendedFunctionType.QueryGenerator Or
+                   enReportExtendedFunctionType.AutoTranslate Or
                    enReportExtendedFunctionType.LoadOptionsFromString Or
                    enReportExtendedFunctionType.SaveOptionsToString
         End Get

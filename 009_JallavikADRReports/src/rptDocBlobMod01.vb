@@ -240,11 +240,11 @@ Partial Public Class rptDocBlobMod01
 
     Public ReadOnly Property SupportedFunctions As enReportExtendedFunctionType Implements IReportWithExtendedFunctions.SupportedFunctions
         Get
-            ' ExecuteMainQuery announces ExecuteQuery, and UseReportNamedParameters announces
+            ' QueryGenerator announces ExecuteQuery, and Parameters announces
             ' Parameter.
             Return enReportExtendedFunctionType.AssignDefaultDataSet Or
-                enReportExtendedFunctionType.ExecuteMainQuery Or
-                enReportExtendedFunctionType.UseReportNamedParameters
+                enReportExtendedFunctionType.QueryGenerator Or
+                enReportExtendedFunctionType.Parameters
         End Get
     End Property
 

@@ -386,7 +386,7 @@ Public Class rptDocProceduraMod01
         Get
             ' Query, translation and parameters are declared. Custom methods are not among the
             ' flags, which fits EvokeCustomMethod doing nothing.
-            Return enReportExtendedFunctionType.ReportQuery Or enReportExtendedFunctionType.ReportTranslate Or enReportExtendedFunctionType.ReportParameters
+            Return enReportExtendedFunctionType.QueryGenerator Or enReportExtendedFunctionType.AutoTranslate Or enReportExtendedFunctionType.Parameters
         End Get
     End Property
 

@@ -605,8 +605,8 @@ Public Class rptDocRelazioneIncidenteMod01
     ''' </summary>
     Public ReadOnly Property SupportedFunctions() As Framework.UI.Reports.Enums.enReportExtendedFunctionType Implements UI.Reports.Interfaces.IReportWithExtendedFunctions.SupportedFunctions
         Get
-            Return (Framework.UI.Reports.Enums.enReportExtendedFunctionType.TranslateReport Or _
-                    Framework.UI.Reports.Enums.enReportExtendedFunctionType.ExecuteQuery)
+            Return (Framework.UI.Reports.Enums.enReportExtendedFunctionType.AutoTranslate Or _
+                    Framework.UI.Reports.Enums.enReportExtendedFunctionType.QueryGenerator)
         End Get
     End Property
 

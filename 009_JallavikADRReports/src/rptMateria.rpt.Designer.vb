@@ -331,7 +331,7 @@ Public Class rptMateria
 
     Public ReadOnly Property SupportedFunctions() As enReportExtendedFunctionType Implements IReportWithExtendedFunctions.SupportedFunctions
         Get
-            Return enReportExtendedFunctionType.AutoTranslateReport + enReportExtendedFunctionType.ReportParameters
+            Return enReportExtendedFunctionType.AutoTranslate + enReportExtendedFunctionType.Parameters
         End Get
     End Property
 

@@ -56,7 +56,7 @@ Partial Public Class rptRubricaAziende
     Public ReadOnly Property SupportedFunctions() As enReportExtendedFunctionType Implements IReportWithExtendedFunctions.SupportedFunctions
       Get
         ' The flags are combined with Or, so callers test each bit on its own.
-        Return enReportExtendedFunctionType.Translation Or enReportExtendedFunctionType.ExecuteQuery
+        Return enReportExtendedFunctionType.AutoTranslate Or enReportExtendedFunctionType.QueryGenerator
       End Get
     End Property
 

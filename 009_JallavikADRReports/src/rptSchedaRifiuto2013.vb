@@ -295,10 +295,10 @@ Partial Public Class rptSchedaRifiuto2013
 
   Public ReadOnly Property SupportedFunctions() As enReportExtendedFunctionType Implements IReportWithExtendedFunctions.SupportedFunctions
     Get
-      Return enReportExtendedFunctionType.ExecuteQuery Or
+      Return enReportExtendedFunctionType.QueryGenerator Or
              enReportExtendedFunctionType.AutoAssignDataSource Or
-             enReportExtendedFunctionType.ExecuteCustomMethod Or
-             enReportExtendedFunctionType.TranslateReport
+             enReportExtendedFunctionType.JallavikCustomMethods Or
+             enReportExtendedFunctionType.AutoTranslate
     End Get
   End Property
 

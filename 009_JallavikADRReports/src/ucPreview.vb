@@ -322,7 +322,7 @@ Public Class ucPreview
                 'Nella vecchia funzionea aggiornava anche il numero di pagine
                 'e guarda caso il vecchio era sottointeso anche se fatto cazzo...
 
-                If cReportHelper IsNot Nothing AndAlso cReportHelper.SupportedFunctions.HasFlag(enReportExtendedFunctionType.ClearAndPerformNewStatement) Then
+                If cReportHelper IsNot Nothing AndAlso cReportHelper.SupportedFunctions.HasFlag(enReportExtendedFunctionType.QueryGenerator) Then
                     cReportHelper.ExecuteQuery()
                 End If
 

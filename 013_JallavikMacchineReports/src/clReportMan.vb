@@ -441,7 +441,7 @@ Public Class clReportMan
 			' they always receive the dataset.
 			Dim eExtFunctionType As enReportExtendedFunctionType = If(TypeOf (rpt) Is Jallavik.Framework.UI.Reports.Interfaces.IReportWithExtendedFunctions, DirectCast(rpt, Jallavik.Framework.UI.Reports.Interfaces.IReportWithExtendedFunctions).SupportedFunctions, Nothing)
 			' Reports flagged for OLE DB keep their own connection and are not given the dataset.
-			If Not eExtFunctionType.HasFlag(enReportExtendedFunctionType.UseOLEDBConnection) Then
+			If Not eExtFunctionType.HasFlag(enReportExtendedFunctionType.DataSourceManagedExternally) Then
                 rpt.SetDataSource(Me.Parameters.DataSetSource)
 
                 If rpt.Subreports.Count > 0 Then

@@ -57,9 +57,9 @@ Public Class docDC001
 
 	Public ReadOnly Property SupportedFunctions As enReportExtendedFunctionType Implements IReportWithExtendedFunctions.SupportedFunctions
 		Get
-			' UseOLEDBConnection is not set, so clReportMan pushes its DataSetSource into this
+			' DataSourceManagedExternally is not set, so clReportMan pushes its DataSetSource into this
 			' report and into each subreport that has tables.
-			Return enReportExtendedFunctionType.Translate Or enReportExtendedFunctionType.Parameters
+			Return enReportExtendedFunctionType.AutoTranslate Or enReportExtendedFunctionType.Parameters
 		End Get
 	End Property
 

@@ -87,8 +87,8 @@ Public Class docDC002
   Public ReadOnly Property SupportedFunctions() As enReportExtendedFunctionType Implements IReportWithExtendedFunctions.SupportedFunctions
     Get
 
-      Return (enReportExtendedFunctionType.Translation Or _
-              enReportExtendedFunctionType.QueryExecution)
+      Return (enReportExtendedFunctionType.AutoTranslate Or _
+              enReportExtendedFunctionType.QueryGenerator)
 
     End Get
   End Property

@@ -66,7 +66,7 @@ Public Class docDC004
         Get
             ' The value joins flags with Or, so callers must test each flag on its own rather than
             ' compare the whole value for equality.
-            Return (enReportExtendedFunctionType.AutoTranslate Or enReportExtendedFunctionType.ExecuteQuery)
+            Return (enReportExtendedFunctionType.AutoTranslate Or enReportExtendedFunctionType.QueryGenerator)
         End Get
     End Property
 

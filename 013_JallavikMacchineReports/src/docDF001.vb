@@ -62,7 +62,7 @@ Public Class docDF001
     Public ReadOnly Property SupportedFunctions As enReportExtendedFunctionType Implements IReportWithExtendedFunctions.SupportedFunctions
         Get
             ' The flags are combined with Or, so test each flag separately.
-            Return (enReportExtendedFunctionType.AutoTranslate Or enReportExtendedFunctionType.ExecuteQuery)
+            Return (enReportExtendedFunctionType.AutoTranslate Or enReportExtendedFunctionType.QueryGenerator)
         End Get
     End Property
 

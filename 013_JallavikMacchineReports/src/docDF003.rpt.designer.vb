@@ -40,7 +40,7 @@ Public Class docDF003
 
     ReadOnly Property SupportedFunctions() As Jallavik.Framework.UI.Reports.Enums.enReportExtendedFunctionType Implements IReportWithExtendedFunctions.SupportedFunctions
         Get
-            Return Jallavik.Framework.UI.Reports.Enums.enReportExtendedFunctionType.FunctionParameters + Jallavik.Framework.UI.Reports.Enums.enReportExtendedFunctionType.FunctionTranslations
+            Return Jallavik.Framework.UI.Reports.Enums.enReportExtendedFunctionType.Parameters + Jallavik.Framework.UI.Reports.Enums.enReportExtendedFunctionType.AutoTranslate
         End Get
     End Property
 

@@ -99,7 +99,7 @@ Public Class docFTI01
            Get
                ' Keep ExecuteQuery out of these flags as long as ExecuteQuery above does no work
                ' and always returns False.
-               Return enReportExtendedFunctionType.TranslateReport Or enReportExtendedFunctionType.Parameters
+               Return enReportExtendedFunctionType.AutoTranslate Or enReportExtendedFunctionType.Parameters
            End Get
        End Property
 

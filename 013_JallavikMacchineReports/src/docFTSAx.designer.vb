@@ -39,7 +39,7 @@ Public Class docFTSAx
     End Property
     Public ReadOnly Property SupportedFunctions() As Jallavik.Framework.UI.Reports.Enums.enReportExtendedFunctionType Implements Jallavik.Framework.UI.Reports.Interfaces.IReportWithExtendedFunctions.SupportedFunctions
         Get
-            Return Framework.UI.Reports.Enums.enReportExtendedFunctionType.enFunctionGetDynamicParameters + Framework.UI.Reports.Enums.enReportExtendedFunctionType.enFunctionSetDynamicParameters + Framework.UI.Reports.Enums.enReportExtendedFunctionType.enFunctionSilentApplyParameters
+            Return Framework.UI.Reports.Enums.enReportExtendedFunctionType.Parameters + Framework.UI.Reports.Enums.enReportExtendedFunctionType.Parameters + Framework.UI.Reports.Enums.enReportExtendedFunctionType.Parameters
         End Get
     End Property
     Public Function EvokeCustomMethod(ByVal sMethodName As String) As Boolean Implements Jallavik.Framework.UI.Reports.Interfaces.IReportWithExtendedFunctions.EvokeCustomMethod

@@ -188,7 +188,7 @@ Public Class docFTVR1p001
             ' The flags are combined by addition. That equals Or only while the two values
             ' share no bits. Adding a flag that is already present would give a different
             ' value.
-            Return Framework.UI.Reports.Enums.enReportExtendedFunctionType.TranslateReportDocument + Framework.UI.Reports.Enums.enReportExtendedFunctionType.ExecuteQuery
+            Return Framework.UI.Reports.Enums.enReportExtendedFunctionType.AutoTranslate + Framework.UI.Reports.Enums.enReportExtendedFunctionType.QueryGenerator
         End Get
     End Property
 

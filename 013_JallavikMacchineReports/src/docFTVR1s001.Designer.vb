@@ -200,7 +200,7 @@ Public Class docFTVR1s001
     ''' <remarks></remarks>
     Public ReadOnly Property SupportedFunctions() As enReportExtendedFunctionType Implements IReportWithExtendedFunctions.SupportedFunctions
         Get
-            Return enReportExtendedFunctionType.AutoTranslate Or enReportExtendedFunctionType.ExecuteQuery Or enReportExtendedFunctionType.Parameter
+            Return enReportExtendedFunctionType.AutoTranslate Or enReportExtendedFunctionType.QueryGenerator Or enReportExtendedFunctionType.Parameters
         End Get
     End Property
 

@@ -124,9 +124,9 @@ Public Class docFTVR2p001 : Inherits CrystalDecisions.CrystalReports.Engine.Repo
 
     Public ReadOnly Property SupportedFunctions As Jallavik.Framework.UI.Reports.Enums.enReportExtendedFunctionType Implements Interfaces.IReportWithExtendedFunctions.SupportedFunctions
         Get
-            ' Only Translate and ExecuteSafeQuery are declared. EvokeCustomMethod is not
+            ' Only AutoTranslate and QueryGenerator are declared. EvokeCustomMethod is not
             ' listed and always returns False.
-            Return Enums.enReportExtendedFunctionType.Translate Or Enums.enReportExtendedFunctionType.ExecuteSafeQuery
+            Return Enums.enReportExtendedFunctionType.AutoTranslate Or Enums.enReportExtendedFunctionType.QueryGenerator
         End Get
     End Property
 

@@ -58,7 +58,7 @@ Public Class docFTx01
     ''' </summary>
     Public ReadOnly Property SupportedFunctions As Framework.UI.Reports.Enums.enReportExtendedFunctionType Implements Framework.UI.Reports.Interfaces.IReportWithExtendedFunctions.SupportedFunctions
         Get
-            Return Framework.UI.Reports.Enums.enReportExtendedFunctionType.AutoTranslate Or Framework.UI.Reports.Enums.enReportExtendedFunctionType.CustomReportParameters
+            Return Framework.UI.Reports.Enums.enReportExtendedFunctionType.AutoTranslate Or Framework.UI.Reports.Enums.enReportExtendedFunctionType.Parameters
         End Get
     End Property
 

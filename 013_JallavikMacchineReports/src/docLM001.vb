@@ -95,7 +95,7 @@ Public Class docLM001
             ' Unlike the other two reports, ExecuteQuery is listed here because this report loads
             ' extra rows before printing. Removing the flag while keeping the method body would
             ' leave those rows unloaded.
-            Return enReportExtendedFunctionType.AutoTranslate Or enReportExtendedFunctionType.ExecuteQuery Or enReportExtendedFunctionType.CustomReportParameters
+            Return enReportExtendedFunctionType.AutoTranslate Or enReportExtendedFunctionType.QueryGenerator Or enReportExtendedFunctionType.Parameters
         End Get
     End Property
 

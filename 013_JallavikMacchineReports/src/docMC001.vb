@@ -52,12 +52,12 @@ Public Class docMC001
     End Property
 
     ''' <summary>
-    ''' AutoTranslate and CustomReportParameters are the only flags. Listing another flag requires
+    ''' AutoTranslate and Parameters are the only flags. Listing another flag requires
     ''' the matching method to do real work.
     ''' </summary>
     Public ReadOnly Property SupportedFunctions As Framework.UI.Reports.Enums.enReportExtendedFunctionType Implements Framework.UI.Reports.Interfaces.IReportWithExtendedFunctions.SupportedFunctions
         Get
-            Return Framework.UI.Reports.Enums.enReportExtendedFunctionType.AutoTranslate Or Framework.UI.Reports.Enums.enReportExtendedFunctionType.CustomReportParameters
+            Return Framework.UI.Reports.Enums.enReportExtendedFunctionType.AutoTranslate Or Framework.UI.Reports.Enums.enReportExtendedFunctionType.Parameters
         End Get
     End Property
 

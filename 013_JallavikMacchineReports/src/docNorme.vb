@@ -119,7 +119,7 @@ Public Class docNorme
         Get
             ' ExecuteQuery is listed because this report loads its missing header rows itself
             ' before printing.
-            Return enReportExtendedFunctionType.TranslateReport Or enReportExtendedFunctionType.ExecuteQuery Or enReportExtendedFunctionType.Parameters
+            Return enReportExtendedFunctionType.AutoTranslate Or enReportExtendedFunctionType.QueryGenerator Or enReportExtendedFunctionType.Parameters
         End Get
     End Property
 

@@ -224,7 +224,7 @@ Public Class rptAX002
     End Property
 
     ''' <summary>
-    ''' Passes back the helper's result. This matches TranslateReport being listed in
+    ''' Passes back the helper's result. This matches AutoTranslate being listed in
     ''' SupportedFunctions.
     ''' </summary>
     Public Function AutoTranslate() As Boolean Implements Interfaces.IReportWithExtendedFunctions.AutoTranslate
@@ -251,12 +251,12 @@ Public Class rptAX002
     End Property
 
     ''' <summary>
-    ''' ExecuteCustomMethod is left out of the flags, which is consistent with EvokeCustomMethod
+    ''' JallavikCustomMethods is left out of the flags, which is consistent with EvokeCustomMethod
     ''' always returning False.
     ''' </summary>
     Public ReadOnly Property SupportedFunctions() As Enums.enReportExtendedFunctionType Implements Interfaces.IReportWithExtendedFunctions.SupportedFunctions
         Get
-            Return Enums.enReportExtendedFunctionType.TranslateReport Or _
+            Return Enums.enReportExtendedFunctionType.AutoTranslate Or _
                 Enums.enReportExtendedFunctionType.RunInQueue
         End Get
     End Property

@@ -148,7 +148,7 @@ Public Class rptCartelli
     ''' </summary>
     Public ReadOnly Property SupportedFunctions() As Enums.enReportExtendedFunctionType Implements Interfaces.IReportWithExtendedFunctions.SupportedFunctions
         Get
-            Return Enums.enReportExtendedFunctionType.TranslateReport Or _
+            Return Enums.enReportExtendedFunctionType.AutoTranslate Or _
                 Enums.enReportExtendedFunctionType.RunInQueue
         End Get
     End Property

@@ -146,11 +146,11 @@ Partial Public Class rptCartello
 
     Public ReadOnly Property SupportedFunctions() As Enums.enReportExtendedFunctionType Implements Interfaces.IReportWithExtendedFunctions.SupportedFunctions
         Get
-            ' Adds ExecuteCustomMethod to the flags. Of the four reports, only this one does so,
+            ' Adds JallavikCustomMethods to the flags. Of the four reports, only this one does so,
             ' and only this one handles a name in EvokeCustomMethod.
-            Return Enums.enReportExtendedFunctionType.TranslateReport Or _
+            Return Enums.enReportExtendedFunctionType.AutoTranslate Or _
                 Enums.enReportExtendedFunctionType.RunInQueue Or _
-                Enums.enReportExtendedFunctionType.ExecuteCustomMethod
+                Enums.enReportExtendedFunctionType.JallavikCustomMethods
         End Get
     End Property
 

@@ -42,11 +42,9 @@ Namespace Jallavik.Framework.UI.Reports.Enums
 
     ''' <summary>
     ''' What a report class can do beyond showing its data (flags). The report manager acts on the
-    ''' first four (parameters, query, translation, custom methods, in that order); the report
-    ''' classes of 009 and 013 name the same flags under several names, which stand here as equal
-    ''' members. The report manager gives the report its data set unless DataSourceManagedExternally
-    ''' (or UseOLEDBConnection) is set; on a refresh the preview runs the query again when
-    ''' ClearAndPerformNewStatement (the query flag) is set.
+    ''' first four (parameters, query, translation, custom methods, in that order). The report
+    ''' manager gives the report its data set unless DataSourceManagedExternally is set; on a refresh
+    ''' the preview runs the query again when QueryGenerator is set.
     ''' </summary>
     <Flags()>
     Public Enum enReportExtendedFunctionType As Integer
@@ -63,42 +61,6 @@ Namespace Jallavik.Framework.UI.Reports.Enums
         AssignDefaultLayoutPage = 512
         LoadOptionsFromString = 1024
         SaveOptionsToString = 2048
-
-        Parameter = Parameters
-        ReportParameters = Parameters
-        CustomReportParameters = Parameters
-        UseReportNamedParameters = Parameters
-        FunctionParameters = Parameters
-        enFunctionGetDynamicParameters = Parameters
-        enFunctionSetDynamicParameters = Parameters
-        enFunctionSilentApplyParameters = Parameters
-
-        ExecuteQuery = QueryGenerator
-        QueryExecution = QueryGenerator
-        QueryCapability = QueryGenerator
-        ExecuteSafeQuery = QueryGenerator
-        ExecuteMainQuery = QueryGenerator
-        ExecuteDefaultQuery = QueryGenerator
-        ReportQuery = QueryGenerator
-        ClearAndPerformNewStatement = QueryGenerator
-        __ExecuteQuery = QueryGenerator
-        __ReportQuery = QueryGenerator
-
-        Translation = AutoTranslate
-        Translate = AutoTranslate
-        TranslateReport = AutoTranslate
-        TranslateReportDocument = AutoTranslate
-        TranslateCaptions = AutoTranslate
-        AutoTranslateReport = AutoTranslate
-        AutoTranslationCapability = AutoTranslate
-        ReportTranslate = AutoTranslate
-        FunctionTranslations = AutoTranslate
-        __TranslateReport = AutoTranslate
-
-        ExecuteCustomMethod = JallavikCustomMethods
-        CustomMethodEvocation = JallavikCustomMethods
-
-        UseOLEDBConnection = DataSourceManagedExternally
     End Enum
 
 End Namespace
