@@ -885,7 +885,7 @@ Public Class rptDocRelazioneMod05
 		Get
 			' The values are combined with Or, so each supported function can be tested as a
 			' separate flag.
-			Return (enReportExtendedFunctionType.AutoTranslate Or enReportExtendedFunctionType.QueryGenerator Or enReportExtendedFunctionType.QueryGenerator)
+			Return (enReportExtendedFunctionType.AutoTranslate Or enReportExtendedFunctionType.QueryGenerator)
 		End Get
 	End Property
 

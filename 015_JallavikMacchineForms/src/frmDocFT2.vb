@@ -3126,7 +3126,7 @@ Public Class frmDocFT2
             If Me.EnableControls Then
                 Me.cMainSplitExtender.DetailPanel.EmptyMessage = BaseApp.GetString("Fai click per allegare una risorsa")
                 If Me.cMainSplitExtender.DetailPanel.EmptyMessagePicture Is Nothing Then
-                    Me.cMainSplitExtender.DetailPanel.EmptyMessagePicture = absIconManager.Current.GetSingleResourceImage("tbrNewResource", enIconSize.Size256x256 Or enIconSize.Size256x256)
+                    Me.cMainSplitExtender.DetailPanel.EmptyMessagePicture = absIconManager.Current.GetSingleResourceImage("tbrNewResource", enIconSize.Size256x256)
                 End If
                 Me.cMainSplitExtender.DetailPanel.EmptyMessagePictureClickEventHandler = Nothing
                 Me.cMainSplitExtender.DetailPanel.EmptyMessagePictureClickEventHandler = AddressOf cMainSplitExtender_EmptyMessagePictureClick
@@ -3609,7 +3609,7 @@ Public Class frmDocFT2
                     Dim imaPrev As New Bitmap(256, 256, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
                     ' Office and text types use their type icon, for example "FTDOCZZZ" for
                     ' DOC, drawn on white.
-                    Dim imaEMPTY As Image = absIconManager.Current.GetSingleResourceImage(String.Format("FT{0}ZZZ", sTipo), enIconSize.Size256x256 Or enIconSize.Size256x256)
+                    Dim imaEMPTY As Image = absIconManager.Current.GetSingleResourceImage(String.Format("FT{0}ZZZ", sTipo), enIconSize.Size256x256)
                     Using g As Graphics = Graphics.FromImage(imaPrev)
                         ' pulizia dello sfondo per evitare aloni
                         g.Clear(Color.White)
