@@ -104,6 +104,18 @@ Namespace Jallavik.Tests
             End Using
         End Sub
 
+        ''' <summary>A page title whose header is cleared and set again shows the subtitle set after that.</summary>
+        <Fact>
+        Public Sub APageTitleShowsTheSubtitleSetAfterItsHeaderIsBack()
+            Dim cNoParent As Jallavik.Framework.UI.Navajo.Core.Interfaces.INavajoTag = Nothing
+            Using cTitle As New Jallavik.Macchine.Web.Pages.Gentelella.Base.tagGnDivPageTitle(cNoParent, "Macchine", "elenco")
+                cTitle.Header = String.Empty
+                cTitle.Header = "Macchine"
+                cTitle.Small = "archivio"
+                Assert.Contains("archivio", cTitle.HTML)
+            End Using
+        End Sub
+
     End Class
 
 End Namespace
