@@ -116,6 +116,18 @@ Namespace Jallavik.Tests
             End Using
         End Sub
 
+        ''' <summary>A panel's new header text is written before its subtitle, as the first one was.</summary>
+        <Fact>
+        Public Sub APanelsNewHeaderComesBeforeItsSubtitle()
+            Dim cNoParent As Jallavik.Framework.UI.Navajo.Core.Interfaces.INavajoTag = Nothing
+            Using cPanel As New Jallavik.Macchine.Web.Pages.Gentelella.Base.tagGnDivXPanel(cNoParent, "Vendite", "oggi")
+                cPanel.Header = "Acquisti"
+                Dim sHtml As String = cPanel.HTML
+                Assert.Contains("Acquisti", sHtml)
+                Assert.True(sHtml.IndexOf("Acquisti") < sHtml.IndexOf("oggi"), sHtml)
+            End Using
+        End Sub
+
     End Class
 
 End Namespace
