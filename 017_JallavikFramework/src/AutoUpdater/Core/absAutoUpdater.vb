@@ -1,3 +1,4 @@
+Imports System.Runtime.InteropServices
 Imports System.ServiceModel
 Imports System.Threading
 Imports Jallavik.Framework.Core.Log
@@ -951,8 +952,8 @@ Namespace Jallavik.Framework.AutoUpdater.Core
                     Using cert2 As New System.Security.Cryptography.X509Certificates.X509Certificate2(cert), chain As New System.Security.Cryptography.X509Certificates.X509Chain()
                         chain.ChainPolicy.ApplicationPolicy.Add(New System.Security.Cryptography.Oid("1.3.6.1.5.5.7.3.3"))
 
-                        ' Tramite il nome pubblicatore di questo file si verifica se è l'aggiornamento corretto
-                        If chain.Build(cert2) AndAlso cert2.Subject.Contains("Jallavik") Then intLogIDEntry = 301
+                        ' Tramite il nome pubblicatore di questo file si verifica se è l'aggiornamento corretto; la firma deve anche valere per il file così com'è (non alterato dopo la firma)
+                        If chain.Build(cert2) AndAlso cert2.Subject.Contains("Jallavik") AndAlso proIsSignatureValid(sFileName) Then intLogIDEntry = 301
                     End Using
                 Else
                     intLogIDEntry = 322
@@ -969,6 +970,53 @@ Namespace Jallavik.Framework.AutoUpdater.Core
             End Try
 
             Return boResult
+        End Function
+
+        ''' <summary>Verifica Authenticode (WinVerifyTrust) del file: la firma è valida e il contenuto del file è quello firmato</summary>
+        ''' <param name="sFileName">Il file firmato da verificare.</param>
+        ''' <returns>True se la firma è valida per il file così com'è.</returns>
+        Private Shared Function proIsSignatureValid(sFileName As String) As Boolean
+            Dim fileInfo As New WINTRUST_FILE_INFO With {.cbStruct = Marshal.SizeOf(GetType(WINTRUST_FILE_INFO)), .pcwszFilePath = sFileName}
+            Dim pFile As IntPtr = Marshal.AllocHGlobal(fileInfo.cbStruct)
+            Marshal.StructureToPtr(fileInfo, pFile, False)
+            Try
+                ' WTD_UI_NONE = 2, WTD_REVOKE_NONE = 0 (la revoca la controlla già la catena), WTD_CHOICE_FILE = 1
+                Dim trustData As New WINTRUST_DATA With {.cbStruct = Marshal.SizeOf(GetType(WINTRUST_DATA)), .dwUIChoice = 2, .fdwRevocationChecks = 0, .dwUnionChoice = 1, .pFile = pFile}
+                Return WinVerifyTrust(New IntPtr(-1), WINTRUST_ACTION_GENERIC_VERIFY_V2, trustData) = 0
+            Finally
+                Marshal.DestroyStructure(pFile, GetType(WINTRUST_FILE_INFO))
+                Marshal.FreeHGlobal(pFile)
+            End Try
+        End Function
+
+        Private Shared ReadOnly WINTRUST_ACTION_GENERIC_VERIFY_V2 As New Guid("00AAC56B-CD44-11d0-8CC2-00C04FC295EE")
+
+        <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Unicode)>
+        Private Structure WINTRUST_FILE_INFO
+            Public cbStruct As Integer
+            Public pcwszFilePath As String
+            Public hFile As IntPtr
+            Public pgKnownSubject As IntPtr
+        End Structure
+
+        <StructLayout(LayoutKind.Sequential)>
+        Private Structure WINTRUST_DATA
+            Public cbStruct As Integer
+            Public pPolicyCallbackData As IntPtr
+            Public pSIPClientData As IntPtr
+            Public dwUIChoice As Integer
+            Public fdwRevocationChecks As Integer
+            Public dwUnionChoice As Integer
+            Public pFile As IntPtr
+            Public dwStateAction As Integer
+            Public hWVTStateData As IntPtr
+            Public pwszURLReference As IntPtr
+            Public dwProvFlags As Integer
+            Public dwUIContext As Integer
+        End Structure
+
+        <DllImport("wintrust.dll", ExactSpelling:=True)>
+        Private Shared Function WinVerifyTrust(hwnd As IntPtr, ByRef pgActionID As Guid, ByRef pWVTData As WINTRUST_DATA) As Integer
         End Function
 
         Protected Overridable Function proLauncherLaunch() As Boolean
