@@ -781,8 +781,8 @@ Public Class WinManager
 		
 		''' <summary>
 		''' Moves cOriginal under cNewParent and saves it through a new context on the current
-		''' connection. Returns False when cNewParent is Nothing, when the types do not match, or on
-		''' error.
+		''' connection. Returns False when cNewParent is Nothing, when the types do not match, when the
+		''' entity's own Cut refuses the move (nothing is saved then), or on error.
 		''' </summary>
 		Public Overridable Function Cut( _
 			cOriginal As Object, tableConfigs As DataTable(), cNewParent As Object) As Boolean
@@ -832,20 +832,24 @@ Public Class WinManager
 								End If
 
 								' forza il salvataggio delle modifiche
-								oContext.Entry(cOriginal).State = EntityState.Modified
-								oContext.SaveChanges()
+								If bCutted Then
+									oContext.Entry(cOriginal).State = EntityState.Modified
+									oContext.SaveChanges()
+								End If
 
 							End Using
 
-							bCutted = True
+							If bCutted Then
 
-							' secondary effect
-							Clipboard.Clear()
+								' secondary effect
+								Clipboard.Clear()
 
-							' notification
-							Framework.App.BaseApp.Current.GlobalLogger.AppendLine(
-								String.Concat("Indicate.", enMenuIndex.Cut.ToString()),
-								String.Empty)
+								' notification
+								Framework.App.BaseApp.Current.GlobalLogger.AppendLine(
+									String.Concat("Indicate.", enMenuIndex.Cut.ToString()),
+									String.Empty)
+
+							End If
 
 						End If
 
