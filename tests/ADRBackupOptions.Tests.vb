@@ -112,6 +112,50 @@ Namespace Jallavik.Tests
                 End Sub)
         End Sub
 
+        ''' <summary>
+        ''' Restore of the database (mdiMain.RestoreDB) from a file that is no backup: after Sì to closing the windows
+        ''' and the file chosen, the failure of the restore is told (1509), not its end (1004).
+        ''' </summary>
+        <Fact>
+        Public Sub RestoreThatFailsIsToldAsAFailure()
+            Dim sFile = IO.Path.Combine(TestSupport.NewTempFolder("adrrestore"), "backup.bak")
+            IO.File.WriteAllText(sFile, "not a backup")
+            ADRDatesTextsTests.WithADR(Guid.NewGuid(),
+                Sub(main, app)
+                    Dim lstSeen As New List(Of String)
+                    Dim tmrDialog As New Timer With {.Interval = 500}
+                    AddHandler tmrDialog.Tick,
+                        Sub()
+                            For Each msg In Application.OpenForms.OfType(Of frmMsgBox)().Where(Function(f) f.Visible).ToList()
+                                lstSeen.Add(msg.Text.Split(" "c)(0))
+                                CType(msg.Controls.Find("buButton0", True)(0), Button).PerformClick()
+                            Next
+                            Dim dlg = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "DialogForm")
+                            If dlg IsNot Nothing Then
+                                Dim stack As New Stack(Of Control)(dlg.Controls.Cast(Of Control)())
+                                Dim lstAll As New List(Of Control)
+                                While stack.Count > 0
+                                    Dim c = stack.Pop()
+                                    lstAll.Add(c)
+                                    For Each child As Control In c.Controls
+                                        stack.Push(child)
+                                    Next
+                                End While
+                                lstAll.OfType(Of ComboBox)().First(Function(cb) cb.Visible AndAlso cb.DropDownStyle = ComboBoxStyle.DropDown).Text = sFile
+                                lstAll.OfType(Of Button)().First(Function(b) b.Visible AndAlso b.Text.Replace("&", "") = "Open").PerformClick()
+                            End If
+                        End Sub
+                    tmrDialog.Start()
+                    Try
+                        main.RestoreDB()
+                    Finally
+                        tmrDialog.Dispose()
+                    End Try
+
+                    Assert.Equal("1003|1509", String.Join("|", lstSeen))
+                End Sub)
+        End Sub
+
     End Class
 
 End Namespace

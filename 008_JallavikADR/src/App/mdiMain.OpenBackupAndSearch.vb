@@ -227,7 +227,7 @@ Partial Public Class mdiMain
             End If
         Catch ex As Exception
             Framework.App.BaseApp.Current.GlobalLogger.Append(ex)
-            Framework.App.BaseApp.Current.EventMan.Generate(Framework.App.EventCodes.RestoreDB_Info, ex.Message)
+            Framework.App.BaseApp.Current.EventMan.Generate(1509, ex.Message)
             Framework.App.BaseApp.Current.EventMan.Display()
         End Try
     End Sub
