@@ -55,6 +55,14 @@ Namespace Jallavik.Tests
                         stack.Push(child)
                     Next
                 End While
+
+                ' The summary set to its placeholders after a substance whose transport is not allowed: no banner is left
+                Dim uInfo = CType(doc.Controls.Find("uInfo", True)(0), Global.Jallavik.ADR.Core.UI.ucClassRiepilogoHtml)
+                uInfo.SuspendUpdate = False
+                uInfo.Divieto = "2"
+                Assert.Contains("Face02", uInfo.Text)
+                uInfo.Clear("(nessun valore)")
+                Assert.DoesNotContain("Face02", uInfo.Text)
             Finally
                 If main IsNot Nothing Then main.Dispose()
                 fCurrent.SetValue(Nothing, oOther)

@@ -662,11 +662,12 @@ Namespace Core.UI
         End If
       Next
 
-      For Each sField In dicFieldsONU.Keys
+      For Each sField In dicFieldsONU.Keys.ToList()
         If Not sField.StartsWith(" ") Then
           SetValue(sField, sClear)
         Else
           SetValue(sField, String.Empty)
+          dicFieldsONU(sField) = String.Empty
         End If
       Next
 
