@@ -361,8 +361,8 @@ Public Class BaseOrderedTreeModel : Implements Aga.Controls.Tree.ITreeModel
             ' children, reader gives 4 rows of which 3 match, so OldChild is 2 and the sweep runs.
             ' If all 5 come back it is 0 and the sweep is skipped, whatever new rows were added.
             proCleanNode(nParent, dtUpdate, OldChild)
-            ' The result is always Nothing; this method works by changing nParent's children.
-            Return Nothing
+            ' The result is nParent's children, as changed above; the view lists them.
+            Return nParent.Nodes
         End If
         Return Nothing
     End Function
