@@ -780,10 +780,10 @@ Public Class frmPro
             ' property adds the handler to any already there.
             IsModiChangedDelegate = AddressOf frmPro_isModiChanged
             If OnInitExternal() Then
-                ' With no caller DataSet the form starts from an empty one, and Sync fills it
-                ' through the factory.
+                ' With no caller DataSet the form starts from an empty cemfuDataSet, which holds
+                ' the table to bind, and Sync fills it through the factory.
                 If ds Is Nothing Then
-                    ds = New DataSet
+                    ds = New Global.Jallavik.Macchine.Datasets.cemfuDataSet
                 End If
                 bsOggetto = New BindingSource
                 bsOggetto.DataSource = ds
