@@ -83,6 +83,12 @@ Namespace Jallavik.Tests
             Assert.Contains("G(03)", sText)
             Assert.Contains("F(04)", sText)
             Assert.Contains("R(ND)", sText)
+
+            Dim cWaste As New Jallavik.Macchine.Core.UI.clCALVIVANStimaParser("AB!&04&02")
+            Assert.True(cWaste.flBeni)
+            Assert.Equal(2, cWaste.FValue)
+            Assert.Equal(0, cWaste.RValue)
+            Assert.Contains("R(ND)", cWaste.ToStringExternal("AB!&04&02", 1))
         End Sub
 
         ''' <summary>

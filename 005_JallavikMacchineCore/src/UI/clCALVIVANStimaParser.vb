@@ -353,8 +353,8 @@ Namespace UI
                 Dim sNum, sRead As String
                 For i = enCALVIVANSingleItem.Gravita To enCALVIVANSingleItem.Rischio
                     ' Each search starts just after the previous "&", so the scores are taken in
-                    ' enum order. A field that is not numeric reads as 0.
-                    Pos = InStr(Pos, sNumeri, "&")
+                    ' enum order. A field that is not numeric or missing reads as 0.
+                    If Pos >= 1 Then Pos = InStr(Pos, sNumeri, "&")
                     sNum = ""
                     sRead = CStr(0)
                     If Pos >= 1 Then
@@ -428,7 +428,7 @@ Namespace UI
                 Dim Pos As Integer = 1
                 Dim sNum As String
                 For iSingleItem As enCALVIVANSingleItem = enCALVIVANSingleItem.Gravita To enCALVIVANSingleItem.Rischio
-                    Pos = InStr(Pos, sNumeri, "&")
+                    If Pos >= 1 Then Pos = InStr(Pos, sNumeri, "&")
                     sNum = ""
                     If Pos >= 1 Then
                         Pos = Pos + 1
