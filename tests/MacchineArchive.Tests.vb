@@ -42,6 +42,16 @@ Namespace Jallavik.Tests
             Assert.True(RunBehindTheCheck(Of ArchiveRun, Boolean)("tArchiveBefore", False, Function(run, cs, gMacchina) run.AddBefore(cs)))
         End Sub
 
+        ''' <summary>
+        ''' The archive finds the machine, then the node above it is selected and found in its turn: that node stays
+        ''' selected, not the machine found before.
+        ''' </summary>
+        <Fact>
+        Public Sub FindingTheSelectedNodeKeepsItSelected()
+            Dim gResult As Guid() = RunBehindTheCheck(Of ArchiveRun, Guid())("tArchiveFind", True, Function(run, cs, gMacchina) run.FindSelectedAgain(cs, gMacchina))
+            Assert.Equal(gResult(1), gResult(0))
+        End Sub
+
         ''' <summary>Runs the program on a new database and returns the tree's texts of the window reopened from the menu.</summary>
         Private Shared Function ReopenedTitles(ByVal sMenu As String, ByVal sNewItem As String, ByVal sTitle As String) As String()
             Return RunBehindTheCheck(Of ArchiveRun, String())("tArchive", False, Function(run, cs, gMacchina) run.TypeSaveReopen(cs, sMenu, sNewItem, sTitle))
@@ -215,6 +225,45 @@ Namespace Jallavik.Tests
             app.WindowsFormApplicationLoop()
             tim.Dispose()
             Return boRes
+        End Function
+
+        ''' <summary>
+        ''' Finds the machine in the archive (EnsureVisibleInTree), selects the node above it and finds that one; returns
+        ''' the GUIDs of the node then selected and of the node above the machine.
+        ''' </summary>
+        Public Function FindSelectedAgain(ByVal sConnection As String, ByVal gMacchina As Guid) As Guid()
+            Using cn As New SqlClient.SqlConnection(sConnection)
+                cn.Open()
+                ' The archive lists the company, project and machine that have their Statistiche rows.
+                For Each sTable As String In {"Azienda", "Progetto", "Macchina"}
+                    Using cmd As New SqlClient.SqlCommand(String.Format("INSERT INTO Statistiche (GUID, Tabella, dtCreazione, dtModifica) SELECT GUID, @t, @d, @d FROM {0}", sTable), cn)
+                        cmd.Parameters.AddWithValue("@t", sTable)
+                        cmd.Parameters.AddWithValue("@d", Now)
+                        cmd.ExecuteNonQuery()
+                    End Using
+                Next
+            End Using
+            Dim gResult As Guid() = Nothing
+            RunProgram(sConnection,
+                Function(ds As Global.Jallavik.Macchine.Datasets.cemfuDataSet, frmMain As Form) As Boolean
+                    Dim frmArc As Global.Jallavik.Macchine.Core.frmArchivio = Application.OpenForms.OfType(Of Global.Jallavik.Macchine.Core.frmArchivio)().First(Function(f) f.Text = "Archivio")
+                    Dim tree As Object = frmArc.Controls.Find("tvStruttura", True).First()
+                    Dim GuidOf = Function(n As Object) CType(n.Tag, Global.Jallavik.Macchine.Core.UI.Tree.BaseNode).GUID
+                    ' The archive's nodes opened, as a user opens them, then the machine found.
+                    Dim lisNodes As New List(Of Object) From {tree.Root}
+                    For k As Integer = 0 To 20
+                        If k >= lisNodes.Count Then Exit For
+                        lisNodes(k).Expand()
+                        lisNodes.AddRange(CType(lisNodes(k).Children, IEnumerable).Cast(Of Object)())
+                    Next
+                    frmArc.EnsureVisibleInTree("Macchina", gMacchina, False, False)
+                    tree.SelectedNode = tree.SelectedNode.Parent
+                    Dim gAbove As Guid = GuidOf(tree.SelectedNode)
+                    frmArc.EnsureVisibleInTree("Progetto", gAbove, False, False)
+                    gResult = {GuidOf(tree.SelectedNode), gAbove}
+                    Return True
+                End Function)
+            Return gResult
         End Function
 
         Private Shared Function Forms(ByVal ctl As Control) As IEnumerable(Of Form)

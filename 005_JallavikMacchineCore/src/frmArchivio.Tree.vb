@@ -473,6 +473,10 @@ Partial Public Class frmArchivio
                 Me.tvStruttura.EnsureVisible(Me.tvStruttura.SelectedNode)
                 EnsureVisibleInTreeArchivio = True
 
+                ' No search runs for the node already selected, so a target left by an earlier
+                ' call must not be selected or opened below.
+                Me.nNodeTarget = Nothing
+
             End If
 
             If Not EnsureVisibleInTreeArchivio Then
@@ -677,6 +681,10 @@ Partial Public Class frmArchivio
 
                 Me.tvStruttura.EnsureVisible(Me.tvStruttura.SelectedNode)
                 EnsureVisibleInTreeNormativa = True
+
+                ' No search runs for the node already selected, so a target left by an earlier
+                ' call must not be selected or opened below.
+                Me.nNodeTarget = Nothing
 
             End If
 
