@@ -91,6 +91,19 @@ Namespace Jallavik.Tests
             Assert.Contains("R(ND)", cWaste.ToStringExternal("AB!&04&02", 1))
         End Sub
 
+        ''' <summary>The RTF card writes a risk estimate stored in the newer code (SRv3) with the values it holds.</summary>
+        <Fact>
+        Public Sub RtfCardWritesTheValuesOfANewerEstimateCode()
+            Dim domain As AppDomain = AppDomain.CreateDomain("CEMEstimateRtf", Nothing, AppDomain.CurrentDomain.SetupInformation)
+            Try
+                Dim run As EstimateRtfRun = CType(domain.CreateInstanceAndUnwrap(GetType(EstimateRtfRun).Assembly.FullName, GetType(EstimateRtfRun).FullName), EstimateRtfRun)
+                Dim sText As String = run.InitialEstimate("SRv3;P01;03;05;03;03;11;00;00;//")
+                Assert.Contains("Se(03) | Fr(05) + Pr(03) + Av(03) = Cl(11)", sText)
+            Finally
+                AppDomain.Unload(domain)
+            End Try
+        End Sub
+
         ''' <summary>
         ''' The log window's settings show the saving that is stored: to a file when the buffer is full, with no
         ''' idle flush (not the defaults that choosing the file destination gives).
@@ -116,6 +129,18 @@ Namespace Jallavik.Tests
             End Try
         End Sub
 
+    End Class
+
+    ''' <summary>The machinery program's application, started in a domain of its own, writing a risk row's field as its RTF card does.</summary>
+    Public Class EstimateRtfRun
+        Inherits MarshalByRefObject
+
+        Public Function InitialEstimate(ByVal sStima As String) As String
+            BaseApp.Current(GetType(Jallavik.Macchine.App.CEMApp)).Start(New String() {})
+            Dim rowVR As cemfuDataSet.docFTASSchedaVRRow = New cemfuDataSet().docFTASSchedaVR.NewdocFTASSchedaVRRow()
+            rowVR.StimaRischioIniziale = sStima
+            Return New Jallavik.Macchine.Core.Export.clPreviewRTF().GetVRFields(Jallavik.Macchine.Core.Export.enASFieldTypes.StimaRischio1, rowVR, False)
+        End Function
     End Class
 
 End Namespace

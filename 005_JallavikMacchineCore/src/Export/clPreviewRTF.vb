@@ -894,7 +894,7 @@ Namespace Export
                 ' Estimates containing the "SRv3" marker go to the ISO parser. All others go to
                 ' the CALVIVAN parser.
                 If sStima.Contains("SRv3") Then
-                  Dim iso As New clISOStimaParser
+                  Dim iso As New clISOStimaParser(sStima)
                   GetVRFields = iso.ToFormattedString("RTF") & sNota
                 Else
                   Dim calvivan As New clCALVIVANStimaParser
