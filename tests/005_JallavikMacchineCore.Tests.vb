@@ -104,6 +104,29 @@ Namespace Jallavik.Tests
             End Try
         End Sub
 
+        ''' <summary>A download on a profile that asks for credentials goes with the user name and password its handler gives.</summary>
+        <Fact>
+        Public Sub ADownloadGoesWithTheCredentialsTheHandlerGives()
+            BaseApp.Current(GetType(FrameworkTestApp)).Start(New String() {})
+            Dim cProfile As New Jallavik.Macchine.Core.Files.Sharing.clFileSharingProfile With {
+                .Protocol = Jallavik.Macchine.Core.Files.Sharing.enProtocol.FtpDownload,
+                .Login = Jallavik.Macchine.Core.Files.Sharing.enLoginType.CredentialsRequired}
+            Dim rlAdded As MyDownloader.Core.ResourceLocation = Nothing
+            Dim hAdded As EventHandler(Of MyDownloader.Core.DownloaderEventArgs) = Sub(s, e) rlAdded = e.Downloader.ResourceLocation
+            AddHandler MyDownloader.Core.DownloadManager.Instance.DownloadAdded, hAdded
+            Try
+                Assert.True(cProfile.AppendDownload(Guid.NewGuid(), IO.Path.GetTempFileName(), "ftp://127.0.0.1:1/cartelli.zip",
+                    Sub(s, e)
+                        e.UserName = "mrossi"
+                        e.Password = "Officine1"
+                    End Sub, Nothing))
+            Finally
+                RemoveHandler MyDownloader.Core.DownloadManager.Instance.DownloadAdded, hAdded
+            End Try
+            Assert.Equal("mrossi", rlAdded.Login)
+            Assert.Equal("Officine1", rlAdded.Password)
+        End Sub
+
         ''' <summary>
         ''' The log window's settings show the saving that is stored: to a file when the buffer is full, with no
         ''' idle flush (not the defaults that choosing the file destination gives).

@@ -765,17 +765,17 @@ Namespace Files.Sharing
                 rl.Authenticate = True
                 rl.Login = clUtente.CurrentUser.Campi("CI", String.Empty)
                 If deleCredentials Is Nothing Then
-                    boRet = Me.OnCredentialsRequired(rl.Login)
+                    boRet = Me.OnCredentialsRequired(rl.Login, rl)
                 Else
-                    boRet = Me.OnCredentialsRequired(rl.Login, deleCredentials)
+                    boRet = Me.OnCredentialsRequired(rl.Login, deleCredentials, rl)
                 End If
             ElseIf Me.Login = enLoginType.CredentialsRequired Then
                 rl.Authenticate = True
                 ' Without a suggested name the handler is told no username is known.
                 If deleCredentials Is Nothing Then
-                    boRet = Me.OnCredentialsRequired()
+                    boRet = Me.OnCredentialsRequired(rl)
                 Else
-                    boRet = Me.OnCredentialsRequired(deleCredentials)
+                    boRet = Me.OnCredentialsRequired(deleCredentials, rl)
                 End If
             End If
 
@@ -815,8 +815,9 @@ Namespace Files.Sharing
         ''' disponibili attraverso gli argomenti.
         ''' </summary>
         ''' <param name="sUserName">Il nome utente suggerito.</param>
+        ''' <param name="rl">La risorsa che riceve nome utente e password forniti.</param>
         ''' <returns>True se le credenziali sono disponibili.</returns>
-        Friend Function OnCredentialsRequired(ByVal sUserName As String) As Boolean
+        Friend Function OnCredentialsRequired(ByVal sUserName As String, Optional ByVal rl As MyDownloader.Core.ResourceLocation = Nothing) As Boolean
             Dim boCredentialsFound As Boolean = False
             ' With no subscriber, credentials count as unavailable. The second argument is True
             ' only when a name is suggested. A handler refuses by setting Cancel.
@@ -824,6 +825,7 @@ Namespace Files.Sharing
                 Dim clArgs As New CredentialsRequiredEventArgs(sUserName, Not String.IsNullOrEmpty(sUserName))
                 RaiseEvent CredentialsRequired(Me, clArgs)
                 boCredentialsFound = Not clArgs.Cancel
+                If rl IsNot Nothing Then rl.Login = clArgs.UserName : rl.Password = clArgs.Password
             End If
             Return boCredentialsFound
         End Function
@@ -831,9 +833,10 @@ Namespace Files.Sharing
         ''' <summary>
         ''' Richiama OnCredentialsRequired(String) passando senza suggerimento.
         ''' </summary>
+        ''' <param name="rl">La risorsa che riceve nome utente e password forniti.</param>
         ''' <returns>True se le credenziali sono disponibili.</returns>
-        Friend Function OnCredentialsRequired() As Boolean
-            Return OnCredentialsRequired(String.Empty)
+        Friend Function OnCredentialsRequired(Optional ByVal rl As MyDownloader.Core.ResourceLocation = Nothing) As Boolean
+            Return OnCredentialsRequired(String.Empty, rl)
         End Function
 
         ''' <summary>
@@ -842,14 +845,16 @@ Namespace Files.Sharing
         ''' </summary>
         ''' <param name="sUserName">Il nome utente suggerito.</param>
         ''' <param name="delEvent">Il delegate che accoglie l'evento.</param>
+        ''' <param name="rl">La risorsa che riceve nome utente e password forniti.</param>
         ''' <returns>True se le credenziali sono disponibili.</returns>
-        Friend Function OnCredentialsRequired(ByVal sUserName As String, ByVal delEvent As EventHandler(Of CredentialsRequiredEventArgs)) As Boolean
+        Friend Function OnCredentialsRequired(ByVal sUserName As String, ByVal delEvent As EventHandler(Of CredentialsRequiredEventArgs), Optional ByVal rl As MyDownloader.Core.ResourceLocation = Nothing) As Boolean
             Dim boCredentialsFound As Boolean = False
             ' A Nothing delegate means credentials are unavailable.
             If delEvent IsNot Nothing Then
                 Dim clArgs As New CredentialsRequiredEventArgs(sUserName, Not String.IsNullOrEmpty(sUserName))
                 delEvent.Invoke(Me, clArgs)
                 boCredentialsFound = Not clArgs.Cancel
+                If rl IsNot Nothing Then rl.Login = clArgs.UserName : rl.Password = clArgs.Password
             End If
             Return boCredentialsFound
         End Function
@@ -859,9 +864,10 @@ Namespace Files.Sharing
         ''' disponibili attraverso gli argomenti.
         ''' </summary>
         ''' <param name="delEvent">Il delegate che accoglie l'evento.</param>
+        ''' <param name="rl">La risorsa che riceve nome utente e password forniti.</param>
         ''' <returns>True se le credenziali sono disponibili.</returns>
-        Friend Function OnCredentialsRequired(ByVal delEvent As EventHandler(Of CredentialsRequiredEventArgs)) As Boolean
-            Return OnCredentialsRequired(String.Empty, delEvent)
+        Friend Function OnCredentialsRequired(ByVal delEvent As EventHandler(Of CredentialsRequiredEventArgs), Optional ByVal rl As MyDownloader.Core.ResourceLocation = Nothing) As Boolean
+            Return OnCredentialsRequired(String.Empty, delEvent, rl)
         End Function
 
         Public ReadOnly Events As New EventHandlerList()
