@@ -4,7 +4,7 @@ Imports Jallavik.Macchine.Datasets
 
 Namespace Jallavik.Tests
 
-    ''' <summary>The machinery program's File menu: export and import of machines and norms.</summary>
+    ''' <summary>The machinery program's File menu: export and import of machines and norms, import of collections.</summary>
     Public Class MachineExportImportTests
 
         ''' <summary>
@@ -40,6 +40,22 @@ Namespace Jallavik.Tests
                     End Using
                     Return True
                 End Function)
+        End Sub
+
+        ''' <summary>File > Importa > Raccolta lists only the collections of the file browsed last, not those of the one before.</summary>
+        <Fact>
+        Public Sub ASecondFileBrowsedListsOnlyItsOwnCollections()
+            Dim sFolder As String = NewTempFolder("tImpRaccolte")
+            Dim sFiles As String() = {IO.Path.Combine(sFolder, "meccanici.imp"), IO.Path.Combine(sFolder, "elettrici.imp")}
+            For k As Integer = 0 To 1
+                Dim dsFile As New cemfuDataSet()
+                dsFile.norPericoloGruppoView.AddnorPericoloGruppoViewRow("IT", {"Rischi meccanici", "Rischi elettrici"}(k), 3)
+                Using fs As New IO.FileStream(sFiles(k), IO.FileMode.Create), z As New IO.Compression.DeflateStream(fs, IO.Compression.CompressionMode.Compress)
+                    dsFile.WriteXml(z)
+                End Using
+            Next
+            Dim seen As String() = RunBehindTheCheck(Of MachineExportImportRun, String())("tImpRaccolteRun", False, Function(run, cs, g) run.BrowseCollections(cs, sFiles))
+            Assert.Equal({"Rischi meccanici", "Rischi elettrici"}, seen)
         End Sub
 
         ''' <summary>
@@ -192,6 +208,38 @@ Namespace Jallavik.Tests
                     Return False
                 End Function)
         End Sub
+
+        ''' <summary>
+        ''' File > Importa > Raccolta: browses each file in turn in the same window; returns, for each, the collections then
+        ''' listed (their names as the list shows them, joined by |), and closes the window.
+        ''' </summary>
+        Public Function BrowseCollections(ByVal sConnection As String, ByVal sFiles As String()) As String()
+            Dim seen As New List(Of String)
+            Dim iStep As Integer = 0
+            RunProgram(sConnection,
+                Function(ds As cemfuDataSet, frmMain As Form) As Boolean
+                    Dim frmImp As Form = Shown("frmImportRaccoltaGenerica")
+                    Dim frmDia As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso f IsNot frmImp AndAlso f.Modal)
+                    If seen.Count = sFiles.Length Then Return frmImp Is Nothing
+                    If iStep = 0 Then
+                        iStep = 1
+                        MenuItem(frmMain, "mnuFileImportCollection").PerformClick()
+                    ElseIf iStep Mod 2 = 1 Then
+                        ' The window, with the file browsed before listed.
+                        If frmImp Is Nothing OrElse frmDia IsNot Nothing OrElse (iStep > 1 AndAlso Not frmImp.Controls.Find("grdPreview", True).First().Enabled) Then Return False
+                        If iStep > 1 Then seen.Add(String.Join("|", CType(frmImp.Controls.Find("grdPreview", True).First(), ListView).Items.Cast(Of ListViewItem)().Select(Function(r) r.SubItems(1).Text)))
+                        iStep += 1
+                        CType(frmImp.Controls.Find(If(seen.Count < sFiles.Length, "buBrowse", "buCancel"), True).First(), Button).PerformClick()
+                    Else
+                        If frmDia Is Nothing Then Return False
+                        AllControls(frmDia).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown AndAlso c.Visible).Text = sFiles(iStep \ 2 - 1)
+                        iStep += 1
+                        AllControls(frmDia).OfType(Of Button)().First(Function(b) b.Visible AndAlso b.Text.Replace("&", "") = "Open" OrElse b.Text.Replace("&", "") = "Apri").PerformClick()
+                    End If
+                    Return False
+                End Function)
+            Return seen.ToArray()
+        End Function
 
         ''' <summary>File > Importa > Macchina: opens the file, checks all its machines and presses OK.</summary>
         Public Sub ImportMachine(ByVal sConnection As String, ByVal sFile As String)

@@ -191,6 +191,8 @@ Public Class frmImportRaccoltaGenerica
             grdPreview.SetDataSource(Nothing, String.Empty)
             grdPreview.Enabled = False
             grdPreview.SelectedIndex = -1
+            ' The list holds only the collections of the file now chosen.
+            dtSource.Rows.Clear()
             ' Each preview loads the file into a new dataset, so this file's rows are not merged
             ' into a previous one.
             InternalCommand.dsExternal = dsTempData
