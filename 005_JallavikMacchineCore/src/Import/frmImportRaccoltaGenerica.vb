@@ -197,6 +197,8 @@ Public Class frmImportRaccoltaGenerica
             ' into a previous one.
             InternalCommand.dsExternal = dsTempData
             InternalCommand.FileName = txtFileName.Text
+            ' Clearing isLoaded drops the version check cached for the file read before.
+            InternalCommand.isLoaded = False
             labPreview.Text = BaseApp.GetString("Raccolte contenute nel file:")
             
             If InternalCommand.LoadFile Then
