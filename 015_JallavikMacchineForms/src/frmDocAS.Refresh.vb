@@ -231,7 +231,6 @@ Partial Public Class frmDocAS
                     If Not SelectedRow.IsLocalizzazionePericoloNull Then
                         strValue = SelectedRow.LocalizzazionePericolo
                     End If
-                ' Both fields show the row's Note.
                 Case enASFieldTypes.Note
                     If Not SelectedRow.IsNoteNull Then
                         strValue = SelectedRow.Note
@@ -325,7 +324,6 @@ Partial Public Class frmDocAS
             priRefreshVRDetails(enASFieldTypes.StimaRischio1)
             priRefreshVRDetails(enASFieldTypes.StimaRischio2)
             priRefreshVRDetails(enASFieldTypes.Requisiti)
-            priRefreshVRDetails(enASFieldTypes.Note)
         Else
             grdVR.CellValue(enASFieldTypes.CondizioneOperativa) = String.Empty
             grdVR.CellValue(enASFieldTypes.Indicazioni) = String.Empty
@@ -338,7 +336,6 @@ Partial Public Class frmDocAS
             grdVR.CellValue(enASFieldTypes.StimaRischio1) = String.Empty
             grdVR.CellValue(enASFieldTypes.StimaRischio2) = String.Empty
             grdVR.CellValue(enASFieldTypes.Requisiti) = String.Empty
-            grdVR.CellValue(enASFieldTypes.Note) = String.Empty
         End If
 #Enable Warning BC42016
     End Sub
