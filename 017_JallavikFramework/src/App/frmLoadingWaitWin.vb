@@ -36,7 +36,7 @@ Namespace Jallavik.Framework.App
           If imaIcon64 IsNot Nothing Then frmWaitForm.picIco.Image = imaIcon64
           frmWaitForm.Show()
           frmWaitForm.Refresh()
-        ElseIf frmWaitForm Is Nothing Then
+        ElseIf frmWaitForm Is Nothing AndAlso (thrWait Is Nothing OrElse Not thrWait.IsAlive) Then
           Dim info As New Tuple(Of String, String, Image)(sTitle, sMessage, imaIcon64)
           thrWait = New Threading.Thread(New Threading.ParameterizedThreadStart(AddressOf ShowForm))
           thrWait.Name = "WaitWin"
@@ -75,7 +75,9 @@ Namespace Jallavik.Framework.App
           End If
         End If
 
-        thrWait = Nothing
+        ' A close that finds no form yet keeps the wait thread tracked: its form's timer closes it, and a new
+        ' show in between cancels that close instead of starting a second window.
+        If frmWaitForm IsNot Nothing OrElse boBrutally Then thrWait = Nothing
         frmWaitForm = Nothing
 
       Catch oExc As Exception
