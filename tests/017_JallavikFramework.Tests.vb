@@ -117,7 +117,7 @@ Namespace Jallavik.Tests
 
     End Class
 
-    ''' <summary>017: the DataSet retriever that pages a table of a DataSet.</summary>
+    ''' <summary>017: the DataSet retriever that pages a table of a DataSet, and the search engine over such tables.</summary>
     Public Class FrameworkDataSetRetrieverTests
 
         <Fact>
@@ -135,6 +135,33 @@ Namespace Jallavik.Tests
             dr.WhereADD = "Attivo = True"
 
             Assert.Equal(2, dr.RowCount)
+        End Sub
+
+        <Fact>
+        Public Sub MatchesOfTwoTablesWithTheSameKeyStayTwoResults()
+            BaseApp.Current(GetType(FrameworkTestApp)).Start(New String() {})
+            Dim ds As New System.Data.DataSet()
+            For Each sTable As String In {"SeA", "SeB"}
+                Dim dt As System.Data.DataTable = ds.Tables.Add(sTable)
+                dt.Columns.Add("ID", GetType(Integer))
+                dt.Columns.Add("Nome", GetType(String))
+                dt.Rows.Add(1, "Acme " & sTable)
+            Next
+            Dim eng As New Global.Jallavik.Framework.Data.LINQ.clDataSetSearchEngine(ds)
+            ' The engine lays out its SearchTables, then its SearchColumns, the first time it reads them.
+            eng.Search("acme")
+            For Each sTable As String In {"SeA", "SeB"}
+                BaseApp.Current.LocaleDataSet.Tables("SearchTables").Rows.Add(1, sTable, sTable, "ID", "Nome")
+            Next
+            eng.Search("acme")
+            For Each sTable As String In {"SeA", "SeB"}
+                BaseApp.Current.LocaleDataSet.Tables("SearchColumns").Rows.Add(1, sTable, "Nome", "Nome", GetType(String), "SearchInString")
+            Next
+
+            Assert.True(eng.Search("acme"))
+
+            Assert.Equal(2, eng.ResultsTable.Rows.Count)
+            Assert.Equal("Acme SeB", eng.ResultsTable("SeB").Rows(0)("CI"))
         End Sub
 
     End Class

@@ -577,8 +577,9 @@ Namespace Jallavik.Framework.Data
 
                     '-- primary key
                     colResultKey.AllowDBNull = False
-                    ' Rows.Find on Chiave relies on this key, so there is one row per record key.
-                    tabLocal.PrimaryKey = New DataColumn() {colResultKey}
+                    ' Rows.Find on Chiave and Tabella relies on this key, so there is one row per
+                    ' record key of each table, and equal keys of two tables stay two results.
+                    tabLocal.PrimaryKey = New DataColumn() {colResultKey, tabLocal.Columns("Tabella")}
 
                     '-- add it to the dataset
                     ResultsDataSet.Tables.Add(tabLocal)
@@ -811,7 +812,7 @@ Namespace Jallavik.Framework.Data
                 ' This is raised before RunningState takes its final value, so handlers still see
                 ' Running, Aborting or EndedWithExceptions, and its return value is ignored.
                 ' Contains avoids creating an empty ResultsTable just to count it. The count is of
-                ' distinct result keys, and the seconds are rounded by CInt.
+                ' distinct table and record key pairs, and the seconds are rounded by CInt.
                 OnChangingIndicate(String.Format(sEnd, CInt(sw.Elapsed.TotalSeconds), If(ResultsDataSet.Tables.Contains(RESULTS_TABLE), ResultsTable.Rows.Count, 0)))
 
                 RunningState = stateEnd
@@ -1568,7 +1569,7 @@ Namespace Jallavik.Framework.Data
                                         ' row, so one record yields one result row with one DS
                                         ' paragraph per matching field.
                                         If rowTableResults Is Nothing Then
-                                            rowTableResults = ResultsTable.Rows.Find(CObj(oKey))
+                                            rowTableResults = ResultsTable.Rows.Find(New Object() {oKey, CurrentTableName})
                                         End If
 
                                         If rowTableResults Is Nothing Then
@@ -1684,7 +1685,7 @@ Namespace Jallavik.Framework.Data
                 ' and key as ResultsTable and is created on first use.
                 Dim tabellaPrincipale As DataTable = ResultsTable(rowResult("Tabella"))
                 Dim oKey As Object = CObj(rowResult("Chiave"))
-                Dim rowTableMain As DataRow = tabellaPrincipale.Rows.Find(CObj(oKey))
+                Dim rowTableMain As DataRow = tabellaPrincipale.Rows.Find(New Object() {oKey, rowResult("Tabella")})
 
                 If rowTableMain Is Nothing Then
                     rowTableMain = tabellaPrincipale.NewRow()
