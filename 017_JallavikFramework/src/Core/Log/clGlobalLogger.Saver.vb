@@ -565,7 +565,7 @@ Namespace Jallavik.Framework.Core.Log
                     ' this instance alive and let it save after disposal.
                     RemoveHandler System.Windows.Forms.Application.Idle, AddressOf Application_Idle
                     deleCustomLogEventTriggeredDelegate = Nothing
-                    Logger.UnSubscribe(Me)
+                    If Logger IsNot Nothing Then Logger.UnSubscribe(Me)
 
                     ' Buffered entries not yet saved are discarded; call Save before Dispose to
                     ' keep them.
