@@ -353,6 +353,29 @@ Namespace Jallavik.Tests
             End Using
         End Sub
 
+        ''' <summary>A layout's check column (type 2), with no theme manager, draws True and False with different images.</summary>
+        <Fact>
+        Public Sub CheckColumnWithoutThemeDrawsTrueAndFalseApart()
+            BaseApp.Current(GetType(FrameworkTestApp)).Start(New String() {})
+            Dim t As DataTable = BaseApp.Current.LocaleDataSet.Tables.Add("TableLayout")
+            For Each sCol In {"ID", "CI", "ColumnName", "ColumnText", "ColumnType", "StateTable", "StateColumn", "FillWeight", "MinimumWidth", "Width"}
+                t.Columns.Add(sCol)
+            Next
+            t.Rows.Add(1, "TEST.CHECK", "Fatto", "Fatto", 2)
+            Using lv As New Jallavik.Framework.UI.ucDataListView()
+                Assert.True(lv.LoadLayout("TEST.CHECK"))
+                Dim ren As BrightIdeasSoftware.BaseRenderer = CType(lv.AllColumns(0).Renderer, BrightIdeasSoftware.BaseRenderer)
+                Dim Draw = Function(oValue As Object) As String
+                               Using bmp As New Bitmap(18, 18), g As Graphics = Graphics.FromImage(bmp)
+                                   ren.Aspect = oValue
+                                   ren.Render(g, New Rectangle(0, 0, 18, 18))
+                                   Return String.Join(",", Enumerable.Range(0, 324).Select(Function(i) bmp.GetPixel(i Mod 18, i \ 18).ToArgb()))
+                               End Using
+                           End Function
+                Assert.NotEqual(Draw(True), Draw(False))
+            End Using
+        End Sub
+
     End Class
 
     ''' <summary>017: a user's authorizations, as the programs assign, save and load them.</summary>

@@ -1024,11 +1024,11 @@ Namespace Jallavik.Framework.UI
                                     End If
                                 Case 2
                                     ' True, False and DBNull map to the themed disabled check
-                                    ' images. Without a theme manager all three use the same
-                                    ' resource image.
+                                    ' images. Without a theme manager True uses the checked and
+                                    ' the others the unchecked resource image.
                                     itmCOL.Renderer = New BrightIdeasSoftware.MappedImageRenderer(New Object() {True, If(BaseApp.Current.ThemeMan Is Nothing, My.Resources.chkTDs16, BaseApp.Current.ThemeMan.ApplicationImage(EasyRender.ApplicationUIElement.CheckedDisabled)), _
-                                                                                                                False, If(BaseApp.Current.ThemeMan Is Nothing, My.Resources.chkTDs16, BaseApp.Current.ThemeMan.ApplicationImage(EasyRender.ApplicationUIElement.UncheckedDisabled)), _
-                                                                                                                DBNull.Value, If(BaseApp.Current.ThemeMan Is Nothing, My.Resources.chkTDs16, BaseApp.Current.ThemeMan.ApplicationImage(EasyRender.ApplicationUIElement.UncheckedDisabled))})
+                                                                                                                False, If(BaseApp.Current.ThemeMan Is Nothing, My.Resources.chkFDs16, BaseApp.Current.ThemeMan.ApplicationImage(EasyRender.ApplicationUIElement.UncheckedDisabled)), _
+                                                                                                                DBNull.Value, If(BaseApp.Current.ThemeMan Is Nothing, My.Resources.chkFDs16, BaseApp.Current.ThemeMan.ApplicationImage(EasyRender.ApplicationUIElement.UncheckedDisabled))})
                                     ' ObjectListView draws custom renderers only in owner-draw
                                     ' mode.
                                     Me.OwnerDraw = True

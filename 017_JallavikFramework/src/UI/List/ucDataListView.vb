@@ -1467,15 +1467,16 @@ Namespace Jallavik.Framework.UI.List
                                         End If
 
                                     ' Type 2 draws True, False and DBNull as images. Without a
-                                    ' theme manager all three map to the same resource image.
+                                    ' theme manager True maps to the checked resource image and
+                                    ' the others to the unchecked one.
                                     ' OwnerDraw must be on, or the renderer does not draw.
                                     Case 2
                                         col.Renderer = New BrightIdeasSoftware.MappedImageRenderer(True, _
                                             If(App.BaseApp.Current.ThemeMan Is Nothing, My.Resources.chkTDs16, App.BaseApp.Current.ThemeMan.ApplicationImage(ApplicationUIElement.CheckedDisabled)), _
                                             False, _
-                                            If(App.BaseApp.Current.ThemeMan Is Nothing, My.Resources.chkTDs16, App.BaseApp.Current.ThemeMan.ApplicationImage(ApplicationUIElement.UncheckedDisabled)), _
+                                            If(App.BaseApp.Current.ThemeMan Is Nothing, My.Resources.chkFDs16, App.BaseApp.Current.ThemeMan.ApplicationImage(ApplicationUIElement.UncheckedDisabled)), _
                                             DBNull.Value, _
-                                            If(App.BaseApp.Current.ThemeMan Is Nothing, My.Resources.chkTDs16, App.BaseApp.Current.ThemeMan.ApplicationImage(ApplicationUIElement.UncheckedDisabled)))
+                                            If(App.BaseApp.Current.ThemeMan Is Nothing, My.Resources.chkFDs16, App.BaseApp.Current.ThemeMan.ApplicationImage(ApplicationUIElement.UncheckedDisabled)))
                                         MyBase.OwnerDraw = True
                                     Case 4
                                         ' Colonna immagine
