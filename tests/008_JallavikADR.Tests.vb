@@ -104,6 +104,20 @@ Namespace Jallavik.Tests
             System.Data.SQLite.SQLiteConnection.ClearAllPools()
         End Sub
 
+        <Fact>
+        Public Sub ExemptionCheckKeepsAnIncompatiblePairAfterALaterWarning()
+            ' The ONU's label 3 is barred with the row's 2.1; its label 8 with 2.1 only needs a look
+            Dim ds As New Jallavik.ADR.Datasets.adrdataDataSet
+            ds.adrCompatibilita.AddadrCompatibilitaRow(1, "3-2.1", 1)
+            ds.adrCompatibilita.AddadrCompatibilitaRow(2, "8-2.1", 255)
+            Dim rowONU = ds.ONU.NewONURow()
+            rowONU.ONU = "1203" : rowONU.Etichetta1 = "3" : rowONU.Etichetta2 = "8"
+            Dim lisDocs As New List(Of Jallavik.ADR.Entities.Main.DocEsenzione) From {New Jallavik.ADR.Entities.Main.DocEsenzione With {.Selezionato = True, .ONU = "1965", .Etichetta1 = "2.1"}}
+            Dim res = Jallavik.ADR.Extensions.CheckCompatibilityLabels(lisDocs, rowONU)
+            Assert.Equal(14002, res.ErrorCode)
+            Assert.False(res.UserConfirm)
+        End Sub
+
     End Class
 
 End Namespace

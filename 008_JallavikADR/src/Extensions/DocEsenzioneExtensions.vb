@@ -235,9 +235,9 @@ Namespace Extensions
             Dim strFilter As String = String.Format(" CI = '{0}' ", strCI.Replace("'", "''"))
             Dim boOK As Boolean = False
 
-            ' Divieto 0 means compatible. 255 is compatible but sets 14255 with UserConfirm and
-            ' adds a line. Other values leave boOK unchanged, so a pair with no accepting row
-            ' counts as incompatible.
+            ' Divieto 0 means compatible. 255 is compatible but sets 14255 with UserConfirm, unless
+            ' an incompatible pair has already set 14002, and adds a line. Other values leave boOK
+            ' unchanged, so a pair with no accepting row counts as incompatible.
             For Each rowCOMP As adrdataDataSet.adrCompatibilitaRow In adsData.adrCompatibilita.Select(strFilter)
               Select Case rowCOMP.Divieto
                 Case 0
@@ -245,8 +245,10 @@ Namespace Extensions
                 Case 255
                   ' Warning ma compatibile.
                   boOK = True
-                  iErrCode = 14255
-                  boErrUs = True
+                  If Not (iErrCode = 14002) Then
+                    iErrCode = 14255
+                    boErrUs = True
+                  End If
                   If (sbDetails Is Nothing) Then
                     sbDetails = New System.Text.StringBuilder(1024)
                   Else
@@ -264,6 +266,7 @@ Namespace Extensions
               ' On an incompatible pair, the remaining document labels for this ONU label are
               ' skipped. The next ONU label is still checked.
               iErrCode = 14002
+              boErrUs = False
               If (sbDetails Is Nothing) Then
                 sbDetails = New System.Text.StringBuilder(1024)
               Else
