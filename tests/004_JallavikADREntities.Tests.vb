@@ -146,6 +146,23 @@ Namespace Jallavik.Tests
             End Using
         End Sub
 
+        ''' <summary>The parameters set on the query generator narrow the list that the query name alone asks for.</summary>
+        <Fact>
+        Public Sub QueryByNameKeepsTheParametersSetBefore()
+            Dim file = NewMainDatabase("adrman-query",
+                "CREATE TABLE Doc (GUID UNIQUEIDENTIFIER PRIMARY KEY, GUIDP_Azienda UNIQUEIDENTIFIER, GUIDP_Consulente UNIQUEIDENTIFIER, " &
+                "Stato TEXT, dtDoc DATETIME, Tipo TEXT NOT NULL, CI TEXT, Revisione TEXT, DS TEXT)")
+            Dim gAzienda = Guid.NewGuid()
+            Using adr As adrman = MainConnection("adrman-query", file).DbContextFactory.Create()
+                For Each g In {gAzienda, Guid.NewGuid()}
+                    adr.Doc.Add(New Doc With {.GUID = Guid.NewGuid(), .GUIDP_Azienda = g, .Stato = "ABI", .Tipo = "REL"})
+                Next
+                adr.SaveChanges()
+                Dim gen As New Global.Jallavik.ADR.Entities.Utilities.ManLinqQueryGenerator(adr) With {.Parameters = New Dictionary(Of String, Object) From {{"GuidAzienda", gAzienda}}}
+                Assert.Single(gen.GenerateQueries("Doc")(0).Cast(Of Object)())
+            End Using
+        End Sub
+
     End Class
 
 End Namespace

@@ -78,13 +78,11 @@ Namespace Entities
         ''' </summary>
         ''' <remarks>La funzione genera le query supponendo che l'insieme di parametri sia quello già caricato nella proprietà <see cref="Parameters"/> e le query con chiave <paramref name="sQueryName"/>.</remarks>
         Public Overridable Function GenerateQueries(sQueryName As String) As List(Of IEnumerable)
-            ' This overload always resets Parameters to Nothing before generating. The
-            ' implementation therefore receives no caller parameters and has to set up its own
-            ' defaults.
+            ' Parameters is left as the caller set it (Nothing if it was never set), so the
+            ' implementation generates with the caller's parameters.
             Me.Name = sQueryName
-            Me.Parameters = Nothing
-            ' Name and Parameters keep the values set here, so a later call to the parameterless
-            ' overload reuses them.
+            ' Name keeps the value set here, so a later call to the parameterless overload reuses
+            ' it.
             Return GenerateQueries()
         End Function
 
