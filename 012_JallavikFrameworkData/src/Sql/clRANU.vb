@@ -1192,13 +1192,18 @@ Namespace Sql
 
     Public Function DetachDatabase() As Boolean
       Dim sDBFile As String = String.Empty
-      Dim sConnectionString As String = String.Format("Data Source=(LocalDB)\v11.0;Initial Catalog=master;Integrated Security=True")
+      Dim sConnectionString As String = BaseApp.Current.ConnectionMan(BaseApp.Current.ConnectionKey).MyConnection("DetachDatabase").ConnectionString
       Using conn As New System.Data.SqlClient.SqlConnection(sConnectionString)
         conn.Open()
+        ' The name is the one the server gave the connection's database; the commands run from
+        ' master, since a database cannot be taken offline through a connection that uses it.
+        sDBFile = conn.Database
+        conn.ChangeDatabase("master")
         Dim cmd As System.Data.SqlClient.SqlCommand = conn.CreateCommand()
-        cmd.CommandText = String.Format("ALTER DATABASE [{0}] SET OFFLINE WITH ROLLBACK IMMEDIATE", sDBFile)
+        cmd.CommandText = String.Format("ALTER DATABASE [{0}] SET OFFLINE WITH ROLLBACK IMMEDIATE", sDBFile.Replace("]", "]]"))
         cmd.ExecuteNonQuery()
-        cmd.CommandText = String.Format("exec sp_detach_db '{0}'", sDBFile)
+        cmd.CommandText = "exec sp_detach_db @dbname"
+        cmd.Parameters.Add("@dbname", SqlDbType.NVarChar).Value = sDBFile
         cmd.ExecuteNonQuery()
       End Using
       Return True

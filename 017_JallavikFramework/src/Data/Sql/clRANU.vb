@@ -1363,23 +1363,27 @@ Namespace Jallavik.Framework.Data.Sql
 #Region " Detach and Create database "
 
 		''' <summary>
-		''' Connects to master on the LocalDB instance, because a database cannot be taken offline
-		''' or detached through a connection that uses it. Returns True or throws.
+		''' Connects to the connection's server and database, takes the database's name, then
+		''' changes to master, because a database cannot be taken offline or detached through a
+		''' connection that uses it. Returns True or throws.
 		''' </summary>
 		Public Function DetachDatabase() As Boolean
 
 			Dim LocalDB As String = String.Empty
 
-			Dim connString As String = String.Format("Data Source=(LocalDB)\v11.0;Initial Catalog=master;Integrated Security=True")
+			Dim connString As String = BaseApp.Current.ConnectionMan(BaseApp.Current.ConnectionKey).MyConnection("DetachDatabase").ConnectionString
 			Using connection As SqlConnection = New SqlConnection(connString)
 				connection.Open()
+				LocalDB = connection.Database
+				connection.ChangeDatabase("master")
 
 				Dim command As SqlCommand = connection.CreateCommand()
-				command.CommandText = String.Format("ALTER DATABASE [{0}] SET OFFLINE WITH ROLLBACK IMMEDIATE", LocalDB)
+				command.CommandText = String.Format("ALTER DATABASE [{0}] SET OFFLINE WITH ROLLBACK IMMEDIATE", LocalDB.Replace("]", "]]"))
 
 				command.ExecuteNonQuery()
 
-				command.CommandText = String.Format("exec sp_detach_db '{0}'", LocalDB)
+				command.CommandText = "exec sp_detach_db @dbname"
+				command.Parameters.Add("@dbname", SqlDbType.NVarChar).Value = LocalDB
 
 				command.ExecuteNonQuery()
 			End Using
