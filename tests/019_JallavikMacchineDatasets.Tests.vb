@@ -100,6 +100,13 @@ Namespace Jallavik.Tests
             Assert.Equal(expected, actual)
         End Sub
 
+        ''' <summary>A counter that cannot reach its server gives no number, not the first one.</summary>
+        <Fact>
+        Public Sub Counter_WhenTheServerCannotBeReached_GivesNoNumber()
+            Dim c As New clContatore("Data Source=127.0.0.1,1;Integrated Security=False;Connect Timeout=2", New cemfuDataSet())
+            Assert.Equal(String.Empty, c.GetCounter("Requisito", String.Empty))
+        End Sub
+
     End Class
 
 End Namespace

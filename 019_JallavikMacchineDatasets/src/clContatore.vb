@@ -21,7 +21,8 @@ Public Class clContatore
     ''' <param name="sWhereADD">Condizioni WHERE aggiuntive (senza il WHERE!)</param>
     ''' <returns>Prossimo numero in stringa formattata con 0 a sinistra</returns>
     Public Function GetCounter(ByVal sTableName As String, ByVal sWhereADD As String) As String
-        ' Callers get "001" both for an empty table and when the connection or query fails.
+        ' Callers get "001" for an empty table, and an empty string when the connection or query
+        ' fails, so a failure is never taken for a fresh number.
         Dim sResult As String = "001"
 
         Try
@@ -55,7 +56,7 @@ Public Class clContatore
                 End If
             End Using
         Catch ex As Exception
-
+            sResult = String.Empty
         End Try
 
         'ritorna risultato funzione
