@@ -365,6 +365,8 @@ Public Class frmImportRaccolta
 
 
         Catch ex As Exception
+            ' Reports event 2702 and aborts the import, so buOk_Click raises no 2701.
+            Me.InternalCommand.LastException = ex
         Finally
 
             ' This runs on every exit from the method, including when no collection was selected
