@@ -705,6 +705,8 @@ Namespace Import
             Catch ex As Exception
 
                 BaseApp.Current.GlobalLogger.Append("Export", enGlobalLoggerSeverity.critical, ex)
+                ' Reports event 2702 and aborts the import, so buOk_Click raises no 2701.
+                If cmdImportCommand IsNot Nothing Then cmdImportCommand.LastException = ex
 
             Finally
 
