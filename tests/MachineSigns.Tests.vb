@@ -30,6 +30,16 @@ Namespace Jallavik.Tests
             Assert.Equal({"S1", "S3", "S2"}, sCodes.Skip(1).ToArray())
         End Sub
 
+        ''' <summary>
+        ''' Strumenti > Sposta in > B, with sign S1 of collection A checked, moves it: B's tree then shows it (no sign was
+        ''' moved, as the list switched to B first and dropped the checked signs).
+        ''' </summary>
+        <Fact>
+        Public Sub ACheckedSignMovesToAnotherCollection()
+            Dim sCodes As String() = RunBehindTheCheck(Of SignsRun, String())("tSignsMove", False, Function(run, cs, g) run.CheckedSignMoved(cs))
+            Assert.Contains("S1", sCodes)
+        End Sub
+
     End Class
 
     ''' <summary>Runs the program in its own application domain and works its sign window.</summary>
@@ -91,6 +101,40 @@ Namespace Jallavik.Tests
                     Next
                     sCodes = CType(frmDoc.Controls.Find("tvStruttura", True).First(), TreeView).Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text.Split(" "c)(0)).ToArray()
                     ToolStripItemNamed(frmMain, "tbrSave").PerformClick()
+                    Return False
+                End Function)
+            Return sCodes
+        End Function
+
+        ''' <summary>
+        ''' Adds collections B and A, then sign S1 in A; checks it, moves it to B and answers Sì; returns the codes heading
+        ''' the tree's texts then.
+        ''' </summary>
+        Public Function CheckedSignMoved(ByVal sConnection As String) As String()
+            Dim sCodes As String() = Nothing
+            Dim iStep As Integer = 0
+            RunProgram(sConnection,
+                Function(ds As cemfuDataSet, frmMain As Form) As Boolean
+                    Dim frmDoc As Form = Application.OpenForms.Cast(Of Form)().Concat(AllControls(frmMain).OfType(Of Form)()).FirstOrDefault(Function(f) TypeOf f Is Global.Jallavik.Macchine.Forms.frmDocCartello AndAlso f.Visible)
+                    Dim lisDlg As List(Of Form) = Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso f.Visible AndAlso f.GetType().Name = "frmMsgBox").ToList()
+                    lisDlg.ForEach(Sub(dlg) CType(dlg.Controls.Find("buButton0", True).First(), Button).PerformClick())
+                    If frmDoc Is Nothing Then MenuItem(frmMain, "mnuToolManCartelli").PerformClick() : Return False
+                    Dim tv As TreeView = CType(frmDoc.Controls.Find("tvStruttura", True).First(), TreeView)
+                    iStep += 1
+                    If iStep = 1 Then
+                        For Each sName As String In {"B", "A"}
+                            frmDoc.GetType().GetMethod("AggiungiRaccolta", New Type() {GetType(String)}).Invoke(frmDoc, New Object() {sName})
+                        Next
+                        MenuItem(frmDoc, "mnuNewCartelloAfter").PerformClick()
+                        ToolStripItemNamed(frmDoc, "txtCodice").Text = "S1"
+                        tv.Nodes(1).Checked = True
+                        Dim itm As ToolStripItem = MenuItem(frmDoc, "mnuToolsMoveToB")
+                        frmDoc.BeginInvoke(CType(Sub() itm.PerformClick(), MethodInvoker))
+                    ElseIf iStep > 3 AndAlso lisDlg.Count = 0 Then
+                        sCodes = tv.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text.Split(" "c)(0)).ToArray()
+                        ToolStripItemNamed(frmMain, "tbrSave").PerformClick()
+                        Return True
+                    End If
                     Return False
                 End Function)
             Return sCodes

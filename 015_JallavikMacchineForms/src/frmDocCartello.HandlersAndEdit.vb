@@ -236,6 +236,9 @@ Partial Class frmDocCartello
 
         If nResponse <> Framework.Core.Log.enMsgBoxResult.Yes Then Exit Sub
 
+        ' The list shows the target collection without reloading the tree, so the checked signs
+        ' are still there to be moved; the tree is reloaded once they are.
+        RemoveHandler comRaccolta.SelectedIndexChanged, AddressOf comRaccolta_SelectedIndexChanged
         If String.IsNullOrEmpty(sCIRaccolta) Then
             'RAC: Vuoi creare un nuova raccolta? OK
             sCIRaccolta = Me.AggiungiRaccolta(False)
@@ -250,9 +253,11 @@ Partial Class frmDocCartello
             Next
             Me.comRaccolta.SelectedIndex = nIndex
         End If
+        AddHandler comRaccolta.SelectedIndexChanged, AddressOf comRaccolta_SelectedIndexChanged
 
         If Not String.IsNullOrEmpty(sCIRaccolta) Then
             Dim nChangedCount As Integer = priMultiSetFormatoStatoRaccolta(String.Empty, String.Empty, sCIRaccolta)
+            comRaccolta_SelectedIndexChanged(comRaccolta, EventArgs.Empty)
 
             If nChangedCount = 1 Then
                 Framework.App.BaseApp.Current.EventMan.Generate(12903, sCIRaccolta)
