@@ -313,6 +313,7 @@ Partial Public Class frmDocAS
                     ' Copy must run before priDeleteVR. Copy skips a row whose state is
                     ' Deleted, so the reverse order would put no entry data on the clipboard.
                     Copy()
+                    If Not bCopiaRiuscita Then Return
                     priDeleteVR(SelectedRow)
                     priRefreshVRList(SelectedCard)
                 End If
@@ -333,7 +334,11 @@ Partial Public Class frmDocAS
         End Get
     End Property
 
+    ' Set by Copy only once the clipboard holds the data, so Cut deletes nothing otherwise.
+    Private bCopiaRiuscita As Boolean = False
+
     Public Sub Copy() Implements ISupportsEdit.Copy
+        bCopiaRiuscita = False
         Try
             If CanCopy Then
                 Dim oDTO As New DataObject
@@ -404,6 +409,7 @@ Partial Public Class frmDocAS
                     End If
                     oDTO.SetData(CLIPFORMAT, False, oDS)
                     Clipboard.SetDataObject(oDTO)
+                    bCopiaRiuscita = True
                 End Using
             End If
         Catch ex As Exception
