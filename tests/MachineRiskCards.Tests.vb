@@ -18,6 +18,11 @@ Namespace Jallavik.Tests
             Dim result As String() = RunBehindTheCheck(Of RiskCardsRun, String())("tVR1Analysis", True, Function(run, cs, gMacchina) run.AddAnalysisToRequirement(cs, gMacchina))
             Assert.Equal(New String() {"Misure di protezione|Cartelli", "Misure di protezione|Cartelli"}, result)
         End Sub
+        ''' <summary>The same with a hazard field: a hazard chosen in it, renamed and chosen again, is refused.</summary>
+        <Fact>
+        Public Sub AHazardChosenAgainInAnAnalysisIsLinkedOnce()
+            Assert.Equal("False True 1", RunBehindTheCheck(Of RiskCardsRun, String)("tVR1Hazard", True, Function(run, cs, gMacchina) run.ChooseHazardTwice(cs, gMacchina)))
+        End Sub
     End Class
 
     ''' <summary>Works a machine's VR1 in the program run behind the licence check.</summary>
@@ -81,6 +86,45 @@ Namespace Jallavik.Tests
                     Return False
                 End Function)
             Return lisResult.ToArray()
+        End Function
+
+        ''' <summary>Hands a hazard twice, renamed between, to the VR1's SelectMasterPericolo for its analysis's hazard field.</summary>
+        Public Function ChooseHazardTwice(ByVal cs As String, ByVal gMacchina As Guid) As String
+            Dim sResult As String = Nothing, iStep As Integer = 0
+            Using cn As New SqlClient.SqlConnection(cs), cmd As New SqlClient.SqlCommand("INSERT INTO docFTVRSchedaARCampo (GUID, GUIDP_AR, Ordine, Stato, Tipo) VALUES (NEWID(), '2b08192d-ae24-40a6-9a8c-8c5caa6eea77', 3, 'RWR', 'PER')", cn)
+                cn.Open() : cmd.ExecuteNonQuery()
+            End Using
+            RunProgram(cs,
+                Function(ds As cemfuDataSet, frmMain As Form) As Boolean
+                    Dim frmDoc As frmDocVRVR1 = Application.OpenForms.OfType(Of frmDocVRVR1)().FirstOrDefault(Function(f) f.Visible)
+                    If iStep > 0 AndAlso frmDoc Is Nothing Then Return False
+                    iStep += 1
+                    If iStep = 1 Then
+                        Global.Jallavik.Macchine.App.DataObjectFactoryAssistant.Instance("cemfu.sqlclient").GenerateDefaultFT(ds, gMacchina)
+                        Global.Jallavik.Macchine.Core.WinManager.WinManager.Current.Open(New Global.Jallavik.Framework.UI.FormManager.Events.OpenDocFormEventArgs("DOCFTVR.VR1", ds.FascicoloTecnico.First(Function(r) r.Tipo = "VR1").GUID))
+                    ElseIf iStep = 3 Then
+                        Dim tree As Control = frmDoc.Controls.Find("tvStruttura", True).Last()
+                        tree.GetType().GetProperty("SelectedNode").SetValue(tree, FindNode(tree, Function(tag) tag.ToString().Contains("1.2")))
+                    ElseIf iStep = 4 Then
+                        Dim buStatus As ToolStripDropDownItem = CType(ToolStripItemNamed(frmDoc, "buNodeStatus"), ToolStripDropDownItem)
+                        buStatus.ShowDropDown()
+                        buStatus.DropDownItems("mnuApp001").PerformClick()
+                    ElseIf iStep = 5 Then
+                        Dim rowCampo = CType(frmDoc.ConsumerDataSource, cemfuDataSet).docFTVRSchedaARCampo.Last(Function(r) r.Tipo = "PER")
+                        Dim rowP As cemfuDataSet.norPericoloRow = ds.norPericolo.NewnorPericoloRow()
+                        rowP.GUID = Guid.NewGuid() : rowP.Tipo = "PER" : rowP.Titolo = "Urto" : rowP.NumerazioneInterna = 1 : rowP.NumerazioneInternaCopia = 0
+                        ds.norPericolo.AddnorPericoloRow(rowP)
+                        Dim e As New Global.Jallavik.Framework.CancelEventArgs(Of cemfuDataSet.norPericoloRow)(rowP), del = frmDoc.CommandDelegate("SelectMasterPericolo")
+                        del(rowCampo, e)
+                        sResult = e.Cancel & " "
+                        rowP.Titolo = "Urto 2"
+                        del(rowCampo, e)
+                        sResult &= e.Cancel & " " & rowCampo.GetrelARCampoPericoloRows().Length
+                        rowCampo.Table.DataSet.RejectChanges()
+                    End If
+                    Return iStep = 5
+                End Function)
+            Return sResult
         End Function
     End Class
 

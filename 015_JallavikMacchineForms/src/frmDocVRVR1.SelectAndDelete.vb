@@ -52,10 +52,12 @@ Partial Public Class frmDocVRVR1
                     Dim Stato As String = If(rowPericolo.IsStatoNull, "CRE", rowPericolo.Stato)
                     ' Cerca il legame: deve esistere in caso di deselect o CRE o SHA ma già legato.
                     Dim tblRel As relARCampoPericoloDataTable = cemfuDS.relARCampoPericolo
-                    ' The existing link is looked up with the GUID of the row passed in, not with
-                    ' the shadow's GUID.
+                    ' The existing link is looked up with the GUID of the row passed in; a master
+                    ' being selected is also already linked when the field holds one of its shadows.
                     Dim rowRel As relARCampoPericoloRow = tblRel.FindByGUIDP_ARCampoGUID_norPericolo _
                         (rowARCampo.GUID, rowPericolo.GUID)
+                    If (rowRel Is Nothing AndAlso boSelect AndAlso Stato <> "SHA") Then rowRel = rowARCampo.GetrelARCampoPericoloRows().FirstOrDefault( _
+                        Function(r) r.norPericoloRow IsNot Nothing AndAlso Not r.norPericoloRow.IsGUIDP_norPericoloMasterNull AndAlso r.norPericoloRow.GUIDP_norPericoloMaster = rowPericolo.GUID)
                     ' DataTable.Rows still counts deleted rows until AcceptChanges, so with 3
                     ' links of which 1 is deleted the new order is 4, not 3.
                     Dim iNewOrder As Integer = tblRel.Rows.Count + 1
