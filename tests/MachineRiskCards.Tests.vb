@@ -18,10 +18,10 @@ Namespace Jallavik.Tests
             Dim result As String() = RunBehindTheCheck(Of RiskCardsRun, String())("tVR1Analysis", True, Function(run, cs, gMacchina) run.AddAnalysisToRequirement(cs, gMacchina))
             Assert.Equal(New String() {"Misure di protezione|Cartelli", "Misure di protezione|Cartelli"}, result)
         End Sub
-        ''' <summary>The same with a hazard field: a hazard chosen in it, renamed and chosen again, is refused.</summary>
+        ''' <summary>The same with a hazard field: a hazard chosen in it, renamed and chosen again, is refused; a sign chosen twice in the signs field likewise.</summary>
         <Fact>
         Public Sub AHazardChosenAgainInAnAnalysisIsLinkedOnce()
-            Assert.Equal("False True 1", RunBehindTheCheck(Of RiskCardsRun, String)("tVR1Hazard", True, Function(run, cs, gMacchina) run.ChooseHazardTwice(cs, gMacchina)))
+            Assert.Equal("False True 1 False True 1", RunBehindTheCheck(Of RiskCardsRun, String)("tVR1Hazard", True, Function(run, cs, gMacchina) run.ChooseHazardTwice(cs, gMacchina)))
         End Sub
     End Class
 
@@ -88,7 +88,7 @@ Namespace Jallavik.Tests
             Return lisResult.ToArray()
         End Function
 
-        ''' <summary>Hands a hazard twice, renamed between, to the VR1's SelectMasterPericolo for its analysis's hazard field.</summary>
+        ''' <summary>Hands a hazard twice, renamed between, to the VR1's SelectMasterPericolo for its analysis's hazard field, then a sign twice to SelectMasterCartello for its signs field.</summary>
         Public Function ChooseHazardTwice(ByVal cs As String, ByVal gMacchina As Guid) As String
             Dim sResult As String = Nothing, iStep As Integer = 0
             Using cn As New SqlClient.SqlConnection(cs), cmd As New SqlClient.SqlCommand("INSERT INTO docFTVRSchedaARCampo (GUID, GUIDP_AR, Ordine, Stato, Tipo) VALUES (NEWID(), '2b08192d-ae24-40a6-9a8c-8c5caa6eea77', 3, 'RWR', 'PER')", cn)
@@ -120,6 +120,15 @@ Namespace Jallavik.Tests
                         rowP.Titolo = "Urto 2"
                         del(rowCampo, e)
                         sResult &= e.Cancel & " " & rowCampo.GetrelARCampoPericoloRows().Length
+                        Dim rowCar = CType(frmDoc.ConsumerDataSource, cemfuDataSet).docFTVRSchedaARCampo.Last(Function(r) r.Tipo = "CAR")
+                        Dim rowC As cemfuDataSet.norCartelloRow = ds.norCartello.NewnorCartelloRow()
+                        rowC.GUID = Guid.NewGuid() : rowC.CI = "S1" : rowC.NumerazioneInterna = 1 : rowC.NumerazioneInternaCopia = 0
+                        ds.norCartello.AddnorCartelloRow(rowC)
+                        Dim eC As New Global.Jallavik.Framework.CancelEventArgs(Of cemfuDataSet.norCartelloRow)(rowC), delC = frmDoc.CommandDelegate("SelectMasterCartello")
+                        delC(rowCar, eC)
+                        sResult &= " " & eC.Cancel
+                        delC(rowCar, eC)
+                        sResult &= " " & eC.Cancel & " " & rowCar.GetrelARCampoCartelloRows().Length
                         rowCampo.Table.DataSet.RejectChanges()
                     End If
                     Return iStep = 5

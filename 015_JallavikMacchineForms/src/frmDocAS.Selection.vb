@@ -671,6 +671,8 @@ Partial Public Class frmDocAS
 				relRow = myData.relVRPericolo
 				' Looked up before creating, so the same VR/hazard pair is never added twice.
 				rowRel = relRow.FindByGUIDP_VRGUID_norPericolo(rowVR.GUID, rowPericolo.GUID)
+				' A master being selected is also already linked when the entry holds one of its shadows.
+				If rowRel Is Nothing AndAlso boSelect AndAlso sStato <> "SHA" Then rowRel = rowVR.GetrelVRPericoloRows().FirstOrDefault(Function(r) r.norPericoloRow IsNot Nothing AndAlso Not r.norPericoloRow.IsGUIDP_norPericoloMasterNull AndAlso r.norPericoloRow.GUIDP_norPericoloMaster = rowPericolo.GUID)
 				If boSelect = True Then
 					If rowRel Is Nothing Then
 						rowNew = rowPericolo
@@ -735,6 +737,8 @@ Partial Public Class frmDocAS
 
 				relRow = myData.relVRCartello
 				rowRel = relRow.FindByGUIDP_VRGUID_norCartello(rowVR.GUID, rowCartello.GUID)
+				' A master being selected is also already linked when the entry holds one of its shadows.
+				If rowRel Is Nothing AndAlso boSelect AndAlso sStato <> "SHA" Then rowRel = rowVR.GetrelVRCartelloRows().FirstOrDefault(Function(r) r.norCartelloRow IsNot Nothing AndAlso Not r.norCartelloRow.IsGUIDP_norCartelloMasterNull AndAlso r.norCartelloRow.GUIDP_norCartelloMaster = rowCartello.GUID)
 				If boSelect = True Then
 					If rowRel Is Nothing Then
 						rowNew = rowCartello

@@ -543,6 +543,8 @@ Partial Public Class frmDocVRVR1
                         Dim sStatoCartello As String = If(rowCartello.IsStatoNull, "CRE", rowCartello.Stato)
                         Dim rowsRelCampoCartello As cemfuDataSet.relARCampoCartelloDataTable = .relARCampoCartello
                         Dim rowRelCampoCartello As cemfuDataSet.relARCampoCartelloRow = rowsRelCampoCartello.FindByGUIDP_ARCampoGUID_norCartello(rowARCampo.GUID, rowCartello.GUID)
+                        ' A master being selected is also already linked when the field holds one of its shadows.
+                        If rowRelCampoCartello Is Nothing AndAlso boSelect AndAlso sStatoCartello <> "SHA" Then rowRelCampoCartello = rowARCampo.GetrelARCampoCartelloRows().FirstOrDefault(Function(r) r.norCartelloRow IsNot Nothing AndAlso Not r.norCartelloRow.IsGUIDP_norCartelloMasterNull AndAlso r.norCartelloRow.GUIDP_norCartelloMaster = rowCartello.GUID)
                         ' Rows.Count covers every row of the link table, deleted rows included,
                         ' and is not limited to this field. For example, 4 rows with one deleted
                         ' gives order 5.

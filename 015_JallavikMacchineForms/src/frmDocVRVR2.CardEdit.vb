@@ -388,6 +388,8 @@ Partial Public Class frmDocVRVR2
                     Dim sStatoNewDef = If(rowCartello.IsStatoNull, "CRE", rowCartello.Stato)
                     Dim dt As cemfuDataSet.relARCampoCartelloDataTable = ds.relARCampoCartello
                     Dim rowRelSearch As cemfuDataSet.relARCampoCartelloRow = dt.FindByGUIDP_ARCampoGUID_norCartello(rowARCampo.GUID, rowCartello.GUID)
+                    ' A master being selected is also already linked when the field holds one of its shadows.
+                    If rowRelSearch Is Nothing AndAlso boSelect AndAlso sStatoNewDef <> "SHA" Then rowRelSearch = rowARCampo.GetrelARCampoCartelloRows().FirstOrDefault(Function(r) r.norCartelloRow IsNot Nothing AndAlso Not r.norCartelloRow.IsGUIDP_norCartelloMasterNull AndAlso r.norCartelloRow.GUIDP_norCartelloMaster = rowCartello.GUID)
                     ' Ordine is the table's row count plus one, deleted rows included, so the
                     ' link sorts after every link in the table, not just those of this field.
                     ' For example, 7 rows give 8.
