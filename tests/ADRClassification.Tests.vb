@@ -71,6 +71,17 @@ Namespace Jallavik.Tests
             End Try
         End Sub
 
+        ''' <summary>The summary's substance name set to Nothing is cleared, as an empty name is.</summary>
+        <Fact>
+        Public Sub SummaryNameSetToNothingIsCleared()
+            AdrEntitiesTestApp.Ensure()
+            Using uInfo As New Global.Jallavik.ADR.Core.UI.ucClassRiepilogoHtml With {.NullFieldText = "(nessun valore)"}
+                uInfo.ONUDS = "Benzina"
+                uInfo.ONUDS = Nothing
+                Assert.Equal(String.Empty, uInfo.ONUDS)
+            End Using
+        End Sub
+
     End Class
 
 End Namespace

@@ -320,9 +320,9 @@ Namespace Core.UI
 
     Public Property ONUDS As String
       Set(value As String)
-        ' The placeholder text is stored as given. Any other value is stored in upper case, so
-        ' setting the same name in a different case is not a change.
-        If value <> NullFieldText Then value = value.ToUpperInvariant
+        ' Nothing clears the name, and the placeholder text is stored as given. Any other value is
+        ' stored in upper case, so setting the same name in a different case is not a change.
+        If value IsNot Nothing AndAlso value <> NullFieldText Then value = value.ToUpperInvariant
         If SetValue(Framework.App.BaseApp.GetString("Denominazione [2]"), value) Then
           Aggiorna()
         End If
