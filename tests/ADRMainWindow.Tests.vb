@@ -125,6 +125,18 @@ Namespace Jallavik.Tests
             End Try
         End Sub
 
+        ''' <summary>The notices panel in HTML, made taller, gives its page the panel's new height.</summary>
+        <Fact>
+        Public Sub HtmlNoticesPanelMadeTallerGivesItsPageTheNewHeight()
+            AdrEntitiesTestApp.Ensure()
+            Using frm As New Global.Jallavik.ADR.Core.frmPanelIndicate("Indicate.HTML") With {.Size = New Size(300, 200)}
+                frm.HelpHTMLText = "Avviso"
+                Dim htm = frm.Controls.OfType(Of Global.Jallavik.Framework.UI.HtmlRenderer.WinForms.HtmlPanel)().Single()
+                frm.Height = 400
+                Assert.Contains(Global.Jallavik.ADR.Core.UI.HtmlRenderer.ADRHtmlRenderingHelper.DefaultHeightSize(htm, 20), htm.Text)
+            End Using
+        End Sub
+
     End Class
 
 End Namespace

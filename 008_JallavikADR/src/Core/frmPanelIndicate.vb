@@ -152,8 +152,11 @@ Public Class frmPanelIndicate
 
     Private Sub frmPanelIndicate_Resize(sender As Object, e As System.EventArgs)
 
-        ' Reassigning runs the setter again, reloading the box from its own Rtf.
-        Me.HelpRTFText = Me.HelpRTFText
+        ' The setter formats the text again only when it differs, so the stored text is emptied first:
+        ' the HTML then takes the panel's new height.
+        Dim sText As String = Me.sHelpHTMLText
+        Me.sHelpHTMLText = Nothing
+        Me.HelpHTMLText = sText
 
     End Sub
 
