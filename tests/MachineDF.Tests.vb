@@ -51,6 +51,21 @@ Namespace Jallavik.Tests
                 AppDomain.Unload(domain)
             End Try
         End Sub
+
+        ''' <summary>A declaration of conformity's other directives typed on two lines print as two paragraphs, the second whole.</summary>
+        <Fact>
+        Public Sub ADeclarationsOtherDirectivesKeepTheirSecondLine()
+            Assert.Contains("Alfa\par Beta", PreviewDC1("Alfa" & Environment.NewLine & "Beta")(0))
+        End Sub
+
+        Private Shared Function PreviewDC1(ByVal sAltre As String) As String()
+            Dim domain As AppDomain = AppDomain.CreateDomain("CEMDC1Preview", Nothing, AppDomain.CurrentDomain.SetupInformation)
+            Try
+                Return CType(domain.CreateInstanceAndUnwrap(GetType(MachineDFRun).Assembly.FullName, GetType(MachineDFRun).FullName), MachineDFRun).PreviewDC1(sAltre)
+            Finally
+                AppDomain.Unload(domain)
+            End Try
+        End Function
     End Class
 
     ''' <summary>Works the declaration of incorporation's window in the program, started in an application domain of its own.</summary>
@@ -142,6 +157,21 @@ Namespace Jallavik.Tests
             rowDC.dtDoc = Now
             ds.docFTDC.AdddocFTDCRow(rowDC)
             Return New Global.Jallavik.Macchine.Core.Export.RTF.clDCPreviewRTF(Of cemfuDataSet.docFTDCRow)() With {.Localizzazione = "IT"}.ToFormattedString(rowDC)
+        End Function
+
+        ''' <summary>
+        ''' After PreviewDC4 (which starts the program's windows), previews a declaration with no norm and those other
+        ''' directives; returns the RTF and the locale table the preview read its labels from.
+        ''' </summary>
+        Public Function PreviewDC1(ByVal sAltre As String) As String()
+            PreviewDC4(String.Empty)
+            Dim ds As New cemfuDataSet()
+            Dim rowDC As cemfuDataSet.docFTDCRow = ds.docFTDC.NewdocFTDCRow()
+            rowDC.GUID = Guid.NewGuid()
+            rowDC.AltreDirettive = sAltre
+            ds.docFTDC.AdddocFTDCRow(rowDC)
+            Dim clPreview As New Global.Jallavik.Macchine.Core.Export.RTF.clDCPreviewRTF(Of cemfuDataSet.docFTDCRow)() With {.Localizzazione = "IT"}
+            Return {clPreview.ToFormattedString(rowDC), clPreview.LocaleTableName}
         End Function
     End Class
 

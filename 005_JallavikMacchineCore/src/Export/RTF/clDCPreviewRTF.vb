@@ -177,7 +177,7 @@ Public Class clDCPreviewRTF(Of TDataRow As docFTDCRow)
 
         ' Environment.NewLine is swapped for the RTF paragraph control word so that each line
         ' typed by the user becomes its own paragraph. Other line break forms are left unchanged.
-        If Not rowSource.IsAltreDirettiveNull Then strAltreDirettive = rowSource.AltreDirettive.Replace(Environment.NewLine, "\par")
+        If Not rowSource.IsAltreDirettiveNull Then strAltreDirettive = rowSource.AltreDirettive.Replace(Environment.NewLine, "\par ")
 
         If Not rowSource.IsNormeTDSNull Then aNorme(0) = rowSource.NormeTDS
         If Not rowSource.IsNormeNDSNull Then aNorme(1) = rowSource.NormeNDS
