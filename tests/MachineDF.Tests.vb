@@ -58,6 +58,12 @@ Namespace Jallavik.Tests
             Assert.Contains("Alfa\par Beta", PreviewDC1("Alfa" & Environment.NewLine & "Beta")(0))
         End Sub
 
+        ''' <summary>A declaration of conformity with no norm prints form 1 (98/37/CE), so its labels come from form 1's table.</summary>
+        <Fact>
+        Public Sub ADeclarationWithNoNormReadsItsLabelsFromFormOne()
+            Assert.Equal("ReportDC1", PreviewDC1(String.Empty)(1))
+        End Sub
+
         Private Shared Function PreviewDC1(ByVal sAltre As String) As String()
             Dim domain As AppDomain = AppDomain.CreateDomain("CEMDC1Preview", Nothing, AppDomain.CurrentDomain.SetupInformation)
             Try

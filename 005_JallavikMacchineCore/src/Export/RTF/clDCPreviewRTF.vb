@@ -60,10 +60,11 @@ Public Class clDCPreviewRTF(Of TDataRow As docFTDCRow)
                                            ByVal dsCEM As cemfuDataSet, _
                                            ByVal rowDoc As FascicoloTecnicoRow, _
                                            ByVal rowHeader As ReportHeaderViewerRow)
-        ' The defaults select form 1. If GUID_Norma is null, they stay in effect and
-        ' sLocaleTableName is not touched.
+        ' The defaults select form 1 and its ReportDC1 labels. If GUID_Norma is null, they stay
+        ' in effect.
         Dim iNormativa As Integer = 1
         Dim strLocaleTable As String = "ProprietaDC1"
+        sLocaleTableName = "ReportDC1"
         Dim aUte(6) As String
         Dim aMac(7) As String
         Dim iOrgGUID As Integer = 0
