@@ -42,6 +42,14 @@ Namespace Jallavik.Tests
                 End Function)
         End Sub
 
+        ''' <summary>A machine exported from an export window whose list holds no pending rows is still written to its file.</summary>
+        <Fact>
+        Public Sub AMachineExportedWithNoPendingRowsIsWritten()
+            Dim sFile As String = IO.Path.Combine(NewTempFolder("tMacExpNone"), "MAC-01.xml")
+            Assert.True(RunBehindTheCheck(Of MachineExportImportRun, Boolean)("tMacExpNoneDb", True, Function(run, cs, gMacchina) run.ExportUnlisted(cs, gMacchina, sFile)))
+            Assert.True(IO.File.Exists(sFile))
+        End Sub
+
         ''' <summary>File > Importa > Raccolta lists only the collections of the file browsed last, not those of the one before.</summary>
         <Fact>
         Public Sub ASecondFileBrowsedListsOnlyItsOwnCollections()
@@ -164,6 +172,29 @@ Namespace Jallavik.Tests
                     Return False
                 End Function)
             Return sListed
+        End Function
+
+        ''' <summary>
+        ''' Builds the machine's technical file and exports the machine, as File > Esporta > Macchina does, from an export
+        ''' window never shown (so nothing is pending in its list); returns whether the export ran.
+        ''' </summary>
+        Public Function ExportUnlisted(ByVal sConnection As String, ByVal gMacchina As Guid, ByVal sFile As String) As Boolean
+            Dim boRes As Boolean = False, iStep As Integer = 0
+            RunProgram(sConnection,
+                Function(ds As cemfuDataSet, frmMain As Form) As Boolean
+                    If iStep = 0 Then
+                        iStep = STEP_END
+                        Assert.True(Global.Jallavik.Macchine.App.DataObjectFactoryAssistant.Instance("cemfu.sqlclient").GenerateDefaultFT(ds, gMacchina))
+                        Dim frm As New Global.Jallavik.Macchine.Core.Export.frmExportMacchina(False) With {.FileName = sFile, .SelectedKeys = New List(Of Guid) From {gMacchina}}
+                        ' Returns once the steps below have closed its progress window.
+                        boRes = Global.Jallavik.Macchine.Core.WinManager.WinManager.Current.OpenPerfExport(New Global.Jallavik.Macchine.Core.WinManager.Events.OpenProFormConsumerEventArgs(frm.DataMemberTable, Guid.Empty, frm.Parameters) With {.ParentConsumer = frm})
+                        Return Not boRes
+                    End If
+                    If iStep = STEP_END AndAlso Shown("frmMsgBox") Is Nothing Then Return False
+                    iStep = STEP_END + 1
+                    Return CloseTheEnd()
+                End Function)
+            Return boRes
         End Function
 
         ''' <summary>

@@ -1917,7 +1917,7 @@ Namespace WinManager
                     ' Ricopiatura dei dati del consumer nel dataset per export
                     ' con forzatura sulla DataTable
 
-                    Dim dschanges As DataSet = args.ParentConsumer.ConsumerDataSource.GetChanges
+                    Dim dschanges As DataSet = If(args.ParentConsumer.ConsumerDataSource.GetChanges, New DataSet)
                     For Each dtbl As DataTable In dschanges.Tables
                         For Each drow As DataRow In dtbl.Rows
                             dsexport.Tables(dtbl.TableName).ImportRow(drow)
