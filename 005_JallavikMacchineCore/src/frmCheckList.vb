@@ -325,8 +325,8 @@ Public Class frmCheckList
         End If
 
         If Not tn Is Nothing Then
-            If boEventi Then
-                ' When boEventi is True, the selection below does not open a window, because
+            If Not boEventi Then
+                ' When boEventi is False, the selection below does not open a window, because
                 ' AfterSelect sees the "!" mark.
                 tvCheckList.Tag = "!"
             End If

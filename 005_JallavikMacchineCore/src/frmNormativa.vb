@@ -457,9 +457,9 @@ Public Class frmNormativa
         End If
 
         If goNode Is Nothing = False Then
-            ' Despite its name, a True boEventi suppresses the AfterSelect action for this
-            ' selection.
-            If boEventi Then tvNormativa.Tag = "!"
+            ' Without boEventi the AfterSelect action is suppressed for this selection, so
+            ' nothing is opened.
+            If Not boEventi Then tvNormativa.Tag = "!"
 
             tvNormativa.SelectedNode = goNode
             goNode.EnsureVisible()
