@@ -152,6 +152,22 @@ Namespace Jallavik.Tests
             End Try
         End Sub
 
+        ''' <summary>News that finish loading while the home shows another page leave that page shown (no jump to the news).</summary>
+        <Theory>
+        <InlineData(GetType(Jallavik.Macchine.Core.clHomeGenerator))>
+        Public Sub NewsLoadedWhileAnotherPageIsShownLeaveThatPage(tHome As Type)
+            BaseApp.Current(GetType(FrameworkTestApp)).Start(New String() {})
+            Dim gen As Jallavik.Macchine.Core.absHomeGenerator = CType(Activator.CreateInstance(tHome), Jallavik.Macchine.Core.absHomeGenerator)
+            gen.GetType().GetProperty("TempFile").SetValue(gen, IO.Path.GetTempFileName())
+            GetType(Jallavik.Macchine.Core.absHomeGenerator).GetProperty("FavouriteNodes", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(gen, New DOL.DHtml.DHtmlParser.DHtmlGeneralParser().Parse("<div></div>")(0), {"content"})
+            Dim lisPages As New List(Of Integer)
+            AddHandler gen.eRefresh, Sub(i) lisPages.Add(i)
+            gen.GoToPage(Jallavik.Macchine.Core.absHomeGenerator.enHomeMenu.Home)
+            ' The news thread's work, run here as it ends.
+            tHome.GetMethod("priGeneraHTMLNews", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(gen, Nothing)
+            Assert.Equal(New Integer() {0}, lisPages.ToArray())
+        End Sub
+
     End Class
 
     ''' <summary>The machinery program's application, started in a domain of its own, writing a risk row's field as its RTF card does.</summary>

@@ -527,6 +527,7 @@ Public Class clHomeGenerator
 
   Public Overrides Function GoToPage(ByVal iPagina As Integer, ByVal boAutoRefresh As Boolean, ByVal ParamArray sPara() As String) As Boolean
     Dim boRet As Boolean = False
+    Me.iPaginaCorrente = iPagina
     Me.sbDocumentText = New StringBuilder(1024)
     Try
       'Svuotiamo la sidebar
@@ -1612,9 +1613,10 @@ Public Class clHomeGenerator
       sb.AppendLine("<h2>Errore di caricamento</h2>")
       sb.AppendFormat("<p>{0}</p>", WebUtility.HtmlEncode(ex.Message))
     Finally
-      'Salviamo l'html in una variabile associata, forziamo il refresh della pagina di News
+      'Salviamo l'html in una variabile associata, rifacciamo la pagina di News (sul thread della UI) solo se e' quella mostrata
       Me.sLoadedNews = sb.ToString
-      Me.GoToPage(clHomeGenerator.enHomeMenu.News)
+      Dim delRefresh As New MethodInvoker(Sub() If Me.iPaginaCorrente = clHomeGenerator.enHomeMenu.News Then Me.GoToPage(clHomeGenerator.enHomeMenu.News))
+      If clThreadSafeCalls.InvokeRequired Then clThreadSafeCalls.Invoke(delRefresh) Else delRefresh()
       If boNewsError Then
         Me.sLoadedNews = String.Empty
         Me.thrBackgroundNews = Nothing
@@ -2255,6 +2257,7 @@ Public Class clHomeGenerator
   Private sLoadedStore As String
   Private Const RESULTS_PER_PAGE As Integer = 20
   Private iSearchPageIndex As Integer
+  Private iPaginaCorrente As Integer
   Private lisSearchPages As IList(Of String)
   Private boInit As Boolean
   Private cFactory As DataObjectFactory
