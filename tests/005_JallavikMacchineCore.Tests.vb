@@ -155,6 +155,7 @@ Namespace Jallavik.Tests
         ''' <summary>News that finish loading while the home shows another page leave that page shown (no jump to the news).</summary>
         <Theory>
         <InlineData(GetType(Jallavik.Macchine.Core.clHomeGenerator))>
+        <InlineData(GetType(Jallavik.Macchine.Core.clHomeGeneratorClassic))>
         Public Sub NewsLoadedWhileAnotherPageIsShownLeaveThatPage(tHome As Type)
             BaseApp.Current(GetType(FrameworkTestApp)).Start(New String() {})
             Dim gen As Jallavik.Macchine.Core.absHomeGenerator = CType(Activator.CreateInstance(tHome), Jallavik.Macchine.Core.absHomeGenerator)

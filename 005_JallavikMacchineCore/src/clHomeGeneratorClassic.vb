@@ -74,6 +74,11 @@ Partial Public Class clHomeGeneratorClassic
     ''' </summary>
     Private sLoadedNews As String = String.Empty
 
+    ''' <summary>
+    ''' Pagina mostrata (l'ultima chiesta a GoToPage)
+    ''' </summary>
+    Private iPaginaCorrente As Integer = 0
+
 #End Region
 
 #Region " Gestione pagine risultati "
@@ -550,6 +555,7 @@ Partial Public Class clHomeGeneratorClassic
 
     Public Overrides Function GoToPage(ByVal iPagina As Integer, ByVal boAutoRefresh As Boolean, ByVal ParamArray sPara() As String) As Boolean
         Dim boGoTo As Boolean = False
+        iPaginaCorrente = iPagina
         sbDocumentText = New StringBuilder(1024)
         Try
             'Aggiorno il menù checkato
@@ -1034,8 +1040,9 @@ Partial Public Class clHomeGeneratorClassic
             sbNews.Append("<h3>Testo delle news</h3>")
             sbNews.Append(strNewsHTML)
             sLoadedNews = sbNews.ToString
-            'Refresha la home se ero in visualizzazione delle news
-            GoToPage(enHomeMenu.Store)
+            'Refresha la home (sul thread della UI) se ero in visualizzazione delle news
+            Dim delRefresh As New MethodInvoker(Sub() If iPaginaCorrente = enHomeMenu.Store Then GoToPage(enHomeMenu.Store))
+            If Jallavik.Framework.UI.clThreadSafeCalls.InvokeRequired Then Jallavik.Framework.UI.clThreadSafeCalls.Invoke(delRefresh) Else delRefresh()
         Catch ex As System.Exception
             BaseApp.Current.GlobalLogger.Append(ex)
             thrBackgroundNews = Nothing
