@@ -253,6 +253,21 @@ Namespace Jallavik.Tests
             End Using
         End Sub
 
+        <Fact>
+        Public Sub LoadLayout_NameWithNoRows_ShowsNoColumnOfThePreviousLayout()
+            FormManagerTests.StartedApp()
+            Dim t As DataTable = BaseApp.Current.LocaleDataSet.Tables.Add("TableLayout")
+            For Each sCol In {"ID", "CI", "ColumnName", "ColumnText", "ColumnType", "StateTable", "StateColumn", "FillWeight", "MinimumWidth", "Width"}
+                t.Columns.Add(sCol)
+            Next
+            t.Rows.Add(1, "TEST.A", "Nome", "Nome", 0)
+            Using lv As New Jallavik.Framework.UI.List.ucDataListView()
+                Assert.True(lv.LoadLayout("TEST.A"))
+                Assert.True(lv.LoadLayout("TEST.B"))
+                Assert.Equal(0, lv.Columns.Count)
+            End Using
+        End Sub
+
     End Class
 
     ''' <summary>A page of the in-program web pages, registered by its attribute as the pages of 002 and 021 are.</summary>

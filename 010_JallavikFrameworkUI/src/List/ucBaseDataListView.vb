@@ -900,6 +900,8 @@ Public Class ucBaseDataListView : Inherits BrightIdeasSoftware.DataListView
                End If
                Me.RebuildColumns()
                ' ...end Use Layout column
+            Else
+               Me.RebuildColumns()
             End If
             ' ...end new Layout
          End If
