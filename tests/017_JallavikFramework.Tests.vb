@@ -376,6 +376,16 @@ Namespace Jallavik.Tests
             End Using
         End Sub
 
+        <Fact>
+        Public Sub SpringableHostWithCanSpringFalseKeepsItsWidth()
+            Using bar As New System.Windows.Forms.ToolStrip() With {.Width = 600}
+                Dim host As New Jallavik.Framework.UI.Bars.ToolStripSpringableControlHost(New System.Windows.Forms.TextBox() With {.Width = 100})
+                bar.Items.Add(host)
+
+                Assert.Equal(100, host.GetPreferredSize(Size.Empty).Width)
+            End Using
+        End Sub
+
     End Class
 
     ''' <summary>017: a user's authorizations, as the programs assign, save and load them.</summary>

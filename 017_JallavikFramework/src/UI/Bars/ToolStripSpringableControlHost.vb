@@ -11,7 +11,7 @@ Namespace Jallavik.Framework.UI.Bars
 #Region "Functions and Sub"
         ''' <summary>
         ''' Fills the row width left by all other items, split evenly among the items whose
-        ''' CanSpring is True.
+        ''' CanSpring is True. With CanSpring False the host keeps its default size.
         ''' </summary>
         Public Overrides Function GetPreferredSize(constrainingSize As System.Drawing.Size) As System.Drawing.Size
 
@@ -22,7 +22,8 @@ Namespace Jallavik.Framework.UI.Bars
             If Not Me.AutoSize Then Return Me.Size
 
             If Me.IsOnOverflow = True _
-                Or Me.Owner.Orientation = Orientation.Vertical Then
+                Or Me.Owner.Orientation = Orientation.Vertical _
+                Or Me.CanSpring = False Then
 
                 iPreferredSize = MyBase.DefaultSize
 
