@@ -15,13 +15,13 @@ Public MustInherit Class absTag : Implements INavajoTag, IDisposable
 #End Region
 #Region " Events Handlers "
 	''' <summary>
-	''' Adopting a child clears the cached text. A child that already has a parent is rejected, so a
-	''' tag belongs to one tree only.
+	''' Adopting a child clears the cached text. A child built with this tag as parent is accepted; one
+	''' that already has another parent is rejected, so a tag belongs to one tree only.
 	''' </summary>
 	Private Sub Tags_eTagAdded(ByVal sender As Object, ByVal e As EventArgs(Of INavajoTag))
 		Me.ClearCachedText()
 		If Not e.Value Is Nothing Then
-			If Not e.Value.ParentTag Is Nothing Then
+			If Not e.Value.ParentTag Is Nothing AndAlso Not e.Value.ParentTag Is Me Then
 				Throw New Exception("This tag has already a parent tag")
 			End If
 			e.Value.ParentTag = Me
