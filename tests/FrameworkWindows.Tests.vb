@@ -160,6 +160,47 @@ Namespace Jallavik.Tests
             Assert.Same(uAddress, app.MyProxy.ProxyAddress)
         End Sub
 
+        ''' <summary>Answers the next file window: its first type, the file sFile, then its button sButton.</summary>
+        Private Shared Function AnswerFileWindow(sFile As String, sButton As String) As Timer
+            Dim tm As New Timer With {.Interval = 300}
+            AddHandler tm.Tick, Sub()
+                                    Dim dlg As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.Modal)
+                                    If dlg Is Nothing Then Return
+                                    tm.Stop()
+                                    AllControls(dlg).OfType(Of ComboBox)().First(Function(c) c.Visible AndAlso c.DropDownStyle = ComboBoxStyle.DropDownList).SelectedIndex = 0
+                                    AllControls(dlg).OfType(Of ComboBox)().First(Function(c) c.Visible AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = sFile
+                                    AllControls(dlg).OfType(Of Button)().First(Function(b) b.Visible AndAlso b.Text.Replace("&", "") = sButton).PerformClick()
+                                End Sub
+            tm.Start()
+            Return tm
+        End Function
+
+        ''' <summary>The resource editor saves its dataset in its first file type (compressed) and opens it again.</summary>
+        <Fact>
+        Public Sub ResourceEditorSavedCompressedReopensWithItsColumnTypes()
+            StartedApp()
+            Dim sFile As String = IO.Path.Combine(TestSupport.NewTempFolder("editorrisorse"), "risorse.xml")
+            Dim ds As New DataSet("Risorse")
+            ds.Tables.Add("Voci").Columns.Add("Quantita", GetType(Integer))
+            ds.Tables("Voci").Rows.Add(7)
+            Using frm As New Jallavik.Framework.UI.frmEditorRisorse()
+                frm.Show()
+                frm.DataSource = ds
+                frm.ReadOnly = False
+
+                Using AnswerFileWindow(sFile, "Save")
+                    Assert.True(frm.Save())
+                End Using
+                Using AnswerFileWindow(sFile, "Open")
+                    Assert.True(frm.Open())
+                End Using
+
+                Assert.NotSame(ds, frm.DataSource)
+                Assert.Equal(GetType(Integer), frm.DataSource.Tables("Voci").Columns("Quantita").DataType)
+                Assert.Equal(7, frm.DataSource.Tables("Voci").Rows(0)("Quantita"))
+            End Using
+        End Sub
+
     End Class
 
 End Namespace

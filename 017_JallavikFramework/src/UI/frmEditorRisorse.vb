@@ -413,10 +413,9 @@ Public Class frmEditorRisorse
                     Dim bm As New Core.clBLOBMan
 
                     Using MS As New IO.MemoryStream
-                        ' No schema is written before compression, unlike the plain XML branch.
-                        ' Column types of a compressed file are inferred again when it is
-                        ' reopened.
-                        Me.DataSource.WriteXml(MS)
+                        ' The schema is written before compression, as in the plain XML branch,
+                        ' so column types come back when the file is reopened.
+                        Me.DataSource.WriteXml(MS, XmlWriteMode.WriteSchema)
                         bytXML = MS.ToArray
                         MS.Close()
                     End Using
