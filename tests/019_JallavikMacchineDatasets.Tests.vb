@@ -107,6 +107,21 @@ Namespace Jallavik.Tests
             Assert.Equal(String.Empty, c.GetCounter("Requisito", String.Empty))
         End Sub
 
+        ''' <summary>A counter whose stored values cannot be loaded gives no number, not the first one again.</summary>
+        <Fact>
+        Public Sub Counter_WhenTheStoredCountersCannotBeLoaded_GivesNoNumber()
+            ' The table adapters read their connection string from the program's settings.
+            Dim settings = CType(Type.GetType("Jallavik.Macchine.Datasets.My.MySettings, JallavikMacchineDatasets", True).GetProperty("Default").GetValue(Nothing), Configuration.ApplicationSettingsBase)
+            Dim previous As Object = settings("DatabaseConnectionString")
+            Try
+                settings("DatabaseConnectionString") = "Data Source=127.0.0.1,1;Integrated Security=False;Connect Timeout=2"
+                Dim c As New clContatore(CStr(settings("DatabaseConnectionString")), New cemfuDataSet())
+                Assert.Equal(String.Empty, c.GetCounter("FascicoloTecnico.CI"))
+            Finally
+                settings("DatabaseConnectionString") = previous
+            End Try
+        End Sub
+
     End Class
 
 End Namespace

@@ -3,6 +3,7 @@ Imports System.Data.SqlClient
 Public Class clContatore
     Private dsCEM As cemfuDataSet
     Private sConnectionString As String
+    Private flFilled As Boolean
 
     Public Property ConnectionString() As String
         Get
@@ -75,7 +76,9 @@ Public Class clContatore
     ''' contatori sono aritmetici e non di stringa.
     ''' </remarks>
     Public Function GetCounter(ByVal sCounterCI As String) As String
-        ' This is returned unchanged when the code is empty or the lookup fails.
+        ' This is returned unchanged when the code is empty or the lookup fails. When the stored
+        ' counters could not be loaded the result is empty: a counter made anew would restart from
+        ' Minimo and repeat numbers already given.
         Dim sResult As String = "000001"
 
         Try
@@ -83,7 +86,9 @@ Public Class clContatore
             ' result is returned.
             sCounterCI = sCounterCI.ToUpperInvariant()
 
-            If Not String.IsNullOrEmpty(sCounterCI) Then
+            If Not flFilled Then
+                sResult = String.Empty
+            ElseIf Not String.IsNullOrEmpty(sCounterCI) Then
                 'definisce ID contatore
                 Dim iCounterID As Integer = 0
 
@@ -534,7 +539,7 @@ Public Class clContatore
         dsCEM = dsCEMNEW
         sConnectionString = sConnectionStringNEW
 
-        ' The result of Fill is discarded, so a failed load is not reported to the caller.
-        Me.Fill()
+        ' A failed load is kept, so GetCounter gives no number instead of one counted from Minimo.
+        flFilled = Me.Fill()
     End Sub
 End Class
