@@ -122,6 +122,38 @@ Namespace Jallavik.Tests
             End Try
         End Sub
 
+        ''' <summary>Counting the documents by type (here a check list, S60) leaves the technical file's next number as it was.</summary>
+        <Fact>
+        Public Sub CounterStats_LeaveTheTechnicalFileNumberCounterAsItWas()
+            ' Only the stand-in's database is used here, not the program.
+            RunBehindTheCheck(Of ProcessTreeRun, Boolean)("tCounterStats", False,
+                Function(run, cs, gMacchina)
+                    Dim settings = CType(Type.GetType("Jallavik.Macchine.Datasets.My.MySettings, JallavikMacchineDatasets", True).GetProperty("Default").GetValue(Nothing), Configuration.ApplicationSettingsBase)
+                    Dim previous As Object = settings("DatabaseConnectionString")
+                    Try
+                        settings("DatabaseConnectionString") = cs
+                        Using cn As New SqlClient.SqlConnection(cs), cmd As New SqlClient.SqlCommand("INSERT INTO FascicoloTecnico (GUID, Tipo) VALUES (@g, 'S60')", cn)
+                            cmd.Parameters.AddWithValue("@g", Guid.NewGuid())
+                            cn.Open()
+                            cmd.ExecuteNonQuery()
+                        End Using
+                        Dim c As New clContatore(cs, New cemfuDataSet())
+                        Assert.Equal("000001", c.GetCounter("FascicoloTecnico.CI"))
+                        Assert.Equal("000002", c.GetCounter("FascicoloTecnico.CI"))
+                        Assert.True(c.Update())
+                        ' The program's own document types, as its start counts them.
+                        Dim tipo As DataTable = Jallavik.Framework.App.BaseApp.GetResource(Of DataSet)(GetType(Jallavik.Macchine.App.CEMApp).Assembly, "LocalDataSet").Tables("TipoFascicoloTecnico")
+                        Dim stats As New clContatore(cs, New cemfuDataSet())
+                        stats.GetCounterStats(tipo, Nothing, Nothing)
+                        stats.Update()
+                        Assert.Equal("000003", New clContatore(cs, New cemfuDataSet()).GetCounter("FascicoloTecnico.CI"))
+                    Finally
+                        settings("DatabaseConnectionString") = previous
+                    End Try
+                    Return True
+                End Function)
+        End Sub
+
     End Class
 
 End Namespace
