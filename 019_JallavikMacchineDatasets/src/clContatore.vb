@@ -434,6 +434,8 @@ Public Class clContatore
             End Try
         End If
 
+        ' Kept, so GetCounter gives no number instead of one counted from Minimo after a failed load.
+        flFilled = flRes
         Return flRes
     End Function
 
@@ -539,7 +541,6 @@ Public Class clContatore
         dsCEM = dsCEMNEW
         sConnectionString = sConnectionStringNEW
 
-        ' A failed load is kept, so GetCounter gives no number instead of one counted from Minimo.
-        flFilled = Me.Fill()
+        Me.Fill()
     End Sub
 End Class
